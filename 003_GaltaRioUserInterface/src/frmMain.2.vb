@@ -1,0 +1,10 @@
+#Region "Imports"
+
+Imports System.Windows.Forms
+
+
+#End Region
+
+Partial Public Class frmMain
+	Inherits RTLForm
+End Class

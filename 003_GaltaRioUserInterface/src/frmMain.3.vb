@@ -1,0 +1,19 @@
+#Region "Imports"
+Imports GaltaRio.Lib.DI_LibDAL
+Imports GaltaRio.Lib.DI_LibBAL
+Imports GaltaRio.Lib.DI_LibSDMX
+Imports GaltaRio.Lib.DI_LibSDMX.Sdmx
+Imports GaltaRio.Lib.DI_LibSDMX.Utility
+Imports Infragistics.Win.UltraWinGrid
+
+#End Region
+
+Partial Public Class frmMain
+    Inherits GaltaRio.Lib.DI_LibDAL.Utility.RTLForm
+
+#Region " Other routines "
+
+
+#End Region
+
+End Class

@@ -1,0 +1,248 @@
+Option Strict Off
+Option Explicit On
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class frmSDMXRegistryMaster
+    Inherits RTLForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
+    Friend WithEvents PnlTop As System.Windows.Forms.Panel
+    Friend WithEvents Pnltopbarbottom As System.Windows.Forms.Panel
+    Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
+    Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
+    Friend WithEvents PnlMain As System.Windows.Forms.Panel
+    Friend WithEvents PnlSelectedFile As System.Windows.Forms.Panel
+    Friend WithEvents PnlSelectPath As System.Windows.Forms.Panel
+    Friend WithEvents pnlDEOnline As RTLPanel
+    Friend WithEvents lstDataSets As RTLListView
+    Friend WithEvents cmbOnlineDB As System.Windows.Forms.ComboBox
+    Friend WithEvents btnNew As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
+    Friend WithEvents btnDelete As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSDMXRegistryMaster))
+        Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
+        Me.PnlTop = New System.Windows.Forms.Panel
+        Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
+        Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
+        Me.Pnltopbarbottom = New System.Windows.Forms.Panel
+        Me.PnlMain = New System.Windows.Forms.Panel
+        Me.PnlSelectedFile = New System.Windows.Forms.Panel
+        Me.PnlSelectPath = New System.Windows.Forms.Panel
+        Me.pnlDEOnline = New RTLPanel
+        Me.btnDelete = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
+        Me.btnNew = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
+        Me.lstDataSets = New RTLListView
+        Me.cmbOnlineDB = New System.Windows.Forms.ComboBox
+        Me.PnlTop.SuspendLayout()
+        Me.PnlMain.SuspendLayout()
+        Me.pnlDEOnline.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'uc_DI5_NavigationBar1
+        '
+        Me.uc_DI5_NavigationBar1.diprop_BackText = "Back"
+        Me.uc_DI5_NavigationBar1.diprop_ButtonWidthMin = 64
+        Me.uc_DI5_NavigationBar1.diprop_CancelText = "Cancel"
+        Me.uc_DI5_NavigationBar1.diprop_FinishText = "Finish"
+        Me.uc_DI5_NavigationBar1.diprop_GotoText = "Goto"
+        Me.uc_DI5_NavigationBar1.diprop_NextText = "Next"
+        Me.uc_DI5_NavigationBar1.diprop_RTL = False
+        Me.uc_DI5_NavigationBar1.diprop_SelectedItem = Nothing
+        Me.uc_DI5_NavigationBar1.diprop_SetForms = Nothing
+        Me.uc_DI5_NavigationBar1.diprop_ShowtoolTip = True
+        Me.uc_DI5_NavigationBar1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.uc_DI5_NavigationBar1.Location = New System.Drawing.Point(0, 432)
+        Me.uc_DI5_NavigationBar1.Name = "uc_DI5_NavigationBar1"
+        Me.uc_DI5_NavigationBar1.Size = New System.Drawing.Size(664, 48)
+        Me.uc_DI5_NavigationBar1.TabIndex = 9
+        '
+        'PnlTop
+        '
+        Me.PnlTop.Controls.Add(Me.DI5_ToolBar1)
+        Me.PnlTop.Controls.Add(Me.uc_DI5_CaptionBar)
+        Me.PnlTop.Controls.Add(Me.Pnltopbarbottom)
+        Me.PnlTop.Dock = System.Windows.Forms.DockStyle.Top
+        Me.PnlTop.Location = New System.Drawing.Point(0, 0)
+        Me.PnlTop.Name = "PnlTop"
+        Me.PnlTop.Size = New System.Drawing.Size(664, 72)
+        Me.PnlTop.TabIndex = 28
+        '
+        'DI5_ToolBar1
+        '
+        Me.DI5_ToolBar1.diprop_BackColor = System.Drawing.Color.Gray
+        Me.DI5_ToolBar1.diprop_BigToolBar = False
+        Me.DI5_ToolBar1.diprop_HorizontalSpacing = 1
+        Me.DI5_ToolBar1.diprop_RTL = False
+        Me.DI5_ToolBar1.diprop_SearchValue = ""
+        Me.DI5_ToolBar1.diprop_ShowToolTips = True
+        Me.DI5_ToolBar1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DI5_ToolBar1.Location = New System.Drawing.Point(0, 27)
+        Me.DI5_ToolBar1.Name = "DI5_ToolBar1"
+        Me.DI5_ToolBar1.Size = New System.Drawing.Size(664, 44)
+        Me.DI5_ToolBar1.TabIndex = 39
+        '
+        'uc_DI5_CaptionBar
+        '
+        Me.uc_DI5_CaptionBar.BackColor = System.Drawing.Color.White
+        Me.uc_DI5_CaptionBar.diprop_CaptionLeft = "Label1"
+        Me.uc_DI5_CaptionBar.diprop_CaptionRight = ""
+        Me.uc_DI5_CaptionBar.diprop_RTL = False
+        Me.uc_DI5_CaptionBar.Dock = System.Windows.Forms.DockStyle.Top
+        Me.uc_DI5_CaptionBar.Location = New System.Drawing.Point(0, 0)
+        Me.uc_DI5_CaptionBar.Name = "uc_DI5_CaptionBar"
+        Me.uc_DI5_CaptionBar.Size = New System.Drawing.Size(664, 27)
+        Me.uc_DI5_CaptionBar.TabIndex = 38
+        '
+        'Pnltopbarbottom
+        '
+        Me.Pnltopbarbottom.BackColor = System.Drawing.SystemColors.Control
+        Me.Pnltopbarbottom.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Pnltopbarbottom.Location = New System.Drawing.Point(0, 71)
+        Me.Pnltopbarbottom.Name = "Pnltopbarbottom"
+        Me.Pnltopbarbottom.Size = New System.Drawing.Size(664, 1)
+        Me.Pnltopbarbottom.TabIndex = 36
+        '
+        'PnlMain
+        '
+        Me.PnlMain.Controls.Add(Me.PnlSelectedFile)
+        Me.PnlMain.Controls.Add(Me.PnlSelectPath)
+        Me.PnlMain.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PnlMain.Location = New System.Drawing.Point(0, 0)
+        Me.PnlMain.Name = "PnlMain"
+        Me.PnlMain.Size = New System.Drawing.Size(656, 334)
+        Me.PnlMain.TabIndex = 29
+        '
+        'PnlSelectedFile
+        '
+        Me.PnlSelectedFile.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.PnlSelectedFile.Location = New System.Drawing.Point(0, 40)
+        Me.PnlSelectedFile.Name = "PnlSelectedFile"
+        Me.PnlSelectedFile.Size = New System.Drawing.Size(656, 294)
+        Me.PnlSelectedFile.TabIndex = 32
+        '
+        'PnlSelectPath
+        '
+        Me.PnlSelectPath.Dock = System.Windows.Forms.DockStyle.Top
+        Me.PnlSelectPath.Location = New System.Drawing.Point(0, 0)
+        Me.PnlSelectPath.Name = "PnlSelectPath"
+        Me.PnlSelectPath.Size = New System.Drawing.Size(656, 32)
+        Me.PnlSelectPath.TabIndex = 31
+        '
+        'pnlDEOnline
+        '
+        Me.pnlDEOnline.Controls.Add(Me.btnDelete)
+        Me.pnlDEOnline.Controls.Add(Me.btnNew)
+        Me.pnlDEOnline.Controls.Add(Me.lstDataSets)
+        Me.pnlDEOnline.Controls.Add(Me.cmbOnlineDB)
+        Me.pnlDEOnline.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlDEOnline.Location = New System.Drawing.Point(0, 72)
+        Me.pnlDEOnline.Name = "pnlDEOnline"
+        Me.pnlDEOnline.Size = New System.Drawing.Size(664, 360)
+        Me.pnlDEOnline.TabIndex = 25
+        '
+        'btnDelete
+        '
+        Me.btnDelete.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnDelete.BackColor = System.Drawing.Color.Transparent
+        Me.btnDelete.BackColor1 = System.Drawing.Color.Transparent
+        Me.btnDelete.BackColor2 = System.Drawing.Color.Transparent
+        Me.btnDelete.BorderHover = True
+        Me.btnDelete.BorderHoverColor = System.Drawing.Color.Gray
+        Me.btnDelete.BorderNormalColor = System.Drawing.Color.Transparent
+        Me.btnDelete.BorderSelectedColor = System.Drawing.Color.Gray
+        Me.btnDelete.ClickColor1 = System.Drawing.Color.Transparent
+        Me.btnDelete.ClickColor2 = System.Drawing.Color.Transparent
+        Me.btnDelete.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.btnDelete.HoverColor1 = System.Drawing.Color.Transparent
+        Me.btnDelete.HoverColor2 = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.btnDelete.Image = CType(resources.GetObject("btnDelete.Image"), System.Drawing.Image)
+        Me.btnDelete.ImageAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.btnDelete.Location = New System.Drawing.Point(624, 14)
+        Me.btnDelete.Name = "btnDelete"
+        Me.btnDelete.Size = New System.Drawing.Size(20, 20)
+        Me.btnDelete.TabIndex = 42
+        '
+        'btnNew
+        '
+        Me.btnNew.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnNew.BackColor = System.Drawing.Color.Transparent
+        Me.btnNew.BackColor1 = System.Drawing.Color.Transparent
+        Me.btnNew.BackColor2 = System.Drawing.Color.Transparent
+        Me.btnNew.BorderHover = True
+        Me.btnNew.BorderHoverColor = System.Drawing.Color.Gray
+        Me.btnNew.BorderNormalColor = System.Drawing.Color.Transparent
+        Me.btnNew.BorderSelectedColor = System.Drawing.Color.Gray
+        Me.btnNew.ClickColor1 = System.Drawing.Color.Transparent
+        Me.btnNew.ClickColor2 = System.Drawing.Color.Transparent
+        Me.btnNew.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.btnNew.HoverColor1 = System.Drawing.Color.Transparent
+        Me.btnNew.HoverColor2 = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.btnNew.Image = CType(resources.GetObject("btnNew.Image"), System.Drawing.Image)
+        Me.btnNew.ImageAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.btnNew.Location = New System.Drawing.Point(595, 14)
+        Me.btnNew.Name = "btnNew"
+        Me.btnNew.Size = New System.Drawing.Size(20, 20)
+        Me.btnNew.TabIndex = 41
+        '
+        'lstDataSets
+        '
+        Me.lstDataSets.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.lstDataSets.HideSelection = False
+        Me.lstDataSets.Location = New System.Drawing.Point(16, 41)
+        Me.lstDataSets.Name = "lstDataSets"
+        Me.lstDataSets.Size = New System.Drawing.Size(628, 313)
+        Me.lstDataSets.TabIndex = 20
+        Me.lstDataSets.UseCompatibleStateImageBehavior = False
+        Me.lstDataSets.View = System.Windows.Forms.View.List
+        '
+        'cmbOnlineDB
+        '
+        Me.cmbOnlineDB.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmbOnlineDB.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbOnlineDB.DropDownWidth = 620
+        Me.cmbOnlineDB.ItemHeight = 13
+        Me.cmbOnlineDB.Location = New System.Drawing.Point(16, 14)
+        Me.cmbOnlineDB.Name = "cmbOnlineDB"
+        Me.cmbOnlineDB.Size = New System.Drawing.Size(573, 21)
+        Me.cmbOnlineDB.TabIndex = 14
+        '
+        'frmSDMXRegistryMaster
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.BackColor = System.Drawing.Color.White
+        Me.ClientSize = New System.Drawing.Size(664, 480)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.pnlDEOnline)
+        Me.Controls.Add(Me.PnlTop)
+        Me.Controls.Add(Me.uc_DI5_NavigationBar1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.Name = "frmSDMXRegistryMaster"
+        Me.Text = "frmDE_Select"
+        Me.PnlTop.ResumeLayout(False)
+        Me.PnlMain.ResumeLayout(False)
+        Me.pnlDEOnline.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+End Class

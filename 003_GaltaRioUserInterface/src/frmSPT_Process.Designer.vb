@@ -1,0 +1,207 @@
+Partial Class frmSPT_Process
+    Inherits RTLForm
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    Friend WithEvents pnlTop As RTLPanel
+    Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
+    Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
+    Friend WithEvents pnlbottombar As RTLPanel
+    Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
+    Friend WithEvents pnlMain As RTLPanel
+    Friend WithEvents col_location As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lstFile As RTLListView
+    Friend WithEvents txtdBx_Address As System.Windows.Forms.TextBox
+    Friend WithEvents Pnl1 As RTLPanel
+    Friend WithEvents Pnl2 As RTLPanel
+    Friend WithEvents btnopen As System.Windows.Forms.Button
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.pnlTop = New RTLPanel
+        Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
+        Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
+        Me.pnlbottombar = New RTLPanel
+        Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
+        Me.pnlMain = New RTLPanel
+        Me.Pnl2 = New RTLPanel
+        Me.lstFile = New RTLListView
+        Me.col_location = New System.Windows.Forms.ColumnHeader
+        Me.Pnl1 = New RTLPanel
+        Me.btnopen = New System.Windows.Forms.Button
+        Me.txtdBx_Address = New System.Windows.Forms.TextBox
+        Me.pnlTop.SuspendLayout()
+        Me.pnlMain.SuspendLayout()
+        Me.Pnl2.SuspendLayout()
+        Me.Pnl1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'pnlTop
+        '
+        Me.pnlTop.Controls.Add(Me.DI5_ToolBar1)
+        Me.pnlTop.Controls.Add(Me.uc_DI5_CaptionBar)
+        Me.pnlTop.Controls.Add(Me.pnlbottombar)
+        Me.pnlTop.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlTop.Location = New System.Drawing.Point(0, 0)
+        Me.pnlTop.Name = "pnlTop"
+        Me.pnlTop.Size = New System.Drawing.Size(592, 72)
+        Me.pnlTop.TabIndex = 14
+        '
+        'DI5_ToolBar1
+        '
+        Me.DI5_ToolBar1.BackColor = System.Drawing.Color.White
+        Me.DI5_ToolBar1.diprop_BackColor = System.Drawing.Color.WhiteSmoke
+        Me.DI5_ToolBar1.diprop_BigToolBar = False
+        Me.DI5_ToolBar1.diprop_HorizontalSpacing = 1
+        Me.DI5_ToolBar1.diprop_RTL = False
+        Me.DI5_ToolBar1.diprop_SearchValue = ""
+        Me.DI5_ToolBar1.diprop_ShowToolTips = True
+        Me.DI5_ToolBar1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DI5_ToolBar1.Location = New System.Drawing.Point(0, 26)
+        Me.DI5_ToolBar1.Name = "DI5_ToolBar1"
+        Me.DI5_ToolBar1.Size = New System.Drawing.Size(592, 45)
+        Me.DI5_ToolBar1.TabIndex = 50
+        '
+        'uc_DI5_CaptionBar
+        '
+        Me.uc_DI5_CaptionBar.BackColor = System.Drawing.Color.White
+        Me.uc_DI5_CaptionBar.diprop_CaptionLeft = "Label1"
+        Me.uc_DI5_CaptionBar.diprop_CaptionRight = ""
+        Me.uc_DI5_CaptionBar.diprop_RTL = False
+        Me.uc_DI5_CaptionBar.Dock = System.Windows.Forms.DockStyle.Top
+        Me.uc_DI5_CaptionBar.Location = New System.Drawing.Point(0, 0)
+        Me.uc_DI5_CaptionBar.Name = "uc_DI5_CaptionBar"
+        Me.uc_DI5_CaptionBar.Size = New System.Drawing.Size(592, 26)
+        Me.uc_DI5_CaptionBar.TabIndex = 9
+        '
+        'pnlbottombar
+        '
+        Me.pnlbottombar.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlbottombar.Location = New System.Drawing.Point(0, 71)
+        Me.pnlbottombar.Name = "pnlbottombar"
+        Me.pnlbottombar.Size = New System.Drawing.Size(592, 1)
+        Me.pnlbottombar.TabIndex = 10
+        '
+        'uc_DI5_NavigationBar1
+        '
+        Me.uc_DI5_NavigationBar1.diprop_BackText = "Back"
+        Me.uc_DI5_NavigationBar1.diprop_ButtonWidthMin = 64
+        Me.uc_DI5_NavigationBar1.diprop_CancelText = "Cancel"
+        Me.uc_DI5_NavigationBar1.diprop_FinishText = "Finish"
+        Me.uc_DI5_NavigationBar1.diprop_GotoText = "Goto"
+        Me.uc_DI5_NavigationBar1.diprop_NextText = "Next"
+        Me.uc_DI5_NavigationBar1.diprop_RTL = False
+        Me.uc_DI5_NavigationBar1.diprop_SelectedItem = Nothing
+        Me.uc_DI5_NavigationBar1.diprop_SetForms = Nothing
+        Me.uc_DI5_NavigationBar1.diprop_ShowtoolTip = True
+        Me.uc_DI5_NavigationBar1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.uc_DI5_NavigationBar1.Location = New System.Drawing.Point(0, 472)
+        Me.uc_DI5_NavigationBar1.Name = "uc_DI5_NavigationBar1"
+        Me.uc_DI5_NavigationBar1.Size = New System.Drawing.Size(592, 48)
+        Me.uc_DI5_NavigationBar1.TabIndex = 15
+        '
+        'pnlMain
+        '
+        Me.pnlMain.Controls.Add(Me.Pnl2)
+        Me.pnlMain.Controls.Add(Me.Pnl1)
+        Me.pnlMain.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlMain.Location = New System.Drawing.Point(0, 72)
+        Me.pnlMain.Name = "pnlMain"
+        Me.pnlMain.Size = New System.Drawing.Size(592, 400)
+        Me.pnlMain.TabIndex = 16
+        '
+        'Pnl2
+        '
+        Me.Pnl2.Controls.Add(Me.lstFile)
+        Me.Pnl2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Pnl2.Location = New System.Drawing.Point(0, 40)
+        Me.Pnl2.Name = "Pnl2"
+        Me.Pnl2.Size = New System.Drawing.Size(592, 360)
+        Me.Pnl2.TabIndex = 15
+        '
+        'lstFile
+        '
+        Me.lstFile.Activation = System.Windows.Forms.ItemActivation.OneClick
+        Me.lstFile.AllowDrop = True
+        Me.lstFile.AutoArrange = False
+        Me.lstFile.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.lstFile.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.col_location})
+        Me.lstFile.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.lstFile.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lstFile.GridLines = True
+        Me.lstFile.Location = New System.Drawing.Point(0, 0)
+        Me.lstFile.Name = "lstFile"
+        Me.lstFile.Size = New System.Drawing.Size(592, 360)
+        Me.lstFile.TabIndex = 11
+        Me.lstFile.View = System.Windows.Forms.View.Details
+        '
+        'col_location
+        '
+        Me.col_location.Text = "#Location"
+        Me.col_location.Width = 581
+        '
+        'Pnl1
+        '
+        Me.Pnl1.Controls.Add(Me.btnopen)
+        Me.Pnl1.Controls.Add(Me.txtdBx_Address)
+        Me.Pnl1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Pnl1.Location = New System.Drawing.Point(0, 0)
+        Me.Pnl1.Name = "Pnl1"
+        Me.Pnl1.Size = New System.Drawing.Size(592, 40)
+        Me.Pnl1.TabIndex = 14
+        '
+        'btnopen
+        '
+        Me.btnopen.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnopen.BackColor = System.Drawing.SystemColors.Control
+        Me.btnopen.Enabled = False
+        Me.btnopen.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.btnopen.Location = New System.Drawing.Point(555, 7)
+        Me.btnopen.Name = "btnopen"
+        Me.btnopen.Size = New System.Drawing.Size(25, 21)
+        Me.btnopen.TabIndex = 36
+        Me.btnopen.Text = "..."
+        '
+        'txtdBx_Address
+        '
+        Me.txtdBx_Address.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtdBx_Address.Enabled = False
+        Me.txtdBx_Address.Location = New System.Drawing.Point(8, 8)
+        Me.txtdBx_Address.Name = "txtdBx_Address"
+        Me.txtdBx_Address.Size = New System.Drawing.Size(544, 20)
+        Me.txtdBx_Address.TabIndex = 13
+        Me.txtdBx_Address.Text = ""
+        '
+        'frmSPT_Process
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.BackColor = System.Drawing.Color.White
+        Me.ClientSize = New System.Drawing.Size(592, 520)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.pnlMain)
+        Me.Controls.Add(Me.uc_DI5_NavigationBar1)
+        Me.Controls.Add(Me.pnlTop)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.Name = "frmSPT_Process"
+        Me.Text = "frmSPT_Process"
+        Me.pnlTop.ResumeLayout(False)
+        Me.pnlMain.ResumeLayout(False)
+        Me.Pnl2.ResumeLayout(False)
+        Me.Pnl1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,578 @@
+#Region "Imports statements"
+Imports System.IO
+Imports GaltaRio.Lib.DI_LibRTL
+Imports DI5_ToolBar
+Imports DI5_ToolBar.DI5_ToolBar
+Imports System.Data.Odbc
+Imports System.ComponentModel
+Imports Infragistics.Win.UltraWinGrid
+Imports System.Runtime.InteropServices
+#End Region
+
+Partial Public Class frmMapping
+    Inherits RTLForm
+
+#Region " Windows Form Designer generated code "
+
+#End Region
+
+
+#Region " Variable declarations "
+
+#End Region
+
+#Region " Build Validation dataview and export into Spreadsheet coding starts here "
+    'Function is used to export file in Excel File
+    Public Sub buildDesXLSFile(ByRef oDataTable As DataTable, ByVal sfilename As String, ByRef xlWorkBook As Excel.Workbook, ByVal sSheet_Prefix As String, ByRef iSheetNo As Integer, ByVal iTableIndex As Integer)
+        ' Loop to check nos. of indicators in datatable if more than 1 ?
+        Dim iRow_Count As Integer
+        Dim iCol_Count, iCol_Count_Ind, iCol_Count_Unit, i_CCI As Integer, i As Integer
+        Dim sArr_Ind(0) As String, sArr_Unit(0) As String
+        Dim oXLSheet As Excel.Worksheet
+
+        Dim oDV As DataView
+        Dim oDatTab As DataTable
+        Dim bFlag_MultipleInd As Boolean
+        Dim i_CI As Integer, sCI As String
+        Dim iCount_Ind As Integer, iCount_Unit As Integer, iCount As Integer, iCount_Ind_Unit As Integer
+        Dim oDRV As DataRowView, sTime As String
+        Dim iArr_Ind() As String, sInd As String
+        Dim iArr_Unit() As String, sUnit As String
+        Dim sArea_Id As String, sArea_Name As String, sDataValue As String
+        Dim objDT As DataTable
+
+        Try
+            'Make a copy of odatatable.
+
+            oDatTab = New DataTable
+            ' Work on a copy so that the Sort and RowFilter set below change only the copy's
+            ' default view, never the caller's table.
+            oDatTab = oDataTable.Copy
+            oDV = oDatTab.DefaultView
+            objDT = oDV.Table
+            ' Both arrays end up holding every column name by position, plus one empty slot at the
+            ' end from the last ReDim. sArr_Unit(i) is the name of column i, and the reads below
+            ' rely on that: 0 to 8 for data, 15 and 16 for the header values.
+            For iCol_Count_Ind = 0 To objDT.Columns.Count - 1
+                iCol_Count_Unit += 1
+                sArr_Ind(UBound(sArr_Ind)) = oDV.Table.Columns(iCol_Count_Ind).ColumnName '--Store Column Names 
+                sArr_Unit(UBound(sArr_Unit)) = objDT.Columns(iCol_Count_Ind).ColumnName '--Store column name as Unit
+                ReDim Preserve sArr_Ind(UBound(sArr_Ind) + 1)
+                ReDim Preserve sArr_Unit(UBound(sArr_Unit) + 1)
+            Next iCol_Count_Ind 'for Columns
+            objDT = Nothing
+
+            ' Sorting by indicator then unit puts equal indicator names next to each other, so the
+            ' run test below sees each indicator once.
+            oDV.Sort = "Indicator_Name,Unit_name"
+            '-- Loop thru for iscombination of and indicator in the DB
+
+            ' DatView defined to Store Data based on Indiator Number followed by Unit Number 
+            For i_CCI = 9 To 10
+                sArea_Id = ""
+                sCI = ""
+                sArea_Name = ""
+                For Each oDRV In oDV
+                    sArea_Name = oDRV.Item(i_CCI)
+                    If sArea_Id <> sArea_Name Then
+                        If sArea_Id.Length > 0 Then
+                            If sCI.IndexOf(sArea_Name) <> -1 Then
+                                Continue For
+                            End If
+                            sCI += "%"
+                        End If
+                        sArea_Id = sArea_Name
+                        sCI += sArea_Id
+                    End If
+                Next
+                If i_CCI = 9 Then
+                    iArr_Ind = sCI.Split("%"c)
+                End If
+                If i_CCI = 10 Then
+                    iArr_Unit = sCI.Split("%"c)
+                End If
+            Next i_CCI
+            iCount = 0
+
+            ' This first pass only counts the indicator and unit pairs that have rows. That way
+            ' the sheet naming below knows whether a suffix is needed before any sheet is written.
+            For iCount_Ind = 0 To iArr_Ind.Length - 1 'Loop For indicator
+                For iCount_Unit = 0 To iArr_Unit.Length - 1    'Loop for unit
+                    oDV.RowFilter = "Indicator_name = '" & AppGeneral.RemoveQuotes(iArr_Ind(iCount_Ind)) & "' and Unit_Name = '" & AppGeneral.RemoveQuotes(iArr_Unit(iCount_Unit)) & "'"
+                    If oDV.Count > 0 Then
+                        iCount += 1
+                    End If
+                Next
+            Next
+            If iCount > 1 Then
+                bFlag_MultipleInd = True
+            End If
+            i_CI = 1
+            For iCount_Ind = 0 To iArr_Ind.Length - 1   'Loop for Indicator
+                For iCount_Unit = 0 To iArr_Unit.Length - 1 'Loop for Unit
+                    oDV.RowFilter = "Indicator_name = '" & AppGeneral.RemoveQuotes(iArr_Ind(iCount_Ind)) & "' and Unit_Name = '" & AppGeneral.RemoveQuotes(iArr_Unit(iCount_Unit)) & "'"
+                    If oDV.Count <> 0 Then
+                        sTime = ""
+                        iSheetNo = iSheetNo + 1
+                        ' iSheetNo is passed by reference and carries on across calls, so sheets
+                        ' are numbered through the whole workbook. Each new sheet is placed after
+                        ' the previous one and is then found by its default name, Sheet plus the
+                        ' number.
+                        If iSheetNo > 3 Then
+                            'Add New Sheet - If iSheetNo is more than 3 because by default 3 sheets are appended in the Excel File
+                            xlWorkBook.Worksheets.Add(, xlWorkBook.Worksheets(iSheetNo - 1))
+                        End If
+                        oXLSheet = xlWorkBook.Worksheets("Sheet" & iSheetNo)
+                        ' Excel sheet names must be unique in a workbook. With more than one pair,
+                        ' names become prefix-1, prefix-2 and so on. i_CI restarts at 1 on each
+                        ' call, so callers need a different sSheet_Prefix per call.
+                        If bFlag_MultipleInd = True Then
+                            oXLSheet.Name = sSheet_Prefix & "-" & i_CI.ToString
+                        Else
+                            oXLSheet.Name = sSheet_Prefix
+                        End If
+                        i_CI = i_CI + 1
+                        ' Heading for Various levels
+                        iRow_Count = 10
+                        ' Store data into sheet for 1. WorkBoot Heading   2. Sector/Class/Indicator/Unit/Time Name fields
+                        With oXLSheet
+                            .Cells(1, 1) = "   DevInfo Data Entry Spreadsheet"
+                            ' Time.Name
+                            .Cells(4, 2) = sTime
+                            ' Indicator.Name
+                            .Cells(5, 2) = iArr_Ind(iCount_Ind)
+                            ' Unit.Name
+                            .Cells(7, 2) = iArr_Unit(iCount_Unit)
+                            .Cells(3, 1) = "Sector" '--Sector
+                            .Cells(4, 1) = "Class" '--Class
+                            .Cells(5, 1) = "Indicator" ' Indicator
+                            .Cells(7, 1) = "Unit" ' Unit
+                            .Cells(9, 1) = "Time" '--Time Name
+                            .Cells(9, 2) = "Area Id" ' Area id
+                            .Cells(9, 3) = "Area Name" ' Area Name
+                            .Cells(9, 4) = "Datavalue" ' DataValue
+                            .Cells(9, 5) = "Subgroup" '--Subgroup
+                            .Cells(9, 6) = "Source" ' Source
+                            .Cells(9, 7) = "Footnote" ' FootNote
+                            .Cells(9, 8) = "Denominator" ' Denominator
+                            .Cells(7, 7) = "Decimals" '-- Decimals length
+                            ' This throws when the defaults table has no Decimals row, and the
+                            ' error is shown by the handler below. A blank value means zero
+                            ' decimals. sInd is reused as the rounding digits for the data column.
+                            sInd = moDefaultDT(iTableIndex).Select("Element='Decimals'")(0).Item("Value").ToString()
+                            If sInd.Length = 0 Then
+                                sInd = "0"
+                            End If
+                            .Cells(7, 8) = sInd
+                            .Range(.Cells(1, 1), .Cells(1, 1)).Font.Size = 14
+                            .Range(.Cells(1, 1), .Cells(7, 8)).Font.Bold = True
+                            .Range(.Cells(3, 2), .Cells(7, 2)).Font.Bold = False
+                            .Range(.Cells(9, 1), .Cells(9, 12)).Font.Italic = True
+                            ' Header values are taken from the first row of the pair only; a
+                            ' DBNull becomes an empty cell.
+                            sDataValue = IIf(IsDBNull(oDV.Item(0).Item(sArr_Unit(16))), "", oDV.Item(0).Item(sArr_Unit(16))) ' Min
+                            oXLSheet.Cells(5, 12) = sDataValue
+                            sDataValue = IIf(IsDBNull(oDV.Item(0).Item(sArr_Unit(15))), "", oDV.Item(0).Item(sArr_Unit(15))) ' Max
+                            oXLSheet.Cells(7, 12) = sDataValue
+                        End With
+                        ' actual data is being entered in the this step
+                        For iRow_Count_Data As Integer = 0 To oDV.Count - 1
+                            iRow_Count = iRow_Count + 1
+                            iCol_Count_Ind = iRow_Count
+                            iCol_Count_Unit = 1
+                            iCol_Count = 0
+                            ' Columns 0 to 7 go to sheet columns A to H; column 8 is written to
+                            ' column 12 (L) instead of I.
+                            Do While iCol_Count < 9 '-- Here 9 columns are being fetched
+                                sDataValue = IIf(IsDBNull(oDV.Item(iRow_Count_Data).Item(sArr_Unit(iCol_Count))), "", oDV.Item(iRow_Count_Data).Item(sArr_Unit(iCol_Count))) ' value
+                                If iCol_Count = 8 Then
+                                    oXLSheet.Cells(iRow_Count, 12) = sDataValue
+                                Else
+                                    ' Column 3 holds the data value. Numeric text is rounded to
+                                    ' the Decimals setting, for example 3.14159 with Decimals 2
+                                    ' gives 3.14. Math.Round rounds halves to even, so 2.5 with 0
+                                    ' decimals gives 2.
+                                    If iCol_Count = 3 Then
+                                        If IsNumeric(sDataValue) Then
+                                            oXLSheet.Cells(iRow_Count, iCol_Count_Unit) = Math.Round(CDbl(sDataValue), CInt(sInd)).ToString()
+                                        Else
+                                            oXLSheet.Cells(iRow_Count, iCol_Count_Unit) = sDataValue.ToString()
+                                        End If
+                                    Else
+                                        oXLSheet.Cells(iRow_Count, iCol_Count_Unit) = sDataValue
+                                    End If
+                                End If
+                                iCol_Count_Unit = iCol_Count_Unit + 1
+                                iCol_Count += 1
+                            Loop
+                        Next
+                        With oXLSheet
+                            .Range(.Cells(1, 1), .Cells(8, 1)).Columns.AutoFit()
+                            ' Autofit covers columns A to L so column 12 is sized with the rest.
+                            .Range(.Cells(9, 1), .Cells(iRow_Count, 12)).Columns.AutoFit()
+                        End With
+                        iCol_Count_Unit = 1
+                    End If
+                Next iCount_Unit
+            Next iCount_Ind
+        Catch ex As Exception
+            AppGeneral.ShowErrorMessage(ex)
+        Finally
+            Cursor = Cursors.Default
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Returns {Subgroup_Val, Subgroup_Val_Gid} of the first matching row, or two Nothing entries
+    ''' when there is no match. Any Gid not found resolves to Nid 0 before the lookup.
+    ''' </summary>
+    Private Function findSubgroup_VAl_GID(ByVal sSex_Gid As String, ByVal sAge_Gid As String, ByVal sLocation_Gid As String, ByVal sOthers_Gid As String) As String()
+        Dim iSubgroup_Sex_Nid As Integer
+        Dim iSubgroup_Age_Nid As Integer
+        Dim iSubgroup_Location_Nid As Integer
+        Dim iSubgroup_Others_Nid As Integer
+        Dim oMatchingSubgroup_DT As DataTable
+        Dim sSubgroupVals(1) As String
+
+        iSubgroup_Sex_Nid = findSubgroupNID(AppGeneral.mElementType.SEX, sSex_Gid)
+        iSubgroup_Location_Nid = findSubgroupNID(AppGeneral.mElementType.LOCATION, sLocation_Gid)
+        iSubgroup_Age_Nid = findSubgroupNID(AppGeneral.mElementType.AGE, sAge_Gid)
+        iSubgroup_Others_Nid = findSubgroupNID(AppGeneral.mElementType.OTHERS, sOthers_Gid)
+
+        oMatchingSubgroup_DT = New DataTable
+        ' The Nids are passed in the order sex, location, age, others, which differs from the
+        ' parameter order of this function.
+        oMatchingSubgroup_DT = AppGeneral.getMatchingSubgroup_VAls(AppGeneral.gsMainDatabaseFile, msTablePrefix, msLngCode, iSubgroup_Sex_Nid, iSubgroup_Location_Nid, iSubgroup_Age_Nid, iSubgroup_Others_Nid)
+
+        If oMatchingSubgroup_DT.Rows.Count > 0 Then
+            sSubgroupVals(0) = oMatchingSubgroup_DT.Rows(0).Item("Subgroup_Val").ToString
+            sSubgroupVals(1) = oMatchingSubgroup_DT.Rows(0).Item("Subgroup_Val_Gid").ToString
+        End If
+
+        Return sSubgroupVals
+    End Function
+
+    ''' <summary>
+    ''' Returns 0 when no record matches; only the first matching row is used.
+    ''' </summary>
+    Private Function findSubgroupNID(ByVal eType As AppGeneral.mElementType, ByVal sGid As String) As Integer
+        Dim oSubgroupVals_DT As New DataTable
+        Dim iSubgroup_Nid As Integer = 0
+        oSubgroupVals_DT = AppGeneral.getRecords(AppGeneral.gsMainDatabaseFile, msTablePrefix, msLngCode, eType, True, sGid, "%")
+        If oSubgroupVals_DT.Rows.Count > 0 Then
+            iSubgroup_Nid = oSubgroupVals_DT.Rows(0).Item("Subgroup_Nid")
+        End If
+        oSubgroupVals_DT.Dispose()
+        Return iSubgroup_Nid
+    End Function
+
+    ''' <summary>
+    ''' Column order matters because buildDesXLSFile reads columns by position. On error the partly
+    ''' built table is still returned.
+    ''' </summary>
+    Private Function createDataTable() As DataTable
+        createDataTable = New DataTable("DataView")
+        Try
+            With createDataTable.Columns
+                'Populated the COlumn by the predefined values
+                Dim column1 As New DataColumn("Timeperiod", GetType(String))
+                .Add(column1)
+                Dim column2 As New DataColumn("Area_Id", GetType(String))
+                .Add(column2)
+                Dim column3 As New DataColumn("Area_Name", GetType(String))
+                .Add(column3)
+                Dim column4 As New DataColumn("Data", GetType(String))
+                .Add(column4)
+                Dim column5 As New DataColumn("Subgroup_val", GetType(String))
+                .Add(column5)
+                Dim column6 As New DataColumn("IC_Name", GetType(String))
+                .Add(column6)
+                .Add("Footnote", Type.GetType("System.String"))
+
+                Dim column8 As New DataColumn("Denominator", GetType(String))
+                .Add(column8)
+                Dim column9 As New DataColumn("Subgroup_Val_GId", GetType(String))
+                .Add(column9)
+                Dim column10 As New DataColumn("Indicator_Name", GetType(String))
+                .Add(column10)
+                Dim column11 As New DataColumn("Unit_Name", GetType(String))
+                .Add(column11)
+
+                Dim column12 As New DataColumn("TimePeriod_NId", GetType(String))
+                .Add(column12)
+                Dim column13 As New DataColumn("Area_Nid", GetType(String))
+                .Add(column13)
+                Dim column14 As New DataColumn("IC_Nid", GetType(String))
+                .Add(column14)
+                Dim column15 As New DataColumn("IUSNId", GetType(String))
+                .Add(column15)
+                Dim column16 As New DataColumn("Unit_GId", GetType(String))
+                .Add(column16)
+                Dim column17 As New DataColumn("Indicator_GId", GetType(String))
+                .Add(column17)
+
+                Dim column18 As New DataColumn("Indicator_Nid", GetType(String))
+                .Add(column18)
+                Dim column19 As New DataColumn("Footnote_Nid", GetType(String))
+                .Add(column19)
+
+            End With
+
+            'Allow values of the column to accept the NULL values
+            'Set the Default value to blank
+            Dim i As Integer
+
+            ' Every column accepts DBNull and defaults to an empty string, so a new row starts
+            ' with blanks instead of nulls.
+            For i = 0 To createDataTable.Columns.Count - 1
+                createDataTable.Columns(i).AllowDBNull = True
+                createDataTable.Columns(i).DefaultValue = ""
+            Next
+
+        Catch ex As Exception
+            AppGeneral.ShowErrorMessage(ex)
+        End Try
+    End Function
+
+    Private Sub getAndSet_Prefix_LngCode()
+        Dim oCmd As Odbc.OdbcCommand
+        Dim sCon As String
+        Dim sSQl As String
+
+        ' Access stores a true Yes/No value as -1, so this picks the default database.
+        sSQl = "SELECT DB_Available_Databases.AvlDB_Prefix  " & _
+                " FROM DB_Available_Databases Where DB_Available_Databases.AvlDB_Default=-1 "
+
+        'Create an OdbcConnection and OdbcCommand to connect to the MS ACCESS and Get Prefix of the ACCESS Database
+        sCon = String.Concat("Driver=Microsoft Access Driver (*.mdb);Dbq=", AppGeneral.gsMainDatabaseFile, ";Uid=Admin;Pwd=<password>;")
+        oCmd = New Odbc.OdbcCommand(sSQl, New Odbc.OdbcConnection(sCon))
+
+        Try
+            With oCmd
+                .Connection.Open()
+                ' This must run before the second query, whose table name is built from the
+                ' prefix. For example, "ab" gives "AB_" and the table "AB_Language". With no
+                ' default row ExecuteScalar returns Nothing and ToString throws, which the handler
+                ' shows.
+                msTablePrefix = .ExecuteScalar().ToString().ToUpper() & "_"
+                sSQl = "select language_code from " & msTablePrefix & "Language where language_default=-1"
+                .CommandText = sSQl
+                ' A language code "en" is kept as "_en".
+                msLngCode = "_" & .ExecuteScalar()
+            End With
+        Catch ex As Exception
+            AppGeneral.ShowErrorMessage(ex)
+        Finally
+            ' Closes the connection whether or not either query succeeded.
+            oCmd.Connection.Close()
+            oCmd.Dispose()
+        End Try
+    End Sub
+
+    Private Sub loadToolBarButtons(Optional ByVal bShowInfoIcon As Boolean = True)
+        Dim loDI5_ToolBar As DI5_ToolBar.DI5_ToolBar = Me.ucDI5ToolBar
+        With loDI5_ToolBar
+            .diprop_BigToolBar = True
+            .diprop_BarType = ToolBarType.Standard
+            .diprop_ShowToolTips = True
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnSave, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnUndo, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnEdit, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnInfo, bShowInfoIcon)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnRefresh, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnFind, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnDelete, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnAdd, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnNext, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnPrint, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnhelp, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnLoadAction, False)
+            .diMet_LoadToolBarButtons()
+        End With
+        loDI5_ToolBar = Nothing
+    End Sub
+
+    Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles ucDI5ToolBar.DI_ToolBar_Button_Clicked
+        Select Case iButtonLocation
+            Case 5
+                If tabMapping.SelectedTab Is tpSPO Then
+                    Dim iSelectedCol, iSelectedRow As Integer
+                    iSelectedRow = ucUGridSPO.ActiveRow.Index
+                    iSelectedCol = ucUGridSPO.ActiveCell.Column.Index
+                    ' The grid shows the mapped row headers and column headers ahead of the data,
+                    ' so only a cell past both header blocks maps to data. For example, with 3
+                    ' header rows and 2 header columns, cell (5, 4) becomes (2, 2).
+                    If (iSelectedRow >= moMappedDT_Cols(msTableIndex).Rows.Count And iSelectedCol >= moMappedDT_Rows(msTableIndex).Columns.Count) Then
+                        Dim iRowCount, iColCount As Integer
+                        iRowCount = iSelectedRow - moMappedDT_Cols(msTableIndex).Rows.Count
+                        iColCount = iSelectedCol - moMappedDT_Rows(msTableIndex).Columns.Count
+                        showMappedInfo(iRowCount, iColCount)
+                    End If
+                End If
+
+            Case 9
+                importDXS()
+
+            Case 10
+                exportToDXSFile()
+
+        End Select
+    End Sub
+
+    Private Sub exportToDXSFile()
+        'This sub routine is used to export the files to Data Exchange Spreadsheet file
+        Dim sDXSFile As String = ""
+        Dim i As Integer
+        Dim oDS As DataSet
+
+        With AppGeneral.saveFileDialog1
+            .InitialDirectory = AppGeneral.gsSpreadsheetFldrpath
+            .FileName = "DX App CSPRO " & IO.Path.GetFileNameWithoutExtension(AppGeneral.gsHTML_Filename) & ".dxc"
+            .Filter = "DX App CSPRO File (*.dxc)|*.dxc"
+            .DefaultExt = ".dxc"
+
+            If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+                ' The name is rebuilt so the file always ends in .dxc; for example, a chosen
+                ' "report.txt" is saved as "report.dxc".
+                sDXSFile = System.IO.Path.GetDirectoryName(.FileName) & "/" & IO.Path.GetFileNameWithoutExtension(.FileName) & ".dxc"
+            End If
+        End With
+
+        Me.Refresh()
+        If sDXSFile.Length > 0 Then
+            Cursor = Cursors.WaitCursor
+
+            If System.IO.File.Exists(sDXSFile) Then
+                System.IO.File.Delete(sDXSFile)
+            End If
+
+            oDS = New DataSet("DXS")
+
+            ' One group of tables is added per row of moDT, so moDT must have as many rows as each
+            ' stored array has entries.
+            For i = 0 To moDT.Rows.Count - 1
+                exportTable(oDS, i)
+            Next
+
+            Try
+                '-- Write the data into the DXS file
+                oDS.WriteXml(sDXSFile, XmlWriteMode.WriteSchema)
+            Catch ex As Exception
+                AppGeneral.ShowErrorMessage(ex)
+            Finally
+                oDS.Dispose()
+            End Try
+
+            Cursor = Cursors.Default
+        End If
+    End Sub
+
+    Private Sub exportTable(ByRef oDS As DataSet, ByVal iTableIndex As Integer)
+        'This sub routine adds copies of the tables of one mapping to the export dataset
+        Dim oDT_Cols As DataTable
+        Dim oDT_Rows As DataTable
+        Dim oMappedDT_Cols As DataTable
+        Dim oMappedDT_Rows As DataTable
+        Dim oMapTypeDT_Cols As DataTable
+        Dim oMapTypeDT_Rows As DataTable
+        Dim oDefaultDT As DataTable
+
+        Cursor = Cursors.WaitCursor
+
+        ' Copies are added because a DataTable can belong to only one DataSet. The copies keep the
+        ' source TableName, and DataSet.Tables.Add throws on a duplicate name, so each index needs
+        ' distinct table names.
+        oDT_Cols = moDT_Cols(iTableIndex).Copy
+        oDT_Rows = moDT_Rows(iTableIndex).Copy
+        oMappedDT_Cols = moMappedDT_Cols(iTableIndex).Copy
+        oMappedDT_Rows = moMappedDT_Rows(iTableIndex).Copy
+        oMapTypeDT_Cols = moMapTypeDT_Cols(iTableIndex).Copy
+        oMapTypeDT_Rows = moMapTypeDT_Rows(iTableIndex).Copy
+        oDefaultDT = moDefaultDT(iTableIndex).Copy
+
+        Try
+            oDS.Tables.Add(oDT_Cols)
+            oDS.Tables.Add(oDT_Rows)
+            oDS.Tables.Add(oMappedDT_Cols)
+            oDS.Tables.Add(oMappedDT_Rows)
+            oDS.Tables.Add(oMapTypeDT_Cols)
+            oDS.Tables.Add(oMapTypeDT_Rows)
+            oDS.Tables.Add(oDefaultDT)
+        Catch ex As Exception
+            AppGeneral.ShowErrorMessage(ex)
+        Finally
+            oDT_Cols.Dispose()
+            oDT_Rows.Dispose()
+            oMappedDT_Cols.Dispose()
+            oMappedDT_Rows.Dispose()
+            oMapTypeDT_Cols.Dispose()
+            oMapTypeDT_Rows.Dispose()
+        End Try
+
+    End Sub
+
+    Private Function isValidFileFormat_AllTable(ByRef oDS As DataSet, ByVal iTableIndex As Integer) As Boolean
+        'This function is used to compare the original data with orginal dataset defined during the export
+
+        Dim iRow, iCol As Integer
+
+        ' The import is found by name, so the exported tables must be named OriginalCol_Table and
+        ' OriginalRow_Table followed by the index. Cells are compared as trimmed text, so " 5"
+        ' equals "5" and DBNull equals an empty string. Only the imported rows and columns are
+        ' checked, and the current table must have at least as many.
+        For iRow = 0 To oDS.Tables(OrgColTblName & iTableIndex).Rows.Count - 1
+            For iCol = 0 To oDS.Tables(OrgColTblName & iTableIndex).Columns.Count - 1
+                If oDS.Tables(OrgColTblName & iTableIndex).Rows(iRow).Item(iCol).ToString().Trim() <> moDT_Cols(iTableIndex).Rows(iRow).Item(iCol).ToString().Trim() Then
+                    Return False
+                End If
+            Next
+        Next
+
+        For iRow = 0 To oDS.Tables(OrgRowTblName & iTableIndex).Rows.Count - 1
+            For iCol = 0 To oDS.Tables(OrgRowTblName & iTableIndex).Columns.Count - 1
+                If oDS.Tables(OrgRowTblName & iTableIndex).Rows(iRow).Item(iCol).ToString().Trim() <> moDT_Rows(iTableIndex).Rows(iRow).Item(iCol).ToString().Trim() Then
+                    Return False
+                End If
+            Next
+        Next
+
+        Return True
+    End Function
+
+    Private Function isValidFileFormat_CurrentTable(ByRef oDS As DataSet) As Boolean
+        'This function is used to compare the original data with orginal dataset defined during the export
+
+        Dim iRow, iCol As Integer
+
+        ' Same check as isValidFileFormat_AllTable, using the selected table index msTableIndex.
+        For iRow = 0 To oDS.Tables(OrgColTblName & msTableIndex).Rows.Count - 1
+            For iCol = 0 To oDS.Tables(OrgColTblName & msTableIndex).Columns.Count - 1
+                If oDS.Tables(OrgColTblName & msTableIndex).Rows(iRow).Item(iCol).ToString().Trim() <> moDT_Cols(msTableIndex).Rows(iRow).Item(iCol).ToString().Trim() Then
+                    Return False
+                End If
+            Next
+        Next
+
+        For iRow = 0 To oDS.Tables(OrgRowTblName & msTableIndex).Rows.Count - 1
+            For iCol = 0 To oDS.Tables(OrgRowTblName & msTableIndex).Columns.Count - 1
+                If oDS.Tables(OrgRowTblName & msTableIndex).Rows(iRow).Item(iCol).ToString().Trim() <> moDT_Rows(msTableIndex).Rows(iRow).Item(iCol).ToString().Trim() Then
+                    Return False
+                End If
+            Next
+        Next
+
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The event passes rows before columns, which differs from the order of the fields set here.
+    ''' </summary>
+    Private Sub moFrmImportOptions_selected_ImportOptions(ByVal bDefault As Boolean, ByVal bRows As Boolean, ByVal bCols As Boolean) Handles moFrmImportOptions.selected_ImportOptions
+        mbDefault = bDefault
+        mbCols = bCols
+        mbRows = bRows
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,264 @@
+Partial Class frmSelectTemplate
+    Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer. 
+    'Do not modify it using the code editor.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not components Is Nothing Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+    Friend WithEvents chkRegistry As System.Windows.Forms.CheckBox
+    Friend WithEvents cmbFile As System.Windows.Forms.ComboBox
+    Friend WithEvents ucDI5SelectionList As DI5_SelectionList.DI5_SelectionList
+    Friend WithEvents ucDI5NavigationBar As DI5_NavigationBar.DI5_NavigationBar
+    Friend WithEvents pnlSelectedFile As System.Windows.Forms.Panel
+    Friend WithEvents pnlSelectPath As System.Windows.Forms.Panel
+    Friend WithEvents pnlMain As System.Windows.Forms.Panel
+    Friend WithEvents pnlTop As System.Windows.Forms.Panel
+    Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
+    Friend WithEvents ucDI5CaptionBar As DI5_CaptionBar.DI5_CaptionBar
+    Friend WithEvents pnlTopBarBottom As System.Windows.Forms.Panel
+    Friend WithEvents pnlSelectList As System.Windows.Forms.Panel
+    Friend WithEvents pnlCombo As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents rbnTemplate As System.Windows.Forms.RadioButton
+    Friend WithEvents rbnDatabase As System.Windows.Forms.RadioButton
+    Friend WithEvents lblUseRegistry As System.Windows.Forms.Label
+    Friend WithEvents btnDB As System.Windows.Forms.Button
+    Friend WithEvents dlgfld As System.Windows.Forms.FolderBrowserDialog
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar
+        Me.pnlSelectedFile = New System.Windows.Forms.Panel
+        Me.pnlSelectPath = New System.Windows.Forms.Panel
+        Me.pnlMain = New System.Windows.Forms.Panel
+        Me.pnlTop = New System.Windows.Forms.Panel
+        Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
+        Me.ucDI5CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
+        Me.pnlTopBarBottom = New System.Windows.Forms.Panel
+        Me.pnlSelectList = New System.Windows.Forms.Panel
+        Me.ucDI5SelectionList = New DI5_SelectionList.DI5_SelectionList
+        Me.pnlCombo = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.cmbFile = New System.Windows.Forms.ComboBox
+        Me.rbnTemplate = New System.Windows.Forms.RadioButton
+        Me.rbnDatabase = New System.Windows.Forms.RadioButton
+        Me.chkRegistry = New System.Windows.Forms.CheckBox
+        Me.lblUseRegistry = New System.Windows.Forms.Label
+        Me.btnDB = New System.Windows.Forms.Button
+        Me.dlgfld = New System.Windows.Forms.FolderBrowserDialog
+        Me.pnlTop.SuspendLayout()
+        Me.pnlSelectList.SuspendLayout()
+        Me.pnlCombo.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'ucDI5NavigationBar
+        '
+        Me.ucDI5NavigationBar.diprop_BackText = "Back"
+        Me.ucDI5NavigationBar.diprop_ButtonWidthMin = 64
+        Me.ucDI5NavigationBar.diprop_CancelText = "Cancel"
+        Me.ucDI5NavigationBar.diprop_FinishText = "Finish"
+        Me.ucDI5NavigationBar.diprop_GotoText = "Goto"
+        Me.ucDI5NavigationBar.diprop_NextText = "Next"
+        Me.ucDI5NavigationBar.diprop_RTL = AppGeneral.RTL
+        Me.ucDI5NavigationBar.diprop_SelectedItem = Nothing
+        Me.ucDI5NavigationBar.diprop_SetForms = Nothing
+        Me.ucDI5NavigationBar.diprop_ShowtoolTip = True
+        Me.ucDI5NavigationBar.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.ucDI5NavigationBar.Location = New System.Drawing.Point(0, 432)
+        Me.ucDI5NavigationBar.Name = "ucDI5NavigationBar"
+        Me.ucDI5NavigationBar.Size = New System.Drawing.Size(752, 48)
+        Me.ucDI5NavigationBar.TabIndex = 9
+        '
+        'pnlSelectedFile
+        '
+        Me.pnlSelectedFile.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.pnlSelectedFile.Location = New System.Drawing.Point(0, 40)
+        Me.pnlSelectedFile.Name = "pnlSelectedFile"
+        Me.pnlSelectedFile.Size = New System.Drawing.Size(656, 294)
+        Me.pnlSelectedFile.TabIndex = 32
+        '
+        'pnlSelectPath
+        '
+        Me.pnlSelectPath.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlSelectPath.Location = New System.Drawing.Point(0, 0)
+        Me.pnlSelectPath.Name = "pnlSelectPath"
+        Me.pnlSelectPath.Size = New System.Drawing.Size(656, 32)
+        Me.pnlSelectPath.TabIndex = 31
+        '
+        'pnlMain
+        '
+        Me.pnlMain.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlMain.Location = New System.Drawing.Point(0, 0)
+        Me.pnlMain.Name = "pnlMain"
+        Me.pnlMain.Size = New System.Drawing.Size(656, 334)
+        Me.pnlMain.TabIndex = 29
+        '
+        'pnlTop
+        '
+        Me.pnlTop.BackColor = System.Drawing.Color.White
+        Me.pnlTop.Controls.Add(Me.ucDI5ToolBar)
+        Me.pnlTop.Controls.Add(Me.ucDI5CaptionBar)
+        Me.pnlTop.Controls.Add(Me.pnlTopBarBottom)
+        Me.pnlTop.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlTop.Location = New System.Drawing.Point(0, 0)
+        Me.pnlTop.Name = "pnlTop"
+        Me.pnlTop.Size = New System.Drawing.Size(752, 72)
+        Me.pnlTop.TabIndex = 28
+        '
+        'ucDI5ToolBar
+        '
+        Me.ucDI5ToolBar.BackColor = System.Drawing.Color.White
+        Me.ucDI5ToolBar.diprop_BackColor = System.Drawing.Color.WhiteSmoke
+        Me.ucDI5ToolBar.diprop_BigToolBar = False
+        Me.ucDI5ToolBar.diprop_HorizontalSpacing = 1
+        Me.ucDI5ToolBar.diprop_RTL = AppGeneral.RTL
+        Me.ucDI5ToolBar.diprop_SearchValue = ""
+        Me.ucDI5ToolBar.diprop_ShowToolTips = True
+        Me.ucDI5ToolBar.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ucDI5ToolBar.Location = New System.Drawing.Point(0, 27)
+        Me.ucDI5ToolBar.Name = "ucDI5ToolBar"
+        Me.ucDI5ToolBar.Size = New System.Drawing.Size(752, 44)
+        Me.ucDI5ToolBar.TabIndex = 51
+        '
+        'ucDI5CaptionBar
+        '
+        Me.ucDI5CaptionBar.BackColor = System.Drawing.Color.White
+        Me.ucDI5CaptionBar.diprop_CaptionLeft = ""
+        Me.ucDI5CaptionBar.diprop_CaptionRight = ""
+        Me.ucDI5CaptionBar.diprop_RTL = AppGeneral.RTL
+        Me.ucDI5CaptionBar.Dock = System.Windows.Forms.DockStyle.Top
+        Me.ucDI5CaptionBar.Location = New System.Drawing.Point(0, 0)
+        Me.ucDI5CaptionBar.Name = "ucDI5CaptionBar"
+        Me.ucDI5CaptionBar.Size = New System.Drawing.Size(752, 27)
+        Me.ucDI5CaptionBar.TabIndex = 38
+        '
+        'pnlTopBarBottom
+        '
+        Me.pnlTopBarBottom.BackColor = System.Drawing.SystemColors.Control
+        Me.pnlTopBarBottom.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlTopBarBottom.Location = New System.Drawing.Point(0, 71)
+        Me.pnlTopBarBottom.Name = "pnlTopBarBottom"
+        Me.pnlTopBarBottom.Size = New System.Drawing.Size(752, 1)
+        Me.pnlTopBarBottom.TabIndex = 36
+        '
+        'pnlSelectList
+        '
+        Me.pnlSelectList.Controls.Add(Me.ucDI5SelectionList)
+        Me.pnlSelectList.Controls.Add(Me.pnlCombo)
+        Me.pnlSelectList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlSelectList.Location = New System.Drawing.Point(0, 72)
+        Me.pnlSelectList.Name = "pnlSelectList"
+        Me.pnlSelectList.Size = New System.Drawing.Size(752, 360)
+        Me.pnlSelectList.TabIndex = 34
+        '
+        'ucDI5SelectionList
+        '
+        Me.ucDI5SelectionList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ucDI5SelectionList.Location = New System.Drawing.Point(0, 80)
+        Me.ucDI5SelectionList.Name = "ucDI5SelectionList"
+        Me.ucDI5SelectionList.Size = New System.Drawing.Size(752, 280)
+        Me.ucDI5SelectionList.TabIndex = 36
+        '
+        'pnlCombo
+        '
+        Me.pnlCombo.BackColor = System.Drawing.Color.White
+        Me.pnlCombo.Controls.Add(Me.cmbFile)
+        Me.pnlCombo.Controls.Add(Me.rbnTemplate)
+        Me.pnlCombo.Controls.Add(Me.rbnDatabase)
+        Me.pnlCombo.Controls.Add(Me.chkRegistry)
+        Me.pnlCombo.Controls.Add(Me.lblUseRegistry)
+        Me.pnlCombo.Controls.Add(Me.btnDB)
+        Me.pnlCombo.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlCombo.Location = New System.Drawing.Point(0, 0)
+        Me.pnlCombo.Name = "pnlCombo"
+        Me.pnlCombo.Size = New System.Drawing.Size(752, 80)
+        Me.pnlCombo.TabIndex = 35
+        Me.pnlCombo.Mirrored = AppGeneral.RTL
+        '
+        'cmbFile
+        '
+        Me.cmbFile.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmbFile.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbFile.Location = New System.Drawing.Point(8, 28)
+        Me.cmbFile.Name = "cmbFile"
+        Me.cmbFile.Size = New System.Drawing.Size(712, 21)
+        Me.cmbFile.TabIndex = 106
+        '
+        'rbnTemplate
+        '
+        Me.rbnTemplate.Location = New System.Drawing.Point(247, 7)
+        Me.rbnTemplate.Name = "rbnTemplate"
+        Me.rbnTemplate.Size = New System.Drawing.Size(136, 16)
+        Me.rbnTemplate.TabIndex = 105
+        Me.rbnTemplate.Text = "Template"
+        '
+        'rbnDatabase
+        '
+        Me.rbnDatabase.Location = New System.Drawing.Point(8, 8)
+        Me.rbnDatabase.Name = "rbnDatabase"
+        Me.rbnDatabase.Size = New System.Drawing.Size(136, 16)
+        Me.rbnDatabase.TabIndex = 104
+        Me.rbnDatabase.Text = "Database"
+        '
+        'chkRegistry
+        '
+        Me.chkRegistry.BackColor = System.Drawing.Color.White
+        Me.chkRegistry.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.chkRegistry.Location = New System.Drawing.Point(8, 52)
+        Me.chkRegistry.Name = "chkRegistry"
+        Me.chkRegistry.Size = New System.Drawing.Size(14, 18)
+        Me.chkRegistry.TabIndex = 102
+        '
+        'lblUseRegistry
+        '
+        Me.lblUseRegistry.AutoSize = True
+        Me.lblUseRegistry.Location = New System.Drawing.Point(24, 54)
+        Me.lblUseRegistry.Name = "lblUseRegistry"
+        Me.lblUseRegistry.Size = New System.Drawing.Size(111, 16)
+        Me.lblUseRegistry.TabIndex = 101
+        Me.lblUseRegistry.Text = "Use DevInfo Registry"
+        '
+        'btnDB
+        '
+        Me.btnDB.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnDB.BackColor = System.Drawing.SystemColors.Control
+        Me.btnDB.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.btnDB.Location = New System.Drawing.Point(722, 28)
+        Me.btnDB.Name = "btnDB"
+        Me.btnDB.Size = New System.Drawing.Size(25, 21)
+        Me.btnDB.TabIndex = 35
+        Me.btnDB.Text = "..."
+        '
+        'frmSelectTemplate
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.BackColor = System.Drawing.Color.White
+        Me.ClientSize = New System.Drawing.Size(752, 480)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.pnlSelectList)
+        Me.Controls.Add(Me.pnlTop)
+        Me.Controls.Add(Me.ucDI5NavigationBar)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.Name = "frmSelectTemplate"
+        Me.Text = "SPSS"
+        Me.pnlTop.ResumeLayout(False)
+        Me.pnlSelectList.ResumeLayout(False)
+        Me.pnlCombo.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,1808 @@
+Imports System
+Imports System.Xml
+Imports System.Data
+Imports System.IO
+
+Imports DI5_DB
+Imports DI5_DAQuery
+Imports DI5_MessageBox
+Imports DI5_MessageBox.frmMessage
+Imports DI5_INIFile
+Imports Microsoft.Office.Interop
+Imports System.Windows.Forms
+Imports System.Drawing
+Imports System.Runtime.InteropServices
+Imports Infragistics.Win
+Imports Infragistics.Win.UltraWinGrid
+Imports UtilityComp
+Imports DI5_SelectionList
+Imports System.Data.OleDb
+Imports DI5_ToolBar
+Imports DI5_NavigationBar
+
+Module AppGeneral
+
+
+#Region "API "
+
+    <DllImport("User32.dll")> _
+    Public Function SendMessage(ByVal hWnd As IntPtr, ByVal Msg As Int32, ByVal wParam As Int32, ByVal lParam As Int32) As IntPtr
+
+    End Function
+
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)> _
+      Public Structure LVCOLUMN
+        Public mask As Integer
+        Public fmt As Integer
+        Public cx As Integer
+        Public pszText As IntPtr
+        Public cchTextMax As Integer
+        Public iSubItem As Integer
+        Public iImage As Integer
+        Public iOrder As Integer
+    End Structure
+
+    <DllImport("User32", CharSet:=CharSet.Auto)> Public Function SendMessage(ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByRef lParam As LVCOLUMN) As IntPtr
+    End Function
+#End Region
+
+#Region "Declarations"
+
+#Region "Constants"
+    ''' <summary>
+    ''' VB arrays take an inclusive upper bound, so the arrays below hold indexes 0 to 8, which is
+    ''' nine wizard steps.
+    ''' </summary>
+    Public Const ITOTALFORMS As Integer = 8
+    Public ArrayFormsName(ITOTALFORMS, 1) As String
+    Public CurrentFormIndex As Integer = 0
+    Public ArrayForms(ITOTALFORMS) As Form
+
+    ''' <summary>
+    ''' Captured once, at module initialisation. TempFolderPath below is built from it and is wiped
+    ''' at every start.
+    ''' </summary>
+    Public gsAppPath As String = Application.StartupPath
+    Public DAApplicationPath As String = String.Empty
+    Public DataFolderPath As String = String.Empty
+    Public TempFolderPath As String = gsAppPath & "\bin\temp"
+    Public SrcDataBasePrefix As String = "UT_"
+
+#End Region
+
+#Region "Enums"
+    Public Enum MRU_KEY
+        MRU_DATABASES = 0
+        MRU_TEMPLATES = 1
+        MRU_SPREADSHEETS = 2
+        MRU_DI4_DATABASES = 3
+        MRU_LANGUAGE = 4
+        MRU_REPORTS = 5
+        MRU_SPS = 6
+        MRU_SPO = 7
+        MRU_DX_LANGUAGE = 8
+        MRU_WDI = 9
+    End Enum
+
+    Public Enum DefaultFolders
+        DATABASE = 1
+        SPREADSHEETS = 2
+    End Enum
+
+    Public Enum ImageFileType
+        Icon = 0
+        GIF = 1
+        JPG = 2
+        PNG = 3
+    End Enum
+    Public Enum ClassificationType
+        Sector = 0
+        Goal = 1
+        CF = 2
+        Theme = 3
+        Source = 4
+        Institution = 5
+        Convention = 6
+    End Enum
+
+
+#End Region
+
+    Public Enum MessageStrings
+        APPLICATION_ERROR = -1
+        Confirm_to_exit = 1
+        Confirm_to_delete = 2
+        Entry_already_exists = 3
+        Invalid_file_format = 4
+        No_records_found = 5
+        Select_Database = 6
+        Connection_Failed = 7
+        Connection_Success = 8
+        Select_Rows = 9
+        Enter_FileName = 10
+        Restart_Application = 11
+        Entry_cannot_be_blank = 12
+        Invalid_Value = 13
+        Overwrite = 14
+        SaveFile = 15
+        Select_Language = 16
+        Invalid_File_Selection = 17
+        Invalid_Selections = 18
+        Overwrite_Destination_File = 19
+        Database_Transformed_Sucessfully = 20
+        File_Already_Exists_WantTo_Overwrite = 21
+        Select_Where_Data_Exists = 22
+        Language_file_not_found = 23
+        Invalid_User = 24
+        Registry_Updated = 25
+        Select_Indicator = 26
+        Select_Time = 27
+        Select_Area = 28
+        Select_Source = 29
+        Sum_of_Weights_100 = 30
+        Too_Many_Selections = 31
+        File_In_Use = 32
+    End Enum
+
+#Region "Variables"
+
+#Region "Common ADO Objects"
+
+    Public IMPDataset As DataSet
+    Public goIMP_QueriesSource As Queries
+    Public goIMP_QueriesTarget As Queries
+    Public goIMP_ConnectionTarget As DataBase
+    Public goIMP_ConnectionSource As DataBase
+
+#End Region
+
+#Region "IMPORT Variables"
+    Public gbIMP_Process As Boolean
+    Public gbIMP_ChangeSelectionFile As Boolean
+    Public gsIMP_Path As String
+    Public gsTemp_Path As String
+    Public gsIMP_Filename As String
+    Public gsExcelfilePath As String
+    Public gsExcelfilenames As String
+    Public gbExcelorMDB As Boolean
+    Public gbXmlFile As Boolean
+    Public gbIMP_SelectedDatabase As Boolean
+    Public gbIMP_Fileselected As Boolean
+    Public giIMP_Log_Time As Integer
+    Public giIMP_Log_Source As Integer
+    Public giIMP_Log_Data As Integer
+    Public gsAreaskiped As String
+    Public gsAreaNotfound As String
+    Public gsSubskiped As String
+    Public gsTimeskiped As String
+    Public gsDatakiped As String
+    Public gsSourceskiped As String
+    Public ImpDataTable As New DataTable()
+    Public ImpNotesTable As New DataTable()
+    Public ImpDataTableName As Object = "DataViewTable"
+    Public ImpNotesTableName As Object = "NotesTable"
+    Public IsTableStructureNeedsChange As Boolean = False
+    Public DSet_DuplicateRec As New DataSet
+    Public DTable_DuplicateRec As New DataTable
+    Public schangedDataNIds As String = String.Empty
+    Public gsIMP_StartTime As String
+    Public GlobalFileIndex As Integer = 0
+#End Region
+
+#Region "COMMON Boolean & Value Type Variables"
+    Public gsNoFileSelected As String
+    Public gsCurrentApp As String
+    Public gbDT_AppSaved As Boolean
+    Public gbDL_AppSaved As Boolean
+    Public gbDC_AppSaved As Boolean
+    Public gbDE_AppSaved As Boolean
+    Public gbMAP_AppSaved As Boolean
+
+    Public gsCurrentDT_DB_File As String
+    Public gsDTOpenFileLoc As String
+    Public gsFldrSysFiles As String
+
+#End Region
+
+#Region "COMMON Folder Paths"
+
+    Public gsFldrAdaptation As String ' Adaptation folder path of the Data Admin application
+    Public gsFldrEditAdaptation As String ' Adaptation folder path of the Edit Adaptation application
+    Public gsFldrImages As String ' Path of the images located in the adaptation folder
+    Public gsFldrStock As String
+    Public gsFldrGall As String
+    Public gsFldrTemplates As String
+    Public gsFldrLanguages As String
+    Public gsFldrReports As String
+    Public gsFldrDefData As String
+    Public gsFldrExchange As String
+    Public gsFldrDefSpreadsheets As String
+    Public gsFldrContent As String
+    Public gsIMPMappingFile As String
+
+    Public gsDAModFile As String
+    Public isImportProcessed As Boolean = False
+    Public gbChangeDataview As Boolean = True
+
+
+#End Region
+
+#Region "COMMON Color Variables"
+
+    Public gsLabelColor As String
+    Public gsLabelSelColor As String
+    Public gsSelListBGColor As String
+    Public gsSeperatorColor As String
+
+    Public goGridHdClr As Drawing.Color
+    Public goGridForeClr As Drawing.Color
+    Public goGridTxtBgClr As Drawing.Color
+
+    Public gsButtonFont As String
+    Public giButtonFontSize As Integer
+    Public giButtonFontStyle As Integer
+
+#End Region
+
+#Region "COMMON Objects"
+    Public goFrmMain As frmMain
+
+
+#End Region
+
+#Region "COMMON DataBase objects"
+
+    Public goDT_DB As DataBase ' Dev info database creation
+    Public goDA_Queries As Queries ' Dev info database queries generation
+
+    Public goDE_DB As DataBase ' Dev info language database creation
+    Public goDE_Queries As Queries ' Dev info language database queries generation
+
+    Public goDRC_queies As Queries ' Data Review And Correction queries generation
+#End Region
+
+#Region "Current Operation Variables"
+
+    Public gsCurrentDE_Operation As String = ""
+    Public gsCurrentDC_Operation As String = ""
+    Public gsCurrentDT_Operation As String = ""
+    Public gsCurrentDL_Operation As String = ""
+
+#End Region
+
+#Region "DT Variables"
+
+    Public gsDT_LastActiveForm As String = "" ' To store last open form incase of database creation
+
+#End Region
+
+#Region "Mnu_Control Variables"
+
+    Public gsMnu_CurrentControl As String = ""
+
+#End Region
+
+#Region "Form Navigation variable "
+
+    Public gsDE_LastActiveForm As String = ""
+    Public gsDL_LastActiveForm As String = ""
+    Public gsDC_LastActiveForm As String = ""
+    Public gsDSR_LastActiveForm As String = ""
+    Public gsDBC_LastActiveForm As String = ""
+
+    Public gsDU_LastActiveForm As String = ""
+
+
+    Public gsMAP_LastActiveForm As String = ""
+    Public gsMDU_LastActiveForm As String = ""
+    Public gsMDO_LastActiveForm As String = ""
+
+#End Region
+
+#Region "Preferences"
+
+    Public gsAppVer As String
+    Public gsAppLng As String
+    Public gsAppLngCode As String
+    Public gsAppFontName As String
+    Public giAppFontStyle As Integer
+    Public giAppFontSize As Integer
+    Public goGlobalColor As Drawing.Color
+    Public gbGlobalColorShow As Boolean
+    Public gsDG_LastActiveForm As String = "" ' Stores the last active form in Dynamic Grid
+    Public gsREG_LastActiveForm As String = "" ' Stores the last active form in Region
+    Public gsREC_SRC_LastActiveForm As String = ""
+    Public gsDCR_LastActiveForm As String = ""
+    Public gsEXP_LastActiveForm As String = "" ' Stores the last active form in Export
+    Public gsSPT_LastActiveForm As String = "" ' Stores the last active form in sp templates
+    Public gsIMP_LastActiveForm As String = "" ' Stores the last active form in Import
+    Public gsUPLD_LastActiveForm As String = ""
+    Public gsSPL_LastActiveForm As String = ""
+    Public gsOG_LastActiveForm As String = "" ' Stores the last active form in Online gallery
+    Public gsVALID_LastActiveForm As String = ""
+    Public gsDRC_LastActiveForm As String = ""
+    Public gArrDI5Tables(10) As String
+    Public gArrDI5Tables_Lng(15) As String
+
+#End Region
+
+#Region "COMMON Prog Filesp and path"
+
+    ' Declare path and file string
+    Public gbPiSpellChecker As Boolean
+    Public gbPiFindAndReplace As Boolean
+    Public gbPiOnlineGallery As Boolean
+
+    Public gbSDMX As Boolean
+    Public gbBigToolBar As Boolean
+
+#End Region
+
+#End Region
+
+#Region "Variables For Template Manager"
+    Public giTemplateTempFileIndex As Integer = 1
+    Public gbPiSP2 As Boolean = True ' variable to enable or disable data administration
+#End Region
+
+#Region "Variables For Dx DB Viewer "
+    Public gbRTL As Boolean = False
+
+#End Region
+
+    Public gsAppName As String = "DX Import Comments"
+
+#Region " Subs and Functions"
+
+    <STAThread()> _
+    Sub main()
+        Dim sArgAppString() As String
+        Dim lstrEnvCmdLine As String
+        Dim lcharQuoteChar As Char
+
+        ' sArgAppString, when not Nothing, must have at least three elements: the Data Admin path,
+        ' the language name and the language code. Empty elements keep the defaults.
+        sArgAppString = DevInfo.GetDACommandLineArgs(System.Environment.CommandLine)
+        gsAppLng = ""
+        gsAppLngCode = ""
+
+        goFrmMain = New frmMain
+        goGlobalColor = goFrmMain.ForeColor
+        ' Find the path of data administrator from the registry
+
+        lstrEnvCmdLine = Environment.CommandLine
+        lcharQuoteChar = CChar("*")
+
+
+        ' Only one instance may run. A second process with the same name exits before any form is
+        ' shown.
+        If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
+            Dim p As Process() = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
+            Application.ExitThread()
+            Application.Exit()
+            Exit Sub
+        End If
+        If Not IsNothing(sArgAppString) Then
+            If sArgAppString(0).Length > 0 Then
+                DAApplicationPath = sArgAppString(0)
+            End If
+            If sArgAppString(1).Length > 0 Then
+                gsAppLng = sArgAppString(1)
+            End If
+
+            If sArgAppString(2).Length > 0 Then
+                gsAppLngCode = sArgAppString(2)
+            End If
+        End If
+        Try
+            If DAApplicationPath = "" Then
+                DAApplicationPath = DevInfo.GetDevInfoDataAdminPath
+            End If
+
+            If DAApplicationPath.Trim.Length = 0 Then
+                DAApplicationPath = "C:\devinfo\DevInfo 5.0 Data Admin"
+            End If
+
+            ' The Data Admin path must be set before the language folder is built.
+            If DAApplicationPath = "" Then Exit Sub
+
+            If gsAppLng.Length = 0 Then
+                gsAppLngCode = "en"
+                gsAppLng = "DI_English [en]"
+
+                ' The language name ends with its code in brackets. For example, "DI_English [en]"
+                ' gives gsAppLngCode "en". A name without "[" throws here and lands in the Catch,
+                ' which clears DAApplicationPath.
+                GetOrSetDxLanguage()
+                If gsAppLng.Length > 0 Then
+                    gsAppLngCode = gsAppLng.Substring(gsAppLng.IndexOf("["))
+                    gsAppLngCode = gsAppLngCode.Replace("[", "")
+                    gsAppLngCode = gsAppLngCode.Replace("]", "")
+                    gsAppLngCode = gsAppLngCode.Replace(" ", "")
+                End If
+            End If
+            gsFldrLanguages = DAApplicationPath & "\Language\"
+
+            If Directory.Exists(DAApplicationPath) Then
+                ' LoadPrefrences runs after the command-line language is chosen. When pref.xml
+                ' exists, its app_lng replaces that choice.
+                LoadSystemFile()
+                LoadPrefrences()
+            Else
+                DAApplicationPath = ""
+            End If
+        Catch ex As Exception
+            DAApplicationPath = ""
+        End Try
+
+        ' Everything in the temp folder is removed at each start. Files in subfolders make
+        ' Directory.Delete throw; the error is ignored and the folder is left as is.
+        If Directory.Exists(TempFolderPath) Then
+            Try
+                Dim oTempFolder As New IO.DirectoryInfo(TempFolderPath)
+                Dim oFileN As IO.FileInfo
+                For Each oFileN In oTempFolder.GetFiles
+                    oFileN.Delete()
+                Next
+                Directory.Delete(TempFolderPath)
+            Catch ex As Exception
+            End Try
+
+        End If
+
+        ' The folder is created again empty, ready for this session's files.
+        Directory.CreateDirectory(TempFolderPath)
+
+        ' Forms are built only after the preferences and language are loaded, because their
+        ' captions come from the language file.
+        LoadForms()
+
+        Application.Run(goFrmMain)
+
+    End Sub
+
+    Public Sub CheckTemperoryFolder()
+        If Not Directory.Exists(TempFolderPath) Then
+            Directory.CreateDirectory(TempFolderPath)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Only six keys have a section name. MRU_SPS, MRU_SPO, MRU_DX_LANGUAGE and MRU_WDI fall
+    ''' through and return "".
+    ''' </summary>
+    Private Function findMRUString(ByVal eMruKey As AppGeneral.MRU_KEY) As String
+        findMRUString = ""
+        Select Case eMruKey
+            Case MRU_KEY.MRU_DATABASES
+                findMRUString = "mru_databases"
+            Case MRU_KEY.MRU_DI4_DATABASES
+                findMRUString = "mru_di4_databases"
+            Case MRU_KEY.MRU_LANGUAGE
+                findMRUString = "mru_language"
+            Case MRU_KEY.MRU_REPORTS
+                findMRUString = "mru_reports"
+            Case MRU_KEY.MRU_SPREADSHEETS
+                findMRUString = "mru_spreadsheets"
+            Case MRU_KEY.MRU_TEMPLATES
+                findMRUString = "mru_templates"
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' Lists up to four entries from pref.xml, using only those that name an existing folder. Other
+    ''' non-empty entries are blanked, and the file is saved for each one. The combo text becomes
+    ''' the first entry listed.
+    ''' </summary>
+    Public Sub GetMRU(ByVal eMruKey As MRU_KEY, ByRef oCtrl As ComboBox)
+
+        Dim sRegValue As String
+        Dim iCount As Integer
+        sRegValue = findMRUString(eMruKey)
+
+        Dim oIniFile As DI5_IniFileReader
+        oIniFile = New DI5_IniFileReader(gsAppPath & "/pref.xml")
+        oCtrl.Items.Clear()
+        With oIniFile
+            Try
+                ' Slots are named "mru1" to "mru4" in the key's section.
+                For iCount = 1 To 4
+                    If .GetIniValue(sRegValue, "mru" & iCount).Length > 0 Then
+                        If IO.Directory.Exists(.GetIniValue(sRegValue, "mru" & iCount)) Then
+                            oCtrl.Items.Add(.GetIniValue(sRegValue, "mru" & iCount))
+                        Else
+                            .SetIniValue(sRegValue, "mru" & iCount, "")
+                            .OutputFilename = gsAppPath & "/pref.xml"
+                            .Save()
+                        End If
+                    End If
+                Next
+            Catch ex As Exception
+
+            End Try
+        End With
+        oIniFile = Nothing
+
+        If oCtrl.Items.Count > 0 Then
+            oCtrl.Text = CStr(oCtrl.Items(0))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Moves sPath to the first of the four "mru" slots, comparing paths ignoring case. A new path
+    ''' shifts slots 1 to 3 down one place and drops slot 4: with A,B,C,D, adding E gives E,A,B,C.
+    ''' An existing path is only swapped with slot 1: choosing C gives C,B,A,D.
+    ''' </summary>
+    Public Sub SetMRU(ByVal eMruKey As MRU_KEY, ByVal sPath As String, ByRef oCtrl As ComboBox, Optional ByVal bSetvalue As Boolean = True)
+        Dim bIsValAlreadyInMRU As Boolean = False
+        Dim sRegValue As String
+        Dim iCount As Integer
+
+        sRegValue = findMRUString(eMruKey)
+        bIsValAlreadyInMRU = False
+
+        Dim oIniFile As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/pref.xml")
+
+        With oIniFile
+            Try
+                For iCount = 1 To 4
+                    If .GetIniValue(sRegValue, "mru" & iCount).Length > 0 AndAlso _
+                        .GetIniValue(sRegValue, "mru" & iCount).ToUpper = sPath.ToUpper Then
+                        bIsValAlreadyInMRU = True
+                        Exit For
+                    End If
+                Next
+            Catch ex As Exception
+
+            End Try
+        End With
+
+        Try
+            With oIniFile
+
+                If Not bIsValAlreadyInMRU Then
+                    'Bottom to top shift
+                    For iCount = 4 To 2 Step -1
+                        .SetIniValue(sRegValue, "mru" & iCount, _
+                         .GetIniValue(sRegValue, "mru" & iCount - 1))
+                    Next
+                    .SetIniValue(sRegValue, "mru1", sPath)
+                Else
+                    For iCount = 1 To 4
+                        If .GetIniValue(sRegValue, "mru" & iCount).Length > 0 AndAlso _
+                        .GetIniValue(sRegValue, "mru" & iCount).ToUpper = sPath.ToUpper Then
+                            Dim sTmp As String = .GetIniValue(sRegValue, "mru1")
+                            .SetIniValue(sRegValue, "mru1", sPath)
+                            .SetIniValue(sRegValue, "mru" & iCount, sTmp)
+                            Exit For
+                        End If
+                    Next
+                End If
+
+                .OutputFilename = gsAppPath & "/pref.xml"
+                .Save()
+            End With
+            ' With bSetvalue False, the file is saved but the combo is not reloaded.
+            If bSetvalue Then
+                GetMRU(eMruKey, oCtrl)
+            End If
+
+        Catch ex As Exception
+        End Try
+        oIniFile = Nothing
+
+    End Sub
+
+#End Region
+
+#Region "GetOrSetDxLanguage"
+
+    ''' <summary>
+    ''' Reads dx_language from bin/DX_Pref.xml into gsAppLng and does nothing if that file is
+    ''' absent. The file is written back only when reading threw, and then it stores the current
+    ''' gsAppLng.
+    ''' </summary>
+    Public Sub GetOrSetDxLanguage()
+        Dim bExit As Boolean
+        Dim sRegValue As String
+        Dim sPrefFile As String
+        Dim oIniFile As DI5_INIFile.DI5_IniFileReader
+        sRegValue = findMRUString(MRU_KEY.MRU_DX_LANGUAGE)
+
+        sPrefFile = gsAppPath & "/bin/DX_Pref.xml"
+
+        bExit = True
+
+        If Not IO.File.Exists(sPrefFile) Then
+            Exit Sub
+        Else
+            oIniFile = New DI5_INIFile.DI5_IniFileReader(sPrefFile)
+        End If
+
+        With oIniFile
+            Try
+                If .GetIniValue(sRegValue, "dx_language").Length > 0 Then
+                    gsAppLng = .GetIniValue(sRegValue, "dx_language")
+                End If
+            Catch ex As Exception
+                bExit = False
+            End Try
+
+
+            Try
+                If Not bExit Then
+                    ' This is reached only after reading failed.
+                    .SetIniValue(sRegValue, "dx_language", gsAppLng)
+                    .OutputFilename = sPrefFile
+                    .Save()
+                End If
+
+            Catch ex As Exception
+
+            End Try
+        End With
+        oIniFile = Nothing
+    End Sub
+
+#End Region
+
+
+#Region "For Dx Form "
+
+    Private Sub LoadForms()
+        Dim iCount As Integer
+        Dim xmlLngDoc As XmlDocument = GetLanguageFile("")
+        ' Row order must match the indexes in ArrayForms and in FindAndDisplayThisAppForm, because
+        ' navigation works on names and display works on indexes. Steps 8 and 9 use fixed English
+        ' captions.
+        ArrayFormsName(0, 0) = "frmIMP_SelectFile" : ArrayFormsName(0, 1) = GetLngStringValue(xmlLngDoc, "IMP_STEP_1")
+        ArrayFormsName(1, 0) = "frmIMP_SelectDataBase" : ArrayFormsName(1, 1) = GetLngStringValue(xmlLngDoc, "IMP_STEP_2")
+        ArrayFormsName(2, 0) = "frmIMP_IndMatch" : ArrayFormsName(2, 1) = GetLngStringValue(xmlLngDoc, "IMP_STEP_3")
+        ArrayFormsName(3, 0) = "frmIMP_UnitMatch" : ArrayFormsName(3, 1) = GetLngStringValue(xmlLngDoc, "IMP_STEP_4")
+        ArrayFormsName(4, 0) = "frmIMP_SGMatch" : ArrayFormsName(4, 1) = GetLngStringValue(xmlLngDoc, "IMP_STEP_5")
+        ArrayFormsName(5, 0) = "frmIMP_IUSMatch" : ArrayFormsName(5, 1) = GetLngStringValue(xmlLngDoc, "IMP_STEP_6")
+        ArrayFormsName(6, 0) = "frmIMP_AreaMatch" : ArrayFormsName(6, 1) = GetLngStringValue(xmlLngDoc, "IMP_STEP_7")
+        ArrayFormsName(7, 0) = "frmIMP_NotesPrefrence" : ArrayFormsName(7, 1) = "Step 8 - Notes Selection"
+        ArrayFormsName(8, 0) = "frmIMP_Process" : ArrayFormsName(8, 1) = "Step 9 - Process"
+
+
+        ArrayForms(0) = New frmIMP_SelectFile()
+        ArrayForms(1) = New frmIMP_SelectDataBase()
+        ArrayForms(2) = New frmIMP_IndMatch()
+        ArrayForms(3) = New frmIMP_UnitMatch()
+        ArrayForms(4) = New frmIMP_SGMatch()
+        ArrayForms(5) = New frmIMP_IUSMatch()
+        ArrayForms(6) = New frmIMP_AreaMatch()
+        ArrayForms(7) = New frmIMP_NotesPrefrence()
+        ArrayForms(8) = New frmIMP_Process()
+        ' Each form is shown inside the main window, filling it without a border.
+        For iCount = 0 To UBound(ArrayForms)
+            ArrayForms(iCount).MdiParent = goFrmMain
+            ArrayForms(iCount).Dock = DockStyle.Fill
+            ArrayForms(iCount).FormBorderStyle = Windows.Forms.FormBorderStyle.None
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Walks arrForms in order and returns the name after sCurtFrmName for "NEXT", or the name
+    ''' before it for any other sOrder. Names are compared ignoring case. For "frmIMP_UnitMatch",
+    ''' next is "frmIMP_SGMatch" and previous is "frmIMP_IndMatch". For the last form, "NEXT"
+    ''' returns the form itself. For the first form, the previous name is "".
+    ''' </summary>
+    Public Function GetNavigationForm(ByVal arrForms(,) As String, ByVal sCurtFrmName As String, Optional ByVal sOrder As String = "NEXT") As String
+        Dim sFrmName As String = String.Empty
+        Dim sPrevName As String = String.Empty
+        Dim IsFound As Boolean
+        Dim iCount As Integer
+        For iCount = 0 To UBound(arrForms)
+            sFrmName = arrForms(iCount, 0)
+
+            If IsFound Then
+                Exit For
+            ElseIf arrForms(iCount, 0).ToLower = sCurtFrmName.ToLower Then
+                IsFound = True
+            Else
+                sPrevName = arrForms(iCount, 0)
+            End If
+        Next
+
+        If sOrder = "NEXT" Then
+            Return sFrmName
+        Else
+            Return sPrevName
+        End If
+    End Function
+
+    Public Sub FindAndDisplayThisAppForm(ByVal sFrmName As String)
+        Dim iCount As Integer
+        ' A name not listed leaves CurrentFormIndex at its previous value, so the previous step is
+        ' shown again.
+        Select Case sFrmName
+            Case "frmIMP_SelectFile"
+                CurrentFormIndex = 0
+            Case "frmIMP_SelectDataBase"
+                CurrentFormIndex = 1
+            Case "frmIMP_IndMatch"
+                CurrentFormIndex = 2
+            Case "frmIMP_UnitMatch"
+                CurrentFormIndex = 3
+            Case "frmIMP_SGMatch"
+                CurrentFormIndex = 4
+            Case "frmIMP_IUSMatch"
+                CurrentFormIndex = 5
+            Case "frmIMP_AreaMatch"
+                CurrentFormIndex = 6
+            Case "frmIMP_NotesPrefrence"
+                CurrentFormIndex = 7
+            Case "frmIMP_Process"
+                CurrentFormIndex = 8
+        End Select
+        ' Only steps 2 to 8 are recreated. The file and database selection forms at indexes 0 and
+        ' 1 are not replaced.
+        If ArrayForms(CurrentFormIndex).IsDisposed Then
+            ArrayForms(2) = New frmIMP_IndMatch()
+            ArrayForms(3) = New frmIMP_UnitMatch()
+            ArrayForms(4) = New frmIMP_SGMatch()
+            ArrayForms(5) = New frmIMP_IUSMatch()
+            ArrayForms(6) = New frmIMP_AreaMatch()
+            ArrayForms(7) = New frmIMP_NotesPrefrence()
+            ArrayForms(8) = New frmIMP_Process()
+            For iCount = 2 To UBound(ArrayForms)
+                ArrayForms(iCount).MdiParent = goFrmMain
+                ArrayForms(iCount).Dock = DockStyle.Fill
+                ArrayForms(iCount).FormBorderStyle = Windows.Forms.FormBorderStyle.None
+            Next
+        End If
+        ArrayForms(CurrentFormIndex).Show()
+        ArrayForms(CurrentFormIndex).BringToFront()
+    End Sub
+
+#End Region
+
+    Public Function ClearObjects(Optional ByVal bAskToSave As Boolean = True) As Boolean
+        ' Exits without asking when bAskToSave is False.
+        If Not bAskToSave Then
+            goFrmMain.Cursor = Windows.Forms.Cursors.WaitCursor
+            Application.Exit()
+            Return True
+        End If
+
+        ' The dialog result is compared with 6. Any other answer leaves the application running
+        ' and returns False.
+        If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Msg_Dec_Lng_Exit, Msg_ButtonType.Msg_But_YesNo, True) = 6 Then
+
+            goFrmMain.Cursor = Windows.Forms.Cursors.WaitCursor
+            Application.Exit()
+            Return True
+        End If
+    End Function
+
+#Region "Load Pref & System File"
+
+    ''' <summary>
+    ''' A missing da.xml clears DAApplicationPath. A failed CInt shows the error, and the settings
+    ''' after it stay unread.
+    ''' </summary>
+    Public Sub LoadSystemFile()
+        Dim oIniFile As DI5_IniFileReader
+
+        If Not IO.File.Exists(DAApplicationPath & "\da.xml") Then
+            DAApplicationPath = "" ' Data admin is nolonger existing any more
+            Exit Sub
+        End If
+
+
+        oIniFile = New DI5_IniFileReader(DAApplicationPath & "\da.xml")
+
+        With oIniFile
+            Try
+                DataFolderPath = .GetIniValue("locations", "def_data_folder")
+                gsButtonFont = .GetIniValue("command_buttons", "font")
+                giButtonFontSize = CInt(.GetIniValue("command_buttons", "size"))
+                giButtonFontStyle = CInt(.GetIniValue("command_buttons", "style"))
+            Catch ex As System.Exception
+                ShowErrorMessage(ex)
+            Finally
+                oIniFile = Nothing
+            End Try
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' When pref.xml is absent, only the global colour is set, to black. The font name, size and
+    ''' style stay unset, and SetSelectionList builds its font from them.
+    ''' </summary>
+    Public Sub LoadPrefrences()
+        Dim sPrefFile As String
+        Dim oIniFile As DI5_INIFile.DI5_IniFileReader
+
+        sPrefFile = DAApplicationPath & "/pref.xml"
+        If Not IO.File.Exists(sPrefFile) Then
+            goGlobalColor = Color.Black
+            Exit Sub
+        Else
+            oIniFile = New DI5_INIFile.DI5_IniFileReader(sPrefFile)
+        End If
+
+        With oIniFile
+            gsAppFontName = .GetIniValue("language", "fontname")
+            giAppFontStyle = CInt(.GetIniValue("language", "fontstyle"))
+            giAppFontSize = CInt(.GetIniValue("language", "fontsize"))
+            gsAppLng = .GetIniValue("language", "app_lng")
+            ' The code is taken from the "[" onward, with the brackets and ".xml" removed. For
+            ' example, "DI_English [en].xml" gives "en". GetRTL is called only after the code is
+            ' set.
+            gsAppLngCode = Mid(gsAppLng, InStr(1, gsAppLng, "["))
+            gsAppLngCode = gsAppLngCode.Replace("[", "")
+            gsAppLngCode = gsAppLngCode.Replace("]", "")
+            gsAppLngCode = gsAppLngCode.Replace(".xml", "")
+            gsAppLngCode = gsAppLngCode
+            GetRTL()
+            gsAppFontName = .GetIniValue("language", "fontname")
+            giAppFontStyle = CInt(.GetIniValue("language", "fontstyle"))
+            giAppFontSize = CInt(.GetIniValue("language", "fontsize"))
+            goGlobalColor = ColorTranslator.FromHtml(.GetIniValue("general", "global_color"))
+
+        End With
+        oIniFile = Nothing
+    End Sub
+
+
+#End Region
+
+#Region "ListView Drag and Drop"
+    ''' <summary>
+    ''' The first data format of the drag must be a ListViewItemCollection. Each item's Tag is the
+    ''' key and its first subitem the caption. Failures are ignored.
+    ''' </summary>
+    Public Sub lstDragDrop(ByVal oObject As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+        Dim olistItem As ListViewItem
+        Dim lstDragitemcol As ListView.ListViewItemCollection
+        Dim lstAvlble As ListView
+        Try
+            lstAvlble = CType(oObject, System.Windows.Forms.ListView)
+            lstDragitemcol = CType(e.Data.GetData(e.Data.GetFormats()(0), True), System.Windows.Forms.ListView.ListViewItemCollection)
+            For Each olistItem In lstDragitemcol
+                AddSel(olistItem.Tag.ToString, olistItem.SubItems(0).Text, lstAvlble)
+            Next
+        Catch ex As System.Exception
+        End Try
+    End Sub
+
+
+    ''' <summary>
+    ''' Items are matched by Tag, so a dropped item already in the list is not added again. The
+    ''' visible text is a single space, and the caption goes in the second column.
+    ''' </summary>
+    Public Sub AddSel(ByVal sTag As String, ByVal sSubItem As String, ByVal lstvw As ListView)
+        Dim oLstItem As New ListViewItem()
+
+        If CheckDuplicate(sTag, lstvw) Then
+        Else
+            oLstItem.ImageIndex = 6
+            oLstItem.SubItems.Add(sSubItem)
+            oLstItem.Tag = sTag
+            oLstItem.Text = " "
+            lstvw.Items.Add(oLstItem)
+        End If
+        lstvw.Refresh()
+    End Sub
+
+    Public Sub lstDragDropGrid(ByVal oObject As Object)
+        Dim lstsel As ListView
+        lstsel = CType(oObject, System.Windows.Forms.ListView)
+        lstsel.DoDragDrop(lstsel.SelectedItems, DragDropEffects.All)
+    End Sub
+
+    Public Sub lstDragEnter(ByVal oObje As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+        If e.Data.GetDataPresent(DataFormats.Text) Then
+            ' KeyState 1 is the left mouse button with no modifier key, which copies. Any other
+            ' state moves.
+            If e.KeyState = 1 Then
+                e.Effect = DragDropEffects.Copy
+            Else
+                e.Effect = DragDropEffects.Move
+            End If
+        Else
+            e.Effect = DragDropEffects.All
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Returns False when no item's Tag equals oTag, because Nothing converts to False.
+    ''' </summary>
+    Public Function CheckDuplicate(ByVal oTag As Object, ByVal lstsel As ListView) As Boolean
+        Dim oLstItem As ListViewItem
+        For Each oLstItem In lstsel.Items
+            If oLstItem.Tag = oTag Then Return True
+        Next
+        Return Nothing
+    End Function
+
+#End Region
+
+#Region "ListView Properties"
+    ''' <summary>
+    ''' icheckbox 0, the default, turns checkboxes on. Any other value leaves them as they are.
+    ''' Items and columns are cleared, so call this before adding columns.
+    ''' </summary>
+    Public Sub SetListProperties(ByVal lstVw As ListView, Optional ByVal icheckbox As Integer = 0)
+        With lstVw
+            .View = System.Windows.Forms.View.Details
+            .LabelEdit = False
+            .AllowColumnReorder = True
+            If icheckbox = 0 Then .CheckBoxes = True
+            .FullRowSelect = True
+            .GridLines = False
+            .Sorting = SortOrder.Ascending
+            .HideSelection = False
+            .Alignment = ListViewAlignment.Left
+            .Items.Clear()
+            .Columns.Clear()
+
+        End With
+    End Sub
+
+#End Region
+
+#Region "ctrl+A Functionality in ListView"
+    Public Sub CtrlACheck(ByVal osender As ListView)
+        Dim lstItem As New ListViewItem
+        For Each lstItem In osender.Items
+            lstItem.Checked = True
+        Next
+    End Sub
+#End Region
+
+#Region "Apply ColumnHeader sorting"
+    Public Sub ApplyColumnSort(ByVal lst As ListView, ByVal ColNum As Integer)
+        Dim Result As IntPtr
+        Dim i As Integer
+        Dim ArrowDirection As Int32
+        Dim Result2 As IntPtr
+        Dim lvc As LVCOLUMN
+        With lst
+            ' Each call flips the sort order; on a list sorted ascending, the first call sorts
+            ' descending. ArrowDirection 4 goes with descending and 3 with ascending.
+            If .Sorting = SortOrder.Ascending Then
+                .Sorting = SortOrder.Descending
+                ArrowDirection = 4
+            Else
+                .Sorting = SortOrder.Ascending
+                ArrowDirection = 3
+            End If
+            .ListViewItemSorter = New ColumnSorter(.Sorting, ColNum)
+            .Sort()
+        End With
+        Result = SendMessage(lst.Handle, 4127, 0, 0)
+        For i = 0 To lst.Columns.Count - 1
+            lvc.mask = &H1 Or &H10
+            lvc.fmt = &H800
+            ' Only the sorted column gets an image. The others get -1, which clears the indicator
+            ' left by an earlier sort.
+            If i = ColNum Then
+                lvc.iImage = ArrowDirection
+            Else
+                lvc.iImage = -1
+            End If
+            lvc.cchTextMax = 0
+            lvc.cx = 0
+            lvc.iOrder = 0
+            lvc.iSubItem = 0
+            lvc.pszText = IntPtr.Zero
+            Result2 = SendMessage(lst.Handle, 4122, i, lvc)
+        Next
+
+    End Sub
+#End Region
+
+#Region "ClearLstviewSelection"
+    Public Sub ClearlstViewSelection(ByVal lstChkSel As ListView)
+        Dim lstItem As ListViewItem
+        For Each lstItem In lstChkSel.CheckedItems
+            lstItem.Checked = False
+        Next
+    End Sub
+
+
+#End Region
+
+#Region "Status bar Progress"
+    ''' <summary>
+    ''' Minimum and Maximum are taken as given, with no check between them.
+    ''' </summary>
+    Public goStatusBar As New ProgressStatus
+    Public Sub SetProgressbar(ByVal iMinVal As Integer, ByVal iMaxVal As Integer)
+        With goStatusBar.progressBar
+            .Visible = True
+            .Minimum = iMinVal
+            .Maximum = iMaxVal
+        End With
+    End Sub
+#End Region
+
+#Region "Navigation Bar"
+    Public Sub SetNavigationBarText(ByRef oXML As XmlDocument, ByVal oUC_DI5NavigationBar As DI5_NavigationBar.DI5_NavigationBar)
+        With oUC_DI5NavigationBar
+            .diprop_ShowtoolTip = True
+            .diprop_CancelText = GetLngStringValue(oXML, "Cancel")
+            .diprop_BackText = GetLngStringValue(oXML, "Back")
+            .diprop_NextText = GetLngStringValue(oXML, "Next")
+            .diprop_FinishText = GetLngStringValue(oXML, "Finish")
+        End With
+    End Sub
+#End Region
+
+#Region "Selection List"
+    Public Sub SetSelectionList(ByRef oXML As XmlDocument, ByVal oUC_DI5SelectionList As DI5_SelectionList.DI5_SelectionList)
+        ' The font comes from the preference values, so LoadPrefrences must have run.
+        With oUC_DI5SelectionList
+            .diprop_Font = New Font(gsAppFontName, giAppFontSize, CType(giAppFontStyle, FontStyle))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.Available, GetLngStringValue(oXML, "AVAILABLE"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.Selected, GetLngStringValue(oXML, "SELECTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.Files, GetLngStringValue(oXML, "FILES"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllBtn, GetLngStringValue(oXML, "REMOVEALL"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveBtn, GetLngStringValue(oXML, "REMOVEHIGHLIGHTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllBtn, GetLngStringValue(oXML, "SELECTALL"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectBtn, GetLngStringValue(oXML, "SELECTHIGHLIGHTED"))
+
+            .SetListsLayout()
+        End With
+    End Sub
+#End Region
+
+#Region "TollBar"
+    ''' <summary>
+    ''' Includes procedure for Setting the ToolButtons Tool Tip text
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Sub SetToolBarText(ByRef oXML As XmlDocument, ByVal oUC_DI5_ToolBar As DI5_ToolBar.DI5_ToolBar)
+        With oUC_DI5_ToolBar
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.NormalToolBar
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_SEARCH, True)
+
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_NEW, GetLngStringValue(oXML, "New"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_EDIT, GetLngStringValue(oXML, "EDIT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_DELETE, GetLngStringValue(oXML, "Delete"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_SAVE, GetLngStringValue(oXML, "SAVE"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_DETAILS, GetLngStringValue(oXML, "Information"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_SORT, GetLngStringValue(oXML, "Sort"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_PRINT, GetLngStringValue(oXML, "Print"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_IMPORT, GetLngStringValue(oXML, "Import"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_EXPORT, GetLngStringValue(oXML, "Export"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_SEARCH, GetLngStringValue(oXML, "SEARCH"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_DOCK, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
+
+            .diprop_ShowToolTips = True
+            .diprop_BigToolBar = True
+            .diMet_LoadToolBarButtons()
+        End With
+    End Sub
+#End Region
+
+#Region "Grid Procedures"
+
+#Region "Check whether the grid cell is blank"
+    ''' <summary>
+    ''' Text that is not empty returns False.
+    ''' </summary>
+    Public Function IsGridCellBlank(ByVal oUltraGrid As UltraGrid, ByVal iRow As Integer, ByVal iCol As Integer) As Boolean
+        Dim bValue As String
+        bValue = oUltraGrid.Rows(iRow).Cells(iCol).Text.ToString()
+        If IsNothing(bValue) OrElse bValue = "" Then Return True Else Return Nothing
+    End Function
+
+#End Region
+
+#Region "Generate New GUID to selected grid cell if it is blank"
+    ''' <summary>
+    ''' Only a blank cell gets a GUID, so an existing GUID is kept.
+    ''' </summary>
+    Public Function GenerateNewGUID(ByVal oUltraGrid As UltraGrid, ByVal iRow As Integer, ByVal iCol As Integer) As Boolean
+        If IsGridCellBlank(oUltraGrid, iRow, iCol) Then
+            ' GetGUID supplies the value.
+            oUltraGrid.Rows(iRow).Cells(iCol).Value = GetGUID()
+        End If
+    End Function
+#End Region
+
+#Region "Set Grid Global Item"
+    Public Function SetGridGlobalItem(ByVal oUltraGrid As UltraGrid, ByVal iRow As Integer, ByVal iGlobalItemCol As Integer, ByVal iGlobalAffectedCol As Integer) As Boolean
+        Dim oUltraGridRow As UltraGridRow
+        oUltraGridRow = oUltraGrid.Rows(iRow)
+
+        ' The DBNull test must come first, because CBool on DBNull throws. Global rows get the
+        ' global colour and a cell that can be activated but not edited. Non-global rows are not
+        ' reset.
+        If Not IsDBNull(oUltraGridRow.Cells(iGlobalItemCol).Value) AndAlso CBool(oUltraGridRow.Cells(iGlobalItemCol).Value) Then
+            oUltraGridRow.Cells(iGlobalAffectedCol).Appearance.ForeColor = goGlobalColor
+            oUltraGridRow.Cells(iGlobalAffectedCol).Activation = Activation.ActivateOnly
+            oUltraGridRow.Cells(iGlobalAffectedCol).IgnoreRowColActivation = True
+        End If
+
+        oUltraGridRow = Nothing
+
+    End Function
+#End Region
+
+#Region "Check whether the Global Item is selected"
+    ''' <summary>
+    ''' Grid checks whether the global item is selected or not
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Sub CheckGlobalItemSelected(ByVal oUltraGrid As UltraGrid)
+        ' Depends on SetGridGlobalItem having marked global cells ActivateOnly. The grid must have
+        ' an active cell.
+        If oUltraGrid.ActiveCell.Activation = Infragistics.Win.UltraWinGrid.Activation.ActivateOnly Then
+            oUltraGrid.DisplayLayout.Override.ActiveCellAppearance.ForeColor = goGlobalColor
+        Else
+            oUltraGrid.DisplayLayout.Override.ActiveCellAppearance.ForeColor = Color.Black
+        End If
+    End Sub
+#End Region
+
+#Region "Delete Selected Row "
+    ''' <summary>
+    ''' Delete the row from grid and also from the dataset
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Sub DeleteRow(ByVal oUltraGrid As UltraGrid, ByVal oDS As DataSet, ByVal sDT_Name As String, Optional ByVal sType As String = "", Optional ByVal bDeleteFromGrid As Boolean = True)
+        Dim sNIDValue As String = ""
+        Dim i As Integer = 0
+        Try
+            If oUltraGrid.Selected.Rows.Count > 0 Then
+                With oUltraGrid.Selected.Rows
+                    ' The NIds are gathered from column 0 before any row is deleted, because
+                    ' deleting empties Selected.Rows. Rows with a blank column 0 are skipped.
+                    ' Nothing is gathered when sType is empty. For example, two selected rows with
+                    ' NIds 12 and 15 give "12,15".
+                    For i = 0 To .Count - 1
+                        If Not sType = "" And Not IsGridCellBlank(oUltraGrid, .Item(i).Index, 0) Then
+                            If sNIDValue.Length > 0 Then
+                                sNIDValue = sNIDValue & ","
+                            End If
+                            sNIDValue = sNIDValue & .Item(i).Cells(0).Text
+                        End If
+                    Next
+                    ' With bDeleteFromGrid False, the rows stay in the grid.
+                    If bDeleteFromGrid Then
+                        ' Each delete removes the row from the selection, so item 0 is deleted
+                        ' until none are left. Delete(False) suppresses the grid's confirmation
+                        ' prompt.
+                        While .Count > 0
+                            .Item(0).Delete(False)
+                        End While
+                    End If
+                End With
+            End If
+
+            ' The database cleanup runs even when bDeleteFromGrid is False.
+            If sNIDValue.Length > 0 Then
+                DeleteIUSElement(sNIDValue, sType)
+            End If
+
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+        End Try
+
+    End Sub
+#End Region
+
+#Region "Delete IUS Elements"
+    ''' <summary>
+    ''' Cleanup all the values associated with this ius element for all the 
+    ''' language tables for selected data
+    ''' </summary>
+    ''' <param name="sNID"></param>
+    ''' <remarks></remarks>
+    Public Sub DeleteIUSElement(ByVal sNID As String, ByVal sType As String)
+        ' Removes everything tied to the given NIds across every language table, including the
+        ' current language. sNID may be a comma list, such as "12,15". sType must be "IND",
+        ' "UNIT", "SUBVAL" or "SG"; any other value deletes nothing.
+        Dim oReader As OleDbDataReader
+        Dim sLngCode As String
+        Dim sArrLng() As String
+        Dim i As Integer
+
+        Dim j As Integer
+        Dim k As Integer
+        Dim n As Integer
+        Dim sIC_NId As String
+        Dim sIUS_IC As String
+        Try
+            sIUS_IC = ""
+            sLngCode = LanguageTblInformation(True)
+            If sLngCode = "" Then
+                Exit Sub
+            End If
+            ' The language codes are joined with the literal "[{~~}]" separator. For example,
+            ' "en[{~~}]fr" splits into "en" and "fr".
+            sArrLng = Split(sLngCode, "[{~~}]")
+
+            Select Case sType
+
+                ' For each type, the language-value rows go first. The affected IUS NIds are then
+                ' read and passed to delete_IUS_Class. The reader is closed before any further
+                ' command runs on goDT_DB.
+                Case "IND"
+                    For i = 0 To sArrLng.Length - 1
+                        goDT_DB.ExecuteNonQuery(goDA_Queries.Delete_Lng_Values(sArrLng(i), sNID, "", ""))
+                    Next
+                    sIUS_IC = ""
+                    oReader = goDT_DB.ExecuteReader(goDA_Queries.Get_IUS_Ids_IUS(sNID, "", ""), CommandBehavior.Default)
+                    With oReader
+                        Do While (.Read())
+                            If sIUS_IC.Length > 0 Then
+                                sIUS_IC = sIUS_IC & ","
+                            End If
+                            sIUS_IC = sIUS_IC & .Item(0)
+                        Loop
+                        .Close()
+                    End With
+                    ' No IUS NIds means there is nothing further to delete.
+                    If sIUS_IC.Length > 0 Then
+
+                        delete_IUS_Class(sIUS_IC)
+                    End If
+
+                Case "UNIT"
+                    For j = 0 To sArrLng.Length - 1
+                        goDT_DB.ExecuteNonQuery(goDA_Queries.Delete_Lng_Values(sArrLng(j), "", sNID, ""))
+
+                    Next
+                    sIUS_IC = ""
+                    oReader = goDT_DB.ExecuteReader(goDA_Queries.Get_IUS_Ids_IUS("", sNID, ""), CommandBehavior.Default)
+                    With oReader
+                        Do While (.Read())
+                            If sIUS_IC.Length > 0 Then
+                                sIUS_IC = sIUS_IC & ","
+                            End If
+                            sIUS_IC = sIUS_IC & .Item(0)
+                        Loop
+                        .Close()
+                    End With
+                    If sIUS_IC.Length > 0 Then
+
+                        delete_IUS_Class(sIUS_IC)
+                    End If
+                Case "SUBVAL"
+                    For k = 0 To sArrLng.Length - 1
+                        goDT_DB.ExecuteNonQuery(goDA_Queries.Delete_Lng_Values(sArrLng(k), "", "", sNID))
+
+                    Next
+                    sIUS_IC = ""
+                    oReader = goDT_DB.ExecuteReader(goDA_Queries.Get_IUS_Ids_IUS("", "", sNID), CommandBehavior.Default)
+                    With oReader
+                        Do While (.Read())
+                            If sIUS_IC.Length > 0 Then
+                                sIUS_IC = sIUS_IC & ","
+                            End If
+                            sIUS_IC = sIUS_IC & .Item(0)
+                        Loop
+                        .Close()
+                    End With
+                    If sIUS_IC.Length > 0 Then
+                        delete_IUS_Class(sIUS_IC)
+                    End If
+                ' Subgroups cascade one level further. The subgroup-val NIds that use these
+                ' subgroups are found, and those are cleaned up like "SUBVAL".
+                Case "SG"
+                    For n = 0 To sArrLng.Length - 1
+                        ' Delete_Lng_Subgroup is passed the code with a leading "_", such as
+                        ' "_en". Delete_Lng_Values is passed the bare code.
+                        goDT_DB.ExecuteNonQuery(goDA_Queries.Delete_Lng_Subgroup("_" & sArrLng(n), sNID))
+                    Next
+                    sIC_NId = ""
+                    oReader = goDT_DB.ExecuteReader(goDA_Queries.GetSubgroupValNID(sNID), CommandBehavior.Default)
+                    With oReader
+                        Do While (.Read())
+                            If sIC_NId.Length > 0 Then
+                                sIC_NId = sIC_NId & ","
+                            End If
+                            sIC_NId = sIC_NId & .Item(0)
+                        Loop
+                        .Close()
+                    End With
+                    If sIC_NId.Length > 0 Then
+                        For k = 0 To sArrLng.Length - 1
+                            goDT_DB.ExecuteNonQuery(goDA_Queries.Delete_Lng_Values(sArrLng(k), "", "", sIC_NId))
+                        Next
+                        sIUS_IC = ""
+                        oReader = goDT_DB.ExecuteReader(goDA_Queries.Get_IUS_Ids_IUS("", "", sIC_NId), CommandBehavior.Default)
+                        With oReader
+                            Do While (.Read())
+                                If sIUS_IC.Length > 0 Then
+                                    sIUS_IC = sIUS_IC & ","
+                                End If
+                                sIUS_IC = sIUS_IC & .Item(0)
+                            Loop
+                            .Close()
+                        End With
+                        If sIUS_IC.Length > 0 Then
+                            delete_IUS_Class(sIUS_IC)
+                        End If
+                    End If
+            End Select
+
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Takes a comma-separated list of IUS NIds, such as "4,9". The IUS-subgroup rows for the list
+    ''' are deleted before the IUS rows themselves.
+    ''' </summary>
+    Private Sub delete_IUS_Class(ByVal sIC_IUS As String)
+        goDT_DB.ExecuteNonQuery(goDA_Queries.DB_DeleteIUSSubGroup(sIC_IUS))
+        goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_IUS(sIC_IUS))
+
+    End Sub
+#End Region
+
+#Region "Get language code information "
+    ''' <summary>
+    ''' Gets the language code  for selected data
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Function LanguageTblInformation(Optional ByVal bIncludeCurrentLng As Boolean = False) As String
+        Dim oReader As OleDbDataReader
+        oReader = goDT_DB.ExecuteReader(goDA_Queries.GetDefaultLanguages("", True), CommandBehavior.Default)
+        LanguageTblInformation = ""
+        With oReader
+            Do While (.Read())
+                ' The query's Language value carries a leading "_", so the code is compared with
+                ' "_" added.
+                If bIncludeCurrentLng Or goDA_Queries.Language <> "_" & .Item("Language_Code") Then
+                    If LanguageTblInformation.Length > 0 Then
+                        LanguageTblInformation = LanguageTblInformation & "[{~~}]"
+                    End If
+                    LanguageTblInformation = LanguageTblInformation & .Item("Language_Code")
+                End If
+
+            Loop
+        End With
+        oReader.Close()
+    End Function
+
+
+    ''' <summary>
+    ''' Unlike LanguageTblInformation, this never leaves out the current language.
+    ''' </summary>
+    Public Function LanguageTblInformationForDE() As String
+        Dim oReader As OleDbDataReader
+        oReader = goDE_DB.ExecuteReader(goDE_Queries.GetDefaultLanguages("", True), CommandBehavior.Default)
+        LanguageTblInformationForDE = ""
+        With oReader
+            Do While (.Read())
+                If LanguageTblInformationForDE.Length > 0 Then
+                    LanguageTblInformationForDE = LanguageTblInformationForDE & "[{~~}]"
+                End If
+                LanguageTblInformationForDE = LanguageTblInformationForDE & .Item("Language_Code")
+            Loop
+        End With
+        oReader.Close()
+    End Function
+
+    ''' <summary>
+    ''' Reads the import target database, not goDT_DB. Every language is included.
+    ''' </summary>
+    Public Function LanguageTblInformationForImport() As String
+        Dim oReader As OleDbDataReader
+        oReader = goIMP_ConnectionTarget.ExecuteReader(goIMP_QueriesTarget.GetDefaultLanguages("", True), CommandBehavior.Default)
+        LanguageTblInformationForImport = ""
+        With oReader
+            Do While (.Read())
+                If LanguageTblInformationForImport.Length > 0 Then
+                    LanguageTblInformationForImport = LanguageTblInformationForImport & "[{~~}]"
+                End If
+                LanguageTblInformationForImport = LanguageTblInformationForImport & .Item("Language_Code")
+            Loop
+        End With
+        oReader.Close()
+    End Function
+#End Region
+
+    ''' <summary>
+    ''' The command builder must be attached to oDA before Update so the adapter gets its insert,
+    ''' update and delete commands. Brackets quote table and column names. When there are no
+    ''' changes, nothing is sent. A concurrency error is shown; other errors are ignored.
+    ''' </summary>
+    Public Sub UpdateRecords(ByRef oDA As OleDbDataAdapter, ByRef oDS As DataSet, ByVal sDT_Name As String)
+        Dim oBld As New OleDbCommandBuilder
+        Try
+            With oDS
+                If .HasChanges Then
+                    oBld = New OleDbCommandBuilder(oDA)
+                    oBld.QuotePrefix = "["
+                    oBld.QuoteSuffix = "]"
+                    oDA.Update(oDS, sDT_Name)
+                    oDA.AcceptChangesDuringFill = True
+                    gbDT_AppSaved = False
+                End If
+            End With
+        Catch exception As DBConcurrencyException
+
+            ShowErrorMessage(exception)
+        Catch exception2 As Exception
+
+        Finally
+            If Not IsNothing(oBld) Then
+                oBld.Dispose()
+                oBld = Nothing
+            End If
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Renames every subgroup val that refers to any of the given subgroup NIds. sSubgroup_Nid is
+    ''' placed straight into an IN list, so it must be a comma list of numbers, such as "3,7". A
+    ''' null or empty list returns at once.
+    ''' </summary>
+    Public Sub UpdateSubgroupVals(ByVal sSubgroup_Nid As String, ByVal sOldValue As String, ByVal sType As String)
+        Dim oDTable As DataTable
+        Dim oDRow As DataRow
+        Dim iSex As Integer
+        Dim iAge As Integer
+        Dim iOthers As Integer
+        Dim iLocation As Integer
+        Dim oDRows() As DataRow
+        Dim sSex As String = ""
+        Dim sAge As String = ""
+        Dim sOthers As String = ""
+        Dim sLocation As String = ""
+        Dim sFirstText As String = ""
+
+        If sSubgroup_Nid Is Nothing OrElse sSubgroup_Nid.Length = 0 Then
+            Exit Sub
+        End If
+
+
+        Try
+
+            'to get the sgvals information for subgroup
+            oDTable = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupValInfo_Ids("", Queries.IDType.NId)).Tables(0)
+            With oDTable
+                ' The IN list matches the NId in any of the four dimension columns.
+                oDRows = .Select(" Subgroup_Val_Sex in (" & sSubgroup_Nid & ") or Subgroup_Val_Age in (" & sSubgroup_Nid & ") " & _
+                                 " or Subgroup_Val_Others in (" & sSubgroup_Nid & ") or Subgroup_Val_Location in (" & sSubgroup_Nid & ") ")
+                For Each oDRow In oDRows
+                    ' A dimension NId of 0 or less means the dimension is unused, and its name
+                    ' stays "".
+                    iSex = CInt(oDRow.Item("Subgroup_Val_Sex").ToString)
+                    iAge = CInt(oDRow.Item("Subgroup_Val_Age").ToString)
+                    iOthers = CInt(oDRow.Item("Subgroup_Val_Others").ToString)
+                    iLocation = CInt(oDRow.Item("Subgroup_Val_Location").ToString)
+                    sSex = ""
+                    sAge = ""
+                    sOthers = ""
+                    sLocation = ""
+                    If iSex > 0 Then
+                        sSex = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupInfo_Ids(CStr(iSex), Queries.IDType.NId, "", True)).Tables(0).Rows(0).Item("Subgroup_Name").ToString
+                    End If
+                    If iAge > 0 Then
+                        sAge = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupInfo_Ids(CStr(iAge), Queries.IDType.NId, "", True)).Tables(0).Rows(0).Item("Subgroup_Name").ToString
+                    End If
+                    If iLocation > 0 Then
+                        sLocation = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupInfo_Ids(CStr(iLocation), Queries.IDType.NId, "", True)).Tables(0).Rows(0).Item("Subgroup_Name").ToString
+                    End If
+                    If iOthers > 0 Then
+                        sOthers = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupInfo_Ids(CStr(iOthers), Queries.IDType.NId, "", True)).Tables(0).Rows(0).Item("Subgroup_Name").ToString
+                    End If
+                    Dim oXmlDoc As XmlDocument
+                    sFirstText = ""
+                    Try
+
+                        ' The "Total" prefix comes from the language file except for "_en". If the
+                        ' lookup fails, it falls back to the English word.
+                        If goDA_Queries.Language <> "_en" Then
+                            oXmlDoc = GetLanguageFile("")
+                            sFirstText = GetLngStringValue(oXmlDoc, "Total")
+
+                        Else
+                            sFirstText = "Total"
+                        End If
+                    Catch ex As Exception
+
+                        ShowErrorMessage(ex)
+                        sFirstText = "Total"
+                    Finally
+                        oXmlDoc = Nothing
+                    End Try
+
+                    Dim sFinalText As String
+                    Dim sQuery As String
+                    Dim sSGVals As String
+                    ' This is the stored text before the update.
+                    sSGVals = oDRow.Item("Subgroup_Val").ToString
+
+                    'get the new suggestion for subgroup text
+                    sFinalText = createSubgroupValsText(sSex, sOthers, sLocation, sAge, sType, sOldValue)
+                    If sFinalText.Length = 0 Then
+                        sFinalText = sFirstText
+                    Else
+                        sFinalText = sFirstText & " " & sFinalText
+                    End If
+
+                    Dim sSqText As String
+                    sSqText = ""
+                    sSqText = createSubgroupValsText(sSex, sOthers, sLocation, sAge, "", "")
+                    ' The "Total" prefix is kept only when the stored text matched the old text
+                    ' with the prefix (ignoring case). For example, with Location Urban, Sex
+                    ' Female, sType "LOCATION" and sOldValue "Rural": a stored "Total Rural
+                    ' Female" becomes "Total Urban Female". Any other stored text becomes "Urban
+                    ' Female".
+                    If sSGVals.ToUpper = sFinalText.ToUpper Then
+                        sSqText = sFirstText & " " & sSqText
+                    End If
+                    ' Trimming removes the leading space left when no dimension name is present.
+                    sSqText = LTrim(sSqText)
+                    sSqText = RTrim(sSqText)
+                    'Update the query
+                    sQuery = goDA_Queries.DB_InsertUpdate_SubGroupVal(Queries.QueryType.Update, RemoveQuotes(sSqText), oDRow.Item("Subgroup_Val_GId").ToString, CBool(oDRow.Item("Subgroup_Val_Global")), -1, -1, -1, -1, "Subgroup_Val_NId", oDRow.Item("Subgroup_Val_NId").ToString)
+                    goDT_DB.ExecuteNonQuery(sQuery)
+
+                Next
+
+            End With
+
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The order is always Location, Sex, Age, Others. A dimension with an empty name is left out
+    ''' even when it is the one named by sType, so sOldValue is used only for dimensions that are
+    ''' present.
+    ''' </summary>
+    Private Function createSubgroupValsText(ByVal sSex As String, ByVal sOthers As String, ByVal sLocation As String, ByVal sAge As String, ByVal sType As String, ByVal sOldValue As String) As String
+        createSubgroupValsText = ""
+        If sLocation.Length > 0 Then
+            If sType.ToUpper = "LOCATION" Then
+                createSubgroupValsText = addValue(createSubgroupValsText, sOldValue)
+            Else
+                createSubgroupValsText = addValue(createSubgroupValsText, sLocation)
+            End If
+        End If
+        If sSex.Length > 0 Then
+            If sType.ToUpper = "SEX" Then
+                createSubgroupValsText = addValue(createSubgroupValsText, sOldValue)
+            Else
+                createSubgroupValsText = addValue(createSubgroupValsText, sSex)
+            End If
+        End If
+        If sAge.Length > 0 Then
+            If sType.ToUpper = "AGE" Then
+                createSubgroupValsText = addValue(createSubgroupValsText, sOldValue)
+            Else
+                createSubgroupValsText = addValue(createSubgroupValsText, sAge)
+            End If
+        End If
+        If sOthers.Length > 0 Then
+            If sType.ToUpper = "OTHERS" Then
+                createSubgroupValsText = addValue(createSubgroupValsText, sOldValue)
+            Else
+                createSubgroupValsText = addValue(createSubgroupValsText, sOthers)
+            End If
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Joins with a single space unless the first value is empty. For example, addValue("Urban",
+    ''' "Female") gives "Urban Female", and addValue("", "Female") gives "Female".
+    ''' </summary>
+    Private Function addValue(ByVal sOldValue As String, ByVal sConcatenateValue As String)
+        If sOldValue.ToString.Length = 0 Then
+            sOldValue = sConcatenateValue
+        Else
+            sOldValue = sOldValue & " " & sConcatenateValue
+        End If
+        Return sOldValue
+    End Function
+
+#Region "Set UltraGrid"
+    Public Sub SetUltraGrid(ByVal oGrid As UltraGrid, Optional ByVal bEnterKey As Boolean = False)
+        With oGrid
+            .DisplayLayout.Override.BorderStyleRowSelector = UIElementBorderStyle.Etched
+            .DisplayLayout.Appearance.BorderColor = Color.LightGray
+            .DisplayLayout.Override.HeaderStyle = HeaderStyle.Standard
+            .DisplayLayout.GroupByBox.Hidden = True
+            .DisplayLayout.Override.CellMultiLine = DefaultableBoolean.True
+            .DisplayLayout.Override.RowSizing = RowSizing.AutoFree
+            .DisplayLayout.AutoFitStyle = AutoFitStyle.ExtendLastColumn
+            .DisplayLayout.Override.ActiveRowAppearance.BackColor = Color.LightGray
+            .DisplayLayout.Override.ActiveRowAppearance.ForeColor = Color.Black
+            .DisplayLayout.Override.RowSelectors = DefaultableBoolean.True
+            .DisplayLayout.Override.RowSelectorAppearance.BackColor = Color.LightGray
+            .DisplayLayout.Override.SelectedRowAppearance.BackColor = Color.LightGray
+            .DisplayLayout.Override.RowSelectorStyle = HeaderStyle.XPThemed
+            .DisplayLayout.Override.AllowAddNew = AllowAddNew.FixedAddRowWithButtons
+            .UpdateMode = UpdateMode.OnCellChange
+            .DisplayLayout.Override.HeaderClickAction = HeaderClickAction.SortMulti
+            ' This value replaces the LightGray active-row colour set above, because it is
+            ' assigned later.
+            .DisplayLayout.Override.ActiveRowAppearance.BackColor = System.Drawing.ColorTranslator.FromHtml("#F1EFE2")
+        End With
+        ' Unless bEnterKey is set, every Tab mapping gets an Enter copy, so Enter moves through
+        ' cells like Tab.
+        If Not bEnterKey Then
+            Dim ActionMapEnumerator As Infragistics.Win.UltraWinGrid.GridKeyActionMappings.GridKeyActionMappingEnumerator = _
+            oGrid.KeyActionMappings.GetEnumerator()
+            Dim oActionMap As GridKeyActionMapping
+            While ActionMapEnumerator.MoveNext()
+                oActionMap = ActionMapEnumerator.Current()
+                If oActionMap.KeyCode = Keys.Tab Then
+                    Dim oActionMapNew As GridKeyActionMapping = New GridKeyActionMapping(Keys.Enter, oActionMap.ActionCode, oActionMap.StateDisallowed, oActionMap.StateRequired, oActionMap.SpecialKeysDisallowed, oActionMap.SpecialKeysRequired)
+                    oGrid.KeyActionMappings.Add(oActionMapNew)
+                End If
+            End While
+        End If
+
+        ' Down jumps to the first cell of the last row and Up to the first row. This applies only
+        ' with no modifier key held and only in the listed grid states.
+        Dim ActionMapEnumerator1 As GridKeyActionMapping = New GridKeyActionMapping(Keys.Down, UltraGridAction.LastRowFirstCell, UltraGridState.AddRowUIElementIsNotAvailable, UltraGridState.CellEditModeIsNotActive, SpecialKeys.All, SpecialKeys.None)
+        oGrid.KeyActionMappings.Add(ActionMapEnumerator1)
+
+        Dim ActionMapEnumerator3 As GridKeyActionMapping = New GridKeyActionMapping(Keys.Up, UltraGridAction.FirstRowFirstCell, UltraGridState.AddRowUIElementIsNotAvailable, UltraGridState.CellEditModeIsNotActive, SpecialKeys.All, SpecialKeys.None)
+        oGrid.KeyActionMappings.Add(ActionMapEnumerator3)
+    End Sub
+    Public Sub setScrollbarsInGrid(ByRef grid As UltraGrid, ByVal vertical As Boolean, ByVal Horizontal As Boolean)
+        Try
+            If vertical And Horizontal Then
+                grid.DisplayLayout.Scrollbars = Infragistics.Win.UltraWinGrid.Scrollbars.Both
+            ElseIf vertical Then
+                grid.DisplayLayout.Scrollbars = Infragistics.Win.UltraWinGrid.Scrollbars.Vertical
+            ElseIf Horizontal Then
+                grid.DisplayLayout.Scrollbars = Infragistics.Win.UltraWinGrid.Scrollbars.Horizontal
+            Else
+                grid.DisplayLayout.Scrollbars = Infragistics.Win.UltraWinGrid.Scrollbars.None
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Reverses the editing set-up made by SetUltraGrid: shows the group-by box, turns off add and
+    ''' update, and switches to a white background.
+    ''' </summary>
+    Public Sub AfterFillReaddOnlyGrid(ByVal oGrid As UltraGrid)
+        With oGrid.DisplayLayout
+            .GroupByBox.Hidden = False
+            .Override.AllowAddNew = AllowAddNew.No
+            .Override.AllowUpdate = DefaultableBoolean.False
+            .Override.HeaderAppearance.TextHAlign = HAlign.Left
+            .Appearance.BackColor = Color.White
+        End With
+    End Sub
+#End Region
+
+#End Region
+
+#Region "Error Handler"
+    ''' <summary>
+    ''' Not language-based, so the exception text is shown rather than a lookup.
+    ''' </summary>
+    Public Sub ShowErrorMessage(ByVal ex As System.Exception)
+        ShowMsg(MessageStrings.APPLICATION_ERROR, Msg_IconType.Msg_Icon_Error, Msg_ButtonType.Msg_But_OK, False, ex)
+    End Sub
+#End Region
+
+#Region "Information Message Box String"
+    Public Function ShowMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As Msg_IconType = Msg_IconType.Msg_Icon_Info, Optional ByVal eButtonType As Msg_ButtonType = Msg_ButtonType.Msg_But_Done, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As System.Exception = Nothing) As Msg_Buttons
+        Dim oForm As New frmMessage()
+        Dim bIsExceptionHandlerReport As Boolean = False
+        Dim obtnResult As Msg_Buttons
+        Dim xmlLngDoc As XmlDocument
+        Dim sEmailAddress As String = ""
+        oForm.StartPosition = FormStartPosition.CenterScreen
+        xmlLngDoc = GetLanguageFile("")
+        oForm.diprop_SetRTL = gbRTL
+
+        'To set application name
+        oForm.Text = gsAppName
+        Dim sMessageString As String
+
+        ' An APPLICATION_ERROR shows the exception's source, message and stack trace, so ex must
+        ' not be Nothing. Without bLngBased, the text is the enum's number. Otherwise the key is
+        ' "MSG_" plus the number: Confirm_to_exit looks up "MSG_1".
+        If Not bLngBased Or eMessageString = MessageStrings.APPLICATION_ERROR Then
+            If eMessageString = MessageStrings.APPLICATION_ERROR Then
+                sMessageString = ex.Source & vbCr & ex.Message & vbCr & ex.StackTrace
+                bIsExceptionHandlerReport = True
+                sEmailAddress = GetLngStringValue(xmlLngDoc, "EMAIL")
+            Else
+                sMessageString = CStr(eMessageString)
+            End If
+        Else
+            sMessageString = GetLngStringValue(xmlLngDoc, "MSG_" & CStr(eMessageString))
+        End If
+
+        ' Show message box
+        obtnResult = oForm.dimet_ShowMessageBox(sMessageString, eIconType, eButtonType, gsAppFontName, giAppFontSize, giAppFontStyle, bLngBased, GetLngStringValue(xmlLngDoc, "OK"), GetLngStringValue(xmlLngDoc, "CANCEL"), GetLngStringValue(xmlLngDoc, "APPLY"), GetLngStringValue(xmlLngDoc, "DONE"), GetLngStringValue(xmlLngDoc, "YES"), GetLngStringValue(xmlLngDoc, "NO"), GetLngStringValue(xmlLngDoc, "RETRY"), sEmailAddress, GetLngStringValue(xmlLngDoc, "YES_TO_ALL"), bIsExceptionHandlerReport)
+        oForm.Dispose()
+        oForm = Nothing
+        Return obtnResult
+
+    End Function
+
+#End Region
+
+#Region "Initiate Impor tObjects"
+    ''' <summary>
+    ''' Disposes both import connections and resets the file name before a new import starts.
+    ''' </summary>
+    Public Sub Init_IMP_Objects()
+        If goIMP_ConnectionSource IsNot Nothing Then
+            goIMP_ConnectionSource.Dispose()
+            goIMP_ConnectionSource = Nothing
+        End If
+
+        If goIMP_ConnectionTarget IsNot Nothing Then
+            goIMP_ConnectionTarget.Dispose()
+            goIMP_ConnectionTarget = Nothing
+        End If
+
+        gsIMP_Filename = ""
+
+    End Sub
+#End Region
+
+#Region "Disable All Buttons in Toolbar"
+    Public Sub disableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
+        With oCtrl
+            .diprop_BigToolBar = True
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.NormalToolBar
+            .diprop_ShowToolTips = True
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_NEW, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_SAVE, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_EDIT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_DETAILS, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_DELETE, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_PRINT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_SORT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_DOCK, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_EXPORT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_IMPORT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_CLASSIC_PUBLISH, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_SEARCH, False)
+            .diMet_LoadToolBarButtons()
+        End With
+    End Sub
+#End Region
+
+
+    ''' <summary>
+    ''' Returns a new PNG-encoded copy scaled to iWidth by iHeight on a transparent background. The
+    ''' image passed in is disposed, so the caller must not use it afterwards. Nothing in gives
+    ''' Nothing out.
+    ''' </summary>
+    Public Function GetImage(ByVal img As Image, ByVal iWidth As Integer, ByVal iHeight As Integer) As Image
+        If img Is Nothing Then Return Nothing
+
+        Dim bmp As New Bitmap(iWidth, iHeight)
+        Dim g As Graphics = Graphics.FromImage(bmp)
+        Dim stream As New IO.MemoryStream()
+        GetImage = Nothing
+
+        ' The bitmap is cleared to transparent before drawing, so areas the image leaves uncovered
+        ' stay transparent.
+        g.Clear(Color.Transparent)
+        g.DrawImage(img, 0, 0, iWidth, iHeight)
+        bmp.Save(stream, Imaging.ImageFormat.Png)
+        GetImage = Image.FromStream(stream)
+
+        bmp.Dispose()
+        bmp = Nothing
+        g.Dispose()
+        g = Nothing
+        stream.Dispose()
+        stream = Nothing
+        img.Dispose()
+        img = Nothing
+    End Function
+    Public Sub CancelApplication()
+        Application.Exit()
+    End Sub
+#End Region
+
+End Module
