@@ -581,22 +581,22 @@ Module AppGeneral2
     Public Function DE_bCheckValues() As Boolean
         DE_bCheckValues = True
         If goUserSelection.Indicators.Length = 0 Then
-            ShowMsg(MessageStrings.Select_Indicator, DI5_MessageBox.frmMessage.Msg_IconType.Alert, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Select_Indicator, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             FindAndDisplayThisAppForm("DE", "frmde_indicator".ToLower)
             Return False
         End If
         If goUserSelection.Time.Length = 0 Then
-            ShowMsg(MessageStrings.Select_Time, DI5_MessageBox.frmMessage.Msg_IconType.Alert, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Select_Time, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             FindAndDisplayThisAppForm("DE", "frmde_time".ToLower)
             Return False
         End If
         If goUserSelection.Areas.Length = 0 Then
-            ShowMsg(MessageStrings.Select_Area, DI5_MessageBox.frmMessage.Msg_IconType.Alert, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Select_Area, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             FindAndDisplayThisAppForm("DE", "frmde_area".ToLower)
             Return False
         End If
         If goUserSelection.Source.Length = 0 Then
-            ShowMsg(MessageStrings.Select_Source, DI5_MessageBox.frmMessage.Msg_IconType.Alert, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Select_Source, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             FindAndDisplayThisAppForm("DE", "frmde_source".ToLower)
 
             Return False
@@ -607,7 +607,7 @@ Module AppGeneral2
         DE_bCheckDatabase = True
 
         If goDE_DB Is Nothing Then
-            ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Alert, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
 
@@ -949,7 +949,7 @@ Module AppGeneral2
         End If
 
         If (e.Row.Cells(iCol).Text.Trim.Length = 0 And e.Row.Cells(iCol).Text.Length > 0) Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Alert, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             e.Cancel = True
             e.Row.Selected = True
             e.Row.Activated = True

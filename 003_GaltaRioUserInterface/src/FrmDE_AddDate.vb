@@ -142,7 +142,7 @@ Partial Public Class FrmDE_AddDate
         If CheckDate() = True Then
             mInsertTime()
         Else
-            ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.icon_Information, DI5_MessageBox.frmMessage.Msg_ButtonType.Button_OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             bClickButton = False
         End If
 
@@ -318,7 +318,7 @@ Partial Public Class FrmDE_AddDate
         Catch ex As InvalidCastException
             ' CInt throws InvalidCastException on a part that is not a number, such as an unfilled
             ' "__".
-            ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.icon_Stop, DI5_MessageBox.frmMessage.Msg_ButtonType.Button_OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
         Return True
     End Function

@@ -273,7 +273,7 @@ Public Class FrmDE_AddSource
         bClickButton = True
         If bcheckValue() Then
             ' /// it will display if textbox is empty..
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Information, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Button_OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
         xmlWriterReader(True, mcmbISOCode)
@@ -460,7 +460,7 @@ Public Class FrmDE_AddSource
                 Return True
             Else
                 ' > Entry already exists
-                ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Information, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Button_OK, True, Nothing)
+                ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return False
             End If
         End If

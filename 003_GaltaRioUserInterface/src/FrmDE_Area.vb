@@ -1,7 +1,7 @@
 Imports Devinfo.Userinterface.Commands
 Imports Devinfo.Userinterface.Mapping
 Imports DI5_INIFile
-Imports DI5_MessageBox.DI5_MessageBox
+Imports DI5_MessageBox.frmMessage
 Imports System.Data
 Imports System.IO
 Imports System.Windows.Forms

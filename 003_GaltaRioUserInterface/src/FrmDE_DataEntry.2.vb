@@ -264,7 +264,7 @@ Partial Public Class FrmDE_DataEntry
     ''' </summary>
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim oShowMsg As DI5_MessageBox.frmMessage.Msg_Buttons
-        oShowMsg = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.Yes_No, True, Nothing)
+        oShowMsg = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
         If oShowMsg = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If

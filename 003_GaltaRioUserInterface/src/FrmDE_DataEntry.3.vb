@@ -203,7 +203,7 @@ Partial Public Class FrmDE_DataEntry
 
     Private Sub MnuCount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCount.Click
         ' The count includes rows that hold no data value.
-        AppGeneral.ShowMsg(mDT_Source.Rows.Count, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, False, Nothing)
+        AppGeneral.ShowMsg(mDT_Source.Rows.Count, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, False, Nothing)
     End Sub
 
     Private Sub MnuFootnotes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFootnotes.Click

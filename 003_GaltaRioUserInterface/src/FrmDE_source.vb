@@ -403,7 +403,7 @@ Public Class FrmDE_source
                 If lstAvl.SelectedItems.Count > 0 Then
                     gbDE_AppSaved = False
                     oDEmsg = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
-                    If oDEmsg = DI5_MessageBox.frmMessage.Msg_Buttons.DI5_Cancel Then Exit Sub
+                    If oDEmsg = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then Exit Sub
                     Me.Cursor = Cursors.WaitCursor
 
                     Dim delarray() As String = Nothing
@@ -550,7 +550,7 @@ Public Class FrmDE_source
         Dim oDEmsg As DI5_MessageBox.frmMessage.Msg_Buttons
         oDEmsg = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
         ' OK closes the tab that hosts this form.
-        If oDEmsg = DI5_MessageBox.frmMessage.Msg_Buttons.DI5_OK Then gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
+        If oDEmsg = DI5_MessageBox.frmMessage.Msg_Buttons.OK Then gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked

@@ -204,7 +204,7 @@ Public Class FrmDL_NewLanguage
                     mDataset.WriteXml(sFilePath)      ' Write to the XML. 
                     RaiseEvent DestinationFileChanged()
                 Else
-                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.msg_Error, DI5_MessageBox.frmMessage.Msg_ButtonType.msg_OKOnly, True, Nothing)
+                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     lbReturn = False
                 End If
             Else

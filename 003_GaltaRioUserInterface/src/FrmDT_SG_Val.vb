@@ -166,7 +166,7 @@ Public Class frmDT_SG_Val
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If (ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MSG_IMPORTANT, DI5_MessageBox.frmMessage.Msg_ButtonType.MSG_BUTTON_OKCANCEL, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.MSG_OK) Then
+        If (ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.OK) Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
 
@@ -211,7 +211,7 @@ Public Class frmDT_SG_Val
 
                 If ultragridsubval.Selected.Rows.Count > 0 OrElse ultragridsubval.Selected.Cells.Count > 0 Then 'Allow delete on selected rows only
 
-                    If (ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.MSG_IMPORTANT, DI5_MessageBox.frmMessage.Msg_ButtonType.MSG_BUTTON_YESNO) = DI5_MessageBox.frmMessage.Msg_Buttons.MSG_YES) Then
+                    If (ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes) Then
                         ' Clearing this flag stops BeforeRowsDeleted from asking a second
                         ' time. It is set back to True after the block whether or not the user
                         ' confirmed.
@@ -321,9 +321,9 @@ Public Class frmDT_SG_Val
 
         If mbShowConfMsg Then
 
-            Select Case ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.MSG_IMPORTANT, DI5_MessageBox.frmMessage.Msg_ButtonType.MSG_BUTTON_YESNO, True, Nothing) 'DeleteMsg from Message.xml
+            Select Case ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) 'DeleteMsg from Message.xml
 
-                Case DI5_MessageBox.frmMessage.Msg_Buttons.MSG_NO, DI5_MessageBox.frmMessage.Msg_Buttons.MSG_CANCEL
+                Case DI5_MessageBox.frmMessage.Msg_Buttons.No, DI5_MessageBox.frmMessage.Msg_Buttons.Cancel
                     DeleteRow(ultragridsubval, moDS_subval, DATA_SET_TBL_NAME, "SUBVAL", False)
                     e.Cancel = True
                     Exit Sub
@@ -392,7 +392,7 @@ Public Class frmDT_SG_Val
 
             'Since none is selected, so throw a message and exit
 
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.MSG_WARNING, DI5_MessageBox.frmMessage.Msg_ButtonType.MSG_BUTTON_OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         Else 'Else proceed for operation depending upon the condition
 
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor

@@ -502,7 +502,7 @@ Partial Public Class WordSpellChecker
             ' True is returned.
             oOLDR = goDT_DB.ExecuteReader(goDA_Queries.Get_IC_Duplicate_Name(sICName, iICNID, iParentNID, iSelClsf), CommandBehavior.Default)
             If oOLDR.Read() Then
-                ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.INFO, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 isIndicationClassificationExits = True
 
             End If
@@ -520,7 +520,7 @@ Partial Public Class WordSpellChecker
             oOLDR = moDB.ExecuteReader(goDA_Queries.Get_Area_Duplicate_Name(sSuggestedString, iCurrentNid, iParentNid, True, True), CommandBehavior.Default)
 
             If oOLDR.Read() Then
-                ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.INFO, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 isAreaNameAlreadyExist = True
             End If
             oOLDR.Close()

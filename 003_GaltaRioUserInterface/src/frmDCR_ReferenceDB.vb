@@ -42,7 +42,7 @@ Public Class frmDCR_ReferenceDB
                 mbProcessing = True
                 uc_DI5_NavigationBar1.diprop_SelectedItem = "frmDCR_ReferenceDB"
                 mbProcessing = False
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
         Else
             SavePrefrences()
@@ -59,7 +59,7 @@ Public Class frmDCR_ReferenceDB
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim iRetVal As DI5_MessageBox.frmMessage.Msg_Buttons
         iRetVal = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
-        If iRetVal = DI5_MessageBox.frmMessage.Msg_Buttons.btn_YES Then
+        If iRetVal = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' Only a Yes answer closes the tab; No leaves the step as it is.
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
@@ -113,7 +113,7 @@ Public Class frmDCR_ReferenceDB
             mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
 
         Catch ex As Exception
-            Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error_Renamed, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+            Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
     End Sub
 
@@ -127,7 +127,7 @@ Public Class frmDCR_ReferenceDB
                     ' only if SetMRU made it the current entry.
                     DI5_SelectionList.diprop_Address = cmbFilePath.Text
                 Catch ex As Exception
-                    Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error_Renamed, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                    Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End Try
             End If
         End With
@@ -143,7 +143,7 @@ Public Class frmDCR_ReferenceDB
             ' Clearing the selection makes ChangeView refuse to advance, since it needs a selected
             ' item.
             DI5_SelectionList.diprop_ClearSelectedItems = True
-            Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+            Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
 

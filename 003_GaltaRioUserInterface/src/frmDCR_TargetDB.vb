@@ -244,8 +244,8 @@ Partial Public Class frmDCR_TargetDB
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         ' Only Yes closes the hosting tab; No leaves the wizard as it was.
-        Dim NavResult As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.msgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
-        If NavResult = DI5_MessageBox.frmMessage.Msg_Buttons.btnYes Then
+        Dim NavResult As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        If NavResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -268,7 +268,7 @@ Partial Public Class frmDCR_TargetDB
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
 
         Else
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.msgExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
     End Sub
 #End Region
@@ -319,7 +319,7 @@ Partial Public Class frmDCR_TargetDB
             ' give "C:\Data\a.mdb".
             mFilePath = cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
         Catch ex
-            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 
         End Try
 
@@ -339,7 +339,7 @@ Partial Public Class frmDCR_TargetDB
                 ' left in cmbFilePath.
                 DI5_SelectionList.diprop_Address = Me.cmbFilePath.Text
             Catch ex
-                ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End Try
         End If
         ' This clears only the local reference; the form's FolderBrowserDialog field still
@@ -351,7 +351,7 @@ Partial Public Class frmDCR_TargetDB
         ' invalid pick is cleared, so the selection check in Finish then refuses it.
         If IsDevInfo5Database(cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems) = False Then
             DI5_SelectionList.diprop_ClearSelectedItems = True
-            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.msgExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         Else
 

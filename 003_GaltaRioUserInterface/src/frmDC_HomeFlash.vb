@@ -271,9 +271,9 @@ Partial Public Class frmDC_HomeFlash
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        Dim eResult As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MsgIconQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButtonYesNoCancel, True, Nothing)
+        Dim eResult As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing)
         ' Only Yes closes the tab; No and Cancel both leave the form open.
-        If (eResult = DI5_MessageBox.frmMessage.Msg_Buttons.MsgResultYes) Then gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
+        If (eResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes) Then gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked

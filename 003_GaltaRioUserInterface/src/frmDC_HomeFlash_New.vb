@@ -243,10 +243,10 @@ Public Class frmDC_HomeFlash_New
         Dim msgBtn As DI5_MessageBox.frmMessage.Msg_Buttons
 
         'Ask once again to user to exit
-        msgBtn = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Msg_CONFIRM, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YESCANCEL)
+        msgBtn = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesCancel)
 
         ' The tab is closed only on Yes. The slideshow list is not rewritten on this path.
-        If msgBtn = DI5_MessageBox.frmMessage.Msg_Buttons.Msg_YES Then
+        If msgBtn = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If
 

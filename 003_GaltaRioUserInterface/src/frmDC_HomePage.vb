@@ -68,7 +68,7 @@ Partial Public Class frmDC_HomePage
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim lMsgRVal As DI5_MessageBox.frmMessage.Msg_Buttons = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
-        If lMsgRVal = DI5_MessageBox.frmMessage.Msg_Buttons.btnYes Then
+        If lMsgRVal = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub

@@ -98,10 +98,10 @@ Partial Public Class frmDC_HomePage2
         Dim MsgChoice As DI5_MessageBox.frmMessage.Msg_Buttons
 
         MsgChoice = ShowMsg(MessageStrings.Confirm_to_exit, _
-                    DI5_MessageBox.frmMessage.Msg_IconType.msg_Criticle_Icon, _
-                     DI5_MessageBox.frmMessage.Msg_ButtonType.msg_Yes_No, True, Nothing)
+                    DI5_MessageBox.frmMessage.Msg_IconType.Error, _
+                     DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-        If MsgChoice = DI5_MessageBox.frmMessage.Msg_Buttons.msg_Yes Then
+        If MsgChoice = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
 
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
 

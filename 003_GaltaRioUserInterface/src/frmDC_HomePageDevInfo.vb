@@ -85,8 +85,8 @@ Public Class frmDC_HomePageDevInfo
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 
-        Select Case ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YesNo, True, Nothing)
-            Case DI5_MessageBox.frmMessage.Msg_Buttons.Msg_Button1_Yes
+        Select Case ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+            Case DI5_MessageBox.frmMessage.Msg_Buttons.Yes
                 ' Only a Yes answer closes the tab.
                 gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End Select

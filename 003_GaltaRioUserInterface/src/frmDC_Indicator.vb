@@ -56,8 +56,8 @@ Public Class frmDC_Indicator
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim MsgRes As DI5_MessageBox.frmMessage.Msg_Buttons
         ' Only OK closes the tab. Nothing from this step is saved.
-        MsgRes = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MSG_ICON_INFORMATION, DI5_MessageBox.frmMessage.Msg_ButtonType.MSG_BUTTON_OKCANCEL, True, Nothing)
-        If MsgRes = DI5_MessageBox.frmMessage.Msg_Buttons.MSG_BUTTON_OK Then
+        MsgRes = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
+        If MsgRes = DI5_MessageBox.frmMessage.Msg_Buttons.OK Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub

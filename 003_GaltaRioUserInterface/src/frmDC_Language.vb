@@ -74,9 +74,9 @@ Public Class frmDC_Language
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim MsgResult As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        MsgResult = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Icon_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Button_YesNo, True, Nothing)
+        MsgResult = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-        If MsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.Button_Yes Then
+        If MsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -242,7 +242,7 @@ Public Class frmDC_Language
                     ' An overwritten file keeps its existing list row, so no duplicate row is
                     ' added. A declined overwrite still advances the progress bar.
                     If File.Exists(msLngFldrPath & Path.GetFileName(selectedFileName)) Then
-                        If ShowMsg(MessageStrings.File_Already_Exists_WantTo_Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.Icon_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Button_YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Button_Yes Then
+                        If ShowMsg(MessageStrings.File_Already_Exists_WantTo_Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                             File.Copy(selectedFileName, msLngFldrPath & Path.GetFileName(selectedFileName), True)
                             ' Clearing attributes keeps a read-only source from producing a
                             ' read-only copy, which File.Delete in cmdDelLng_Click could not

@@ -47,8 +47,8 @@ Partial Public Class frmDC_Misc
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 
         Dim enResult As DI5_MessageBox.frmMessage.Msg_Buttons
-        enResult = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MsgIcon_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButton_YesNo, True, Nothing)
-        If enResult = DI5_MessageBox.frmMessage.Msg_Buttons.Button_Yes Then
+        enResult = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        If enResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
 

@@ -177,9 +177,9 @@ Public Class frmDC_Preview
 
         Dim iResult As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        iResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.DIMSG_INFO, DI5_MessageBox.frmMessage.Msg_ButtonType.YES_NO, True, Nothing)
+        iResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-        If iResult = DI5_MessageBox.frmMessage.Msg_Buttons.DIMSGBTN_YES Then
+        If iResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             DisposeHomePageButtonscontrol()
             ' Closes the wizard tab only after the user confirms with Yes.
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)

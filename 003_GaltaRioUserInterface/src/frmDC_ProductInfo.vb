@@ -121,9 +121,9 @@ Partial Public Class frmDC_ProductInfo
         sMsgText = MessageStrings.Confirm_to_exit
 
         ' Display the message
-        MsgReply = AppGeneral.ShowMsg(sMsgText, DI5_MessageBox.frmMessage.Msg_IconType.mMsg_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.mMsgButtons_YesNo, True, Nothing)
+        MsgReply = AppGeneral.ShowMsg(sMsgText, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-        If MsgReply = DI5_MessageBox.frmMessage.Msg_Buttons.mMsgReply_Yes Then
+        If MsgReply = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' Closing the tab discards the step without saving.
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         Else

@@ -616,7 +616,7 @@ Partial Public Class frmDE_Indicator
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim oRetVal As DI5_MessageBox.frmMessage.Msg_Buttons
-        oRetVal = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Yes_No, True, Nothing)
+        oRetVal = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
         ' Only a return value of 1 closes the tab, and any other answer keeps the form open.
         If CInt(oRetVal) = 1 Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)

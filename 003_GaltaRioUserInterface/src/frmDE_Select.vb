@@ -97,7 +97,7 @@ Public Class frmDE_Select
 			mFilePath = Me.cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
 
 		Catch ex As Exception
-			ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.ic_Error_Msg, Msg_ButtonType.OK, True, Nothing)
+			ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
 		End Try
 	End Sub
 
@@ -169,13 +169,13 @@ Public Class frmDE_Select
 		Else	' This is online database
 			' Both the user name and the password are required.
 			If UserNameInPanel.Length = 0 OrElse PwdInPanel.Length = 0 Then
-				ShowMsg(MessageStrings.Invalid_Value, Msg_IconType.ic_Info_Msg, Msg_ButtonType.OK, True, Nothing)
+				ShowMsg(MessageStrings.Invalid_Value, Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)
 
 				Exit Sub
 			End If
 
 			If SelectedOnlineDb.Length = 0 Then
-				ShowMsg(MessageStrings.Select_Database, Msg_IconType.ic_Info_Msg, Msg_ButtonType.OK, True, Nothing)
+				ShowMsg(MessageStrings.Select_Database, Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)
 
 				Exit Sub
 			End If
@@ -310,7 +310,7 @@ Public Class frmDE_Select
 
 					Return True
 				Else
-					ShowMsg(MessageStrings.Invalid_Value, Msg_IconType.ic_Error_Msg, Msg_ButtonType.OK, True, Nothing)
+					ShowMsg(MessageStrings.Invalid_Value, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
 
 					.Close()
 
@@ -328,9 +328,9 @@ Public Class frmDE_Select
 	Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 		Dim eResult As Msg_Buttons
 
-		eResult = ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.ic_Question_Msg, Msg_ButtonType.Yes_No, True, Nothing)
+		eResult = ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing)
 
-		If eResult = Msg_Buttons.btnYes Then
+		If eResult = Msg_Buttons.Yes Then
 			gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
 		End If
 	End Sub
@@ -386,7 +386,7 @@ Public Class frmDE_Select
 		' An invalid file only clears the list selection. No working copy is made here.
 		If Not IsDevInfo5Database(mFilePath & Me.DI5_SelectionList.diprop_GetSelectedItems) Then
 
-			ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.ic_Error_Msg, Msg_ButtonType.OK, True, Nothing)
+			ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
 			Me.DI5_SelectionList.diprop_ClearSelectedItems = True
 			Exit Sub
 

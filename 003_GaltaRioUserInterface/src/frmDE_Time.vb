@@ -726,7 +726,7 @@ Public Class frmDE_Time
             For Each oItem As ListViewItem In lstAvl.Items
                 If p_value = oItem.Text Then
                     If Not (mbLookinSelected) Then
-                        ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Exclaim, frmMessage.Msg_ButtonType.OK, True)
+                        ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True)
                     End If
                     IsValueInsert = False
                     Exit Function

@@ -95,9 +95,9 @@ Public Class frmDE_UM_Manage
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim ioResult As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        ioResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgYesNo, True, Nothing)
+        ioResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
         ' This closes whichever tab is selected, which is taken to be the one hosting this form.
-        If ioResult = DI5_MessageBox.frmMessage.Msg_Buttons.MsgBtn_Yes Then
+        If ioResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             'Close this form.
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If
@@ -395,7 +395,7 @@ Public Class frmDE_UM_Manage
             Case CType(DI5_ToolBar.clsButton.ButtonTypes.BTN_DELETE, Integer)
                 ' The signed-in user can never be deleted. AndAlso skips the confirmation box
                 ' entirely in that case. The grid is reloaded whether or not anything was deleted.
-                If UltraGridUsers.ActiveRow.Cells("User_NId").Value <> AppGeneral.giUser_Nid AndAlso AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgDeleteCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.MsgBtn_Delete Then
+                If UltraGridUsers.ActiveRow.Cells("User_NId").Value <> AppGeneral.giUser_Nid AndAlso AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.DeleteCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Delete Then
 
                     ' Access for the current database prefix is removed first, then the user
                     ' record itself.

@@ -31,7 +31,7 @@ Public Class frmDE_UM_Select
         Dim bRet As Boolean = False
         Dim objBitmap As System.Drawing.Bitmap
         If UserNameInPanel.Length = 0 OrElse PwdInPanel.Length = 0 Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.MsgInfo, frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
         ElseIf SelectedOnlineDb.Length <> 0 Then
             ChangeDatabase(DE_Module.DBLocation.online, SelectedOnlineDb)
             If Not UserCheck(UserNameInPanel, PwdInPanel) Then Exit Function
@@ -72,7 +72,7 @@ Public Class frmDE_UM_Select
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim msgResult As frmMessage.Msg_Buttons
-        msgResult = ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.MsgQuestion, frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
+        msgResult = ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
         If msgResult = frmMessage.Msg_Buttons.OK Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
@@ -114,7 +114,7 @@ Public Class frmDE_UM_Select
 
     Private Function UserCheck(ByVal sUserName As String, ByVal sPassword As String) As Boolean
         If IsNothing(goDE_DB) Then
-            ShowMsg(MessageStrings.Invalid_User, frmMessage.Msg_IconType.MsgInfo, frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_User, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
 
@@ -129,7 +129,7 @@ Public Class frmDE_UM_Select
                 goDE_DB.ExecuteNonQuery(goDE_Queries.User_LogStatus(giUser_Nid, True))
                 Return True
             Else
-                ShowMsg(MessageStrings.Invalid_User, frmMessage.Msg_IconType.MsgInfo, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_User, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 .Close()
                 Return False
             End If

@@ -65,10 +65,10 @@ Public Class frmDG_NewGallery
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim Result As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        Result = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Question, _
-                            DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YESNO, True, Nothing)
+        Result = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, _
+                            DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-        If Result = DI5_MessageBox.frmMessage.Msg_Buttons.Msg_Button_Yes Then
+        If Result = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab) 'Select case done in the function for any app
         End If
     End Sub
@@ -85,8 +85,8 @@ Public Class frmDG_NewGallery
             ' shown there and not rethrown.
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab) 'Select case done in the function for any app
         Else
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Error, _
-                                DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, _
+                                DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
 
     End Sub

@@ -256,7 +256,7 @@ Public Class frmDL_InfoEdit
             Else
                 sFName = IO.Path.GetFileName(.FileName).ToLower
                 If bExists Then
-                    ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Infomation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Else
                     oRead = New IO.StreamReader(.FileName)
                     sXsltText = oRead.ReadToEnd

@@ -84,7 +84,7 @@ Public Class frmDL_SelectLanguage
                 Try
                     Me.DI5_SelectionList.diprop_Address = cmbSource.Text
                 Catch ex As Exception
-                    AppGeneral.ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                    AppGeneral.ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End Try
 
             End If
@@ -124,9 +124,9 @@ Public Class frmDL_SelectLanguage
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim iRet As DI5_MessageBox.frmMessage.Msg_Buttons
-        iRet = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        iRet = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-        If iRet = DI5_MessageBox.frmMessage.Msg_Buttons.iYes Then
+        If iRet = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -327,7 +327,7 @@ Public Class frmDL_SelectLanguage
                 Try
                     Me.DI5_SelectionList.diprop_Address = cmbSource.Text
                 Catch ex As Exception
-                    AppGeneral.ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                    AppGeneral.ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End Try
             End If
         End With
@@ -340,7 +340,7 @@ Public Class frmDL_SelectLanguage
             Try
                 Me.DI5_SelectionList.diprop_Address = cmbSource.Text
             Catch ex As Exception
-                AppGeneral.ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                AppGeneral.ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End Try
         End If
     End Sub
@@ -431,9 +431,9 @@ Public Class frmDL_SelectLanguage
             gDL_srclng = ""
 
             If gDL_TranslationType = TranslationType.InterfaceString Then
-                ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Error_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Else
-                ShowMsg(MessageStrings.Select_Language, DI5_MessageBox.frmMessage.Msg_IconType.Error_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                ShowMsg(MessageStrings.Select_Language, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
             Return False
         End If
@@ -451,7 +451,7 @@ Public Class frmDL_SelectLanguage
                 ' "French".
                 gDL_srclng = IO.Path.GetFileNameWithoutExtension(Me.DI5_SelectionList.diprop_GetSelectedItems)
             Else
-                ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return False
             End If
         Else

@@ -112,7 +112,7 @@ Public Class frmDL_TransferTo
             Else
                 ' Cleared so that a language stored by an earlier Next is not kept.
                 gDL_trglng = ""
-                ShowMsg(MessageStrings.Select_Language, frmMessage.Msg_IconType.is_Warning, frmMessage.Msg_ButtonType.btnOK, True, Nothing)
+                ShowMsg(MessageStrings.Select_Language, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
         End If
     End Sub
@@ -122,8 +122,8 @@ Public Class frmDL_TransferTo
         '* PURPOSE: Cancel Button Code
         '************************************************************************
         Dim iRes As frmMessage.Msg_Buttons
-        iRes = ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.is_Question, frmMessage.Msg_ButtonType.btnYesNo, True, Nothing)
-        If iRes = frmMessage.Msg_Buttons.btn_Yes Then
+        iRes = ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        If iRes = frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -158,7 +158,7 @@ Public Class frmDL_TransferTo
                     gDL_trglng = ""
                     ' Puts the navigation bar back on this step, since the jump was refused.
                     Me.uc_DI5_NavigationBar1.diprop_SelectedItem = "frmDL_TransferTo"
-                    ShowMsg(MessageStrings.Select_Language, frmMessage.Msg_IconType.is_Warning, frmMessage.Msg_ButtonType.btnOK, True, Nothing)
+                    ShowMsg(MessageStrings.Select_Language, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End If
             End If
         Else

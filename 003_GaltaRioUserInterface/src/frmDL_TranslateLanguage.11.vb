@@ -324,7 +324,7 @@ Partial Public Class frmDL_TranslateLanguage
             xlSheet = xlworksheet
             ' The sheet must be named after the table, ignoring case, or nothing is read from it.
             If xlSheet.Name.ToUpper <> CType(sTableName.ToUpper, String) Then
-                ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Critical, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return ImportResult.SHEETNAME_NOT_MATCHED
             End If
             Dim sSrcTrg As String

@@ -432,9 +432,9 @@ Partial Public Class frmDL_TranslateLanguage
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 
         ' Only Yes removes the tab. Any other answer leaves the wizard open on this step.
-        Select Case AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.msg_Error_Icon _
-          , DI5_MessageBox.frmMessage.Msg_ButtonType.msg_YesNo_Button, True, Nothing)
-            Case DI5_MessageBox.frmMessage.Msg_Buttons.msg_Bttn_Yes
+        Select Case AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Error _
+          , DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+            Case DI5_MessageBox.frmMessage.Msg_Buttons.Yes
                 AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End Select
 

@@ -55,17 +55,17 @@ Partial Public Class frmDL_TranslateLanguage
                                 blnRead = True
                                 Call replace_gridTxt(i, CStr(row(2)))
                             Else
-                                response = ShowMsg(MessageStrings.Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.vbGrilm_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.vbGrilm_YesNoAllCancel, True, Nothing)
+                                response = ShowMsg(MessageStrings.Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoYesToAllCancel, True, Nothing)
                                 Cursor = Cursors.WaitCursor
-                                If response = DI5_MessageBox.frmMessage.Msg_Buttons.vbGrilmYesAll Then
+                                If response = DI5_MessageBox.frmMessage.Msg_Buttons.YesToAll Then
                                     ' Do not ask again
                                     blnRead = False
                                     Call replace_gridTxt(i, CStr(row(2)))
                                     Exit For
-                                ElseIf response = DI5_MessageBox.frmMessage.Msg_Buttons.vbGrilmYes Then
+                                ElseIf response = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                                     blnRead = True
                                     Call replace_gridTxt(i, CStr(row(2)))
-                                ElseIf response = DI5_MessageBox.frmMessage.Msg_Buttons.vbGrilmNo Then
+                                ElseIf response = DI5_MessageBox.frmMessage.Msg_Buttons.No Then
                                     blnRead = True
                                 Else
                                     Exit For
@@ -90,7 +90,7 @@ Partial Public Class frmDL_TranslateLanguage
             End If
 
             ' Cancel by user
-            If response = DI5_MessageBox.frmMessage.Msg_Buttons.vbGrilmCancel Then
+            If response = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
                 Exit For
             End If
 
@@ -153,9 +153,9 @@ Partial Public Class frmDL_TranslateLanguage
                                     mDataTable.AcceptChanges()
                                 End If
                             ElseIf blnRead Then
-                                Dim l_res As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.vbGrilm_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.vbGrilm_YesNoAllCancel, True, Nothing)
+                                Dim l_res As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoYesToAllCancel, True, Nothing)
                                 Cursor = Cursors.WaitCursor
-                                If l_res = DI5_MessageBox.frmMessage.Msg_Buttons.vbGrilmYesAll Then
+                                If l_res = DI5_MessageBox.frmMessage.Msg_Buttons.YesToAll Then
                                     ' Do not ask again
                                     blnRead = False
                                     Dim l_moDL_datareplace As DataRow = mDataTable.Rows.Find(xmlTextRead.Item(0))
@@ -163,14 +163,14 @@ Partial Public Class frmDL_TranslateLanguage
                                         l_moDL_datareplace(2) = xmlTextRead.Item(1)
                                         mDataTable.AcceptChanges()
                                     End If
-                                ElseIf l_res = DI5_MessageBox.frmMessage.Msg_Buttons.vbGrilmYes Then
+                                ElseIf l_res = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                                     blnRead = True
                                     Dim l_moDL_datareplace As DataRow = mDataTable.Rows.Find(xmlTextRead.Item(0))
                                     If l_moDL_datareplace IsNot Nothing Then
                                         l_moDL_datareplace(2) = xmlTextRead.Item(1)
                                         mDataTable.AcceptChanges()
                                     End If
-                                ElseIf l_res = DI5_MessageBox.frmMessage.Msg_Buttons.vbGrilmNo Then
+                                ElseIf l_res = DI5_MessageBox.frmMessage.Msg_Buttons.No Then
                                     blnRead = True
                                 Else
                                     Exit Do
@@ -257,17 +257,17 @@ Partial Public Class frmDL_TranslateLanguage
                                         blnRead = True
                                         Call replace_gridTxt(j, CStr(oTable.Rows(i).Item(1)))
                                     Else
-                                        response = ShowMsg(MessageStrings.Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.vbGrilm_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.vbGrilm_YesNoAllCancel, True, Nothing)
+                                        response = ShowMsg(MessageStrings.Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoYesToAllCancel, True, Nothing)
                                         Cursor = Cursors.WaitCursor
-                                        If response = DI5_MessageBox.frmMessage.Msg_Buttons.vbGrilmYesAll Then
+                                        If response = DI5_MessageBox.frmMessage.Msg_Buttons.YesToAll Then
                                             ' Do not ask again
                                             blnRead = False
                                             Call replace_gridTxt(j, CStr(oTable.Rows(i).Item(1)))
                                             Exit For
-                                        ElseIf response = DI5_MessageBox.frmMessage.Msg_Buttons.vbGrilmYes Then
+                                        ElseIf response = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                                             blnRead = True
                                             Call replace_gridTxt(j, CStr(oTable.Rows(i).Item(1)))
-                                        ElseIf response = DI5_MessageBox.frmMessage.Msg_Buttons.vbGrilmNo Then
+                                        ElseIf response = DI5_MessageBox.frmMessage.Msg_Buttons.No Then
                                             blnRead = True
                                         Else
                                             Exit For
@@ -286,7 +286,7 @@ Partial Public Class frmDL_TranslateLanguage
                         Next
                     End If
 
-                    If response = DI5_MessageBox.frmMessage.Msg_Buttons.vbGrilmCancel Then Exit For
+                    If response = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then Exit For
                     ' Value is the zero-based index, so it reaches Count - 1 rather than the
                     ' maximum.
                     goStatusBar.progressBar.Value = i
@@ -295,7 +295,7 @@ Partial Public Class frmDL_TranslateLanguage
 
         Catch notNull As NullReferenceException
         Catch ex As Exception
-            ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.vbGrilm_Error, DI5_MessageBox.frmMessage.Msg_ButtonType.vbGrilm_OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         Finally
             oTable.Dispose()
             oData.Dispose()

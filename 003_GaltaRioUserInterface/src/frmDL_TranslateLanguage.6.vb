@@ -74,7 +74,7 @@ Partial Public Class frmDL_TranslateLanguage
                 ' Headers are compared case-insensitively, and a mismatch leaves bImported False
                 ' so nothing is imported.
                 If sGridColumname.ToLower <> sExcelColumnName.ToLower Then
-                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     bImported = False
                     Exit Try
                 End If
@@ -116,7 +116,7 @@ Partial Public Class frmDL_TranslateLanguage
                                         bAllData = True
                                         replace_gridTxt(iSDataString_Col, oExcelWorkSheet.cells(iFirstData_Row, 3).value)
                                     Else
-                                        objDl_ExistingValue = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.Exclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoYesToAllCancel, True, Nothing)
+                                        objDl_ExistingValue = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoYesToAllCancel, True, Nothing)
                                         Me.Cursor = Cursors.WaitCursor
                                         If objDl_ExistingValue = DI5_MessageBox.frmMessage.Msg_Buttons.YesToAll Then
                                             bAllData = False
@@ -151,7 +151,7 @@ Partial Public Class frmDL_TranslateLanguage
                                             bAllData = True
                                             replace_gridTxt(iCtr, oExcelWorkSheet.cells(iFirstData_Row, 2).value)
                                         Else
-                                            objDl_ExistingValue = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.Exclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoYesToAllCancel, True, Nothing)
+                                            objDl_ExistingValue = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoYesToAllCancel, True, Nothing)
                                             Me.Cursor = Cursors.WaitCursor
                                             If objDl_ExistingValue = DI5_MessageBox.frmMessage.Msg_Buttons.YesToAll Then
                                                 bAllData = False

@@ -107,8 +107,8 @@ Public Class frmDL_TranslateOption
 
         Dim nReply As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        nReply = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.diInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.diYesNo, True, Nothing)
-        If nReply = DI5_MessageBox.frmMessage.Msg_Buttons.diYes Then
+        nReply = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        If nReply = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
 
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
 
@@ -304,7 +304,7 @@ Public Class frmDL_TranslateOption
             AppGeneral2.SetMRU(Me.findMruKey(), Me.cmbFile.Text, Me.cmbFile, False)
 
         Catch ex As Exception
-            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.diExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.diOKOnly, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
 
     End Sub
@@ -325,7 +325,7 @@ Public Class frmDL_TranslateOption
                     Me.DI5_SelectionList.diprop_Address = cmbFile.Text
 
                 Catch ex As Exception
-                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.diExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.diOKOnly, True, Nothing)
+                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End Try
 
             End If
@@ -338,7 +338,7 @@ Public Class frmDL_TranslateOption
         ' cleared, so set_values then rejects the empty selection.
         If Not AppGeneral.gDL_TranslationType = TranslationType.InterfaceString AndAlso Not Me.DI5_SelectionList.diprop_GetSelectedItems = "" Then
             If Not AppGeneral2.IsDevInfo5Database(Me.cmbFile.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems) Then
-                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.diPrelimWarning, DI5_MessageBox.frmMessage.Msg_ButtonType.diOKOnly, True, Nothing)
+                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Me.DI5_SelectionList.diprop_ClearSelectedItems = True
             End If
         End If
@@ -362,9 +362,9 @@ Public Class frmDL_TranslateOption
         ' A file is required unless this is a new interface-string language.
         If Not (AppGeneral.gDL_TranslationType = TranslationType.InterfaceString And AppGeneral.gsCurrentDL_Operation = "NEW") And Me.DI5_SelectionList.diprop_GetSelectedItems = "" Then
             If AppGeneral.gDL_TranslationType = TranslationType.InterfaceString Then
-                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.diExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.diOKOnly, True, Nothing)
+                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Else
-                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.diExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.diOKOnly, True, Nothing)
+                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
             Return False
         End If
@@ -393,7 +393,7 @@ Public Class frmDL_TranslateOption
                         Call get_file(Me.cmbFile.Text)
                     End If
                 Else
-                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.diExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.diOKOnly, True, Nothing)
+                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return False
                 End If
                 oDIFilename = Nothing

@@ -80,9 +80,9 @@ Public Class frmDRC_RangeCheckReport
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        Dim retMsg As DI5_MessageBox.frmMessage.Msg_Buttons = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.InfoMessage, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo)
+        Dim retMsg As DI5_MessageBox.frmMessage.Msg_Buttons = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo)
         ' Ask for closing the application if clicked on Yes then exit from apllication
-        If retMsg = DI5_MessageBox.frmMessage.Msg_Buttons.btnYes Then
+        If retMsg = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' The tab is closed only after the user confirms with Yes.
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If
@@ -467,7 +467,7 @@ Public Class frmDRC_RangeCheckReport
         If AppGeneral2.IsDevInfo5Database(sFileName) Then
             ChangeDatabase(DBLocation.offline, Trim(sFileName))
         Else
-            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.ErrorMessage)
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error)
             Me.DI5_SelectionList.diprop_ClearSelectedItems = True
         End If
         Return bConnectDatabase

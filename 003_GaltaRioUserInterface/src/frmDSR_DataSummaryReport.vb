@@ -50,8 +50,8 @@ Public Class frmDSR_DataSummaryReport
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim iDialogResult As DI5_MessageBox.frmMessage.Msg_Buttons
-        iDialogResult = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.imgInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.btnYesNo, True, Nothing)
-        If iDialogResult = DI5_MessageBox.frmMessage.Msg_Buttons.btnYes Then
+        iDialogResult = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        If iDialogResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -107,7 +107,7 @@ Public Class frmDSR_DataSummaryReport
             ' Folder and item are joined with "\" the same way here, in createDataSummaryReport
             ' and in getAndSet_Prefix.
             If Not IsDevInfo5Database(cmbFile.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) Then
-                ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.imgErr, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOnly1, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 DI5_SelectionList.diprop_ClearSelectedItems = True
             End If
         End If
@@ -120,7 +120,7 @@ Public Class frmDSR_DataSummaryReport
             DI5_SelectionList.diprop_Address = cmbFile.Text
             SetMRU(MRU_KEY.sKEY_DSR_DB, cmbFile.Text, cmbFile, False)
         Catch ex As Exception
-            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.imgStopErr, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOnly1, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
     End Sub
 
@@ -135,7 +135,7 @@ Public Class frmDSR_DataSummaryReport
                 Try
                     DI5_SelectionList.diprop_Address = cmbFile.Text
                 Catch ex As Exception
-                    ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.imgStopErr, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOnly1, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End Try
             End If
         End With
@@ -201,7 +201,7 @@ Public Class frmDSR_DataSummaryReport
                         ' An empty code means the default language could not be read. The report
                         ' is abandoned and the tab stays open.
                         If sLngCode.Length = 0 Then
-                            ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.imgStopErr, DI5_MessageBox.frmMessage.Msg_ButtonType.btnYesNo, True, Nothing)
+                            ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
                             Return False
                         Else
                             .diprop_Database_Language_code = "_" & sLngCode
@@ -254,7 +254,7 @@ Public Class frmDSR_DataSummaryReport
             ' keeps it open.
             Return True
         Else
-            ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.imgErr, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOnly1, True, Nothing)
+            ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
     End Function

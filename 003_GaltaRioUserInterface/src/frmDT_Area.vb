@@ -401,7 +401,7 @@ Public Class frmDT_Area
     End Sub
     Private Sub cmdAddUpdate_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAddUpdate.Click
         If trvAreas.SelectedNode Is Nothing Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.None)
             Exit Sub
         End If
 
@@ -562,7 +562,7 @@ Public Class frmDT_Area
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim ret As DI5_MessageBox.frmMessage.Msg_Buttons
         ret = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
-        If ret = DI5_MessageBox.frmMessage.Msg_Buttons.BMP_BUTTON_YES Then
+        If ret = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
 
         End If
     End Sub
@@ -642,12 +642,12 @@ Public Class frmDT_Area
 
         If meAreaBy = AreaBy.NAME Then
             If Len(sAreaName) = 0 Then
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.None)
                 txtAreaName.Focus()
                 Exit Function
             End If
             If Len(sAreaId) = 0 Then
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.None)
                 txtAreaID.Focus()
                 Exit Function
             End If
@@ -663,7 +663,7 @@ Public Class frmDT_Area
             iSelNId = NEW_ITEM_NID
         Else
             If miSelNodeId = -1 Then
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.None)
                 Exit Function
             End If
             iParentNId = trvAreas.SelectedNode.Parent.Tag
@@ -839,9 +839,9 @@ Public Class frmDT_Area
         If trvAreas.SelectedNode Is Nothing Then Exit Sub
         If trvAreas.SelectedNode.Tag = -1 Then Exit Sub
         Dim retmsgbox As DI5_MessageBox.frmMessage.Msg_Buttons
-        retmsgbox = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo)
+        retmsgbox = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.None, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo)
 
-        If retmsgbox = DI5_MessageBox.frmMessage.Msg_Buttons.BMP_BUTTON_YES Then
+        If retmsgbox = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             DeleteAreas(trvAreas.SelectedNode.Tag)
             trvAreas.Nodes.Remove(trvAreas.SelectedNode)
         End If
@@ -1511,7 +1511,7 @@ Public Class frmDT_Area
             ElseIf eOperation = PgOperation.ADD Then
                 If bDupExists = True Then
                     'Warn here
-                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly)
+                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.None)
                     Return -1 'Operation Failed
                 Else
                     goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Insert, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal))
@@ -1520,7 +1520,7 @@ Public Class frmDT_Area
             ElseIf eOperation = PgOperation.UPDATE Then
                 If bDupExists = True Then
                     'Warn here
-                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly)
+                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.None)
                     Return -1 'Operation Failed
                 Else
                     goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Update, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal))

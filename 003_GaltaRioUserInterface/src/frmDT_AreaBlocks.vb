@@ -227,8 +227,8 @@ Public Class frmDT_AreaBlocks
 
 	Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 		Dim response As frmMessage.Msg_Buttons
-		response = ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNoButtons, True, Nothing)
-		If response = frmMessage.Msg_Buttons.BUTTON_1 Then
+		response = ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+		If response = frmMessage.Msg_Buttons.Yes Then
 		End If
 	End Sub
 
@@ -278,16 +278,16 @@ Public Class frmDT_AreaBlocks
 		Dim iAdd As Integer
 
 		If trvAreas.SelectedNode Is Nothing Then
-			ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OKButton, True, Nothing)
+			ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
 			Exit Sub
 		End If
 		If txtAreaID.Text.Length = 0 Then
-			ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OKButton, True, Nothing)
+			ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
 			Exit Sub
 		End If
 
 		If Me.txtAreaName.Text.Length = 0 Then
-			ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OKButton, True, Nothing)
+			ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
 			Exit Sub
 		End If
 		iAdd = AddUpdateAreas(txtAreaName.Text, txtAreaID.Text)
@@ -379,7 +379,7 @@ Public Class frmDT_AreaBlocks
 
 		If sAreaNIdCheckedList.Length = 0 Then
 			'No Areas selected from the Available list on added to the Block
-			ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OKButton, True, Nothing)
+			ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
 			Return -1
 		End If
 		If mePgOperation = PgOperation.ADD Then
@@ -389,7 +389,7 @@ Public Class frmDT_AreaBlocks
 			' In update mode the selected node is the block itself, so its parent in the tree
 			' supplies the parent NId.
 			If miSelNodeId = -1 Then
-				ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OKButton, True, Nothing)
+				ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
 				Exit Function
 			End If
 			iParentNId = GetSelAreaNId(Me.trvAreas.SelectedNode.Parent.Tag)
@@ -552,7 +552,7 @@ Public Class frmDT_AreaBlocks
 				End If
 			ElseIf eOperation = PgOperation.ADD Then
 				If bDuplicate Then
-					ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OKButton, True, Nothing)
+					ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
 					Return -1
 				Else
 					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.InsertData, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
@@ -561,7 +561,7 @@ Public Class frmDT_AreaBlocks
 
 			ElseIf eOperation = PgOperation.UPDATE Then
 				If bDuplicate Then
-					ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OKButton, True, Nothing)
+					ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
 					Return -1
 				Else
 					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.UpdateData, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
@@ -669,7 +669,7 @@ Public Class frmDT_AreaBlocks
 		If mbBlockSelected = False Then
 			Exit Sub
 		End If
-		If ShowMsg(MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.OKButton, True, Nothing) = frmMessage.Msg_Buttons.BUTTON_1 Then
+		If ShowMsg(MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.OK, True, Nothing) = frmMessage.Msg_Buttons.OK Then
 			DeleteAreas(Me.miSelNodeId)
 			Me.trvAreas.Nodes.Remove(Me.trvAreas.SelectedNode)
 			Me.SetNewMode()

@@ -205,8 +205,8 @@ Public Class frmDT_AreaFeatures
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         If (ShowMsg(MessageStrings.Confirm_to_exit, _
-                    DI5_MessageBox.frmMessage.Msg_IconType.Msg_Information, _
-                    DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Msg_Yes) Then
+                    DI5_MessageBox.frmMessage.Msg_IconType.Information, _
+                    DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes) Then
             ' Closes this screen by removing its tab from the main form.
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
@@ -252,16 +252,16 @@ Public Class frmDT_AreaFeatures
     ''' </summary>
     Private Sub cmdAddUpdate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAddUpdate.Click
         If (trvAreas.SelectedNode Is Nothing) Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
         If cmbFeatName.Text.Length = 0 Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
 
         If CStr(txtFeatFile.Tag).Length = 0 And mePgOperation = PgOperation.ADD Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
 
@@ -714,7 +714,7 @@ Public Class frmDT_AreaFeatures
         If (trvAreas.SelectedNode Is Nothing) Then Exit Sub
         If lstFeatures.SelectedItems.Count = 0 Then Exit Sub
 
-        If (ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Information, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Msg_Yes) Then
+        If (ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes) Then
             RemoveFeatLayerAssociation(CType(trvAreas.SelectedNode.Tag, Integer), CInt(lstFeatures.SelectedItems(0).Tag))
 
             lstFeatures.Items.Remove(lstFeatures.SelectedItems(0))

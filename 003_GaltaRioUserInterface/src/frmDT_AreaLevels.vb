@@ -74,9 +74,9 @@ Public Class frmDT_AreaLevels
     'handles Cancel Click event of navigation bar
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         If ShowMsg(MessageStrings.Confirm_to_exit, _
-            DI5_MessageBox.frmMessage.Msg_IconType.diMsg_IconType_Question, _
-            DI5_MessageBox.frmMessage.Msg_ButtonType.diMsg_BtnType_YesNo, _
-            True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.diMsg_Btn_Yes Then
+            DI5_MessageBox.frmMessage.Msg_IconType.Question, _
+            DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, _
+            True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
 
             ' Closing removes this form's tab from the main window.
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)

@@ -185,8 +185,8 @@ Public Class frmDT_AreaMapLayers
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         If ShowMsg(MessageStrings.Confirm_to_exit, _
-                        DI5_MessageBox.frmMessage.Msg_IconType.EnuQuestion, _
-                        DI5_MessageBox.frmMessage.Msg_ButtonType.enuYesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.enuYes Then
+                        DI5_MessageBox.frmMessage.Msg_IconType.Question, _
+                        DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             Exit Sub
         End If
     End Sub

@@ -158,7 +158,7 @@ Public Class frmDT_AreaNames
         ' Re-load the form records.
 
         If trvAreas.SelectedNode Is Nothing Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return
         End If
 
@@ -296,7 +296,7 @@ Public Class frmDT_AreaNames
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.PROMPT_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.YES_NO, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.YES_BUTTON Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
 
@@ -397,14 +397,14 @@ Public Class frmDT_AreaNames
 
         ' Check if we have value in text box holding Area description
         If sAreaName.Trim.Length = 0 Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             txtAreaName.Focus()
             Exit Function
         End If
 
         ' Check if we have value in text box holding Area ID
         If sAreaId.Trim.Length = 0 Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             txtAreaID.Focus()
             Exit Function
         End If
@@ -421,7 +421,7 @@ Public Class frmDT_AreaNames
         Else
             ' Update
             If miSelNodeId = -1 Then
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Function
             End If
 
@@ -671,7 +671,7 @@ Public Class frmDT_AreaNames
             Exit Sub
         End If
 
-        If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.YES_NO, True, Nothing) <> DI5_MessageBox.frmMessage.Msg_Buttons.YES_BUTTON Then
+        If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) <> DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             Exit Sub
         End If
 
@@ -1178,7 +1178,7 @@ Public Class frmDT_AreaNames
             ElseIf eOperation = PgOperation.ADD Then
 
                 If bDup Then
-                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return -1
                 Else
                     ' Duplicate item not found, therefore insert new record and return newly inserted ID
@@ -1191,7 +1191,7 @@ Public Class frmDT_AreaNames
             ElseIf eOperation = PgOperation.UPDATE Then
 
                 If bDup Then
-                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return -1
                 Else
                     ' Duplicate NID not found, therefore update record and return original NID

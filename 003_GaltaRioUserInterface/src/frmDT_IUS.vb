@@ -226,7 +226,7 @@ Public Class frmDT_IUS
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MsgWarning, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgTwoButtonYesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.MsgButtonYes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -310,7 +310,7 @@ Public Class frmDT_IUS
                 refrehctrl()
                 Exit Sub
             Else
-                ShowMsg(MessageStrings.No_records_found, DI5_MessageBox.frmMessage.Msg_IconType.MsgInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgOneButton, True, Nothing)
+                ShowMsg(MessageStrings.No_records_found, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Sub
             End If
 
@@ -650,7 +650,7 @@ Public Class frmDT_IUS
                 Next
             End If
 
-            If sSelectedIndSub.Length > 0 AndAlso ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.MsgWarning, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgTwoButtonDeleteCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.MsgButtonDelete Then
+            If sSelectedIndSub.Length > 0 AndAlso ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.DeleteCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Delete Then
                 goDT_DB.ExecuteNonQuery(goDA_Queries.DB_DeleteIUSSubGroup(sSelectedIndSub))
             End If
 

@@ -173,7 +173,7 @@ Public Class frmDT_IUS_MinMax
         Call AppGeneral.FindAndDisplayThisAppForm("DT", AppGeneral.GetNavigationForm(AppGeneral.garrDTForms, Me.Name, "NEXT"))
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgYesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
+        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -410,7 +410,7 @@ Public Class frmDT_IUS_MinMax
                 Next
             End If
             If sCellValue.Length > 0 Then
-                If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgYesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.YesToAll Then
+                If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.YesToAll Then
                     AppGeneral.goDT_DB.ExecuteNonQuery(AppGeneral.goDA_Queries.DB_DeleteIUSSubGroup(sCellValue))
                 End If
             End If

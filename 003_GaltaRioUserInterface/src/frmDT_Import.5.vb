@@ -335,7 +335,7 @@ Partial Public Class frmDT_Import
       iLngCount = mo_SelectedDB.ExecuteScalar(moDA_Queries.check_language_exists(msLng, "", True))
       If iLngCount <= 0 Then
         Me.Cursor = Cursors.Default
-        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Language_file_not_found, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Error_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Ok_Button, True, Nothing)
+        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Language_file_not_found, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         txtDBSelection.Text = ""
         Exit Sub
       End If
@@ -357,7 +357,7 @@ Partial Public Class frmDT_Import
       ' When the language is missing, the selection, checkboxes and connection are all cleared.
       If iLngCount <= 0 Then
         Me.Cursor = Cursors.Default
-        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Language_file_not_found, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Error_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Ok_Button, True, Nothing)
+        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Language_file_not_found, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         txtDBSelection.Text = ""
         chkRegistry.Checked = False
         chkSelectAll.Checked = False

@@ -592,7 +592,7 @@ Public Class frmDT_IndClassifications
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Confirmation, DI5_MessageBox.frmMessage.Msg_ButtonType.Yes_No, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.bYes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -628,7 +628,7 @@ Public Class frmDT_IndClassifications
             If moCurrentCFItem Is Nothing Then Exit Sub
             If AddFlow1.SelectedItems.Count = 0 Then Exit Sub
 
-            If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Confirmation, DI5_MessageBox.frmMessage.Msg_ButtonType.Yes_No, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.bYes Then
+            If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                 ' The IC row goes first, then the diagram node. The save afterwards drops the node
                 ' from the stored XML.
                 goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_IC(CInt(moCurrentCFItem.Url)))
@@ -677,7 +677,7 @@ Public Class frmDT_IndClassifications
         Try
 
             If moCurrentCFItem Is Nothing Then
-                ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Critical, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Function
             End If
 
@@ -1438,7 +1438,7 @@ Public Class frmDT_IndClassifications
         If trvClassification.SelectedNode.Tag = -1 Then Exit Sub
 
         'Change DeleteMode
-        If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Confirmation, DI5_MessageBox.frmMessage.Msg_ButtonType.Yes_No, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.bYes Then
+        If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' The database delete must run before the tree node is removed.
             ' RemoveIUSRelationForParent reads trvClassification.SelectedNode to find the
             ' ancestors.

@@ -96,7 +96,7 @@ Public Class frmDT_Indicator
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If (ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Info, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Button1) Then
+        If (ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Information, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes) Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -166,9 +166,9 @@ Public Class frmDT_Indicator
     End Sub
 
     Private Function BeforeDelete() As Boolean
-        Dim opt As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_delete, Msg_IconType.Info, Msg_ButtonType.YesNoCancel, True, Nothing)
+        Dim opt As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_delete, Msg_IconType.Information, Msg_ButtonType.YesNoCancel, True, Nothing)
         ' Button7 or Button2 cancels the delete; any other answer goes on.
-        If opt = Msg_Buttons.Button7 Or opt = Msg_Buttons.Button2 Then Return False
+        If opt = Msg_Buttons.No Or opt = Msg_Buttons.Cancel Then Return False
         ' Icons are removed first, while the selected rows still exist to read their NIds from.
         If gbPiSP2 = True Then
             Call DeleteImage()
@@ -353,7 +353,7 @@ Public Class frmDT_Indicator
 
     Private Sub ToolDelete()
         ' Only Button6 goes on with the delete; every other answer leaves the rows in place.
-        If ShowMsg(MessageStrings.Confirm_to_delete, Msg_IconType.Info, Msg_ButtonType.YesNoCancel, True, Nothing) = Msg_Buttons.Button6 Then
+        If ShowMsg(MessageStrings.Confirm_to_delete, Msg_IconType.Information, Msg_ButtonType.YesNoCancel, True, Nothing) = Msg_Buttons.Yes Then
             ' Tells BeforeRowsDeleted that this delete is already confirmed.
             mbShowConfMsg = False
             If gbPiSP2 = True Then

@@ -76,7 +76,7 @@ Public Class frmDT_SG_Location
         AppGeneral.FindAndDisplayThisAppForm("DT", CStr(AppGeneral.GetNavigationForm(AppGeneral.garrDTForms, Me.Name, "NEXT")))
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.msg_Icon_Exclamation, frmMessage.Msg_ButtonType.msg_Button_OKCancel, True, Nothing) = frmMessage.Msg_Buttons.msg_Btn_OK Then
+        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OKCancel, True, Nothing) = frmMessage.Msg_Buttons.OK Then
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -198,9 +198,9 @@ Public Class frmDT_SG_Location
     End Sub
     Private Function BeforeDelete() As Boolean
         Dim eResult As frmMessage.Msg_Buttons
-        eResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.msg_Icon_Exclamation, _
-                                      frmMessage.Msg_ButtonType.msg_Button_YesNo, True, Nothing)
-        If eResult = frmMessage.Msg_Buttons.msg_Btn_No Or eResult = frmMessage.Msg_Buttons.msg_Btn_Cancel Then
+        eResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.Warning, _
+                                      frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        If eResult = frmMessage.Msg_Buttons.No Or eResult = frmMessage.Msg_Buttons.Cancel Then
             Return False
         Else
             AppGeneral.DeleteRow(UltraGridLoc, moDS_Loc, DATA_SET_TBL_NAME, "SG", False)
@@ -337,10 +337,10 @@ Public Class frmDT_SG_Location
     End Sub
     Private Sub ToolDelete()
         Dim eResult As frmMessage.Msg_Buttons
-        eResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.msg_Icon_Exclamation, _
-                                     frmMessage.Msg_ButtonType.msg_Button_YesNo, True, Nothing)
+        eResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.Warning, _
+                                     frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-        If eResult = frmMessage.Msg_Buttons.msg_Btn_Yes Then
+        If eResult = frmMessage.Msg_Buttons.Yes Then
             ' Cleared before the delete so that BeforeRowsDeleted, if it is raised by the
             ' deletion, does not ask a second time. The toolbar handler sets it back to True
             ' afterwards.

@@ -204,10 +204,10 @@ Partial Public Class frmDT_SG_Others
     Private Function BeforeDelete() As Boolean
 
         'delete data
-        Dim imsgBtnClicked As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YesNoCancel, True, Nothing)
+        Dim imsgBtnClicked As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing)
 
         ' Only Yes continues; No and Cancel both cancel the deletion.
-        If imsgBtnClicked = DI5_MessageBox.frmMessage.Msg_Buttons.Msg_No Or imsgBtnClicked = DI5_MessageBox.frmMessage.Msg_Buttons.Msg_Cancel Then
+        If imsgBtnClicked = DI5_MessageBox.frmMessage.Msg_Buttons.No Or imsgBtnClicked = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
             'If any of the two is true then we should not proceed with move
             Return False
         End If
@@ -242,8 +242,8 @@ Partial Public Class frmDT_SG_Others
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim iMsgBtnClicked As DI5_MessageBox.frmMessage.Msg_Buttons
-        iMsgBtnClicked = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YesNo, True, Nothing)
-        If iMsgBtnClicked = DI5_MessageBox.frmMessage.Msg_Buttons.Msg_OK Then
+        iMsgBtnClicked = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        If iMsgBtnClicked = DI5_MessageBox.frmMessage.Msg_Buttons.OK Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         Else
             Exit Sub
@@ -387,8 +387,8 @@ Partial Public Class frmDT_SG_Others
     End Sub
 
     Private Sub ToolDelete()
-        Dim imsgBtnClicked As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YesNoCancel, True, Nothing)
-        If imsgBtnClicked = DI5_MessageBox.frmMessage.Msg_Buttons.Msg_Yes Then
+        Dim imsgBtnClicked As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing)
+        If imsgBtnClicked = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             mbShowConfMsg = False
             DeleteRow(Me.UltraGridOthers, moDS_other, DATA_SET_TBL_NAME, "SG", True)
             moDS_other.Tables(0).AcceptChanges()

@@ -110,7 +110,7 @@ Partial Public Class frmDT_SG_Sex
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 
         ' Only OK closes the tab. Nothing is saved on this path.
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MsgBox_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgBox_OKCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.btnOK Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.OK Then
             ' Remove this tab
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
@@ -261,10 +261,10 @@ Partial Public Class frmDT_SG_Sex
     Private Function BeforeDelete() As Boolean
 
         Dim iRes As DI5_MessageBox.frmMessage.Msg_Buttons
-        iRes = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.MsgBox_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgBox_YesNo, True, Nothing)
+        iRes = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
         ' Closing the message box with Cancel counts as No.
-        If iRes = DI5_MessageBox.frmMessage.Msg_Buttons.btnNo Or iRes = DI5_MessageBox.frmMessage.Msg_Buttons.btnCancel Then
+        If iRes = DI5_MessageBox.frmMessage.Msg_Buttons.No Or iRes = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
 
             Return False
         End If
@@ -431,7 +431,7 @@ Partial Public Class frmDT_SG_Sex
 
     Private Sub ToolDelete()
 
-        If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.MsgBox_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgBox_YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.btnYes Then
+        If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             'To handle grid's deleted rows
             mbShowConfMsg = False
 

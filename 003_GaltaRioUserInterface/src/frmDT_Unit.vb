@@ -109,7 +109,7 @@ Public Class frmDT_Unit
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim doResult As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        doResult = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.INFO, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
+        doResult = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
 
         ' Only OK closes the tab; any other answer keeps the form open.
         If doResult = DI5_MessageBox.frmMessage.Msg_Buttons.OK Then
@@ -282,9 +282,9 @@ Public Class frmDT_Unit
 
         Dim doResult As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        doResult = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.INFO, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        doResult = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-        If doResult = DI5_MessageBox.frmMessage.Msg_Buttons.YES Then
+        If doResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
 
             'Set show confirmation variable to false, as it will be set to true
             'by code invoked by "Delete" ULTRACLICK button (DeleteRecord).
@@ -397,9 +397,9 @@ Public Class frmDT_Unit
 
         Dim doResult As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        doResult = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.INFO, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        doResult = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-        If doResult = DI5_MessageBox.frmMessage.Msg_Buttons.NO Or doResult = DI5_MessageBox.frmMessage.Msg_Buttons.CANCEL Then
+        If doResult = DI5_MessageBox.frmMessage.Msg_Buttons.No Or doResult = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
             Return False
         Else
             ' Icons are removed while the selected rows still carry their NIDs.

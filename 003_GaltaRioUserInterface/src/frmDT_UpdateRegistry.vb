@@ -82,7 +82,7 @@ Public Class frmDT_UpdateRegistry
         Try
             objFTP.Login()
         Catch ex As Exception
-            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
             Exit Sub
 
@@ -93,7 +93,7 @@ Public Class frmDT_UpdateRegistry
             DownloadThread.Start()
             UpdatePrefFile()
         Else
-            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
         End If
 
@@ -118,16 +118,16 @@ Public Class frmDT_UpdateRegistry
                 objFTP.Download(txtFileName.Text, gsAppPath & "\" & msRegistryLocation & "\" & txtFileName.Text, True)
             End If
         Catch ex As System.IO.IOException
-            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
         Catch ex As System.Net.Sockets.SocketException
-            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 
             uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
         Catch ex As System.Threading.ThreadAbortException
             uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
         Catch ex As Exception
-            ShowMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, ex)
+            ShowMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, ex)
         End Try
 
 
@@ -141,7 +141,7 @@ Public Class frmDT_UpdateRegistry
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub FTPDownloadComplete()
-        ShowMsg(MessageStrings.Registry_Updated, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+        ShowMsg(MessageStrings.Registry_Updated, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         DownloadThread = Nothing
         gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
 
@@ -226,9 +226,9 @@ Public Class frmDT_UpdateRegistry
     ''' <remarks></remarks>
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim iReply As DI5_MessageBox.frmMessage.Msg_Buttons
-        iReply = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.WARNING, DI5_MessageBox.frmMessage.Msg_ButtonType.YESNOCANCEL, True, Nothing)
+        iReply = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing)
 
-        If iReply = DI5_MessageBox.frmMessage.Msg_Buttons.YES Then
+        If iReply = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             If IsNothing(DownloadThread) = False Then
                 If DownloadThread.IsAlive Then
                     DownloadThread.Abort()

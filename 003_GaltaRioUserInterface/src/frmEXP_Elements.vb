@@ -166,7 +166,7 @@ Public Class frmEXP_Elements
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             AppGeneral.gbEXP_StartProcess = False
             ' Closes the main window tab that holds this wizard.
             gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)

@@ -66,7 +66,7 @@ Partial Public Class frmEXP_Process
                             File.Delete(sFileName)
                         End If
                     Catch exFile As Exception
-                        AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Exclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                        AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         Return Nothing
                     End Try
                     File.Copy(AppGeneral.gsFldrTemplates & "\DataEntry.xls", sFileName)
@@ -88,7 +88,7 @@ Partial Public Class frmEXP_Process
                         File.Delete(sFileName)
                     End If
                 Catch exFile As Exception
-                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Exclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return Nothing
                 End Try
                 File.Copy(AppGeneral.gsFldrTemplates & "\DataEntry.xls", sFileName)

@@ -120,7 +120,7 @@ Partial Public Class frmEXP_Process
                 Try
                     File.Delete(sPath)
                 Catch ex As Exception
-                    ShowMsg(MessageStrings.File_In_Use, frmMessage.Msg_IconType.MSG_ICONINFO, frmMessage.Msg_ButtonType.MSG_BUTTONOK, True, Nothing)
+                    ShowMsg(MessageStrings.File_In_Use, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return Nothing
                 End Try
             End If
@@ -244,7 +244,7 @@ Partial Public Class frmEXP_Process
                 Try
                     File.Delete(sPath)
                 Catch ex As Exception
-                    ShowMsg(MessageStrings.File_In_Use, frmMessage.Msg_IconType.MSG_ICONINFO, frmMessage.Msg_ButtonType.MSG_BUTTONOK, True, Nothing)
+                    ShowMsg(MessageStrings.File_In_Use, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return Nothing
                 End Try
             End If

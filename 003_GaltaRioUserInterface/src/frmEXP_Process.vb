@@ -273,10 +273,10 @@ Partial Public Class frmEXP_Process
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim iRes As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        iRes = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MsgWarning, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgYesNo, True, Nothing)
+        iRes = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
         ' Only Yes closes the wizard tab. Any other answer leaves the user on this step.
-        If iRes = DI5_MessageBox.frmMessage.Msg_Buttons.MsgYes Then
+        If iRes = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub

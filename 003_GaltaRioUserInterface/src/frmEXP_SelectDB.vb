@@ -94,7 +94,7 @@ Public Class frmEXP_SelectDB
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim ResultToClose As DI5_MessageBox.frmMessage.Msg_Buttons
-        ResultToClose = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Yes_No, True, Nothing)
+        ResultToClose = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
         If ResultToClose = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' The process flag is cleared before the tab is removed.
             AppGeneral.gbEXP_StartProcess = False

@@ -47,9 +47,9 @@ Public Class frmIMP_IUSMatch
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         'Initialize nResult
         Dim nResult As Integer = 999
-        nResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.msgIcon_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.msgButton_YesNo, True, Nothing)
+        nResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
         ' The tab is closed only on Yes.
-        If nResult = DI5_MessageBox.frmMessage.Msg_Buttons.msg_ButtonYes Then _
+        If nResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then _
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
     End Sub
 

@@ -164,7 +164,7 @@ Public Class frmIMP_IndMatch
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.msg_Question_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.msg_YesNo_Button, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.msg_ButtonYes Then
+        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
 
             ' The tab is closed only when the user answers Yes.
             AppGeneral.gfrmMain.RemoveTabPage((AppGeneral.gfrmMain.TabControlMain.SelectedTab))

@@ -85,7 +85,7 @@ Public Class frmIMP_SGMatch
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         ' The tab closes only when the first button of the Yes/No confirmation is chosen.
-        If (ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.MsgIconType_Question, frmMessage.Msg_ButtonType.MsgButton_YesNo, True, Nothing) = frmMessage.Msg_Buttons.Button1) Then
+        If (ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Yes) Then
             CancelApplication()
         End If
     End Sub

@@ -112,7 +112,7 @@ Public Class frmIMP_SelectDataBase
         DI5_SelectionList1.diprop_Address = cmbFile.Text
         mFilePath = cmbFile.Text & "\" & DI5_SelectionList1.diprop_GetSelectedItems
       Catch ex As Exception
-        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.ICON_ERROR, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
       End Try
     End Sub
 
@@ -140,7 +140,7 @@ Public Class frmIMP_SelectDataBase
       AppGeneral.gbIMP_ChangeSelectionFile = False
       AppGeneral.gsIMP_Path = cmbFile.Text & "/" & DI5_SelectionList1.diprop_GetSelectedItems
       If AppGeneral2.IsDevInfo5Database(AppGeneral.gsIMP_Path) = False Then
-        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.ICON_ERROR, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         DI5_SelectionList1.diprop_ClearSelectedItems = True
         AppGeneral.gsIMP_Path = ""
         Exit Sub
@@ -168,7 +168,7 @@ Public Class frmIMP_SelectDataBase
       ' gsExcelfilePath holds the source files chosen in the previous step. When it is empty the
       ' user is sent back there.
       If (AppGeneral.gsExcelfilePath.Length = 0) Then
-        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.ICON_WARNING, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         DI5_SelectionList1.diprop_ClearSelectedItems = True
         AppGeneral.FindAndDisplayThisAppForm("IMP", "frmimp_selectfile")
         Return False
@@ -177,7 +177,7 @@ Public Class frmIMP_SelectDataBase
       Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
       If Not ConnectDatabase() Then
         Me.Cursor = System.Windows.Forms.Cursors.Default
-        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.ICON_WARNING, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Return False
       End If
@@ -244,8 +244,8 @@ Public Class frmIMP_SelectDataBase
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
       Dim iResult As DI5_MessageBox.frmMessage.Msg_Buttons = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, _
-                DI5_MessageBox.frmMessage.Msg_IconType.ICON_QUESTION, DI5_MessageBox.frmMessage.Msg_ButtonType.YES_NO, True, Nothing)
-      If iResult = DI5_MessageBox.frmMessage.Msg_Buttons.YES Then
+                DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+      If iResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
         CancelApplication()
       End If
     End Sub

@@ -79,7 +79,7 @@ Public Class frmIMP_SelectFile
                 Call SetMRU(MRU_KEY.MRU_Imp_mdb, cmbFile.Text, cmbFile, False)
             End If
         Catch e1 As Exception
-            ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Critical, frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
 
         End Try
     End Sub
@@ -136,7 +136,7 @@ Public Class frmIMP_SelectFile
         If RdDatabase.Checked Then
             For ipos = 0 To s.Length - 1
                 If IsDevInfo5Database(s(ipos)) = False Then
-                    ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Critical, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     DI5_SelectionList1.diprop_ClearSelectedItems = True
                     gsExcelfilePath = ""
                     Me.Cursor = Cursors.Default
@@ -238,7 +238,7 @@ Public Class frmIMP_SelectFile
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Exclamation, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
             ' The wizard's tab is closed only after the user answers Yes.
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If

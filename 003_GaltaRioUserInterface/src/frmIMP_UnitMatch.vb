@@ -66,7 +66,7 @@ Public Class frmIMP_UnitMatch
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         ' The tab is closed only when the user confirms with Yes.
-        If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Warning_Icon, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.btnYes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub

@@ -83,7 +83,7 @@ Public Class frmIMP_Process
         AppGeneral.FindAndDisplayThisAppForm("IMP", AppGeneral.GetNavigationForm(AppGeneral.garrIMPForms, Me.Name, "NEXT"))
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.btnYes Then
+        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -107,7 +107,7 @@ Public Class frmIMP_Process
                 End If
             Catch ex As Exception
                 Me.Cursor = Cursors.Default
-                AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Information, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Sub
             End Try
 

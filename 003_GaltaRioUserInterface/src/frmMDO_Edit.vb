@@ -230,7 +230,7 @@ Public Class frmMDO_Edit
                 moxmldoc.Load(DI5_MetaDataEditor.di_prp_XMLFile)
             Catch ex As Exception
                 'An Error occured while loading the XML file.The file is invalid
-                ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Exclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 ' cmdOK_Click still closes the form after this message, so the edits are not
                 ' stored.
                 Exit Sub

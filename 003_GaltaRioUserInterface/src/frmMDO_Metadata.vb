@@ -129,8 +129,8 @@ Public Class frmMDO_Metadata
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Type_Question, _
-                              DI5_MessageBox.frmMessage.Msg_ButtonType.Yes_No, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Btn_Yes Then
+        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, _
+                              DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             Call CancelApplication()
         End If
     End Sub
@@ -193,7 +193,7 @@ Public Class frmMDO_Metadata
                         If Not IsNothing(Me.tvMetaData.SelectedNode) Then
                             ' The root node (Tag -1) is only a caption.
                             If Me.tvMetaData.SelectedNode.Tag = -1 Then
-                                ShowMsg(AppGeneral.MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Type_Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                                ShowMsg(AppGeneral.MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                                 Exit Sub
                             End If
                             Dim frmEditInfo As New frmMDO_Edit(Me.tvMetaData.SelectedNode.Tag, sMDType, -1, False)
@@ -817,7 +817,7 @@ Public Class frmMDO_Metadata
                 SetRtfInfo(Me.tvMetaData.SelectedNode.Tag)
 
             Catch ex As Exception
-                ShowMsg(AppGeneral.MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Type_Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(AppGeneral.MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End Try
 
         Else

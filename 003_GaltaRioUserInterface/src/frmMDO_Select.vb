@@ -90,8 +90,8 @@ Public Class frmMDO_Select
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         If ShowMsg(MessageStrings.Confirm_to_exit, _
-                   Msg_IconType.msg_Icon_Exclamation, _
-                   Msg_ButtonType.msg_ButtonYesNo, True, Nothing) = Msg_Buttons.msg_Button_Yes Then
+                   Msg_IconType.Warning, _
+                   Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
 
             'Close the application without saving.
             CancelApplication()
@@ -277,7 +277,7 @@ Public Class frmMDO_Select
 
         ' Without a selected file, the user is warned and the wizard stays on this step.
         If DI5_SelectionList.diprop_GetSelectedItems = "" Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.msg_Icon_Exclamation, Msg_ButtonType.msg_ButtonYesNo, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.Warning, Msg_ButtonType.YesNo, True, Nothing)
             Return False
         End If
 
@@ -298,7 +298,7 @@ Public Class frmMDO_Select
         gMD_TempDatabasePath = gsFldrTemp + "\MD_Temp.tpl"
 
         If Not AppGeneral2.IsDevInfo5Database(gMD_SrcDatabasePath) Then
-            ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.msg_Icon_Exclamation, Msg_ButtonType.msg_ButtonOK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
 

@@ -123,7 +123,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OKCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Msg_Cancel Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
             e.Cancel = True
         Else
             ' Closes open tabs one at a time through picCloseApp_Click. The loop ends only when no
@@ -233,8 +233,8 @@ Partial Public Class frmMain
             mbClosingMsgPrompted = True
 
             Dim liRetVal As DI5_MessageBox.frmMessage.Msg_Buttons
-            liRetVal = ShowMsg(MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YesNo, True, Nothing)
-            If liRetVal = DI5_MessageBox.frmMessage.Msg_Buttons.Msg_Yes Then
+            liRetVal = ShowMsg(MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+            If liRetVal = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                 Dim mFrmDLTrns As New frmDL_TranslateLanguage
                 ' The tab is removed only when saving reports success. On failure it stays open
                 ' with its data.
@@ -242,7 +242,7 @@ Partial Public Class frmMain
                     RemoveTabPage(TabControlMain.SelectedTab)
                 End If
 
-            ElseIf liRetVal = DI5_MessageBox.frmMessage.Msg_Buttons.Msg_No Then
+            ElseIf liRetVal = DI5_MessageBox.frmMessage.Msg_Buttons.No Then
                 ' No discards the changes and closes the tab. There is no Cancel choice in this
                 ' prompt.
                 RemoveTabPage(TabControlMain.SelectedTab)
@@ -375,7 +375,7 @@ Partial Public Class frmMain
                     gsDC_NewCustomization = New System.IO.DirectoryInfo(FldrBrwDlg.SelectedPath).Name
                     RunThisApplication("DC")
                 Else
-                    ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Stop, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End If
             End If
         Else
@@ -467,8 +467,8 @@ Partial Public Class frmMain
                                 ' the map tab.
                                 If gbMAP_AppSaved = False Then
                                     Dim liRetval As DI5_MessageBox.frmMessage.Msg_Buttons
-                                    liRetval = ShowMsg(MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YesNoCancel, True, Nothing)
-                                    If liRetval = DI5_MessageBox.frmMessage.Msg_Buttons.Msg_Yes Then
+                                    liRetval = ShowMsg(MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing)
+                                    If liRetval = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                                         MAP_SaveData()
                                     End If
                                 End If

@@ -243,7 +243,7 @@ Partial Public Class frmMain
           ' The index is read late-bound from the sender.
           Select Case sender.index
               Case 0
-                  AppGeneral.ShowMsg(oListView.Items.Count, DI5_MessageBox.frmMessage.Msg_IconType.miInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.mbOK, False, Nothing)
+                  AppGeneral.ShowMsg(oListView.Items.Count, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, False, Nothing)
               Case 1
                   If oListView.CheckBoxes Then
                       For Each oLV_Item As ListViewItem In oListView.Items
@@ -299,7 +299,7 @@ Partial Public Class frmMain
                       End Try
                   End If
 
-                  AppGeneral.ShowMsg(iRowCount, DI5_MessageBox.frmMessage.Msg_IconType.miInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.mbOK, False, Nothing)
+                  AppGeneral.ShowMsg(iRowCount, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, False, Nothing)
               Case 1  ' Select All
                   oUltraGrid.Selected.Rows.AddRange(CType(oUltraGrid.Rows.All, Infragistics.Win.UltraWinGrid.UltraGridRow()))
               Case 2  ' Unselect All
@@ -394,7 +394,7 @@ Partial Public Class frmMain
              Case 4
                  ' The count comes from the child form's ShowCount(True), not from the ListView
                  ' item count.
-                 AppGeneral.ShowMsg(oForm.ShowCount(True), DI5_MessageBox.frmMessage.Msg_IconType.miInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.mbOK, False, Nothing)
+                 AppGeneral.ShowMsg(oForm.ShowCount(True), DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, False, Nothing)
          End Select
       End If
    End Sub
@@ -449,7 +449,7 @@ Partial Public Class frmMain
              Case 4
                  ' Unlike the available list, the selected list count is the ListView's own item
                  ' count.
-                 AppGeneral.ShowMsg(oListView.Items.Count, DI5_MessageBox.frmMessage.Msg_IconType.miInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.mbOK, False, Nothing)
+                 AppGeneral.ShowMsg(oListView.Items.Count, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, False, Nothing)
          End Select
       End If
    End Sub

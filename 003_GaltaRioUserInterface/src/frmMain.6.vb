@@ -413,15 +413,15 @@ Partial Public Class frmMain
       End If
 
       If Not TabControlMain.SelectedTab Is Nothing Then
-        lsMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCncl)
+        lsMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
 
 
-        If lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.MsgYes Then
+        If lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
           ' A failed save returns False, so the caller keeps the tab and the window open.
           If AppGeneral.DC_SaveValues() = False Then
             Return False
           End If
-        ElseIf lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.MsgCancel Then
+        ElseIf lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
           Return False
         End If
         ' No discards changes and closes the tab, the same as a successful Yes.
@@ -495,9 +495,9 @@ Partial Public Class frmMain
         If TabControlMain.SelectedTab.Tag = "DL" Then
           ' Recorded so later closing code knows the user was already asked.
           mbClosingMsgPrompted = True
-          lsMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCncl)
+          lsMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
 
-          If lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.MsgYes Then
+          If lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             Dim dlTransAppForm As frmDL_TranslateLanguage
             dlTransAppForm = New frmDL_TranslateLanguage
             ' Yes saves through a new frmDL_TranslateLanguage instance. A False result keeps the
@@ -505,7 +505,7 @@ Partial Public Class frmMain
             If dlTransAppForm.DL_Save_Data() = False Then
               Return False
             End If
-          ElseIf lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.MsgCancel Then
+          ElseIf lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
             Return False
           End If
           RemoveTabPage(TabControlMain.SelectedTab)
@@ -528,12 +528,12 @@ Partial Public Class frmMain
     AppGeneral.gbDT_AppSaved = False Then
       Dim sMessage As DI5_MessageBox.frmMessage.Msg_Buttons
       mbClosingMsgPrompted = True
-      sMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCncl)
+      sMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
       ' The flag is set before the answer is checked. No and Cancel put it back below, so it
       ' stays True only after Yes.
       AppGeneral.gbDT_AppSaved = True
 
-      If sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.MsgYes Then
+      If sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
         Dim i As Integer
 
         ' Finds the child form named in gsDT_LastActiveForm and calls UpdateFormRecords
@@ -556,8 +556,8 @@ Partial Public Class frmMain
           AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File, AppGeneral.gsDTOpenFileLoc)
         End If
 
-      ElseIf sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.MsgCancel Or _
-          sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.MsgNo Then
+      ElseIf sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Or _
+          sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.No Then
         AppGeneral.gbDT_AppSaved = False
         Return False
       End If
@@ -582,9 +582,9 @@ Partial Public Class frmMain
           ' Online databases get no save prompt, but the DE tab is still closed below.
           If DE_Module.geDBLocation <> DE_Module.DBLocation.online Then
             Dim sMessage As DI5_MessageBox.frmMessage.Msg_Buttons
-            sMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCncl)
+            sMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
 
-            If sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.MsgYes Then
+            If sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
               ' A new data-entry file has no location yet, so the user picks an .mdb path before
               ' saving.
               If AppGeneral.gsCurrentDE_Operation.ToUpper = "NEW" Then
@@ -596,7 +596,7 @@ Partial Public Class frmMain
                 AppGeneral.DE_SaveData()
               End If
 
-            ElseIf sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.MsgCancel Then
+            ElseIf sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
               Return False
             End If
           End If
@@ -699,7 +699,7 @@ Partial Public Class frmMain
           Me.Cursor = Cursors.WaitCursor
           If Not AppGeneral2.IsGaltaRio5Database(sCurrentDT_DB_File) Then
             Me.Cursor = Cursors.Default
-            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.MsgError)
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error)
             ' Clearing the operation leaves no template marked as open after a rejected file.
             ' The same happens on Cancel below.
             AppGeneral.gsCurrentDT_Operation = ""

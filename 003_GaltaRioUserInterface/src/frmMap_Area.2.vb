@@ -362,8 +362,8 @@ Partial Public Class frmMap_Area
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.msg_Icon_Confirmation, _
-                    DI5_MessageBox.frmMessage.Msg_ButtonType.msg_Button_YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.msg_btn_Yes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, _
+                    DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             CancelApplication()
         End If
     End Sub
@@ -461,7 +461,7 @@ Partial Public Class frmMap_Area
                         'that is valid so proceed normaly
                     Else
                         'message for invalid data map shape file in selection
-                        ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.msg_Icon_Error, DI5_MessageBox.frmMessage.Msg_ButtonType.msg_Button_OK, True, Nothing)
+                        ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         Exit While
                     End If
                 End If

@@ -235,7 +235,7 @@ Partial Public Class frmMap_Area
         oDataView = goMap_DB.ExtractDataView(sQuery)
 
         If oDataView.Count > 0 Then
-            If DisplayPrompt Then ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+            If DisplayPrompt Then ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
             oDataView = Nothing
             Return False
         End If
@@ -282,7 +282,7 @@ Partial Public Class frmMap_Area
             Case 2 'Set AreaName
                 'validation to check blank value
                 If e.Row.Cells(2).Text.Trim = "" Then
-                    ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     e.Cancel = True
                 Else
 
@@ -296,7 +296,7 @@ Partial Public Class frmMap_Area
 
                 'validation to check blank value
                 If e.Row.Cells(3).Text.Trim = "" Then
-                    ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     e.Cancel = True
                 Else
 
@@ -309,7 +309,7 @@ Partial Public Class frmMap_Area
                 ' A negative LayerNId means the row has no layer, so there is no layer name to
                 ' rename.
                 If (e.Row.Cells(1).Text.StartsWith("-") Or e.Row.Cells(4).Text.Trim = "") Then
-                    ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     e.Cancel = True
                 Else
                     'Validate File Name column
@@ -323,7 +323,7 @@ Partial Public Class frmMap_Area
 
                     If oDataView.Count > 0 Then
                         'Display duplicate message
-                        ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                        ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                         e.Cancel = True
                     Else
                         ' The stored name is passed through MakeValidFileName, so it can
@@ -347,7 +347,7 @@ Partial Public Class frmMap_Area
                         If IsDate(e.Row.Cells(7).Value) Then
                             'Start Date is less than the end date
                             If CDate(e.Row.Cells(6).Value) > CDate(e.Row.Cells(7).Value) Then
-                                ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                                ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                                 e.Row.Cells(6).Selected = True
                                 Exit Sub
                             End If
@@ -379,7 +379,7 @@ Partial Public Class frmMap_Area
                         If IsDate(e.Row.Cells(6).Value) Then
                             'End Date is greater than the start date
                             If CDate(e.Row.Cells(6).Value) > CDate(e.Row.Cells(7).Value) Then
-                                ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                                ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                                 e.Row.Cells(7).Selected = True
                                 Exit Sub
                             End If
@@ -461,7 +461,7 @@ Partial Public Class frmMap_Area
                 If ugMapFile.Selected.Rows.Count > 0 Then
 
                     ' Confirm deletion
-                    If ShowMsg(MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.QuestionIcon, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.IDYES Then
+                    If ShowMsg(MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
 
                         Dim iAreaNId As Integer
                         Dim iLayerNId As Integer

@@ -485,14 +485,14 @@ Partial Public Class frmMap_Area
                 ' Only the column being edited is checked; cancelling keeps the row in edit,
                 ' so a blank id or name never reaches the .dbf write in AfterRowUpdate.
                 If (e.Row.Cells(0).Text.Trim) = "" Then
-                    ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.cError, DI5_MessageBox.frmMessage.Msg_ButtonType.cOK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     e.Cancel = True
                     Exit Sub
                 End If
             Case 1
 
                 If (e.Row.Cells(1).Text.Trim) = "" Then
-                    ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.cError, DI5_MessageBox.frmMessage.Msg_ButtonType.cOK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     e.Cancel = True
                     Exit Sub
                 End If
@@ -856,7 +856,7 @@ Partial Public Class frmMap_Area
                     moMap.Layers.Clear()
                     ugMapArea.DataSource = Nothing
 
-                    ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.cCritical, DI5_MessageBox.frmMessage.Msg_ButtonType.cOK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     txtShapeFile.Text = ""
                     txtMapName.Text = ""
                 End Try
@@ -889,7 +889,7 @@ Partial Public Class frmMap_Area
             ' Set so the LostFocus raised by the error message box is ignored once.
             mbShpTextLostFocus = True
 
-            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.cCritical, DI5_MessageBox.frmMessage.Msg_ButtonType.cOK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             txtShapeFile.SelectAll()
             Exit Sub
         End Try
@@ -942,7 +942,7 @@ Partial Public Class frmMap_Area
 
                             mbShpTextLostFocus = True
 
-                            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.cCritical, DI5_MessageBox.frmMessage.Msg_ButtonType.cOK, True, Nothing)
+                            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             txtShapeFile.SelectAll()
                             Exit Sub
 

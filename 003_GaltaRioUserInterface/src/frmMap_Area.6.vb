@@ -11,25 +11,25 @@ Partial Public Class frmMap_Area
 
     Private Sub cmdApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdApply.Click
         If IsNothing(tvArea.SelectedNode) Then
-            ShowMsg(MessageStrings.Select_Area, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+            ShowMsg(MessageStrings.Select_Area, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
         ' A tree node painted in moBlockColor is refused as a target.
         If tvArea.SelectedNode.BackColor = moBlockColor Then
-            ShowMsg(MessageStrings.Invalid_Selections, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_Selections, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
         ' Blocks mode builds its own shapefile from the selected areas, so only the other
         ' modes need a loaded map with at least one layer.
         If geMapLink <> MapLink.Blocks Then
             If IsNothing(moMap) Then
-                ShowMsg(MessageStrings.Enter_FileName, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+                ShowMsg(MessageStrings.Enter_FileName, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 txtShapeFile.Focus()
                 txtShapeFile.Select(0, txtShapeFile.Text.Length)
                 Exit Sub
             Else
                 If moMap.Layers.Count = 0 Then
-                    ShowMsg(MessageStrings.Enter_FileName, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+                    ShowMsg(MessageStrings.Enter_FileName, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     txtShapeFile.Focus()
                     txtShapeFile.Select(0, txtShapeFile.Text.Length)
                     Exit Sub
@@ -38,7 +38,7 @@ Partial Public Class frmMap_Area
         End If
 
         If txtMapName.Text.Trim = "" Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             txtMapName.Focus()
             txtMapName.Select(0, txtMapName.Text.Length)
             Exit Sub
@@ -46,7 +46,7 @@ Partial Public Class frmMap_Area
 
         'to check file name does not have any unsupported character
         If txtMapName.Text.ToLower <> MakeValidFileName(txtMapName.Text.ToLower()) Then
-            ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             txtMapName.Focus()
             txtMapName.Select(0, txtMapName.Text.Length)
             Exit Sub
@@ -54,19 +54,19 @@ Partial Public Class frmMap_Area
 
         If geMapLink = MapLink.Blocks Then
             If txtLevelName.Text.Trim = "" Then
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 txtLevelName.Focus()
                 txtLevelName.Select(0, txtLevelName.Text.Length)
                 Exit Sub
             End If
             If txtBlockName.Text.Trim = "" Then
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 txtBlockName.Focus()
                 txtBlockName.Select(0, txtBlockName.Text.Length)
                 Exit Sub
             End If
             If lvSel.Items.Count = 0 Then
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 lvSel.Focus()
                 Exit Sub
             End If
@@ -91,20 +91,20 @@ Partial Public Class frmMap_Area
             ' 2/30 throws and is reported as an invalid value.
             lnStartDate = DateTime.Parse(cboStartMonth.Text & "/" & cboStartDay.Text & "/" & cboStartYear.Text, New CultureInfo("en-US", False))
         Catch ex As Exception
-            ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             cboStartDay.Select()
             Exit Sub
         End Try
         Try
             lnEndDate = DateTime.Parse(cboEndMonth.Text & "/" & cboEndDay.Text & "/" & cboEndYear.Text, New CultureInfo("en-US", False))
         Catch ex As Exception
-            ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             cboEndDay.Select()
             Exit Sub
         End Try
         ' Equal start and end dates are accepted. Only a start after the end is refused.
         If lnStartDate > lnEndDate Then
-            ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             cboStartYear.Select()
             Exit Sub
         End If
@@ -284,7 +284,7 @@ Partial Public Class frmMap_Area
                 'Is map file with this name has already entered in database?
                 loDV = goMap_DB.ExtractDataView("SELECT Layer_NId FROM " & moQueries.TablePrefix & "Area_Map_Metadata" & moQueries.Language & " WHERE Layer_Name = '" & RemoveQuotes(MakeValidFileName(txtMapName.Text)) & "'")
                 If loDV.Count > 0 Then
-                    ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+                    ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     ' The wait cursor set earlier is reset here because this exit skips the
                     ' reset at the end.
                     Me.Cursor = Cursors.Default
@@ -313,7 +313,7 @@ Partial Public Class frmMap_Area
 
                 loDV = goMap_DB.ExtractDataView("SELECT Layer_NId FROM " & moQueries.TablePrefix & "Area_Map_Metadata" & moQueries.Language & " WHERE Layer_Name = '" & RemoveQuotes(lsShpName) & "'")
                 If loDV.Count > 0 Then
-                    ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.MsgExclamation, frmMessage.Msg_ButtonType.msgOKOnly, True, Nothing)
+                    ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Me.Cursor = Cursors.Default
                     txtMapName.Focus()
                     txtMapName.Select(0, txtMapName.Text.Length)

@@ -88,7 +88,7 @@ Public Class frmMap_Select
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.msg_Icon_Question, Msg_ButtonType.msg_btnType_YesNo, True, Nothing) = Msg_Buttons.msg_btn_yes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
             CancelApplication()
         End If
     End Sub
@@ -168,7 +168,7 @@ Public Class frmMap_Select
 
         'If no database is selected then exit
         If Me.DI5_SelectionList.diprop_GetSelectedItems() = "" Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.msg_Icon_Question, Msg_ButtonType.msg_btnType_YesNo, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing)
             Return False
         End If
 
@@ -189,7 +189,7 @@ Public Class frmMap_Select
 
         'Check if selected file is of proper database type -DIV5.0
         If IsDevInfo5Database(gsMap_SrcDatabasePath) = False Then
-            ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.msg_Icon_Question, Msg_ButtonType.msg_btnType_OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.Question, Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
 

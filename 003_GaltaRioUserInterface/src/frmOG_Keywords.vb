@@ -185,7 +185,7 @@ Public Class frmOG_Keywords
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.ico_Question, frmMessage.Msg_ButtonType.btnYesNo, True, Nothing) = frmMessage.Msg_Buttons.btnYes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
             mbClosing = True
             Excel_Navigation()
 

@@ -55,7 +55,7 @@ Partial Public Class frmOG_Select
         End If
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Accept Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' The shared object is disposed before the wizard's tab is removed.
             goOnlineGallery.Dispose()
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
@@ -87,7 +87,7 @@ Partial Public Class frmOG_Select
         If Me.DI5_SelectionList.diprop_GetSelectedItems.Trim.Length > 0 Then
             Return True
         Else
-            ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.MsgWarning, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
     End Function

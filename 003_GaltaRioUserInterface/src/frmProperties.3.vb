@@ -100,7 +100,7 @@ Partial Public Class frmProperties
             AppGeneral.ShowMsg( _
                     AppGeneral.MessageStrings.Restart_Application, _
                     DI5_MessageBox.frmMessage.Msg_IconType.Information, _
-                    DI5_MessageBox.frmMessage.Msg_ButtonType.Close, _
+                    DI5_MessageBox.frmMessage.Msg_ButtonType.OK, _
                     True, _
                     Nothing)
         End If
@@ -152,7 +152,7 @@ Partial Public Class frmProperties
             cmbFontName.Text = AppGeneral.gsAppFontName
             cmbFontStyle.SelectedValue = AppGeneral.giAppFontStyle
             cmbFontSize1.Value = AppGeneral.giAppFontSize
-            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.CriticalError, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End Try
 

@@ -458,8 +458,8 @@ Partial Public Class frmProperties
                         ' An existing file is replaced only when the user agrees. The name is
                         ' already listed, so it is not added again.
                         If ShowMsg(MessageStrings.Entry_already_exists, _
-                                  DI5_MessageBox.frmMessage.Msg_IconType.miQuestion, _
-                                  DI5_MessageBox.frmMessage.Msg_ButtonType.mbYesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.miYes Then
+                                  DI5_MessageBox.frmMessage.Msg_IconType.Question, _
+                                  DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                             File.Copy(fileBrowser.FileName, gsFldrLanguages + "\" + Path.GetFileName(fileBrowser.FileName), True)
 
                             cmbLanguages.Text = Path.GetFileNameWithoutExtension(fileBrowser.FileName)
@@ -474,7 +474,7 @@ Partial Public Class frmProperties
                     'datamanage lang
                     gsLngName = Path.GetFileNameWithoutExtension(fileBrowser.FileName)
                 Else
-                    ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.miError, DI5_MessageBox.frmMessage.Msg_ButtonType.mbYesNo, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
                 End If
             End With
         End If

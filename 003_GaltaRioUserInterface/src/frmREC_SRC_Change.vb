@@ -20,8 +20,8 @@ Public Class frmREC_SRC_Change
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        Dim lMsgResult As Long = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Icon_Asterisk, DI5_MessageBox.frmMessage.Msg_ButtonType.Button_YesNoCancel, True)
-        If (lMsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.Button_Yes) Then
+        Dim lMsgResult As Long = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True)
+        If (lMsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes) Then
             ' Only Yes closes the step. No and Cancel leave it open.
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If

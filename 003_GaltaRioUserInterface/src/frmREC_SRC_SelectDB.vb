@@ -68,7 +68,7 @@ Public Class frmREC_SRC_SelectDB
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim selection As Msg_Buttons
-        selection = ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.msgQuestion, Msg_ButtonType.OKCancel, True, Nothing)
+        selection = ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.OKCancel, True, Nothing)
         If selection = Msg_Buttons.OK Then
             ' OK closes the whole wizard tab; Cancel leaves the form as it is.
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
@@ -115,7 +115,7 @@ Public Class frmREC_SRC_SelectDB
             SetMRU(MRU_KEY.kMRU_RECODE_SRCFILE, cmbFilePath.Text, cmbFilePath, False)
             mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
         Catch exp As Exception
-            ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.msgError, Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
         End Try
 
     End Sub
@@ -128,7 +128,7 @@ Public Class frmREC_SRC_SelectDB
                 Try
                     DI5_SelectionList.diprop_Address = cmbFilePath.Text
                 Catch exp As Exception
-                    ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.msgError, Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
                 End Try
             End If
         End With
@@ -141,7 +141,7 @@ Public Class frmREC_SRC_SelectDB
             Exit Sub
         End If
         DI5_SelectionList.diprop_ClearSelectedItems = True
-        ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.msgWarning, Msg_ButtonType.OK, True, Nothing)
+        ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
     End Sub
 
     Private Sub EnableDisableToolBar()

@@ -192,7 +192,7 @@ Public Class frmSDMXRegistryMaster
 
     Private Sub uc_DI5_NavigationBar1_DINav_Next_Clicked() Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
         If Me.cmbOnlineDB.Items.Count = 0 Or Me.cmbOnlineDB.SelectedIndex = -1 Then
-            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.MsgCriticalError, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgOK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
         AppGeneral.FindAndDisplayThisAppForm("REG", CStr(AppGeneral.GetNavigationForm(AppGeneral.garrSdmxREGForm, Me.Name, "NEXT")))
@@ -200,8 +200,8 @@ Public Class frmSDMXRegistryMaster
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim answer As DI5_MessageBox.frmMessage.Msg_Buttons
-        answer = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgYesNoCancel, True, Nothing)
-        If answer = DI5_MessageBox.frmMessage.Msg_Buttons.MsgYes Then
+        answer = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing)
+        If answer = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' Only Yes closes the wizard tab. No and Cancel leave it open.
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If

@@ -160,8 +160,8 @@ Partial Public Class frmSDMXRegistryUpdate
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim oResult As Msg_Buttons
-        oResult = ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Msg_Icon_Question, Msg_ButtonType.Msg_ButtonYes_No, True, Nothing)
-        If oResult = Msg_Buttons.Msg_Button_Yes Then
+        oResult = ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing)
+        If oResult = Msg_Buttons.Yes Then
             ' This closes whichever tab is selected, which is taken to be the one hosting this
             ' form.
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)

@@ -93,8 +93,8 @@ Public Class frmSPL_CheckSpelling
 
         Dim lvw As ListView
         Dim oItem As ListViewItem
-        Dim RetValue As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.eQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.eYesNo, True, Nothing)
-        If (RetValue = DI5_MessageBox.frmMessage.Msg_Buttons.eYes) Then
+        Dim RetValue As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        If (RetValue = DI5_MessageBox.frmMessage.Msg_Buttons.Yes) Then
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If
 

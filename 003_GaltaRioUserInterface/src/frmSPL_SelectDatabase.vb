@@ -65,7 +65,7 @@ Public Class frmSPL_SelectDatabase
             AppGeneral.FindAndDisplayThisAppForm("SPL", AppGeneral.GetNavigationForm(AppGeneral.garrSPLForms, Me.Name, "NEXT"))
         Else
             'No selection => File Name is not entered, then give always error message of file is not selected
-            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
 
     End Sub
@@ -78,7 +78,7 @@ Public Class frmSPL_SelectDatabase
                 AppGeneral.FindAndDisplayThisAppForm("SPL", sFormName)
             Else
                 'No selection => File Name is not entered then give only error message if file name is not selected
-                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 ' Puts the navigation bar back on this form, since the chosen form was not shown.
                 uc_DI5_NavigationBar1.diprop_SelectedItem = Me.Name
             End If
@@ -88,7 +88,7 @@ Public Class frmSPL_SelectDatabase
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim oMsgBtn As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        oMsgBtn = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.question, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
+        oMsgBtn = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
         If oMsgBtn = DI5_MessageBox.frmMessage.Msg_Buttons.OK Then
             ' The wizard tab is closed only on OK.
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
@@ -172,7 +172,7 @@ Public Class frmSPL_SelectDatabase
             AppGeneral.gsVLD_TemplateFile = cmbFile.Text & "\" & DI5_SelectionList1.diprop_GetSelectedItems
 
         Catch ex As Exception
-            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
 
     End Sub
@@ -184,7 +184,7 @@ Public Class frmSPL_SelectDatabase
             AppGeneral2.GetMRU(0, cmbFile)
             DI5_SelectionList1.diprop_Address = cmbFile.Text
         Catch ex As Exception
-            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
     End Sub
 
@@ -194,7 +194,7 @@ Public Class frmSPL_SelectDatabase
             AppGeneral2.GetMRU(1, cmbFile)
             DI5_SelectionList1.diprop_Address = cmbFile.Text
         Catch ex As Exception
-            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
     End Sub
     Private Sub Bopen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Bopen.Click
@@ -212,7 +212,7 @@ Public Class frmSPL_SelectDatabase
                 Try
                     DI5_SelectionList1.diprop_Address = cmbFile.Text
                 Catch ex As Exception
-                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End Try
             End If
         End With
@@ -224,7 +224,7 @@ Public Class frmSPL_SelectDatabase
                 ' A cleared selection makes Next and form changes stop with the Enter_FileName
                 ' message.
                 DI5_SelectionList1.diprop_ClearSelectedItems = True
-                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
         End If
     End Sub

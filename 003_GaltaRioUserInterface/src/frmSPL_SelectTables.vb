@@ -119,7 +119,7 @@ Public Class frmSPL_SelectTables
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim l_eButtonClicked As DI5_MessageBox.frmMessage.Msg_Buttons
         l_eButtonClicked = ShowMsg(MessageStrings.Confirm_to_exit, 2, 3, True, Nothing)
-        If l_eButtonClicked = DI5_MessageBox.frmMessage.Msg_Buttons.MsgBtn_Yes Then
+        If l_eButtonClicked = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' Closes the whole tab that hosts the wizard, and only on Yes.
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If

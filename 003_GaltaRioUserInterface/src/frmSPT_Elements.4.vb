@@ -59,13 +59,13 @@ Partial Public Class frmSPT_Elements
             FindAndDisplayThisAppForm("SPT", GetNavigationForm(garrSPTForms, Me.Name, "NEXT"))
         Else
             ' need to show warning since the validation failed
-            ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.WARNING, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
 
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.QUESTION, DI5_MessageBox.frmMessage.Msg_ButtonType.YES_NO, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.BUTTON1_YES Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' The split flag and the selections are cleared before the tab is removed, so no
             ' half-made selection is left behind.
             gbSPT_StartSplitProcess = False
@@ -94,7 +94,7 @@ Partial Public Class frmSPT_Elements
             FindAndDisplayThisAppForm("SPT", sFormName)
         Else
             ' need to show warning since the validation failed
-            ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.WARNING, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             ' Puts the navigation bar back on this form, because the move was refused.
             uc_DI5_NavigationBar1.diprop_SelectedItem = Me.Name
         End If

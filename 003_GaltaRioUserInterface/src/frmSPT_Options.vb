@@ -159,7 +159,7 @@ Public Class frmSPT_Options
                 gbSPT_StartSplitProcess = True
             End If
         Catch ex As Exception
-            ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Exclamation, Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
         End Try
 
     End Sub
@@ -177,7 +177,7 @@ Public Class frmSPT_Options
                     gsSPT_SaveFldrPath = cmbFile.Text
 
                 Catch ex As Exception
-                    ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Exclamation, Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                 End Try
             End If
         End With

@@ -72,13 +72,13 @@ Public Class frmSPT_SelectDB
         If gsSPT_DbFldrPath.Length > 0 Then
             FindAndDisplayThisAppForm("SPT", GetNavigationForm(garrSPTForms, Me.Name, "NEXT"))
         Else
-            ShowMsg(MessageStrings.Enter_FileName, frmMessage.Msg_IconType.msg_Warning, frmMessage.Msg_ButtonType.msg_ButtonOK, True, Nothing)
+            ShowMsg(MessageStrings.Enter_FileName, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
 
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.msg_Question, frmMessage.Msg_ButtonType.msg_ButtonYESNO, True, Nothing) = frmMessage.Msg_Buttons.msg_ButtonYES Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
             gbSPT_StartSplitProcess = False
             gsSPT_SelectedValues = Nothing
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
@@ -108,14 +108,14 @@ Public Class frmSPT_SelectDB
             ' gsSPT_SelectedValues to "0", so a length of 1 or less means nothing was chosen there
             ' yet, and the user is sent to the elements step instead.
             If sFormName.ToUpper <> "FRMSPT_ELEMENTS" And gsSPT_SelectedValues.Length <= 1 Then
-                ShowMsg(MessageStrings.Invalid_Selections, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msg_ButtonOK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_Selections, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 sFormName = "frmSPT_Elements"
             End If
 
             FindAndDisplayThisAppForm("SPT", sFormName)
         Else
 
-            ShowMsg(MessageStrings.Enter_FileName, frmMessage.Msg_IconType.msg_Warning, frmMessage.Msg_ButtonType.msg_ButtonOK, True, Nothing)
+            ShowMsg(MessageStrings.Enter_FileName, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             ' Put the bar's selection back on this step so it matches the form still shown.
             uc_DI5_NavigationBar1.diprop_SelectedItem = "frmSPT_SelectDB"
 
@@ -134,7 +134,7 @@ Public Class frmSPT_SelectDB
 
             mFilePath = Me.cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
         Catch ex As Exception
-            ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msg_ButtonOK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
     End Sub
 
@@ -153,7 +153,7 @@ Public Class frmSPT_SelectDB
             Try
                 Me.DI5_SelectionList.diprop_Address = Me.cmbFilePath.Text
             Catch ex As Exception
-                ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msg_ButtonOK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
             End Try
         End If
         ' The dialog belongs to the main form and is shared, so only the reference is dropped
@@ -179,7 +179,7 @@ Public Class frmSPT_SelectDB
 
         Else
             gsSPT_DbFldrPath = ""
-            ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.msg_Warning, frmMessage.Msg_ButtonType.msg_ButtonOK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Me.DI5_SelectionList.diprop_ClearSelectedItems = True
         End If
         Me.Cursor = Cursors.Default

@@ -446,11 +446,11 @@ GetTables:
         moConnection.Close()
         Parent.DisableProgress()
         If marrErrors.Count > 0 Then
-            If ShowMsg(MessageStrings.Select_Indicator, frmMessage.Msg_IconType.Msg_Question, frmMessage.Msg_ButtonType.Msg_YesNo, True, Nothing) = frmMessage.Msg_Buttons.Msg_Yes Then
+            If ShowMsg(MessageStrings.Select_Indicator, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
                 Process.Start(GetErrorFile)
             End If
         Else
-            ShowMsg(MessageStrings.Database_Transformed_Sucessfully, frmMessage.Msg_IconType.Msg_Information, frmMessage.Msg_ButtonType.MsgOK, True, Nothing)
+            ShowMsg(MessageStrings.Database_Transformed_Sucessfully, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
         Parent.setTransformComplete()
     End Sub

@@ -596,9 +596,9 @@ Public Class dbAccess
 
         'inform the user about the errors
         If marrErrors.Count > 0 Then
-            If ShowMsg(MessageStrings.Select_Indicator, DI5_MessageBox.frmMessage.Msg_IconType.ICON_INFO, DI5_MessageBox.frmMessage.Msg_ButtonType.BTN_YESNO, True) = DI5_MessageBox.frmMessage.Msg_Buttons.BUTTON_YES Then Process.Start(GetErrorFile)
+            If ShowMsg(MessageStrings.Select_Indicator, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then Process.Start(GetErrorFile)
         Else
-            ShowMsg(MessageStrings.Database_Transformed_Sucessfully, DI5_MessageBox.frmMessage.Msg_IconType.ICON_INFORMATION, DI5_MessageBox.frmMessage.Msg_ButtonType.BTN_OK, True)
+            ShowMsg(MessageStrings.Database_Transformed_Sucessfully, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True)
         End If
         'Copy the db file to another location
         Dim sfd As New SaveFileDialog()

@@ -659,12 +659,12 @@ Public Class dbMySQLServer
 
         If marrErrors.Count > 0 Then
             'Ask the user if the error file is to be viewed
-            If ShowMsg(MessageStrings.Select_Indicator, frmMessage.Msg_IconType.EnumMsgIconType_Exclamation, frmMessage.Msg_ButtonType.EnumMsgButtonType_YesNo, True, Nothing) = frmMessage.Msg_Buttons.EnumMsgBtn_Yes Then
+            If ShowMsg(MessageStrings.Select_Indicator, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
                 ' Process.Start opens the HTML report with the default handler for .htm files.
                 Process.Start(GetErrorFile)
             End If
         Else
-            ShowMsg(MessageStrings.Database_Transformed_Sucessfully, frmMessage.Msg_IconType.EnumMsgIconType_Information, frmMessage.Msg_ButtonType.EnumMsgButtonType_OK, True, Nothing)
+            ShowMsg(MessageStrings.Database_Transformed_Sucessfully, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
         Parent.setTransformComplete()
     End Sub

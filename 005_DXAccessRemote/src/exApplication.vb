@@ -82,12 +82,12 @@ Public Class exApplication
     Friend Function IsReadyForTransform() As Boolean
 
         If Not moSource.isReady Then
-            ShowMsg(MessageStrings.Invalid_User, Msg_IconType.Msg_Error, Msg_ButtonType.Msg_OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_User, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
 
         If Not moDestination.isReady Then
-            ShowMsg(MessageStrings.Overwrite_Destination_File, Msg_IconType.Msg_Error, Msg_ButtonType.Msg_OK, True, Nothing)
+            ShowMsg(MessageStrings.Overwrite_Destination_File, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
 

@@ -69,7 +69,7 @@ Public Class frmDestination
                     goApplication.Destination.Prefix = goApplication.Source.Prefix
                 Else
                     ' write error message to UI
-                    modMain.ShowMsg(MessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Icon_Error, frmMessage.Msg_ButtonType.Button_OK, True, Nothing)
+                    modMain.ShowMsg(MessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End If
             End If
         Else
@@ -139,7 +139,7 @@ Public Class frmDestination
     Private Sub btnAdvance_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdvance.Click
         ' Advanced options need a database picked from the online list first.
         If Len(SelectedOnlineDb) < 1 Then
-            modMain.ShowMsg(MessageStrings.Select_Database, frmMessage.Msg_IconType.Icon_Information, frmMessage.Msg_ButtonType.Button_OK, True, Nothing)
+            modMain.ShowMsg(MessageStrings.Select_Database, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return
         End If
         Dim advanceform As New frmAdvance
@@ -175,7 +175,7 @@ Public Class frmDestination
     ''' </summary>
     Private Sub txtBulkCount_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBulkCount.TextChanged
         If Val(txtBulkCount.Text.Trim) <= 0 Then
-            modMain.ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Icon_Information, frmMessage.Msg_ButtonType.Button_OK, True, Nothing)
+            modMain.ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
             txtBulkCount.Text = "100"
         Else
             goApplication.Destination.BulkCount = CInt(Val(txtBulkCount.Text.Trim))

@@ -68,7 +68,7 @@ Public Class frmMain
             If moThread.IsAlive Then moThread.Suspend()
         End If
 
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Btn_Yes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             'remove temp database if any
             Dim l_sTempDatabaseName As String = ""
             If goApplication.Destination.ServerType = ServerType.ACCESS Then
@@ -189,7 +189,7 @@ Public Class frmMain
                 ' Setting index 1 re-enters this handler. That validates the option page and loads
                 ' the source page before the message appears.
                 cmbPage.SelectedIndex = 1
-                ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Info, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Sub
             End If
         End If

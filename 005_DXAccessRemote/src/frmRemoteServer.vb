@@ -120,7 +120,7 @@ Public Class frmRemoteServer
 	Private Function TestConnection() As Boolean
         ' A connection name that already exists fails before any connection is tried.
         If ConnectionNameExist(Me.txtConName.Text.Trim) Then
-            ShowMsg(Select_Rows, Msg_IconType.INFORMATION, Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(Select_Rows, Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)
             Return False
 		End If
 
@@ -130,17 +130,17 @@ Public Class frmRemoteServer
 
         If CType(Me.Owner, frmBase).Name = "frmSource" Then
 			If goApplication.Source.TestConnection(lscon, True) = False Then
-				ShowMsg(Invalid_Selections, Msg_IconType.INFORMATION, Msg_ButtonType.OK, True, Nothing)
+				ShowMsg(Invalid_Selections, Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)
 				Return False
 			End If
 		Else
 			If goApplication.Destination.TestConnection(lscon, False) = False Then
-				ShowMsg(Connection_Failed, Msg_IconType.INFORMATION, Msg_ButtonType.OK, True, Nothing)
+				ShowMsg(Connection_Failed, Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)
 				Return False
 			End If
 		End If
 
-		ShowMsg(Connection_Success, Msg_IconType.INFORMATION, Msg_ButtonType.OK, True, Nothing)
+		ShowMsg(Connection_Success, Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)
 		Return True
 
 	End Function

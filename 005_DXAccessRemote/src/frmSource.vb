@@ -110,13 +110,13 @@ Public Class frmSource
                                 dbase.DatabaseName, dbase.ServerName, dbase.UserName, dbase.password), True) Then
                                 goApplication.Source.Prefix = dbase.GetPrefix
                             Else
-                                ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                                ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                                 goApplication.Source.Prefix = ""
                                 Return False
                             End If
                         End If
                     Else
-                        ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                        ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         goApplication.Source.Prefix = ""
                         Return False
                     End If
@@ -127,11 +127,11 @@ Public Class frmSource
                             dbase.DatabaseName, dbase.ServerName, dbase.UserName, dbase.password), True) Then
                             goApplication.Source.Prefix = dbase.GetPrefix
                         Else
-                            ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                            ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             Return False
                         End If
                     Else
-                        ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                        ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         Return False
                     End If
                 End If
@@ -141,14 +141,14 @@ Public Class frmSource
                         If (uc_Selectionlist.diprop_GetSelectedItems.Length > 0) Then
                             goApplication.Source.Prefix = goApplication.Source.GetPrefix(uc_Selectionlist.diprop_GetSelectedItems.ToString.Trim)
                         Else
-                            ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                            ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             Return False
                         End If
                     Else
                         If (uc_Selectionlist.diprop_GetSelectedItems.Length > 0) Then
                             goApplication.Source.Prefix = goApplication.Source.GetPrefix(uc_Selectionlist.diprop_GetSelectedItems.ToString.Trim)
                         Else
-                            ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                            ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             Return False
                         End If
                     End If
@@ -156,7 +156,7 @@ Public Class frmSource
                     If (uc_Selectionlist.diprop_GetSelectedItems.Length > 0) Then
                         goApplication.Source.Prefix = goApplication.Source.GetPrefix(uc_Selectionlist.diprop_GetSelectedItems.ToString.Trim)
                     Else
-                        ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                        ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         Return False
                     End If
                 End If
@@ -166,14 +166,14 @@ Public Class frmSource
                         If (uc_Selectionlist.diprop_GetSelectedItems.Length > 0) Then
                             goApplication.Source.Prefix = goApplication.Source.GetPrefix(uc_Selectionlist.diprop_GetSelectedItems.ToString.Trim)
                         Else
-                            ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                            ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             Return False
                         End If
                     Else
                         If (uc_Selectionlist.diprop_GetSelectedItems.Length > 0) Then
                             goApplication.Source.Prefix = goApplication.Source.GetPrefix(uc_Selectionlist.diprop_GetSelectedItems.ToString.Trim)
                         Else
-                            ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                            ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             Return False
                         End If
                     End If
@@ -181,7 +181,7 @@ Public Class frmSource
                     If (uc_Selectionlist.diprop_GetSelectedItems.Length > 0) Then
                         goApplication.Source.Prefix = goApplication.Source.GetPrefix(uc_Selectionlist.diprop_GetSelectedItems.ToString.Trim)
                     Else
-                        ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                        ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         Return False
                     End If
                 End If

@@ -346,7 +346,7 @@ Module AppGeneral
             closeSPSS()
 			System.Windows.Forms.Application.Exit()
 
-		ElseIf ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.msg_question, DI5_MessageBox.frmMessage.Msg_ButtonType.yes_no_but) = DI5_MessageBox.frmMessage.Msg_Buttons.yes_but Then
+		ElseIf ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gFrmMain.Cursor = Cursors.WaitCursor
             closeSPSS()
 			System.Windows.Forms.Application.Exit()
@@ -680,7 +680,7 @@ Module AppGeneral
 
 
     Public Sub ShowErrorMessage(ByVal ex As Exception)
-        ShowMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.msg_error, frmMessage.Msg_ButtonType.okay_but, False, ex)
+        ShowMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
 
     ''' <summary>
@@ -689,7 +689,7 @@ Module AppGeneral
     ''' EMAIL key; ex must be set in that case.
     ''' </summary>
     Public Function ShowMsg(ByVal eMessageString As MessageStrings, _
-      Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = frmMessage.Msg_IconType.msg_info, Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = frmMessage.Msg_ButtonType.done_but, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As frmMessage.Msg_Buttons
+      Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = frmMessage.Msg_IconType.Information, Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = frmMessage.Msg_ButtonType.Done, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As frmMessage.Msg_Buttons
         Dim msg As New DI5_MessageBox.frmMessage
         Dim sMsg As String
         Dim bLogdExcption As Boolean = False

@@ -94,7 +94,7 @@ Public Class frmAddSource
     End Sub
 
     Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        If bValidateValue() = False Then ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.MsgIconExclamation, Msg_ButtonType.MsgButtonOK, True, Nothing) : Exit Sub
+        If bValidateValue() = False Then ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing) : Exit Sub
         ' The code is saved before the label is raised, so the caller sees a file that already
         ' holds it.
         readAndWrite_ISOCode()

@@ -137,7 +137,7 @@ Public Class frmAddTime
             RaiseEvent AddTime(Me.mskEdBox.FormattedText)
             Me.BtnCancel_Click(Nothing, Nothing)
         Else
-            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_Value, Msg_IconType.ICONWARNING, Msg_ButtonType.BUTTONOK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_Value, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
     End Sub

@@ -188,7 +188,7 @@ Public Class frmSelectHTML
             ' On a missing file the stored name and the main window title are cleared so later
             ' steps never see the rejected name.
             If System.IO.File.Exists(gsHTML_Filename) = False Then
-                ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.diErrorIcon, DI5_MessageBox.frmMessage.Msg_ButtonType.diOKOnly, True, Nothing)
+                ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 gsHTML_Filename = ""
                 gFrmMain.Text = "CYLEREL App CSPRO"
                 Return False

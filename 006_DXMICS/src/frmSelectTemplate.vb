@@ -219,7 +219,7 @@ Public Class frmSelectTemplate
         'check that the file name has been specified
         If ucDI5SelectionList.diprop_GetSelectedItems = "" Then
             'ask the user to enter a file name
-            ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.iconWarning, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOK, True)
+            ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True)
             Return False
         End If
 
@@ -234,7 +234,7 @@ Public Class frmSelectTemplate
             Else
                 'make sure the "Registry indicator" is off.
                 If bUseReg = True And ucDI5SelectionList.diprop_GetSelectedItems = "" Then
-                    ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.iconWarning, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOK, True)
+                    ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True)
                     Return False
                 Else
                     ' The path is the folder plus the selected item, e.g. "C:\Data" and "a.mdb"

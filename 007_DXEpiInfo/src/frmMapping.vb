@@ -1,5 +1,5 @@
 Imports Microsoft.Win32
-Imports DI5_MessageBox.DI5_MessageBox
+Imports DI5_MessageBox.frmMessage
 
 Imports Microsoft.VisualBasic.FileIO
 Imports DI5_NavigationBar

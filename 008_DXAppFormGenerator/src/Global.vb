@@ -413,7 +413,7 @@ Module [Global]
             End If
         Else
             bRetValue = False
-            showMsg(MessageStrings.Invalid_Page_No, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+            showMsg(MessageStrings.Invalid_Page_No, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
         End If
         Return bRetValue
     End Function
@@ -810,7 +810,7 @@ Module [Global]
             End If
 
             If gDBConnection Is Nothing Then
-                showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+                showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                 Exit Function
             End If
         End If
@@ -818,7 +818,7 @@ Module [Global]
 
             Case "FRMSELECTFONT"
                 If gDBConnection Is Nothing Then
-                    showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+                    showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                     Exit Function
                 Else
                     If gbNewFile Then
@@ -842,7 +842,7 @@ Module [Global]
                 End If
             Case "FRMQUESTIONS"
                 If gDBConnection Is Nothing Then
-                    showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+                    showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                     Exit Function
                 Else
                     iCurrentFormIndex = 4
@@ -851,7 +851,7 @@ Module [Global]
 
             Case "FRMREQUIREDQUESTIONS"
                 If gDBConnection Is Nothing Then
-                    showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+                    showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                     Exit Function
                 Else
                     iCurrentFormIndex = 3
@@ -870,12 +870,12 @@ Module [Global]
         Dim bRetVal As Boolean = True
         If bXML Then
             If gsXMLFilePath.Length = 0 Then
-                showMsg(MessageStrings.Select_XML, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+                showMsg(MessageStrings.Select_XML, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                 Return False
             End If
         Else
             If gDBConnection Is Nothing Then
-                showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+                showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                 Return False
             End If
 
@@ -892,11 +892,11 @@ Module [Global]
     ''' </summary>
     Public Function clearObjects(ByVal bConditional As Boolean) As Boolean
         Dim bRetVal As Boolean = True
-        If bConditional AndAlso showMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.IconQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.btnNo Then
+        If bConditional AndAlso showMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.No Then
             Return False
         End If
         If gbSaved = False Then
-            If showMsg(MessageStrings.Save_File, DI5_MessageBox.frmMessage.Msg_IconType.IconQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.btnYes Then
+            If showMsg(MessageStrings.Save_File, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                 saveFile()
             End If
         End If
@@ -1202,7 +1202,7 @@ Module [Global]
 #End Region
 #Region "MessageString Handling section"
     Public Sub showErrorMessage(ByVal ex As Exception)
-        showMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.IconError, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, False, ex)
+        showMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
     ''' <summary>
     ''' Language-based messages use the key "MSG_" plus the enum number. Question_Text,
@@ -1210,7 +1210,7 @@ Module [Global]
     ''' values, such as Connection_Failed, show empty text. gFrmMain must exist because its font is
     ''' used.
     ''' </summary>
-    Public Function showMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.iconInformaiton, Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As DI5_MessageBox.frmMessage.Msg_Buttons
+    Public Function showMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.Information, Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As DI5_MessageBox.frmMessage.Msg_Buttons
         Dim oMsg As New DI5_MessageBox.frmMessage
         Dim bFlag As Boolean = False
         Dim caption As String = ""

@@ -530,18 +530,18 @@ Public Class pdaAnswerTypePanel
     ''' </summary>
     Private Function bValidate() As Boolean
         If CmbIndicator.SelectedValue Is Nothing Then
-            showMsg(MessageStrings.Select_Indicator, frmMessage.Msg_IconType.Exclamation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+            showMsg(MessageStrings.Select_Indicator, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
         If CmbUnit.SelectedValue Is Nothing Then
-            showMsg(MessageStrings.Select_Unit, frmMessage.Msg_IconType.Exclamation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+            showMsg(MessageStrings.Select_Unit, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
         Select Case CmbType.SelectedValue.ToString.ToUpper
             Case "SCB", "SRB", "CH"
                 Dim g As UltraGrid = myPdaOthersPanel.PdaSubgroupPanel1.grdSubGroup
                 If g.Rows.Count = 0 Then
-                    showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Exclamation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return False
                 Else
                     ' Column 2 is checked only when the grid has exactly three columns.
@@ -549,7 +549,7 @@ Public Class pdaAnswerTypePanel
                         For iterator As Integer = 0 To g.Rows.Count - 1
                             Dim row As UltraGridRow = g.Rows(iterator)
                             If (row.Cells(1).Text.Trim = "") Or (row.Cells(2).Text.Trim = "") Then
-                                showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Exclamation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                                showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                                 Return False
                             End If
                             row = Nothing
@@ -559,20 +559,20 @@ Public Class pdaAnswerTypePanel
                 g = Nothing
             Case Else
                 If CmbSub.SelectedValue Is Nothing Then
-                    showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Exclamation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return False
                 End If
         End Select
         If (CmbType.SelectedValue.ToString = "RB") Or (CmbType.SelectedValue.ToString = "CB") Then
             Dim g As UltraGrid = myPdaOthersPanel.PdaSubgroupPanel1.grdSubGroup
             If (g.Rows.Count = 0) Then
-                showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Exclamation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return False
             Else
                 For iterator As Integer = 0 To g.Rows.Count - 1
                     Dim row As UltraGridRow = g.Rows(iterator)
                     If (row.Cells(1).Text.Trim = "") Then
-                        showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Exclamation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                        showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                         Return False
                     End If
                     row = Nothing
@@ -583,21 +583,21 @@ Public Class pdaAnswerTypePanel
         ' A blank formula is rejected here; its syntax is left to parseFormula in Apply.
         If CmbType.SelectedValue.ToString = "CALCULATE" Then
             If myPdaFormulaPanel.txtFormula.Text.Trim.Length = 0 Then
-                showMsg(MessageStrings.Invalid_Formula, frmMessage.Msg_IconType.Exclamation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                showMsg(MessageStrings.Invalid_Formula, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return False
             End If
         End If
 
         If CmbType.SelectedValue.ToString.ToUpper = "TBN" Then
             If myPdaOthersPanel.IsValidRange() = False Then
-                showMsg(MessageStrings.Invalid_Selections, frmMessage.Msg_IconType.Exclamation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                showMsg(MessageStrings.Invalid_Selections, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return False
             End If
         End If
         Select Case (CmbType.SelectedValue.ToString.ToUpper)
             Case "CH", "CB", "SCB", "RB", "SRB"
                 If myPdaOthersPanel.IsValidDefaultValue() = False Then
-                    showMsg(MessageStrings.Invalid_Default_Value, frmMessage.Msg_IconType.Exclamation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    showMsg(MessageStrings.Invalid_Default_Value, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return False
                 End If
         End Select

@@ -238,7 +238,7 @@ Partial Public Class FrmSelectIUS
                 txtAggFormula.Text = sFormula
 
                 If IsValidAggregateFormula() = False Then
-                    [Global].showMsg(MessageStrings.Invalid_Formula, frmMessage.Msg_IconType.ExclamationMark, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    [Global].showMsg(MessageStrings.Invalid_Formula, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     txtFormula.Text = ""
                 Else
                     SelectQuestionsUsedInAggFormula()

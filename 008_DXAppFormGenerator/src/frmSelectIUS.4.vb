@@ -104,19 +104,19 @@ Partial Public Class FrmSelectIUS
         Dim record As UltraGridRow
 
         If Me.TxtText.Text.Trim().Length = 0 Then
-            showMsg(MessageStrings.Question_Text, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+            showMsg(MessageStrings.Question_Text, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
 
         ' The Grid Type question is the only type that may be saved without an indicator or unit.
         If CmbIndicator.SelectedValue Is Nothing And CmbType.Text <> GRIDTYPEQUESTION Then
-            showMsg(MessageStrings.Select_Indicator, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+            showMsg(MessageStrings.Select_Indicator, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
 
 
         If CmbUnit.SelectedValue Is Nothing And CmbType.Text <> GRIDTYPEQUESTION Then
-            showMsg(MessageStrings.Select_Unit, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+            showMsg(MessageStrings.Select_Unit, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
 
@@ -127,7 +127,7 @@ Partial Public Class FrmSelectIUS
             Case "SCB", "SRB", "CH"
                 'Check whether subgroup is blank
                 If GrdSubGroup.Rows.Count = 0 Then
-                    showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+                    showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return False
                 ElseIf GrdSubGroup.DisplayLayout.Bands(0).Columns.Count = 4 Then
                     bValidate = False
@@ -136,10 +136,10 @@ Partial Public Class FrmSelectIUS
                     For intRowCounter = 0 To GrdSubGroup.Rows.Count - 1
                         record = GrdSubGroup.Rows(intRowCounter)
                         If record.Cells(1).Text.Trim = "" Or record.Cells(2).Text.Trim = "" Then
-                            showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+                            showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                             Return False
                         ElseIf isSubgroupAlreadyMapped(GrdSubGroup.Rows(intRowCounter).Cells("subgroup").Text, intRowCounter) Then
-                            showMsg(MessageStrings.Invalid_Subgroup_Value, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+                            showMsg(MessageStrings.Invalid_Subgroup_Value, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                             Return False
                         End If
 
@@ -149,7 +149,7 @@ Partial Public Class FrmSelectIUS
             Case Else
                 ' Every other non-grid type takes its single subgroup from CmbSub.
                 If cmbSub.SelectedValue Is Nothing And CmbType.Text <> GRIDTYPEQUESTION Then
-                    showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+                    showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return False
                 End If
         End Select
@@ -157,7 +157,7 @@ Partial Public Class FrmSelectIUS
         'code added for validation of subgroup in case of radio 
         If CmbType.SelectedValue.ToString = "RB" Or CmbType.SelectedValue.ToString = "CB" Then
             If GrdSubGroup.Rows.Count = 0 Then
-                showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+                showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return False
 
             ElseIf CmbType.Text = GRIDTYPEQUESTION Then
@@ -165,7 +165,7 @@ Partial Public Class FrmSelectIUS
                 For intCounter = 0 To GrdSubGroup.Rows.Count - 1
                     record = GrdSubGroup.Rows(intCounter)
                     If record.Cells(1).Text.Trim = "" Then
-                        showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+                        showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                         Return False
                     End If
                 Next
@@ -177,14 +177,14 @@ Partial Public Class FrmSelectIUS
         ' This only checks that the formula is not empty. btnValidate does a fuller test.
         If CmbType.SelectedValue.ToString = "CALCULATE" Then
             If txtFormula.Text.Trim.Length = 0 Then
-                showMsg(MessageStrings.Invalid_Formula, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+                showMsg(MessageStrings.Invalid_Formula, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return False
             End If
         End If
 
         If CmbType.SelectedValue.ToString = "AGGREGATE" Then
             If Me.IsValidAggregateFormula() = False Then
-                showMsg(MessageStrings.Invalid_Formula, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+                showMsg(MessageStrings.Invalid_Formula, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return False
             End If
         End If
@@ -192,7 +192,7 @@ Partial Public Class FrmSelectIUS
         'If Question Type is Numeric Text Box then validate the range
         If CmbType.SelectedValue.ToString.ToUpper = "TBN" Then
             If IsValidRange() = False Then
-                showMsg(MessageStrings.Invalid_Selections, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+                showMsg(MessageStrings.Invalid_Selections, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return False
             End If
         End If
@@ -201,14 +201,14 @@ Partial Public Class FrmSelectIUS
         Select Case CmbType.SelectedValue.ToString.ToUpper
             Case "CH", "CB", "SCB", "RB", "SRB"
                 If IsValidDefaultValue() = False Then
-                    showMsg(MessageStrings.Invalid_Default_Value, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+                    showMsg(MessageStrings.Invalid_Default_Value, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return False
                 End If
         End Select
         'if grid type question then validate gridtype properties
         If CmbType.Text = GRIDTYPEQUESTION Then
             If Not IsValidGridTypeQuestion() Then
-                showMsg(MessageStrings.Invalid_Selections, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msgButtons_OK, True, Nothing)
+                showMsg(MessageStrings.Invalid_Selections, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return False
             End If
         End If

@@ -259,12 +259,12 @@ Module AppGeneral
         validateFilePath = True
         If bXML Then
             If gsXMLfilePath.Length = 0 Then
-                showMsg(geMessageStrings.Select_XML, , frmMessage.Msg_ButtonType.enOK)
+                showMsg(geMessageStrings.Select_XML, , frmMessage.Msg_ButtonType.OK)
                 Return False
             End If
         Else
             If gsSelectedDatabasePath.Length = 0 Then
-                showMsg(geMessageStrings.Select_Database, , frmMessage.Msg_ButtonType.enOK)
+                showMsg(geMessageStrings.Select_Database, , frmMessage.Msg_ButtonType.OK)
                 Return False
             End If
         End If
@@ -346,7 +346,7 @@ Module AppGeneral
             disposeConnection()
             Application.Exit()
             Return True
-        ElseIf showMsg(geMessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.enQuestion) = frmMessage.Msg_Buttons.enYes Then
+        ElseIf showMsg(geMessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question) = frmMessage.Msg_Buttons.Yes Then
             gFrmMain.Cursor = Cursors.WaitCursor
 
 
@@ -528,7 +528,7 @@ Module AppGeneral
 #End Region
 #Region "Show Error Message"
     Public Sub showErrorMessage(ByVal ex As Exception)
-        showMsg(AppGeneral.geMessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.enError, frmMessage.Msg_ButtonType.enOK, False, ex)
+        showMsg(AppGeneral.geMessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
 #End Region
 #Region "ShowMsg"
@@ -538,7 +538,7 @@ Module AppGeneral
     ''' shows the enum's numeric value as text. A language-based value without a Case below shows an
     ''' empty message. The defaults are the Stop icon with Yes/No buttons.
     ''' </summary>
-    Public Function showMsg(ByVal eMessageString As geMessageStrings, Optional ByVal eIconType As frmMessage.Msg_IconType = frmMessage.Msg_IconType.enStop, Optional ByVal eButtonType As frmMessage.Msg_ButtonType = frmMessage.Msg_ButtonType.enYesNo, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As frmMessage.Msg_Buttons
+    Public Function showMsg(ByVal eMessageString As geMessageStrings, Optional ByVal eIconType As frmMessage.Msg_IconType = frmMessage.Msg_IconType.Error, Optional ByVal eButtonType As frmMessage.Msg_ButtonType = frmMessage.Msg_ButtonType.YesNo, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As frmMessage.Msg_Buttons
         Dim frmMsgBox As New frmMessage
         Dim bError As Boolean = False
         Dim sMailButtoncaption As String = ""
@@ -587,7 +587,7 @@ Module AppGeneral
     ''' </summary>
     Public Function IsFileSelected(ByRef DI5_SelectionList As DI5_SelectionList.DI5_SelectionList) As Boolean
         If DI5_SelectionList.diprop_GetSelectedItems.Length = 0 Then
-            showMsg(geMessageStrings.Enter_FileName, , frmMessage.Msg_ButtonType.enOK)
+            showMsg(geMessageStrings.Enter_FileName, , frmMessage.Msg_ButtonType.OK)
             Return False
         Else
             Return True

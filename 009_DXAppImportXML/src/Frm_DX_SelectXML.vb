@@ -58,7 +58,7 @@ Public Class Frm_DX_SelectXML
             If IsValidXML(asFileNames(asFileNames.Length - 1)) Then
                 gsXMLfilePath = DI5_SelectionList1.diprop_GetFilenameWithPath
             Else
-                showMsg(geMessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.msgOK, True, Nothing)
+                showMsg(geMessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 DI5_SelectionList1.diprop_ClearSelectedItems = True
                 gsXMLfilePath = ""
             End If
@@ -136,7 +136,7 @@ Public Class Frm_DX_SelectXML
                 ' with the temporary paths.
                 gsXMLfilePath = DI5_SelectionList1.diprop_GetFilenameWithPath
             Else
-                showMsg(geMessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.msgOK, True, Nothing)
+                showMsg(geMessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 DI5_SelectionList1.diprop_ClearSelectedItems = True
                 gsXMLfilePath = ""
                 ' One invalid file clears the whole selection and stops the check before anything

@@ -963,13 +963,13 @@ Module AppGeneral
     Public Sub ShowErrorMessage(ByVal ex As Exception)
         ' The text is the exception's source, message and stack trace, shown with the email button
         ' and no language lookup.
-        ShowMsg(geMessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error_Renamed, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgBox, False, ex)
+        ShowMsg(geMessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
 
     '''<exclude/>
     Public Function ShowMsg(ByVal eMessageString As geMessageStrings, _
                             Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.Information, _
-                            Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.OkCancel, _
+                            Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, _
                             Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As _
                             DI5_MessageBox.frmMessage.Msg_Buttons
         Dim ofrmMessageBox As New DI5_MessageBox.frmMessage

@@ -35,7 +35,7 @@ Public Class frmAddSource
 
 	Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
 		If BValidateValue() = False Then
-			ShowMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, Msg_IconType.ERROR_ICON, Msg_ButtonType.OK_BUTTON, True, Nothing)
+			ShowMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
 			Exit Sub
 		End If
 

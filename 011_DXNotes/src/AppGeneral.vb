@@ -317,7 +317,7 @@ Module AppGeneral
                 ' Returning here ends main before Application.Run, so the program closes after the
                 ' message.
                 If gsDAAppPath = "" Or gsDI5Path = "" Then
-                    showMsg(geMessageStrings.INVALID_VALUE, frmMessage.Msg_IconType.msg_Information, frmMessage.Msg_ButtonType.msg_OK_Button)
+                    showMsg(geMessageStrings.INVALID_VALUE, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK)
                     Return
                 End If
                 If Not Directory.Exists(gsDAAppPath) Then
@@ -344,7 +344,7 @@ Module AppGeneral
                 End If
 
                 If gsDAAppPath.Trim.Length = 0 Then
-                    showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.msg_Critical, frmMessage.Msg_ButtonType.msg_OK_Button)
+                    showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
                     Application.Exit()
                 End If
 
@@ -692,7 +692,7 @@ Module AppGeneral
             Return True
         Else
 
-            If showMsg(geMessageStrings.CONFIRM_TO_EXIT, frmMessage.Msg_IconType.msg_Warning, frmMessage.Msg_ButtonType.msg_YesNoCancel_Button) = frmMessage.Msg_Buttons.msg_Yes Then
+            If showMsg(geMessageStrings.CONFIRM_TO_EXIT, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.YesNoCancel) = frmMessage.Msg_Buttons.Yes Then
                 Dim bDIClosed As Boolean = False
                 'CLOSE THE USER INTERFACE IF IT IS RUNNING
                 Try
@@ -1143,7 +1143,7 @@ Module AppGeneral
         Dim bValue As Boolean = True
 
         ' Shows the select-database message and returns False when no connection is open.
-        If goDE_DB Is Nothing Then showMsg(geMessageStrings.SELECT_DATABASE, frmMessage.Msg_IconType.msg_Information, frmMessage.Msg_ButtonType.msg_OK_Button) : Return False
+        If goDE_DB Is Nothing Then showMsg(geMessageStrings.SELECT_DATABASE, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK) : Return False
         Return bValue
     End Function
     ''' <summary>
@@ -1256,7 +1256,7 @@ Module AppGeneral
 
             Case "Frm_DX_Classifications"
                 If gsProfileNId = "" Then
-                    showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.msg_Critical, frmMessage.Msg_ButtonType.msg_OK_Button)
+                    showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
                     iCurrentFormIndex = 1
                 Else
                     frmMain.ResetMDIForm()
@@ -1269,10 +1269,10 @@ Module AppGeneral
             Case "Frm_DX_Notes"
                 CType(oFrmArray(2), Frm_DX_Classifications).GetClassifications("")
                 If gsProfileNId = "" Then
-                    showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.msg_Critical, frmMessage.Msg_ButtonType.msg_OK_Button)
+                    showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
                     iCurrentFormIndex = 1
                 ElseIf CType(oFrmArray(2), Frm_DX_Classifications).UltraGridInd.Rows.Count < 1 Then
-                    showMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, frmMessage.Msg_IconType.msg_Critical, frmMessage.Msg_ButtonType.msg_OK_Button)
+                    showMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
                     iCurrentFormIndex = 2
                 Else
                     frmMain.SetToRight()
@@ -1390,7 +1390,7 @@ Module AppGeneral
         ' PURPOSE: Show the error message to the user
         ' PARAMETERS: ex 
         '--------------------------------------------------------------------
-        showMsg(geMessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msg_OK_Button, False, ex)
+        showMsg(geMessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, False, ex)
 
     End Sub
     ''' <summary>
@@ -1795,7 +1795,7 @@ Module AppGeneral
         If mbDI5UILoaded Then Exit Sub
         If Not IsNothing(goDI5UIProc) Then Exit Sub
         If Not File.Exists(sFldr & "Language\" & gsAppLng & ".xml") Then
-            showMsg(geMessageStrings.LANGUAGE_FILE_NOT_FOUND, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msg_OK_Button)
+            showMsg(geMessageStrings.LANGUAGE_FILE_NOT_FOUND, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
             ' When the language file is missing, the DIInfo navigation button is enabled again and
             ' no process starts.
             CType(oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.DIInfo) = True

@@ -117,7 +117,7 @@ Module AppGeneral2
         Dim bValidate As Boolean = True
         ' Only an empty path is rejected. The user sees the select-database prompt.
         If gsSelectedDatabasePath.Length = 0 Then
-            Call showMsg(geMessageStrings.SELECT_DATABASE, frmMessage.Msg_IconType.ICON_INFO, frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+            Call showMsg(geMessageStrings.SELECT_DATABASE, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
         Return bValidate
@@ -126,7 +126,7 @@ Module AppGeneral2
     Public Function IsFileSelected(ByRef DI5_SelectionList As Global.DI5_SelectionList.DI5_SelectionList) As Boolean
         ' An empty selection shows the enter-filename prompt and returns False.
         If DI5_SelectionList.diprop_GetSelectedItems.Length = 0 Then
-            Call showMsg(geMessageStrings.ENTER_FILENAME, frmMessage.Msg_IconType.ICON_INFO, frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+            Call showMsg(geMessageStrings.ENTER_FILENAME, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
         Return True

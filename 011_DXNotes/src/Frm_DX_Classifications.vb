@@ -121,9 +121,9 @@ Public Class Frm_DX_Classifications
     End Sub
     Private Sub ToolDelete()
         Dim dlgResult As Integer
-        dlgResult = AppGeneral.showMsg(AppGeneral.geMessageStrings.CONFIRM_TO_DELETE, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Yes_No, True, Nothing)
+        dlgResult = AppGeneral.showMsg(AppGeneral.geMessageStrings.CONFIRM_TO_DELETE, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
         ' Answering Yes turns off mbShowConfMsg.
-        If dlgResult = frmMessage.Msg_Buttons.Msg_Button1 Then
+        If dlgResult = frmMessage.Msg_Buttons.Yes Then
             mbShowConfMsg = False
         End If
     End Sub
@@ -286,9 +286,9 @@ Public Class Frm_DX_Classifications
             End If
 
             Dim dlgResult As Integer
-            dlgResult = AppGeneral.showMsg(AppGeneral.geMessageStrings.CONFIRM_TO_DELETE, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Yes_No, True, Nothing)
+            dlgResult = AppGeneral.showMsg(AppGeneral.geMessageStrings.CONFIRM_TO_DELETE, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-            If dlgResult = frmMessage.Msg_Buttons.Msg_Button1 Then
+            If dlgResult = frmMessage.Msg_Buttons.Yes Then
                 Dim sCNIDSToBeDeleted As String = ""
                 Dim i As Integer = 0
                 Try
@@ -382,7 +382,7 @@ Public Class Frm_DX_Classifications
 
     Private Sub UltraGridInd_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles UltraGridInd.AfterRowUpdate
         If e.Row.Cells(1).Text.Trim.Length = 0 Then
-            AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
 
@@ -402,7 +402,7 @@ Public Class Frm_DX_Classifications
             Return False
         Else
             If e.Row.Cells(iCol).Text.Trim.Length = 0 And e.Row.Cells(iCol).Text.Length > 0 Then
-                AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 e.Cancel = True
                 e.Row.Selected = True
                 e.Row.Activated = True
@@ -419,7 +419,7 @@ Public Class Frm_DX_Classifications
         oRows = oDS.Tables(0).Select(e.Row.Cells(iCol).Column.ToString & "='" & RemoveQuotes(e.Row.Cells(iCol).Text) & "'")
 
         If oRows.Length >= 1 Then
-            AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             e.Cancel = True
             e.Row.Selected = True
             e.Row.Activated = True

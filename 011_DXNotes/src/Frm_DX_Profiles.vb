@@ -157,7 +157,7 @@ Public Class Frm_DX_Profiles
             ' Delete acts only in selection mode with a profile chosen. Otherwise, and when the
             ' user answers No, the function ends and returns False.
             If (ComboBox1.Visible) And ComboBox1.SelectedValue <> Nothing Then
-                If showMsg(geMessageStrings.CONFIRM_TO_DELETE, DI5_MessageBox.frmMessage.Msg_IconType.MSG_ICON_QUESTION_mark, DI5_MessageBox.frmMessage.Msg_ButtonType.MSG_BUTTONS_YES_NO, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.MSG_BUTTON1 Then
+                If showMsg(geMessageStrings.CONFIRM_TO_DELETE, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                 Else
                     Exit Function
                 End If
@@ -252,12 +252,12 @@ Public Class Frm_DX_Profiles
             ' selection mode nothing is written and the result is False.
             If txtName.Visible Then
                 If txtName.Text = "" Then
-                    showMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.MSG_ICON_STOP, DI5_MessageBox.frmMessage.Msg_ButtonType.MSG_BUTTONS_OK_ONLY, True, Nothing)
+                    showMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     txtName.Focus()
                     Exit Function
                 End If
                 If txtEMail.Text = "" Then
-                    showMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.MSG_ICON_STOP, DI5_MessageBox.frmMessage.Msg_ButtonType.MSG_BUTTONS_OK_ONLY, True, Nothing)
+                    showMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     txtEMail.Focus()
                     Exit Function
                 End If
@@ -270,7 +270,7 @@ Public Class Frm_DX_Profiles
                     ' existing e-mail.
                     oRows = dtbProfile.Select("Profile_EMail ='" & AppGeneral.RemoveQuotes(txtEMail.Text) & "'")
                     If oRows.Length > 0 Then
-                        showMsg(geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.MSG_ICON_STOP, DI5_MessageBox.frmMessage.Msg_ButtonType.MSG_BUTTONS_OK_ONLY, True, Nothing)
+                        showMsg(geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         txtEMail.Focus()
                         txtEMail.SelectAll()
                         Exit Function
@@ -293,7 +293,7 @@ Public Class Frm_DX_Profiles
                     ' e-mail is allowed.
                     oRows = dtbProfile.Select("Profile_EMail ='" & AppGeneral.RemoveQuotes(txtEMail.Text) & "'" & " AND Profile_NId <>" & ComboBox1.SelectedValue)
                     If oRows.Length > 0 Then
-                        showMsg(geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.MSG_ICON_STOP, DI5_MessageBox.frmMessage.Msg_ButtonType.MSG_BUTTONS_OK_ONLY, True, Nothing)
+                        showMsg(geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         txtEMail.Focus()
                         txtEMail.SelectAll()
                         Exit Function

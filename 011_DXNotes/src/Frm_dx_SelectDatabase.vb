@@ -58,17 +58,17 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
 
     Private Sub uc_DI5_NavigationBar1_DINav_Next_Clicked() Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
         If AppGeneral.geDBLocation <> AppGeneral.DBLocation.offline And AppGeneral.geDBLocation <> AppGeneral.DBLocation.online Then
-            AppGeneral.showMsg(AppGeneral.geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+            AppGeneral.showMsg(AppGeneral.geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return
         End If
         If DI5_SelectionList.diprop_GetSelectedItems.Length() = 0 AndAlso AppGeneral.geDBLocation = AppGeneral.DBLocation.offline Then
-            AppGeneral.showMsg(AppGeneral.geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+            AppGeneral.showMsg(AppGeneral.geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return
         End If
 
         If AppGeneral.geDBLocation = AppGeneral.DBLocation.online Then
             If SelectedOnlineConn.Length() = 0 Then
-                AppGeneral.showMsg(AppGeneral.geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+                AppGeneral.showMsg(AppGeneral.geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Sub
             End If
         End If
@@ -91,7 +91,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
                     End If
                 Next
                 If lngSelected = False Then
-                    AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+                    AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     'set this flag true so that after clicking ok this dialog box does not open again.
                     DirectCast(AppGeneral.oFrmArray(0), Frm_dx_SelectDatabase).DI5_SelectionList.diprop_ClearSelectedItems = True
                     AppGeneral.gbMainDBChanged = True
@@ -108,11 +108,11 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
             End If
         Else
             If UserNameInPanel.Length = 0 OrElse PwdInPanel.Length = 0 Then
-                AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Critical, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+                AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Sub
             End If
             If SelectedOnlineConn.Length() <= 0 Then
-                AppGeneral.showMsg(AppGeneral.geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Critical, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+                AppGeneral.showMsg(AppGeneral.geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Sub
             End If
 
@@ -128,7 +128,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
             AppGeneral.SavePrefrences()
             AppGeneral.TruncateTransactionLog()
             If AppGeneral.geDBLocation = AppGeneral.DBLocation.online AndAlso AppGeneral.IsGaltaRio5Database("", True) = False Then
-                AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+                AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 AppGeneral.gbMainDBChanged = True
                 Exit Sub
             End If
@@ -143,7 +143,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
                 End If
             Next
             If lngSelected = False Then
-                AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+                AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 'set this flag true so that after clicking ok this dialog box does not open again.
                 AppGeneral.gbMainDBChanged = True
                 Exit Sub
@@ -185,14 +185,14 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
     Private Sub uc_DI5_NavigationBar1_DINav_FormSelection_Changed(ByVal sFormName As String) Handles uc_DI5_NavigationBar1.DINav_FormSelection_Changed
         If sFormName.ToLower <> Me.Name.ToLower Then
             If AppGeneral.geDBLocation <> AppGeneral.DBLocation.offline And AppGeneral.geDBLocation <> AppGeneral.DBLocation.online Then
-                AppGeneral.showMsg(AppGeneral.geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+                AppGeneral.showMsg(AppGeneral.geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 uc_DI5_NavigationBar1.diprop_SelectedItem = AppGeneral.garrDEForms(0, 1)
                 uc_DI5_NavigationBar1.diprop_SelectedItem = Me.Name
                 Exit Sub
             End If
 
             If DI5_SelectionList.diprop_GetSelectedItems.Length() = 0 AndAlso AppGeneral.geDBLocation = AppGeneral.DBLocation.offline Then
-                AppGeneral.showMsg(AppGeneral.geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+                AppGeneral.showMsg(AppGeneral.geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 uc_DI5_NavigationBar1.diprop_SelectedItem = AppGeneral.garrDEForms(0, 1)
                 uc_DI5_NavigationBar1.diprop_SelectedItem = Me.Name
                 Exit Sub
@@ -216,7 +216,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
                         End If
                     Next
                     If bLanguageChoosen = False Then
-                        AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+                        AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         'set this flag true so that after clicking ok this dialog box does not open again.
                         DirectCast(AppGeneral.oFrmArray(0), Frm_dx_SelectDatabase).DI5_SelectionList.diprop_ClearSelectedItems = True
                         AppGeneral.gbMainDBChanged = True
@@ -240,7 +240,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
                 AppGeneral.TruncateTransactionLog()
 
                 If AppGeneral.geDBLocation = AppGeneral.DBLocation.online AndAlso AppGeneral.IsGaltaRio5Database("", True) = False Then
-                    AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+                    AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     AppGeneral.gbMainDBChanged = True
                     Exit Sub
                 End If
@@ -255,7 +255,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
                     End If
                 Next
                 If bLanguageSelected = False Then
-                    AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+                    AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     'set this flag true so that after clicking ok this dialog box does not open again.
                     AppGeneral.gbMainDBChanged = True
                     Exit Sub
@@ -294,7 +294,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
             mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
 
         Catch ex As Exception
-            AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+            AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
     End Sub
 #End Region
@@ -319,12 +319,12 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
         End If
 
         If gsSelectedDatabasePath <> "" And Not IsNothing(goDI5UIProc) Then
-            If AppGeneral.showMsg(AppGeneral.geMessageStrings.SAVEFILE, DI5_MessageBox.frmMessage.Msg_IconType.Critical, DI5_MessageBox.frmMessage.Msg_ButtonType.btnYesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.btnYes Then
+            If AppGeneral.showMsg(AppGeneral.geMessageStrings.SAVEFILE, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                 File.Copy(gsTempDBFilepath, gsSelectedDatabasePath, True)
             End If
         End If
         If AppGeneral.IsGaltaRio5Database(mFilePath & DI5_SelectionList.diprop_GetSelectedItems, False) = False Then
-            AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+            AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             DI5_SelectionList.diprop_ClearSelectedItems = True
             AppGeneral.gbMainDBChanged = True
             Exit Sub
@@ -386,7 +386,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
                     AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.User_LogStatus(AppGeneral.giUser_Nid, True))
                     Return True
                 Else
-                    AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.btnOk, True, Nothing)
+                    AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     .Close()
                     Return False
                 End If

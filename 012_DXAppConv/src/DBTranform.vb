@@ -50,8 +50,8 @@ Partial Friend Class DBTranform
         If System.IO.File.Exists(g_DestinationDb.FileNameWPath) Then
 
             Dim reply As DI5_MessageBox.frmMessage.Msg_Buttons
-            reply = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Overwrite_Destination_File, DI5_MessageBox.frmMessage.Msg_IconType.QuestionIcon, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
-            If reply = DI5_MessageBox.frmMessage.Msg_Buttons.VBYes Then
+            reply = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Overwrite_Destination_File, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+            If reply = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                 'to avoid io exception user might not be able to delete the file and then continue copy operation
                 System.Threading.Thread.Sleep(100)
                 System.IO.File.Delete(g_DestinationDb.FileNameWPath)
@@ -173,7 +173,7 @@ Partial Friend Class DBTranform
                     Command.ExecuteNonQuery()
                 End With
             Else
-                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.ErrorIcon, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
         Catch ex As Exception
 

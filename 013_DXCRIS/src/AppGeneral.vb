@@ -396,7 +396,7 @@ Module AppGeneral
     Public Sub ShowErrorMessage(ByVal ex As Exception)
         ' bLngBased is False, but the APPLICATION_ERROR check in ShowMsg builds the body from ex
         ' either way.
-        ShowMsg(MessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Msg_Error, frmMessage.Msg_ButtonType.Msg_btnok, False, ex)
+        ShowMsg(MessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
     ''' <summary>
     ''' Shows frmMessge calling dimet_ShowMessageBox with the values in enum
@@ -407,7 +407,7 @@ Module AppGeneral
     ''' <param name="bLngBased">Label is ot from language xml</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function ShowMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As frmMessage.Msg_IconType = frmMessage.Msg_IconType.Msg_Info, Optional ByVal eButtonType As frmMessage.Msg_ButtonType = frmMessage.Msg_ButtonType.Msg_btnOkCancel, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As frmMessage.Msg_Buttons
+    Public Function ShowMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As frmMessage.Msg_IconType = frmMessage.Msg_IconType.Information, Optional ByVal eButtonType As frmMessage.Msg_ButtonType = frmMessage.Msg_ButtonType.OKCancel, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As frmMessage.Msg_Buttons
         Dim oForm As DI5_MessageBox.frmMessage
         Dim bIsMail As Boolean
         Dim sMailBody As String

@@ -157,13 +157,13 @@ Friend Class Cris2Devinfo
     Protected Friend Overrides Function GetFormByIndex(ByVal iStepNumber As Integer) As DI5_CaptionBar.frmBase
         If iStepNumber > 2 Then
             If msCrisXml.Length <= 0 Then
-                AppGeneral.ShowMsg(MessageStrings.Select_Indicator, frmMessage.Msg_IconType.MsgInformation, frmMessage.Msg_ButtonType.MsgOKOnly, True, Nothing)
+                AppGeneral.ShowMsg(MessageStrings.Select_Indicator, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 iStepNumber = 2
             End If
         End If
         If iStepNumber > 3 Then
             If msDevInfo.Length <= 0 Then
-                AppGeneral.ShowMsg(MessageStrings.Select_Time, frmMessage.Msg_IconType.MsgInformation, frmMessage.Msg_ButtonType.MsgOKOnly, True, Nothing)
+                AppGeneral.ShowMsg(MessageStrings.Select_Time, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 iStepNumber = 3
             End If
         End If
@@ -540,7 +540,7 @@ Friend Class Cris2Devinfo
 
             oXMLNode = Nothing
         Catch ex As Exception
-            AppGeneral.ShowMsg(MessageStrings.No_records_found, frmMessage.Msg_IconType.MsgInformation, frmMessage.Msg_ButtonType.MsgOKOnly, True, Nothing)
+            AppGeneral.ShowMsg(MessageStrings.No_records_found, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
 
     End Function

@@ -498,7 +498,7 @@ Class DevInfo2Cris
         sLang = Nothing
         ConversionComplete()
 
-        ShowMsg(MessageStrings.Database_Transformed_Sucessfully, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+        ShowMsg(MessageStrings.Database_Transformed_Sucessfully, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
     End Sub
 
     ''' <summary>
@@ -582,7 +582,7 @@ Class DevInfo2Cris
         If iStepNumber > 2 Then
             If msDevInfo.Length <= 0 Then
                 iStepNumber = 2
-                ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
         End If
 

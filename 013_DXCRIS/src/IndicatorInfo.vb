@@ -209,7 +209,7 @@ Friend Class IndicatorInfo
             End With
 
             oBooks.Save()
-            AppGeneral.ShowMsg(MessageStrings.SaveFile, frmMessage.Msg_IconType.INFORMATION, frmMessage.Msg_ButtonType.YES_NO, True, Nothing)
+            AppGeneral.ShowMsg(MessageStrings.SaveFile, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
         Finally
             sCellValues = Nothing

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Imports DI5_MessageBox.clsUtility
+Imports DI5_MessageBox
 Imports DI5_MessageBox.frmMessage
 
 ''' <summary>
@@ -88,7 +88,7 @@ Public Class frmStep5
             ' The worker is paused while the confirmation dialog is open.
             If m_Thread.ThreadState = Threading.ThreadState.Background AndAlso m_Thread.IsAlive = True Then
                 m_Thread.Suspend()
-                If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Query, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
+                If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
                     m_Thread.Resume()
                     Return True
                 Else

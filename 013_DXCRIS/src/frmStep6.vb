@@ -100,7 +100,7 @@ Public Class frmStep6
             ' list.
             txtSearch.Text = ""
         Else
-            AppGeneral.ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.icoStop, DI5_MessageBox.frmMessage.Msg_ButtonType.cmdOK, True, Nothing)
+            AppGeneral.ShowMsg(MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
     End Sub
 

@@ -74,7 +74,7 @@ Public Class frmStep7
 
     Public Overrides Function CancelConversion() As Boolean
 
-        If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.icon_Question, Msg_ButtonType.button_YesNo, True, Nothing) = Msg_Buttons.btn_Yes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
 
 
             Dim oProcess As Cris2Devinfo = CType(goProcess, Cris2Devinfo)
@@ -145,7 +145,7 @@ Public Class frmStep7
                 ' then replaces m_CurrentIndicator with the next one.
                 .Dispose()
             Else
-                ShowMsg(MessageStrings.Invalid_Value, Msg_IconType.icon_Warning, Msg_ButtonType.button_OK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_Value, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                 Exit Sub
             End If
 

@@ -769,7 +769,7 @@ Module AppGeneral
 
         ' The dialog result is compared with 6. Any other answer leaves the application running
         ' and returns False.
-        If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Msg_Dec_Lng_Exit, Msg_ButtonType.Msg_But_YesNo, True) = 6 Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.YesNo, True) = 6 Then
 
             goFrmMain.Cursor = Windows.Forms.Cursors.WaitCursor
             Application.Exit()
@@ -1683,12 +1683,12 @@ Module AppGeneral
     ''' Not language-based, so the exception text is shown rather than a lookup.
     ''' </summary>
     Public Sub ShowErrorMessage(ByVal ex As System.Exception)
-        ShowMsg(MessageStrings.APPLICATION_ERROR, Msg_IconType.Msg_Icon_Error, Msg_ButtonType.Msg_But_OK, False, ex)
+        ShowMsg(MessageStrings.APPLICATION_ERROR, Msg_IconType.Error, Msg_ButtonType.OK, False, ex)
     End Sub
 #End Region
 
 #Region "Information Message Box String"
-    Public Function ShowMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As Msg_IconType = Msg_IconType.Msg_Icon_Info, Optional ByVal eButtonType As Msg_ButtonType = Msg_ButtonType.Msg_But_Done, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As System.Exception = Nothing) As Msg_Buttons
+    Public Function ShowMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As Msg_IconType = Msg_IconType.Information, Optional ByVal eButtonType As Msg_ButtonType = Msg_ButtonType.Done, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As System.Exception = Nothing) As Msg_Buttons
         Dim oForm As New frmMessage()
         Dim bIsExceptionHandlerReport As Boolean = False
         Dim obtnResult As Msg_Buttons

@@ -119,8 +119,8 @@ Public Class frmIMP_AreaMatch
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim objReturn As DI5_MessageBox.frmMessage.Msg_Buttons
-        objReturn = ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.msg_Question, frmMessage.Msg_ButtonType.msg_YesNo, True, Nothing)
-        If objReturn = frmMessage.Msg_Buttons.msg_btn_Yes Then
+        objReturn = ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        If objReturn = frmMessage.Msg_Buttons.Yes Then
             CancelApplication()
         End If
     End Sub

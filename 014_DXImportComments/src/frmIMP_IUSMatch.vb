@@ -302,7 +302,7 @@ Public Class frmIMP_IUSMatch
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         ' Are you sure you want to exit.
-        If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.msg_Ques_Icon, Msg_ButtonType.msg_YesNoCancel_Button, True, Nothing) = Msg_Buttons.msg_Button1_Clicked Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.YesNoCancel, True, Nothing) = Msg_Buttons.Yes Then
             CancelApplication()
         End If
     End Sub

@@ -133,7 +133,7 @@ Public Class frmIMP_IndMatch
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         ' Exit only after the user confirms with Yes.
-        If AppGeneral.ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.MsgIcon_Question, Msg_ButtonType.MsgButton_YesNo, True, Nothing) = Msg_Buttons.Button_Yes Then
+        If AppGeneral.ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
             AppGeneral.CancelApplication()
         End If
     End Sub

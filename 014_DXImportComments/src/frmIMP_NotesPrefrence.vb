@@ -76,7 +76,7 @@ Public Class frmIMP_NotesPrefrence
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.diWarning, DI5_MessageBox.frmMessage.Msg_ButtonType.diYesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.diYes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             CancelApplication()
         End If
     End Sub

@@ -111,7 +111,7 @@ Public Class frmIMP_Process
                     End If
                 Catch ex As Exception
                     Me.Cursor = Cursors.Default
-                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, Msg_IconType.MsgIcon_Exclamation, Msg_ButtonType.MsgButton_OK, True, Nothing)
+                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                     Exit Sub
                 End Try
 
@@ -184,7 +184,7 @@ Public Class frmIMP_Process
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 
         ' Resources are released only when the user confirms with Yes.
-        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, Msg_IconType.MsgIcon_Critical, Msg_ButtonType.MsgButton_YesNo, True, Nothing) = Msg_Buttons.Button_Yes Then
+        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, Msg_IconType.Error, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
 
             ' To release the resources if user click cancel button
             AppGeneral.CancelApplication()

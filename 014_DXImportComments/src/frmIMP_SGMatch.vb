@@ -111,7 +111,7 @@ Public Class frmIMP_SGMatch
         ' ask to confirm cancel 
         Select Case AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit)
             ' Only Yes ends the application. Any other answer leaves the form as it was.
-            Case DI5_MessageBox.frmMessage.Msg_Buttons.Button_Yes
+            Case DI5_MessageBox.frmMessage.Msg_Buttons.Yes
                 'yes so exit
                 CancelApplication()
         End Select

@@ -101,7 +101,7 @@ Public Class frmIMP_SelectFile
                 AppGeneral.SetMRU(AppGeneral.MRU_KEY.MDB_KEY, cmbFile.Text, cmbFile, False)
             End If
         Catch ex As Exception
-            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Critical, frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
     End Sub
 
@@ -143,7 +143,7 @@ Public Class frmIMP_SelectFile
                     ' The first database in the wrong format clears the whole selection and blanks
                     ' the path, so Next and Goto will refuse to continue.
                     If AppGeneral2.IsDevInfo5Database(gsArray(i)) = False Then
-                        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Critical, frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                         DI5_SelectionList1.diprop_ClearSelectedItems = True
                         AppGeneral.gsExcelfilePath = ""
                         Me.Cursor = Cursors.Default
@@ -231,7 +231,7 @@ Public Class frmIMP_SelectFile
     Private Sub uc_DI5_NavigationBar1_DINav_Next_Clicked() Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
         ' An empty path means nothing has been chosen yet, so the wizard stays on this step.
         If AppGeneral.gsExcelfilePath.Length = 0 Then
-            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             DI5_SelectionList1.diprop_ClearSelectedItems = True
             Exit Sub
         Else
@@ -243,7 +243,7 @@ Public Class frmIMP_SelectFile
 
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Query, frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
+        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
             AppGeneral.CancelApplication()
         End If
     End Sub
@@ -262,7 +262,7 @@ Public Class frmIMP_SelectFile
             Exit Sub
         Else
             If AppGeneral.gsExcelfilePath.Length = 0 Then
-                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 ' The Goto selector is set back to this form, so it does not show a step that was
                 ' never opened.
                 uc_DI5_NavigationBar1.diprop_SelectedItem = "frmimp_selectfile"
@@ -270,7 +270,7 @@ Public Class frmIMP_SelectFile
             ElseIf sFormName.ToLower() = "frmimp_selectdatabase" Then
                 AppGeneral.FindAndDisplayThisAppForm(sFormName)
             ElseIf AppGeneral.goIMP_ConnectionTarget Is Nothing Then
-                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Select_Database, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                AppGeneral.ShowMsg(AppGeneral.MessageStrings.Select_Database, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 AppGeneral.FindAndDisplayThisAppForm("frmIMP_SelectDataBase")
             Else
                 AppGeneral.FindAndDisplayThisAppForm(sFormName)

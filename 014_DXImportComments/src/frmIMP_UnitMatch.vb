@@ -99,7 +99,7 @@ Public Class frmIMP_UnitMatch
 
 	Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 
-		If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Type_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Type_YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.VbYes Then
+		If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
 			CancelApplication()
 		End If
 

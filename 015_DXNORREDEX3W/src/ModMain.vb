@@ -369,7 +369,7 @@ Module ModMain
 
             Application.Exit()
         Else
-            If ShowMsg("Confirm to exit", DI5_MessageBox.frmMessage.Msg_IconType.iExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.bYesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
+            If ShowMsg("Confirm to exit", DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                 goFrmMain.Cursor = Cursors.WaitCursor
                 If Not IsNothing(goApplication) Then goApplication.Dispose()
 
@@ -400,7 +400,7 @@ Module ModMain
 #End Region
 
 #Region " Show Message Function...."
-    Public Function ShowMsg(ByVal sMessage As String, Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.iNoIcon, Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.bOKOnly, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As DI5_MessageBox.frmMessage.Msg_Buttons
+    Public Function ShowMsg(ByVal sMessage As String, Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.None, Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.OK, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As DI5_MessageBox.frmMessage.Msg_Buttons
         Dim frmMsg As DI5_MessageBox.frmMessage = New DI5_MessageBox.frmMessage
         Dim bDontAskMeAgain As Boolean = False
         Dim MsgBoxResult As DI5_MessageBox.frmMessage.Msg_Buttons

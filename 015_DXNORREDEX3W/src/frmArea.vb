@@ -175,7 +175,7 @@ Public Class frmArea
                         End With
 
                     Catch ex As Exception
-                        ShowMsg(ex.Message, DI5_MessageBox.frmMessage.Msg_IconType.Critical, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                        ShowMsg(ex.Message, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     End Try
                 End While
                 oReader.Close()
@@ -199,7 +199,7 @@ Public Class frmArea
         If MapFolderValidation() = True Then
             FindAndDisplayThisAppForm(GetNavigationForm(sSPSFormsArray, Me.Name, "NEXT"), Me)
         Else
-            ModMain.ShowMsg("Invalid Folder Selection", DI5_MessageBox.frmMessage.Msg_IconType.Critical, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ModMain.ShowMsg("Invalid Folder Selection", DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             cmbMapFolder.Focus()
         End If
     End Sub
@@ -214,7 +214,7 @@ Public Class frmArea
             Else
                 ' Puts the selector back on this form because the move was refused.
                 Me.uc_NavigationBar.diprop_SelectedItem = Me.Name
-                ModMain.ShowMsg("Invalid Folder Selection", DI5_MessageBox.frmMessage.Msg_IconType.Critical, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ModMain.ShowMsg("Invalid Folder Selection", DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 cmbMapFolder.Focus()
             End If
         End If

@@ -346,11 +346,11 @@ Public Class frmMain
     End Sub
     Private Sub uc_NavigationBar_DINav_Next_Clicked() Handles uc_NavigationBar.DINav_Next_Clicked
         If Me.cmbOnlineDB.SelectedIndex = -1 Then
-            ModMain.ShowMsg("Select Connection", Msg_IconType.MsgIcon_Warning, Msg_ButtonType.MsgButton_OK, False, Nothing)
+            ModMain.ShowMsg("Select Connection", Msg_IconType.Warning, Msg_ButtonType.OK, False, Nothing)
             Me.cmbOnlineDB.Focus()
             Exit Sub
         ElseIf Me.txtDatabase.Text.Trim = "" Then
-            ModMain.ShowMsg("Enter Database Name", Msg_IconType.MsgIcon_Warning, Msg_ButtonType.MsgButton_OK, False, Nothing)
+            ModMain.ShowMsg("Enter Database Name", Msg_IconType.Warning, Msg_ButtonType.OK, False, Nothing)
             Me.txtDatabase.Focus()
             Exit Sub
         Else
@@ -374,12 +374,12 @@ Public Class frmMain
         ' connection and file name checks as Next.
         If sFormName <> Me.Name Then
             If Me.cmbOnlineDB.SelectedIndex = -1 Then
-                ModMain.ShowMsg("Select Connection", Msg_IconType.MsgIcon_Warning, Msg_ButtonType.MsgButton_OK, False, Nothing)
+                ModMain.ShowMsg("Select Connection", Msg_IconType.Warning, Msg_ButtonType.OK, False, Nothing)
                 Me.cmbOnlineDB.Focus()
                 Me.uc_NavigationBar.diprop_SelectedItem = Me.Name
                 Exit Sub
             ElseIf Me.txtDatabase.Text.Trim = "" Then
-                ModMain.ShowMsg("Enter Database Name", Msg_IconType.MsgIcon_Warning, Msg_ButtonType.MsgButton_OK, False, Nothing)
+                ModMain.ShowMsg("Enter Database Name", Msg_IconType.Warning, Msg_ButtonType.OK, False, Nothing)
                 Me.txtDatabase.Focus()
                 Me.uc_NavigationBar.diprop_SelectedItem = Me.Name
                 Exit Sub
@@ -417,7 +417,7 @@ Public Class frmMain
                                     ";Pwd=" & tmpINI.GetIniValue("onlinedb", "db" & iIndex & ".pwd") & ";"
                 .Open()
             Catch ex As Exception
-                ModMain.ShowMsg("Connection Failed.", Msg_IconType.MsgIcon_Warning, Msg_ButtonType.MsgButton_OK, True, Nothing)
+                ModMain.ShowMsg("Connection Failed.", Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                 ' On failure the connection is disposed and False is returned, so the caller stays
                 ' on this step.
                 .Dispose()
@@ -432,7 +432,7 @@ Public Class frmMain
                 ' True only when both steps succeed.
                 .StartImport()
             Catch ex As Exception
-                ModMain.ShowMsg(ex.Message, Msg_IconType.MsgIcon_Warning, Msg_ButtonType.MsgButton_OK, True, Nothing)
+                ModMain.ShowMsg(ex.Message, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                 .Dispose()
                 Return False
             End Try

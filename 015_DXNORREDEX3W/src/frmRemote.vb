@@ -35,13 +35,13 @@ Public Class frmRemote
 
 		If GetDBType() = -1 Or _
 				 (IsNothing(ConnectDB(GetDBType(), txtServerName.Text, txtDBName.Text, txtUserName.Text, txtPassword.Text, txtPort.Text)) = True) Then
-			ShowMsg("Connection Failed", Msg_IconType.mtxOk, Msg_ButtonType.mbbDefault, True, Nothing)
+			ShowMsg("Connection Failed", Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)
             mbConnectionFailed = True
         Else
 
             If mbSaving = False Then
                 'if we are in SaveMode, no need to say Connection Success
-                ShowMsg("Connection Success", Msg_IconType.mtxDoneGreen, Msg_ButtonType.mbbDefault, True, Nothing)
+                ShowMsg("Connection Success", Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)
             End If
 
             mbConnectionFailed = False
@@ -56,7 +56,7 @@ Public Class frmRemote
 
         'make sure a name was entered
         If txtConnectionName.Text.Length = 0 Then
-            ShowMsg("Entry cannot be blank", Msg_IconType.mtxInformation, Msg_ButtonType.mbbDefault, True, Nothing)
+            ShowMsg("Entry cannot be blank", Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)
             txtConnectionName.Focus()
             Cursor = Cursors.Default
             Exit Sub

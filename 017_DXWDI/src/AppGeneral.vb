@@ -610,7 +610,7 @@ Friend Module AppGeneral
             Application.Exit()
             Return True
         End If
-        If ShowMsg(geMessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.warning, DI5_MessageBox.frmMessage.Msg_ButtonType.btn_yesno) = DI5_MessageBox.frmMessage.Msg_Buttons.msg_yes Then
+        If ShowMsg(geMessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             goFrmMain.Cursor = Cursors.WaitCursor
             DisposeDBObjects()
             Application.Exit()
@@ -761,7 +761,7 @@ Friend Module AppGeneral
 
                     Catch ex As Exception
                         SuccessReturn = False
-                        ShowMsg(geMessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.information, DI5_MessageBox.frmMessage.Msg_ButtonType.btn_OK, True)
+                        ShowMsg(geMessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True)
 
                     End Try
                 End If
@@ -1005,11 +1005,11 @@ Friend Module AppGeneral
     End Sub
 
     Public Sub ShowErrorMessage(ByVal ex As Exception)
-        ShowMsg(geMessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.error, DI5_MessageBox.frmMessage.Msg_ButtonType.btn_OK, False, ex)
+        ShowMsg(geMessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
     Public Function ShowMsg(ByVal eMessageString As geMessageStrings, _
-                    Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.information, _
-                    Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.btn_OKCancel, _
+                    Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.Information, _
+                    Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, _
                     Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As DI5_MessageBox.frmMessage.Msg_Buttons
         'Display the dialog box
         Dim oDlg As New DI5_MessageBox.frmMessage

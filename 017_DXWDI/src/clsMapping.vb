@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports Microsoft.Office.Core
-Imports DI5_MessageBox.Messages
+Imports DI5_MessageBox.frmMessage
 Imports System.IO
 Imports System.Globalization
 Imports System.Threading

@@ -173,7 +173,7 @@ Public Class frmSelectTemplate
         With Me
             If .ucDI5SelectionList.diprop_GetSelectedItems = "" Then
                 If bShowMsg Then
-                    ShowMsg(geMessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Exclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                    ShowMsg(geMessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End If
                 ' An empty selection always clears the chosen file and flags a change, even when
                 ' no message is shown.

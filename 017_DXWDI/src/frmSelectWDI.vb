@@ -103,8 +103,8 @@ Public Class frmSelectWDI
         '   changes and selects 2 or more and then goes back and selected 1 file.
         ' can just put it after the if both clause
         If ucDI5SelectionList.diprop_GetSelectedItems.Length = 0 Then
-            ShowMsg(geMessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Info, _
-                              DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            ShowMsg(geMessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Information, _
+                              DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             ' Puts the navigation combo back on this form, since the move was refused.
             ucDI5NavigationBar.diprop_SelectedItem = Name
             Return False

@@ -1,5 +1,5 @@
-Imports DI5_MessageBox.clsMessage
-Imports DI5_MessageBox.frmMessagebox
+Imports DI5_MessageBox
+Imports DI5_MessageBox.frmMessage
 
 
 Partial Class frmSeriesMapping

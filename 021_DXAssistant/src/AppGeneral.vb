@@ -341,7 +341,7 @@ Module AppGeneral
             ' Both the Data Admin path and the user interface path are needed. Without either one
             ' the application stops before any form is loaded.
             If gsDAAppPath = "" Or gsDI5Path = "" Then
-                ShowMsg(geMessageStrings.PATH_NOT_FOUND, Msg_IconType.Ico_Information, Msg_ButtonType.Btn_OK)
+                ShowMsg(geMessageStrings.PATH_NOT_FOUND, Msg_IconType.Information, Msg_ButtonType.OK)
                 Exit Sub
             End If
 
@@ -794,7 +794,7 @@ Module AppGeneral
 
 
         ' When the user answers No, nothing is closed and the function returns the default False.
-        If ShowMsg(geMessageStrings.CONFIRM_TO_EXIT, Msg_IconType.Ico_Question, Msg_ButtonType.Btn_YesNo) = Msg_Buttons.Btn_Yes Then
+        If ShowMsg(geMessageStrings.CONFIRM_TO_EXIT, Msg_IconType.Question, Msg_ButtonType.YesNo) = Msg_Buttons.Yes Then
 
             goFrmMain.Cursor = Cursors.WaitCursor
             CloseDI5UI()
@@ -1323,7 +1323,7 @@ Module AppGeneral
         Dim bRetVal As Boolean = True
 
         If goDE_DB Is Nothing Then
-            ShowMsg(geMessageStrings.SELECT_DATABASE, Msg_IconType.Ico_Information, Msg_ButtonType.Btn_OK)
+            ShowMsg(geMessageStrings.SELECT_DATABASE, Msg_IconType.Information, Msg_ButtonType.OK)
             Return False
         End If
 
@@ -1503,10 +1503,10 @@ Module AppGeneral
     End Sub
 
     Public Sub ShowErrorMessage(ByVal ex As Exception)
-        ShowMsg(geMessageStrings.APPLICATION_ERROR, Msg_IconType.Ico_Critical, Msg_ButtonType.Btn_OK, False, ex)
+        ShowMsg(geMessageStrings.APPLICATION_ERROR, Msg_IconType.Error, Msg_ButtonType.OK, False, ex)
     End Sub
 
-    Public Function ShowMsg(ByVal eMessageString As geMessageStrings, Optional ByVal eIconType As Msg_IconType = Msg_IconType.Ico_Information, Optional ByVal eButtonType As Msg_ButtonType = Msg_ButtonType.Btn_YesNo, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As Msg_Buttons
+    Public Function ShowMsg(ByVal eMessageString As geMessageStrings, Optional ByVal eIconType As Msg_IconType = Msg_IconType.Information, Optional ByVal eButtonType As Msg_ButtonType = Msg_ButtonType.YesNo, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As Msg_Buttons
 
         Dim bShowEmail As Boolean
         Dim oMsgBox As New DI5_MessageBox.frmMessage

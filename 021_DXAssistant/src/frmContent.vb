@@ -309,7 +309,7 @@ Public Class frmContent
         End Try
 
         If bConfirmToDelete Then
-            If ShowMsg(geMessageStrings.CONFIRM_TO_DELETE, Msg_IconType.Mit_Information, Msg_ButtonType.Mbt_YESNO, True, Nothing) = Msg_Buttons.Mb_Yes Then
+            If ShowMsg(geMessageStrings.CONFIRM_TO_DELETE, Msg_IconType.Information, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
                 bCanDelete = True
             Else
                 bCanDelete = False
@@ -519,7 +519,7 @@ Public Class frmContent
 
             ' Only imports ask before overwriting; ordinary saves overwrite without asking.
             If bForImport Then 'this is specially when importing info.
-                If ShowMsg(geMessageStrings.OVERWRITE, Msg_IconType.Mit_Warning, Msg_ButtonType.Mbt_YESNO, True, Nothing) = Msg_Buttons.Mb_Yes Then
+                If ShowMsg(geMessageStrings.OVERWRITE, Msg_IconType.Warning, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
                     bCanSend = True
                 Else
                     bCanSend = False

@@ -104,7 +104,7 @@ Public Class frmImport
 
             Me.cmdApply.Enabled = False
             If Not IsDevInfo5Database(sTempFile) Then
-                ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Error_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_Only, True, Nothing)
+                ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Me.chkSelectAll.Enabled = False
                 Me.lstImportIUS.Enabled = False
                 Exit Sub

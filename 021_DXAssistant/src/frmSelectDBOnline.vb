@@ -47,10 +47,10 @@ Partial Public Class frmSelectDBOnline
 
         Cursor = Cursors.WaitCursor
         If GetDBType() = -1 Or IsNothing(AppGeneral.ConnectDB(GetDBType(), txtServerName.Text, txtDBName.Text, txtUserName.Text, txtPassword.Text, txtPort.Text)) Then
-            AppGeneral.ShowMsg(geMessageStrings.CONNECTION_FAILED, frmMessage.Msg_IconType.msgIcon_Error, frmMessage.Msg_ButtonType.msgButton_Ok, True, Nothing)
+            AppGeneral.ShowMsg(geMessageStrings.CONNECTION_FAILED, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
             mbConnectionFailed = True
         Else
-            If Not mbSaving Then AppGeneral.ShowMsg(geMessageStrings.CONNECTION_SUCCESS, frmMessage.Msg_IconType.msgIcon_CheckSuccess, frmMessage.Msg_ButtonType.msgButton_Ok, True, Nothing)
+            If Not mbSaving Then AppGeneral.ShowMsg(geMessageStrings.CONNECTION_SUCCESS, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
             mbConnectionFailed = False
         End If
         Cursor = Cursors.Default
@@ -61,7 +61,7 @@ Partial Public Class frmSelectDBOnline
         Cursor = Cursors.WaitCursor
 
         If txtConnectionName.Text.Length = 0 Then
-            AppGeneral.ShowMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, frmMessage.Msg_IconType.msgIcon_Warning, frmMessage.Msg_ButtonType.msgButton_Ok, True, Nothing)
+            AppGeneral.ShowMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             txtConnectionName.Focus()
             Cursor = Cursors.Default
             Exit Sub

@@ -149,7 +149,7 @@ Public Class frmSelectDatabase
             SetMRU(MRU_KEY.DADEDBPATH, cmbFilePath.Text, cmbFilePath, False, False)
             mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
         Catch ex As Exception
-            ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.msgOk, True, Nothing)
+            ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
     End Sub
     Private Sub btnopen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnopen.Click
@@ -171,8 +171,8 @@ Public Class frmSelectDatabase
             If gbSaveDatabase Then
                 ' Only Yes saves through the content form at goFormsArray(3). No and Cancel both
                 ' go on with the switch.
-                Select Case ShowMsg(geMessageStrings.SAVEFILE, DI5_MessageBox.frmMessage.Msg_IconType.msgInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.msgYesNoCancel, True, Nothing)
-                    Case DI5_MessageBox.frmMessage.Msg_Buttons.msgYes
+                Select Case ShowMsg(geMessageStrings.SAVEFILE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing)
+                    Case DI5_MessageBox.frmMessage.Msg_Buttons.Yes
                         DirectCast(goFormsArray(3), frmContent).SaveTempChanges()
                         DirectCast(goFormsArray(3), frmContent).UpdateOriginalFile()
                         DirectCast(goFormsArray(3), frmContent).saveChanges(False)
@@ -190,7 +190,7 @@ Public Class frmSelectDatabase
             ' The file must pass IsDevInfo5Database. Otherwise the selection is cleared and the
             ' user must pick again.
             If IsDevInfo5Database(cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) = False Then
-                ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.msgOk, True, Nothing)
+                ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 DI5_SelectionList.diprop_ClearSelectedItems = True
                 gbMainDBChanged = True
                 Exit Sub
@@ -243,7 +243,7 @@ Public Class frmSelectDatabase
                     goDE_DB.ExecuteNonQuery(goDE_Queries.User_ClearLogoutTime(giUser_Nid, SelectedOnlineDbTag.Replace("_", "")))
                     Return True
                 Else
-                    ShowMsg(geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.msgOk, True, Nothing)
+                    ShowMsg(geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     .Close()
                     Return False
                 End If
@@ -266,7 +266,7 @@ Public Class frmSelectDatabase
             gbMainDBChanged = True
             Return True
         Else
-            ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.msgInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.msgOk, True, Nothing)
+            ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
     End Function
@@ -274,11 +274,11 @@ Public Class frmSelectDatabase
     Private Function ResetOnlineDBObjects() As Boolean
         ' Exit Function here returns False, the Boolean default.
         If UserNameInPanel.Length = 0 OrElse PwdInPanel.Length = 0 Then
-            ShowMsg(geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.msgInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.msgOk, True, Nothing)
+            ShowMsg(geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Function
         End If
         If SelectedOnlineConn.Length <= 0 Then
-            ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.msgInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.msgOk, True, Nothing)
+            ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Function
         End If
         ' The comparison ignores case. When offline, gsDBFilepath holds the temp copy path, so

@@ -66,7 +66,7 @@ Public Class frmTopics
 
         ' Moving forward needs a selected topic; Previous does not check.
         If ucDI5SelectionList.diprop_GetSelectedItems.Length = 0 Then
-            AppGeneral.ShowMsg(AppGeneral.geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Info, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return
         End If
         AppGeneral.FindAndDisplayThisAppForm(AppGeneral.GetNavigationForm(AppGeneral.gsFormsArray, Me.Name, "NEXT"))
@@ -93,7 +93,7 @@ Public Class frmTopics
                 AppGeneral.FindAndDisplayThisAppForm(sFormName)
             Else
                 If ucDI5SelectionList.diprop_GetSelectedItems.Length = 0 Then
-                    AppGeneral.ShowMsg(AppGeneral.geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Info, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    AppGeneral.ShowMsg(AppGeneral.geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     ' Puts the bar back on this step after refusing the change.
                     ucDI5NavigationBar.diprop_SelectedItem = Me.Name
                     Return
@@ -173,7 +173,7 @@ Public Class frmTopics
             ' Reloads even after a failed update so the list matches the database.
             loadTopics()
         Else
-            AppGeneral.ShowMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Info, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
     End Sub
 
@@ -187,7 +187,7 @@ Public Class frmTopics
             AppGeneral.InsertTopicInDB(sTopic, "", "")
             loadTopics()
         Else
-            AppGeneral.ShowMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Info, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
     End Sub
 

@@ -290,7 +290,7 @@ Module AppGeneral
             goFrmMain.Cursor = Cursors.WaitCursor
             Application.Exit()
         Else
-            If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.msg_Icon_Question, frmMessage.Msg_ButtonType.msg_btn_YesNo, True) = frmMessage.Msg_Buttons.msg_btn_YES Then
+            If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True) = frmMessage.Msg_Buttons.Yes Then
                 goFrmMain.Cursor = Cursors.WaitCursor
                 Application.Exit()
             End If
@@ -480,7 +480,7 @@ Module AppGeneral
 #Region "error handeling: public"
 
     Sub ShowErrorMessage(ByVal ex As System.Exception)
-        ShowMsg(MessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.msg_Icon_error, frmMessage.Msg_ButtonType.msg_btnRepMail, False, ex)
+        ShowMsg(MessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
 
 #End Region
@@ -488,7 +488,7 @@ Module AppGeneral
 #Region "show message: public"
 
 
-    Function ShowMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As frmMessage.Msg_IconType = frmMessage.Msg_IconType.msg_Icon_None, Optional ByVal eButtonType As frmMessage.Msg_ButtonType = frmMessage.Msg_ButtonType.msg_Btn_OK, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As frmMessage.Msg_Buttons
+    Function ShowMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As frmMessage.Msg_IconType = frmMessage.Msg_IconType.None, Optional ByVal eButtonType As frmMessage.Msg_ButtonType = frmMessage.Msg_ButtonType.OK, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As frmMessage.Msg_Buttons
         Dim objMsgBox As New frmMessage()
         Dim bHasError As Boolean = False
         Dim sCaption As String = ""

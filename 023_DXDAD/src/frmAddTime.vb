@@ -108,7 +108,7 @@ Partial Public Class frmAddTime
             btnCancel_Click(Nothing, Nothing)
         Else
             ' The dialog stays open so the value can be corrected.
-            ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.iExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.bYesNo, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
             Exit Sub
         End If
 

@@ -101,15 +101,15 @@ Public Class frmDefault
 
 
         If cmbUnit.Text = "" Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.OKOnly, Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.None, Msg_ButtonType.OK, True, Nothing)
             cmbUnit.Focus()
             Exit Sub
         ElseIf txtTime.Text = "" Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.OKOnly, Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.None, Msg_ButtonType.OK, True, Nothing)
             txtTime.Focus()
             Exit Sub
         ElseIf txtArea.Text = "" Or txtAreaId.Text = "" Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.OKOnly, Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.None, Msg_ButtonType.OK, True, Nothing)
             txtArea.Focus()
             Exit Sub
 

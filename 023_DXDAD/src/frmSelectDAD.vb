@@ -71,7 +71,7 @@ Public Class frmSelectDAD
                 ' Going to frmDefault also needs slot 1 to pass SaveAndCheckFilename. The CType
                 ' throws InvalidCastException if that slot holds another form type.
                 If Not CType(oFormsArray(1), frmSelectTemplate).SaveAndCheckFilename(False) Then
-                    ShowMsg(MessageStrings.Select_Database, Msg_IconType.WARNING, Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Select_Database, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                     ucDI5_NavigationBar1.diprop_SelectedItem = Me.Name
                     Exit Sub
                 End If
@@ -91,7 +91,7 @@ Public Class frmSelectDAD
         If gsDADFileName <> (gsDADFilePath & "\" & ucDI5_SelectionList.diprop_GetSelectedItems) Then
             gsDADFileName = gsDADFilePath & "\" & ucDI5_SelectionList.diprop_GetSelectedItems
             If Not File.Exists(gsDADFileName) Then
-                ShowMsg(MessageStrings.Enter_FileName, Msg_IconType.WARNING, Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Enter_FileName, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                 ' On failure the stored file is cleared, so the next call re-checks, and the title
                 ' drops the old name.
                 gsDADFileName = ""

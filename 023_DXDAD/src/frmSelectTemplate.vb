@@ -221,7 +221,7 @@ Public Class frmSelectTemplate
         ElseIf Me.ucDI5_SelectionList2.diprop_GetSelectedItems = "" Then
             ' Passing bShowMsg = False suppresses the prompt, but the call still returns False.
             If bShowMsg Then
-                ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Msg_IconExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_ButtonOK, True, Nothing)
+                ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
             Return False
         End If
@@ -241,7 +241,7 @@ Public Class frmSelectTemplate
                         Return True
                     Else
                         If bShowMsg Then
-                            ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Msg_IconExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_ButtonOK, True, Nothing)
+                            ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         End If
                         Return False
                     End If

@@ -17,7 +17,7 @@ namespace DX_Import_Free_Format_XLS.Common
         /// </summary>
         public static void ShowErrorMessage(System.Exception ex)
         {
-            DIMessageBox.ShowMsg(DIMessageBox.DIMessage.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, false, ex);
+            DIMessageBox.ShowMsg(DIMessageBox.DIMessage.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, false, ex);
         }
 
 
@@ -26,7 +26,7 @@ namespace DX_Import_Free_Format_XLS.Common
         /// </summary>
         public static frmMessage.Msg_Buttons ShowMsg(DIMessage geMessageStrings)
         {
-            return ShowMsg(geMessageStrings, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, true, null);
+            return ShowMsg(geMessageStrings, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, true, null);
         }
 
         /// <summary>
@@ -34,7 +34,7 @@ namespace DX_Import_Free_Format_XLS.Common
         /// </summary>
         public static frmMessage.Msg_Buttons ShowMsg(DIMessage geMessageStrings, DI5_MessageBox.frmMessage.Msg_IconType eIconType)
         {
-            return ShowMsg(geMessageStrings, eIconType, DI5_MessageBox.frmMessage.Msg_ButtonType.OkCancel, true, null);
+            return ShowMsg(geMessageStrings, eIconType, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, true, null);
         }
 
         public static frmMessage.Msg_Buttons ShowMsg(DIMessage geMessageStrings, DI5_MessageBox.frmMessage.Msg_IconType eIconType, DI5_MessageBox.frmMessage.Msg_ButtonType eButtonType)

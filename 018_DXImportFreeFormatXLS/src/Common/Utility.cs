@@ -134,7 +134,7 @@ namespace DX_Import_Free_Format_XLS.Common
             {
                 // Only the third button counts as a confirmation; any other answer cancels the
                 // exit.
-                if (DIMessageBox.ShowMsg(DIMessageBox.DIMessage.CONFIRM_TO_EXIT, frmMessage.Msg_IconType.miYESNO, frmMessage.Msg_ButtonType._YesNo) != frmMessage.Msg_Buttons.Button_3)
+                if (DIMessageBox.ShowMsg(DIMessageBox.DIMessage.CONFIRM_TO_EXIT, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo) != frmMessage.Msg_Buttons.Yes)
                 {
                     isClose = false;
                     closeMainForm = false;

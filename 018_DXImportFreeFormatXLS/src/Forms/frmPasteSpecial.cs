@@ -109,7 +109,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             }
             else
             {
-                DIMessageBox.ShowMsg(DIMessageBox.DIMessage.INVALID_SELECTIONS, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Ok);
+                DIMessageBox.ShowMsg(DIMessageBox.DIMessage.INVALID_SELECTIONS, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK);
             }
 
         }

@@ -274,7 +274,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             //if File is not selected and opened
             if (!IsFileSelected())
             {
-                DX_Import_Free_Format_XLS.Common.DIMessageBox.ShowMsg(DX_Import_Free_Format_XLS.Common.DIMessageBox.DIMessage.SELECT_FILE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly);
+                DX_Import_Free_Format_XLS.Common.DIMessageBox.ShowMsg(DX_Import_Free_Format_XLS.Common.DIMessageBox.DIMessage.SELECT_FILE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK);
                 this.DI5_SelectionList.diprop_ClearSelectedItems = true;
                 e.Cancel = true;
                 return;

@@ -90,7 +90,7 @@ namespace DX_STATA.Classes
             //if bAskToSave, ask user to close
             if (bAskToSave)
             {
-                if (Utility.ShowMsg(MessageStrings.CONFIRM_TO_EXIT, DI5_MessageBox.frmMessage.Msg_IconType.Exclamation_image, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo)
+                if (Utility.ShowMsg(MessageStrings.CONFIRM_TO_EXIT, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo)
                      != DI5_MessageBox.frmMessage.Msg_Buttons.Yes)
                 {
                     bToClear = false;
@@ -641,7 +641,7 @@ namespace DX_STATA.Classes
 
         public static DI5_MessageBox.frmMessage.Msg_Buttons ShowMsg(MessageStrings geMessageStrings)
         {           
-            return ShowMsg(geMessageStrings, DI5_MessageBox.frmMessage.Msg_IconType.Exclamation_image, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, true, null);                   
+            return ShowMsg(geMessageStrings, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, true, null);                   
         }
 
         public static DI5_MessageBox.frmMessage.Msg_Buttons ShowMsg(MessageStrings geMessageStrings, DI5_MessageBox.frmMessage.Msg_IconType eIconType)

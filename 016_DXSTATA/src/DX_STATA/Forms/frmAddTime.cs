@@ -212,7 +212,7 @@ namespace DX_STATA.Forms
                 }
                 else
                 {
-                    Utility.ShowMsg(MessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.critical, DI5_MessageBox.frmMessage.Msg_ButtonType.ok);
+                    Utility.ShowMsg(MessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK);
                 }
             }
 

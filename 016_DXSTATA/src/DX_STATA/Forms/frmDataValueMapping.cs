@@ -186,7 +186,7 @@ namespace DX_STATA.Forms
                     this.Close();
                 }
                 else
-                    Utility.ShowMsg(MessageStrings.INVALID_VALUE, frmMessage.Msg_IconType.ErrorMessage, frmMessage.Msg_ButtonType.onlyOk);
+                    Utility.ShowMsg(MessageStrings.INVALID_VALUE, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK);
             }
             catch (Exception)
             {

@@ -269,7 +269,7 @@ namespace DX_STATA.Forms
             // returning false.
             if (ucDI5SelectionList.diprop_GetSelectedItems.Length == 0)
             {
-                Utility.ShowMsg(MessageStrings.ENTER_FILENAME, DI5_MessageBox.frmMessage.Msg_IconType.Message_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgBox_OK);
+                Utility.ShowMsg(MessageStrings.ENTER_FILENAME, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK);
 
                 // Reselecting this form in the navigation bar undoes the pending jump chosen in
                 // the Goto list, so the bar keeps pointing at the step still shown.
