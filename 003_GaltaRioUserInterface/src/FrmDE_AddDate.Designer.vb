@@ -29,11 +29,11 @@ Partial Public Class FrmDE_AddDate
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(FrmDE_AddDate))
-        Me.PnlDateEntry = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlDateEntry = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.AxMaskEdBox = New AxMSMask.AxMaskEdBox
         Me.LblFormat = New System.Windows.Forms.Label
         Me.CmbFormat = New System.Windows.Forms.ComboBox
-        Me.PnlDateButtons = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlDateButtons = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.BtnApply = New System.Windows.Forms.Button
         Me.BtnCancel = New System.Windows.Forms.Button
         Me.BtnOk = New System.Windows.Forms.Button

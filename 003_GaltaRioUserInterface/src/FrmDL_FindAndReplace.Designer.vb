@@ -1,5 +1,5 @@
 Partial Class FrmDL_FindAndReplace
-	Inherits GaltaRio.Lib.DI_LibBAL.UI.RTLForm
+	Inherits GaltaRio.UserInterface.RTLForm
 
 	'Form overrides dispose to clean up the component list.
 	Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -17,7 +17,7 @@ Partial Class FrmDL_FindAndReplace
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.  
 	'Do not modify it using the code editor.
-	Friend WithEvents Panel2 As GaltaRio.Lib.DI_LibBAL.UI.RTLPanel
+	Friend WithEvents Panel2 As GaltaRio.Lib.DI_LibRTL.RTLPanel
 	Friend WithEvents btnReplaceAll As System.Windows.Forms.Button
 	Friend WithEvents btnFindAll As System.Windows.Forms.Button
 	Friend WithEvents btnClose As System.Windows.Forms.Button
@@ -32,14 +32,14 @@ Partial Class FrmDL_FindAndReplace
 	Friend WithEvents chkBoxWholeWord As System.Windows.Forms.CheckBox
 	Friend WithEvents chkBoxMatchCase As System.Windows.Forms.CheckBox
 	Friend WithEvents lblReplaceWith As System.Windows.Forms.Label
-	Friend WithEvents oDL_StBar As GaltaRio.Lib.DI_LibBAL.UI.RTLStatusBar
+	Friend WithEvents oDL_StBar As GaltaRio.Lib.DI_LibRTL.RTLStatusBar
 	Friend WithEvents chkBoxWordOnly As System.Windows.Forms.CheckBox
 	Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
 
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
            Me.components = New System.ComponentModel.Container
            Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(FrmDL_FindAndReplace))
-           Me.Panel2 = New GaltaRio.Lib.DI_LibBAL.UI.RTLPanel
+           Me.Panel2 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
            Me.btnReplaceAll = New System.Windows.Forms.Button
            Me.btnFindAll = New System.Windows.Forms.Button
            Me.btnClose = New System.Windows.Forms.Button
@@ -54,7 +54,7 @@ Partial Class FrmDL_FindAndReplace
            Me.rdBtnSrcLang = New System.Windows.Forms.RadioButton
            Me.chkBoxWholeWord = New System.Windows.Forms.CheckBox
            Me.chkBoxMatchCase = New System.Windows.Forms.CheckBox
-           Me.oDL_StBar = New GaltaRio.Lib.DI_LibBAL.UI.RTLStatusBar
+           Me.oDL_StBar = New GaltaRio.Lib.DI_LibRTL.RTLStatusBar
            Me.chkBoxWordOnly = New System.Windows.Forms.CheckBox
            Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
            Me.Panel2.SuspendLayout()

@@ -31,14 +31,14 @@ Partial Public Class frmDCR_TargetDB
     'Do not modify it using the code editor.
     Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
     Friend WithEvents FolderBrowserDialog As System.Windows.Forms.FolderBrowserDialog
-    Friend WithEvents PnlTop As DevInfo.RTLPanel
-    Friend WithEvents PnlMain As DevInfo.RTLPanel
-    Friend WithEvents PnlSelectPath As DevInfo.RTLPanel
+    Friend WithEvents PnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PnlSelectPath As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents btnopen As System.Windows.Forms.Button
     Friend WithEvents cmbFilePath As System.Windows.Forms.ComboBox
-    Friend WithEvents PnlSelectedFile As DevInfo.RTLPanel
+    Friend WithEvents PnlSelectedFile As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_SelectionList As DI5_SelectionList.DI5_SelectionList
-    Friend WithEvents Pnltopbarbottom As DevInfo.RTLPanel
+    Friend WithEvents Pnltopbarbottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Private bCombofilled As Boolean
@@ -50,14 +50,14 @@ Partial Public Class frmDCR_TargetDB
     Private Sub InitializeComponent()
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar()
         Me.FolderBrowserDialog = New System.Windows.Forms.FolderBrowserDialog()
-        Me.PnlTop = New DevInfo.RTLPanel()
+        Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar()
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar()
-        Me.Pnltopbarbottom = New DevInfo.RTLPanel()
-        Me.PnlMain = New DevInfo.RTLPanel()
-        Me.PnlSelectedFile = New DevInfo.RTLPanel()
+        Me.Pnltopbarbottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.PnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.PnlSelectedFile = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.DI5_SelectionList = New DI5_SelectionList.DI5_SelectionList()
-        Me.PnlSelectPath = New DevInfo.RTLPanel()
+        Me.PnlSelectPath = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.btnopen = New System.Windows.Forms.Button()
         Me.cmbFilePath = New System.Windows.Forms.ComboBox()
         Me.PnlTop.SuspendLayout()

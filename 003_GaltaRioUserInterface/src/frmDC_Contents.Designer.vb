@@ -29,7 +29,7 @@ Partial Class frmDC_Contents
     Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents TabControl1 As GaltaRio.UserInterface.RTLTabControl
+    Friend WithEvents TabControl1 As GaltaRio.Lib.DI_LibRTL.RTLTabControl
     Friend WithEvents cmdTour As System.Windows.Forms.Button
     Friend WithEvents lstVew_Tour As GaltaRio.UserInterface.RTLListView
     Friend WithEvents cmdHelp As System.Windows.Forms.Button
@@ -46,15 +46,15 @@ Partial Class frmDC_Contents
     Friend WithEvents tb_database As GaltaRio.UserInterface.RTLTabPage
     Friend WithEvents tb_maps As GaltaRio.UserInterface.RTLTabPage
     Friend WithEvents tb_gallery As GaltaRio.UserInterface.RTLTabPage
-    Friend WithEvents Pnl_tb1 As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents RtlPanel1 As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents RtlPanel2 As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents RtlPanel3 As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents RtlPanel4 As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents RtlPanel5 As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents RtlPanel6 As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents RtlPanel7 As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents pnl_tb9 As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents Pnl_tb1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents RtlPanel1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents RtlPanel2 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents RtlPanel3 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents RtlPanel4 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents RtlPanel5 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents RtlPanel6 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents RtlPanel7 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnl_tb9 As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents lstVew_PresName As GaltaRio.UserInterface.RTLListView
     Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
     Friend WithEvents cmdPresFile As System.Windows.Forms.Button
@@ -73,14 +73,14 @@ Partial Class frmDC_Contents
     Friend WithEvents cmdDel_Tour As System.Windows.Forms.Button
     Friend WithEvents cmdDel_Map As System.Windows.Forms.Button
     Friend WithEvents cmdDel_Gallery As System.Windows.Forms.Button
-    Friend WithEvents PnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents PnlToolBarBottom As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents pnlMain As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlToolBarBottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents tb_buttons As System.Windows.Forms.TabPage
-    Friend WithEvents RtlPanel8 As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents RtlPanel8 As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents moUltraGrid As Infragistics.Win.UltraWinGrid.UltraGrid
     Friend WithEvents cmdAddButton As System.Windows.Forms.Button
     Friend WithEvents cmdNewHomeButton As System.Windows.Forms.Button
@@ -100,63 +100,63 @@ Partial Class frmDC_Contents
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim Appearance15 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
-        Me.TabControl1 = New GaltaRio.UserInterface.RTLTabControl
+        Me.TabControl1 = New GaltaRio.Lib.DI_LibRTL.RTLTabControl
         Me.tb_database = New GaltaRio.UserInterface.RTLTabPage
-        Me.Pnl_tb1 = New GaltaRio.UserInterface.RTLPanel
+        Me.Pnl_tb1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdDel_database = New System.Windows.Forms.Button
         Me.lstVew_Database = New GaltaRio.UserInterface.RTLListView
         Me.ColumnHeader9 = New System.Windows.Forms.ColumnHeader
         Me.cmdDatabase = New System.Windows.Forms.Button
         Me.tb_link = New GaltaRio.UserInterface.RTLTabPage
-        Me.RtlPanel7 = New GaltaRio.UserInterface.RTLPanel
+        Me.RtlPanel7 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdDel_Link = New System.Windows.Forms.Button
         Me.lstVew_link = New GaltaRio.UserInterface.RTLListView
         Me.ColumnHeader6 = New System.Windows.Forms.ColumnHeader
         Me.cmdlink = New System.Windows.Forms.Button
         Me.tb_organisation = New GaltaRio.UserInterface.RTLTabPage
-        Me.RtlPanel6 = New GaltaRio.UserInterface.RTLPanel
+        Me.RtlPanel6 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdDel_Org = New System.Windows.Forms.Button
         Me.lstVew_Org = New GaltaRio.UserInterface.RTLListView
         Me.ColumnHeader5 = New System.Windows.Forms.ColumnHeader
         Me.cmdOrgnisation = New System.Windows.Forms.Button
         Me.tb_product = New GaltaRio.UserInterface.RTLTabPage
-        Me.RtlPanel5 = New GaltaRio.UserInterface.RTLPanel
+        Me.RtlPanel5 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdDel_Product = New System.Windows.Forms.Button
         Me.lstVew_Product = New GaltaRio.UserInterface.RTLListView
         Me.ColumnHeader4 = New System.Windows.Forms.ColumnHeader
         Me.cmdProduct = New System.Windows.Forms.Button
         Me.tb_sound = New GaltaRio.UserInterface.RTLTabPage
-        Me.RtlPanel4 = New GaltaRio.UserInterface.RTLPanel
+        Me.RtlPanel4 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdDel_Sound = New System.Windows.Forms.Button
         Me.lstVew_Sound = New GaltaRio.UserInterface.RTLListView
         Me.ColumnHeader3 = New System.Windows.Forms.ColumnHeader
         Me.cmdSound = New System.Windows.Forms.Button
         Me.tb_help = New GaltaRio.UserInterface.RTLTabPage
-        Me.RtlPanel3 = New GaltaRio.UserInterface.RTLPanel
+        Me.RtlPanel3 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdDel_Help = New System.Windows.Forms.Button
         Me.lstVew_Help = New GaltaRio.UserInterface.RTLListView
         Me.ColumnHeader1 = New System.Windows.Forms.ColumnHeader
         Me.cmdHelp = New System.Windows.Forms.Button
         Me.tb_maps = New GaltaRio.UserInterface.RTLTabPage
-        Me.RtlPanel1 = New GaltaRio.UserInterface.RTLPanel
+        Me.RtlPanel1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdDel_Map = New System.Windows.Forms.Button
         Me.lstVew_Map = New GaltaRio.UserInterface.RTLListView
         Me.ColumnHeader8 = New System.Windows.Forms.ColumnHeader
         Me.cmdMap = New System.Windows.Forms.Button
         Me.Tb_tour = New GaltaRio.UserInterface.RTLTabPage
-        Me.RtlPanel2 = New GaltaRio.UserInterface.RTLPanel
+        Me.RtlPanel2 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdDel_Tour = New System.Windows.Forms.Button
         Me.lstVew_Tour = New GaltaRio.UserInterface.RTLListView
         Me.ColumnHeader2 = New System.Windows.Forms.ColumnHeader
         Me.cmdTour = New System.Windows.Forms.Button
         Me.tb_gallery = New GaltaRio.UserInterface.RTLTabPage
-        Me.pnl_tb9 = New GaltaRio.UserInterface.RTLPanel
+        Me.pnl_tb9 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdDel_Gallery = New System.Windows.Forms.Button
         Me.cmdPresFile = New System.Windows.Forms.Button
         Me.lstVew_PresName = New GaltaRio.UserInterface.RTLListView
         Me.ColumnHeader7 = New System.Windows.Forms.ColumnHeader
         Me.tb_buttons = New System.Windows.Forms.TabPage
-        Me.RtlPanel8 = New GaltaRio.UserInterface.RTLPanel
+        Me.RtlPanel8 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.picDown = New System.Windows.Forms.PictureBox
         Me.picUp = New System.Windows.Forms.PictureBox
         Me.cmdUrlBrowse = New System.Windows.Forms.Button
@@ -171,11 +171,11 @@ Partial Class frmDC_Contents
         Me.lblText = New System.Windows.Forms.Label
         Me.moUltraGrid = New Infragistics.Win.UltraWinGrid.UltraGrid
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.PnlTop = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.PnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel
-        Me.pnlMain = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.Button1 = New System.Windows.Forms.Button
         Me.TextBox2 = New System.Windows.Forms.TextBox

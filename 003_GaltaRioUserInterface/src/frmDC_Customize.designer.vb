@@ -14,15 +14,15 @@ Partial Class frmDC_Customize
 	'Required by the Windows Form Designer
 	Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents TabControl1 As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabControl
-    Friend WithEvents tb_General As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
-    Friend WithEvents tb_group1 As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
-    Friend WithEvents tb_Group2 As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
-    Friend WithEvents tb_Group3 As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
-    Friend WithEvents tb_Group4 As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
-    Friend WithEvents tb_Group5 As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
-    Friend WithEvents tb_Group6 As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
-    Friend WithEvents tb_Group7 As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
+    Friend WithEvents TabControl1 As GaltaRio.Lib.DI_LibRTL.RTLTabControl
+    Friend WithEvents tb_General As GaltaRio.UserInterface.RTLTabPage
+    Friend WithEvents tb_group1 As GaltaRio.UserInterface.RTLTabPage
+    Friend WithEvents tb_Group2 As GaltaRio.UserInterface.RTLTabPage
+    Friend WithEvents tb_Group3 As GaltaRio.UserInterface.RTLTabPage
+    Friend WithEvents tb_Group4 As GaltaRio.UserInterface.RTLTabPage
+    Friend WithEvents tb_Group5 As GaltaRio.UserInterface.RTLTabPage
+    Friend WithEvents tb_Group6 As GaltaRio.UserInterface.RTLTabPage
+    Friend WithEvents tb_Group7 As GaltaRio.UserInterface.RTLTabPage
     Friend WithEvents cmdOk As System.Windows.Forms.Button
     Friend WithEvents lbl_FlashBgImage As System.Windows.Forms.Label
     Friend WithEvents PictBx_flashBgImg As System.Windows.Forms.PictureBox
@@ -71,54 +71,54 @@ Partial Class frmDC_Customize
     Friend WithEvents PictBx_a7 As System.Windows.Forms.PictureBox
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.TabControl1 = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabControl
-        Me.tb_General = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
+        Me.TabControl1 = New GaltaRio.Lib.DI_LibRTL.RTLTabControl
+        Me.tb_General = New GaltaRio.UserInterface.RTLTabPage
         Me.Label17 = New System.Windows.Forms.Label
         Me.PictBx_flashBgImg = New System.Windows.Forms.PictureBox
         Me.lbl_FlashBgImage = New System.Windows.Forms.Label
-        Me.tb_group1 = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
+        Me.tb_group1 = New GaltaRio.UserInterface.RTLTabPage
         Me.Label1 = New System.Windows.Forms.Label
         Me.PictBx_e1 = New System.Windows.Forms.PictureBox
         Me.PictBx_d1 = New System.Windows.Forms.PictureBox
         Me.PictBx_c1 = New System.Windows.Forms.PictureBox
         Me.PictBx_b1 = New System.Windows.Forms.PictureBox
         Me.PictBx_a1 = New System.Windows.Forms.PictureBox
-        Me.tb_Group2 = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
+        Me.tb_Group2 = New GaltaRio.UserInterface.RTLTabPage
         Me.Label2 = New System.Windows.Forms.Label
         Me.PictBx_e2 = New System.Windows.Forms.PictureBox
         Me.PictBx_d2 = New System.Windows.Forms.PictureBox
         Me.PictBx_c2 = New System.Windows.Forms.PictureBox
         Me.PictBx_b2 = New System.Windows.Forms.PictureBox
         Me.PictBx_a2 = New System.Windows.Forms.PictureBox
-        Me.tb_Group3 = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
+        Me.tb_Group3 = New GaltaRio.UserInterface.RTLTabPage
         Me.Label3 = New System.Windows.Forms.Label
         Me.PictBx_e3 = New System.Windows.Forms.PictureBox
         Me.PictBx_d3 = New System.Windows.Forms.PictureBox
         Me.PictBx_c3 = New System.Windows.Forms.PictureBox
         Me.PictBx_b3 = New System.Windows.Forms.PictureBox
         Me.PictBx_a3 = New System.Windows.Forms.PictureBox
-        Me.tb_Group4 = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
+        Me.tb_Group4 = New GaltaRio.UserInterface.RTLTabPage
         Me.Label4 = New System.Windows.Forms.Label
         Me.PictBx_e4 = New System.Windows.Forms.PictureBox
         Me.PictBx_d4 = New System.Windows.Forms.PictureBox
         Me.PictBx_c4 = New System.Windows.Forms.PictureBox
         Me.PictBx_b4 = New System.Windows.Forms.PictureBox
         Me.PictBx_a4 = New System.Windows.Forms.PictureBox
-        Me.tb_Group5 = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
+        Me.tb_Group5 = New GaltaRio.UserInterface.RTLTabPage
         Me.Label5 = New System.Windows.Forms.Label
         Me.PictBx_e5 = New System.Windows.Forms.PictureBox
         Me.PictBx_d5 = New System.Windows.Forms.PictureBox
         Me.PictBx_c5 = New System.Windows.Forms.PictureBox
         Me.PictBx_b5 = New System.Windows.Forms.PictureBox
         Me.PictBx_a5 = New System.Windows.Forms.PictureBox
-        Me.tb_Group6 = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
+        Me.tb_Group6 = New GaltaRio.UserInterface.RTLTabPage
         Me.Label6 = New System.Windows.Forms.Label
         Me.PictBx_e6 = New System.Windows.Forms.PictureBox
         Me.PictBx_d6 = New System.Windows.Forms.PictureBox
         Me.PictBx_c6 = New System.Windows.Forms.PictureBox
         Me.PictBx_b6 = New System.Windows.Forms.PictureBox
         Me.PictBx_a6 = New System.Windows.Forms.PictureBox
-        Me.tb_Group7 = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLTabPage
+        Me.tb_Group7 = New GaltaRio.UserInterface.RTLTabPage
         Me.Label7 = New System.Windows.Forms.Label
         Me.PictBx_e7 = New System.Windows.Forms.PictureBox
         Me.PictBx_d7 = New System.Windows.Forms.PictureBox

@@ -93,7 +93,7 @@ Partial Class frmDC_HomeFlash
         Me.components = New System.ComponentModel.Container
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmDC_HomeFlash))
         Me.AxShockwaveFlash1 = New AxShockwaveFlashObjects.AxShockwaveFlash
-        Me.TabControl1 = New GaltaRio.UserInterface.RTLTabControl
+        Me.TabControl1 = New GaltaRio.Lib.DI_LibRTL.RTLTabControl
         Me.tb_General = New GaltaRio.UserInterface.RTLTabPage
         Me.PictBx_flashBgImg = New System.Windows.Forms.PictureBox
         Me.Label17 = New System.Windows.Forms.Label
@@ -156,11 +156,11 @@ Partial Class frmDC_HomeFlash
         Me.PictBx_a7 = New System.Windows.Forms.PictureBox
         Me.lblFlashFile = New System.Windows.Forms.Label
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.PnlTop = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.PnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel
-        Me.PnlMain = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.PnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         CType(Me.AxShockwaveFlash1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabControl1.SuspendLayout()

@@ -31,15 +31,15 @@ Partial Class frmDC_HomePageDevInfo
     Friend WithEvents PictBx_ProdImg As System.Windows.Forms.PictureBox
     Friend WithEvents lblSetProdImg As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents PnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents PnlToolBarBottom As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents PnlMain As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlToolBarBottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents txtProdImg As System.Windows.Forms.TextBox
     Friend WithEvents cmdProdImg As System.Windows.Forms.Button
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-    Friend WithEvents pnl As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnl As GaltaRio.Lib.DI_LibRTL.RTLPanel
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -60,12 +60,12 @@ Partial Class frmDC_HomePageDevInfo
         Me.PictBx_RightImg = New System.Windows.Forms.PictureBox
         Me.PictBx_LeftImg = New System.Windows.Forms.PictureBox
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.PnlTop = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.PnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel
-        Me.PnlMain = New GaltaRio.UserInterface.RTLPanel
-        Me.pnl = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.PnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnl = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdProdImg = New System.Windows.Forms.Button
         Me.txtProdImg = New System.Windows.Forms.TextBox
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)

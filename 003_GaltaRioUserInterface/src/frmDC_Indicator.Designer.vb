@@ -47,7 +47,7 @@ Partial Class frmDC_Indicator
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.lbl_SelectIndicator = New System.Windows.Forms.Label
-        Me.Panel1 = New GaltaRio.UserInterface.RTLPanel
+        Me.Panel1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.optSource = New System.Windows.Forms.RadioButton
         Me.optCF = New System.Windows.Forms.RadioButton
         Me.optGoal = New System.Windows.Forms.RadioButton
@@ -65,11 +65,11 @@ Partial Class frmDC_Indicator
         Me.optTheme = New System.Windows.Forms.RadioButton
         Me.chkShowIUS = New System.Windows.Forms.CheckBox
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.PnlTop = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.PnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel
-        Me.PnlMain = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.PnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.Panel1.SuspendLayout()
         Me.PnlTop.SuspendLayout()
         Me.PnlMain.SuspendLayout()

@@ -36,11 +36,11 @@ Partial Class frmDC_Language
         Me.Col_Language = New System.Windows.Forms.ColumnHeader
         Me.Col_Default = New System.Windows.Forms.ColumnHeader
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.PnlTop = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.PnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel
-        Me.PnlMain = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.PnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.PnlTop.SuspendLayout()
         Me.PnlMain.SuspendLayout()
@@ -320,10 +320,10 @@ Partial Class frmDC_Language
     Friend WithEvents Col_Default As System.Windows.Forms.ColumnHeader
     Friend WithEvents cmdDefaultLang As System.Windows.Forms.Button
     Friend WithEvents cmdDelLng As System.Windows.Forms.Button
-    Friend WithEvents PnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents PnlToolBarBottom As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents PnlMain As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlToolBarBottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
 End Class

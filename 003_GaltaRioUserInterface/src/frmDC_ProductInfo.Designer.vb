@@ -36,11 +36,11 @@ Partial Public Class frmDC_ProductInfo
     Friend WithEvents PictBx_ProdBannerImg As System.Windows.Forms.PictureBox
     Friend WithEvents lblProdBannerImg As System.Windows.Forms.Label
     Friend WithEvents txtProductName As System.Windows.Forms.TextBox
-    Friend WithEvents PnlTop As GaltaRio.Lib.DI_LibDAL.Utility.RTLPanel
+    Friend WithEvents PnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents PnlToolBarBottom As GaltaRio.Lib.DI_LibDAL.Utility.RTLPanel
-    Friend WithEvents PnlMain As GaltaRio.Lib.DI_LibDAL.Utility.RTLPanel
+    Friend WithEvents PnlToolBarBottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents chkClassicVewAval As System.Windows.Forms.CheckBox
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -63,11 +63,11 @@ Partial Public Class frmDC_ProductInfo
         Me.lblProductName = New System.Windows.Forms.Label
         Me.txtProductName = New System.Windows.Forms.TextBox
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.PnlTop = New GaltaRio.Lib.DI_LibDAL.Utility.RTLPanel
+        Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.PnlToolBarBottom = New GaltaRio.Lib.DI_LibDAL.Utility.RTLPanel
-        Me.PnlMain = New GaltaRio.Lib.DI_LibDAL.Utility.RTLPanel
+        Me.PnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.PnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.chkClassicVewAval = New System.Windows.Forms.CheckBox
         Me.PnlTop.SuspendLayout()
         Me.PnlMain.SuspendLayout()

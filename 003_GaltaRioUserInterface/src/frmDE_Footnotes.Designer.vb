@@ -27,10 +27,10 @@ Partial Class frmDE_Footnotes
     Friend WithEvents pnlSelTop As RTLPanel
     Friend WithEvents btnSelRemoveHighlighted As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents lblPanSel As DI5_LabelPanel.DI5_LabelPanel
-    Friend WithEvents RtlPanel2 As DI5_SelectionList.RTLPanel
-    Friend WithEvents RtlPanel3 As DI5_SelectionList.RTLPanel
-    Friend WithEvents RtlPanel4 As DI5_SelectionList.RTLPanel
-    Friend WithEvents pnlAvlTop As DI5_SelectionList.RTLPanel
+    Friend WithEvents RtlPanel2 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents RtlPanel3 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents RtlPanel4 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlAvlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents lstAvl As RTLListView
     Friend WithEvents lblPanAvl As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents btnAvlSelHighlite As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
@@ -60,11 +60,11 @@ Partial Class frmDE_Footnotes
         Me.pnlSelTop = New RTLPanel()
         Me.btnSelRemoveHighlighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.lblPanSel = New DI5_LabelPanel.DI5_LabelPanel()
-        Me.RtlPanel2 = New DI5_SelectionList.RTLPanel()
+        Me.RtlPanel2 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.lstAvl = New RTLListView()
-        Me.RtlPanel3 = New DI5_SelectionList.RTLPanel()
-        Me.RtlPanel4 = New DI5_SelectionList.RTLPanel()
-        Me.pnlAvlTop = New DI5_SelectionList.RTLPanel()
+        Me.RtlPanel3 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.RtlPanel4 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.pnlAvlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.btnAvlSelHighlite = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.lblPanAvl = New DI5_LabelPanel.DI5_LabelPanel()
         Me.pnlBottom = New RTLPanel()

@@ -15,14 +15,14 @@ Partial Public Class frmDE_Indicator
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
-    Friend WithEvents SpltTree As Devinfo.UserInterface.RTLSplitter
-    Friend WithEvents pnlAvlTop As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents pnlTree As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents pnlAvl As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents pnlSel As Devinfo.UserInterface.RTLPanel
+    Friend WithEvents SpltTree As GaltaRio.Lib.DI_LibRTL.RTLSplitter
+    Friend WithEvents pnlAvlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlTree As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlAvl As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlSel As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents btnAvlSelAll As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-    Friend WithEvents pnlPaging As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents pnlPageStatus As Devinfo.UserInterface.RTLPanel
+    Friend WithEvents pnlPaging As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlPageStatus As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents imgPrevious As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents imgFirst As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents cmbPages As System.Windows.Forms.ComboBox
@@ -41,79 +41,79 @@ Partial Public Class frmDE_Indicator
     Friend WithEvents lblGoal As System.Windows.Forms.Label
     Friend WithEvents lblsepGoal As System.Windows.Forms.Label
     Friend WithEvents lblSector As System.Windows.Forms.Label
-    Friend WithEvents pnlClassification As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents lstAvl As Devinfo.UserInterface.RTLListView
-    Friend WithEvents SpltSel As Devinfo.UserInterface.RTLSplitter
-    Friend WithEvents pnlTreeTop As Devinfo.UserInterface.RTLPanel
+    Friend WithEvents pnlClassification As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents lstAvl As GaltaRio.UserInterface.RTLListView
+    Friend WithEvents SpltSel As GaltaRio.Lib.DI_LibRTL.RTLSplitter
+    Friend WithEvents pnlTreeTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents btnIUS As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnTrSelAll As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnTrAutoselect As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents lblPanAvl As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents lblPanTreeHeader As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents lblPagecount As System.Windows.Forms.Label
-    Friend WithEvents Panel1 As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents pnlAvlPagingSeperator As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents pnlTreeGrad2 As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents pnlTreeGrad1 As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents pnlAvlGrad1 As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents pnlAvlGrad2 As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents pnlTop As Devinfo.UserInterface.RTLPanel
+    Friend WithEvents Panel1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlAvlPagingSeperator As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlTreeGrad2 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlTreeGrad1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlAvlGrad1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlAvlGrad2 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
-    Friend WithEvents pnlToolBarBottom As Devinfo.UserInterface.RTLPanel
+    Friend WithEvents pnlToolBarBottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents btnAvlSelHighlighted As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnavlautoselect As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlSelGrad2 As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents pnlSelGrad1 As Devinfo.UserInterface.RTLPanel
-    Friend WithEvents lstSel As Devinfo.UserInterface.RTLListView
-    Friend WithEvents pnlSelTop As Devinfo.UserInterface.RTLPanel
+    Friend WithEvents pnlSelGrad2 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlSelGrad1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents lstSel As GaltaRio.UserInterface.RTLListView
+    Friend WithEvents pnlSelTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents lblPanSel As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents btnSelRemoveHighlighted As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnselremoveall As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-    Friend WithEvents PnlCaption As Devinfo.UserInterface.RTLPanel
+    Friend WithEvents PnlCaption As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents pnlPageCount As Devinfo.UserInterface.RTLPanel
+    Friend WithEvents pnlPageCount As GaltaRio.Lib.DI_LibRTL.RTLPanel
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmDE_Indicator))
-        Me.pnlTree = New GaltaRio.UserInterface.RTLPanel()
-        Me.pnlTreeGrad2 = New GaltaRio.UserInterface.RTLPanel()
-        Me.pnlTreeGrad1 = New GaltaRio.UserInterface.RTLPanel()
-        Me.pnlTreeTop = New GaltaRio.UserInterface.RTLPanel()
+        Me.pnlTree = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.pnlTreeGrad2 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.pnlTreeGrad1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.pnlTreeTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.lblPanTreeHeader = New DI5_LabelPanel.DI5_LabelPanel()
         Me.btnIUS = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.btnTrSelAll = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.btnTrAutoselect = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
-        Me.SpltTree = New GaltaRio.UserInterface.RTLSplitter()
-        Me.pnlAvl = New GaltaRio.UserInterface.RTLPanel()
-        Me.pnlAvlGrad2 = New GaltaRio.UserInterface.RTLPanel()
-        Me.pnlAvlGrad1 = New GaltaRio.UserInterface.RTLPanel()
+        Me.SpltTree = New GaltaRio.Lib.DI_LibRTL.RTLSplitter()
+        Me.pnlAvl = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.pnlAvlGrad2 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.pnlAvlGrad1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.lstAvl = New GaltaRio.UserInterface.RTLListView()
-        Me.pnlPaging = New GaltaRio.UserInterface.RTLPanel()
-        Me.pnlAvlPagingSeperator = New GaltaRio.UserInterface.RTLPanel()
-        Me.Panel1 = New GaltaRio.UserInterface.RTLPanel()
+        Me.pnlPaging = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.pnlAvlPagingSeperator = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.Panel1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.lblPagecount = New System.Windows.Forms.Label()
-        Me.pnlPageStatus = New GaltaRio.UserInterface.RTLPanel()
+        Me.pnlPageStatus = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.imgNext = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.imgLast = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.imgPrevious = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.imgFirst = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.cmbPages = New System.Windows.Forms.ComboBox()
-        Me.pnlAvlTop = New GaltaRio.UserInterface.RTLPanel()
+        Me.pnlAvlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.btnAvlSelHighlighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.lblPanAvl = New DI5_LabelPanel.DI5_LabelPanel()
         Me.btnAvlSelAll = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.btnavlautoselect = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
-        Me.pnlSel = New GaltaRio.UserInterface.RTLPanel()
-        Me.pnlSelGrad2 = New GaltaRio.UserInterface.RTLPanel()
-        Me.pnlSelGrad1 = New GaltaRio.UserInterface.RTLPanel()
+        Me.pnlSel = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.pnlSelGrad2 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.pnlSelGrad1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.lstSel = New GaltaRio.UserInterface.RTLListView()
-        Me.pnlSelTop = New GaltaRio.UserInterface.RTLPanel()
+        Me.pnlSelTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.lblPanSel = New DI5_LabelPanel.DI5_LabelPanel()
         Me.btnSelRemoveHighlighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.btnselremoveall = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
-        Me.pnlTop = New GaltaRio.UserInterface.RTLPanel()
+        Me.pnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar()
-        Me.pnlClassification = New GaltaRio.UserInterface.RTLPanel()
+        Me.pnlClassification = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.lblConvention = New System.Windows.Forms.Label()
         Me.lblsepConvention = New System.Windows.Forms.Label()
         Me.lblInstitution = New System.Windows.Forms.Label()
@@ -127,12 +127,12 @@ Partial Public Class frmDE_Indicator
         Me.lblGoal = New System.Windows.Forms.Label()
         Me.lblsepGoal = New System.Windows.Forms.Label()
         Me.lblSector = New System.Windows.Forms.Label()
-        Me.pnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel()
-        Me.PnlCaption = New GaltaRio.UserInterface.RTLPanel()
+        Me.pnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.PnlCaption = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar()
-        Me.SpltSel = New GaltaRio.UserInterface.RTLSplitter()
+        Me.SpltSel = New GaltaRio.Lib.DI_LibRTL.RTLSplitter()
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar()
-        Me.pnlPageCount = New GaltaRio.UserInterface.RTLPanel()
+        Me.pnlPageCount = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.pnlTree.SuspendLayout()
         Me.pnlTreeTop.SuspendLayout()
         Me.pnlAvl.SuspendLayout()

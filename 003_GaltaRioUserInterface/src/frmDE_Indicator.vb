@@ -1388,7 +1388,7 @@ Partial Public Class frmDE_Indicator
         ' that a control of another type just falls through.
         If Me.ActiveControl.Name.ToLower.StartsWith("tvw") Then
             Try
-                If TypeOf Me.ActiveControl Is Devinfo.Userinterface.RTLListView Then
+                If TypeOf Me.ActiveControl Is GaltaRio.UserInterface.RTLListView Then
                     Exit Sub
                 End If
             Catch ex As Exception

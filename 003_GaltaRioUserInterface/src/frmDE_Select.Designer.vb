@@ -18,39 +18,39 @@ Partial Class frmDE_Select
 	'Do not modify it using the code editor.
 	Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
 	Friend WithEvents FolderBrowserDialog As System.Windows.Forms.FolderBrowserDialog
-	Friend WithEvents PnlTop As GaltaRio.UserInterface.RTLPanel
-	Friend WithEvents PnlMain As GaltaRio.UserInterface.RTLPanel
-	Friend WithEvents PnlSelectPath As GaltaRio.UserInterface.RTLPanel
+	Friend WithEvents PnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
+	Friend WithEvents PnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
+	Friend WithEvents PnlSelectPath As GaltaRio.Lib.DI_LibRTL.RTLPanel
 	Friend WithEvents btnopen As System.Windows.Forms.Button
 	Friend WithEvents cmbFilePath As System.Windows.Forms.ComboBox
-	Friend WithEvents PnlSelectedFile As GaltaRio.UserInterface.RTLPanel
+	Friend WithEvents PnlSelectedFile As GaltaRio.Lib.DI_LibRTL.RTLPanel
 	Friend WithEvents DI5_SelectionList As DI5_SelectionList.DI5_SelectionList
-	Friend WithEvents Pnltopbarbottom As GaltaRio.UserInterface.RTLPanel
+	Friend WithEvents Pnltopbarbottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
 	Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
 	Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
 	Friend WithEvents DI5_DBConnectOnline1 As DI5_DBConnectOnline.DI5_DBConnectOnline
-	Friend WithEvents tabDE As GaltaRio.UserInterface.RTLTabControl
+	Friend WithEvents tabDE As GaltaRio.Lib.DI_LibRTL.RTLTabControl
 	Friend WithEvents tbPgOffline As GaltaRio.UserInterface.RTLTabPage
 	Friend WithEvents tbPgOnline As GaltaRio.UserInterface.RTLTabPage
-	Friend WithEvents pnlDEOnline As GaltaRio.UserInterface.RTLPanel
+	Friend WithEvents pnlDEOnline As GaltaRio.Lib.DI_LibRTL.RTLPanel
 
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
 	  Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
 	  Me.FolderBrowserDialog = New System.Windows.Forms.FolderBrowserDialog
-	  Me.PnlTop = New GaltaRio.UserInterface.RTLPanel
+	  Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
 	  Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
 	  Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-	  Me.Pnltopbarbottom = New GaltaRio.UserInterface.RTLPanel
-	  Me.PnlMain = New GaltaRio.UserInterface.RTLPanel
-	  Me.PnlSelectedFile = New GaltaRio.UserInterface.RTLPanel
+	  Me.Pnltopbarbottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+	  Me.PnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+	  Me.PnlSelectedFile = New GaltaRio.Lib.DI_LibRTL.RTLPanel
 	  Me.DI5_SelectionList = New DI5_SelectionList.DI5_SelectionList
-	  Me.PnlSelectPath = New GaltaRio.UserInterface.RTLPanel
+	  Me.PnlSelectPath = New GaltaRio.Lib.DI_LibRTL.RTLPanel
 	  Me.btnopen = New System.Windows.Forms.Button
 	  Me.cmbFilePath = New System.Windows.Forms.ComboBox
-	  Me.tabDE = New GaltaRio.UserInterface.RTLTabControl
+	  Me.tabDE = New GaltaRio.Lib.DI_LibRTL.RTLTabControl
 	  Me.tbPgOffline = New GaltaRio.UserInterface.RTLTabPage
 	  Me.tbPgOnline = New GaltaRio.UserInterface.RTLTabPage
-	  Me.pnlDEOnline = New GaltaRio.UserInterface.RTLPanel
+	  Me.pnlDEOnline = New GaltaRio.Lib.DI_LibRTL.RTLPanel
 	  Me.DI5_DBConnectOnline1 = New DI5_DBConnectOnline.DI5_DBConnectOnline
 	  Me.PnlTop.SuspendLayout()
 	  Me.PnlMain.SuspendLayout()

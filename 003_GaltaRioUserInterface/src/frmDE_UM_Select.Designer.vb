@@ -31,7 +31,7 @@ Partial Class frmDE_UM_Select
         Me.PnlMain = New System.Windows.Forms.Panel
         Me.PnlSelectedFile = New System.Windows.Forms.Panel
         Me.PnlSelectPath = New System.Windows.Forms.Panel
-        Me.pnlDEOnline = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlDEOnline = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_DBConnectOnline1 = New DI5_DBConnectOnline.DI5_DBConnectOnline
         Me.PnlTop.SuspendLayout()
         Me.PnlMain.SuspendLayout()

@@ -43,25 +43,25 @@ Partial Class frmDL_InfoEdit
 'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.ssPanelBottom = New GaltaRio.UserInterface.RTLPanel
+        Me.ssPanelBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdOK = New System.Windows.Forms.Button
         Me.cmdCancel = New System.Windows.Forms.Button
         Me.FileOpenDlg = New System.Windows.Forms.OpenFileDialog
-        Me.pnlEdit = New GaltaRio.UserInterface.RTLPanel
-        Me.tcXML = New GaltaRio.UserInterface.RTLTabControl
+        Me.pnlEdit = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.tcXML = New GaltaRio.Lib.DI_LibRTL.RTLTabControl
         Me.tpValue = New GaltaRio.UserInterface.RTLTabPage
         Me.txtValue = New System.Windows.Forms.TextBox
         Me.tpSource = New GaltaRio.UserInterface.RTLTabPage
         Me.txtSource = New System.Windows.Forms.TextBox
-        Me.tbTreevw = New GaltaRio.UserInterface.RTLTabControl
+        Me.tbTreevw = New GaltaRio.Lib.DI_LibRTL.RTLTabControl
         Me.tptrvEdit = New GaltaRio.UserInterface.RTLTabPage
-        Me.tvEdit = New GaltaRio.UserInterface.RTLTreeView
+        Me.tvEdit = New GaltaRio.Lib.DI_LibRTL.RTLTreeView
         Me.tptrvOrg = New GaltaRio.UserInterface.RTLTabPage
-        Me.tvOrg = New GaltaRio.UserInterface.RTLTreeView
-        Me.pnlXML = New GaltaRio.UserInterface.RTLPanel
-        Me.Splitter1 = New GaltaRio.UserInterface.RTLSplitter
-        Me.pnlRTF = New GaltaRio.UserInterface.RTLPanel
-        Me.Splitter2 = New GaltaRio.UserInterface.RTLSplitter
+        Me.tvOrg = New GaltaRio.Lib.DI_LibRTL.RTLTreeView
+        Me.pnlXML = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.Splitter1 = New GaltaRio.Lib.DI_LibRTL.RTLSplitter
+        Me.pnlRTF = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.Splitter2 = New GaltaRio.Lib.DI_LibRTL.RTLSplitter
         Me.rtbEditInfo = New System.Windows.Forms.RichTextBox
         Me.rtbOrgInfo = New System.Windows.Forms.RichTextBox
         Me.ssPanelBottom.SuspendLayout()

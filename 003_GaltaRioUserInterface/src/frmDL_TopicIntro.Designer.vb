@@ -24,11 +24,11 @@ Partial Class frmDL_TopicIntro
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.pnlMain = New Xml_Editor.RTLPanel
-        Me.pnlTrg = New Xml_Editor.RTLPanel
-        Me.RtlSplitter1 = New Xml_Editor.RTLSplitter
-        Me.pnlSrc = New Xml_Editor.RTLPanel
-        Me.pnlBttm = New Xml_Editor.RTLPanel
+        Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnlTrg = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.RtlSplitter1 = New GaltaRio.Lib.DI_LibRTL.RTLSplitter
+        Me.pnlSrc = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnlBttm = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdOK = New System.Windows.Forms.Button
         Me.cmdCancel = New System.Windows.Forms.Button
         Me.ucAssistantTRG = New DI5_Assistant.DI5_Assistant
@@ -144,11 +144,11 @@ Partial Class frmDL_TopicIntro
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents pnlMain As Xml_Editor.RTLPanel
-    Friend WithEvents pnlBttm As Xml_Editor.RTLPanel
-    Friend WithEvents pnlTrg As Xml_Editor.RTLPanel
-    Friend WithEvents RtlSplitter1 As Xml_Editor.RTLSplitter
-    Friend WithEvents pnlSrc As Xml_Editor.RTLPanel
+    Friend WithEvents pnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlBttm As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlTrg As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents RtlSplitter1 As GaltaRio.Lib.DI_LibRTL.RTLSplitter
+    Friend WithEvents pnlSrc As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents ucAssistantTRG As DI5_Assistant.DI5_Assistant
     Friend WithEvents ucAssistantSRC As DI5_Assistant.DI5_Assistant
     Friend WithEvents cmdOK As System.Windows.Forms.Button

@@ -29,11 +29,11 @@ Partial Public Class frmDL_TranslateLanguage
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
         Me.pnlToolBarBottom = New System.Windows.Forms.Panel
         Me.PnlMain = New RTLPanel
-        Me.pnlAssistant = New Xml_Editor.RTLPanel
-        Me.pnlTrg = New Xml_Editor.RTLPanel
+        Me.pnlAssistant = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnlTrg = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.ucAssistantTRG = New DI5_Assistant.DI5_Assistant
-        Me.RtlSplitter1 = New Xml_Editor.RTLSplitter
-        Me.pnlSrc = New Xml_Editor.RTLPanel
+        Me.RtlSplitter1 = New GaltaRio.Lib.DI_LibRTL.RTLSplitter
+        Me.pnlSrc = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.ucAssistantSRC = New DI5_Assistant.DI5_Assistant
         Me.Splitter1 = New RTLSplitter
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu

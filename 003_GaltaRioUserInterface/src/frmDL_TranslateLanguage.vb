@@ -63,11 +63,11 @@ Partial Public Class frmDL_TranslateLanguage
     Public mb_FileSaved As Boolean = False
     Public msAreaMapMetadata_DisplayName As String
 
-    Friend WithEvents pnlAssistant As Xml_Editor.RTLPanel
-    Friend WithEvents pnlTrg As Xml_Editor.RTLPanel
+    Friend WithEvents pnlAssistant As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlTrg As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents ucAssistantTRG As DI5_Assistant.DI5_Assistant
-    Friend WithEvents RtlSplitter1 As Xml_Editor.RTLSplitter
-    Friend WithEvents pnlSrc As Xml_Editor.RTLPanel
+    Friend WithEvents RtlSplitter1 As GaltaRio.Lib.DI_LibRTL.RTLSplitter
+    Friend WithEvents pnlSrc As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents ucAssistantSRC As DI5_Assistant.DI5_Assistant
 
 #Region "Properties"

@@ -27,21 +27,21 @@ Partial Class frmDL_TranslateOption
     Friend WithEvents optInterfaceString As System.Windows.Forms.RadioButton
     Friend WithEvents optTemplate As System.Windows.Forms.RadioButton
     Friend WithEvents optDatabase As System.Windows.Forms.RadioButton
-    Friend WithEvents PnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents PnlToolBarBottom As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents PnlMain As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlToolBarBottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents lbl_InterfaceString As System.Windows.Forms.Label
     Friend WithEvents lbl_Template As System.Windows.Forms.Label
     Friend WithEvents lbl_Database As System.Windows.Forms.Label
-    Friend WithEvents Pnl1 As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents Pnl1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.FolderBrowserDialog1 = New System.Windows.Forms.FolderBrowserDialog
         Me.DI5_SelectionList = New DI5_SelectionList.DI5_SelectionList
-        Me.Pnl1 = New GaltaRio.UserInterface.RTLPanel
+        Me.Pnl1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.lbl_Database = New System.Windows.Forms.Label
         Me.lbl_Template = New System.Windows.Forms.Label
         Me.lbl_InterfaceString = New System.Windows.Forms.Label
@@ -51,11 +51,11 @@ Partial Class frmDL_TranslateOption
         Me.optInterfaceString = New System.Windows.Forms.RadioButton
         Me.optTemplate = New System.Windows.Forms.RadioButton
         Me.optDatabase = New System.Windows.Forms.RadioButton
-        Me.PnlTop = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.PnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel
-        Me.PnlMain = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.PnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.Pnl1.SuspendLayout()
         Me.PnlTop.SuspendLayout()
         Me.PnlMain.SuspendLayout()

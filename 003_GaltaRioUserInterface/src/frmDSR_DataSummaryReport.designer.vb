@@ -14,27 +14,27 @@ Partial Class frmDSR_DataSummaryReport
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents PnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents PnlToolBarBottom As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlToolBarBottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents PnlMain As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_SelectionList As DI5_SelectionList.DI5_SelectionList
-    Friend WithEvents Pnl1 As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents Pnl1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents cmbFile As System.Windows.Forms.ComboBox
     Friend WithEvents lblFile As System.Windows.Forms.Label
     Friend WithEvents cmdFile As System.Windows.Forms.Button
     Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.PnlTop = New GaltaRio.UserInterface.RTLPanel()
+        Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar()
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar()
-        Me.PnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel()
+        Me.PnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar()
-        Me.PnlMain = New GaltaRio.UserInterface.RTLPanel()
+        Me.PnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.DI5_SelectionList = New DI5_SelectionList.DI5_SelectionList()
-        Me.Pnl1 = New GaltaRio.UserInterface.RTLPanel()
+        Me.Pnl1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.cmbFile = New System.Windows.Forms.ComboBox()
         Me.lblFile = New System.Windows.Forms.Label()
         Me.cmdFile = New System.Windows.Forms.Button()

@@ -40,25 +40,25 @@ Partial Class frmDT_AreaBlocks
 	'Do not modify it using the code editor.
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
 		Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-		Me.pnlTop = New GaltaRio.UserInterface.RTLPanel
+		Me.pnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
 		Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
 		Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-		Me.pnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel
-		Me.pnlMain = New GaltaRio.UserInterface.RTLPanel
-		Me.pnlFeats = New GaltaRio.UserInterface.RTLPanel
+		Me.pnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+		Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+		Me.pnlFeats = New GaltaRio.Lib.DI_LibRTL.RTLPanel
 		Me.txtAreaID = New System.Windows.Forms.TextBox
 		Me.lblAreaId = New System.Windows.Forms.Label
 		Me.txtAreaName = New System.Windows.Forms.TextBox
 		Me.lblAreaName = New System.Windows.Forms.Label
 		Me.cmdAddUpdate = New System.Windows.Forms.Button
 		Me.picMap = New System.Windows.Forms.PictureBox
-		Me.Splitter2 = New GaltaRio.UserInterface.RTLSplitter
-		Me.pnlAvl = New GaltaRio.UserInterface.RTLPanel
+		Me.Splitter2 = New GaltaRio.Lib.DI_LibRTL.RTLSplitter
+		Me.pnlAvl = New GaltaRio.Lib.DI_LibRTL.RTLPanel
 		Me.lstVWAreas = New GaltaRio.UserInterface.RTLListView
-		Me.Splitter3 = New GaltaRio.UserInterface.RTLSplitter
+		Me.Splitter3 = New GaltaRio.Lib.DI_LibRTL.RTLSplitter
 		Me.picMapAvl = New System.Windows.Forms.PictureBox
-		Me.Splitter1 = New GaltaRio.UserInterface.RTLSplitter
-		Me.trvAreas = New GaltaRio.UserInterface.RTLTreeView
+		Me.Splitter1 = New GaltaRio.Lib.DI_LibRTL.RTLSplitter
+		Me.trvAreas = New GaltaRio.Lib.DI_LibRTL.RTLTreeView
 		Me.pnlTop.SuspendLayout()
 		Me.pnlMain.SuspendLayout()
 		Me.pnlFeats.SuspendLayout()

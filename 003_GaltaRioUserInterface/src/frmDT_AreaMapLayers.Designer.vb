@@ -33,19 +33,19 @@ Partial Class frmDT_AreaMapLayers
     Friend WithEvents cmdAddUpdate As System.Windows.Forms.Button
     Friend WithEvents picMap As PictureBox
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.pnlTop = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.pnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.PanelMain = New GaltaRio.UserInterface.RTLPanel
+        Me.PanelMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.lstVWAreas = New System.Windows.Forms.ListView
-        Me.Splitter2 = New GaltaRio.UserInterface.RTLSplitter
-        Me.pnlDetails = New GaltaRio.UserInterface.RTLPanel
+        Me.Splitter2 = New GaltaRio.Lib.DI_LibRTL.RTLSplitter
+        Me.pnlDetails = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdAddUpdate = New System.Windows.Forms.Button
         Me.txtLayerName = New System.Windows.Forms.TextBox
         Me.lblLayerName = New System.Windows.Forms.Label
-        Me.Splitter1 = New GaltaRio.UserInterface.RTLSplitter
+        Me.Splitter1 = New GaltaRio.Lib.DI_LibRTL.RTLSplitter
         Me.lvwMapLayers = New System.Windows.Forms.ListView
         Me.picMap = New System.Windows.Forms.PictureBox
         Me.pnlTop.SuspendLayout()

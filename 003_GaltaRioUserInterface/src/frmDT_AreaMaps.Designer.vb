@@ -30,14 +30,14 @@ Partial Class frmDT_AreaMaps
     Private Sub InitializeComponent()
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlTop = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
-        Me.pnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel
-        Me.panelMain = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.panelMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.lstVWAreas = New GaltaRio.UserInterface.RTLListView
-        Me.Splitter1 = New GaltaRio.UserInterface.RTLSplitter
-        Me.panelLeft = New GaltaRio.UserInterface.RTLPanel
-        Me.trvAreas = New GaltaRio.UserInterface.RTLTreeView
+        Me.Splitter1 = New GaltaRio.Lib.DI_LibRTL.RTLSplitter
+        Me.panelLeft = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.trvAreas = New GaltaRio.Lib.DI_LibRTL.RTLTreeView
         Me.pnlTop.SuspendLayout()
         Me.panelMain.SuspendLayout()
         Me.panelLeft.SuspendLayout()

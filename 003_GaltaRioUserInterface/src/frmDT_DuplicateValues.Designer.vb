@@ -24,9 +24,9 @@ Partial Class frmDT_DuplicateValues
 	'It can be modified using the Windows Form Designer.
 	'Do not modify it using the code editor.
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-		Me.Pnlbttm = New GaltaRio.UserInterface.RTLPanel
+		Me.Pnlbttm = New GaltaRio.Lib.DI_LibRTL.RTLPanel
 		Me.moVLD_UltraGrid = New Infragistics.Win.UltraWinGrid.UltraGrid
-		Me.RtlPanel1 = New GaltaRio.UserInterface.RTLPanel
+		Me.RtlPanel1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
 		Me.cmdCancel = New System.Windows.Forms.Button
 		Me.cmdOK = New System.Windows.Forms.Button
 		Me.Pnlbttm.SuspendLayout()

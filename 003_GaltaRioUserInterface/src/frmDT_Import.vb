@@ -124,9 +124,9 @@ Partial Public Class frmDT_Import
         MyBase.Dispose(disposing)
     End Sub
 
-    Friend WithEvents lstImportIUS As GaltaRio.Lib.DI_LibBAL.UI.Grid.RTLListView
-    Friend WithEvents ssPanelBottom As GaltaRio.Lib.DI_LibBAL.UI.RTLPanel
-    Friend WithEvents ssPanelTop As GaltaRio.Lib.DI_LibBAL.UI.RTLPanel
+    Friend WithEvents lstImportIUS As GaltaRio.UserInterface.RTLListView
+    Friend WithEvents ssPanelBottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents ssPanelTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents txtDBSelection As System.Windows.Forms.TextBox
     Friend WithEvents btnImport As System.Windows.Forms.Button
     Friend WithEvents DB_Open_Dialog As System.Windows.Forms.OpenFileDialog

@@ -26,23 +26,23 @@ Partial Class frmDT_IndClassifications
     Friend WithEvents lnkTheme As System.Windows.Forms.LinkLabel
     Friend WithEvents lnkConvention As System.Windows.Forms.LinkLabel
     Friend WithEvents lnkInstitution As System.Windows.Forms.LinkLabel
-    Friend WithEvents panelTreeList As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-    Friend WithEvents lstvwIUS As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLListView
-    Friend WithEvents Splitter1 As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLSplitter
-    Friend WithEvents panelLeft As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-    Friend WithEvents panelCF As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
+    Friend WithEvents panelTreeList As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents lstvwIUS As GaltaRio.UserInterface.RTLListView
+    Friend WithEvents Splitter1 As GaltaRio.Lib.DI_LibRTL.RTLSplitter
+    Friend WithEvents panelLeft As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents panelCF As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents AddFlow1 As Lassalle.Flow.AddFlow
     Friend WithEvents txtCFName As System.Windows.Forms.TextBox
-    Friend WithEvents trvClassification As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLTreeView
+    Friend WithEvents trvClassification As GaltaRio.Lib.DI_LibRTL.RTLTreeView
     Friend WithEvents lblClassificationFor As System.Windows.Forms.Label
-    Friend WithEvents pnlTop As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
+    Friend WithEvents pnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents pnlToolBarBottom As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-    Friend WithEvents pnllnkclassification As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-    Friend WithEvents pnlview1 As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-    Friend WithEvents pnlclassificationlnk As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-    Friend WithEvents pnlmain As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
+    Friend WithEvents pnlToolBarBottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnllnkclassification As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlview1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlclassificationlnk As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlmain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents cmdFillColor As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents cmdBorderColor As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents cmdForeColor As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
@@ -53,8 +53,8 @@ Partial Class frmDT_IndClassifications
     Friend WithEvents shpTriangle As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents shpDiamond As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents cmdLineStyles As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-    Friend WithEvents pnltopheader As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-    Friend WithEvents pnlIUS As GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
+    Friend WithEvents pnltopheader As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlIUS As GaltaRio.Lib.DI_LibRTL.RTLPanel
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -69,15 +69,15 @@ Partial Class frmDT_IndClassifications
         Me.lnkTheme = New System.Windows.Forms.LinkLabel
         Me.lnkInstitution = New System.Windows.Forms.LinkLabel
         Me.lnkConvention = New System.Windows.Forms.LinkLabel
-        Me.pnllnkclassification = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-        Me.panelTreeList = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-        Me.pnlIUS = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-        Me.lstvwIUS = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLListView
-        Me.Splitter1 = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLSplitter
-        Me.panelLeft = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-        Me.panelCF = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
+        Me.pnllnkclassification = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.panelTreeList = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnlIUS = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.lstvwIUS = New GaltaRio.UserInterface.RTLListView
+        Me.Splitter1 = New GaltaRio.Lib.DI_LibRTL.RTLSplitter
+        Me.panelLeft = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.panelCF = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.AddFlow1 = New Lassalle.Flow.AddFlow
-        Me.pnlview1 = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
+        Me.pnlview1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmdLineStyles = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.shpDiamond = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.shpTriangle = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
@@ -88,16 +88,16 @@ Partial Class frmDT_IndClassifications
         Me.cmdFillColor = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.cmdBorderColor = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
         Me.cmdForeColor = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton()
-        Me.pnlclassificationlnk = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
+        Me.pnlclassificationlnk = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.txtCFName = New System.Windows.Forms.TextBox
-        Me.trvClassification = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLTreeView
+        Me.trvClassification = New GaltaRio.Lib.DI_LibRTL.RTLTreeView
         Me.lblClassificationFor = New System.Windows.Forms.Label
-        Me.pnlmain = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-        Me.pnlTop = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
+        Me.pnlmain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.pnlToolBarBottom = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
-        Me.pnltopheader = New GaltaRio.Lib.DI_LibBAL.UI.Forms.RTLPanel
+        Me.pnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnltopheader = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.mnuCtx = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.mnuAdd = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuDelete = New System.Windows.Forms.ToolStripMenuItem

@@ -19,9 +19,9 @@ Partial Class frmDT_SG_Age
     Friend WithEvents cmdSaveUpdate As System.Windows.Forms.Button
     Friend WithEvents cmbPart2 As System.Windows.Forms.ComboBox
     Friend WithEvents cmbPart4 As System.Windows.Forms.ComboBox
-    Friend WithEvents pnlTop As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents pnlbottombar As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents pnlMain As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlbottombar As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents UltraGridAge As GaltaRio.UserInterface.RTLGrid
     Friend WithEvents nump1 As System.Windows.Forms.NumericUpDown
     Friend WithEvents nump3 As System.Windows.Forms.NumericUpDown
@@ -36,9 +36,9 @@ Partial Class frmDT_SG_Age
         Me.cmdSaveUpdate = New System.Windows.Forms.Button
         Me.cmbPart2 = New System.Windows.Forms.ComboBox
         Me.cmbPart4 = New System.Windows.Forms.ComboBox
-        Me.pnlTop = New GaltaRio.UserInterface.RTLPanel
-        Me.pnlbottombar = New GaltaRio.UserInterface.RTLPanel
-        Me.pnlMain = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnlbottombar = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.nump3 = New System.Windows.Forms.NumericUpDown
         Me.nump1 = New System.Windows.Forms.NumericUpDown
         Me.UltraGridAge = New GaltaRio.UserInterface.RTLGrid

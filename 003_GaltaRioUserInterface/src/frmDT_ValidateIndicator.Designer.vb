@@ -22,27 +22,27 @@ Partial Class frmDT_ValidateIndicator
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Me.PnlTop = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.PnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlMain = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.TabControl1 = New System.Windows.Forms.TabControl
         Me.tb_indicator = New System.Windows.Forms.TabPage
-        Me.Pnl1 = New GaltaRio.UserInterface.RTLPanel
+        Me.Pnl1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.lst_UnmatchedIndicator = New System.Windows.Forms.ListView
         Me.col_indicator = New System.Windows.Forms.ColumnHeader
-        Me.pnl1_bttm = New GaltaRio.UserInterface.RTLPanel
+        Me.pnl1_bttm = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.tb_indicator_dupli = New System.Windows.Forms.TabPage
-        Me.pnl2 = New GaltaRio.UserInterface.RTLPanel
+        Me.pnl2 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.lst_IndGID = New System.Windows.Forms.ListView
         Me.col_IndGID = New System.Windows.Forms.ColumnHeader
         Me.Splitter1 = New System.Windows.Forms.Splitter
         Me.lst_IndNames = New System.Windows.Forms.ListView
         Me.col_IndNames = New System.Windows.Forms.ColumnHeader
         Me.tb_language = New System.Windows.Forms.TabPage
-        Me.pnl3 = New GaltaRio.UserInterface.RTLPanel
+        Me.pnl3 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.cmdDelete = New System.Windows.Forms.Button
         Me.PnlTop.SuspendLayout()
@@ -310,20 +310,20 @@ Partial Class frmDT_ValidateIndicator
 
     End Sub
 
-    Friend WithEvents PnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents PnlToolBarBottom As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlToolBarBottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlMain As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
     Friend WithEvents tb_indicator As System.Windows.Forms.TabPage
     Friend WithEvents tb_indicator_dupli As System.Windows.Forms.TabPage
     Friend WithEvents tb_language As System.Windows.Forms.TabPage
-    Friend WithEvents pnl1_bttm As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents pnl2 As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents pnl3 As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents Pnl1 As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnl1_bttm As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnl2 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnl3 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents Pnl1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents col_indicator As System.Windows.Forms.ColumnHeader
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents lst_IndNames As ListView

@@ -205,13 +205,13 @@ Partial Class frmDT_selectDB_Validate
     End Sub
 #End Region
 
-    Friend WithEvents PnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
     Friend WithEvents PnlToolBarBottom As RTLPanel
     Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents PnlMain As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents PCombo As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PCombo As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents RdDatabase As System.Windows.Forms.RadioButton
     Friend WithEvents Rdtemplate As System.Windows.Forms.RadioButton
     Friend WithEvents Bopen As System.Windows.Forms.Button

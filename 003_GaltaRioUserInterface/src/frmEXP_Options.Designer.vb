@@ -13,16 +13,16 @@ Partial Class frmEXP_Options
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents pnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents pnlbottombar As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlbottombar As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlMain As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents chkDSE As System.Windows.Forms.CheckBox
     Friend WithEvents chkDSE_Blank As System.Windows.Forms.CheckBox
-    Friend WithEvents pnlTreeGrad1 As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents pnlTreeGrad2 As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlTreeGrad1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlTreeGrad2 As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents chkIND As System.Windows.Forms.CheckBox
     Friend WithEvents chkArea As System.Windows.Forms.CheckBox
     Friend WithEvents chkGoal As System.Windows.Forms.CheckBox
@@ -40,12 +40,12 @@ Partial Class frmEXP_Options
     'NOTE: The following procedure is required by the Windows Form Designer
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.pnlTop = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.pnlbottombar = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlbottombar = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlMain = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.lbl_location = New System.Windows.Forms.Label
         Me.txtFolderLocation = New System.Windows.Forms.TextBox
         Me.btnBrowse = New System.Windows.Forms.Button
@@ -58,8 +58,8 @@ Partial Class frmEXP_Options
         Me.chkGoal = New System.Windows.Forms.CheckBox
         Me.chkArea = New System.Windows.Forms.CheckBox
         Me.chkIND = New System.Windows.Forms.CheckBox
-        Me.pnlTreeGrad2 = New GaltaRio.UserInterface.RTLPanel
-        Me.pnlTreeGrad1 = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlTreeGrad2 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnlTreeGrad1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.chkDSE_Blank = New System.Windows.Forms.CheckBox
         Me.chkDSE = New System.Windows.Forms.CheckBox
         Me.chkDSE_GUID = New System.Windows.Forms.CheckBox

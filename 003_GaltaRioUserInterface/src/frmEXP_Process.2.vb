@@ -12,7 +12,7 @@ Imports GaltaRio.Lib.DI_LibBAL.Utility
 Imports GaltaRio.Lib.DI_LibBAL.UIUtility
 
 Partial Public Class frmEXP_Process
-    Inherits GaltaRio.Lib.DI_LibBAL.UIUtility.RTLForm
+    Inherits GaltaRio.UserInterface.RTLForm
 
 #Region "Export Data"
     Private Sub Export_Database()

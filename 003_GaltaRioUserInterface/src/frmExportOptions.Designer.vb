@@ -17,7 +17,7 @@ Partial Class frmExportOptions
     Private components As System.ComponentModel.IContainer
 
     Friend WithEvents radXLS As System.Windows.Forms.RadioButton
-    Friend WithEvents panelMain As GaltaRio.Lib.DI_LibBAL.UI.RTLPanel
+    Friend WithEvents panelMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents cmdOK As System.Windows.Forms.Button
     Friend WithEvents cmdCancel As System.Windows.Forms.Button
     Friend WithEvents radPDF As System.Windows.Forms.RadioButton

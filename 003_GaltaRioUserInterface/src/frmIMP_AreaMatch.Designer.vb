@@ -16,52 +16,52 @@ Partial Class frmIMP_AreaMatch
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents pnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents pnlbottombar As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlbottombar As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlMain As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents BtnApply As System.Windows.Forms.Button
     Friend WithEvents LstLinkList As GaltaRio.UserInterface.RTLListView
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents pnnLnkList As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents pnlList As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents PnlCombo As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnnLnkList As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlList As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PnlCombo As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents lblArea As System.Windows.Forms.Label
     Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
     Friend WithEvents LstLinking As GaltaRio.UserInterface.RTLListView
     Friend WithEvents Area_Name As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents PnlUnmatchedArea As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlUnmatchedArea As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents LstUnmatchedArea As GaltaRio.UserInterface.RTLListView
     Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents Pnltopbarbottom As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents Pnltopbarbottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents lblAreaList As System.Windows.Forms.Label
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.pnlTop = New GaltaRio.UserInterface.RTLPanel
-        Me.Pnltopbarbottom = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.Pnltopbarbottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.pnlbottombar = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlbottombar = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlMain = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.lblAreaList = New System.Windows.Forms.Label
-        Me.pnnLnkList = New GaltaRio.UserInterface.RTLPanel
+        Me.pnnLnkList = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.LstLinkList = New GaltaRio.UserInterface.RTLListView
         Me.ColumnHeader1 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader2 = New System.Windows.Forms.ColumnHeader
-        Me.pnlList = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlList = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.LstLinking = New GaltaRio.UserInterface.RTLListView
         Me.Area_Name = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader3 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader4 = New System.Windows.Forms.ColumnHeader
-        Me.PnlCombo = New GaltaRio.UserInterface.RTLPanel
-        Me.PnlUnmatchedArea = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlCombo = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.PnlUnmatchedArea = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.LstUnmatchedArea = New GaltaRio.UserInterface.RTLListView
         Me.ColumnHeader5 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader6 = New System.Windows.Forms.ColumnHeader

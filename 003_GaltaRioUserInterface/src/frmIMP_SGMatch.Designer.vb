@@ -14,19 +14,19 @@ Partial Public Class frmIMP_SGMatch
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents pnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents pnlbottombar As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlbottombar As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlMain As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents cmbAvalablelist As System.Windows.Forms.ComboBox
     Friend WithEvents BtnApply As System.Windows.Forms.Button
     Friend WithEvents LstLinking As GaltaRio.UserInterface.RTLListView
     Friend WithEvents LstLinkList As GaltaRio.UserInterface.RTLListView
-    Friend WithEvents pnnLnkList As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents pnlList As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents PnlCombo As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnnLnkList As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlList As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PnlCombo As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents SubGroup As System.Windows.Forms.ColumnHeader
     Friend WithEvents lblSubgroup As System.Windows.Forms.Label
     Friend WithEvents SubgroupName As System.Windows.Forms.ColumnHeader
@@ -35,22 +35,22 @@ Partial Public Class frmIMP_SGMatch
     Friend WithEvents lblSGList As System.Windows.Forms.Label
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.pnlTop = New GaltaRio.UserInterface.RTLPanel
-        Me.Pnltopbarbottom = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.Pnltopbarbottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.pnlbottombar = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlbottombar = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlMain = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.lblSGList = New System.Windows.Forms.Label
-        Me.pnnLnkList = New GaltaRio.UserInterface.RTLPanel
+        Me.pnnLnkList = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.LstLinkList = New GaltaRio.UserInterface.RTLListView
         Me.SubgroupName = New System.Windows.Forms.ColumnHeader
         Me.Mapto = New System.Windows.Forms.ColumnHeader
-        Me.pnlList = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlList = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.LstLinking = New GaltaRio.UserInterface.RTLListView
         Me.SubGroup = New System.Windows.Forms.ColumnHeader
-        Me.PnlCombo = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlCombo = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.lblSubgroup = New System.Windows.Forms.Label
         Me.cmbAvalablelist = New System.Windows.Forms.ComboBox
         Me.BtnApply = New System.Windows.Forms.Button

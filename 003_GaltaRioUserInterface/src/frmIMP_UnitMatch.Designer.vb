@@ -12,36 +12,36 @@ Partial Class frmIMP_UnitMatch
     End Sub
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
-    Friend WithEvents pnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents pnlbottombar As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlbottombar As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlMain As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents cmbAvalablelist As System.Windows.Forms.ComboBox
     Friend WithEvents BtnApply As System.Windows.Forms.Button
     Friend WithEvents LstLinking As GaltaRio.UserInterface.RTLListView
     Friend WithEvents LstLinkList As GaltaRio.UserInterface.RTLListView
-    Friend WithEvents pnlList As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents PnlCombo As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlList As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PnlCombo As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents Unit As System.Windows.Forms.ColumnHeader
     Friend WithEvents lblUnit As System.Windows.Forms.Label
     Friend WithEvents UnitName As System.Windows.Forms.ColumnHeader
     Friend WithEvents MapTo As System.Windows.Forms.ColumnHeader
-    Friend WithEvents Pnltopbarbottom As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents Pnltopbarbottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents lblUnitList As System.Windows.Forms.Label
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.pnlTop = New GaltaRio.UserInterface.RTLPanel
-        Me.Pnltopbarbottom = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.Pnltopbarbottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.pnlbottombar = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlbottombar = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlMain = New GaltaRio.UserInterface.RTLPanel
-        Me.pnlList = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnlList = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.LstLinking = New GaltaRio.UserInterface.RTLListView
         Me.Unit = New System.Windows.Forms.ColumnHeader
         Me.LstLinkList = New GaltaRio.UserInterface.RTLListView
@@ -49,7 +49,7 @@ Partial Class frmIMP_UnitMatch
         Me.MapTo = New System.Windows.Forms.ColumnHeader
         Me.BtnApply = New System.Windows.Forms.Button
         Me.lblUnitList = New System.Windows.Forms.Label
-        Me.PnlCombo = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlCombo = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.lblUnit = New System.Windows.Forms.Label
         Me.cmbAvalablelist = New System.Windows.Forms.ComboBox
         Me.pnlTop.SuspendLayout()

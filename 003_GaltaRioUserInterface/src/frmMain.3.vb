@@ -9,7 +9,7 @@ Imports Infragistics.Win.UltraWinGrid
 #End Region
 
 Partial Public Class frmMain
-    Inherits GaltaRio.Lib.DI_LibDAL.Utility.RTLForm
+    Inherits GaltaRio.UserInterface.RTLForm
 
 #Region " Other routines "
 

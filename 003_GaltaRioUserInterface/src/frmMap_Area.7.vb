@@ -16,7 +16,7 @@ Imports GaltaRio.Lib.DI_LibBAL.Data
 
 
 Partial Public Class frmMap_Area
-  Inherits GaltaRio.Lib.DI_LibBAL.UserInterface.RTLForm
+  Inherits GaltaRio.UserInterface.RTLForm
 
 #Region " Constants and Enumerations "
 

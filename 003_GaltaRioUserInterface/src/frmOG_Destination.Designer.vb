@@ -20,7 +20,7 @@ Partial Class frmOG_Destination
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
             Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-            Me.pnlFolder = New DI5_ToolBar.RTLPanel
+            Me.pnlFolder = New GaltaRio.Lib.DI_LibRTL.RTLPanel
             Me.PnlSelectPath = New RTLPanel
             Me.txtDetinationFolder = New System.Windows.Forms.TextBox
             Me.btnOpen = New System.Windows.Forms.Button
@@ -185,15 +185,15 @@ Partial Class frmOG_Destination
             Me.ResumeLayout(False)
 
         End Sub
-        Friend WithEvents pnlTop As GaltaRio.UserInterface.RTLPanel
+        Friend WithEvents pnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
         Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
         Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-        Friend WithEvents pnlbottombar As GaltaRio.UserInterface.RTLPanel
+        Friend WithEvents pnlbottombar As GaltaRio.Lib.DI_LibRTL.RTLPanel
         Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
-        Friend WithEvents pnlFolder As DI5_ToolBar.RTLPanel
-        Friend WithEvents PnlSelectPath As GaltaRio.UserInterface.RTLPanel
+        Friend WithEvents pnlFolder As GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Friend WithEvents PnlSelectPath As GaltaRio.Lib.DI_LibRTL.RTLPanel
         Friend WithEvents txtDetinationFolder As System.Windows.Forms.TextBox
-        Friend WithEvents Panel1 As GaltaRio.UserInterface.RTLPanel
+        Friend WithEvents Panel1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
         Friend WithEvents lblDescription As System.Windows.Forms.Label
         Friend WithEvents btnOpen As System.Windows.Forms.Button
     End Class

@@ -155,13 +155,13 @@ Partial Class frmOG_Keywords
 
     End Sub
 
-    Friend WithEvents pnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents pnlbottombar As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlbottombar As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlMain As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
     Friend WithEvents lstFiles As System.Windows.Forms.ListBox
-    Friend WithEvents pnlExcel As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlExcel As GaltaRio.Lib.DI_LibRTL.RTLPanel
 End Class

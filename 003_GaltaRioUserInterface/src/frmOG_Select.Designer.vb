@@ -17,28 +17,28 @@ Partial Class frmOG_Select
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
-    Friend WithEvents pnlTop As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents pnlbottombar As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlbottombar As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlMain As GaltaRio.UserInterface.RTLPanel
-    Friend WithEvents PnlSelectedFile As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PnlSelectedFile As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_SelectionList As DI5_SelectionList.DI5_SelectionList
-    Friend WithEvents PnlSelectPath As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents PnlSelectPath As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents FolderBrowserDialog As System.Windows.Forms.FolderBrowserDialog
     Friend WithEvents btnOpen As System.Windows.Forms.Button
     Friend WithEvents cmbFilePath As System.Windows.Forms.ComboBox
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.pnlTop = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.pnlbottombar = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlbottombar = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlMain = New GaltaRio.UserInterface.RTLPanel
-        Me.PnlSelectedFile = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.PnlSelectedFile = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_SelectionList = New DI5_SelectionList.DI5_SelectionList
-        Me.PnlSelectPath = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlSelectPath = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.cmbFilePath = New System.Windows.Forms.ComboBox
         Me.btnOpen = New System.Windows.Forms.Button
         Me.FolderBrowserDialog = New System.Windows.Forms.FolderBrowserDialog

@@ -119,11 +119,11 @@ Partial Public Class frmProperties
     ''' Handles clauses. Reassigning a field moves those handlers to the new control.
     ''' </summary>
     Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
-    Friend WithEvents Tabs As GaltaRio.Lib.DI_LibBAL.UI.ToolBarControls.RTLTabControl
-    Friend WithEvents tbGeneral As GaltaRio.Lib.DI_LibBAL.UI.ToolBarControls.RTLTabPage
-    Friend WithEvents tbSound As GaltaRio.Lib.DI_LibBAL.UI.ToolBarControls.RTLTabPage
-    Friend WithEvents tbLanguage As GaltaRio.Lib.DI_LibBAL.UI.ToolBarControls.RTLTabPage
-    Friend WithEvents tbIndicator As GaltaRio.Lib.DI_LibBAL.UI.ToolBarControls.RTLTabPage
+    Friend WithEvents Tabs As GaltaRio.Lib.DI_LibRTL.RTLTabControl
+    Friend WithEvents tbGeneral As GaltaRio.UserInterface.RTLTabPage
+    Friend WithEvents tbSound As GaltaRio.UserInterface.RTLTabPage
+    Friend WithEvents tbLanguage As GaltaRio.UserInterface.RTLTabPage
+    Friend WithEvents tbIndicator As GaltaRio.UserInterface.RTLTabPage
     Friend WithEvents chkConvention As System.Windows.Forms.CheckBox
     Friend WithEvents optConvention As System.Windows.Forms.RadioButton
     Friend WithEvents chkInstitution As System.Windows.Forms.CheckBox

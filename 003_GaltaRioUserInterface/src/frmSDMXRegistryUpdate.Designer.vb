@@ -17,7 +17,7 @@ Partial Class frmSDMXRegistryUpdate
     Friend WithEvents PnlMain As System.Windows.Forms.Panel
     Friend WithEvents PnlSelectedFile As System.Windows.Forms.Panel
     Friend WithEvents PnlSelectPath As System.Windows.Forms.Panel
-    Friend WithEvents pnlDEOnline As GaltaRio.UserInterface.RTLPanel
+    Friend WithEvents pnlDEOnline As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents lstDataSets As GaltaRio.UserInterface.RTLListView
 
     'Required by the Windows Form Designer
@@ -36,7 +36,7 @@ Partial Class frmSDMXRegistryUpdate
         Me.PnlMain = New System.Windows.Forms.Panel
         Me.PnlSelectedFile = New System.Windows.Forms.Panel
         Me.PnlSelectPath = New System.Windows.Forms.Panel
-        Me.pnlDEOnline = New GaltaRio.UserInterface.RTLPanel
+        Me.pnlDEOnline = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.lstDataSets = New GaltaRio.UserInterface.RTLListView
         Me.PnlTop.SuspendLayout()
         Me.PnlMain.SuspendLayout()

@@ -33,14 +33,14 @@ Partial Class frmSPL_SelectDatabase
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.PnlTop = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.PnlToolBarBottom = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
-        Me.PnlMain = New GaltaRio.UserInterface.RTLPanel
+        Me.PnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.DI5_SelectionList1 = New DI5_SelectionList.DI5_SelectionList
-        Me.PCombo = New GaltaRio.UserInterface.RTLPanel
+        Me.PCombo = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.lbl_Database = New System.Windows.Forms.Label
         Me.lbl_Template = New System.Windows.Forms.Label
         Me.RdDatabase = New System.Windows.Forms.RadioButton

@@ -7,7 +7,7 @@ Imports GaltaRio.Lib.DI_LibBAL.UserInterface
 Imports GaltaRio.Lib.DI_LibBAL.Utility
 
 Partial Public Class frmSPT_Elements
-    Inherits Forms.RTLForm
+    Inherits GaltaRio.UserInterface.RTLForm
 
 
 #Region "Declarations"

@@ -30,7 +30,7 @@ Partial Class frmMain
         Me.prgRecords = New System.Windows.Forms.ToolStripProgressBar
         Me.uc_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
         Me.uc_ToolBar = New DI5_ToolBar.DI5_ToolBar
-        Me.pnlMain = New DI5_ToolBar.RTLPanel
+        Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.cmbPage = New System.Windows.Forms.ComboBox
         Me.btnCancel = New System.Windows.Forms.Button
@@ -249,7 +249,7 @@ Partial Class frmMain
     Friend WithEvents prgTables As System.Windows.Forms.ToolStripProgressBar
     Friend WithEvents uc_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
     Friend WithEvents uc_ToolBar As DI5_ToolBar.DI5_ToolBar
-    Friend WithEvents pnlMain As DI5_ToolBar.RTLPanel
+    Friend WithEvents pnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents btnFinish As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button

@@ -20,7 +20,7 @@ Partial Class frmSource
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSource))
-        Me.pnlFolder = New DI5_ToolBar.RTLPanel
+        Me.pnlFolder = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.txtConnectionName = New System.Windows.Forms.ComboBox
         Me.btnServer = New System.Windows.Forms.PictureBox
         Me.btnFolder = New System.Windows.Forms.Button
@@ -97,7 +97,7 @@ Partial Class frmSource
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents pnlFolder As DI5_ToolBar.RTLPanel
+    Friend WithEvents pnlFolder As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents btnFolder As System.Windows.Forms.Button
     Friend WithEvents txtConnectionName As System.Windows.Forms.ComboBox
     Friend WithEvents btnServer As System.Windows.Forms.PictureBox

@@ -19,7 +19,7 @@ Partial Class frmArea
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.pnlMain = New DI5_CaptionBar.RTLPanel
+        Me.pnlMain = New DX_NORREDEX_3W.RTLPanel
         Me.dgvAreaMap = New System.Windows.Forms.DataGridView
         Me.btnBrowse = New System.Windows.Forms.Button
         Me.cmbMapFolder = New System.Windows.Forms.ComboBox
@@ -147,7 +147,7 @@ Partial Class frmArea
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents pnlMain As DI5_CaptionBar.RTLPanel
+    Friend WithEvents pnlMain As DX_NORREDEX_3W.RTLPanel
     Friend WithEvents uc_NavigationBar As DI5_NavigationBar.DI5_NavigationBar
     Friend WithEvents uc_ToolBar As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_CaptionBar As DI5_CaptionBar.DI5_CaptionBar

@@ -20,7 +20,7 @@ Partial Class frmMain
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmMain))
-        Me.pnlMain = New DI5_CaptionBar.RTLPanel
+        Me.pnlMain = New DX_NORREDEX_3W.RTLPanel
         Me.chkUnit = New System.Windows.Forms.CheckBox
         Me.lvMapping = New System.Windows.Forms.ListView
         Me.btnBrowse = New System.Windows.Forms.Button
@@ -230,7 +230,7 @@ Partial Class frmMain
     End Sub
     Friend WithEvents uc_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
     Friend WithEvents uc_ToolBar As DI5_ToolBar.DI5_ToolBar
-    Friend WithEvents pnlMain As DI5_CaptionBar.RTLPanel
+    Friend WithEvents pnlMain As DX_NORREDEX_3W.RTLPanel
     Friend WithEvents uc_NavigationBar As DI5_NavigationBar.DI5_NavigationBar
     Friend WithEvents btnDelete As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnNew As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton

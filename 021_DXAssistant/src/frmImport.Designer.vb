@@ -39,7 +39,7 @@ Partial Class frmImport
         Me.DB_Open_Dialog = New System.Windows.Forms.OpenFileDialog
         Me.txtDBSelection = New System.Windows.Forms.TextBox
         Me.btnImport = New System.Windows.Forms.Button
-        Me.lstImportIUS = New DX_Assistant.RTLListView
+        Me.lstImportIUS = New GaltaRio.Lib.DI_LibRTL.RTLListView
         Me.lblImportFile = New System.Windows.Forms.Label
         Me.chkSelectAll = New System.Windows.Forms.CheckBox
         Me.cmdOK = New System.Windows.Forms.Button

@@ -25,14 +25,14 @@ Partial Class frmIndicator
         Me.pnlTopBarBottom = New System.Windows.Forms.Panel
         Me.pnlSelectList = New System.Windows.Forms.Panel
         Me.Splitter2 = New System.Windows.Forms.Splitter
-        Me.pnlSel = New Utility.RTLPanel
-        Me.lstSel = New Utility.RTLListView
-        Me.pnlSelTop = New Utility.RTLPanel
+        Me.pnlSel = New DX_Assistant.RTLPanel
+        Me.lstSel = New GaltaRio.Lib.DI_LibRTL.RTLListView
+        Me.pnlSelTop = New DX_Assistant.RTLPanel
         Me.lblPanSel = New DI5_LabelPanel.DI5_LabelPanel
         Me.btnSelRemoveHighlighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-        Me.pnlAvl = New Utility.RTLPanel
-        Me.lstAvl = New Utility.RTLListView
-        Me.pnlAvlTop = New Utility.RTLPanel
+        Me.pnlAvl = New DX_Assistant.RTLPanel
+        Me.lstAvl = New GaltaRio.Lib.DI_LibRTL.RTLListView
+        Me.pnlAvlTop = New DX_Assistant.RTLPanel
         Me.btnIUS = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.btnAvlSelHighlighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.lblPanAvl = New DI5_LabelPanel.DI5_LabelPanel
@@ -327,16 +327,16 @@ Partial Class frmIndicator
     Friend WithEvents pnlTop As System.Windows.Forms.Panel
     Friend WithEvents ucDI5NavigationBar As DI5_NavigationBar.DI5_NavigationBar
     Friend WithEvents pnlSelectedFile As System.Windows.Forms.Panel
-    Friend WithEvents pnlSel As Utility.RTLPanel
-    Friend WithEvents pnlSelTop As Utility.RTLPanel
+    Friend WithEvents pnlSel As DX_Assistant.RTLPanel
+    Friend WithEvents pnlSelTop As DX_Assistant.RTLPanel
     Friend WithEvents lblPanSel As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents btnSelRemoveHighlighted As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-    Friend WithEvents pnlAvl As Utility.RTLPanel
-    Friend WithEvents pnlAvlTop As Utility.RTLPanel
+    Friend WithEvents pnlAvl As DX_Assistant.RTLPanel
+    Friend WithEvents pnlAvlTop As DX_Assistant.RTLPanel
     Friend WithEvents btnIUS As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnAvlSelHighlighted As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents lblPanAvl As DI5_LabelPanel.DI5_LabelPanel
-    Friend WithEvents lstSel As Utility.RTLListView
-    Friend WithEvents lstAvl As Utility.RTLListView
+    Friend WithEvents lstSel As GaltaRio.Lib.DI_LibRTL.RTLListView
+    Friend WithEvents lstAvl As GaltaRio.Lib.DI_LibRTL.RTLListView
     Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
 End Class

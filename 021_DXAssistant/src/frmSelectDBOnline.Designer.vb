@@ -29,7 +29,7 @@ Partial Public Class frmSelectDBOnline
     Friend WithEvents lblUserName As System.Windows.Forms.Label
     Friend WithEvents lblPassword As System.Windows.Forms.Label
     Friend WithEvents lblNew As System.Windows.Forms.Label
-    Friend WithEvents pnlNewDB As DI5_XPControls.RTLPanel
+    Friend WithEvents pnlNewDB As DX_Assistant.RTLPanel
     Friend WithEvents lblServerType As System.Windows.Forms.Label
     Friend WithEvents cmbServerType As System.Windows.Forms.ComboBox
     Friend WithEvents lblPort As System.Windows.Forms.Label
@@ -48,7 +48,7 @@ Partial Public Class frmSelectDBOnline
         Me.btnCancel = New System.Windows.Forms.Button
         Me.btnTest = New System.Windows.Forms.Button
         Me.btnSave = New System.Windows.Forms.Button
-        Me.pnlNewDB = New DI5_XPControls.RTLPanel
+        Me.pnlNewDB = New DX_Assistant.RTLPanel
         Me.txtConnectionName = New System.Windows.Forms.TextBox
         Me.txtPort = New System.Windows.Forms.TextBox
         Me.cmbServerType = New System.Windows.Forms.ComboBox

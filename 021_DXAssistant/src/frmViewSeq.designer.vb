@@ -29,9 +29,9 @@ Partial Class frmViewSeq
         Me.ucDI5CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
         Me.pnlTopBarBottom = New System.Windows.Forms.Panel
         Me.pnlSelectList = New System.Windows.Forms.Panel
-        Me.pnlSel = New DI5_XPControls.RTLPanel
-        Me.lstSel = New DI5_XPControls.RTLListView
-        Me.pnlSelTop = New DI5_XPControls.RTLPanel
+        Me.pnlSel = New DX_Assistant.RTLPanel
+        Me.lstSel = New GaltaRio.Lib.DI_LibRTL.RTLListView
+        Me.pnlSelTop = New DX_Assistant.RTLPanel
         Me.btnDVUp = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.btnDvdown = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.pnlTop = New System.Windows.Forms.Panel
@@ -239,9 +239,9 @@ Partial Class frmViewSeq
     Friend WithEvents pnlSelectList As System.Windows.Forms.Panel
     Friend WithEvents pnlTop As System.Windows.Forms.Panel
     Friend WithEvents ucDI5NavigationBar As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlSel As DI5_XPControls.RTLPanel
-    Friend WithEvents pnlSelTop As DI5_XPControls.RTLPanel
-    Friend WithEvents lstSel As DI5_XPControls.RTLListView
+    Friend WithEvents pnlSel As DX_Assistant.RTLPanel
+    Friend WithEvents pnlSelTop As DX_Assistant.RTLPanel
+    Friend WithEvents lstSel As GaltaRio.Lib.DI_LibRTL.RTLListView
     Friend WithEvents btnDVUp As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnDvdown As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents lblTopic As System.Windows.Forms.Label

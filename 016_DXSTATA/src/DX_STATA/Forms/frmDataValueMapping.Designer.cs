@@ -28,7 +28,7 @@ namespace DX_STATA.Forms
         /// </summary>
         private void InitializeComponent()
         {
-            this.pnlMain = new DI5_ToolBar.RTLPanel();
+            this.pnlMain = new GaltaRio.Lib.DI_LibRTL.RTLPanel();
             this.lblOR = new System.Windows.Forms.Label();
             this.btnCancel = new System.Windows.Forms.Button();
             this.cmbSubgroupVal = new System.Windows.Forms.ComboBox();
@@ -278,7 +278,7 @@ namespace DX_STATA.Forms
 
         #endregion
 
-        private DI5_ToolBar.RTLPanel pnlMain;
+        private GaltaRio.Lib.DI_LibRTL.RTLPanel pnlMain;
         private System.Windows.Forms.Label lblSubgroup;
         private System.Windows.Forms.ComboBox cmbUnit;
         private System.Windows.Forms.Label lblUnit;

@@ -21,7 +21,7 @@ namespace DX_STATA.Forms {
         /// the contents of this method with the code editor.
         /// </summary>
         private void InitializeComponent() {
-            this.pnlMain = new DI5_ToolBar.RTLPanel();
+            this.pnlMain = new GaltaRio.Lib.DI_LibRTL.RTLPanel();
             this.tab = new GaltaRio.Lib.DI_LibRTL.RTLTabControl();
             this.tbSource = new System.Windows.Forms.TabPage();
             this.pnlSPO = new GaltaRio.Lib.DI_LibRTL.RTLPanel();
@@ -692,7 +692,7 @@ namespace DX_STATA.Forms {
 
         }
         #endregion
-        private DI5_ToolBar.RTLPanel pnlMain;
+        private GaltaRio.Lib.DI_LibRTL.RTLPanel pnlMain;
         internal GaltaRio.Lib.DI_LibRTL.RTLTabControl tab;
         internal System.Windows.Forms.TabPage tbSource;
         internal GaltaRio.Lib.DI_LibRTL.RTLPanel pnlSPO;

@@ -27,7 +27,7 @@ namespace DX_STATA.Forms
         internal DI5_CaptionBar.DI5_CaptionBar ucDI5CaptionBar;
         internal GaltaRio.Lib.DI_LibRTL.RTLPanel pnlTopBarBottom;
         internal DI5_NavigationBar.DI5_NavigationBar ucDI5NavigationBar;
-        private DI5_ToolBar.RTLPanel pnlMain;
+        private GaltaRio.Lib.DI_LibRTL.RTLPanel pnlMain;
         internal DI5_SelectionList.DI5_SelectionList ucDI5SelectionList;
         internal GaltaRio.Lib.DI_LibRTL.RTLPanel pnlCombo;
         internal System.Windows.Forms.ComboBox cmbFile;
@@ -368,7 +368,7 @@ namespace DX_STATA.Forms
             this.ucDI5CaptionBar = new DI5_CaptionBar.DI5_CaptionBar();
             this.pnlTopBarBottom = new GaltaRio.Lib.DI_LibRTL.RTLPanel();
             this.ucDI5NavigationBar = new DI5_NavigationBar.DI5_NavigationBar();
-            this.pnlMain = new DI5_ToolBar.RTLPanel();
+            this.pnlMain = new GaltaRio.Lib.DI_LibRTL.RTLPanel();
             this.ucDI5SelectionList = new DI5_SelectionList.DI5_SelectionList();
             this.pnlCombo = new GaltaRio.Lib.DI_LibRTL.RTLPanel();
             this.cmbFile = new System.Windows.Forms.ComboBox();
