@@ -1845,7 +1845,7 @@ Module AppGeneral
 
         'RESET THE NOTES DATA SELECTIONS IN THE EXCHANGE PREF FILE
         Try
-            Dim strDataAdminPath As String = FindPath.GetDevInfoDataAdminPath()
+            Dim strDataAdminPath As String = UtilityComp.DevInfo.GetDevInfoDataAdminPath()
             Dim strexchngFolderPath As String = ""
 
             Dim oRdaIni As New DI5_IniFileReader(strDataAdminPath & "\" & DA_APP_SYS_FILE)

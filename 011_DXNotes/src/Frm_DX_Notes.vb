@@ -308,7 +308,7 @@ Partial Public Class Frm_DX_Notes
 
         Dim sApplicationName As String = AppGeneral.findMRUString(AppGeneral.MRU_KEY.MRU_NOTES_DATA)
 
-        Dim sDevInfoDataAdminPath As String = FindPath.GetDevInfoDataAdminPath()
+        Dim sDevInfoDataAdminPath As String = UtilityComp.DevInfo.GetDevInfoDataAdminPath()
         Dim sDaXmlLoc As String = ""
         Dim oDAReader As DI5_INIFile.DI5_IniFileReader
 
@@ -363,7 +363,7 @@ Partial Public Class Frm_DX_Notes
 
         Dim sApplicationName As String = AppGeneral.findMRUString(AppGeneral.MRU_KEY.MRU_NOTES_DATA)
 
-        Dim sDevInfoDataAdminPath As String = FindPath.GetDevInfoDataAdminPath()
+        Dim sDevInfoDataAdminPath As String = UtilityComp.DevInfo.GetDevInfoDataAdminPath()
         Dim sDaXmlLoc As String = ""
         Dim oDAReader As DI5_INIFile.DI5_IniFileReader
 
@@ -426,7 +426,7 @@ Partial Public Class Frm_DX_Notes
 
         Dim sApplicationName As String = AppGeneral.findMRUString(AppGeneral.MRU_KEY.MRU_NOTES_DATA)
 
-        Dim sDevInfoDataAdminPath As String = FindPath.GetDevInfoDataAdminPath()
+        Dim sDevInfoDataAdminPath As String = UtilityComp.DevInfo.GetDevInfoDataAdminPath()
         Dim sDaXmlLoc As String = ""
         Dim oDAReader As DI5_INIFile.DI5_IniFileReader
 
@@ -455,7 +455,7 @@ Partial Public Class Frm_DX_Notes
 
         Dim sApplicationName As String = AppGeneral.findMRUString(AppGeneral.MRU_KEY.MRU_NOTES_DATA)
 
-        Dim sDevInfoDataAdminPath As String = FindPath.GetDevInfoDataAdminPath()
+        Dim sDevInfoDataAdminPath As String = UtilityComp.DevInfo.GetDevInfoDataAdminPath()
         Dim sDaXmlLoc As String = ""
         Dim oDAReader As DI5_INIFile.DI5_IniFileReader
 
@@ -484,7 +484,7 @@ Partial Public Class Frm_DX_Notes
 
         Dim sApplicationName As String = AppGeneral.findMRUString(AppGeneral.MRU_KEY.MRU_NOTES_DATA)
 
-        Dim sDevInfoDataAdminPath As String = FindPath.GetDevInfoDataAdminPath()
+        Dim sDevInfoDataAdminPath As String = UtilityComp.DevInfo.GetDevInfoDataAdminPath()
         Dim sDaXmlLoc As String = ""
         Dim oDAReader As DI5_INIFile.DI5_IniFileReader
 

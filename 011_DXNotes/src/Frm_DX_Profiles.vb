@@ -392,7 +392,7 @@ Public Class Frm_DX_Profiles
                 ComboBox1.DisplayMember = "Profile_Name"
                 ComboBox1.ValueMember = "Profile_NId"
                 Dim sDevInfoDataAdminPath As String
-                sDevInfoDataAdminPath = FindPath.GetDevInfoDataAdminPath
+                sDevInfoDataAdminPath = UtilityComp.DevInfo.GetDevInfoDataAdminPath
                 Dim sDevInfoExchangeFolder As String
                 sDevInfoExchangeFolder = ""
 
@@ -528,7 +528,7 @@ Public Class Frm_DX_Profiles
             If ComboBox1.SelectedValue <> Nothing Then
                 gsProfileNId = ComboBox1.SelectedValue.ToString
                 Dim sDevInfoDataAdminPath As String
-                sDevInfoDataAdminPath = FindPath.GetDevInfoDataAdminPath
+                sDevInfoDataAdminPath = UtilityComp.DevInfo.GetDevInfoDataAdminPath
                 Dim sDevInfoExchangeFolder As String
                 sDevInfoExchangeFolder = ""
 

@@ -239,7 +239,7 @@ Partial Public Class frmMain
             '*  DIUI Initiate Selection            Msg = &HA124
             '************************************************************************************************
             If message.Msg = &HA124 Then
-                Dim sPath As String = FindPath.GetDevInfoDataAdminPath
+                Dim sPath As String = UtilityComp.DevInfo.GetDevInfoDataAdminPath
                 Dim sExchangePath As String = ""
                 Dim sPrefXMLPath As String
                 Dim sGroupNotesDataName As String
