@@ -62,17 +62,14 @@ Public Class frmMessage
         txtMessage.BorderStyle = BorderStyle.None
         txtMessage.BackColor = Me.BackColor
         txtMessage.TabStop = False
-        txtMessage.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right Or AnchorStyles.Bottom
 
         lnkEmail.Location = New Point(14, 118)
         lnkEmail.AutoSize = True
         lnkEmail.Visible = False
-        lnkEmail.Anchor = AnchorStyles.Bottom Or AnchorStyles.Left
 
         pnlButtons.FlowDirection = FlowDirection.RightToLeft
         pnlButtons.Location = New Point(100, 110)
         pnlButtons.Size = New Size(312, 34)
-        pnlButtons.Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
 
         Me.Controls.Add(picIcon)
         Me.Controls.Add(txtMessage)
@@ -99,6 +96,13 @@ Public Class frmMessage
         End Try
         txtMessage.Font = Me.Font
         txtMessage.Text = If(sMessage, "").Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Replace(vbLf, vbCrLf)
+        ' The box grows with the text up to 400 pixels; a longer text (a stack trace) scrolls.
+        Dim iTextHeight As Integer = TextRenderer.MeasureText(txtMessage.Text, txtMessage.Font, New Size(txtMessage.Width, 0), TextFormatFlags.WordBreak).Height
+        Me.ClientSize = New Size(Me.ClientSize.Width, Math.Max(100, Math.Min(400, iTextHeight + 74)))
+        If iTextHeight + 74 > 400 Then txtMessage.ScrollBars = ScrollBars.Vertical
+        txtMessage.Height = Me.ClientSize.Height - 70
+        lnkEmail.Top = Me.ClientSize.Height - 32
+        pnlButtons.Top = Me.ClientSize.Height - 40
 
         Select Case eIconType
             Case Msg_IconType.Error : picIcon.Image = SystemIcons.Error.ToBitmap
