@@ -78,6 +78,18 @@ Public Class frmMessage
     End Sub
 
     ''' <summary>
+    ''' Right-to-left languages: the text is right-aligned and the buttons' order is reversed.
+    ''' </summary>
+    Public Property diprop_SetRTL() As Boolean
+        Get
+            Return Me.RightToLeft = RightToLeft.Yes
+        End Get
+        Set(ByVal Value As Boolean)
+            Me.RightToLeft = If(Value, RightToLeft.Yes, RightToLeft.No)
+        End Set
+    End Property
+
+    ''' <summary>
     ''' Shows sMessage modally and returns the button pressed; closing the box otherwise answers
     ''' Cancel where there is a Cancel button, else None. The captions are used as given. When
     ''' bShowEmail is set, sEmail is shown as a link that mails the message.
@@ -150,10 +162,6 @@ Public Class frmMessage
         For Each oButton As Button In pnlButtons.Controls
             If CType(oButton.Tag, Msg_Buttons) = Msg_Buttons.Cancel Then Me.CancelButton = oButton
         Next
-
-        If Me.RightToLeft = RightToLeft.Yes Then
-            pnlButtons.FlowDirection = FlowDirection.LeftToRight
-        End If
 
         meResult = Msg_Buttons.None
         If Me.CancelButton IsNot Nothing Then meResult = Msg_Buttons.Cancel
