@@ -932,7 +932,7 @@ Partial Public Class FrmDE_Area
         End With
 
         ' Next stays disabled on this step.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NextButton) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
 
         oLng = Nothing
         bProcessing = False

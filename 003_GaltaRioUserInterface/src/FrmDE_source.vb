@@ -100,7 +100,7 @@ Public Class FrmDE_source
         SetDEToolBar(DI5_ToolBar1)
         EnableDisableToolBar()
 
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BackwardButton) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = False
         bProcessing = False
     End Sub
 

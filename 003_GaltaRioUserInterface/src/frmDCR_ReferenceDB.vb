@@ -89,7 +89,7 @@ Public Class frmDCR_ReferenceDB
         ' is 456, so a combo starting at 8 ends at 464.
         Me.cmbFilePath.Width = btnopen.Left - 15
         ' Finish stays disabled on this step; the user moves on with Next.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         Me.mbProcessing = False
 
     End Sub

@@ -291,7 +291,7 @@ Partial Public Class frmDCR_TargetDB
         ' at 464, 7 px short of the button.
         cmbFilePath.Width = btnopen.Left - 15
         ' Finish is enabled from the start; the inputs are checked only when it is clicked.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = True
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
     End Sub
 
     Private Sub frmDCR_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated

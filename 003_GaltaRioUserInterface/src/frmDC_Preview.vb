@@ -73,7 +73,7 @@ Public Class frmDC_Preview
     Private Sub frm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Finish starts disabled and the toolbar is blocked while this step is shown;
         ' gbDC_AppSaved is cleared on every load.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         AppGeneral.disableAllToolBarButtons(Me.DI5_ToolBar1)
         AppGeneral.gbDC_AppSaved = False

@@ -71,7 +71,7 @@ Public Class frmDE_Select
 
 		Call setselection()
 		bCombofilled = True
-		Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+		Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
 	End Sub
 

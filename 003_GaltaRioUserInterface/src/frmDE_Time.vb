@@ -363,7 +363,7 @@ Public Class frmDE_Time
             .diMet_LoadToolBarButtons()
         End With
         ' Finish stays disabled; its click handler does nothing.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
     Private Sub ApplyLanguageSettings()

@@ -50,11 +50,11 @@ Public Class frmDE_UM_Manage
 
         ' Next is enabled and Previous disabled on every activation, whatever state the bar was
         ' left in.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BTN_NEXT) = True
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
 
         Call FillGrid()
         Call ShowDataBases()
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BTN_PREV) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = False
 
     End Sub
 

@@ -102,7 +102,7 @@ Public Class frmDE_UM_Select
         ApplyUserPreferences()
         ApplyLanguageSettings()
         SetDEToolBar(DI5_ToolBar1)
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
     End Sub
     Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -52,7 +52,7 @@ Public Class frmDL_TransferTo
             Me.DI5_SelectionList.diprop_MultiSelect = False
             gDL_trglng = ""
             ' This step never finishes the wizard.
-            Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+            Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
         End Try

@@ -60,7 +60,7 @@ Public Class frmDL_TranslateOption
         ' Checking this fires optInterfaceString_CheckedChanged, which sets the .xml extension
         ' and, for a "NEW" operation, disables the file controls.
         optInterfaceString.Checked = True
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.diButtonFinish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
     End Sub
 

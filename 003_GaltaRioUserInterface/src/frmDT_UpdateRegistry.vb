@@ -83,7 +83,7 @@ Public Class frmDT_UpdateRegistry
             objFTP.Login()
         Catch ex As Exception
             ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
-            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
+            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
             Exit Sub
 
         End Try
@@ -94,7 +94,7 @@ Public Class frmDT_UpdateRegistry
             UpdatePrefFile()
         Else
             ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
-            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
+            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         End If
 
         objFTP = Nothing
@@ -119,13 +119,13 @@ Public Class frmDT_UpdateRegistry
             End If
         Catch ex As System.IO.IOException
             ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
-            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
+            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         Catch ex As System.Net.Sockets.SocketException
             ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 
-            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
+            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         Catch ex As System.Threading.ThreadAbortException
-            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
+            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         Catch ex As Exception
             ShowMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, ex)
         End Try
@@ -246,7 +246,7 @@ Public Class frmDT_UpdateRegistry
     ''' <remarks></remarks>
     Private Sub uc_DI5_NavigationBar1_DINav_Finish_Clicked() Handles uc_DI5_NavigationBar1.DINav_Finish_Clicked
         Me.Cursor = Cursors.WaitCursor
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         DownloadFile()
 
@@ -261,8 +261,8 @@ Public Class frmDT_UpdateRegistry
 #Region "Load form"
     Private Sub frmDT_UpdateRegistry_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ApplyUserPrefrences()
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT) = False
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BACK) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = False
         ReadFTPSettings()
         Dim xmlDocLang As Xml.XmlDocument
 

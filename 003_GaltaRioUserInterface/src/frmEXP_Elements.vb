@@ -144,7 +144,7 @@ Public Class frmEXP_Elements
         trvArea.Nodes.Clear()
         FillAreaTree()
         bProcessing = False
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnCancel) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = False
 
         If Not IsNothing(m_TvwArray(0)) Then
             m_TvwArray(0).Focus()

@@ -58,7 +58,7 @@ Public Class frmEXP_Options
         ' chkDSE value.
         CheckBlankSheetCheckBox()
         ' Finish stays disabled on this step; the wizard moves on through Next.
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btFinish) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         Dim xmlDoc As System.Xml.XmlDocument = AppGeneral2.GetLanguageFile("")
         Me.uc_DI5_NavigationBar1.diprop_SetForms = AppGeneral.garrEXPForms
         AppGeneral.SetNavigationBarText(xmlDoc, Me.uc_DI5_NavigationBar1)

@@ -219,7 +219,7 @@ Partial Public Class frmEXP_Process
     End Sub
 
     Private Sub frmEXP_Process_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = True
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         ' Navigation works by form name, so Me.Name must match this step's entry in
         ' garrEXPForms.
         uc_DI5_NavigationBar1.diprop_SelectedItem = Me.Name

@@ -75,7 +75,7 @@ Public Class frmEXP_SelectDB
 
     Private Sub frmEXP_SelectDB_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' This is the first step, so Finish stays disabled and its handler does nothing.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         uc_DI5_NavigationBar1.diprop_SelectedItem = Me.Name
     End Sub
 

@@ -50,7 +50,7 @@ Public Class frmEXP_Sort
     Private Sub frmEXP_Sort_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' This is re-applied on every activation, so Back stays disabled and the bar marks this
         ' form by its Name.
-        uc_DI5_NavigationBar1.set_diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BackButton, False)
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = False
         uc_DI5_NavigationBar1.diprop_SelectedItem = Name
     End Sub
 

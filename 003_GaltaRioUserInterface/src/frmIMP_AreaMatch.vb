@@ -75,7 +75,7 @@ Public Class frmIMP_AreaMatch
 
         Me.Cursor = Cursors.Default
         ' Finish is kept disabled, so this step can only be left by navigating.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.bFinish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Next_Clicked() Handles uc_DI5_NavigationBar1.DINav_Next_Clicked

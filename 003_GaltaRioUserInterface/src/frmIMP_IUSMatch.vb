@@ -11,7 +11,7 @@ Public Class frmIMP_IUSMatch
 
         ApplyUserPreferences()
 
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishType) = False 'disable finish button
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False 'disable finish button
 
         ' Outside an import, the lists are left as they are, and Apply is disabled in
         ' ApplyUserPreferences.

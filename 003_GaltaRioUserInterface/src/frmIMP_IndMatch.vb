@@ -78,7 +78,7 @@ Public Class frmIMP_IndMatch
 
         setCount()
         ' Finish stays off on this step; the user moves on with Next.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
     Private Sub BtnApply_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnApply.Click

@@ -64,7 +64,7 @@ Public Class frmIMP_SGMatch
         FillLinkList()
         setCount() : FormatList()
         ' Back is disabled on this step.
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.navPrevious) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = False
     End Sub
 
 #End Region

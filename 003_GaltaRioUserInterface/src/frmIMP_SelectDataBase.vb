@@ -87,7 +87,7 @@ Public Class frmIMP_SelectDataBase
       AppGeneral.disableAllToolBarButtons(DI5_ToolBar1)
       setToolBarButtons(DI5_ToolBar1)
       ' Disable Finish button initially
-      uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = False
+      uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
     End Sub
 #End Region

@@ -52,7 +52,7 @@ Public Class frmIMP_UnitMatch
         FormatList()
         setCount()
         ' Finish stays disabled on this step, and its handler does nothing.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
 #End Region

@@ -93,8 +93,8 @@ Public Class frmMDO_Metadata
         Call EnableDisableToolBar()
 
         ' Finish is disabled on this step.
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Cancel) = True
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = True
         ' Same switch as tcMetadata_SelectedIndexChanged; the two must be kept in step.
         meMetadataType = tcMetadata.SelectedIndex + 1
         Select Case meMetadataType

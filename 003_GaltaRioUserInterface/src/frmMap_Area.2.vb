@@ -51,8 +51,8 @@ Partial Public Class frmMap_Area
         DE_Module.SetDEToolBar(Me.DI5_ToolBar1)
 
         EnableDisableToolBar()
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Cancel) = True
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = True
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = True
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         ' The query object is recreated on each activation, so its language and table prefix
         ' are re-read from the current map database.
         moQueries = New DI5_DAQuery.Queries()

@@ -26,7 +26,7 @@ Public Class frmOG_Destination
 
         ApplyUserPreferences()
         EnableDisableToolBar()
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnGoto) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GOTO_BUTTON) = False
 
 
     End Sub

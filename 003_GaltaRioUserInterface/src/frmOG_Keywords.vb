@@ -29,7 +29,7 @@ Public Class frmOG_Keywords
         ApplyUserPreferences()
         EnableDisableToolBar()
         '
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnFinish) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
 

@@ -47,10 +47,10 @@ Public Class frmOG_Publish
     EnableDisableToolBar()
 
     ' Navigation stays locked while the build runs. PublishComplete_Sink unlocks it.
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Goto_Enable) = False
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next_Enable) = False
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish_Enable) = False
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Cancel_Enable) = False
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GOTO_BUTTON) = False
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = False
     ' DoEvents repaints the disabled buttons and runs pending messages, which may close the form.
     ' That is why mbClosing is checked again below.
     Application.DoEvents()
@@ -196,11 +196,11 @@ Public Class frmOG_Publish
     'the user would gets confused (earlier on successfull finish the form would close by default
     'bring the 'Design Gallery' form in front).
     Me.lstProgress.Items.Add(AppGeneral2.GetLngStringValue(oXmlLngFile, "MSG_20"))
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Goto_Enable) = True
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next_Enable) = True
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GOTO_BUTTON) = True
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
     ' After completion Finish stays disabled, while Goto, Next and Cancel are enabled.
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish_Enable) = False
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Cancel_Enable) = True
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = True
 
     Me.Cursor = Cursors.Default
     AppGeneral.goStatusBar.progressBar.Visible = False

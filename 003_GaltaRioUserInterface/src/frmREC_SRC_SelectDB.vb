@@ -102,7 +102,7 @@ Public Class frmREC_SRC_SelectDB
         cmbFilePath.Width = btnopen.Left - 15
 
         ' Finish is not offered on this step.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
     End Sub
 

@@ -25,7 +25,7 @@ Public Class frmSDMXRegistryMaster
         Call DE_Module.SetDEToolBar(Me.DI5_ToolBar1)
         FillSdmxRegistry()
         'let say User hasn't selected anything yet, that's why hide 'Next' button by default.
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnNext) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
         ' This is set only after loading ends, so navigation-bar selection events during load are
         ' ignored.
         mbFormLoad = True

@@ -39,7 +39,7 @@ Partial Public Class frmSDMXRegistryUpdate
         ApplyLanguageSettings()
         DE_Module.SetDEToolBar(DI5_ToolBar1)
         SetListView()
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Goto_Nav) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GOTO_BUTTON) = False
         mbFormLoad = True
     End Sub
 

@@ -33,7 +33,7 @@ Public Class frmSPL_CheckSpelling
 
     Private Sub frmSPL_load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call disableAllToolBarButtons(Me.DI5_ToolBar1)
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.eFinish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         ApplyUserPreferences()
         'Upgrade the color.
         SetControlGradientEffect(PnlToolBarBottom, GRAD_EffectFor.BOTTOM_LINE1)

@@ -44,8 +44,8 @@ Public Class frmSPL_SelectDatabase
         End If
 
         ' Back and Finish stay disabled; Next or a form choice leaves this step.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.bBack) = False
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.bFinish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
     Private Sub frmSPL_SelectDatabase_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated

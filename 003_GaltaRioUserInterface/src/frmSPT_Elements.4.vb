@@ -14,7 +14,7 @@ Partial Public Class frmSPT_Elements
         End If
 
         '' set enabled state of Finish button.
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         EnableDisableToolBar()
         ' Stays True until the Activated handler finishes loading, so tvw_AfterSelect skips one
         ' selection event while it is set and clears the flag when it does.

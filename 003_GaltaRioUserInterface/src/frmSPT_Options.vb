@@ -32,7 +32,7 @@ Public Class frmSPT_Options
 
         ' Finish stays disabled on this step; the user moves on with Next, Previous or the
         ' step list.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         EnableDisableToolBar()
         ' Cleared before GetMRU fills cmbFile, so any entry it selects differs from the stored
         ' path and is taken as the save folder.

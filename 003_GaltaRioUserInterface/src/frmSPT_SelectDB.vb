@@ -41,7 +41,7 @@ Public Class frmSPT_SelectDB
         Me.Refresh()
 
         ' Next starts disabled until a database is picked.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
 
     End Sub
 

@@ -43,7 +43,7 @@ Partial Public Class frmMapping
     End Sub
     Private Sub frmMapping_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Next stays disabled because this step ends the wizard through Finish.
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.button_goNext) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles ucDI5NavigationBar.DINav_Cancel_Clicked

@@ -15,7 +15,7 @@ Public Class frmSelectHTML
 
     Private Sub frmSelectHTML_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         With Me.ucDI5NavigationBar
-            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnNext) = False
+            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
         End With
         With Me.ucDI5SelectionList
             .diprop_Extension = ".htm"

@@ -30,7 +30,7 @@ Public Class frmSelectTemplate
         ApplyUserPreferences()
 
         'Disable Next Button
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.ButtonNext) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
         rbnDatabase.Checked = True
         ' Called by hand because setting Checked above does not fire the Click handler.
         RdDatabase_CheckedChanged(Nothing, Nothing)

@@ -52,7 +52,7 @@ Partial Public Class frmMapping
     End Sub
     Private Sub frmMapping_Load(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Cancel is disabled on this step.
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Cancel) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = False
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked()
         AppGeneral.ClearObjects(True)

@@ -6,7 +6,7 @@ Public Class frmSelectHTML
      ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' This step moves on only through Next, so Finish stays disabled.
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         ucDI5SelectionList.diprop_Extension = ".htm"
 

@@ -163,7 +163,7 @@ Public Class frmOpen
         DI5_SelectionList1.diprop_SetTextFormat = "xml"
         setSelectionList(Nothing, DI5_SelectionList1)
         ' Finish stays disabled on this step; the wizard can only move forward.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         ApplyLanguageSettings()
 

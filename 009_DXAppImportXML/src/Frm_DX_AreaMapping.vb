@@ -112,7 +112,7 @@ Public Class Frm_DX_AreaMapping
         uc_DI5_CaptionBar.diprop_CaptionLeft = sFormNameArray(3, 1)
         disableAllToolBarButtons(DI5_ToolBar1)
         makeNavigationCombo(uc_DI5_NavigationBar1)
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.MIDDLE_BUTTON) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GOTO_BUTTON) = False
     End Sub
 
     Private Sub fillList()

@@ -31,7 +31,7 @@ Public Class Frm_DX_IUSMApping
             Call setCount()
         End If
         Me.Cursor = Cursors.Default
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 #End Region
 
@@ -120,7 +120,7 @@ Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
         disableAllToolBarButtons(DI5_ToolBar1)
         'make the navigation bar combo for this form
         makeNavigationCombo(uc_DI5_NavigationBar1)
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 #End Region
 

@@ -136,7 +136,7 @@ Public Class Frm_DX_SelectTemplate
         DI5_SelectionList.diprop_ClearListOnAddressChange = True
         setSelectionList(, DI5_SelectionList)
 
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
     Private Sub insertIUS_IUSUM(ByVal sIndName As String, ByVal sUnitName As String, ByVal sSubgroup As String, Optional ByVal iIndNId As Integer = -1, Optional ByVal iUnitNId As Integer = -1, Optional ByVal iSGNId As Integer = -1, Optional ByVal sSourceName As String = "")

@@ -359,7 +359,7 @@ Public Class Frm_DX_SelectXML
         setSelectionList(Nothing, DI5_SelectionList1)
 
         makeNavigationCombo(uc_DI5_NavigationBar1)
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
     End Sub
 

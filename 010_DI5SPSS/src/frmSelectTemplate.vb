@@ -39,7 +39,7 @@ Public Class frmSelectTemplate
 
     Private Sub Frm_SelectTemplate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ApplyUserPreferences()
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
 
         'Default selection
         rbnDatabase.Checked = True
@@ -114,7 +114,7 @@ Public Class frmSelectTemplate
             Else
                 'Direct goto should be enabled if you are not selecting any file
                 If bDirectGoto Then
-                    ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
+                    ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
                     ucDI5NavigationBar.diprop_SelectedItem = Me.Name
                 Else
                     AppGeneral.FindAndDisplayThisAppForm(sFormName)

@@ -1798,7 +1798,7 @@ Module AppGeneral
             showMsg(geMessageStrings.LANGUAGE_FILE_NOT_FOUND, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msg_OK_Button)
             ' When the language file is missing, the DIInfo navigation button is enabled again and
             ' no process starts.
-            CType(oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.DIInfo) = True
+            CType(oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
             Exit Sub
         End If
 

@@ -53,7 +53,7 @@ Public Class Frm_DX_Classifications
         SetToolBar()
         AppGeneral2.SetControlGradientEffect(Me.pnlbottombar, AppGeneral2.GRAD_EffectFor.BOTTOM_LINE1)
         ' Finish stays disabled on this step of the wizard.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BTN_FINISH) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar1.DI_ToolBar_Button_Clicked

@@ -72,7 +72,7 @@ Public Class Frm_DX_Profiles
 
         AppGeneral2.SetNavigationBarText(oXmlDoc, uc_DI5_NavigationBar1)
         ' This step cannot finish the wizard, so Finish is disabled.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.bFinish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         Try
             If AppGeneral.GetLngStringValue(oXmlDoc, "USERNAME").Length <> 0 Then

@@ -51,8 +51,8 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
         'D0819
         DI5_DBConnectOnlineLoad()
         'SPP-279-EDMS: disable these buttons, because they all work as Next button
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnNext) = False
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnBack) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = False
         AppGeneral2.SetControlGradientEffect(Pnltopbarbottom, AppGeneral2.GRAD_EffectFor.BOTTOM_LINE1, Nothing)
     End Sub
 

@@ -197,8 +197,8 @@ Partial Public Class frmMain
             If message.Msg = &HA127 Then
                 ' While the partner's selection is cancelled, Save and Clear are disabled and the
                 ' control box is hidden.
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.set_diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btpSaveItem, False)
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.set_diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btpClearItem, False)
+                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
+                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = False
                 Me.ControlBox = False
             End If
 
@@ -209,8 +209,8 @@ Partial Public Class frmMain
                 ' When the partner exits, Save, Clear, the control box, the notes control and the
                 ' toolbar are all re-enabled. The notes form's properties and preferences file are
                 ' reset first, then its toolbar is set.
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.set_diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btpSaveItem, True)
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.set_diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btpClearItem, True)
+                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
+                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = True
                 Me.ControlBox = True
                 DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).ResetUCTProperties()
                 DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).ResetPrefFile()
@@ -227,8 +227,8 @@ Partial Public Class frmMain
                 ' Starting a selection clears the notes form's properties and enables Save but not
                 ' Clear. It also disables the notes control and toolbar until &HA123 arrives.
                 DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).SetUCTProperties("", "")
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.set_diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btpSaveItem, True)
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.set_diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btpClearItem, False)
+                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
+                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = False
                 Me.ControlBox = True
                 DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uctNotes1.Enabled = False
                 AppGeneral.DisableAllToolBarButtons(DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).DI5_ToolBar1)

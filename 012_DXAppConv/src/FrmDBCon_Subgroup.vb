@@ -40,7 +40,7 @@ Public Class FrmDBCon_Subgroup
     Private Sub FrmDBCon_Subgroup_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call disableAllToolBarButtons(Me.ucDI5ToolBar1)
         msLastSelectSrcFile = "" : msLastSelectMapFldr = ""
-        Me.ucDI5NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        Me.ucDI5NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
     End Sub
 

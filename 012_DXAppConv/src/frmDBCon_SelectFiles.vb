@@ -9,7 +9,7 @@ Public Class FrmDBCon_SelectFiles
         ' An empty destination path makes checkValues delete any earlier converted database, and
         ' makes Activated clear the folder box.
         g_DestinationDb.FileNameWPath = ""
-        ucDI5NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+        ucDI5NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
 

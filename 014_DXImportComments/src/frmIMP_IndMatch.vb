@@ -62,7 +62,7 @@ Public Class frmIMP_IndMatch
         setCount()
         ' Finish stays disabled on this step; the user leaves only through Next, Previous, form
         ' selection or Cancel.
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
     Private Sub BtnApply_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnApply.Click
         If Me.cmbAvalablelist.Text.Length = 0 Then

@@ -1366,7 +1366,7 @@ Public Class frmIMP_NotesPrefrence
         SetToolBarText(ltRSFile, DI5_ToolBar1)
         uc_DI5_NavigationBar1.diprop_SetForms = ArrayFormsName
         SetNavigationBarText(ltRSFile, uc_DI5_NavigationBar1)
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.diFinishBtn) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         uc_DI5_NavigationBar1.diprop_SetForms = ArrayFormsName
 

@@ -226,7 +226,7 @@ Public Class frmIMP_Process
         AppGeneral.SetToolBarText(xnlLang, DI5_ToolBar1)
 
         ' Finish is enabled because this is the last step.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = True
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         uc_DI5_NavigationBar1.diprop_SetForms = AppGeneral.ArrayFormsName
 
         ' Set Navigationbar Text

@@ -90,7 +90,7 @@ Public Class frmIMP_SGMatch
         FormatList()
 
         'Some how disable the save as button. [using tool bar seems to enable it by default!]
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.SaveAs) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
     End Sub
 

@@ -79,7 +79,7 @@ Public Class frmIMP_SelectFile
             AppGeneral.gbExcelorMDB = True
             AppGeneral.gbXmlFile = False
         End If
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
 

@@ -84,7 +84,7 @@ Public Class frmIMP_UnitMatch
 		FormatList()
 		setCount()
 		' This step never finishes the wizard, so Finish stays disabled.
-		uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+		uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 	End Sub
 
 	Private Sub uc_DI5_NavigationBar1_DINav_Next_Clicked() Handles uc_DI5_NavigationBar1.DINav_Next_Clicked

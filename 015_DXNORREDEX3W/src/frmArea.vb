@@ -49,10 +49,10 @@ Public Class frmArea
 
     Private Sub SetNavigationBar()
         With Me.uc_NavigationBar
-            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BackButton) = True
+            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = True
             .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = True
-            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NextButton) = True
-            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
+            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
             ' Previous and next forms are found from this form's position in the wizard form list.
             .diprop_SetForms = sSPSFormsArray

@@ -4,7 +4,7 @@ Public Class frmAreaMapping
 #Region "Form_Activated Event"
     Private Sub DI5_frmMapping_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.FormBorderStyle = FormBorderStyle.None
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GotoButton) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GOTO_BUTTON) = False
         ' Activated fires every time the form regains focus, so the lists are only rebuilt while
         ' gbLoadArea is set, and it is cleared straight after.
         If gbLoadArea = True Then

@@ -16,7 +16,7 @@ Public Class frmSelectTemplate
     Private Sub Frm_SelectTemplate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ApplyUserPreferences()
         ' Finish stays disabled on this step.
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnFinish) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         rbnDatabase.Checked = True
         ' The handler is bound to Click, not CheckedChanged, so setting Checked in code does not
         ' run it. It is called here so msExtenstion and the list follow the Database choice.
@@ -66,7 +66,7 @@ Public Class frmSelectTemplate
                 ' If the check fails for a target that needs a file, the navigation bar goes back
                 ' to this form.
                 If bShowMsg Then
-                    ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnFinish) = False
+                    ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
                     ucDI5NavigationBar.diprop_SelectedItem = Me.Name
                 Else
                     FindAndDisplayThisAppForm(sFormName)

@@ -16,7 +16,7 @@ Public Class frmSelectWDI
 
         'just to make sure it's disabled since we (potentially) arrive here from REM 9 forms 
         'which allow FINISH
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         DisableAllToolBarButtons(ucDI5ToolBar)
 
         ucDI5SelectionList.diprop_MultiSelect = True

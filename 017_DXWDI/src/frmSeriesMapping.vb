@@ -63,7 +63,7 @@ Partial Class frmSeriesMapping
     End Sub
 
     Private Sub DI5_frmMapping_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         txtPath.Text = gsWDI_XMLFldrpath & "\WDI_Mapping.xml"
 

@@ -73,7 +73,7 @@ Public Class WizForm
             ' This only ever disables Back. A non-empty name does not enable it again.
             If String.IsNullOrEmpty(_PreviousFormName) Then
                 'Disable the button if no valid Previous form is specified
-                Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Previous) = False
+                Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = False
             End If
         End Set
     End Property
@@ -88,7 +88,7 @@ Public Class WizForm
             ' This only ever disables Next. A non-empty name does not enable it again.
             If String.IsNullOrEmpty(_NextFormName) Then
                 'Disable the button if no valid next form is specified
-                Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
+                Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
             End If
         End Set
     End Property
@@ -101,7 +101,7 @@ Public Class WizForm
             _EnableFinishButton = Value
 
             ' Unlike Back and Next, Finish follows the value both ways.
-            Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = Value
+            Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = Value
         End Set
     End Property
 

@@ -78,7 +78,7 @@ Public Class frmContent
         LoadDevInfoUserInterface()
         goFrmMain.SetToRight()
         ucDI5NavigationBar.diprop_SelectedItem = Name
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnNext) = True
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
         lblTopic.Text = gsTopicName
         lblIndicator.Text = gsIndicatorOrIUS
 

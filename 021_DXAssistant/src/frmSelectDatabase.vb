@@ -54,7 +54,7 @@ Public Class frmSelectDatabase
         ' The form always starts in offline mode, matching tab 0 selected in the designer.
         geDBLocation = DBLocation.offline
         bCombofilled = True
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnFinish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
     End Sub

@@ -33,7 +33,7 @@ Public Class frmTopics
 
     Private Sub Frm_SelectTemplate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.WindowState = FormWindowState.Normal
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnCancel) = True
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = True
         ' All buttons are disabled first, so only the four enabled in SetToolBarButtons are
         ' active.
         AppGeneral.DisableAllToolBarButtons(ucDI5ToolBar)

@@ -24,7 +24,7 @@ Public Class frmSelectDAD
 
     Private Sub Frm_SelectSPSS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Finish stays off because its handler does nothing here.
-        ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = False
+        ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         ucDI5_SelectionList.diprop_Extension = ".htm"
         GetMRU(MRU_KEY.HTML_MRU, cmbFile, True)
         If cmbFile.Text <> "" Then

@@ -39,7 +39,7 @@ Public Class frmSelectTemplate
         ApplyUserPreferences()
 
         ' Finish stays disabled on this step.
-        ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.cmdFinish) = False
+        ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         rbnDatabase.Checked = True
         ' The radio handler is wired to Click, so setting Checked in code does not run it. It is
@@ -104,7 +104,7 @@ Public Class frmSelectTemplate
                 If SaveAndCheckFilename() Then
                     FindAndDisplayThisAppForm(sFormName, Me)
                 Else
-                    ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.cmdFinish) = False
+                    ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
                 End If
             Else
                 FindAndDisplayThisAppForm(sFormName, Me)
