@@ -599,45 +599,45 @@ Module DE_Module
     Public Sub SetDEToolBar(ByRef oDI5_TLB As DI5_ToolBar.DI5_ToolBar)
         Dim oLngDoc As XmlDocument = AppGeneral2.GetLanguageFile("")
         With oDI5_TLB
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.FLOATING
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_BackColor = Color.White
             .diprop_BigToolBar = True
             .diprop_ShowToolTips() = True
 
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SEARCH, True)
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.NEW, AppGeneral2.GetLngStringValue(oLngDoc, "NEW"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.EDIT, AppGeneral2.GetLngStringValue(oLngDoc, "EDIT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SAVE, AppGeneral2.GetLngStringValue(oLngDoc, "SAVE"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DELETE, AppGeneral2.GetLngStringValue(oLngDoc, "DELETE"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.INFORMATION, AppGeneral2.GetLngStringValue(oLngDoc, "INFORMATION"))
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Search_button, True)
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.New_button, AppGeneral2.GetLngStringValue(oLngDoc, "NEW"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, AppGeneral2.GetLngStringValue(oLngDoc, "EDIT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Save_button, AppGeneral2.GetLngStringValue(oLngDoc, "SAVE"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, AppGeneral2.GetLngStringValue(oLngDoc, "DELETE"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Information_button, AppGeneral2.GetLngStringValue(oLngDoc, "INFORMATION"))
 
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SORT, AppGeneral2.GetLngStringValue(oLngDoc, "SORT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DOCK, AppGeneral2.GetLngStringValue(oLngDoc, "DOCKHORIZONTALLY"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.PRINT, AppGeneral2.GetLngStringValue(oLngDoc, "PRINT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.EXPORT, AppGeneral2.GetLngStringValue(oLngDoc, "EXPORT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.IMPORT, AppGeneral2.GetLngStringValue(oLngDoc, "IMPORT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, AppGeneral2.GetLngStringValue(oLngDoc, "SORT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, AppGeneral2.GetLngStringValue(oLngDoc, "DOCKHORIZONTALLY"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Print_button, AppGeneral2.GetLngStringValue(oLngDoc, "PRINT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export_button, AppGeneral2.GetLngStringValue(oLngDoc, "EXPORT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Import_button, AppGeneral2.GetLngStringValue(oLngDoc, "IMPORT"))
 
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.FILTER, AppGeneral2.GetLngStringValue(oLngDoc, "FILTER"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SEARCH, AppGeneral2.GetLngStringValue(oLngDoc, "SEARCH"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_FILTER, AppGeneral2.GetLngStringValue(oLngDoc, "FILTER"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Search_button, AppGeneral2.GetLngStringValue(oLngDoc, "SEARCH"))
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NEW, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EDIT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SAVE, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DELETE, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.INFORMATION, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SORT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DOCK, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PRINT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EXPORT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.IMPORT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.FILTER, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_FILTER, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SEARCH, False)
-            .diMet_ButtonsLocation(DI5_ToolBar.clsButton.ButtonTypes.SEARCH, 12)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
+            .diMet_ButtonsLocation(DI5_ToolBar.clsButton.ButtonTypes.Search_button, 12)
 
             If gbDockHorizontally Then
-                .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.DOCK) = True
+                .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button) = True
             End If
 
             .diMet_LoadToolBarButtons()

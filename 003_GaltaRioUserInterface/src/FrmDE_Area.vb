@@ -508,9 +508,9 @@ Partial Public Class FrmDE_Area
                 moMap.SetFullExtent()
                 picMap.Refresh()
             Case 3 'Zoom in Rect
-                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomInRect) Then
+                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect) Then
                     eMapFunction = MapFunction.ZoomInRect
-                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.ZoomInRect)
+                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect)
                     picMap.Cursor = New Cursor(gsFldrImages & "Zoom_rubber.CUR")
                 Else
                     eMapFunction = MapFunction.Select_Default
@@ -518,9 +518,9 @@ Partial Public Class FrmDE_Area
                     picMap.Cursor = Cursors.Default
                 End If
             Case 4 'Zoom in
-                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn) Then
+                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn) Then
                     eMapFunction = MapFunction.ZoomIn
-                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn)
+                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn)
                     picMap.Cursor = New Cursor(gsFldrImages & "Zoom_in.CUR")
                 Else
                     eMapFunction = MapFunction.Select_Default
@@ -528,9 +528,9 @@ Partial Public Class FrmDE_Area
                     picMap.Cursor = Cursors.Default
                 End If
             Case 5 'Zoomout
-                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut) Then
+                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut) Then
                     eMapFunction = MapFunction.ZoomOut
-                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut)
+                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut)
                     picMap.Cursor = New Cursor(gsFldrImages & "Zoom_out.CUR")
                 Else
                     eMapFunction = MapFunction.Select_Default
@@ -538,9 +538,9 @@ Partial Public Class FrmDE_Area
                     picMap.Cursor = Cursors.Default
                 End If
             Case 6 'pan
-                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Pan) Then
+                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan) Then
                     eMapFunction = MapFunction.Pan
-                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.Pan)
+                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan)
                     picMap.Cursor = New Cursor(gsFldrImages & "pan_up.cur")
                 Else
                     eMapFunction = MapFunction.Select_Default
@@ -901,7 +901,7 @@ Partial Public Class FrmDE_Area
         Dim oLng As Xml.XmlDocument = AppGeneral2.GetLanguageFile
 
         With DI5_ToolBar2
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Standard
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_BackColor = Color.White
             .diprop_BigToolBar = False
             .diprop_ShowToolTips = True
@@ -1237,13 +1237,13 @@ Partial Public Class FrmDE_Area
     Private Sub UncheckAllBut(ByVal eButtonType As DI5_ToolBar.clsButton.ButtonTypes)
         With DI5_ToolBar2
             If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.Trail Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Trail) = False
-            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.Pan Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Pan) = False
+            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan) = False
             If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.SetHighlighter Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SetHighlighter) = False
             If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.HighlightIndicator Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.HighlightIndicator) = False
             If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.measureDistance Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.measureDistance) = False
-            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.ZoomInRect Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomInRect) = False
-            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.ZoomIn Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn) = False
-            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.ZoomOut Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut) = False
+            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect) = False
+            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn) = False
+            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut) = False
         End With
     End Sub
 

@@ -23,7 +23,7 @@ Partial Public Class FrmDE_DataEntry
 #Region "Event handlers"
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar1.DI_ToolBar_Button_Clicked
         Select Case iButtonLocation
-            Case DI5_ToolBar.clsButton.ButtonTypes.Save
+            Case DI5_ToolBar.clsButton.ButtonTypes.Save_button
                 If DE_Module.geDBLocation = DE_Module.DBLocation.offline Then
                     If AppGeneral.gsCurrentDE_Operation.ToUpper = "NEW" Then
                         'added code to show Save dilaog box if the Database is NEW.
@@ -66,7 +66,7 @@ Partial Public Class FrmDE_DataEntry
                     Call Savedata()
                 End If
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.ExportData
+            Case DI5_ToolBar.clsButton.ButtonTypes.Export_button
 
                 ' The pending cell edit is committed so that it is included in the row count
                 ' and the export.
@@ -108,13 +108,13 @@ Partial Public Class FrmDE_DataEntry
                     Me.Cursor = Cursors.Default
                     frmExpOption.Dispose()
                 End If
-            Case DI5_ToolBar.clsButton.ButtonTypes.Sort
+            Case DI5_ToolBar.clsButton.ButtonTypes.Sort_button
                 UltraGrid.PerformAction(UltraGridAction.CommitRowUpdate)
                 oFrm_sort = New FrmDE_Sort()
                 DE_Module.goUserSelection.Sort = SetSort()
                 oFrm_sort.Getsort()
                 oFrm_sort.ShowDialog()
-            Case DI5_ToolBar.clsButton.ButtonTypes.ImportData
+            Case DI5_ToolBar.clsButton.ButtonTypes.Import_button
                 With OpenFileDialog
                     .Reset()
                     .InitialDirectory = AppGeneral2.GetDefaultFolders(AppGeneral.DefaultFolders.SPREADSHEETS, AppGeneral.gfrmMain.savetplFile.InitialDirectory)
@@ -147,7 +147,7 @@ Partial Public Class FrmDE_DataEntry
 #Region "Event handlers"
 
     Private Sub Mnusort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnusort.Click
-        DI5_ToolBar1_DI_ToolBar_Button_Clicked(DI5_ToolBar.clsButton.ButtonTypes.Sort)
+        DI5_ToolBar1_DI_ToolBar_Button_Clicked(DI5_ToolBar.clsButton.ButtonTypes.Sort_button)
     End Sub
 #End Region
 
@@ -251,16 +251,16 @@ Partial Public Class FrmDE_DataEntry
 
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.[New], False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Open, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SaveAs, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Cut, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Sort, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Paste, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Copy, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExportData, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ImportData, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SaveAs_Enable, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DataEntryForms, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.InterpretData, False)
             .diMet_LoadToolBarButtons()

@@ -111,23 +111,23 @@ Public Class FrmDE_source
         mbUserManagment = DE_Usermanagement_setting(Name)
         oToolbarCls = DI5_ToolBar1
         With oToolbarCls
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NewIcon, mbUserManagment)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.AddIcon, mbUserManagment)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, mbUserManagment)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, mbUserManagment)
             If DE_Module.geDBLocation = DBLocation.offline Then
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.OpenIcon, True)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, True)
             Else
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.OpenIcon, False)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
             End If
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DeleteIcon, mbUserManagment)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Help, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Dock, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, mbUserManagment)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Help, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, True)
 
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Lookin, mbUserManagment)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.LOOKIN, mbUserManagment)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Map, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Chart, False)
 
@@ -956,7 +956,7 @@ Public Class FrmDE_source
             pnlAvl.Dock = DockStyle.Top
             pnlAvl.Width = System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Width - pnlTree.Width - SpltTree.Width
             pnlSel.Width = pnlAvl.Width
-            DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Dock) = True
+            DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button) = True
         Else
             SpltSel.Dock = DockStyle.Left
             pnlAvl.Dock = DockStyle.Left

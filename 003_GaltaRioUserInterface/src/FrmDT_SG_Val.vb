@@ -200,14 +200,14 @@ Public Class frmDT_SG_Val
 
         Select Case iButtonLocation
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_NEW, DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CLONE
+            Case DI5_ToolBar.clsButton.ButtonTypes.New_button, DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CLONE
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_SAVE
+            Case DI5_ToolBar.clsButton.ButtonTypes.Save_button
 
                 Call UpdateFormRecords()
                 gfrmMain.SaveDTApp(False)
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_DELETE
+            Case DI5_ToolBar.clsButton.ButtonTypes.Delete_button
 
                 If ultragridsubval.Selected.Rows.Count > 0 OrElse ultragridsubval.Selected.Cells.Count > 0 Then 'Allow delete on selected rows only
 
@@ -230,7 +230,7 @@ Public Class frmDT_SG_Val
 
             Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT
             Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY
-            Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_PRINT
+            Case DI5_ToolBar.clsButton.ButtonTypes.Print_button
                 If ultragridsubval.Rows.Count > 0 Then 'start export if data table has some rows
 
                     Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -242,7 +242,7 @@ Public Class frmDT_SG_Val
 
             Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_REFERENCE
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_IMPORT
+            Case DI5_ToolBar.clsButton.ButtonTypes.Import_button
                 Try
                     gfrmDTImport.SetCallingForm() = Me.Name
                     gfrmDTImport.ShowDialog(Me)
@@ -252,7 +252,7 @@ Public Class frmDT_SG_Val
                     ShowErrorMessage(ex)
                 End Try
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_EXPORT
+            Case DI5_ToolBar.clsButton.ButtonTypes.Export_button
 
                 ' Export does nothing on an empty grid.
                 If ultragridsubval.Rows.Count() = 0 Then Exit Sub
@@ -277,7 +277,7 @@ Public Class frmDT_SG_Val
                     .Dispose()
                     ofrmExportOpt = Nothing
                 End With
-            Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_SEARCH
+            Case DI5_ToolBar.clsButton.ButtonTypes.Search_button
 
                 Call UpdateFormRecords()
                 ' Pending edits are saved before the grid is reloaded. Quotes and "[" are
@@ -685,7 +685,7 @@ Public Class frmDT_SG_Val
 
         With DI5_ToolBar1
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_NEW, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CLONE, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_REFERENCE, False)

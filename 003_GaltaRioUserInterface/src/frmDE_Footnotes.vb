@@ -417,18 +417,18 @@ Public Class frmDE_Footnotes
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ADD, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EDIT, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.OPEN, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DELETE, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.IMPORT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PIN, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.CHANGENAME, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PRINT, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EXPORT, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.LOOKIN, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PREVIOUS, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NEXT, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Previous_Record, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Next_Record, True)
             .diMet_LoadToolBarButtons()
 
         End With

@@ -515,7 +515,7 @@ Partial Public Class frmDE_Indicator
 
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar1.DI_ToolBar_Button_Clicked
         Select Case iButtonLocation
-            Case DI5_ToolBar.clsButton.ButtonTypes.TbSave
+            Case DI5_ToolBar.clsButton.ButtonTypes.Save_button
                 If gsCurrentDE_Operation.ToUpper = "NEW" Then
                     gfrmMain.savetplFile.InitialDirectory = CStr(AppGeneral2.GetDefaultFolders(DefaultFolders.DATABASE, gfrmMain.savetplFile.InitialDirectory))
                     ' The suggested file name is the database name up to its first ".". A name
@@ -531,7 +531,7 @@ Partial Public Class frmDE_Indicator
                 ElseIf gsCurrentDE_Operation.ToUpper = "OPEN" Then
                     DE_SaveData("", False)
                 End If
-            Case DI5_ToolBar.clsButton.ButtonTypes.TbInfo
+            Case DI5_ToolBar.clsButton.ButtonTypes.Information_button
                 ShowInformation()
             Case DI5_ToolBar.clsButton.ButtonTypes.TbChangelayout
                 If Not gbDockHorizontally Then
@@ -551,7 +551,7 @@ Partial Public Class frmDE_Indicator
                 End If
                 ' gbDockHorizontally is what FormatListViews reads when the lists are rebuilt.
                 SavePrefrences() : SpltSel.Refresh() : Me.ResizeColumnWidths()
-            Case DI5_ToolBar.clsButton.ButtonTypes.TbPrint
+            Case DI5_ToolBar.clsButton.ButtonTypes.Print_button
                 ' Print exports the selected list to PDF and does nothing when it is empty.
                 If lstSel.Items.Count > 0 Then
                     Me.Cursor = Cursors.WaitCursor
@@ -575,7 +575,7 @@ Partial Public Class frmDE_Indicator
                     Me.Cursor = Cursors.Default
                     oDlgExportOptions.Dispose()
                 End If
-            Case DI5_ToolBar.clsButton.ButtonTypes.TbFindNext, DI5_ToolBar.clsButton.ButtonTypes.TbFind
+            Case DI5_ToolBar.clsButton.ButtonTypes.TbFindNext, DI5_ToolBar.clsButton.ButtonTypes.DIFix_Find_Record
                 ' Search results replace the available list and are not paged. The pages combo
                 ' is emptied and the count rises once per row returned.
                 lstAvl.Items.Clear()
@@ -740,21 +740,21 @@ Partial Public Class frmDE_Indicator
     ''' </summary>
     Private Sub EnableDisableToolBar()
         With Me.DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbCut, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbCopy, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
             If geDBLocation = DBLocation.offline Then
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbSave, True)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
             Else
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbSave, False)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
             End If
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbSaveAs, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbInfo, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbNew, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SaveAs_Enable, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbChangelayout, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbPrint, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbExporttoDIsql, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbExport, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbFindNext, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TbSearchOption, True)
 

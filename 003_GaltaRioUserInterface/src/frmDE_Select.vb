@@ -530,18 +530,18 @@ Public Class frmDE_Select
 	Private Sub EnableDisableToolBar()
 
 		With DI5_ToolBar1
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Cancel) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DeleteCategory) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DeleteItem) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Fullscreen) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Listview) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_Indicator) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_Subgroup) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Open) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print) = False
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ttbCancel, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DeleteCategory, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DeleteItem, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Fullscreen, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Listview, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_Indicator, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_Subgroup, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
 		End With
 
 	End Sub

@@ -148,14 +148,14 @@ Public Class frmDE_Time
         'Added the subroutine to trap the click event of the toolbar to do the processing desired.
 
         Select Case iButtonLocation
-            Case DI5_ToolBar.clsButton.ButtonTypes.Add
+            Case DI5_ToolBar.clsButton.ButtonTypes.New_button
                 ' Marked unsaved before the dialog opens, so cancelling still leaves the flag
                 ' False. New dates come back through the dateAdded handler.
                 gbDE_AppSaved = False
                 mfrmAddDate = New FrmDE_AddDate
                 mfrmAddDate.ShowDialog()
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.Edit
+            Case DI5_ToolBar.clsButton.ButtonTypes.Edit_button
                 gbDE_AppSaved = False
                 ' Only the first highlighted period is edited. Its Tag is the NID as text, so CInt
                 ' needs a numeric Tag.
@@ -167,7 +167,7 @@ Public Class frmDE_Time
                     .ShowDialog()
                 End With
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.Save
+            Case DI5_ToolBar.clsButton.ButtonTypes.Save_button
                 If gsCurrentDE_Operation.ToUpper = "NEW" Then
                     gfrmMain.savetplFile.InitialDirectory = GetDefaultFolders(DefaultFolders.DATABASE, gfrmMain.savetplFile.InitialDirectory)
                     ' SelectedDbName must contain a "."; the suggested file name is the part
@@ -190,7 +190,7 @@ Public Class frmDE_Time
                     DE_SaveData()
                 End If
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.Delete
+            Case DI5_ToolBar.clsButton.ButtonTypes.Delete_button
                 ' Without update permission Delete exits before the unsaved flag is touched.
                 If Not mbUserManagment Then Exit Sub
 
@@ -212,14 +212,14 @@ Public Class frmDE_Time
                     Me.Cursor = Cursors.Default
                 End If
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.Print
+            Case DI5_ToolBar.clsButton.ButtonTypes.Print_button
                 If lstSel.Items.Count <= 0 Then Exit Sub
                 Me.Cursor = Cursors.WaitCursor
                 ' Print always exports the Selected list as PDF.
                 ExportData.ExportDataValues(lstSel, ExportData.DI5ExportType.PDF)
                 Me.Cursor = Cursors.Default
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.LookIn
+            Case DI5_ToolBar.clsButton.ButtonTypes.LOOKIN
                 gbDE_AppSaved = False
                 gfrmDELookin.SetCallingForm = "frmde_time"
                 gfrmDELookin.ShowDialog(Me)
@@ -341,25 +341,25 @@ Public Class frmDE_Time
 
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, mbUserManagment)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit, mbUserManagment)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, mbUserManagment)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, mbUserManagment)
 
             ' Save is enabled only for an offline database.
             If geDBLocation = DBLocation.offline Then
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, True)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
             Else
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, False)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
             End If
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, mbUserManagment)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Cut, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Copy, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Paste, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, mbUserManagment)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExportCurrent, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.LookIn, mbUserManagment)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.LOOKIN, mbUserManagment)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Portal, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delink, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.tlbDelink, False)
             .diMet_LoadToolBarButtons()
         End With
         ' Finish stays disabled; its click handler does nothing.
@@ -771,7 +771,7 @@ Public Class frmDE_Time
                 'Add and Replace toolbar buttons replaced with Delete select, Clear one and
                 'Add toolbar buttons.
                 If CType(sender, ListView).Name.ToLower = "lstavl" Then
-                    DI5_ToolBar1_DI_ToolBar_Button_Clicked(DI5_ToolBar.clsButton.ButtonTypes.Delete)
+                    DI5_ToolBar1_DI_ToolBar_Button_Clicked(DI5_ToolBar.clsButton.ButtonTypes.Delete_button)
                 End If
 
                 If CType(sender, ListView).Name.ToLower = "lstsel" Then

@@ -342,10 +342,10 @@ Public Class frmDE_UM_Manage
 
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_ADD, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_EDIT, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_CUT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_DELETE, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_IMPORTDB, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_EXPORTDB, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_PERSPECTIVE, False)
@@ -354,7 +354,7 @@ Public Class frmDE_UM_Manage
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_STOPDATAPROCESSING, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_ARCHIVEPURGE, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_IMPORT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_DEIMPORT, False)
 
             .diMet_LoadToolBarButtons()
@@ -364,7 +364,7 @@ Public Class frmDE_UM_Manage
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar1.DI_ToolBar_Button_Clicked
         Dim oFrmUser As frmDE_UM_Details
         Select Case iButtonLocation
-            Case CType(DI5_ToolBar.clsButton.ButtonTypes.BTN_ADD, Integer)
+            Case CType(DI5_ToolBar.clsButton.ButtonTypes.New_button, Integer)
                 Try
                     oFrmUser = New frmDE_UM_Details
                     oFrmUser.ActionMode = frmDE_UM_Details.Mode.Add
@@ -379,7 +379,7 @@ Public Class frmDE_UM_Manage
                 Catch oExcep As Exception
                     Call AppGeneral.ShowErrorMessage(oExcep)
                 End Try
-            Case CType(DI5_ToolBar.clsButton.ButtonTypes.BTN_EDIT, Integer)
+            Case CType(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, Integer)
                 oFrmUser = New frmDE_UM_Details
                 oFrmUser.ActionMode = frmDE_UM_Details.Mode.Edit
                 oFrmUser.AccessTo = CType(UltraGridUsers.ActiveRow.Cells("Access_To").Value, String)
@@ -392,7 +392,7 @@ Public Class frmDE_UM_Manage
                 End If
 
                 oFrmUser = Nothing
-            Case CType(DI5_ToolBar.clsButton.ButtonTypes.BTN_DELETE, Integer)
+            Case CType(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, Integer)
                 ' The signed-in user can never be deleted. AndAlso skips the confirmation box
                 ' entirely in that case. The grid is reloaded whether or not anything was deleted.
                 If UltraGridUsers.ActiveRow.Cells("User_NId").Value <> AppGeneral.giUser_Nid AndAlso AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgDeleteCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.MsgBtn_Delete Then

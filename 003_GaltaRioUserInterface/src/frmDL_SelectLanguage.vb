@@ -174,7 +174,7 @@ Public Class frmDL_SelectLanguage
     End Sub
 
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar1.DI_ToolBar_Button_Clicked
-        If iButtonLocation = DI5_ToolBar.clsButton.ButtonTypes.Delete And mslngName.Length > 0 Then
+        If iButtonLocation = DI5_ToolBar.clsButton.ButtonTypes.Delete_button And mslngName.Length > 0 Then
 
             If Not IsNothing(Me.DI5_SelectionList.ActiveControl) Then
                 If (Me.DI5_SelectionList.ActiveControl.Name = "lstAvl") Then
@@ -407,9 +407,9 @@ Public Class frmDL_SelectLanguage
 
                     With Me.DI5_ToolBar1
                         .diprop_BigToolBar = True
-                        .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.BUTTON_ONLY
+                        .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
                         .diprop_ShowToolTips = True
-                        .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, True)
+                        .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, True)
                         .diMet_LoadToolBarButtons()
                     End With
                 Else

@@ -238,30 +238,30 @@ Public Class frmDL_TransferTo
         objToolbar = DI5_ToolBar1
         With objToolbar
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.ImageOnly
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
 
             ' New, rename and delete are enabled only outside OPEN mode.
             If gsCurrentDL_Operation = "OPEN" Then
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnNewDS) = False
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnRekeyStart) = False
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnDelete) = False
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnNewDS, False)
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnRekeyStart, False)
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, False)
             Else
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnNewDS) = True
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnRekeyStart) = True
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnDelete) = True
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnNewDS, True)
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnRekeyStart, True)
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, True)
             End If
 
-            .diMet_ButtonsShow(clsButton.ButtonTypes.btnSpel) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnLanguageList) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnOpenDS) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnLabelSearch) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnEditSrv) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnArchives) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnConfirm) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnCntrySerial) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnSpel) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnDebug) = False
+            .diMet_ButtonsShow(clsButton.ButtonTypes.btnSpel, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnLanguageList, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnOpenDS, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnLabelSearch, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnEditSrv, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnArchives, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnConfirm, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnCntrySerial, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnSpel, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnDebug, False)
             ' Called only after every flag above is set.
             .diMet_LoadToolBarButtons()
 
@@ -285,7 +285,7 @@ Public Class frmDL_TransferTo
                     frmNewLanguage.languageName = mslngName
                     frmNewLanguage.ShowDialog()
                 End If
-            Case clsButton.ButtonTypes.btnDelete
+            Case clsButton.ButtonTypes.Delete_button
                 If mslngName IsNot Nothing Then
                     deleteLngInfo()
                 End If

@@ -144,20 +144,20 @@ Public Class frmDSR_DataSummaryReport
     Private Sub setToolBar()
         With DI5_ToolBar1
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.MainToolBar
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
 
             .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.sep2, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.sep1, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnNew, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnSave, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnPrint, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnReport, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnSchedule, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnCut, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnCopy, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnPaste, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnRefresh, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.RefreshRecord_Button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.sep2, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.cmbFind, False)
             .diMet_LoadToolBarButtons()

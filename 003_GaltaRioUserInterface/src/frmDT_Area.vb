@@ -102,10 +102,10 @@ Public Class frmDT_Area
         SetListView(lstVWAreas)
         mePgOperation = PgOperation.ADD
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.dibtn_Save, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.dibtn_Delete, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.dibtn_ExportXML, False)
-            .diMet_ButtonsShow(clsButton.ButtonTypes.dibtn_Refresh, True)
+            .diMet_ButtonsShow(clsButton.ButtonTypes.RefreshRecord_Button, True)
             .diMet_LoadToolBarButtons()
         End With
         trvAreas.Nodes.Clear()
@@ -156,8 +156,8 @@ Public Class frmDT_Area
             If eButtonType <> clsButton.ButtonTypes.dibtn_Identify Then
                 .diprop_Checked(clsButton.ButtonTypes.dibtn_Identify) = False
             End If
-            If eButtonType <> clsButton.ButtonTypes.dibtn_Select Then
-                .diprop_Checked(clsButton.ButtonTypes.dibtn_Select) = False
+            If eButtonType <> clsButton.ButtonTypes.dibtn_SelectToHighlight Then
+                .diprop_Checked(clsButton.ButtonTypes.dibtn_SelectToHighlight) = False
             End If
             If eButtonType <> clsButton.ButtonTypes.dibtn_ClearSelect Then
                 .diprop_Checked(clsButton.ButtonTypes.dibtn_ClearSelect) = False
@@ -220,9 +220,9 @@ Public Class frmDT_Area
                     SetMapDefaut()
                 End If
             Case DI5_ToolBar.DI5_ToolBar.DIToolBar_ButtonLocation.dibtnloc_SelectToHighlight
-                If DI5_ToolBar2.diprop_Checked(clsButton.ButtonTypes.dibtn_Select) Then
+                If DI5_ToolBar2.diprop_Checked(clsButton.ButtonTypes.dibtn_SelectToHighlight) Then
                     eMapFunction = MapFunction.MapSelect
-                    UncheckAllBut(clsButton.ButtonTypes.dibtn_Select)
+                    UncheckAllBut(clsButton.ButtonTypes.dibtn_SelectToHighlight)
                     picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Select_to_highlight.CUR")
                 Else
                     SetMapDefaut()
@@ -985,7 +985,7 @@ Public Class frmDT_Area
     Private Sub SetMappingToolBar(ByVal eBy As AreaBy)
         Dim oLangDom As System.Xml.XmlDocument = GetLanguageFile()
         With DI5_ToolBar2
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.dibar_CtrlMapingBar
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI_MAP
             .diprop_BackColor = Color.White
             .diprop_BigToolBar = False
             .diprop_ShowToolTips = True
@@ -1003,7 +1003,7 @@ Public Class frmDT_Area
             .diMet_ButtonsShow(clsButton.ButtonTypes.dibtn_AutoSynch, False)
             .diMet_ButtonsShow(clsButton.ButtonTypes.dibtn_ControlSettings, False)
             .diMet_ButtonsShow(clsButton.ButtonTypes.dibtn_ControlHelp, False)
-            .diMet_ButtonsText(clsButton.ButtonTypes.dibtn_Select, GetLngStringValue(oLangDom, "SELECT"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.dibtn_SelectToHighlight, GetLngStringValue(oLangDom, "SELECT"))
             .diMet_ButtonsText(clsButton.ButtonTypes.dibtn_FullExtent, GetLngStringValue(oLangDom, "EXTENT"))
             .diMet_ButtonsText(clsButton.ButtonTypes.dibtn_ZoomInbyRect, GetLngStringValue(oLangDom, "ZOOMINRUB"))
             .diMet_ButtonsText(clsButton.ButtonTypes.dibtn_ZoomIn, GetLngStringValue(oLangDom, "ZOOMIN"))

@@ -124,8 +124,8 @@ Public Class frmDT_AreaBlocks
 		'Enable/disable toolbar buttons
 		With DI5_ToolBar1
 			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ButtonAddCopy, False)
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ButtonAddNew, False)
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ButtonPrint, False) 'Not handling printing in the first version
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False) 'Not handling printing in the first version
 			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ButtonUseCopy, False)
 			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ButtonHTMLExport, False)
 			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ButtonRTFExport, False)

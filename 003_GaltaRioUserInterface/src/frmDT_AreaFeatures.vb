@@ -125,14 +125,14 @@ Public Class frmDT_AreaFeatures
         SetListView(lstFeatures)
 
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ImportAll, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExportAll, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DeletePartial, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ImportSelected, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExportSelected, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DeleteAll, False)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Help, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Button_Help, True)
             .diMet_LoadToolBarButtons()
         End With
         trvAreas.Nodes.Clear()
@@ -348,13 +348,13 @@ Public Class frmDT_AreaFeatures
 
         With DI5_ToolBar2
             If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.ClearAll Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ClearAll) = False
-            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.Pan Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Pan) = False
-            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.MapSelect Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.MapSelect) = False
-            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.Identify Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Identify) = False
+            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan) = False
+            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.dibtn_SelectToHighlight Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_SelectToHighlight) = False
+            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify) = False
             If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.CopyDBToMap Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.CopyDBToMap) = False
-            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.ZoomIn Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn) = False
-            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.ZoomInRect Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomInRect) = False
-            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.ZoomOut Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut) = False
+            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn) = False
+            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect) = False
+            If eButtonType <> DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut Then .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut) = False
         End With
 
     End Sub
@@ -362,9 +362,9 @@ Public Class frmDT_AreaFeatures
     Private Sub SetMapDefaut()
         eMapFunction = MapFunction.Select_Default
 
-        UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.MapSelect)
+        UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_SelectToHighlight)
 
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.MapSelect) = True
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_SelectToHighlight) = True
 
         picMap.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
@@ -381,39 +381,39 @@ Public Class frmDT_AreaFeatures
                 moMap.SetFullExtent()
                 picMap.Refresh()
             Case 3
-                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomInRect) Then
+                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect) Then
                     eMapFunction = MapFunction.ZoomInRect
-                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.ZoomInRect)
+                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect)
                     picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Zoom_rubber.CUR")
                 Else
                     SetMapDefaut()
                 End If
             Case 4
-                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn) Then
+                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn) Then
                     eMapFunction = MapFunction.ZoomIn
-                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn)
+                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn)
                     picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Zoom_in.CUR")
                 Else
                     SetMapDefaut()
                 End If
             Case 5
-                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut) Then
+                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut) Then
                     eMapFunction = MapFunction.ZoomOut
-                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut)
+                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut)
                     picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Zoom_out.CUR")
                 Else
                     SetMapDefaut()
                 End If
             Case 6
-                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Pan) Then
+                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan) Then
                     eMapFunction = MapFunction.Pan
-                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.Pan)
+                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan)
                     picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\pan_up.cur")
                 Else
                     SetMapDefaut()
                 End If
             Case 11
-                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.LabelMap) Then
+                If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Labels) Then
                     moMap.Layers.Item(0).LabelVisible = True
                     ' The flag is kept so the next layer loaded by ImportShapeFile or ShowMap uses
                     ' the same label setting.
@@ -754,7 +754,7 @@ Public Class frmDT_AreaFeatures
         Dim xnINI As XmlDocument = GetLanguageFile("")
 
         With DI5_ToolBar2
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.MAPPING
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI_MAP
             .diprop_BackColor = System.Drawing.Color.White
             .diprop_BigToolBar = False
             .diprop_ShowToolTips = True
@@ -764,8 +764,8 @@ Public Class frmDT_AreaFeatures
             .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.InsertLayer, False)
             .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ExportMap, False)
             .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.MapData, False)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.MapInfo, False)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.PrintPreview, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.btnPrintPreview, False)
             .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.PrintMap, False)
             .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.CreateMap, False)
             .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ExportMapData, False)
@@ -776,17 +776,17 @@ Public Class frmDT_AreaFeatures
             .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.TemporalFilter, False)
 
             'Change text to specific language
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.MapSelect, GetLngStringValue(xnINI, "SELECT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.FullExtent, GetLngStringValue(xnINI, "EXTENT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ZoomInRect, GetLngStringValue(xnINI, "ZOOMINRUB"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn, GetLngStringValue(xnINI, "ZOOMIN"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut, GetLngStringValue(xnINI, "ZOOMOUT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Pan, GetLngStringValue(xnINI, "PAN"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Identify, GetLngStringValue(xnINI, "SELECTTOHIGHLIGHT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_SelectToHighlight, GetLngStringValue(xnINI, "SELECT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_FullExtent, GetLngStringValue(xnINI, "EXTENT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect, GetLngStringValue(xnINI, "ZOOMINRUB"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn, GetLngStringValue(xnINI, "ZOOMIN"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut, GetLngStringValue(xnINI, "ZOOMOUT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan, GetLngStringValue(xnINI, "PAN"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify, GetLngStringValue(xnINI, "SELECTTOHIGHLIGHT"))
             .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ClearAll, GetLngStringValue(xnINI, "CLEAR_HIGHLIGHTED"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.LabelMap, GetLngStringValue(xnINI, "LABELS"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Labels, GetLngStringValue(xnINI, "LABELS"))
 
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Identify, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify, False)
             .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ClearAll, False)
 
 

@@ -106,26 +106,26 @@ Public Class frmDT_AreaLevels
         Select Case iButtonLocation
 
             'New button
-            Case DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_New
+            Case DI5_ToolBar.clsButton.ButtonTypes.New_button
                 'Open Office Direct Import Application
             Case DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_OfficeDirectImport
                 'Save button 
-            Case DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_Save
+            Case DI5_ToolBar.clsButton.ButtonTypes.Save_button
                 ' Dataset changes must reach the database before the application save runs.
                 UpdateFormRecords()
                 gfrmMain.SaveDTApp(False)
                 'Delete button
-            Case DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_Delete
+            Case DI5_ToolBar.clsButton.ButtonTypes.Delete_button
                 ' Delete is disabled in SetToolBar and in the grid's AllowDelete, so this case
                 ' is normally unreachable.
                 DeleteRow(UltraGridLevel, moDS_Level, DATA_SET_TBL_NAME, "", True)
 
                 'Import Button
-            Case DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_Import
+            Case DI5_ToolBar.clsButton.ButtonTypes.Import_button
                 'Export Button
-            Case DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_Export
+            Case DI5_ToolBar.clsButton.ButtonTypes.Export_button
                 'Print Button
-            Case DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_Print
+            Case DI5_ToolBar.clsButton.ButtonTypes.Print_button
                 ' There is nothing to print from an empty grid.
                 If UltraGridLevel.Rows.Count = 0 Then Exit Sub
                 Me.Cursor = Cursors.WaitCursor
@@ -273,13 +273,13 @@ Public Class frmDT_AreaLevels
     '' function sets the toolbar as per the selection
     Private Sub SetToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_New, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_OfficeDirectImport, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_Import, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_Export, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_Search, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_Assistant, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_Delete, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

@@ -78,7 +78,7 @@ Public Class frmDT_AreaMapLayers
 
         With DI5_ToolBar1
             ' Disable the other buttons
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Back, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.tlbBack, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Forward, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.OpenDIDB, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpExcel, False)
@@ -86,7 +86,7 @@ Public Class frmDT_AreaMapLayers
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpWord, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpMIFMID, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpCSV, False)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Help, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Button_Help, True)
 
             .diMet_LoadToolBarButtons()
         End With
@@ -294,13 +294,13 @@ Public Class frmDT_AreaMapLayers
     Private Sub SetToolBar()
         With DI5_ToolBar1
             ' Disable the other buttons
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Back, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.tlbBack, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Forward, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpCSV, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpHTML, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpExcel, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpMIFMID, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
 
             .diMet_LoadToolBarButtons()
         End With

@@ -87,15 +87,15 @@ Public Class frmDT_AreaMaps
         SetListView(Me.lstVWAreas)
 
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btn_New, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btn_Edit, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btn_Export, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btn_Delete, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btn_GoogleMap, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btn_copy, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btn_Search, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
 
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.btn_Search, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Search_button, True)
 
             .diMet_LoadToolBarButtons()
         End With
@@ -132,13 +132,13 @@ Public Class frmDT_AreaMaps
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar1.DI_ToolBar_Button_Clicked
 
         Select Case iButtonLocation
-            Case DI5_ToolBar.clsButton.ButtonTypes.btn_New
+            Case DI5_ToolBar.clsButton.ButtonTypes.New_button
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.btn_Edit
+            Case DI5_ToolBar.clsButton.ButtonTypes.Edit_button
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.btn_Save
+            Case DI5_ToolBar.clsButton.ButtonTypes.Save_button
                 AppGeneral.gfrmMain.SaveDTApp(False)
-            Case DI5_ToolBar.clsButton.ButtonTypes.btn_Delete
+            Case DI5_ToolBar.clsButton.ButtonTypes.Delete_button
 
             Case DI5_ToolBar.clsButton.ButtonTypes.btn_InfoSheet
                 If lstVWAreas.SelectedItems.Count > 0 Then
@@ -159,7 +159,7 @@ Public Class frmDT_AreaMaps
                 ExportData.ExportDataValues(Me.lstVWAreas, ExportData.DI5ExportType.PDF, "", True, Nothing, "", ExportData.TranslationType.None, "")
                 Me.Cursor = Cursors.Default
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.btn_Import
+            Case DI5_ToolBar.clsButton.ButtonTypes.Import_button
                 Try
                     AppGeneral.gfrmDTImport.SetCallingForm = Me.Name
                     AppGeneral.gfrmDTImport.ShowDialog()
@@ -168,7 +168,7 @@ Public Class frmDT_AreaMaps
                     AppGeneral.ShowErrorMessage(ex)
                 End Try
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.btn_Export
+            Case DI5_ToolBar.clsButton.ButtonTypes.Export_button
                 If Me.lstVWAreas.Items.Count = 0 Then Exit Sub
                 Dim frmExportOptions As New frmExportOptions()
 

@@ -90,9 +90,9 @@ Public Class frmDT_AreaNames
         ' Set button images whenever the form gets focus
         ' This is to handle when the user changes CO or Application theme.
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.COPY_RECORD, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.GA_BUTTON_COPY, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.PASTE_RECORD, False)
-            .diMet_ButtonsShow(clsButton.ButtonTypes.CUT_RECORD, True)
+            .diMet_ButtonsShow(clsButton.ButtonTypes.GA_BUTTON_CUT, True)
             .diMet_LoadToolBarButtons()
         End With
 
@@ -204,7 +204,7 @@ Public Class frmDT_AreaNames
 
         Select Case iButtonLocation
 
-            Case clsButton.ButtonTypes.NEW_RECORD
+            Case clsButton.ButtonTypes.New_button
                 SetNewMode()
                 panelCreateArea.Visible = True
                 Splitter2.Visible = True
@@ -212,11 +212,11 @@ Public Class frmDT_AreaNames
                 SetUpdateMode()
                 panelCreateArea.Visible = True
                 Splitter2.Visible = True
-            Case clsButton.ButtonTypes.SAVE_RECORD
+            Case clsButton.ButtonTypes.Save_button
                 gfrmMain.SaveDTApp()
-            Case clsButton.ButtonTypes.DELETE_RECORD
+            Case clsButton.ButtonTypes.Delete_button
                 SetDelete()
-            Case clsButton.ButtonTypes.INFORMATION
+            Case clsButton.ButtonTypes.Information_button
 
                 If lstVWAreas.SelectedItems.Count > 0 Then
                     odlgInformation = New frmDT_Information
@@ -230,10 +230,10 @@ Public Class frmDT_AreaNames
 
                 End If
 
-            Case clsButton.ButtonTypes.COPY_RECORD
+            Case clsButton.ButtonTypes.GA_BUTTON_COPY
                 ' Disabled this button - navigation bar has finish button
 
-            Case clsButton.ButtonTypes.PRINT
+            Case clsButton.ButtonTypes.Print_button
                 If lstVWAreas.Items.Count = 0 Then
                     Exit Select
                 End If
@@ -241,7 +241,7 @@ Public Class frmDT_AreaNames
                 ExportData.ExportDataValues(CType(lstVWAreas, Object), ExportData.DI5ExportType.PDF, "")
                 Me.Cursor = Cursors.Default
 
-            Case clsButton.ButtonTypes.IMPORT
+            Case clsButton.ButtonTypes.Import_button
                 Try
                     gfrmDTImport.SetCallingForm = Me.Name
                     gfrmDTImport.ShowDialog()
@@ -249,7 +249,7 @@ Public Class frmDT_AreaNames
                 Catch ex As Exception
                     ShowErrorMessage(ex)
                 End Try
-            Case clsButton.ButtonTypes.EXPORT
+            Case clsButton.ButtonTypes.Export_button
 
                 ' export selected areas 
                 If lstVWAreas.Items.Count = 0 Then
@@ -274,7 +274,7 @@ Public Class frmDT_AreaNames
                 End If
                 Me.Cursor = Cursors.Default
                 odlgDI5_Export.Dispose()
-            Case clsButton.ButtonTypes.FIND
+            Case clsButton.ButtonTypes.DIFix_Find_Record
                 FillAreaListView(-1, RemoveQuotes(DI5_ToolBar1.diprop_SearchValue).Replace("[", ""))
         End Select
 

@@ -795,10 +795,10 @@ Public Class frmDT_IUS
         oToolTip.SetToolTip(Me.cmdApply, GetLngStringValue(oXMLDoc, "APPLY"))
 
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Table, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DocumentNew, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, True)
             .diMet_LoadToolBarButtons()
         End With
         oXMLDoc = Nothing

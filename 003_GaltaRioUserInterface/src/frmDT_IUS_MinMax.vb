@@ -122,7 +122,7 @@ Public Class frmDT_IUS_MinMax
                     DeleteRowOption()
                 End If
                 mbShowConfMsg = True
-            Case DI5_ToolBar.clsButton.ButtonTypes.btnImport
+            Case DI5_ToolBar.clsButton.ButtonTypes.Import_button
                 AppGeneral.gfrmDTImport.SetCallingForm = Me.Name
                 AppGeneral.gfrmDTImport.ShowDialog()
                 Me.Refresh()
@@ -473,12 +473,12 @@ Public Class frmDT_IUS_MinMax
     
         ' Enable Buttons that are necessary
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnAdd, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnEdit, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnSave, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnDelete, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnLink, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnImport, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
             .diMet_LoadToolBarButtons()
         End With
         ' Reclaim Memory

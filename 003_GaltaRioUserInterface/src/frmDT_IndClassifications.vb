@@ -142,7 +142,7 @@ Public Class frmDT_IndClassifications
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.MsgNext, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.MsgPrevious, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Info, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Maximize, True)
 
             .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ImportvalueIndUS, True)
@@ -240,7 +240,7 @@ Public Class frmDT_IndClassifications
                     'In ADD mode after finishing ADD, add another node for the new entry.
                     If mePgOperation = PgOperation.ADD Then
                         mbAfterAutoNodeAdd = True
-                        DI5_ToolBar1_DI_ToolBar_Button_Clicked(DI5_ToolBar.clsButton.ButtonTypes.Add)
+                        DI5_ToolBar1_DI_ToolBar_Button_Clicked(DI5_ToolBar.clsButton.ButtonTypes.New_button)
                     End If
 
                 End If
@@ -278,9 +278,9 @@ Public Class frmDT_IndClassifications
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar1.DI_ToolBar_Button_Clicked
 
         Select Case iButtonLocation
-            Case DI5_ToolBar.clsButton.ButtonTypes.Add
+            Case DI5_ToolBar.clsButton.ButtonTypes.New_button
                 SetNewMode()
-            Case DI5_ToolBar.clsButton.ButtonTypes.Update
+            Case DI5_ToolBar.clsButton.ButtonTypes.UPDATE_RECORD
                 If trvClassification.SelectedNode Is Nothing Then Exit Sub
 
                 'If no items or invalid item is selected then return from here
@@ -300,16 +300,16 @@ Public Class frmDT_IndClassifications
                     End If
                 End If
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.Print
+            Case DI5_ToolBar.clsButton.ButtonTypes.Print_button
                 gfrmMain.SaveDTApp(False)
-            Case DI5_ToolBar.clsButton.ButtonTypes.Delete
+            Case DI5_ToolBar.clsButton.ButtonTypes.Delete_button
                 If miSelClsf = CLSF_CF Then
                     DeleteSelectedCF()
                 Else
                     SetDelete()
                 End If
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.Info
+            Case DI5_ToolBar.clsButton.ButtonTypes.Information_button
                 'Show current record information
                 ShowInformation()
 
@@ -380,7 +380,7 @@ Public Class frmDT_IndClassifications
                 End If
                 oExportOption.Dispose()
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.Search
+            Case DI5_ToolBar.clsButton.ButtonTypes.Search_button
                 FillIUS(RemoveQuotes(Me.DI5_ToolBar1.diprop_SearchValue).Replace("[", ""))
 
             Case Else
@@ -542,7 +542,7 @@ Public Class frmDT_IndClassifications
 #Region "Link Events"
     Private Sub lnkGroup_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkSector.LinkClicked, lnkGoal.LinkClicked, lnkCF.LinkClicked, lnkTheme.LinkClicked, lnkInstitution.LinkClicked, lnkConvention.LinkClicked
 
-        Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, True)
+        Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
         Me.DI5_ToolBar1.diMet_LoadToolBarButtons()
         Dim oICTypeVDPair As Object
         Select Case CType(sender, LinkLabel).Name.ToLower
@@ -557,7 +557,7 @@ Public Class frmDT_IndClassifications
             Case "lnkcf"
                 msTreeSelected = "CF"
                 oICTypeVDPair = New ValueDescriptionPair("CF", CLSF_CF)
-                Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, False)
+                Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
                 Me.DI5_ToolBar1.diMet_LoadToolBarButtons()
                 'Framework
             Case "lnktheme"
@@ -1238,7 +1238,7 @@ Public Class frmDT_IndClassifications
             Me.trvClassification.Visible = False
             Me.trvClassification.Dock = DockStyle.None
 
-            Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, False)
+            Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
 
             Me.DI5_ToolBar1.diMet_LoadToolBarButtons()
 
@@ -1291,7 +1291,7 @@ Public Class frmDT_IndClassifications
         Else
             panelCF.Dock = DockStyle.None
             panelCF.Visible = False
-            Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, True)
+            Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
 
             Me.DI5_ToolBar1.diMet_LoadToolBarButtons()
             trvClassification.Visible = True

@@ -491,13 +491,13 @@ Public Class frmDT_Indicator
 
     Private Sub SetToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(ButtonTypes.ADD, True)
-            .diMet_ButtonsEnable(ButtonTypes.Copy, True)
+            .diMet_ButtonsEnable(ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(ButtonTypes.GA_BUTTON_COPY, True)
             ' Delete starts disabled.
-            .diMet_ButtonsEnable(ButtonTypes.Delete, False)
+            .diMet_ButtonsEnable(ButtonTypes.Delete_button, False)
             .diMet_ButtonsEnable(ButtonTypes.translation, False)
 
-            .diMet_ButtonsEnable(ButtonTypes.Help, True)
+            .diMet_ButtonsEnable(ButtonTypes.Button_Help, True)
             .diMet_ButtonsShow(ButtonTypes.Freeze, True)
 
             .diMet_LoadToolBarButtons()

@@ -596,7 +596,7 @@ Public Class frmDT_SG_Age
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnEditCopy, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnEditSaveAs, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnUserPermissions, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnProperties, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties_Enable, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnPrintPreview, False)
             .diMet_LoadToolBarButtons()
         End With

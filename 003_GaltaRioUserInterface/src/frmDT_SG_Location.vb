@@ -234,7 +234,7 @@ Public Class frmDT_SG_Location
         ' Any toolbar button, including print and export, marks the app as unsaved.
         AppGeneral.gbDT_AppSaved = False
         Select Case iButtonLocation
-            Case DI5_ToolBar.clsButton.ButtonTypes.cmdNew
+            Case DI5_ToolBar.clsButton.ButtonTypes.New_button
                 With UltraGridLoc
                     If .Selected.Rows.Count > 0 Then
                         .Selected.Rows(0).Activated = False
@@ -250,7 +250,7 @@ Public Class frmDT_SG_Location
                     ' that was selected before.
                     .PerformAction(UltraGridAction.AboveCell)
                 End With
-            Case DI5_ToolBar.clsButton.ButtonTypes.cmdInsert
+            Case DI5_ToolBar.clsButton.ButtonTypes.InsertRecord
                 With UltraGridLoc
                     Dim iRow As Integer
                     If .Selected.Rows.Count > 0 Then
@@ -272,7 +272,7 @@ Public Class frmDT_SG_Location
                     .PerformAction(UltraGridAction.CommitRow)
                     .PerformAction(UltraGridAction.AboveCell)
                 End With
-            Case DI5_ToolBar.clsButton.ButtonTypes.cmdSave
+            Case DI5_ToolBar.clsButton.ButtonTypes.Save_button
                 UpdateFormRecords()
                 AppGeneral.gfrmMain.SaveDTApp(False)
                 ' SaveDTApp runs first, then the grid is reloaded from a new DataSet.
@@ -288,9 +288,9 @@ Public Class frmDT_SG_Location
                     End If
                 End If
                 mbShowConfMsg = True
-            Case DI5_ToolBar.clsButton.ButtonTypes.cmdCut
-            Case DI5_ToolBar.clsButton.ButtonTypes.cmdCopy
-            Case DI5_ToolBar.clsButton.ButtonTypes.cmdPrint
+            Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT
+            Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY
+            Case DI5_ToolBar.clsButton.ButtonTypes.Print_button
                 If UltraGridLoc.Rows.Count > 0 Then
                     If UltraGridLoc.Rows(0).Cells(1).Text <> "" Then
                         Me.Cursor = Cursors.WaitCursor
@@ -298,7 +298,7 @@ Public Class frmDT_SG_Location
                         Me.Cursor = Cursors.Default
                     End If
                 End If
-            Case DI5_ToolBar.clsButton.ButtonTypes.cmdImport
+            Case DI5_ToolBar.clsButton.ButtonTypes.Import_button
                 ' Pending edits are written before the import dialog opens, so they are not lost
                 ' when the grid reloads.
                 UpdateFormRecords()
@@ -309,7 +309,7 @@ Public Class frmDT_SG_Location
                 Catch ex As Exception
                     AppGeneral.ShowErrorMessage(ex)
                 End Try
-            Case DI5_ToolBar.clsButton.ButtonTypes.cmdExport
+            Case DI5_ToolBar.clsButton.ButtonTypes.Export_button
                 If UltraGridLoc.Rows.Count = 0 Then Exit Sub
 
                 Dim objfrmExportOptions As frmExportOptions = New frmExportOptions
@@ -326,7 +326,7 @@ Public Class frmDT_SG_Location
                 ' The options form is disposed whether or not the export was cancelled.
                 objfrmExportOptions.Dispose()
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.Refresh
+            Case DI5_ToolBar.clsButton.ButtonTypes.RefreshRecord_Button
 
                 UpdateFormRecords()
                 ' Pending edits are flushed first because GetLocation replaces the DataSet. The
@@ -416,11 +416,11 @@ Public Class frmDT_SG_Location
 
     Private Sub SetToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.cmdNew, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.cmdInsert, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.cmdCopy, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.cmdPaste, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.cmdCut, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.InsertRecord, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

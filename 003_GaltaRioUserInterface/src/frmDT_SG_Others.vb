@@ -283,7 +283,7 @@ Partial Public Class frmDT_SG_Others
         gbDT_AppSaved = False
         With Me
             Select Case iButtonLocation
-                Case DI5_ToolBar.clsButton.ButtonTypes.Add
+                Case DI5_ToolBar.clsButton.ButtonTypes.New_button
                     With UltraGridOthers
                         ' The selection is checked again after deactivation, because deactivating
                         ' can change what is selected.
@@ -301,7 +301,7 @@ Partial Public Class frmDT_SG_Others
                         .PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.ExitEditMode)
                     End With
 
-                Case DI5_ToolBar.clsButton.ButtonTypes.Delete
+                Case DI5_ToolBar.clsButton.ButtonTypes.Delete_button
                     With UltraGridOthers
                         Dim iInsertedRowIndx As Integer = 0
                         ' If deactivating leaves nothing selected, the index becomes -1 and no row
@@ -327,13 +327,13 @@ Partial Public Class frmDT_SG_Others
 
                     End With
 
-                Case DI5_ToolBar.clsButton.ButtonTypes.Save
+                Case DI5_ToolBar.clsButton.ButtonTypes.Save_button
                     UpdateFormRecords()
                     gfrmMain.SaveDTApp(False)
                     ' Reloads after saving so the grid shows what was stored.
                     Getother()
 
-                Case DI5_ToolBar.clsButton.ButtonTypes.Undo
+                Case DI5_ToolBar.clsButton.ButtonTypes.DIFix_Undo
                     ' Nothing happens when no row is selected or the table is empty. The only row
                     ' is also skipped when its name is empty.
                     If UltraGridOthers.Selected.Rows.Count > 0 AndAlso CType(moDS_other.Tables(0).Rows.Count, Integer) > 0 Then
@@ -342,16 +342,16 @@ Partial Public Class frmDT_SG_Others
                         End If
                     End If
                     mbShowConfMsg = True
-                Case DI5_ToolBar.clsButton.ButtonTypes.Paste
+                Case DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD
 
-                Case DI5_ToolBar.clsButton.ButtonTypes.Export
+                Case DI5_ToolBar.clsButton.ButtonTypes.Export_button
                     ' Export is skipped when the grid is empty or the first row has no name.
                     If UltraGridOthers.Rows.Count > 0 AndAlso UltraGridOthers.Rows(0).Cells(1).Text <> "" Then
                         Me.Cursor = Cursors.WaitCursor
                         ExportData.ExportDataValues(UltraGridOthers, ExportData.DI5ExportType.PDF, "Subgroup_Name-Subgroup_Global", True, Nothing, "", , "")
                         Me.Cursor = Cursors.Default
                     End If
-                Case DI5_ToolBar.clsButton.ButtonTypes.Import
+                Case DI5_ToolBar.clsButton.ButtonTypes.Import_button
                     UpdateFormRecords()
                     Dim ex As Exception
                     Try
@@ -376,7 +376,7 @@ Partial Public Class frmDT_SG_Others
                         Me.Cursor = Cursors.Default
                     End If
                     ofrmExportOptions.Dispose()
-                Case DI5_ToolBar.clsButton.ButtonTypes.Search
+                Case DI5_ToolBar.clsButton.ButtonTypes.Search_button
                     UpdateFormRecords()
                     'code is mde for search removing the poosible character 
                     Me.Getother(RemoveQuotes(Me.DI5_ToolBar1.diprop_SearchValue).Replace("[", ""))
@@ -466,11 +466,11 @@ Partial Public Class frmDT_SG_Others
     End Sub
     Private Sub SetToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Paste, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PastePendingVals, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Undo, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Undo, False)
             ' Buttons are loaded after their enabled flags are set.
             .diMet_LoadToolBarButtons()
         End With

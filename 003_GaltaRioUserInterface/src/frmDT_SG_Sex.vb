@@ -534,7 +534,7 @@ Partial Public Class frmDT_SG_Sex
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.InsertMultipleEntry, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SearchEntry, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.FinishEntry, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
 
             .diMet_LoadToolBarButtons()
         End With

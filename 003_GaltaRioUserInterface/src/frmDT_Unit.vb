@@ -156,7 +156,7 @@ Public Class frmDT_Unit
 
             Select Case iButtonLocation
 
-                Case DI5_ToolBar.clsButton.ButtonTypes.AddRecord
+                Case DI5_ToolBar.clsButton.ButtonTypes.New_button
                     If .Selected.Rows.Count > 0 Then .Selected.Rows(0).Activated = False
                     If .Selected.Rows.Count > 0 Then .Selected.Rows(0).Selected = False
 
@@ -189,7 +189,7 @@ Public Class frmDT_Unit
                     .PerformAction(UltraGridAction.AboveRow)
                     .PerformAction(UltraGridAction.ExitEditMode)
 
-                Case DI5_ToolBar.clsButton.ButtonTypes.SaveRecord
+                Case DI5_ToolBar.clsButton.ButtonTypes.Save_button
 
                     ' Records are written, the template is saved, and then the grid is reloaded so
                     ' it shows what was stored.
@@ -200,7 +200,7 @@ Public Class frmDT_Unit
 
                     GetUnits()
 
-                Case DI5_ToolBar.clsButton.ButtonTypes.DeleteRecord
+                Case DI5_ToolBar.clsButton.ButtonTypes.Delete_button
 
                     If .Selected.Rows.Count > 0 Then
                         If moDS_Unit.Tables(0).Rows.Count > 0 Then
@@ -218,9 +218,9 @@ Public Class frmDT_Unit
 
                 Case DI5_ToolBar.clsButton.ButtonTypes.RecordNavigation
 
-                Case DI5_ToolBar.clsButton.ButtonTypes.Sort
+                Case DI5_ToolBar.clsButton.ButtonTypes.Sort_button
 
-                Case DI5_ToolBar.clsButton.ButtonTypes.Import
+                Case DI5_ToolBar.clsButton.ButtonTypes.Import_button
                     If .Rows.Count > 0 Then
                         If .Rows(0).Cells(1).Text <> "" Then
                             Me.Cursor = Cursors.WaitCursor
@@ -229,7 +229,7 @@ Public Class frmDT_Unit
                         End If
                     End If
 
-                Case DI5_ToolBar.clsButton.ButtonTypes.Export
+                Case DI5_ToolBar.clsButton.ButtonTypes.Export_button
                     UpdateFormRecords()
 
                     Try
@@ -266,7 +266,7 @@ Public Class frmDT_Unit
                     ' The options dialog is disposed whether or not the export ran.
                     exportFrmOption.Dispose()
 
-                Case DI5_ToolBar.clsButton.ButtonTypes.Search
+                Case DI5_ToolBar.clsButton.ButtonTypes.Search_button
                     UpdateFormRecords()
 
                     ' Pending edits are written before the grid is replaced by the filtered set.
@@ -449,10 +449,10 @@ Public Class frmDT_Unit
         ' Purpose:      To control which buttons are to be shown and available or disabled.
         '--------------------------------------------------------------------------------------------------------------------
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.AddRecord, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.InsertRecord, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Sort, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Filter, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_FILTER, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.RecordNavigation, False)
 
             .diMet_LoadToolBarButtons()

@@ -201,17 +201,17 @@ Public Class frmDT_UpdateRegistry
 #Region "Set toolbar according to this form"
     Private Sub SetToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NEW_FILE) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.OPEN_FILE) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SAVE_FILE) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PRINT_FILE) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PROPERTIES) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PROPERTIES_TEXT) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DELETE) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BOLD) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ITALIC) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.UNDERLINE) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SEARCH) = False
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties_Enable, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PROPERTIES_TEXT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BOLD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ITALIC, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.UNDERLINE, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
 
             .diMet_LoadToolBarButtons()
         End With

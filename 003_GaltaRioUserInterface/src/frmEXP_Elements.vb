@@ -1496,18 +1496,18 @@ Public Class frmEXP_Elements
     Private Sub EnableDisableToolBar()
 
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnAddFromClipBoard) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnCutCopyElements) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnDeleteFromClipboard) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnMapAPI) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnGroups) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnScripts) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnSort) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnZoom) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnUpdateRelations) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnPrint) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnLanguage) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnTimePeriod) = False
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnAddFromClipBoard, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnCutCopyElements, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnDeleteFromClipboard, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnMapAPI, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnGroups, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnScripts, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnZoom, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnUpdateRelations, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.dibtnLanguage, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnTimePeriod, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

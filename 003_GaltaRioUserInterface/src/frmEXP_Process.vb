@@ -318,20 +318,20 @@ Partial Public Class frmEXP_Process
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.FileAndPrint
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_New, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Open, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Save, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Delete, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Print, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Refresh, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.RefreshRecord_Button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_MoveFirst, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_MovePrevious, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_MoveNext, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_MoveLast, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Help, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Properties, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Help, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties_Enable, False)
 
             'Load toolbar after above settings
             .diMet_LoadToolBarButtons()

@@ -250,18 +250,18 @@ Public Class frmEXP_SelectDB
 
     Private Sub EnableDisableToolBar()
         With Me.DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Open) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Cut) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Copy) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Paste) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Undo) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Help) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Map) = False
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties_Enable, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Undo, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Help, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Map, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

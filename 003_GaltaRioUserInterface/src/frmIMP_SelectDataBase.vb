@@ -1773,7 +1773,7 @@ Public Class frmIMP_SelectDataBase
     Public Sub setToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
       With oCtrl
         .diprop_BigToolBar = True
-        .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI_IMP_TOOLBAR
+        .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
         .diprop_ShowToolTips = True
         .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TB_MAP_IND_SCR_SEL_BROWSE, True)
         .diMet_LoadToolBarButtons()

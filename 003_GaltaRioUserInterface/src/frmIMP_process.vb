@@ -158,9 +158,9 @@ Public Class frmIMP_Process
     Public Sub setToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.ImageAndText
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

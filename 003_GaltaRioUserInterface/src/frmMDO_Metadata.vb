@@ -369,21 +369,21 @@ Public Class frmMDO_Metadata
     ''' </summary>
     Private Sub EnableDisableToolBar()
         With Me.DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_AddNew) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_MetadataEdit) = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_Delete) = False
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_MetadataEdit, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_Find) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_Goto) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_Graph) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_Wizard) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_ViewMode) = False
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Find_Record, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_Goto, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_Graph, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_Wizard, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_ViewMode, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_XMLExport) = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_MetadataDBImport) = True
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_XMLExport, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_MetadataDBImport, True)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_Add_Update) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_IndicatorException) = False
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_Add_Update, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_IndicatorException, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

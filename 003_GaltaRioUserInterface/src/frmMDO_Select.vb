@@ -201,18 +201,18 @@ Public Class frmMDO_Select
 
         With Me.DI5_ToolBar1
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnContentClassDetails) = False 'Disabled
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnContentClassSummary) = False  'Disabled
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnContentList) = False  'Disabled
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnCopy) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnCut) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnFind) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnHelp) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnNew) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnPaste) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnPrint) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnRedo) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnDelete) = False
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnContentClassDetails, False) 'Disabled
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnContentClassSummary, False)  'Disabled
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnContentList, False)  'Disabled
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Find_Record, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnhelp, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnRedo, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
             ' Buttons are loaded after all the enable flags have been set.
             .diMet_LoadToolBarButtons()
 

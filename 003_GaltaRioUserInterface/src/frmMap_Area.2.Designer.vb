@@ -90,7 +90,7 @@ Partial Public Class frmMap_Area
 		'
 		Me.DI5_ToolBar1.BackColor = System.Drawing.Color.White
 		Me.DI5_ToolBar1.diprop_BackColor = System.Drawing.Color.WhiteSmoke
-		Me.DI5_ToolBar1.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.ControlBox
+		Me.DI5_ToolBar1.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
 		Me.DI5_ToolBar1.diprop_BigToolBar = False
 		Me.DI5_ToolBar1.diprop_HorizontalSpacing = Integer.Parse("12")
 		Me.DI5_ToolBar1.diprop_RTL = False

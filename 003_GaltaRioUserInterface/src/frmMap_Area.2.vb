@@ -209,18 +209,18 @@ Partial Public Class frmMap_Area
 #Region "Tool Bar"
     Private Sub EnableDisableToolBar()
         With Me.DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add) = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NextButtons) = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PrevButtons) = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExactMatch) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.HideFields) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SortIndicators) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.AlphaSearch) = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ValidValues) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NotesChanged) = False
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NextButtons, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PrevButtons, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExactMatch, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.HideFields, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SortIndicators, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.AlphaSearch, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ValidValues, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NotesChanged, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub
@@ -237,43 +237,43 @@ Partial Public Class frmMap_Area
 
         Dim lngDoc As System.Xml.XmlDocument = GetLanguageFile("")
         With DI5_ToolBar2
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.FlatControlBox
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_BackColor = System.Drawing.Color.White
             .diprop_BigToolBar = False
             .diprop_ShowToolTips = True
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ZoomCancel) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ZoomToSelection) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.PrintYourMap) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ExportMapAsGIF) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.MapInfo) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Query_Builder) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Map_Labels) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SelectRegion_Button) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SelectFeaturesCircle) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SelectFeaturesRectangle) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ClearRegionSelection) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Map_Legend) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Map_Scale) = False
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Map_NorthArrow) = False
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ZoomCancel, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ZoomToSelection, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.PrintYourMap, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ExportMapAsGIF, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Query_Builder, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Map_Labels, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SelectRegion_Button, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SelectFeaturesCircle, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SelectFeaturesRectangle, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ClearRegionSelection, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Map_Legend, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Map_Scale, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Map_NorthArrow, False)
 
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Select) = GetLngStringValue(lngDoc, "SELECT")
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ZoomToThemeExtent) = GetLngStringValue(lngDoc, "EXTENT")
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn_Button) = GetLngStringValue(lngDoc, "ZOOMINRUB")
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Zoomin_Range) = GetLngStringValue(lngDoc, "ZOOMIN")
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut) = GetLngStringValue(lngDoc, "ZOOMOUT")
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Pan) = GetLngStringValue(lngDoc, "PAN")
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SelectFeatures_Button) = GetLngStringValue(lngDoc, "SELECTTOHIGHLIGHT")
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ClearSelection) = GetLngStringValue(lngDoc, "CLEAR_HIGHLIGHTED")
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.AddText) = GetLngStringValue(lngDoc, "LABELS")
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_SelectToHighlight, GetLngStringValue(lngDoc, "SELECT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ZoomToThemeExtent, GetLngStringValue(lngDoc, "EXTENT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn, GetLngStringValue(lngDoc, "ZOOMINRUB"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Zoomin_Range, GetLngStringValue(lngDoc, "ZOOMIN"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut, GetLngStringValue(lngDoc, "ZOOMOUT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan, GetLngStringValue(lngDoc, "PAN"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SelectFeatures_Button, GetLngStringValue(lngDoc, "SELECTTOHIGHLIGHT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ClearSelect, GetLngStringValue(lngDoc, "CLEAR_HIGHLIGHTED"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.AddText, GetLngStringValue(lngDoc, "LABELS"))
 
             ' In Features mode the highlight select and clear buttons are hidden. All other
             ' modes show them.
             If geMapLink = MapLink.Features Then
-                .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SelectFeatures_Button) = False
-                .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ClearSelection) = False
+                .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SelectFeatures_Button, False)
+                .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ClearSelect, False)
             Else
-                .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SelectFeatures_Button) = True
-                .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ClearSelection) = True
+                .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SelectFeatures_Button, True)
+                .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ClearSelect, True)
             End If
             .diMet_LoadToolBarButtons()
 

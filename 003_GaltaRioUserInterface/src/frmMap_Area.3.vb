@@ -540,45 +540,45 @@ Partial Public Class frmMap_Area
     ''' </summary>
     Private Sub ResetMapActionButton()
 
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Pointer) = False
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Zoom_Rect) = False
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Zoom_In_Once) = False
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Zoom_Out_Once) = False
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Pan) = False
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Info) = False
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Select_Shape) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_PointerMode) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_SelectToHighlight) = False
 
         Select Case meMapAction
 
             Case MapAction.Pointer
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Pointer) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_PointerMode) = True
                 picMap.Cursor = Cursors.Default
 
             Case MapAction.ZoomToRectangle
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Zoom_Rect) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect) = True
                 picMap.Cursor = New Cursor(gsFldrImages & "\Zoom_rubber.CUR")
 
             Case MapAction.ZoomIn
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Zoom_In_Once) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn) = True
                 picMap.Cursor = New Cursor(gsFldrImages & "\Zoom_in.CUR")
 
             Case MapAction.ZoomOut
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Zoom_Out_Once) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut) = True
                 picMap.Cursor = New Cursor(gsFldrImages & "\Zoom_out.CUR")
 
             Case MapAction.Pan
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Pan) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan) = True
                 picMap.Cursor = New Cursor(gsFldrImages & "\pan_up.cur")
 
             Case MapAction.Info
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Info) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify) = True
                 picMap.Cursor = New Cursor(gsFldrImages & "\Information.CUR")
                 ' This replaces the Information cursor just loaded, so Info mode shows the
                 ' default cursor.
                 picMap.Cursor = Cursors.Default
 
             Case MapAction.SelectShape
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Select_Shape) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_SelectToHighlight) = True
                 picMap.Cursor = New Cursor(gsFldrImages & "\Select_to_highlight.CUR")
 
         End Select

@@ -31,7 +31,7 @@ Partial Public Class frmMap_Area
             .LayerPath = ShapeFilePath
             .FillStyle = Devinfo.Userinterface.Mapping.FillStyle.SolidStyle
             ' Label visibility follows the Labels button on the toolbar.
-            .LabelVisible = DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Labels)
+            .LabelVisible = DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Labels)
             .LabelMultirow = False
             .LabelField = "01"
             .LabelMultirow = True

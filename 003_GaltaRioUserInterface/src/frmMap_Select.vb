@@ -119,19 +119,19 @@ Public Class frmMap_Select
     End Sub
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.[New], False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Open, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Cut, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Undo, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Undo, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.OrderUDC, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.FillTable, False)
 
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SelectLayer, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EditCopyMapSetting, False)
             .diMet_LoadToolBarButtons()
         End With

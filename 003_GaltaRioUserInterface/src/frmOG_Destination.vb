@@ -50,18 +50,18 @@ Public Class frmOG_Destination
     Private Sub EnableDisableToolBar()
 
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnNewDatabase) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnSaveDatabase) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnExit) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnReports) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnMaps) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnGraph) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnCustomsSearch) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnClipBoard) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnAssistant) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnTaskPad) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnToggleOnOff) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.None) = False
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnNewDatabase, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnSaveDatabase, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Exit, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Reports, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnMaps, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.mBtn_Graph, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnCustomsSearch, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnClipBoard, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diTbarBtn_Assistant, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnTaskPad, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnToggleOnOff, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.None, False)
             .diMet_LoadToolBarButtons()
 
         End With

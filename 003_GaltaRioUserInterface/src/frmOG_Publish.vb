@@ -115,13 +115,13 @@ Public Class frmOG_Publish
   Private Sub EnableDisableToolBar()
 
     With DI5_ToolBar1
-      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_Enable, False)
-      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Open_Enable, False)
-      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_Enable, False)
+      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
       .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Close_Enable, False)
       .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SaveAs_Enable, False)
       .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties_Enable, False)
-      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_Enable, False)
+      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
       .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.IndicatorLibrary_Enable, False)
       .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExportDBs_Enable, False)
       .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ConnectDestination_Enable, False)

@@ -124,18 +124,18 @@ Partial Public Class frmOG_Select
         With DI5_ToolBar1
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Unselect, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Invert, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Update, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.UPDATE_RECORD, False)
 
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.AboutUs, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Help, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Reports, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Help, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Reports, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
 
             .diMet_LoadToolBarButtons()
         End With

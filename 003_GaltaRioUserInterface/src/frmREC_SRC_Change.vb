@@ -173,18 +173,18 @@ Public Class frmREC_SRC_Change
     End Sub
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnNew, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnOpen, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnSave, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnPrint, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnCut, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnCopy, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnPaste, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnDelete, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnRefresh, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.RefreshRecord_Button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnFileStore, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnZoom, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.toolbtnSearch, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
         End With
     End Sub
     Private Sub lstContent_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstContent.ColumnClick

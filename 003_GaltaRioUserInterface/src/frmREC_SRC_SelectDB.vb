@@ -147,19 +147,19 @@ Public Class frmREC_SRC_SelectDB
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Browse, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Refresh, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.RefreshRecord_Button, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Back, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.tlbBack, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Forward, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GoTo_Spreadsheet, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Undo, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Cut, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Copy, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Paste, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Undo, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
         End With
     End Sub
 

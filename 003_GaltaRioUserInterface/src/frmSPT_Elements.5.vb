@@ -354,7 +354,7 @@ Partial Public Class frmSPT_Elements
 			' panel and the splitter.
 			pnlAvl.Width = Screen.PrimaryScreen.WorkingArea.Width - pnlTree.Width - SpltTree.Width
 			pnlSel.Width = pnlAvl.Width
-			DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.DOCK) = True
+			DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button) = True
 		Else
 			SpltSel.Dock = DockStyle.Left
 			pnlAvl.Dock = DockStyle.Left

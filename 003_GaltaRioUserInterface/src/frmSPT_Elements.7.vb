@@ -181,15 +181,15 @@ Partial Public Class frmSPT_Elements
 
         Dim oToolbar As DI5_ToolBar.DI5_ToolBar = DI5_ToolBar1
 
-        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.HOME, False)
-        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SEARCH, False)
-        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PRINT, False)
-        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EDIT, False)
-        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.REFRESH, False)
-        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DELETE, False)
+        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.tlbHome, False)
+        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
+        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.RefreshRecord_Button, False)
+        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
         oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.COMMENTS, False)
         oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SHOWHIDE_HELP, False)
-        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PRINTPREVIEW, False)
+        oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnPrintPreview, False)
         oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NEW_POPUP, False)
         oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PRINTING, False)
         oToolbar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.FILE_BROWSING, False)

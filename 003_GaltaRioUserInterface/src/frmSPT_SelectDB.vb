@@ -220,17 +220,17 @@ Public Class frmSPT_SelectDB
 
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_New, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Save, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Print, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Connect, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Help, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Search, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_More, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Reports, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_About, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Export, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_PaperLess, False)
         End With
 

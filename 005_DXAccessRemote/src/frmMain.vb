@@ -33,15 +33,15 @@ Public Class frmMain
 
         With uc_ToolBar
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI_TB_Locations
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_CUT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_NEW, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_PRINT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_DELETE, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_SETTING, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_SAVE, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_FILTER, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_VALIDATION, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_CUSTOMISE, False)

@@ -313,21 +313,21 @@ Module AppGeneral
     Public Sub disableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Text
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
             .diMet_ButtonsEnable(clsButton.ButtonTypes.New_button, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Edit, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Information, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Information_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, False)
 
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Print, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Sort, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.DockHorizontally, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Export, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Sort_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DockHorizontal_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import_button, False)
 
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Paste, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.PASTE_RECORD, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.FilterText, False)
             .diMet_LoadToolBarButtons()
         End With
@@ -1308,17 +1308,17 @@ Module AppGeneral
 
         With oUC_DI5_ToolBar
             .diMet_ButtonsText(clsButton.ButtonTypes.New_button, GetLngStringValue(oXML, "New"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Edit, GetLngStringValue(oXML, "EDIT"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Edit_button, GetLngStringValue(oXML, "EDIT"))
 
-            .diMet_ButtonsText(clsButton.ButtonTypes.Delete, GetLngStringValue(oXML, "Delete"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Save, GetLngStringValue(oXML, "SAVE"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Information, GetLngStringValue(oXML, "Information"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Sort, GetLngStringValue(oXML, "Sort"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Print, GetLngStringValue(oXML, "Print"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Import, GetLngStringValue(oXML, "Import"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Export, GetLngStringValue(oXML, "Export"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Delete_button, GetLngStringValue(oXML, "Delete"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Save_button, GetLngStringValue(oXML, "SAVE"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Information_button, GetLngStringValue(oXML, "Information"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Sort_button, GetLngStringValue(oXML, "Sort"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Print_button, GetLngStringValue(oXML, "Print"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Import_button, GetLngStringValue(oXML, "Import"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Export_button, GetLngStringValue(oXML, "Export"))
             .diMet_ButtonsText(clsButton.ButtonTypes.FilterText, GetLngStringValue(oXML, "SEARCH"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.DockHorizontally, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.DockHorizontal_button, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
             .diprop_ShowToolTips = True
         End With
 

@@ -373,18 +373,18 @@ Partial Public Class frmMapping
         Dim loDI5_ToolBar As DI5_ToolBar.DI5_ToolBar = Me.ucDI5ToolBar
         With loDI5_ToolBar
             .diprop_BigToolBar = True
-            .diprop_BarType = ToolBarType.Standard
+            .diprop_BarType = ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnSave, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnUndo, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnEdit, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnInfo, bShowInfoIcon)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnRefresh, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnFind, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnDelete, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnAdd, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnNext, True)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnPrint, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DIFix_Undo, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Information_button, bShowInfoIcon)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.RefreshRecord_Button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DIFix_Find_Record, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DIFix_Next_Record, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Print_button, True)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.btnhelp, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.btnLoadAction, False)
             .diMet_LoadToolBarButtons()

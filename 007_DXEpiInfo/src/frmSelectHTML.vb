@@ -137,7 +137,7 @@ Public Class frmSelectHTML
 
     Public Sub SetToolBar(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, True)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

@@ -910,20 +910,20 @@ Module [Global]
     Public Sub disableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Blue
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NEW, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SAVE, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EDIT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.INFO, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DELETE, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PRINT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SORT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DOCKHORIZONTALLY, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.IMPORT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ENTERKEY, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SEARCH, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
             .diMet_LoadToolBarButtons()
         End With
 
@@ -1581,17 +1581,17 @@ Module [Global]
         If IsNothing(oXML) Then oXML = GetLanguageFile()
         With oUC_DI5_ToolBar
             .diprop_RTL = RTL
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.NEW, GetLngString(oXML, "New"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.EDIT, GetLngString(oXML, "EDIT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DELETE, GetLngString(oXML, "Delete"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SAVE, GetLngString(oXML, "SAVE"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.INFO, GetLngString(oXML, "Information"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SORT, GetLngString(oXML, "Sort"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.PRINT, GetLngString(oXML, "Print"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.IMPORT, GetLngString(oXML, "Import"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export, GetLngString(oXML, "Export"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SEARCH, GetLngString(oXML, "SEARCH"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DOCKHORIZONTALLY, GetLngString(oXML, "DOCKHORIZONTALLY"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.New_button, GetLngString(oXML, "New"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, GetLngString(oXML, "EDIT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, GetLngString(oXML, "Delete"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Save_button, GetLngString(oXML, "SAVE"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Information_button, GetLngString(oXML, "Information"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, GetLngString(oXML, "Sort"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Print_button, GetLngString(oXML, "Print"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Import_button, GetLngString(oXML, "Import"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export_button, GetLngString(oXML, "Export"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Search_button, GetLngString(oXML, "SEARCH"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, GetLngString(oXML, "DOCKHORIZONTALLY"))
             .diprop_ShowToolTips = True
         End With
     End Sub

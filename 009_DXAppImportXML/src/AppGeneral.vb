@@ -274,19 +274,19 @@ Module AppGeneral
     Public Sub disableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.ENNavigational
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ENSave, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ENBack, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ENNext, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ENCancel, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ENUndo, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbBack, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DIFix_Next_Record, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.ttbCancel, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DIFix_Undo, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.ENdtPicker, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ENPrint, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ENFind, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DIFix_Find_Record, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.ENPrintLanguage, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ENHelp, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ENImportDB, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Button_Help, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.BTN_IMPORTDB, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.ENImportPDA, False)
             .diMet_LoadToolBarButtons()
         End With

@@ -398,20 +398,20 @@ Module AppGeneral
     Public Sub DisableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Normal
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Identify, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SortList, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SelectAll, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search, False) ' Disable search button by default.
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False) ' Disable search button by default.
             .diMet_LoadToolBarButtons()
         End With
     End Sub
@@ -1087,17 +1087,17 @@ Module AppGeneral
     End Sub
     Public Sub SetToolBarText(ByRef oXML As XmlDocument, ByVal oUC_DI5_ToolBar As DI5_ToolBar.DI5_ToolBar)
         With oUC_DI5_ToolBar
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Add, GetLngStringValue(oXML, "New"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Edit, GetLngStringValue(oXML, "EDIT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Delete, GetLngStringValue(oXML, "Delete"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Save, GetLngStringValue(oXML, "SAVE"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Identify, GetLngStringValue(oXML, "IDENTIFY"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.New_button, GetLngStringValue(oXML, "New"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, GetLngStringValue(oXML, "EDIT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, GetLngStringValue(oXML, "Delete"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Save_button, GetLngStringValue(oXML, "SAVE"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify, GetLngStringValue(oXML, "IDENTIFY"))
             .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SortList, GetLngStringValue(oXML, "Sort"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Print, GetLngStringValue(oXML, "Print"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Import, GetLngStringValue(oXML, "Import"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export, GetLngStringValue(oXML, "Export"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Search, GetLngStringValue(oXML, "SEARCH"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Print_button, GetLngStringValue(oXML, "Print"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Import_button, GetLngStringValue(oXML, "Import"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export_button, GetLngStringValue(oXML, "Export"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Search_button, GetLngStringValue(oXML, "SEARCH"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
             .diprop_ShowToolTips = True
             ' This takes RTL as it is now, so SetRtl must run first for the setting to apply.
             .diprop_RTL = AppGeneral.RTL

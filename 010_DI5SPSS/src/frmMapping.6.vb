@@ -405,13 +405,13 @@ Partial Public Class frmMapping
 
         With ucDI5ToolBar
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.LabelTxtWithIcon
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.CancelChanges, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Info, bShowInfoIcon)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties_Enable, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, bShowInfoIcon)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DataLinkage, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.MetadataLinkage, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ViewLog, False)
@@ -430,7 +430,7 @@ Partial Public Class frmMapping
         Dim yCell As Integer
 
         Select Case iButtonLocation
-            Case DI5_ToolBar.clsButton.ButtonTypes.Info
+            Case DI5_ToolBar.clsButton.ButtonTypes.Information_button
 
                 Try
 

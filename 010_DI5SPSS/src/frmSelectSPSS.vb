@@ -265,8 +265,8 @@ Public Class frmSelectSPSS
 
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Horizontal
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information) = bEnableInformation
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, bEnableInformation)
             .diMet_LoadToolBarButtons()
         End With
 

@@ -591,18 +591,18 @@ Module AppGeneral
         '--------------------------------------------------------------------
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.BIG
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.[New], False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.SAVE, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Editbtn, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.INFORMATION, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.DELETE, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.PRINT, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Sort, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.DOCKHORIZONTALLY, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Export, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Information_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Sort_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DockHorizontal_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import_button, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.CLEARSORT, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.SearchDelete, False)
             .diMet_LoadToolBarButtons()
@@ -617,20 +617,20 @@ Module AppGeneral
         '--------------------------------------------------------------------
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.BIG
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.[New], True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.New_button, True)
             ' Save stays disabled for online databases. Buttons not named here keep whatever state
             ' they already had.
             If geDBLocation = DBLocation.online Then
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.SAVE, False)
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
             Else
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.SAVE, True)
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, True)
             End If
 
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Editbtn, True)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.DELETE, True)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Edit_button, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import_button, True)
             .diMet_LoadToolBarButtons()
         End With
     End Sub
@@ -645,21 +645,21 @@ Module AppGeneral
         '--------------------------------------------------------------------
         With oUC_DI5_ToolBar
 
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.BIG
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             'TO BE SHOWN ON FRM_MAIN'
             .diMet_ButtonsShow(clsButton.ButtonTypes.SearchDelete, True)
-            .diMet_ButtonsText(clsButton.ButtonTypes.[New], GetLngStringValue(oXML, "New"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Editbtn, GetLngStringValue(oXML, "EDIT"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Delete, GetLngStringValue(oXML, "Delete"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.New_button, GetLngStringValue(oXML, "New"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Edit_button, GetLngStringValue(oXML, "EDIT"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Delete_button, GetLngStringValue(oXML, "Delete"))
 
-            .diMet_ButtonsText(clsButton.ButtonTypes.Save, GetLngStringValue(oXML, "SAVE"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Information, GetLngStringValue(oXML, "Information"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Sort, GetLngStringValue(oXML, "Sort"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.PRINT, GetLngStringValue(oXML, "Print"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Import, GetLngStringValue(oXML, "Import"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Export, GetLngStringValue(oXML, "Export"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Save_button, GetLngStringValue(oXML, "SAVE"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Information_button, GetLngStringValue(oXML, "Information"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Sort_button, GetLngStringValue(oXML, "Sort"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Print_button, GetLngStringValue(oXML, "Print"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Import_button, GetLngStringValue(oXML, "Import"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Export_button, GetLngStringValue(oXML, "Export"))
             .diMet_ButtonsText(clsButton.ButtonTypes.SearchDelete, GetLngStringValue(oXML, "SEARCH"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.DockHorizontally, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.DockHorizontal_button, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
 
             .diprop_ShowToolTips = True
             .diprop_BigToolBar = True

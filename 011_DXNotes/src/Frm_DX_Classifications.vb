@@ -433,26 +433,26 @@ Public Class Frm_DX_Classifications
 
         With DI5_ToolBar1
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Vertical
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_ADD, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_SAVE, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
 
             If geDBLocation = DBLocation.offline Then
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_SAVE, True)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
             End If
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_DELETE, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, True)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_CUT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_COPY, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_RESET, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_EDIT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_VIEW_INFORMATION, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_EXPORT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_IMPORT, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_DELETE_Classification, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_LOAD_CLASSIFICATIONS, False)
 

@@ -146,16 +146,16 @@ Partial Public Class Frm_DX_Notes
 
             ' Save is enabled only in offline mode.
             If AppGeneral.geDBLocation = AppGeneral.DBLocation.online Then
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, False)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
             Else
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, True)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
             End If
 
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NewInfo, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Cut, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Copy, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
 
         End With
 

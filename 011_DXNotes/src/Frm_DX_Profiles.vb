@@ -114,18 +114,18 @@ Public Class Frm_DX_Profiles
 
 
         With ucDI5ToolBar
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.NEW_BUTTON) = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.EDIT_BUTTON) = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.DELETE_BUTTON) = True
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Edit_button, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, True)
 
 
             ' The update-database button is offered only for an offline database, matching the
             ' copy in UpdateDatabase.
             If geDBLocation = DBLocation.offline Then
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.UPDATE_DB) = True
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.UPDATE_DB, True)
                 .diMet_LoadToolBarButtons()
             End If
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.IMPORTEXCEL) = True
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.IMPORTEXCEL, True)
             .diMet_LoadToolBarButtons()
 
         End With

@@ -774,21 +774,21 @@ Module AppGeneral
 
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.IconAndCaption
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnNew, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnSave, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnEdit, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnInformation, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnDelete, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnPrint, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnSort, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnDock, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnExport, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnImport, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnHelp, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnSearch, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnhelp, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
             .diMet_LoadToolBarButtons()
 
         End With
@@ -1122,17 +1122,17 @@ Module AppGeneral
 
         With oUC_DI5_ToolBar
             .diprop_RTL = RTL
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.btnNew, GetLngStringValue(oXML, "New"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.btnEdit, GetLngStringValue(oXML, "EDIT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.btnDelete, GetLngStringValue(oXML, "Delete"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.btnSave, GetLngStringValue(oXML, "SAVE"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.btnInformation, GetLngStringValue(oXML, "Information"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.btnSort, GetLngStringValue(oXML, "Sort"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.btnPrint, GetLngStringValue(oXML, "Print"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.btnImport, GetLngStringValue(oXML, "Import"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.btnExport, GetLngStringValue(oXML, "Export"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.btnSearch, GetLngStringValue(oXML, "SEARCH"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.btnDock, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.New_button, GetLngStringValue(oXML, "New"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, GetLngStringValue(oXML, "EDIT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, GetLngStringValue(oXML, "Delete"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Save_button, GetLngStringValue(oXML, "SAVE"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Information_button, GetLngStringValue(oXML, "Information"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, GetLngStringValue(oXML, "Sort"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Print_button, GetLngStringValue(oXML, "Print"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Import_button, GetLngStringValue(oXML, "Import"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export_button, GetLngStringValue(oXML, "Export"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Search_button, GetLngStringValue(oXML, "SEARCH"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
             .diprop_ShowToolTips = True
 
         End With

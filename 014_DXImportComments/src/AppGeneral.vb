@@ -1058,20 +1058,20 @@ Module AppGeneral
     ''' <remarks></remarks>
     Public Sub SetToolBarText(ByRef oXML As XmlDocument, ByVal oUC_DI5_ToolBar As DI5_ToolBar.DI5_ToolBar)
         With oUC_DI5_ToolBar
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.NormalToolBar
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_SEARCH, True)
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Search_button, True)
 
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_NEW, GetLngStringValue(oXML, "New"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_EDIT, GetLngStringValue(oXML, "EDIT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_DELETE, GetLngStringValue(oXML, "Delete"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_SAVE, GetLngStringValue(oXML, "SAVE"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.New_button, GetLngStringValue(oXML, "New"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, GetLngStringValue(oXML, "EDIT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, GetLngStringValue(oXML, "Delete"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Save_button, GetLngStringValue(oXML, "SAVE"))
             .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_DETAILS, GetLngStringValue(oXML, "Information"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_SORT, GetLngStringValue(oXML, "Sort"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_PRINT, GetLngStringValue(oXML, "Print"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_IMPORT, GetLngStringValue(oXML, "Import"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_EXPORT, GetLngStringValue(oXML, "Export"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_SEARCH, GetLngStringValue(oXML, "SEARCH"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.ID_BTN_TB_DOCK, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, GetLngStringValue(oXML, "Sort"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Print_button, GetLngStringValue(oXML, "Print"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Import_button, GetLngStringValue(oXML, "Import"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export_button, GetLngStringValue(oXML, "Export"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Search_button, GetLngStringValue(oXML, "SEARCH"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
 
             .diprop_ShowToolTips = True
             .diprop_BigToolBar = True
@@ -1751,20 +1751,20 @@ Module AppGeneral
     Public Sub disableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.NormalToolBar
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_NEW, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_SAVE, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_EDIT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Edit_button, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_DETAILS, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_DELETE, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_PRINT, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_SORT, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_DOCK, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_EXPORT, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_TB_IMPORT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Sort_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DockHorizontal_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import_button, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_CLASSIC_PUBLISH, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.ID_BTN_SEARCH, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Search_button, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

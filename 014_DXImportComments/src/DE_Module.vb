@@ -454,68 +454,68 @@ Public Module DE_Module
 
             'Init General Properties
             '------------------------
-            .diprop_BarType = ToolBarType.IM_MAIN_TB
+            .diprop_BarType = ToolBarType.DI5
             .diprop_BackColor = Color.White
             .diprop_BigToolBar = True
             .diprop_ShowToolTips = True
 
             'Show Data Buttons
             '--------------------------------------------------------------------------
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.NEW_DOC, True)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.EDIT_DOC, True)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SAVE_DOC, True)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.DELETE_DOC, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, True)
             ' Hidden, but still given a tooltip and disabled below, so it can be shown later
             ' without more setup.
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.INFO_DOC, False)   'true if the library supports this capability
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Information_button, False)   'true if the library supports this capability
             .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.EXPAND_DOC, True)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.DOCK_ORIENT, True)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.PRINT_DOC, True)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.IMPORT_DOC, False)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.EXPORT_DOC, True)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.FILTER_DOC, True)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.SEARCH_DOC, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Print_button, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Export_button, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_FILTER, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Search_button, True)
 
 
             'Set buttons tooltips 
             '---------------------------------------------------------------------
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.NEW_DOC, AppGeneral2.GetLngStringValue(oXML, "NEW"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.EDIT_DOC, AppGeneral2.GetLngStringValue(oXML, "EDIT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SAVE_DOC, AppGeneral2.GetLngStringValue(oXML, "SAVE"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DELETE_DOC, AppGeneral2.GetLngStringValue(oXML, "DELETE"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.INFO_DOC, AppGeneral2.GetLngStringValue(oXML, "INFORMATION"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.New_button, AppGeneral2.GetLngStringValue(oXML, "NEW"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, AppGeneral2.GetLngStringValue(oXML, "EDIT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Save_button, AppGeneral2.GetLngStringValue(oXML, "SAVE"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, AppGeneral2.GetLngStringValue(oXML, "DELETE"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Information_button, AppGeneral2.GetLngStringValue(oXML, "INFORMATION"))
             .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.EXPAND_DOC, AppGeneral2.GetLngStringValue(oXML, "SORT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DOCK_ORIENT, AppGeneral2.GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, AppGeneral2.GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
 
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.PRINT_DOC, AppGeneral2.GetLngStringValue(oXML, "PRINT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.EXPORT_DOC, AppGeneral2.GetLngStringValue(oXML, "EXPORT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.IMPORT_DOC, AppGeneral2.GetLngStringValue(oXML, "IMPORT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.FILTER_DOC, AppGeneral2.GetLngStringValue(oXML, "FILTER"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SEARCH_DOC, AppGeneral2.GetLngStringValue(oXML, "SEARCH"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Print_button, AppGeneral2.GetLngStringValue(oXML, "PRINT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export_button, AppGeneral2.GetLngStringValue(oXML, "EXPORT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Import_button, AppGeneral2.GetLngStringValue(oXML, "IMPORT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_FILTER, AppGeneral2.GetLngStringValue(oXML, "FILTER"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Search_button, AppGeneral2.GetLngStringValue(oXML, "SEARCH"))
 
 
             'The toolbar will generate a visual button base on the information
             'stored in the collection of IM_DI_ButtonSettings_DEF structures
             '----------------------------------------------------------------
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NEW_DOC, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EDIT_DOC, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SAVE_DOC, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DELETE_DOC, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.INFO_DOC, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EXPAND_DOC, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DOCK_ORIENT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PRINT_DOC, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EXPORT_DOC, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.IMPORT_DOC, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.FILTER_DOC, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SEARCH_DOC, False) 'Set to false because this is not implemented
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_FILTER, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False) 'Set to false because this is not implemented
 
             ' SEARCH_DOC is placed at slot 12.
-            .diMet_ButtonsLocation(DI5_ToolBar.clsButton.ButtonTypes.SEARCH_DOC, 12)
+            .diMet_ButtonsLocation(DI5_ToolBar.clsButton.ButtonTypes.Search_button, 12)
 
             ' The dock button's checked state mirrors the saved docking preference.
             If gbDockHorizontally Then
-                .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.DOCK_ORIENT) = True
+                .diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button) = True
             End If
 
             .diMet_LoadToolBarButtons()

@@ -174,7 +174,7 @@ Module ModMain
     Public Sub disableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.tbrTool
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnFileOpen, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnFileSave, False)

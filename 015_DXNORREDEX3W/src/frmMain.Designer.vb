@@ -190,7 +190,7 @@ Partial Class frmMain
         'uc_ToolBar
         '
         Me.uc_ToolBar.diprop_BackColor = System.Drawing.Color.White
-        Me.uc_ToolBar.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.TopBar
+        Me.uc_ToolBar.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
         Me.uc_ToolBar.diprop_BigToolBar = True
         Me.uc_ToolBar.diprop_HorizontalSpacing = 12
         Me.uc_ToolBar.diprop_RTL = False

@@ -609,20 +609,20 @@ Module AppGeneral
 
         With oUC_DI5_ToolBar
 
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Big
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
 
-            .diMet_ButtonsShow(ButtonTypes.tlbSearch, True)
+            .diMet_ButtonsShow(ButtonTypes.Search_button, True)
 
-            .diMet_ButtonsText(ButtonTypes.tlbTBNew, GetLngStringValue(oXML, "New"))
-            .diMet_ButtonsText(ButtonTypes.tlbTBEdit, GetLngStringValue(oXML, "EDIT"))
-            .diMet_ButtonsText(ButtonTypes.tlbTBDelete, GetLngStringValue(oXML, "Delete"))
-            .diMet_ButtonsText(ButtonTypes.tlbTBSave, GetLngStringValue(oXML, "SAVE"))
+            .diMet_ButtonsText(ButtonTypes.New_button, GetLngStringValue(oXML, "New"))
+            .diMet_ButtonsText(ButtonTypes.Edit_button, GetLngStringValue(oXML, "EDIT"))
+            .diMet_ButtonsText(ButtonTypes.Delete_button, GetLngStringValue(oXML, "Delete"))
+            .diMet_ButtonsText(ButtonTypes.Save_button, GetLngStringValue(oXML, "SAVE"))
             .diMet_ButtonsText(ButtonTypes.tlbTBhelp, GetLngStringValue(oXML, "Information"))
             .diMet_ButtonsText(ButtonTypes.tlbTBMove, GetLngStringValue(oXML, "Sort"))
             .diMet_ButtonsText(ButtonTypes.tlbTBprint, GetLngStringValue(oXML, "Print"))
-            .diMet_ButtonsText(ButtonTypes.tlbTBImport, GetLngStringValue(oXML, "Import"))
-            .diMet_ButtonsText(ButtonTypes.tlbTBExport, GetLngStringValue(oXML, "Export"))
-            .diMet_ButtonsText(ButtonTypes.tlbSearch, GetLngStringValue(oXML, "SEARCH"))
+            .diMet_ButtonsText(ButtonTypes.Import_button, GetLngStringValue(oXML, "Import"))
+            .diMet_ButtonsText(ButtonTypes.Export_button, GetLngStringValue(oXML, "Export"))
+            .diMet_ButtonsText(ButtonTypes.Search_button, GetLngStringValue(oXML, "SEARCH"))
             .diMet_ButtonsText(ButtonTypes.tlbTBShift, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
 
             .diprop_ShowToolTips = True
@@ -756,21 +756,21 @@ Module AppGeneral
     Public Sub DisableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Big
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(ButtonTypes.tlbTBNew, False)
+            .diMet_ButtonsEnable(ButtonTypes.New_button, False)
             ' Save is the only button left enabled.
-            .diMet_ButtonsEnable(ButtonTypes.tlbTBSave, True)
-            .diMet_ButtonsEnable(ButtonTypes.tlbTBEdit, False)
+            .diMet_ButtonsEnable(ButtonTypes.Save_button, True)
+            .diMet_ButtonsEnable(ButtonTypes.Edit_button, False)
             .diMet_ButtonsEnable(ButtonTypes.tlbTBhelp, False)
-            .diMet_ButtonsEnable(ButtonTypes.tlbTBDelete, False)
+            .diMet_ButtonsEnable(ButtonTypes.Delete_button, False)
             .diMet_ButtonsEnable(ButtonTypes.tlbTBprint, False)
             .diMet_ButtonsEnable(ButtonTypes.tlbTBMove, False)
             .diMet_ButtonsEnable(ButtonTypes.tlbTBShift, False)
-            .diMet_ButtonsEnable(ButtonTypes.tlbTBExport, False)
-            .diMet_ButtonsEnable(ButtonTypes.tlbTBImport, False)
-            .diMet_ButtonsEnable(ButtonTypes.tlbReport, False)
-            .diMet_ButtonsEnable(ButtonTypes.tlbSearch, False)
+            .diMet_ButtonsEnable(ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(ButtonTypes.Import_button, False)
+            .diMet_ButtonsEnable(ButtonTypes.btnReport, False)
+            .diMet_ButtonsEnable(ButtonTypes.Search_button, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

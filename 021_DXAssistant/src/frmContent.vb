@@ -266,10 +266,10 @@ Public Class frmContent
 
         With udtToolbarObj
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.ttbAssistant
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ttbCancel, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ttbDelete, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, True)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

@@ -296,13 +296,13 @@ Public Class frmTopics
     Public Sub SetToolBarButtons()
         With ucDI5ToolBar
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Custom
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.AddNew, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, True)
 
             .diMet_LoadToolBarButtons()
         End With

@@ -142,20 +142,20 @@ Module AppGeneral
     Sub disableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.CW
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.NEW_DOCUMENT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.New_button, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.OPEN_FOLDER, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.SAVE, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.PRINT, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.CUT, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.COPY, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.PASTE, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.PASTE_RECORD, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.EXTRACT, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.EDITSELECTED, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.DELETESELECTED, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.IMPORT, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.EXPORT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Export_button, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

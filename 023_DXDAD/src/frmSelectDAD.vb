@@ -130,7 +130,7 @@ Public Class frmSelectDAD
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles ucDI5_ToolBar1.DI_ToolBar_Button_Clicked
         Dim sFileNme As String
         Select Case iButtonLocation
-            Case DI5_ToolBar.clsButton.ButtonTypes.INFO
+            Case DI5_ToolBar.clsButton.ButtonTypes.Information_button
                 sFileNme = gsDADFilePath & "\" & mSelectedAVL
                 ' Under Option Strict Off a nonzero Length counts as True, so an empty selection
                 ' shows no info.
@@ -162,7 +162,7 @@ Public Class frmSelectDAD
     End Sub
     Sub SetToolBar(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.INFO, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, True)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

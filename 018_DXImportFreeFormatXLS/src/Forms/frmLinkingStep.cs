@@ -48,7 +48,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             //
             // ucDI5_ToolBar
             //
-            ucDI5_ToolBar.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Horizontal;
+            ucDI5_ToolBar.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5;
             ucDI5_ToolBar.diprop_BigToolBar = true;
             ucDI5_ToolBar.diprop_HorizontalSpacing = 12;
             ucDI5_ToolBar.Size = new System.Drawing.Size(639, 44);
@@ -115,7 +115,7 @@ namespace DX_Import_Free_Format_XLS.Forms
 
         void frmLinkingStep_Load(object sender, EventArgs e)
         {
-            ucDI5_ToolBar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.cmdPrint, true);
+            ucDI5_ToolBar.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, true);
             ucDI5_ToolBar.diMet_LoadToolBarButtons();
         }
 

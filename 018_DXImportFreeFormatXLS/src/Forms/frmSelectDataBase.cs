@@ -74,7 +74,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             this.PCombo.SuspendLayout();
             this.SuspendLayout();
 
-            this.ucDI5_ToolBar.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Wizard;
+            this.ucDI5_ToolBar.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5;
             this.ucDI5_ToolBar.diprop_BigToolBar = true;
             this.ucDI5_ToolBar.diprop_HorizontalSpacing = 12;
             this.ucDI5_ToolBar.Size = new System.Drawing.Size(777, 44);

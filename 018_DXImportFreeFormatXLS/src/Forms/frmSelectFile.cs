@@ -62,7 +62,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             this.PCombo.SuspendLayout();
             this.SuspendLayout();
 
-            this.ucDI5_ToolBar.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Wizard;
+            this.ucDI5_ToolBar.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5;
             this.ucDI5_ToolBar.diprop_BigToolBar = true;
             this.ucDI5_ToolBar.diprop_HorizontalSpacing = 12;
 

@@ -584,22 +584,22 @@ namespace DX_STATA.Classes
             // Sets the toolbar style and turns every listed button off before the toolbar is
             // built, so each form turns on only the buttons it needs.
             oCtrl.diprop_BigToolBar = true;
-            oCtrl.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Mixed;
+            oCtrl.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5;
             oCtrl.diprop_ShowToolTips = true;
 
             
-            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NEW, false);
-            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EDIT, false);
-            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SAVE, false);
-            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.INFORMATION, false);
-            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DELETE, false);
-            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PRINT, false);
-            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SORT, false);
-            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DOCKHORIZONTALLY, false);
-            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EXPORT, false);
-            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.IMPORT, false);
-            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.FILTER, false);
-            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SEARCH, false);
+            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, false);
+            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, false);
+            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, false);
+            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, false);
+            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, false);
+            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, false);
+            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, false);
+            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, false);
+            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, false);
+            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, false);
+            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BUTTON_FILTER, false);
+            oCtrl.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, false);
 
             oCtrl.diMet_LoadToolBarButtons();
            
@@ -868,17 +868,17 @@ namespace DX_STATA.Classes
         /// <param name="toolBar"></param>
         public static void SetToolBarText(ref XmlDocument oXML, DI5_ToolBar.DI5_ToolBar toolBar)
         {
-            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.NEW, GetLngStringValue(oXML, "New"));
-            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.EDIT, GetLngStringValue(oXML, "EDIT"));
-            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DELETE, GetLngStringValue(oXML, "Delete"));
-            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SAVE, GetLngStringValue(oXML, "SAVE"));
-            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.INFORMATION, GetLngStringValue(oXML, "Information"));
-            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SORT, GetLngStringValue(oXML, "Sort"));
-            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.PRINT, GetLngStringValue(oXML, "Print"));
-            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.IMPORT, GetLngStringValue(oXML, "Import"));
-            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.EXPORT, GetLngStringValue(oXML, "Export"));
-            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SEARCH, GetLngStringValue(oXML, "SEARCH"));
-            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DOCKHORIZONTALLY, GetLngStringValue(oXML, "DOCKHORIZONTALLY"));
+            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.New_button, GetLngStringValue(oXML, "New"));
+            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, GetLngStringValue(oXML, "EDIT"));
+            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, GetLngStringValue(oXML, "Delete"));
+            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Save_button, GetLngStringValue(oXML, "SAVE"));
+            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Information_button, GetLngStringValue(oXML, "Information"));
+            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, GetLngStringValue(oXML, "Sort"));
+            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Print_button, GetLngStringValue(oXML, "Print"));
+            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Import_button, GetLngStringValue(oXML, "Import"));
+            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export_button, GetLngStringValue(oXML, "Export"));
+            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Search_button, GetLngStringValue(oXML, "SEARCH"));
+            toolBar.diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, GetLngStringValue(oXML, "DOCKHORIZONTALLY"));
             toolBar.diprop_ShowToolTips = true;
             toolBar.diprop_RTL = RTL;
         }
