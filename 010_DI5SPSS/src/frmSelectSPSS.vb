@@ -403,7 +403,7 @@ Public Class frmSelectSPSS
                         ' runs it. True means a .sav file is still missing.
                         If ChangeSavPath() = True Then
                             AppGeneral.goFrmMain.Cursor = Cursors.Default
-                            ucDI5SelectionList.diprop_SelectValueInSelectedList = System.IO.Path.GetFileName(lsFileName)
+                            ucDI5SelectionList.diprop_SetSelectedItems = System.IO.Path.GetFileName(lsFileName)
                             MsgBox(".sav file for '" & System.IO.Path.GetFileName(lsFileName) & "' not found. Please remove this file from the selection list.", , "DX App SPSS")
                             AppGeneral.gsSPS_Filename = ""
                             AppGeneral.gsLastSelectedFile = ""

@@ -594,11 +594,11 @@ Module AppGeneral
 
             .dimet_SetCaptions(DI5_SelListCaptionFor.RemoveAllButton, _
                                 GetLngStringValue(oXML, "REMOVEALL"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.RemoveButton, _
+            .dimet_SetCaptions(DI5_SelListCaptionFor.RemoveHighlighted, _
                                 GetLngStringValue(oXML, "REMOVEHIGHLIGHTED"))
             .dimet_SetCaptions(DI5_SelListCaptionFor.SelectAllButton, _
                                 GetLngStringValue(oXML, "SELECTALL"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.SelectButton, _
+            .dimet_SetCaptions(DI5_SelListCaptionFor.SelectHighlighted, _
                                 GetLngStringValue(oXML, "SELECTHIGHLIGHTED"))
             .SetListsLayout()
         End With
