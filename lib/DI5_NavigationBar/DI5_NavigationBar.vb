@@ -13,11 +13,14 @@ Public Class DI5_NavigationBar
         GOTO_BUTTON = 5
     End Enum
 
-    Public Event DINav_Cancel_Clicked()
-    Public Event DINav_Previous_Clicked()
-    Public Event DINav_Next_Clicked()
-    Public Event DINav_Finish_Clicked()
-    Public Event DINav_FormSelection_Changed(ByVal sFormName As String)
+    Public Delegate Sub DINavBar_EventHandler()
+    Public Delegate Sub DINavBar_EventHandlerArg(ByVal sFormName As String)
+
+    Public Event DINav_Cancel_Clicked As DINavBar_EventHandler
+    Public Event DINav_Previous_Clicked As DINavBar_EventHandler
+    Public Event DINav_Next_Clicked As DINavBar_EventHandler
+    Public Event DINav_Finish_Clicked As DINavBar_EventHandler
+    Public Event DINav_FormSelection_Changed As DINavBar_EventHandlerArg
 
     Private WithEvents btnCancel As New Button
     Private WithEvents btnBack As New Button

@@ -6,6 +6,32 @@
 Public Class clsButton
 
     Public Enum ButtonTypes
+        ' The DI5 bar
+        New_button = 1
+        Edit_button = 2
+        Save_button = 3
+        Delete_button = 4
+        Information_button = 5
+        Sort_button = 6
+        DockHorizontal_button = 7
+        Print_button = 8
+        Import_button = 9
+        Export_button = 10
+        Search_button = 11
+        Market_button = 12
+        ' The map bar (ToolBarType.DI_MAP)
+        dibtn_PointerMode = 1
+        dibtn_FullExtent = 2
+        dibtn_ZoomInbyRect = 3
+        dibtn_ZoomIn = 4
+        dibtn_ZoomOut = 5
+        dibtn_Pan = 6
+        dibtn_Identify = 7
+        dibtn_SelectToHighlight = 8
+        dibtn_ClearSelect = 9
+        ZoomToSelection = 10
+        dibtn_Labels = 11
+        ' The buttons that single forms place on their bars
         All = 1
         Ba_DeleteTemplate = 1
         Browse = 1
@@ -24,7 +50,6 @@ Public Class clsButton
         CancelChanges = 1
         ClearAll = 1
         dibtn_Addpgesall = 1
-        dibtn_PointerMode = 1
         DIFix_First_Record = 1
         ExportvalueIC = 1
         GA_BUTTON_CLONE = 1
@@ -34,7 +59,6 @@ Public Class clsButton
         InsertEntry = 1
         Label = 1
         Legend = 1
-        New_button = 1
         NewInfo = 1
         NewReference = 1
         sep2 = 1
@@ -60,9 +84,7 @@ Public Class clsButton
         btnSaveDatabase = 2
         Button_Open = 2
         dibtn_AddSource = 2
-        dibtn_FullExtent = 2
         diTbarBtn_OfficeDirectImport = 2
-        Edit_button = 2
         Forward = 2
         gDBDelete = 2
         ImportAll = 2
@@ -89,7 +111,6 @@ Public Class clsButton
         DeleteCategory = 3
         dibtn_CtrlCopy = 3
         dibtn_ExportXML = 3
-        dibtn_ZoomInbyRect = 3
         DIFix_Exit = 3
         DocumentNew = 3
         ExportAll = 3
@@ -98,7 +119,6 @@ Public Class clsButton
         MsgPrevious = 3
         OpenDIDB = 3
         PrintYourMap = 3
-        Save_button = 3
         SearchEntry = 3
         TbChangelayout = 3
         BTN_RESET = 4
@@ -111,11 +131,9 @@ Public Class clsButton
         ButtonUseCopy = 4
         Close_Enable = 4
         Cmddelete = 4
-        Delete_button = 4
         DeleteItem = 4
         DeletePartial = 4
         dibtn_Options = 4
-        dibtn_ZoomIn = 4
         DIFix_Last_Record = 4
         DIFix_Undo = 4
         ExpExcel = 4
@@ -142,13 +160,11 @@ Public Class clsButton
         ButtonHTMLExport = 5
         CopyDBToMap = 5
         dibtn_CtrlPaste = 5
-        dibtn_ZoomOut = 5
         ExpHTML = 5
         GA_BUTTON_CUT = 5
         GoTo_Spreadsheet = 5
         gUserManagement = 5
         ImportSelected = 5
-        Information_button = 5
         LockUnlockPage = 5
         Maximize = 5
         mBtn_Goto = 5
@@ -169,7 +185,6 @@ Public Class clsButton
         ButtonRTFExport = 6
         DataLinkage = 6
         dibtn_CtrlTextCapture = 6
-        dibtn_Pan = 6
         DIFix_Find_Record = 6
         EmailPage = 6
         ENdtPicker = 6
@@ -186,7 +201,6 @@ Public Class clsButton
         PIN = 6
         PROPERTIES_TEXT = 6
         Query_Builder = 6
-        Sort_button = 6
         TbFindNext = 6
         tlbFindData = 6
         tlbTBhelp = 6
@@ -203,8 +217,6 @@ Public Class clsButton
         COMMENTS = 7
         DeleteAll = 7
         dibtn_CtrlImageCapture = 7
-        dibtn_Identify = 7
-        DockHorizontal_button = 7
         ExpMIFMID = 7
         ExportCurrent = 7
         File_MoveFirst = 7
@@ -234,7 +246,6 @@ Public Class clsButton
         ButtonDBSummary = 8
         CreateMap = 8
         dibtn_CtrlTextImageCapture = 8
-        dibtn_SelectToHighlight = 8
         dibtnSwitch = 8
         diTbarBtn_Assistant = 8
         ExpCSV = 8
@@ -250,7 +261,6 @@ Public Class clsButton
         mBtn_ViewMode = 8
         NewExport = 8
         Portal = 8
-        Print_button = 8
         SelectRegion_Button = 8
         SHOWHIDE_HELP = 8
         SortIndicators = 8
@@ -270,7 +280,6 @@ Public Class clsButton
         Button_GotoDBCreator = 9
         Chart = 9
         CheckSpelling = 9
-        dibtn_ClearSelect = 9
         dibtn_Image = 9
         diTbarBtn_Advance_Export = 9
         EDITSELECTED = 9
@@ -280,7 +289,6 @@ Public Class clsButton
         ExportMapData = 9
         File_MoveNext = 9
         gLanguageSelect = 9
-        Import_button = 9
         ImportvalueIC = 9
         ITALIC = 9
         LastVisited = 9
@@ -308,7 +316,6 @@ Public Class clsButton
         DELETESELECTED = 10
         dibtn_ControlSave = 10
         diTbarBtn_MetaData = 10
-        Export_button = 10
         File_MoveLast = 10
         gTemplate = 10
         ImportMapData = 10
@@ -318,7 +325,6 @@ Public Class clsButton
         SelectFeaturesRectangle = 10
         toolbtnFileStore = 10
         UNDERLINE = 10
-        ZoomToSelection = 10
         btnExportTextEntry = 11
         btnhelp = 11
         btnRedo = 11
@@ -329,7 +335,6 @@ Public Class clsButton
         CLEARSORT = 11
         CUSTOM6 = 11
         DataEntryForms = 11
-        dibtn_Labels = 11
         dibtn_SwitchReport = 11
         dibtnLanguage = 11
         DIFix_Previous_Record = 11
@@ -341,7 +346,6 @@ Public Class clsButton
         mBtn_Add_Update = 11
         PRINTING = 11
         RefreshRecord_Button = 11
-        Search_button = 11
         SelectAll = 11
         Thesaurus = 11
         ValidValues = 11
@@ -366,7 +370,6 @@ Public Class clsButton
         InterpretData = 12
         Map_Legend = 12
         MapApp = 12
-        Market_button = 12
         mBtn_IndicatorException = 12
         [None] = 12
         NotesChanged = 12

@@ -265,13 +265,13 @@ namespace DX_Import_Free_Format_XLS.Common
         /// <param name="selectionList">Selection List</param>
         public static void SetSelectionList(ref System.Xml.XmlDocument  XMLDoc, DI5_SelectionList.DI5_SelectionList selectionList)
         {
-           selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DI5_SelListCaption_AvailableList, Utility.GetLngStringValue(XMLDoc, "AVAILABLE"));
-           selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DI5_SelListCaption_SelectedList, Utility.GetLngStringValue(XMLDoc, "SELECTED"))   ;
-        selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DI5_SelListCaption_Title, Utility.GetLngStringValue(XMLDoc, "FILES"));
-        selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DI5_SelListCaption_RemoveAllButton, Utility.GetLngStringValue(XMLDoc, "REMOVEALL"));
-        selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DI5_SelListCaption_RemoveHighlightedButton, Utility.GetLngStringValue(XMLDoc, "REMOVEHIGHLIGHTED"));
-        selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DI5_SelListCaption_SelectAllButton, Utility.GetLngStringValue(XMLDoc, "SELECTALL"));
-        selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DI5_SelListCaption_SelectHighlightedButton, Utility.GetLngStringValue(XMLDoc, "SELECTHIGHLIGHTED"));
+           selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, Utility.GetLngStringValue(XMLDoc, "AVAILABLE"));
+           selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, Utility.GetLngStringValue(XMLDoc, "SELECTED"))   ;
+        selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, Utility.GetLngStringValue(XMLDoc, "FILES"));
+        selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, Utility.GetLngStringValue(XMLDoc, "REMOVEALL"));
+        selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, Utility.GetLngStringValue(XMLDoc, "REMOVEHIGHLIGHTED"));
+        selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, Utility.GetLngStringValue(XMLDoc, "SELECTALL"));
+        selectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, Utility.GetLngStringValue(XMLDoc, "SELECTHIGHLIGHTED"));
            selectionList.SetListsLayout();
 
         }

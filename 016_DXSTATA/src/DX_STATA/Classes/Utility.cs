@@ -613,13 +613,13 @@ namespace DX_STATA.Classes
        /// <param name="oUC_DI5SelectionList"></param>
         public static void SetSelectionList(ref XmlDocument oXML, DI5_SelectionList.DI5_SelectionList oUC_DI5SelectionList)
         {
-            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "AVAILABLE"));
-            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "SELECTED"));
-            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.ListCaption, GetLngStringValue(oXML, "Files"));
-            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oXML, "Remove all"));
-            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlight, GetLngStringValue(oXML, "Remove highlighted"));
-            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oXML, "Select all"));
-            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlight, GetLngStringValue(oXML, "Select highlighted"));
+            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "AVAILABLE"));
+            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "SELECTED"));
+            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "Files"));
+            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oXML, "Remove all"));
+            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oXML, "Remove highlighted"));
+            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oXML, "Select all"));
+            oUC_DI5SelectionList.dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oXML, "Select highlighted"));
             oUC_DI5SelectionList.SetListsLayout();
         }
 
