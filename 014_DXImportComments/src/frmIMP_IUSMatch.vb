@@ -264,7 +264,7 @@ Public Class frmIMP_IUSMatch
 
         Call ApplyUserPreferences()
         ' Finish is disabled on every activation of this step, and its handler is empty.
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(ButtonType.NavigationBar_Finish) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(ButtonType.FINISH_BUTTON) = False
 
         ' Lists are loaded only while an import is in progress. BtnApply is enabled under the same
         ' flag.

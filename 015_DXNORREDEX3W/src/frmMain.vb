@@ -189,9 +189,9 @@ Public Class frmMain
     Private Sub SetNavigationBar()
         With Me.uc_NavigationBar
             .diprop_EnableButton(ButtonType.CancelButton) = True
-            .diprop_EnableButton(ButtonType.NextButton) = False
-            .diprop_EnableButton(ButtonType.BackButton) = True
-            .diprop_EnableButton(ButtonType.FinishButton) = False
+            .diprop_EnableButton(ButtonType.NEXT_BUTTON) = False
+            .diprop_EnableButton(ButtonType.PREVIOUS_BUTTON) = True
+            .diprop_EnableButton(ButtonType.FINISH_BUTTON) = False
             .diprop_SetForms = ModMain.sSPSFormsArray
             .diprop_SelectedItem = Me.Name
         End With

@@ -44,7 +44,7 @@ Public Class frmIndicator
         'The finish button will signal the mdi form to start examining the finalcompletion property
         'to see if the last form for the wizard has been completed. If it has, it will close the entire wizard
         'All other buttons ought to be disabled through the diprop_enable property
-        ucDI5NavigationBar.diprop_EnableButton(ButtonType.btnFinish) = True
+        ucDI5NavigationBar.diprop_EnableButton(ButtonType.FINISH_BUTTON) = True
 
         'All toolbar buttons should be disabled
         DisableAllToolBarButtons(Me.ucDI5ToolBar)
