@@ -201,4 +201,49 @@ Public Class WizardControlsTests
             Assert.Equal(New String() {"2"}, sPicked.ToArray())
         End Using
     End Sub
+
+    <Fact>
+    Public Sub DBConnectOnline_ListsTheDatasetsOfTheChosenMySqlConnection()
+        Dim sDatabase As String = "wiz" & Guid.NewGuid().ToString("N").Substring(0, 12)
+        Using oConnection As New MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Uid=devinfo;Pwd=devinfo")
+            oConnection.Open()
+            Using oCommand As New MySql.Data.MySqlClient.MySqlCommand("CREATE DATABASE " & sDatabase & "; USE " & sDatabase & "; " & _
+                    "CREATE TABLE DB_Available_Databases (AvlDB_Prefix VARCHAR(10), AvlDB_Name VARCHAR(50)); " & _
+                    "INSERT INTO DB_Available_Databases VALUES (@p1, @n1), (@p2, @n2)", oConnection)
+                oCommand.Parameters.AddWithValue("@p1", "di")
+                oCommand.Parameters.AddWithValue("@n1", "Country data")
+                oCommand.Parameters.AddWithValue("@p2", "sd")
+                oCommand.Parameters.AddWithValue("@n2", "Survey data")
+                oCommand.ExecuteNonQuery()
+            End Using
+        End Using
+        Try
+            Dim sBin As String = TempFolder()
+            Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(sBin, "DX_Pref.xml"))
+            For Each sPair As String() In New String()() {New String() {"connection_name", "Local MySQL"}, New String() {"name", sDatabase}, _
+                    New String() {"data_source", "127.0.0.1"}, New String() {"port", "3306"}, New String() {"data_type", "3"}, _
+                    New String() {"uid", "devinfo"}, New String() {"pwd", "devinfo"}}
+                oPref.SetIniValue("onlinedb", "db1." & sPair(0), sPair(1))
+            Next
+            oPref.Save()
+            Dim dbc As New DI5_DBConnectOnline.DI5_DBConnectOnline
+            Dim sPicked As New List(Of String)
+            AddHandler dbc.ListOnlineDB_selection, Sub(sDb As String, sServer As String, sTag As String) sPicked.Add(sDb & "|" & sServer & "|" & sTag)
+            Using frm As Form = Host(dbc)
+                dbc.IsDxSQl_Module = True
+                dbc.ApplicationPath = sBin
+                dbc.GetComboOnline.SelectedIndex = 1
+                Assert.Equal(2, dbc.AvailabledDatabasesDataView.Count)
+                dbc.lstOnlineText = "Survey data"
+                Assert.Equal(New String() {"Survey data|1|sd_"}, sPicked.ToArray())
+            End Using
+        Finally
+            Using oConnection As New MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Uid=devinfo;Pwd=devinfo")
+                oConnection.Open()
+                Using oCommand As New MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE " & sDatabase, oConnection)
+                    oCommand.ExecuteNonQuery()
+                End Using
+            End Using
+        End Try
+    End Sub
 End Class
