@@ -89,12 +89,13 @@ Public Class DI5_ToolBar
     End Sub
 
 #Region " Properties "
-    ''' <summary>Setting the bar type puts back that bar's buttons with their default state.</summary>
+    ''' <summary>Another bar type puts up that bar's buttons with their default state.</summary>
     Public Property diprop_BarType() As ToolBarType
         Get
             Return meBarType
         End Get
         Set(ByVal value As ToolBarType)
+            If value = meBarType Then Exit Property
             meBarType = value
             SetBarButtons()
         End Set

@@ -95,8 +95,11 @@ Public Class WizardControlsTests
             Click(Child(Of CheckBox)(pnl, "Import data"))
             Click(Child(Of CheckBox)(pnl, "Delete"))
 
-            Assert.False(Child(Of CheckBox)(pnl, "Save").Enabled)
             Assert.Equal(New Integer() {9, 4}, iLocations.ToArray())
+            ' Relabelling sets the same bar type again, which keeps the buttons' state.
+            tlb.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
+            tlb.diMet_LoadToolBarButtons()
+            Assert.False(Child(Of CheckBox)(pnl, "Save").Enabled)
             Assert.DoesNotContain(pnl.Controls.OfType(Of CheckBox)(), Function(c) c.Text = "Market")
 
             ' Enabling again by type takes effect on the laid-out bar at once.
