@@ -89,7 +89,7 @@ Public Class frmDCR_ReferenceDB
         ' is 456, so a combo starting at 8 ends at 464.
         Me.cmbFilePath.Width = btnopen.Left - 15
         ' Finish stays disabled on this step; the user moves on with Next.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         Me.mbProcessing = False
 
     End Sub
@@ -153,11 +153,11 @@ Public Class frmDCR_ReferenceDB
         With DI5_ToolBar1
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NewReference, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SavePage, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.LockUnlockPage, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EmailPage, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GoTo_Renamed, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.CheckSpelling, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.CustomizeCells, False)

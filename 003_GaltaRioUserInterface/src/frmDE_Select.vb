@@ -71,7 +71,7 @@ Public Class frmDE_Select
 
 		Call setselection()
 		bCombofilled = True
-		Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+		Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
 	End Sub
 
@@ -530,18 +530,18 @@ Public Class frmDE_Select
 	Private Sub EnableDisableToolBar()
 
 		With DI5_ToolBar1
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Cancel) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DeleteCategory) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DeleteItem) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Fullscreen) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Listview) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_Indicator) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_Subgroup) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Open) = False
-			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print) = False
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ttbCancel, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DeleteCategory, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DeleteItem, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Fullscreen, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Listview, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_Indicator, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_Subgroup, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+			.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
 		End With
 
 	End Sub

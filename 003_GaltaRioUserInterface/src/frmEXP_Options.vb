@@ -58,7 +58,7 @@ Public Class frmEXP_Options
         ' chkDSE value.
         CheckBlankSheetCheckBox()
         ' Finish stays disabled on this step; the wizard moves on through Next.
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btFinish) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         Dim xmlDoc As System.Xml.XmlDocument = AppGeneral2.GetLanguageFile("")
         Me.uc_DI5_NavigationBar1.diprop_SetForms = AppGeneral.garrEXPForms
         AppGeneral.SetNavigationBarText(xmlDoc, Me.uc_DI5_NavigationBar1)
@@ -214,18 +214,18 @@ Public Class frmEXP_Options
 
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NewFile, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Open, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Cut, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Copy, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Paste, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Find, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Refresh, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Help, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Find_Record, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.RefreshRecord_Button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Help, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

@@ -87,7 +87,7 @@ Public Class frmIMP_SelectDataBase
       AppGeneral.disableAllToolBarButtons(DI5_ToolBar1)
       setToolBarButtons(DI5_ToolBar1)
       ' Disable Finish button initially
-      uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = False
+      uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
     End Sub
 #End Region
@@ -1773,7 +1773,7 @@ Public Class frmIMP_SelectDataBase
     Public Sub setToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
       With oCtrl
         .diprop_BigToolBar = True
-        .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI_IMP_TOOLBAR
+        .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
         .diprop_ShowToolTips = True
         .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TB_MAP_IND_SCR_SEL_BROWSE, True)
         .diMet_LoadToolBarButtons()

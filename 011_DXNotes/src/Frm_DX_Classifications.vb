@@ -53,7 +53,7 @@ Public Class Frm_DX_Classifications
         SetToolBar()
         AppGeneral2.SetControlGradientEffect(Me.pnlbottombar, AppGeneral2.GRAD_EffectFor.BOTTOM_LINE1)
         ' Finish stays disabled on this step of the wizard.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BTN_FINISH) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar1.DI_ToolBar_Button_Clicked
@@ -433,26 +433,26 @@ Public Class Frm_DX_Classifications
 
         With DI5_ToolBar1
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Vertical
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_ADD, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_SAVE, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
 
             If geDBLocation = DBLocation.offline Then
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_SAVE, True)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
             End If
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_DELETE, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, True)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_CUT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_COPY, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_RESET, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_EDIT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_VIEW_INFORMATION, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_EXPORT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_IMPORT, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_DELETE_Classification, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_LOAD_CLASSIFICATIONS, False)
 

@@ -72,7 +72,7 @@ Public Class Frm_DX_Profiles
 
         AppGeneral2.SetNavigationBarText(oXmlDoc, uc_DI5_NavigationBar1)
         ' This step cannot finish the wizard, so Finish is disabled.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.bFinish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         Try
             If AppGeneral.GetLngStringValue(oXmlDoc, "USERNAME").Length <> 0 Then
@@ -114,18 +114,18 @@ Public Class Frm_DX_Profiles
 
 
         With ucDI5ToolBar
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.NEW_BUTTON) = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.EDIT_BUTTON) = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.DELETE_BUTTON) = True
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Edit_button, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, True)
 
 
             ' The update-database button is offered only for an offline database, matching the
             ' copy in UpdateDatabase.
             If geDBLocation = DBLocation.offline Then
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.UPDATE_DB) = True
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.UPDATE_DB, True)
                 .diMet_LoadToolBarButtons()
             End If
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.IMPORTEXCEL) = True
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.IMPORTEXCEL, True)
             .diMet_LoadToolBarButtons()
 
         End With

@@ -226,7 +226,7 @@ Public Class frmIMP_Process
         AppGeneral.SetToolBarText(xnlLang, DI5_ToolBar1)
 
         ' Finish is enabled because this is the last step.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = True
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         uc_DI5_NavigationBar1.diprop_SetForms = AppGeneral.ArrayFormsName
 
         ' Set Navigationbar Text
@@ -247,9 +247,9 @@ Public Class frmIMP_Process
     Sub setToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.ImportBar
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save) = True
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
 
             ' Reflect the Property changes at run Time
             .diMet_LoadToolBarButtons()

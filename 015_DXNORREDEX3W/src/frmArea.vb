@@ -33,13 +33,13 @@ Public Class frmArea
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Previous_Record, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Next_Record, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Last_Record, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Add_Record, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Delete_Record, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Save_Record, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Find_Record, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Print, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Undo, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Help, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Help, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Exit, False)
             'reload the toolbutton
             .diMet_LoadToolBarButtons()
@@ -49,10 +49,10 @@ Public Class frmArea
 
     Private Sub SetNavigationBar()
         With Me.uc_NavigationBar
-            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BackButton) = True
+            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = True
             .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = True
-            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NextButton) = True
-            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
+            .diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
             ' Previous and next forms are found from this form's position in the wizard form list.
             .diprop_SetForms = sSPSFormsArray

@@ -167,18 +167,18 @@ Public Class frmMain
 #Region "ToolBar Section"
     Private Sub SetToolBar()
         With Me.uc_ToolBar
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbSave, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbSearch, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Search_button, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbHome, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbBack, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbUp, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbFindData, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbBackColor, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbHelp, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbFind, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbProperties, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Button_Help, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DIFix_Find_Record, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Properties_Enable, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbDelink, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbLink, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnLink, False)
             .diMet_LoadToolBarButtons()
             .PerformLayout()
         End With
@@ -189,9 +189,9 @@ Public Class frmMain
     Private Sub SetNavigationBar()
         With Me.uc_NavigationBar
             .diprop_EnableButton(ButtonType.CancelButton) = True
-            .diprop_EnableButton(ButtonType.NextButton) = False
-            .diprop_EnableButton(ButtonType.BackButton) = True
-            .diprop_EnableButton(ButtonType.FinishButton) = False
+            .diprop_EnableButton(ButtonType.NEXT_BUTTON) = False
+            .diprop_EnableButton(ButtonType.PREVIOUS_BUTTON) = True
+            .diprop_EnableButton(ButtonType.FINISH_BUTTON) = False
             .diprop_SetForms = ModMain.sSPSFormsArray
             .diprop_SelectedItem = Me.Name
         End With
