@@ -12,24 +12,24 @@ using System.Runtime.InteropServices;
 [ComImport]
 [TypeLibType((short)4160)]
 [Guid("70779009-F6F6-11D1-9C09-0060975001E5")]
-public interface IFensaraIGraphAreaElement : IFensaraIGraphElement
+public interface ISpssIGraphAreaElement : ISpssIGraphElement
 {
     #region Methods
 
     [DispId(1)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphText GetKeyTitle();
+    ISpssIGraphText GetKeyTitle();
 
     [DispId(2)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphFrame GetKeyFrame();
+    ISpssIGraphFrame GetKeyFrame();
 
     [DispId(3)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphText GetKeyDescription();
+    ISpssIGraphText GetKeyDescription();
 
     /// <summary>
     /// The optional query is passed by reference as a VARIANT. When it is omitted, the marshaler
@@ -39,27 +39,27 @@ public interface IFensaraIGraphAreaElement : IFensaraIGraphElement
     [DispId(101)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphArea GetArea([In, Optional, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
+    ISpssIGraphArea GetArea([In, Optional, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
 
     [DispId(102)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphText GetPointLabel([In, Optional, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
+    ISpssIGraphText GetPointLabel([In, Optional, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
 
     [DispId(103)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphConnector GetPointLabelConnector([In, Optional, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
+    ISpssIGraphConnector GetPointLabelConnector([In, Optional, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
 
     [DispId(104)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphText GetAreaLabel([In, Optional, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
+    ISpssIGraphText GetAreaLabel([In, Optional, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
 
     [DispId(105)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphConnector GetAreaLabelConnector([In, Optional, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
+    ISpssIGraphConnector GetAreaLabelConnector([In, Optional, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
 
     /// <summary>
     /// Both parameters come back as VARIANTs whose contents depend on the summary function
@@ -68,8 +68,8 @@ public interface IFensaraIGraphAreaElement : IFensaraIGraphElement
     /// </summary>
     [DispId(115)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    [return: ComAliasName("TelnoTec.FensaraSummaryFunction")]
-    FensaraSummaryFunction GetSummaryFunction(
+    [return: ComAliasName("TelnoTec.SpssSummaryFunction")]
+    SpssSummaryFunction GetSummaryFunction(
         [Optional, MarshalAs(UnmanagedType.Struct)] out object pvParam1, [Optional, MarshalAs(UnmanagedType.Struct)] out object pvParam2);
 
     /// <summary>
@@ -78,7 +78,7 @@ public interface IFensaraIGraphAreaElement : IFensaraIGraphElement
     /// </summary>
     [DispId(116)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    void SetSummaryFunction([In, ComAliasName("TelnoTec.FensaraSummaryFunction")] FensaraSummaryFunction sumFunc,
+    void SetSummaryFunction([In, ComAliasName("TelnoTec.SpssSummaryFunction")] SpssSummaryFunction sumFunc,
         [In, Optional, MarshalAs(UnmanagedType.Struct)] object vParam1, [In, Optional, MarshalAs(UnmanagedType.Struct)] object vParam2);
 
     #endregion
@@ -94,30 +94,30 @@ public interface IFensaraIGraphAreaElement : IFensaraIGraphElement
     [DispId(5)]
     bool Key { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: In] set; }
 
-    [ComAliasName("TelnoTec.FensaraTextAlign")]
+    [ComAliasName("TelnoTec.SpssTextAlign")]
     [DispId(6)]
-    FensaraTextAlign KeyTitleAlign { [return: ComAliasName("TelnoTec.FensaraTextAlign")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.FensaraTextAlign")] set; }
+    SpssTextAlign KeyTitleAlign { [return: ComAliasName("TelnoTec.SpssTextAlign")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.SpssTextAlign")] set; }
 
     [DispId(7)]
-    [ComAliasName("TelnoTec.FensaraLegendTitleLocation")]
-    FensaraLegendTitleLocation KeyTitleLocation { [return: ComAliasName("TelnoTec.FensaraLegendTitleLocation")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.FensaraLegendTitleLocation")] set; }
+    [ComAliasName("TelnoTec.SpssLegendTitleLocation")]
+    SpssLegendTitleLocation KeyTitleLocation { [return: ComAliasName("TelnoTec.SpssLegendTitleLocation")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.SpssLegendTitleLocation")] set; }
 
     /// <summary>
     /// The "new" modifier hides the inherited Type member so this interface can give it DispId 8 in
     /// its own vtable slot. Calls made through the base interface still reach the base slot.
     /// </summary>
     [DispId(8)]
-    [ComAliasName("TelnoTec.FensaraIGraphElementType")]
-    new FensaraIGraphElementType Type { [MethodImpl(MethodImplOptions.InternalCall)] [return: ComAliasName("TelnoTec.FensaraIGraphElementType")] get; }
+    [ComAliasName("TelnoTec.SpssIGraphElementType")]
+    new SpssIGraphElementType Type { [MethodImpl(MethodImplOptions.InternalCall)] [return: ComAliasName("TelnoTec.SpssIGraphElementType")] get; }
 
     /// <summary>
     /// The DispIds from 126 onward sit outside the 1 to 118 range used by the other members.
     /// Lookups go by DispId, so the numbers must match the type library and not their position
     /// here.
     /// </summary>
-    [ComAliasName("TelnoTec.FensaraLineInterpolation")]
+    [ComAliasName("TelnoTec.SpssLineInterpolation")]
     [DispId(126)]
-    FensaraLineInterpolation Interpolation { [return: ComAliasName("TelnoTec.FensaraLineInterpolation")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.FensaraLineInterpolation")] set; }
+    SpssLineInterpolation Interpolation { [return: ComAliasName("TelnoTec.SpssLineInterpolation")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.SpssLineInterpolation")] set; }
 
     [DispId(127)]
     bool BreakLinesAtMissingValues { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: In] set; }

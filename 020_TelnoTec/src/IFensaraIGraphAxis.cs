@@ -11,7 +11,7 @@ using System.Runtime.InteropServices;
 [ComImport]
 [TypeLibType((short)4160)]
 [Guid("70778FE9-F6F6-11D1-9C09-0060975001E5")]
-public interface IFensaraIGraphAxis
+public interface ISpssIGraphAxis
 {
     #region Methods
 
@@ -23,53 +23,53 @@ public interface IFensaraIGraphAxis
     [DispId(1)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphText GetTitle();
+    ISpssIGraphText GetTitle();
 
     [DispId(2)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphText GetLabels();
+    ISpssIGraphText GetLabels();
 
     [DispId(3)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphLine GetLine();
+    ISpssIGraphLine GetLine();
 
     [DispId(4)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphLine GetMajorGridLine();
+    ISpssIGraphLine GetMajorGridLine();
 
     [DispId(5)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphLine GetMinorGridLine();
+    ISpssIGraphLine GetMinorGridLine();
 
     [DispId(6)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphTick GetMajorTicks();
+    ISpssIGraphTick GetMajorTicks();
 
     [DispId(7)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall)]
-    IFensaraIGraphTick GetMinorTicks();
+    ISpssIGraphTick GetMinorTicks();
 
     #endregion
 
     #region Properties
 
-    [ComAliasName("TelnoTec.FensaraTextAlign")]
+    [ComAliasName("TelnoTec.SpssTextAlign")]
     [DispId(8)]
-    FensaraTextAlign TitleAlign { [return: ComAliasName("TelnoTec.FensaraTextAlign")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.FensaraTextAlign")] set; }
+    SpssTextAlign TitleAlign { [return: ComAliasName("TelnoTec.SpssTextAlign")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.SpssTextAlign")] set; }
 
-    [ComAliasName("TelnoTec.FensaraAxisLabelOrientation")]
+    [ComAliasName("TelnoTec.SpssAxisLabelOrientation")]
     [DispId(9)]
-    FensaraAxisLabelOrientation LabelOrientation { [return: ComAliasName("TelnoTec.FensaraAxisLabelOrientation")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.FensaraAxisLabelOrientation")] set; }
+    SpssAxisLabelOrientation LabelOrientation { [return: ComAliasName("TelnoTec.SpssAxisLabelOrientation")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.SpssAxisLabelOrientation")] set; }
 
-    [ComAliasName("TelnoTec.FensaraAxisLabelFrequency")]
+    [ComAliasName("TelnoTec.SpssAxisLabelFrequency")]
     [DispId(10)]
-    FensaraAxisLabelFrequency LabelFrequency { [return: ComAliasName("TelnoTec.FensaraAxisLabelFrequency")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.FensaraAxisLabelFrequency")] set; }
+    SpssAxisLabelFrequency LabelFrequency { [return: ComAliasName("TelnoTec.SpssAxisLabelFrequency")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.SpssAxisLabelFrequency")] set; }
 
     /// <summary>
     /// DispId 11 is not declared in this interface. Number 12 follows 10, so nothing can be
@@ -85,9 +85,9 @@ public interface IFensaraIGraphAxis
     [DispId(13)]
     int NumberOfEvenlySpacedGridLines { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: In] set; }
 
-    [ComAliasName("TelnoTec.FensaraIGraphGridLineLocation")]
+    [ComAliasName("TelnoTec.SpssIGraphGridLineLocation")]
     [DispId(14)]
-    FensaraIGraphGridLineLocation GridLinesLocation { [return: ComAliasName("TelnoTec.FensaraIGraphGridLineLocation")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.FensaraIGraphGridLineLocation")] set; }
+    SpssIGraphGridLineLocation GridLinesLocation { [return: ComAliasName("TelnoTec.SpssIGraphGridLineLocation")] [MethodImpl(MethodImplOptions.InternalCall)] get;[MethodImpl(MethodImplOptions.InternalCall)] [param: In] [param: ComAliasName("TelnoTec.SpssIGraphGridLineLocation")] set; }
 
     /// <summary>
     /// A double passed unchanged to the control. The name suggests a percentage, but no range is

@@ -9,86 +9,86 @@ namespace TelnoTec
     /// element, so legend and type members behave alike across both.
     /// </summary>
     [TypeLibType(0x1040), ComImport, Guid("70778FF5-F6F6-11D1-9C09-0060975001E5")]
-    public interface IFensaraIGraphBoxElement : IFensaraIGraphElement
+    public interface ISpssIGraphBoxElement : ISpssIGraphElement
     {
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall), DispId(1)]
-        IFensaraIGraphText GetKeyTitle();
+        ISpssIGraphText GetKeyTitle();
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall), DispId(2)]
-        IFensaraIGraphFrame GetKeyFrame();
+        ISpssIGraphFrame GetKeyFrame();
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall), DispId(3)]
-        IFensaraIGraphText GetKeyDescription();
+        ISpssIGraphText GetKeyDescription();
         [DispId(4)]
         int Instance { [MethodImpl(MethodImplOptions.InternalCall), DispId(4)] get; }
         [DispId(5)]
         bool Key { [MethodImpl(MethodImplOptions.InternalCall), DispId(5)] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(5)] set; }
-        [ComAliasName("TelnoTec.FensaraTextAlign")]
+        [ComAliasName("TelnoTec.SpssTextAlign")]
         [DispId(6)]
-        FensaraTextAlign KeyTitleAlign { [MethodImpl(MethodImplOptions.InternalCall), DispId(6)] [return: ComAliasName("TelnoTec.FensaraTextAlign")] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(6)] set; }
+        SpssTextAlign KeyTitleAlign { [MethodImpl(MethodImplOptions.InternalCall), DispId(6)] [return: ComAliasName("TelnoTec.SpssTextAlign")] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(6)] set; }
         [DispId(7)]
-        [ComAliasName("TelnoTec.FensaraLegendTitleLocation")]
-        FensaraLegendTitleLocation KeyTitleLocation { [MethodImpl(MethodImplOptions.InternalCall), DispId(7)] [return: ComAliasName("TelnoTec.FensaraLegendTitleLocation")] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(7)] set; }
-        [ComAliasName("TelnoTec.FensaraIGraphElementType")]
+        [ComAliasName("TelnoTec.SpssLegendTitleLocation")]
+        SpssLegendTitleLocation KeyTitleLocation { [MethodImpl(MethodImplOptions.InternalCall), DispId(7)] [return: ComAliasName("TelnoTec.SpssLegendTitleLocation")] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(7)] set; }
+        [ComAliasName("TelnoTec.SpssIGraphElementType")]
         [DispId(8)]
-        FensaraIGraphElementType Type { [MethodImpl(MethodImplOptions.InternalCall), DispId(8)] [return: ComAliasName("TelnoTec.FensaraIGraphElementType")] get; }
+        SpssIGraphElementType Type { [MethodImpl(MethodImplOptions.InternalCall), DispId(8)] [return: ComAliasName("TelnoTec.SpssIGraphElementType")] get; }
         /// <summary>
         /// DispIds jump from 0x66 to 0x68; the gap must stay, since renumbering would bind calls to
         /// different members.
         /// </summary>
         [return: MarshalAs(UnmanagedType.Interface)]
         [DispId(0x65), MethodImpl(MethodImplOptions.InternalCall)]
-        IFensaraIGraphArea GetArea([Optional, In, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
+        ISpssIGraphArea GetArea([Optional, In, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
         /// <summary>
         /// A missing pQuery is sent as an omitted optional variant; which median line is returned
         /// is then up to the component.
         /// </summary>
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x66)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        IFensaraIGraphLine GetMedianLine([MarshalAs(UnmanagedType.Struct), In, Optional] ref object pQuery);
+        ISpssIGraphLine GetMedianLine([MarshalAs(UnmanagedType.Struct), In, Optional] ref object pQuery);
         [return: MarshalAs(UnmanagedType.Interface)]
         [DispId(0x68), MethodImpl(MethodImplOptions.InternalCall)]
-        IFensaraIGraphLine GetWhisker([MarshalAs(UnmanagedType.Struct), Optional, In] ref object pQuery);
+        ISpssIGraphLine GetWhisker([MarshalAs(UnmanagedType.Struct), Optional, In] ref object pQuery);
         /// <summary>
         /// Outliers and extremes are separate symbols, each with its own label and connector, so
         /// styling one does not affect the other.
         /// </summary>
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x69)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        IFensaraIGraphSymbol GetOutlier([Optional, In, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
+        ISpssIGraphSymbol GetOutlier([Optional, In, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
         [return: MarshalAs(UnmanagedType.Interface)]
         [DispId(0x6a), MethodImpl(MethodImplOptions.InternalCall)]
-        IFensaraIGraphSymbol GetExtreme([MarshalAs(UnmanagedType.Struct), In, Optional] ref object pQuery);
+        ISpssIGraphSymbol GetExtreme([MarshalAs(UnmanagedType.Struct), In, Optional] ref object pQuery);
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6b)]
-        IFensaraIGraphText GetCountLabel([Optional, MarshalAs(UnmanagedType.Struct), In] ref object pQuery);
+        ISpssIGraphText GetCountLabel([Optional, MarshalAs(UnmanagedType.Struct), In] ref object pQuery);
         [return: MarshalAs(UnmanagedType.Interface)]
         [DispId(0x6c), MethodImpl(MethodImplOptions.InternalCall)]
-        IFensaraIGraphText GetExtremeLabel([Optional, MarshalAs(UnmanagedType.Struct), In] ref object pQuery);
+        ISpssIGraphText GetExtremeLabel([Optional, MarshalAs(UnmanagedType.Struct), In] ref object pQuery);
         [return: MarshalAs(UnmanagedType.Interface)]
         [DispId(0x6d), MethodImpl(MethodImplOptions.InternalCall)]
-        IFensaraIGraphConnector GetExtremeLabelConnector([MarshalAs(UnmanagedType.Struct), In, Optional] ref object pQuery);
+        ISpssIGraphConnector GetExtremeLabelConnector([MarshalAs(UnmanagedType.Struct), In, Optional] ref object pQuery);
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall), DispId(110)]
-        IFensaraIGraphText GetOutlierLabel([Optional, In, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
+        ISpssIGraphText GetOutlierLabel([Optional, In, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6f)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        IFensaraIGraphConnector GetOutlierLabelConnector([Optional, MarshalAs(UnmanagedType.Struct), In] ref object pQuery);
+        ISpssIGraphConnector GetOutlierLabelConnector([Optional, MarshalAs(UnmanagedType.Struct), In] ref object pQuery);
         /// <summary>
         /// The same property name carries different DispIds here than on the bar element, so
         /// dispatch calls built for one interface cannot be reused on the other.
         /// </summary>
-        [ComAliasName("TelnoTec.FensaraBaseShape3DConst")]
+        [ComAliasName("TelnoTec.SpssBaseShape3DConst")]
         [DispId(0x70)]
-        FensaraBaseShape3DConst BaseType { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x70)] [return: ComAliasName("TelnoTec.FensaraBaseShape3DConst")] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(0x70)] set; }
+        SpssBaseShape3DConst BaseType { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x70)] [return: ComAliasName("TelnoTec.SpssBaseShape3DConst")] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(0x70)] set; }
         /// <summary>
         /// The alias keeps the lowercase enum name exactly as declared; changing its spelling would
         /// break the type mapping.
         /// </summary>
         [DispId(0x71)]
-        [ComAliasName("TelnoTec.fensaraWhiskerCapStyle")]
-        fensaraWhiskerCapStyle WhiskerCapShape { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x71)] [return: ComAliasName("TelnoTec.fensaraWhiskerCapStyle")] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(0x71)] set; }
+        [ComAliasName("TelnoTec.spssWhiskerCapStyle")]
+        spssWhiskerCapStyle WhiskerCapShape { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x71)] [return: ComAliasName("TelnoTec.spssWhiskerCapStyle")] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(0x71)] set; }
         /// <summary>
         /// Cap width is set independently of the box WidthPercent.
         /// </summary>
@@ -107,10 +107,10 @@ namespace TelnoTec
         /// because they label single markers.
         /// </summary>
         [DispId(0x77)]
-        [ComAliasName("TelnoTec.FensaraPointLabelLocation")]
-        FensaraPointLabelLocation ExtremeLabelLocation { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x77)] [return: ComAliasName("TelnoTec.FensaraPointLabelLocation")] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(0x77)] set; }
-        [ComAliasName("TelnoTec.FensaraPointLabelLocation")]
+        [ComAliasName("TelnoTec.SpssPointLabelLocation")]
+        SpssPointLabelLocation ExtremeLabelLocation { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x77)] [return: ComAliasName("TelnoTec.SpssPointLabelLocation")] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(0x77)] set; }
+        [ComAliasName("TelnoTec.SpssPointLabelLocation")]
         [DispId(120)]
-        FensaraPointLabelLocation OutlierLabelLocation { [MethodImpl(MethodImplOptions.InternalCall), DispId(120)] [return: ComAliasName("TelnoTec.FensaraPointLabelLocation")] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(120)] set; }
+        SpssPointLabelLocation OutlierLabelLocation { [MethodImpl(MethodImplOptions.InternalCall), DispId(120)] [return: ComAliasName("TelnoTec.SpssPointLabelLocation")] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(120)] set; }
     }
 }

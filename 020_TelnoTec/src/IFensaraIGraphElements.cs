@@ -14,7 +14,7 @@ namespace TelnoTec
     [Guid("70778FEE-F6F6-11D1-9C09-0060975001E5")]
     [TypeLibType((short) 0x1040)]
     [ComImport()]
-    public interface IFensaraIGraphElements : IEnumerable
+    public interface ISpssIGraphElements : IEnumerable
     {
         /// <summary>
         /// DispId 0 makes this the default member, so script clients can write Elements(i). Index
@@ -22,23 +22,23 @@ namespace TelnoTec
         /// its range.
         /// </summary>
         [DispId(0)]
-        IFensaraIGraphElement this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [DispId(0)] get; }
+        ISpssIGraphElement this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [DispId(0)] get; }
         [DispId(1)] int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [DispId(1)] get; } 
         /// <summary>
         /// The SpecialName get_ form keeps the type library's indexed property as a plain method,
         /// because C# cannot declare a named property that takes an argument.
         /// </summary>
         [DispId(2)]
-        [return: ComAliasName("TelnoTec.FensaraIGraphElementType")]
+        [return: ComAliasName("TelnoTec.SpssIGraphElementType")]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [SpecialName]
-        FensaraIGraphElementType get_Type([In] int Index);
+        SpssIGraphElementType get_Type([In] int Index);
         
         [DispId(3)]
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [SpecialName]
-        IFensaraIGraphElement get_Element([In] int Index);
+        ISpssIGraphElement get_Element([In] int Index);
 
         /// <summary>
         /// DispId -4 is the standard enumerator slot. The marshaler wraps the returned

@@ -13,7 +13,7 @@ namespace TelnoTec
     [TypeLibType((short) 0x1040)]
     [ComImport()]
     [Guid("70778FF4-F6F6-11D1-9C09-0060975001E5")]
-    public interface IFensaraIGraphErrorBarElement : IFensaraIGraphElement
+    public interface ISpssIGraphErrorBarElement : ISpssIGraphElement
     {
         /// <summary>
         /// The three key accessors return live sub-objects for the legend entry. Changes made
@@ -22,17 +22,17 @@ namespace TelnoTec
         [DispId(1)]
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        IFensaraIGraphText GetKeyTitle();
+        ISpssIGraphText GetKeyTitle();
         
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [DispId(2)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        IFensaraIGraphFrame GetKeyFrame();
+        ISpssIGraphFrame GetKeyFrame();
 
         [return: MarshalAs(UnmanagedType.Interface)]
         [DispId(3)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        IFensaraIGraphText GetKeyDescription();
+        ISpssIGraphText GetKeyDescription();
 
         /// <summary>
         /// Read-only on this interface; no setter is declared, so assigning it does not compile.
@@ -41,19 +41,19 @@ namespace TelnoTec
         [DispId(5)] bool Key { [DispId(5)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [param: In] [DispId(5)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; } 
         
         [DispId(6)]
-        [ComAliasName("TelnoTec.FensaraTextAlign")]
-        FensaraTextAlign KeyTitleAlign { [DispId(6)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: ComAliasName("TelnoTec.FensaraTextAlign")] get; [DispId(6)] [param: In] [param: ComAliasName("TelnoTec.FensaraTextAlign")] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; }  
+        [ComAliasName("TelnoTec.SpssTextAlign")]
+        SpssTextAlign KeyTitleAlign { [DispId(6)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: ComAliasName("TelnoTec.SpssTextAlign")] get; [DispId(6)] [param: In] [param: ComAliasName("TelnoTec.SpssTextAlign")] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; }  
         
         [DispId(7)]
-        [ComAliasName("TelnoTec.FensaraLegendTitleLocation")]
-        FensaraLegendTitleLocation KeyTitleLocation { [DispId(7)] [return: ComAliasName("TelnoTec.FensaraLegendTitleLocation")] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [DispId(7)] [param: In] [param: ComAliasName("TelnoTec.FensaraLegendTitleLocation")] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; } 
+        [ComAliasName("TelnoTec.SpssLegendTitleLocation")]
+        SpssLegendTitleLocation KeyTitleLocation { [DispId(7)] [return: ComAliasName("TelnoTec.SpssLegendTitleLocation")] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [DispId(7)] [param: In] [param: ComAliasName("TelnoTec.SpssLegendTitleLocation")] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; } 
         /// <summary>
         /// This Type property hides the base interface's type information under its own DispId 8.
         /// Callers that go through the base interface reach a different slot.
         /// </summary>
         [DispId(8)]
-        [ComAliasName("TelnoTec.FensaraIGraphElementType")]
-        FensaraIGraphElementType Type { [return: ComAliasName("TelnoTec.FensaraIGraphElementType")] [DispId(8)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; } 
+        [ComAliasName("TelnoTec.SpssIGraphElementType")]
+        SpssIGraphElementType Type { [return: ComAliasName("TelnoTec.SpssIGraphElementType")] [DispId(8)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; } 
         
         /// <summary>
         /// Each Get* accessor takes an optional VARIANT query passed by reference. When the caller
@@ -63,32 +63,32 @@ namespace TelnoTec
         [DispId(101)]
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        IFensaraIGraphLine GetLine([In, MarshalAs(UnmanagedType.Struct), Optional] ref object pQuery);
+        ISpssIGraphLine GetLine([In, MarshalAs(UnmanagedType.Struct), Optional] ref object pQuery);
 
         [DispId(102)]
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        IFensaraIGraphSymbol GetSymbol([In, MarshalAs(UnmanagedType.Struct), Optional] ref object pQuery);
+        ISpssIGraphSymbol GetSymbol([In, MarshalAs(UnmanagedType.Struct), Optional] ref object pQuery);
 
         [DispId(103)]
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        IFensaraIGraphText GetCountLabel([In, MarshalAs(UnmanagedType.Struct), Optional] ref object pQuery);
+        ISpssIGraphText GetCountLabel([In, MarshalAs(UnmanagedType.Struct), Optional] ref object pQuery);
 
         [DispId(104)]
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        IFensaraIGraphConnector GetCountLabelConnector([In, MarshalAs(UnmanagedType.Struct), Optional] ref object pQuery);
+        ISpssIGraphConnector GetCountLabelConnector([In, MarshalAs(UnmanagedType.Struct), Optional] ref object pQuery);
 
         [DispId(105)]
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        IFensaraIGraphText GetMeanLabel([In, MarshalAs(UnmanagedType.Struct), Optional] ref object pQuery);
+        ISpssIGraphText GetMeanLabel([In, MarshalAs(UnmanagedType.Struct), Optional] ref object pQuery);
 
         [DispId(106)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        IFensaraIGraphConnector GetMeanLabelConnector([In, Optional, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
+        ISpssIGraphConnector GetMeanLabelConnector([In, Optional, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
 
         /// <summary>
         /// The two out VARIANTs receive whatever parameters the summary function carries. Their
@@ -98,8 +98,8 @@ namespace TelnoTec
         [DispId(118)]
         [TypeLibFunc(0x40)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        [return: ComAliasName("TelnoTec.FensaraSummaryFunction")]
-        FensaraSummaryFunction GetSummaryFunction([Optional, MarshalAs(UnmanagedType.Struct)] out object pvParam1, [Optional, MarshalAs(UnmanagedType.Struct)] out object pvParam2);
+        [return: ComAliasName("TelnoTec.SpssSummaryFunction")]
+        SpssSummaryFunction GetSummaryFunction([Optional, MarshalAs(UnmanagedType.Struct)] out object pvParam1, [Optional, MarshalAs(UnmanagedType.Struct)] out object pvParam2);
 
         /// <summary>
         /// The counterpart of GetSummaryFunction. Supply vParam1 and vParam2 only when the chosen
@@ -108,7 +108,7 @@ namespace TelnoTec
         [DispId(119)]
         [TypeLibFunc(0x40)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        void SetSummaryFunction([In, ComAliasName("TelnoTec.FensaraSummaryFunction")] FensaraSummaryFunction sumFunc, [Optional, MarshalAs(UnmanagedType.Struct), In] object vParam1, [Optional, MarshalAs(UnmanagedType.Struct), In] object vParam2);
+        void SetSummaryFunction([In, ComAliasName("TelnoTec.SpssSummaryFunction")] SpssSummaryFunction sumFunc, [Optional, MarshalAs(UnmanagedType.Struct), In] object vParam1, [Optional, MarshalAs(UnmanagedType.Struct), In] object vParam2);
 
         /// <summary>
         /// The lower-case name is kept as the type library spells it. IDispatch binds by DispId, so
@@ -116,16 +116,16 @@ namespace TelnoTec
         /// uses it.
         /// </summary>
         [DispId(107)]
-        [ComAliasName("TelnoTec.FensaraErrorBarDirection")]
-        FensaraErrorBarDirection direction { [return: ComAliasName("TelnoTec.FensaraErrorBarDirection")] [DispId(107)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [DispId(107)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In] [param: ComAliasName("TelnoTec.FensaraErrorBarDirection")] set; }
+        [ComAliasName("TelnoTec.SpssErrorBarDirection")]
+        SpssErrorBarDirection direction { [return: ComAliasName("TelnoTec.SpssErrorBarDirection")] [DispId(107)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [DispId(107)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In] [param: ComAliasName("TelnoTec.SpssErrorBarDirection")] set; }
 
         [DispId(108)]
-        [ComAliasName("TelnoTec.FensaraErrorBarShape")]
-        FensaraErrorBarShape Shape { [return: ComAliasName("TelnoTec.FensaraErrorBarShape")] [DispId(108)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [DispId(108)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In] [param: ComAliasName("TelnoTec.FensaraErrorBarShape")] set; }
+        [ComAliasName("TelnoTec.SpssErrorBarShape")]
+        SpssErrorBarShape Shape { [return: ComAliasName("TelnoTec.SpssErrorBarShape")] [DispId(108)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [DispId(108)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In] [param: ComAliasName("TelnoTec.SpssErrorBarShape")] set; }
 
         [DispId(109)]
-        [ComAliasName("TelnoTec.FensaraBaseShape3DConst")]
-        FensaraBaseShape3DConst CapShape3D { [DispId(109)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: ComAliasName("TelnoTec.FensaraBaseShape3DConst")] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In] [param: ComAliasName("TelnoTec.FensaraBaseShape3DConst")] [DispId(109)] set; }
+        [ComAliasName("TelnoTec.SpssBaseShape3DConst")]
+        SpssBaseShape3DConst CapShape3D { [DispId(109)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: ComAliasName("TelnoTec.SpssBaseShape3DConst")] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In] [param: ComAliasName("TelnoTec.SpssBaseShape3DConst")] [DispId(109)] set; }
         
         /// <summary>
         /// The four percent properties are doubles passed to the chart unchanged. This interface
@@ -141,8 +141,8 @@ namespace TelnoTec
         double ClusterDepthPercent { [DispId(113)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [DispId(113)] [param: In] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; } 
 
         [DispId(114)]
-        [ComAliasName("TelnoTec.FensaraErrorBarRepresentation")]
-        FensaraErrorBarRepresentation Representation { [return: ComAliasName("TelnoTec.FensaraErrorBarRepresentation")] [DispId(114)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [DispId(114)] [param: In] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: ComAliasName("TelnoTec.FensaraErrorBarRepresentation")] set; } 
+        [ComAliasName("TelnoTec.SpssErrorBarRepresentation")]
+        SpssErrorBarRepresentation Representation { [return: ComAliasName("TelnoTec.SpssErrorBarRepresentation")] [DispId(114)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [DispId(114)] [param: In] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: ComAliasName("TelnoTec.SpssErrorBarRepresentation")] set; } 
 
         /// <summary>
         /// Scales the error bar size for the chosen Representation; the value is stored as given.
@@ -151,11 +151,11 @@ namespace TelnoTec
         double Multiplier { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [DispId(115)] get; [DispId(115)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In] set; }
 
         [DispId(116)]
-        [ComAliasName("TelnoTec.FensaraPointLabelLocation")]
-        FensaraPointLabelLocation MeanLabelLocation { [DispId(116)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: ComAliasName("TelnoTec.FensaraPointLabelLocation")] get; [param: In] [param: ComAliasName("TelnoTec.FensaraPointLabelLocation")] [DispId(116)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; } 
+        [ComAliasName("TelnoTec.SpssPointLabelLocation")]
+        SpssPointLabelLocation MeanLabelLocation { [DispId(116)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: ComAliasName("TelnoTec.SpssPointLabelLocation")] get; [param: In] [param: ComAliasName("TelnoTec.SpssPointLabelLocation")] [DispId(116)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; } 
 
         [DispId(117)]
-        [ComAliasName("TelnoTec.FensaraErrorBarCountLabelLocation")]
-        FensaraErrorBarCountLabelLocation CountLabelLocation { [return: ComAliasName("TelnoTec.FensaraErrorBarCountLabelLocation")] [DispId(117)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In] [param: ComAliasName("TelnoTec.FensaraErrorBarCountLabelLocation")] [DispId(117)] set; }
+        [ComAliasName("TelnoTec.SpssErrorBarCountLabelLocation")]
+        SpssErrorBarCountLabelLocation CountLabelLocation { [return: ComAliasName("TelnoTec.SpssErrorBarCountLabelLocation")] [DispId(117)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In] [param: ComAliasName("TelnoTec.SpssErrorBarCountLabelLocation")] [DispId(117)] set; }
     }
 }

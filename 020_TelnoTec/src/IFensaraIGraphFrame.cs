@@ -12,7 +12,7 @@ namespace TelnoTec
     [ComImport()]
     [TypeLibType((short) 0x1040)]
     [Guid("70778FE1-F6F6-11D1-9C09-0060975001E5")]
-    public interface IFensaraIGraphFrame : IFensaraIGraphArea
+    public interface ISpssIGraphFrame : ISpssIGraphArea
     {
         /// <summary>
         /// Colours are plain 32-bit ints, not System.Drawing.Color, so callers must pack the value
@@ -24,8 +24,8 @@ namespace TelnoTec
         int BackgroundColor { [DispId(2)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [DispId(2)] [param: In] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; } 
         
         [DispId(3)]
-        [ComAliasName("TelnoTec.FensaraFillType")]
-        FensaraFillType FillType { [return: ComAliasName("TelnoTec.FensaraFillType")] [DispId(3)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [DispId(3)] [param: In] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: ComAliasName("TelnoTec.FensaraFillType")] set; }
+        [ComAliasName("TelnoTec.SpssFillType")]
+        SpssFillType FillType { [return: ComAliasName("TelnoTec.SpssFillType")] [DispId(3)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [DispId(3)] [param: In] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: ComAliasName("TelnoTec.SpssFillType")] set; }
         
         /// <summary>
         /// BStr marshalling copies the string both ways; a null string is sent as a null BSTR.
@@ -33,9 +33,9 @@ namespace TelnoTec
         [DispId(4)]
         string FillPattern { [return: MarshalAs(UnmanagedType.BStr)] [DispId(4)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [param: MarshalAs(UnmanagedType.BStr)] [DispId(4)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In] set; }
         
-        [ComAliasName("TelnoTec.FensaraGradientStyle")]
+        [ComAliasName("TelnoTec.SpssGradientStyle")]
         [DispId(5)]
-        FensaraGradientStyle GradientStyle { [return: ComAliasName("TelnoTec.FensaraGradientStyle")] [DispId(5)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: ComAliasName("TelnoTec.FensaraGradientStyle")] [param: In] [DispId(5)] set; } 
+        SpssGradientStyle GradientStyle { [return: ComAliasName("TelnoTec.SpssGradientStyle")] [DispId(5)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: ComAliasName("TelnoTec.SpssGradientStyle")] [param: In] [DispId(5)] set; } 
         
         [DispId(6)]
         string TextureName { [return: MarshalAs(UnmanagedType.BStr)] [DispId(6)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [param: In] [DispId(6)] [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: MarshalAs(UnmanagedType.BStr)] set; }

@@ -14,7 +14,7 @@ namespace TelnoTec
   [TypeLibType(((short)(4160)))]
   [Guid("70778fe8-f6f6-11d1-9c09-0060975001e5")]
   [ComImport()]
-  public interface IFensaraIGraphPanels : TelnoTec.IFensaraIGraphDataRegion
+  public interface ISpssIGraphPanels : TelnoTec.ISpssIGraphDataRegion
   {
     
     /// <summary>
@@ -25,23 +25,23 @@ namespace TelnoTec
     [DispId(1)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-    TelnoTec.IFensaraIGraphArea GetArea([Optional][In, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
+    TelnoTec.ISpssIGraphArea GetArea([Optional][In, MarshalAs(UnmanagedType.Struct)] ref object pQuery);
     
     /// <summary>
     /// The getter and setter share DispId 2, so late-bound callers reach both through the same id.
     /// The alias keeps the type library's enum name for tools that read the metadata.
     /// </summary>
     [DispId(2)]
-    [ComAliasName("TelnoTec.FensaraOrientation")]
-    TelnoTec.FensaraOrientation Orientation
+    [ComAliasName("TelnoTec.SpssOrientation")]
+    TelnoTec.SpssOrientation Orientation
     {
       [DispId(2)]
-      [return: ComAliasName("TelnoTec.FensaraOrientation")]
+      [return: ComAliasName("TelnoTec.SpssOrientation")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       get;
       [DispId(2)]
       [param: In()]
-      [param: ComAliasName("TelnoTec.FensaraOrientation")]
+      [param: ComAliasName("TelnoTec.SpssOrientation")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       set;
     }
@@ -91,31 +91,31 @@ namespace TelnoTec
     /// labels can face differently.
     /// </summary>
     [DispId(6)]
-    [ComAliasName("TelnoTec.FensaraIGraphTextFacing")]
-    TelnoTec.FensaraIGraphTextFacing AxisTitlesFacing
+    [ComAliasName("TelnoTec.SpssIGraphTextFacing")]
+    TelnoTec.SpssIGraphTextFacing AxisTitlesFacing
     {
       [DispId(6)]
-      [return: ComAliasName("TelnoTec.FensaraIGraphTextFacing")]
+      [return: ComAliasName("TelnoTec.SpssIGraphTextFacing")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       get;
       [DispId(6)]
       [param: In()]
-      [param: ComAliasName("TelnoTec.FensaraIGraphTextFacing")]
+      [param: ComAliasName("TelnoTec.SpssIGraphTextFacing")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       set;
     }
     
     [DispId(7)]
-    [ComAliasName("TelnoTec.FensaraIGraphTextFacing")]
-    TelnoTec.FensaraIGraphTextFacing AxisLabelsFacing
+    [ComAliasName("TelnoTec.SpssIGraphTextFacing")]
+    TelnoTec.SpssIGraphTextFacing AxisLabelsFacing
     {
       [DispId(7)]
-      [return: ComAliasName("TelnoTec.FensaraIGraphTextFacing")]
+      [return: ComAliasName("TelnoTec.SpssIGraphTextFacing")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       get;
       [DispId(7)]
       [param: In()]
-      [param: ComAliasName("TelnoTec.FensaraIGraphTextFacing")]
+      [param: ComAliasName("TelnoTec.SpssIGraphTextFacing")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       set;
     }
@@ -127,23 +127,23 @@ namespace TelnoTec
     [DispId(101)]
     [return: MarshalAs(UnmanagedType.Interface)]
     [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-    TelnoTec.IFensaraIGraphText GetTitles();
+    TelnoTec.ISpssIGraphText GetTitles();
     
     /// <summary>
     /// Arrangement sits alongside Rows and Columns. Setting them in a different order may give a
     /// different layout, depending on how the component reconciles them.
     /// </summary>
     [DispId(102)]
-    [ComAliasName("TelnoTec.FensaraItemArrangement")]
-    TelnoTec.FensaraItemArrangement Arrangement
+    [ComAliasName("TelnoTec.SpssItemArrangement")]
+    TelnoTec.SpssItemArrangement Arrangement
     {
       [DispId(102)]
-      [return: ComAliasName("TelnoTec.FensaraItemArrangement")]
+      [return: ComAliasName("TelnoTec.SpssItemArrangement")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       get;
       [DispId(102)]
       [param: In()]
-      [param: ComAliasName("TelnoTec.FensaraItemArrangement")]
+      [param: ComAliasName("TelnoTec.SpssItemArrangement")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       set;
     }
@@ -196,31 +196,31 @@ namespace TelnoTec
     /// value part of a panel title are controlled independently.
     /// </summary>
     [DispId(106)]
-    [ComAliasName("TelnoTec.FensaraIGraphPanelTitleVariable")]
-    TelnoTec.FensaraIGraphPanelTitleVariable VariablesInTitles
+    [ComAliasName("TelnoTec.SpssIGraphPanelTitleVariable")]
+    TelnoTec.SpssIGraphPanelTitleVariable VariablesInTitles
     {
       [DispId(106)]
-      [return: ComAliasName("TelnoTec.FensaraIGraphPanelTitleVariable")]
+      [return: ComAliasName("TelnoTec.SpssIGraphPanelTitleVariable")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       get;
       [DispId(106)]
       [param: In()]
-      [param: ComAliasName("TelnoTec.FensaraIGraphPanelTitleVariable")]
+      [param: ComAliasName("TelnoTec.SpssIGraphPanelTitleVariable")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       set;
     }
     
     [DispId(107)]
-    [ComAliasName("TelnoTec.FensaraIGraphPanelTitleValue")]
-    TelnoTec.FensaraIGraphPanelTitleValue ValuesInTitles
+    [ComAliasName("TelnoTec.SpssIGraphPanelTitleValue")]
+    TelnoTec.SpssIGraphPanelTitleValue ValuesInTitles
     {
       [DispId(107)]
-      [return: ComAliasName("TelnoTec.FensaraIGraphPanelTitleValue")]
+      [return: ComAliasName("TelnoTec.SpssIGraphPanelTitleValue")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       get;
       [DispId(107)]
       [param: In()]
-      [param: ComAliasName("TelnoTec.FensaraIGraphPanelTitleValue")]
+      [param: ComAliasName("TelnoTec.SpssIGraphPanelTitleValue")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       set;
     }

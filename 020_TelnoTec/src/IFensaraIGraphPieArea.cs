@@ -7,13 +7,13 @@ namespace TelnoTec
   
   /// <summary>
   /// Flag 4160 makes this a dual, dispatchable interface like the panels interface. It extends
-  /// IFensaraIGraphArea, so a pie area is reached through the same area interface that GetArea
+  /// ISpssIGraphArea, so a pie area is reached through the same area interface that GetArea
   /// returns.
   /// </summary>
   [TypeLibType(((short)(4160)))]
   [Guid("70779001-f6f6-11d1-9c09-0060975001e5")]
   [ComImport()]
-  public interface IFensaraIGraphPieArea : TelnoTec.IFensaraIGraphArea
+  public interface ISpssIGraphPieArea : TelnoTec.ISpssIGraphArea
   {
     
     /// <summary>
@@ -49,16 +49,16 @@ namespace TelnoTec
     /// Setting one of them may leave the others with no effect, depending on the fill type.
     /// </summary>
     [DispId(3)]
-    [ComAliasName("TelnoTec.FensaraFillType")]
-    TelnoTec.FensaraFillType FillType
+    [ComAliasName("TelnoTec.SpssFillType")]
+    TelnoTec.SpssFillType FillType
     {
       [DispId(3)]
-      [return: ComAliasName("TelnoTec.FensaraFillType")]
+      [return: ComAliasName("TelnoTec.SpssFillType")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       get;
       [DispId(3)]
       [param: In()]
-      [param: ComAliasName("TelnoTec.FensaraFillType")]
+      [param: ComAliasName("TelnoTec.SpssFillType")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       set;
     }
@@ -82,16 +82,16 @@ namespace TelnoTec
     }
     
     [DispId(5)]
-    [ComAliasName("TelnoTec.FensaraGradientStyle")]
-    TelnoTec.FensaraGradientStyle GradientStyle
+    [ComAliasName("TelnoTec.SpssGradientStyle")]
+    TelnoTec.SpssGradientStyle GradientStyle
     {
       [DispId(5)]
-      [return: ComAliasName("TelnoTec.FensaraGradientStyle")]
+      [return: ComAliasName("TelnoTec.SpssGradientStyle")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       get;
       [DispId(5)]
       [param: In()]
-      [param: ComAliasName("TelnoTec.FensaraGradientStyle")]
+      [param: ComAliasName("TelnoTec.SpssGradientStyle")]
       [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
       set;
     }

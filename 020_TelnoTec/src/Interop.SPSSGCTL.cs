@@ -168,7 +168,7 @@ namespace TelnoTec
 		[TypeLibFunc((short)65)]
     	[DispId(57)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
-		void SetSerializationEvent ([In, ComAliasName ("TelnoTec.FensaraIGraphSerializationEvent")] FensaraIGraphSerializationEvent bFlag);
+		void SetSerializationEvent ([In, ComAliasName ("TelnoTec.SpssIGraphSerializationEvent")] SpssIGraphSerializationEvent bFlag);
 
 		//  Interface: ISPSSGraphCtrl 
 		//  3 parameters 
@@ -217,7 +217,7 @@ namespace TelnoTec
 		[DispId(13)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphText GetTitle ();
+		ISpssIGraphText GetTitle ();
 
 		//  Interface: ISPSSGraphCtrl 
 		//  1 parameter 
@@ -229,7 +229,7 @@ namespace TelnoTec
     	[DispId(14)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphText SetTitle ([In, MarshalAs (UnmanagedType.BStr)] string pText);
+		ISpssIGraphText SetTitle ([In, MarshalAs (UnmanagedType.BStr)] string pText);
 
 		//
 		//  Function: DeleteTitle 
@@ -243,7 +243,7 @@ namespace TelnoTec
 		[DispId(16)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphText GetSubtitle ();
+		ISpssIGraphText GetSubtitle ();
 
 		//  Interface: ISPSSGraphCtrl 
 		//  1 parameter 
@@ -255,7 +255,7 @@ namespace TelnoTec
     	[DispId(17)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphText SetSubtitle ([In, MarshalAs (UnmanagedType.BStr)] string pText);
+		ISpssIGraphText SetSubtitle ([In, MarshalAs (UnmanagedType.BStr)] string pText);
 
 		//
 		//  Function: DeleteSubtitle 
@@ -269,7 +269,7 @@ namespace TelnoTec
 		[DispId(19)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphText GetCaption ();
+		ISpssIGraphText GetCaption ();
 
 		//  Interface: ISPSSGraphCtrl 
 		//  1 parameter 
@@ -281,7 +281,7 @@ namespace TelnoTec
     	[DispId(20)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphText SetCaption ([In, MarshalAs (UnmanagedType.BStr)] string pText);
+		ISpssIGraphText SetCaption ([In, MarshalAs (UnmanagedType.BStr)] string pText);
 
 		//
 		//  Function: DeleteCaption 
@@ -295,7 +295,7 @@ namespace TelnoTec
 		[DispId(24)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphDataRegion GetDataRegion ();
+		ISpssIGraphDataRegion GetDataRegion ();
 
 		//
 		//  Function: GetPanels 
@@ -303,7 +303,7 @@ namespace TelnoTec
 		[DispId(25)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphPanels GetPanels ();
+		ISpssIGraphPanels GetPanels ();
 
 		//
 		//  Function: GetAxis 
@@ -311,7 +311,7 @@ namespace TelnoTec
 		[DispId(26)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphAxis GetAxis ([In, ComAliasName ("TelnoTec.FensaraAxisType")] FensaraAxisType axisType);
+		ISpssIGraphAxis GetAxis ([In, ComAliasName ("TelnoTec.SpssAxisType")] SpssAxisType axisType);
 
 		//
 		//  Function: GetLegend 
@@ -319,7 +319,7 @@ namespace TelnoTec
 		[DispId(27)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphLegend GetLegend ([In, ComAliasName ("TelnoTec.FensaraIGraphLegendType")] FensaraIGraphLegendType legendType);
+		ISpssIGraphLegend GetLegend ([In, ComAliasName ("TelnoTec.SpssIGraphLegendType")] SpssIGraphLegendType legendType);
 
 		//  Interface: ISPSSGraphCtrl 
 		//  1 parameter 
@@ -330,21 +330,21 @@ namespace TelnoTec
 		[DispId(28)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphElement GetElement ([In, ComAliasName ("TelnoTec.FensaraIGraphElementType")] FensaraIGraphElementType elementType);
+		ISpssIGraphElement GetElement ([In, ComAliasName ("TelnoTec.SpssIGraphElementType")] SpssIGraphElementType elementType);
 
 		//
 		//  Function: InsertElement 
 		
 		[DispId(29)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
-		void InsertElement ([In, ComAliasName ("TelnoTec.FensaraIGraphElementType")] FensaraIGraphElementType elemType);
+		void InsertElement ([In, ComAliasName ("TelnoTec.SpssIGraphElementType")] SpssIGraphElementType elemType);
 
 		//
 		//  Function: DeleteElement 
 		
 		[DispId(30)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
-		void DeleteElement ([In, ComAliasName ("TelnoTec.FensaraIGraphElementType")] FensaraIGraphElementType elemType, [In] short Instance);
+		void DeleteElement ([In, ComAliasName ("TelnoTec.SpssIGraphElementType")] SpssIGraphElementType elemType, [In] short Instance);
 
 		//
 		//  Function: VariablesMgr 
@@ -352,7 +352,7 @@ namespace TelnoTec
 		[DispId(42)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphVariablesMgr VariablesMgr ();
+		ISpssIGraphVariablesMgr VariablesMgr ();
 
 		//
 		//  Function: Warnings 
@@ -360,7 +360,7 @@ namespace TelnoTec
     	[DispId(44)]
 		[MethodImpl (MethodImplOptions.InternalCall)]
 		[return:  MarshalAs (UnmanagedType.Interface)]
-		IFensaraIGraphWarnings Warnings ();
+		ISpssIGraphWarnings Warnings ();
 
 		//
 		//  Function: IsDeadChart 
@@ -391,14 +391,14 @@ namespace TelnoTec
 	}
 	
 	/// <summary>
-	/// <para> Interface generated from interface "TelnoTec.IFensaraIGraphArea".</para>
+	/// <para> Interface generated from interface "TelnoTec.ISpssIGraphArea".</para>
 	/// </summary>
 	[Guid("70778FE0-F6F6-11D1-9C09-0060975001E5")]
 	[TypeLibType (4160)]
 	[ComImport]
-	public interface IFensaraIGraphArea
+	public interface ISpssIGraphArea
 	{
-		//  Interface: IFensaraIGraphArea 
+		//  Interface: ISpssIGraphArea 
 		//  1 parameter 
 		
 		//
@@ -407,7 +407,7 @@ namespace TelnoTec
 		[DispId(1)]
 		int ForegroundColor { [MethodImpl (MethodImplOptions.InternalCall)] [DispId(1)] get; [MethodImpl (MethodImplOptions.InternalCall)] [DispId(1)] [param: In] set; }
 
-		//  Interface: IFensaraIGraphArea 
+		//  Interface: ISpssIGraphArea 
 		//  1 parameter 
 		
 		//
@@ -416,17 +416,17 @@ namespace TelnoTec
 		[DispId(2)]
 		int BackgroundColor { [MethodImpl (MethodImplOptions.InternalCall)] [DispId(2)] get; [MethodImpl (MethodImplOptions.InternalCall)] [DispId(2)] [param: In] set; }
 
-		//  Interface: IFensaraIGraphArea 
+		//  Interface: ISpssIGraphArea 
 		//  1 parameter 
 		
 		//
 		//  Function: set_FillType 
 		
 		[DispId(3)]
-		[ComAliasName ("TelnoTec.FensaraFillType")]
-		FensaraFillType FillType { [MethodImpl (MethodImplOptions.InternalCall)] [DispId(3)] [return:  ComAliasName ("TelnoTec.FensaraFillType")] get; [MethodImpl (MethodImplOptions.InternalCall)] [DispId(3)] [param: In, ComAliasName ("TelnoTec.FensaraFillType")] set; }
+		[ComAliasName ("TelnoTec.SpssFillType")]
+		SpssFillType FillType { [MethodImpl (MethodImplOptions.InternalCall)] [DispId(3)] [return:  ComAliasName ("TelnoTec.SpssFillType")] get; [MethodImpl (MethodImplOptions.InternalCall)] [DispId(3)] [param: In, ComAliasName ("TelnoTec.SpssFillType")] set; }
 
-		//  Interface: IFensaraIGraphArea 
+		//  Interface: ISpssIGraphArea 
 		//  1 parameter 
 		
 		//
@@ -435,17 +435,17 @@ namespace TelnoTec
 		[DispId(4)]
 		string FillPattern { [MethodImpl (MethodImplOptions.InternalCall)] [DispId(4)] [return:  MarshalAs (UnmanagedType.BStr)] get; [MethodImpl (MethodImplOptions.InternalCall)] [DispId(4)] [param: In, MarshalAs (UnmanagedType.BStr)] set; }
 
-		//  Interface: IFensaraIGraphArea 
+		//  Interface: ISpssIGraphArea 
 		//  1 parameter 
 		
 		//
 		//  Function: set_GradientStyle 
 		
 		[DispId(5)]
-		[ComAliasName ("TelnoTec.FensaraGradientStyle")]
-		FensaraGradientStyle GradientStyle { [MethodImpl (MethodImplOptions.InternalCall)] [DispId(5)] [return:  ComAliasName ("TelnoTec.FensaraGradientStyle")] get; [MethodImpl (MethodImplOptions.InternalCall)] [DispId(5)] [param: In, ComAliasName ("TelnoTec.FensaraGradientStyle")] set; }
+		[ComAliasName ("TelnoTec.SpssGradientStyle")]
+		SpssGradientStyle GradientStyle { [MethodImpl (MethodImplOptions.InternalCall)] [DispId(5)] [return:  ComAliasName ("TelnoTec.SpssGradientStyle")] get; [MethodImpl (MethodImplOptions.InternalCall)] [DispId(5)] [param: In, ComAliasName ("TelnoTec.SpssGradientStyle")] set; }
 
-		//  Interface: IFensaraIGraphArea 
+		//  Interface: ISpssIGraphArea 
 		//  1 parameter 
 		
 		//
@@ -454,7 +454,7 @@ namespace TelnoTec
 		[DispId(6)]
 		string TextureName { [MethodImpl (MethodImplOptions.InternalCall)] [DispId(6)] [return:  MarshalAs (UnmanagedType.BStr)] get; [MethodImpl (MethodImplOptions.InternalCall)] [DispId(6)] [param: In, MarshalAs (UnmanagedType.BStr)] set; }
 
-		//  Interface: IFensaraIGraphArea 
+		//  Interface: ISpssIGraphArea 
 		//  1 parameter 
 		
 		//
@@ -463,7 +463,7 @@ namespace TelnoTec
 		[DispId(7)]
 		int BorderColor { [MethodImpl (MethodImplOptions.InternalCall)] [DispId(7)] get; [MethodImpl (MethodImplOptions.InternalCall)] [DispId(7)] [param: In] set; }
 
-		//  Interface: IFensaraIGraphArea 
+		//  Interface: ISpssIGraphArea 
 		//  1 parameter 
 		
 		//
@@ -472,7 +472,7 @@ namespace TelnoTec
 		[DispId(8)]
 		int BorderStyle { [MethodImpl (MethodImplOptions.InternalCall)] [DispId(8)] get; [MethodImpl (MethodImplOptions.InternalCall)] [DispId(8)] [param: In] set; }
 
-		//  Interface: IFensaraIGraphArea 
+		//  Interface: ISpssIGraphArea 
 		//  1 parameter 
 		
 		//
@@ -481,7 +481,7 @@ namespace TelnoTec
 		[DispId(9)]
 		double BorderWeight { [MethodImpl (MethodImplOptions.InternalCall)] [DispId(9)] get; [MethodImpl (MethodImplOptions.InternalCall)] [DispId(9)] [param: In] set; }
 
-		//  Interface: IFensaraIGraphArea 
+		//  Interface: ISpssIGraphArea 
 		//  1 parameter 
 		
 		//
@@ -490,7 +490,7 @@ namespace TelnoTec
 		[DispId(10)]
 		bool BorderTransparent { [MethodImpl (MethodImplOptions.InternalCall)] [DispId(10)] get; [MethodImpl (MethodImplOptions.InternalCall)] [DispId(10)] [param: In] set; }
 
-		//  Interface: IFensaraIGraphArea 
+		//  Interface: ISpssIGraphArea 
 		//  1 parameter 
 		
 		//

@@ -287,19 +287,6 @@ namespace TelnoTec
 		spssAxisLabelEveryThirdCategory
 	}
 
-	[Guid("F2CEF287-CA7F-11D1-9447-00A0C973F2D0")]
-	public enum SpssBarLabelLocation
-	{
-		/// <summary>
-		/// Indeterminate is 0, so the default value of this enum reads as no determined label
-		/// location.
-		/// </summary>
-		spssBarLblLctnIndeterminate,
-		spssBarLblLctnInsideBase,
-		spssBarLblLctnOutsideEnd,
-		spssBarLblLctnInsideEnd
-	}
-
 	/// <summary>
 	/// bshpTextOnPlane shares this enum with the 3D base shapes and has the value 2.
 	/// </summary>

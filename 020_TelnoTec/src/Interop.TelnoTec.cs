@@ -7,7 +7,7 @@ namespace TelnoTec {
     [System.Runtime.InteropServices.ComImportAttribute()]
     [System.Runtime.InteropServices.GuidAttribute("70778FFE-F6F6-11D1-9C09-0060975001E5")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4160)))]
-    public interface IFensaraIGraphPieNumText : IFensaraIGraphText {
+    public interface ISpssIGraphPieNumText : ISpssIGraphText {
         
         /// <summary>
         /// The text's foreground color
@@ -47,20 +47,20 @@ namespace TelnoTec {
         /// <summary>
         /// The fill type
         /// </summary>
-        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraFillType")]
+        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssFillType")]
         [System.Runtime.InteropServices.DispIdAttribute(3)]
-        FensaraFillType FillType {
+        SpssFillType FillType {
             // The enum is marshalled as its underlying integer. ComAliasName only records the type
             // library alias name, so a value outside the enum's declared members still passes
             // through unchecked.
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(3)]
-            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraFillType")]
+            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssFillType")]
             get;
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(3)]
             [param: System.Runtime.InteropServices.InAttribute()]
-            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraFillType")]
+            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssFillType")]
             set;
         }
         
@@ -88,17 +88,17 @@ namespace TelnoTec {
         /// <summary>
         /// Valid if FillType is gradient
         /// </summary>
-        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraGradientStyle")]
+        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssGradientStyle")]
         [System.Runtime.InteropServices.DispIdAttribute(5)]
-        FensaraGradientStyle GradientStyle {
+        SpssGradientStyle GradientStyle {
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(5)]
-            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraGradientStyle")]
+            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssGradientStyle")]
             get;
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(5)]
             [param: System.Runtime.InteropServices.InAttribute()]
-            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraGradientStyle")]
+            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssGradientStyle")]
             set;
         }
         
@@ -288,7 +288,7 @@ namespace TelnoTec {
         /// renumbered to close the gap.
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(108)]
-        IFensaraIOFormat DisplayFormat {
+        ISpssIOFormat DisplayFormat {
             // The getter returns a runtime callable wrapper around the component's format object.
             // Changes made through it act on that object directly, not on a copy.
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -323,69 +323,69 @@ namespace TelnoTec {
         /// The horizontal alignment
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(111)]
-        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextAlign")]
-        FensaraTextAlign HAlign {
+        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextAlign")]
+        SpssTextAlign HAlign {
             // Horizontal and vertical alignment share one enum type. Which values make sense on
             // each axis is decided by the component.
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(111)]
-            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextAlign")]
+            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextAlign")]
             get;
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(111)]
             [param: System.Runtime.InteropServices.InAttribute()]
-            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextAlign")]
+            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextAlign")]
             set;
         }
         
         /// <summary>
         /// The vertical alignment
         /// </summary>
-        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextAlign")]
+        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextAlign")]
         [System.Runtime.InteropServices.DispIdAttribute(112)]
-        FensaraTextAlign VAlign {
+        SpssTextAlign VAlign {
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(112)]
-            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextAlign")]
+            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextAlign")]
             get;
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(112)]
             [param: System.Runtime.InteropServices.InAttribute()]
-            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextAlign")]
+            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextAlign")]
             set;
         }
         
         /// <summary>
         /// Textual justification
         /// </summary>
-        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextJustify")]
+        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextJustify")]
         [System.Runtime.InteropServices.DispIdAttribute(113)]
-        FensaraTextJustify Justify {
+        SpssTextJustify Justify {
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(113)]
-            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextJustify")]
+            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextJustify")]
             get;
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(113)]
             [param: System.Runtime.InteropServices.InAttribute()]
-            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextJustify")]
+            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextJustify")]
             set;
         }
         
         /// <summary>
         /// The text's orientation.
         /// </summary>
-        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextOrientation")]
+        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextOrientation")]
         [System.Runtime.InteropServices.DispIdAttribute(114)]
-        FensaraTextOrientation Orientation {
+        SpssTextOrientation Orientation {
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(114)]
-            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextOrientation")]
+            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextOrientation")]
             get;
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(114)]
             [param: System.Runtime.InteropServices.InAttribute()]
-            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextOrientation")]
+            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextOrientation")]
             set;
         }
         
@@ -470,7 +470,7 @@ namespace TelnoTec {
     [System.Runtime.InteropServices.ComImportAttribute()]
     [System.Runtime.InteropServices.GuidAttribute("70778FFC-F6F6-11D1-9C09-0060975001E5")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4688)))]
-    public interface IFensaraIGraphQuery {
+    public interface ISpssIGraphQuery {
         
         /// <summary>
         /// Sets the variable/value pair
@@ -499,12 +499,12 @@ namespace TelnoTec {
     }
     
     /// <summary>
-    /// TelnoTec.FensaraIGraphRefLineElement
+    /// TelnoTec.SpssIGraphRefLineElement
     /// </summary>
     [System.Runtime.InteropServices.ComImportAttribute()]
     [System.Runtime.InteropServices.GuidAttribute("7077900B-F6F6-11D1-9C09-0060975001E5")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4160)))]
-    public interface IFensaraIGraphRefLineElement : IFensaraIGraphElement {
+    public interface ISpssIGraphRefLineElement : ISpssIGraphElement {
         
         /// <summary>
         /// A COM import interface does not inherit its base interface's vtable layout. The members
@@ -513,7 +513,7 @@ namespace TelnoTec {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(1)]
         [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphText GetKeyTitle();
+        ISpssIGraphText GetKeyTitle();
         
         /// <summary>
         /// Each Get call returns a wrapper around an object owned by the element. Holding the
@@ -522,12 +522,12 @@ namespace TelnoTec {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(2)]
         [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphFrame GetKeyFrame();
+        ISpssIGraphFrame GetKeyFrame();
         
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(3)]
         [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphText GetKeyDescription();
+        ISpssIGraphText GetKeyDescription();
         
         /// <summary>
         /// Instance is read-only; no setter is declared, so the number cannot be assigned from
@@ -556,16 +556,16 @@ namespace TelnoTec {
         }
         
         [System.Runtime.InteropServices.DispIdAttribute(6)]
-        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextAlign")]
-        FensaraTextAlign KeyTitleAlign {
+        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextAlign")]
+        SpssTextAlign KeyTitleAlign {
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(6)]
-            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextAlign")]
+            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextAlign")]
             get;
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(6)]
             [param: System.Runtime.InteropServices.InAttribute()]
-            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextAlign")]
+            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextAlign")]
             set;
         }
         
@@ -573,17 +573,17 @@ namespace TelnoTec {
         /// The title location and the title alignment are independent properties and are set
         /// separately.
         /// </summary>
-        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraLegendTitleLocation")]
+        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssLegendTitleLocation")]
         [System.Runtime.InteropServices.DispIdAttribute(7)]
-        FensaraLegendTitleLocation KeyTitleLocation {
+        SpssLegendTitleLocation KeyTitleLocation {
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(7)]
-            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraLegendTitleLocation")]
+            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssLegendTitleLocation")]
             get;
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(7)]
             [param: System.Runtime.InteropServices.InAttribute()]
-            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraLegendTitleLocation")]
+            [param: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssLegendTitleLocation")]
             set;
         }
 
@@ -591,11 +591,11 @@ namespace TelnoTec {
         /// Type is read-only. It reports the element's kind as the enum's integer value.
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(8)]
-        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraIGraphElementType")]
-        FensaraIGraphElementType Type {
+        [System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssIGraphElementType")]
+        SpssIGraphElementType Type {
             [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [System.Runtime.InteropServices.DispIdAttribute(8)]
-            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraIGraphElementType")]
+            [return: System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssIGraphElementType")]
             get;
         }
 
@@ -607,7 +607,7 @@ namespace TelnoTec {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(101)]
         [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphLine GetLine([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.Optional()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] ref object pQuery);
+        ISpssIGraphLine GetLine([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.Optional()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] ref object pQuery);
         
         /// <summary>
         /// DispIds go 101, 102, 104, 105. The missing 103 must not be filled by shifting the later
@@ -616,7 +616,7 @@ namespace TelnoTec {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(102)]
         [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphText GetLabel([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.Optional()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] ref object pQuery);
+        ISpssIGraphText GetLabel([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.Optional()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] ref object pQuery);
         
         /// <summary>
         /// Because the argument is by ref, the component may write a new value into the VARIANT.
@@ -625,7 +625,7 @@ namespace TelnoTec {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(104)]
         [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphConnector GetLabelConnector([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.Optional()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] ref object pQuery);
+        ISpssIGraphConnector GetLabelConnector([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.Optional()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] ref object pQuery);
         
         /// <summary>
         /// Like the other getters here, this takes the same optional VARIANT. An object passed in
@@ -634,6 +634,6 @@ namespace TelnoTec {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(105)]
         [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphSpike GetSpike([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.Optional()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] ref object pQuery);
+        ISpssIGraphSpike GetSpike([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.Optional()] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] ref object pQuery);
     }
 }

@@ -5,11 +5,11 @@ using System.Runtime.InteropServices;
 namespace TelnoTec
 {
 	#region Interfaces
-	#region IFensaraIGraphSmootherElement Interface
+	#region ISpssIGraphSmootherElement Interface
 	/// <summary>
-	/// Exposes the properties and methods of an IFensaraIGraphSmootherElement.</summary>
+	/// Exposes the properties and methods of an ISpssIGraphSmootherElement.</summary>
 	[ComImport, TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable), Guid("70778FF9-F6F6-11D1-9C09-0060975001E5")]
-	public interface IFensaraIGraphSmootherElement : IFensaraIGraphElement
+	public interface ISpssIGraphSmootherElement : ISpssIGraphElement
 	{
 		#region Methods
 		/// <summary>
@@ -19,7 +19,7 @@ namespace TelnoTec
 		/// </summary>
 		[DispId(1)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphText GetKeyTitle();
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphText GetKeyTitle();
 
 		/// <summary>
 		/// The returned sub-object is marshalled as an interface pointer. Changes made through it
@@ -27,11 +27,11 @@ namespace TelnoTec
 		/// </summary>
 		[DispId(2)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphFrame GetKeyFrame();
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphFrame GetKeyFrame();
 
 		[DispId(3)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphText GetKeyDescription();
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphText GetKeyDescription();
 
 		/// <summary>
 		/// Read-only. There is no setter in the vtable, so adding one here would shift every later
@@ -60,24 +60,24 @@ namespace TelnoTec
 		/// type library's numeric values.
 		/// </summary>
 		[DispId(6)]
-		[ComAliasName("TelnoTec.FensaraTextAlign")]
-		FensaraTextAlign KeyTitleAlign {[DispId(6)]
+		[ComAliasName("TelnoTec.SpssTextAlign")]
+		SpssTextAlign KeyTitleAlign {[DispId(6)]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-			[return:ComAliasName("TelnoTec.FensaraTextAlign")]
+			[return:ComAliasName("TelnoTec.SpssTextAlign")]
 			get;[DispId(6)]
 			[param:In]
-			[param:ComAliasName("TelnoTec.FensaraTextAlign")]
+			[param:ComAliasName("TelnoTec.SpssTextAlign")]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 			set;}
 
 		[DispId(7)]
-		[ComAliasName("TelnoTec.FensaraLegendTitleLocation")]
-		FensaraLegendTitleLocation KeyTitleLocation {[DispId(7)]
+		[ComAliasName("TelnoTec.SpssLegendTitleLocation")]
+		SpssLegendTitleLocation KeyTitleLocation {[DispId(7)]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-			[return:ComAliasName("TelnoTec.FensaraLegendTitleLocation")]
+			[return:ComAliasName("TelnoTec.SpssLegendTitleLocation")]
 			get;[DispId(7)]
 			[param:In]
-			[param:ComAliasName("TelnoTec.FensaraLegendTitleLocation")]
+			[param:ComAliasName("TelnoTec.SpssLegendTitleLocation")]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 			set;}
 
@@ -86,20 +86,20 @@ namespace TelnoTec
 		/// casting to a more specific element interface.
 		/// </summary>
 		[DispId(8)]
-		[ComAliasName("TelnoTec.FensaraIGraphElementType")]
-		FensaraIGraphElementType Type {[DispId(8)]
+		[ComAliasName("TelnoTec.SpssIGraphElementType")]
+		SpssIGraphElementType Type {[DispId(8)]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-			[return:ComAliasName("TelnoTec.FensaraIGraphElementType")]
+			[return:ComAliasName("TelnoTec.SpssIGraphElementType")]
 			get;}
 
 		/// <summary>
 		/// DispIds jump from 8 to 101 here. The low numbers repeat members shared with
-		/// IFensaraIGraphElement, which .NET does not lay out in the vtable of a derived ComImport
+		/// ISpssIGraphElement, which .NET does not lay out in the vtable of a derived ComImport
 		/// interface, so they are declared again here in the same order.
 		/// </summary>
 		[DispId(101)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphArea GetSurface(
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphArea GetSurface(
 			[MarshalAs(UnmanagedType.Struct), Optional, In] ref object pQuery);
 
 		/// <summary>
@@ -108,7 +108,7 @@ namespace TelnoTec
 		/// </summary>
 		[DispId(102)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphLine GetLine(
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphLine GetLine(
 			[MarshalAs(UnmanagedType.Struct), Optional, In] ref object pQuery);
 
 		/// <summary>
@@ -118,7 +118,7 @@ namespace TelnoTec
 		/// </summary>
 		[DispId(108)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphSpike GetSpike(
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphSpike GetSpike(
 			[MarshalAs(UnmanagedType.Struct), Optional, In] ref object pQuery);
 
 		#endregion
@@ -128,13 +128,13 @@ namespace TelnoTec
 		/// comes back as a failure HRESULT, which the runtime turns into a COMException.
 		/// </summary>
 		[DispId(103)]
-		[ComAliasName("TelnoTec.FensaraSmootherKernelType")]
-		FensaraSmootherKernelType Kernel {[DispId(103)]
+		[ComAliasName("TelnoTec.SpssSmootherKernelType")]
+		SpssSmootherKernelType Kernel {[DispId(103)]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-			[return:ComAliasName("TelnoTec.FensaraSmootherKernelType")]
+			[return:ComAliasName("TelnoTec.SpssSmootherKernelType")]
 			get;[DispId(103)]
 			[param:In]
-			[param:ComAliasName("TelnoTec.FensaraSmootherKernelType")]
+			[param:ComAliasName("TelnoTec.SpssSmootherKernelType")]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 			set;}
 
@@ -184,17 +184,17 @@ namespace TelnoTec
 
 		#endregion
 	}
-	#endregion	//IFensaraIGraphSmootherElement
-	#region IFensaraIGraphSpike Interface
+	#endregion	//ISpssIGraphSmootherElement
+	#region ISpssIGraphSpike Interface
 	/// <summary>
-	/// Exposes the properties and methods of an IFensaraIGraphSpike.</summary>
+	/// Exposes the properties and methods of an ISpssIGraphSpike.</summary>
 	[ComImport, TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable), Guid("7077900A-F6F6-11D1-9C09-0060975001E5")]
-	public interface IFensaraIGraphSpike : IFensaraIGraphConnector
+	public interface ISpssIGraphSpike : ISpssIGraphConnector
 	{
 		#region Properties
 		/// <summary>
 		/// Like the other element interfaces, this redeclares the members shared with
-		/// IFensaraIGraphConnector at DispIds 1 to 4 ahead of its own, in the same order.
+		/// ISpssIGraphConnector at DispIds 1 to 4 ahead of its own, in the same order.
 		/// </summary>
 		[DispId(1)]
 		bool Show {[DispId(1)]
@@ -253,29 +253,29 @@ namespace TelnoTec
 
 		#endregion
 	}
-	#endregion	//IFensaraIGraphSpike
-	#region IFensaraIGraphSpikeElement Interface
+	#endregion	//ISpssIGraphSpike
+	#region ISpssIGraphSpikeElement Interface
 	/// <summary>
-	/// Exposes the properties and methods of an IFensaraIGraphSpikeElement.</summary>
+	/// Exposes the properties and methods of an ISpssIGraphSpikeElement.</summary>
 	[ComImport, TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable), Guid("7077900D-F6F6-11D1-9C09-0060975001E5")]
-	public interface IFensaraIGraphSpikeElement : IFensaraIGraphElement
+	public interface ISpssIGraphSpikeElement : ISpssIGraphElement
 	{
 		#region Methods
 		/// <summary>
-		/// Same shared key members as IFensaraIGraphSmootherElement, with the same DispIds 1 to 8.
-		/// Both lists must keep the order of IFensaraIGraphElement.
+		/// Same shared key members as ISpssIGraphSmootherElement, with the same DispIds 1 to 8.
+		/// Both lists must keep the order of ISpssIGraphElement.
 		/// </summary>
 		[DispId(1)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphText GetKeyTitle();
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphText GetKeyTitle();
 
 		[DispId(2)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphFrame GetKeyFrame();
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphFrame GetKeyFrame();
 
 		[DispId(3)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphText GetKeyDescription();
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphText GetKeyDescription();
 
 		[DispId(4)]
 		int Instance {[DispId(4)]
@@ -291,32 +291,32 @@ namespace TelnoTec
 			set;}
 
 		[DispId(6)]
-		[ComAliasName("TelnoTec.FensaraTextAlign")]
-		FensaraTextAlign KeyTitleAlign {[DispId(6)]
+		[ComAliasName("TelnoTec.SpssTextAlign")]
+		SpssTextAlign KeyTitleAlign {[DispId(6)]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-			[return:ComAliasName("TelnoTec.FensaraTextAlign")]
+			[return:ComAliasName("TelnoTec.SpssTextAlign")]
 			get;[DispId(6)]
 			[param:In]
-			[param:ComAliasName("TelnoTec.FensaraTextAlign")]
+			[param:ComAliasName("TelnoTec.SpssTextAlign")]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 			set;}
 
 		[DispId(7)]
-		[ComAliasName("TelnoTec.FensaraLegendTitleLocation")]
-		FensaraLegendTitleLocation KeyTitleLocation {[DispId(7)]
+		[ComAliasName("TelnoTec.SpssLegendTitleLocation")]
+		SpssLegendTitleLocation KeyTitleLocation {[DispId(7)]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-			[return:ComAliasName("TelnoTec.FensaraLegendTitleLocation")]
+			[return:ComAliasName("TelnoTec.SpssLegendTitleLocation")]
 			get;[DispId(7)]
 			[param:In]
-			[param:ComAliasName("TelnoTec.FensaraLegendTitleLocation")]
+			[param:ComAliasName("TelnoTec.SpssLegendTitleLocation")]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 			set;}
 
 		[DispId(8)]
-		[ComAliasName("TelnoTec.FensaraIGraphElementType")]
-		FensaraIGraphElementType Type {[DispId(8)]
+		[ComAliasName("TelnoTec.SpssIGraphElementType")]
+		SpssIGraphElementType Type {[DispId(8)]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-			[return:ComAliasName("TelnoTec.FensaraIGraphElementType")]
+			[return:ComAliasName("TelnoTec.SpssIGraphElementType")]
 			get;}
 
 		/// <summary>
@@ -325,7 +325,7 @@ namespace TelnoTec
 		/// </summary>
 		[DispId(101)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphSpike GetSpike(
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphSpike GetSpike(
 			[MarshalAs(UnmanagedType.Struct), Optional, In] ref object pQuery);
 
 		#endregion
@@ -334,33 +334,33 @@ namespace TelnoTec
 		/// The ComAliasName ties this property to the type library's enum.
 		/// </summary>
 		[DispId(102)]
-		[ComAliasName("TelnoTec.FensaraSpikeTypes")]
-		FensaraSpikeTypes SpikeType {[DispId(102)]
+		[ComAliasName("TelnoTec.SpssSpikeTypes")]
+		SpssSpikeTypes SpikeType {[DispId(102)]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-			[return:ComAliasName("TelnoTec.FensaraSpikeTypes")]
+			[return:ComAliasName("TelnoTec.SpssSpikeTypes")]
 			get;[DispId(102)]
 			[param:In]
-			[param:ComAliasName("TelnoTec.FensaraSpikeTypes")]
+			[param:ComAliasName("TelnoTec.SpssSpikeTypes")]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 			set;}
 
 		#endregion
 	}
-	#endregion	//IFensaraIGraphSpikeElement
-	#region IFensaraIGraphStyleLegend Interface
+	#endregion	//ISpssIGraphSpikeElement
+	#region ISpssIGraphStyleLegend Interface
 	/// <summary>
-	/// Exposes the properties and methods of an IFensaraIGraphStyleLegend.</summary>
+	/// Exposes the properties and methods of an ISpssIGraphStyleLegend.</summary>
 	[ComImport, TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable), Guid("70778FEC-F6F6-11D1-9C09-0060975001E5")]
-	public interface IFensaraIGraphStyleLegend : IFensaraIGraphLegend
+	public interface ISpssIGraphStyleLegend : ISpssIGraphLegend
 	{
 		#region Methods
 		/// <summary>
-		/// DispIds 1 to 12 repeat the members of IFensaraIGraphLegend, and the legend's own
+		/// DispIds 1 to 12 repeat the members of ISpssIGraphLegend, and the legend's own
 		/// members begin at 101.
 		/// </summary>
 		[DispId(1)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphText GetTitle();
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphText GetTitle();
 
 		/// <summary>
 		/// The optional pQuery picks which sub-object is returned. The meaning of its values is set
@@ -368,17 +368,17 @@ namespace TelnoTec
 		/// </summary>
 		[DispId(2)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphText GetLabels(
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphText GetLabels(
 			[MarshalAs(UnmanagedType.Struct), Optional, In] ref object pQuery);
 
 		[DispId(3)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphFrame GetFrame(
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphFrame GetFrame(
 			[MarshalAs(UnmanagedType.Struct), Optional, In] ref object pQuery);
 
 		[DispId(4)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphArea GetSwatchItem(
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphArea GetSwatchItem(
 			[MarshalAs(UnmanagedType.Struct), Optional, In] ref object pQuery);
 
 		/// <summary>
@@ -387,19 +387,19 @@ namespace TelnoTec
 		/// </summary>
 		[DispId(5)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphSymbol GetSymbolItem();
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphSymbol GetSymbolItem();
 
 		[DispId(6)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphLine GetLineItem();
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphLine GetLineItem();
 
 		[DispId(7)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphLine GetDotLineItemLine();
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphLine GetDotLineItemLine();
 
 		[DispId(8)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] IFensaraIGraphSymbol GetDotLineItemSymbol();
+		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] ISpssIGraphSymbol GetDotLineItemSymbol();
 
 		#endregion
 		#region Properties
@@ -407,36 +407,36 @@ namespace TelnoTec
 		/// On the properties below, the attribute order (ComAliasName before DispId) has no effect.
 		/// Only the order of the members matters for the vtable.
 		/// </summary>
-		[ComAliasName("TelnoTec.FensaraTextAlign")]
+		[ComAliasName("TelnoTec.SpssTextAlign")]
 		[DispId(9)]
-		FensaraTextAlign TitleAlign {[DispId(9)]
+		SpssTextAlign TitleAlign {[DispId(9)]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-			[return:ComAliasName("TelnoTec.FensaraTextAlign")]
+			[return:ComAliasName("TelnoTec.SpssTextAlign")]
 			get;[DispId(9)]
 			[param:In]
-			[param:ComAliasName("TelnoTec.FensaraTextAlign")]
+			[param:ComAliasName("TelnoTec.SpssTextAlign")]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 			set;}
 
-		[ComAliasName("TelnoTec.FensaraLegendTitleLocation")]
+		[ComAliasName("TelnoTec.SpssLegendTitleLocation")]
 		[DispId(10)]
-		FensaraLegendTitleLocation TitleLocation {[DispId(10)]
+		SpssLegendTitleLocation TitleLocation {[DispId(10)]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-			[return:ComAliasName("TelnoTec.FensaraLegendTitleLocation")]
+			[return:ComAliasName("TelnoTec.SpssLegendTitleLocation")]
 			get;[DispId(10)]
 			[param:In]
-			[param:ComAliasName("TelnoTec.FensaraLegendTitleLocation")]
+			[param:ComAliasName("TelnoTec.SpssLegendTitleLocation")]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 			set;}
 
-		[ComAliasName("TelnoTec.FensaraItemArrangement")]
+		[ComAliasName("TelnoTec.SpssItemArrangement")]
 		[DispId(11)]
-		FensaraItemArrangement ItemArrangement {[DispId(11)]
+		SpssItemArrangement ItemArrangement {[DispId(11)]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-			[return:ComAliasName("TelnoTec.FensaraItemArrangement")]
+			[return:ComAliasName("TelnoTec.SpssItemArrangement")]
 			get;[DispId(11)]
 			[param:In]
-			[param:ComAliasName("TelnoTec.FensaraItemArrangement")]
+			[param:ComAliasName("TelnoTec.SpssItemArrangement")]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 			set;}
 
@@ -459,25 +459,25 @@ namespace TelnoTec
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 			set;}
 
-		[ComAliasName("TelnoTec.FensaraSwatchType")]
+		[ComAliasName("TelnoTec.SpssSwatchType")]
 		[DispId(102)]
-		FensaraSwatchType SwatchType {[DispId(102)]
+		SpssSwatchType SwatchType {[DispId(102)]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-			[return:ComAliasName("TelnoTec.FensaraSwatchType")]
+			[return:ComAliasName("TelnoTec.SpssSwatchType")]
 			get;[DispId(102)]
 			[param:In]
-			[param:ComAliasName("TelnoTec.FensaraSwatchType")]
+			[param:ComAliasName("TelnoTec.SpssSwatchType")]
 			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 			set;}
 
 		#endregion
 	}
-	#endregion	//IFensaraIGraphStyleLegend
-	#region IFensaraIGraphSymbol Interface
+	#endregion	//ISpssIGraphStyleLegend
+	#region ISpssIGraphSymbol Interface
 	/// <summary>
-	/// Exposes the properties and methods of an IFensaraIGraphSymbol.</summary>
+	/// Exposes the properties and methods of an ISpssIGraphSymbol.</summary>
 	[ComImport, TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable), Guid("70778FE2-F6F6-11D1-9C09-0060975001E5")]
-	public interface IFensaraIGraphSymbol
+	public interface ISpssIGraphSymbol
 	{
 		#region Properties
 		/// <summary>
@@ -548,6 +548,6 @@ namespace TelnoTec
 
 		#endregion
 	}
-	#endregion	//IFensaraIGraphSymbol
+	#endregion	//ISpssIGraphSymbol
 	#endregion	//Interfaces
 }

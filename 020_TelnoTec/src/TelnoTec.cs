@@ -5,7 +5,7 @@ namespace TelnoTec
 	[global::System.Runtime.InteropServices.TypeLibTypeAttribute(((short)38))]
 	[global::System.Runtime.InteropServices.ClassInterface(((short)0))]
 	[global::System.Runtime.InteropServices.Guid("61005106-D969-4B5E-9FD1-20383C1F1546")]
-	public partial class IFensaraIGraphClass : ISPSSGraphCtrl, IFensaraIGraph, _DSPSSGCtlEvents_Event {
+	public partial class ISpssIGraphClass : ISPSSGraphCtrl, ISpssIGraph, _DSPSSGCtlEvents_Event {
         /// <summary>
         /// TypeLibType 38 on the class combines the control, licensed and creatable flags.
         /// ClassInterface 0 means no class interface is generated, so callers reach these members
@@ -75,7 +75,7 @@ namespace TelnoTec
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(57)]
         [global::System.Runtime.InteropServices.TypeLibFuncAttribute(((short)65))]
-        public virtual extern void SetSerializationEvent([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraIGraphSerializationEvent")] FensaraIGraphSerializationEvent bFlag);
+        public virtual extern void SetSerializationEvent([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssIGraphSerializationEvent")] SpssIGraphSerializationEvent bFlag);
 
         /// <summary>
         /// DispId 3 comes after 57 in this class. Late-bound callers bind by number, not by
@@ -121,7 +121,7 @@ namespace TelnoTec
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(13)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphText GetTitle();
+        public virtual extern ISpssIGraphText GetTitle();
 
         /// <summary>
         /// This setter is hidden while GetTitle and DeleteTitle are not, so type-library browsers
@@ -132,7 +132,7 @@ namespace TelnoTec
         [global::System.Runtime.InteropServices.TypeLibFuncAttribute(((short)64))]
         [global::System.Runtime.InteropServices.DispIdAttribute(14)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphText SetTitle([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.BStr)] string pText);
+        public virtual extern ISpssIGraphText SetTitle([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.BStr)] string pText);
 
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(15)]
@@ -141,13 +141,13 @@ namespace TelnoTec
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(16)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphText GetSubtitle();
+        public virtual extern ISpssIGraphText GetSubtitle();
 
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(17)]
         [global::System.Runtime.InteropServices.TypeLibFuncAttribute(((short)64))]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphText SetSubtitle([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.BStr)] string pText);
+        public virtual extern ISpssIGraphText SetSubtitle([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.BStr)] string pText);
 
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(18)]
@@ -156,13 +156,13 @@ namespace TelnoTec
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(19)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphText GetCaption();
+        public virtual extern ISpssIGraphText GetCaption();
 
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(20)]
         [global::System.Runtime.InteropServices.TypeLibFuncAttribute(((short)64))]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphText SetCaption([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.BStr)] string pText);
+        public virtual extern ISpssIGraphText SetCaption([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.BStr)] string pText);
 
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(21)]
@@ -171,35 +171,35 @@ namespace TelnoTec
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(24)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphDataRegion GetDataRegion();
+        public virtual extern ISpssIGraphDataRegion GetDataRegion();
 
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(25)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphPanels GetPanels();
+        public virtual extern ISpssIGraphPanels GetPanels();
 
         /// <summary>
-        /// Marshaling does not check enum ranges. A value cast to FensaraAxisType outside its
+        /// Marshaling does not check enum ranges. A value cast to SpssAxisType outside its
         /// declared members still reaches the control unchanged.
         /// </summary>
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(26)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphAxis GetAxis([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraAxisType")] FensaraAxisType axisType);
+        public virtual extern ISpssIGraphAxis GetAxis([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssAxisType")] SpssAxisType axisType);
 
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(27)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphLegend GetLegend([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraIGraphLegendType")] FensaraIGraphLegendType legendType);
+        public virtual extern ISpssIGraphLegend GetLegend([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssIGraphLegendType")] SpssIGraphLegendType legendType);
 
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(28)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphElement GetElement([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraIGraphElementType")] FensaraIGraphElementType elementType);
+        public virtual extern ISpssIGraphElement GetElement([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssIGraphElementType")] SpssIGraphElementType elementType);
 
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(29)]
-        public virtual extern void InsertElement([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraIGraphElementType")] FensaraIGraphElementType elemType);
+        public virtual extern void InsertElement([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssIGraphElementType")] SpssIGraphElementType elemType);
 
         /// <summary>
         /// Instance is 16-bit, so only -32768 to 32767 can be passed. The cloud element's Instance
@@ -208,12 +208,12 @@ namespace TelnoTec
         /// </summary>
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(30)]
-        public virtual extern void DeleteElement([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraIGraphElementType")] FensaraIGraphElementType elemType, [global::System.Runtime.InteropServices.InAttribute()] short Instance);
+        public virtual extern void DeleteElement([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssIGraphElementType")] SpssIGraphElementType elemType, [global::System.Runtime.InteropServices.InAttribute()] short Instance);
 
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(42)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphVariablesMgr VariablesMgr();
+        public virtual extern ISpssIGraphVariablesMgr VariablesMgr();
 
         /// <summary>
         /// Hidden like the other members flagged 64. The returned wrapper follows the same
@@ -223,7 +223,7 @@ namespace TelnoTec
         [global::System.Runtime.InteropServices.DispIdAttribute(44)]
         [global::System.Runtime.InteropServices.TypeLibFuncAttribute(((short)64))]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        public virtual extern IFensaraIGraphWarnings Warnings();
+        public virtual extern ISpssIGraphWarnings Warnings();
 
         /// <summary>
         /// The result crosses as a VARIANT_BOOL, and any nonzero value reads as true.
@@ -245,34 +245,34 @@ namespace TelnoTec
     [global::System.Runtime.InteropServices.ComImport()]
     [global::System.Runtime.InteropServices.TypeLibTypeAttribute(((short)4160))]
     [global::System.Runtime.InteropServices.Guid("70778FF0-F6F6-11D1-9C09-0060975001E5")]
-    public partial interface IFensaraIGraphCloudElement : IFensaraIGraphElement
+    public partial interface ISpssIGraphCloudElement : ISpssIGraphElement
     {
         /// <summary>
         /// Gets Key Title information for this Cloud element
         /// </summary>
-        /// <returns><see cref="IFensaraIGraphText"/> Key Title information</returns>
+        /// <returns><see cref="ISpssIGraphText"/> Key Title information</returns>
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(1)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphText GetKeyTitle();
+        ISpssIGraphText GetKeyTitle();
 
         /// <summary>
         /// Gets information about the Key Frame for a Cloud element
         /// </summary>
-        /// <returns><see cref="IFensaraIGraphFrame"/> Key Frame information</returns>
+        /// <returns><see cref="ISpssIGraphFrame"/> Key Frame information</returns>
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(2)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphFrame GetKeyFrame();
+        ISpssIGraphFrame GetKeyFrame();
 
         /// <summary>
         /// Gets Key Description information for this Cloud element
         /// </summary>
-        /// <returns><see cref="IFensaraIGraphText"/> Key Description information</returns>
+        /// <returns><see cref="ISpssIGraphText"/> Key Description information</returns>
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(3)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphText GetKeyDescription();
+        ISpssIGraphText GetKeyDescription();
 
         /// <summary>
         /// Early-bound calls on this interface use vtable slots taken from declaration order. COM
@@ -308,94 +308,94 @@ namespace TelnoTec
         /// Gets or sets the alignment of the key title for this Cloud element
         /// </summary>
         [global::System.Runtime.InteropServices.DispIdAttribute(6)]
-        [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextAlign")]
-        FensaraTextAlign KeyTitleAlign
+        [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextAlign")]
+        SpssTextAlign KeyTitleAlign
         {
             // The alias names on the property, the getter's return and the setter's parameter only
             // annotate the type library. Marshaling still passes the enum's integral value.
             [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [global::System.Runtime.InteropServices.DispIdAttribute(6)]
-            [return: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextAlign")]
+            [return: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextAlign")]
             get;
             [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [global::System.Runtime.InteropServices.DispIdAttribute(6)]
             [param: global::System.Runtime.InteropServices.InAttribute()]
-            [param: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraTextAlign")]
+            [param: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssTextAlign")]
             set;
         }
 
         [global::System.Runtime.InteropServices.DispIdAttribute(7)]
-        [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraLegendTitleLocation")]
-        FensaraLegendTitleLocation KeyTitleLocation
+        [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssLegendTitleLocation")]
+        SpssLegendTitleLocation KeyTitleLocation
         {
             [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [global::System.Runtime.InteropServices.DispIdAttribute(7)]
-            [return: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraLegendTitleLocation")]
+            [return: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssLegendTitleLocation")]
             get;
             [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [global::System.Runtime.InteropServices.DispIdAttribute(7)]
             [param: global::System.Runtime.InteropServices.InAttribute()]
-            [param: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraLegendTitleLocation")]
+            [param: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssLegendTitleLocation")]
             set;
         }
 
         /// <summary>
         /// Gets the element type of this Cloud element.
         /// </summary>
-        [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraIGraphElementType")]
+        [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssIGraphElementType")]
         [global::System.Runtime.InteropServices.DispIdAttribute(8)]
-        FensaraIGraphElementType Type
+        SpssIGraphElementType Type
         {
             // Read-only, so it holds a single slot. Adding a setter here would add a slot and
             // shift GetSymbol and every member after it.
             [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [global::System.Runtime.InteropServices.DispIdAttribute(8)]
-            [return: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraIGraphElementType")]
+            [return: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssIGraphElementType")]
             get;
         }
 
         /// <summary>
         /// Gets the symbol for this Cloud element
         /// </summary>
-        /// <returns><see cref="IFensaraIGraphSymbol"/> Symbol information</returns>
+        /// <returns><see cref="ISpssIGraphSymbol"/> Symbol information</returns>
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(101)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphSymbol GetSymbol();
+        ISpssIGraphSymbol GetSymbol();
 
         /// <summary>
         /// Gets the label for the Cloud element identified by the query object
         /// </summary>
-        /// <returns><see cref="IFensaraIGraphText"/> Label information</returns>
+        /// <returns><see cref="ISpssIGraphText"/> Label information</returns>
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(102)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphText GetLabel([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Struct)] [global::System.Runtime.InteropServices.OptionalAttribute()] ref object pQuery);
+        ISpssIGraphText GetLabel([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Struct)] [global::System.Runtime.InteropServices.OptionalAttribute()] ref object pQuery);
 
         /// <summary>
         /// Gets the variable connector for the Cloud element identified by the query object
         /// </summary>
-        /// <returns><see cref="IFensaraIGraphConnector"/> Connector information</returns>
+        /// <returns><see cref="ISpssIGraphConnector"/> Connector information</returns>
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(103)]
         [return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Interface)]
-        IFensaraIGraphConnector GetConnector([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Struct)] [global::System.Runtime.InteropServices.OptionalAttribute()] ref object pQuery);
+        ISpssIGraphConnector GetConnector([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.Struct)] [global::System.Runtime.InteropServices.OptionalAttribute()] ref object pQuery);
 
         /// <summary>
         /// Gets or sets individual Cloud label position
         /// </summary>
-        [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraPointLabelLocation")]
+        [global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssPointLabelLocation")]
         [global::System.Runtime.InteropServices.DispIdAttribute(104)]
-        FensaraPointLabelLocation LabelLocation
+        SpssPointLabelLocation LabelLocation
         {
             [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [global::System.Runtime.InteropServices.DispIdAttribute(104)]
-            [return: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraPointLabelLocation")]
+            [return: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssPointLabelLocation")]
             get;
             [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [global::System.Runtime.InteropServices.DispIdAttribute(104)]
             [param: global::System.Runtime.InteropServices.InAttribute()]
-            [param: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.FensaraPointLabelLocation")]
+            [param: global::System.Runtime.InteropServices.ComAliasNameAttribute("TelnoTec.SpssPointLabelLocation")]
             set;
         }
 
