@@ -12,7 +12,7 @@ namespace spsspvt {
     [Guid("49806483-5026-11CF-8865-0020AFEE30B1")]
     [ComImport()]
     [TypeLibType(((short)(4160)))]
-    public interface ISpssDataCells {
+    public interface ISpssDataCells : ISpssDataCellValues, ISpssDataCellFormats {
 
         /// <summary>
         /// DispIds and declaration order form the COM contract; renumbering, inserting or

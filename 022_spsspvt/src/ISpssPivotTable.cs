@@ -102,16 +102,7 @@ namespace spsspvt
             bool bSelCellsOnly);
 
         [DispId(27)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        string get_TitleText();
-        /// <summary>
-        /// The setter takes the string by ref with [In], which matches the COM signature; the value
-        /// is only passed in, never written back.
-        /// </summary>
-        [DispId(27)]
-        void set_TitleText(
-            [In] [MarshalAs(UnmanagedType.BStr)]
-            ref string retval);
+        string TitleText { [return: MarshalAs(UnmanagedType.BStr)] get; [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 
         [DispId(38)]
         void NumericFormat([MarshalAs(UnmanagedType.BStr)] string format, int numDecimals);

@@ -151,6 +151,8 @@ namespace spsspvt {
     [System.Runtime.InteropServices.ComImportAttribute()]
     public class PivotTableClass : ISpssPivotTable, PivotTable, _DSpsspvtEvents_Event {
         
+        public virtual extern event _DSpsspvtEvents_RequestGraphEventHandler RequestGraph;
+        
         /// <summary>
         /// The DispIds must match the component's type library exactly. Calls are routed by the
         /// ComImport class and its interfaces, and a wrong number invokes a different member or
@@ -278,19 +280,18 @@ namespace spsspvt {
         /// The getter and setter share DispId 27 because together they form one COM property. Both
         /// must carry the same number.
         /// </summary>
-        [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(27)]
-        [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)]
-        public virtual extern string get_TitleText();
-        
-        /// <summary>
-        /// The value is passed by ref only to fit the property-put shape declared for this interop.
-        /// It is marked In, so changes made by the component are not expected to flow back to the
-        /// caller.
-        /// </summary>
-        [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [System.Runtime.InteropServices.DispIdAttribute(27)]
-        public virtual extern void set_TitleText([System.Runtime.InteropServices.InAttribute()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] ref string retval);
+        public virtual extern string TitleText {
+            [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispIdAttribute(27)]
+            [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)]
+            get;
+            [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispIdAttribute(27)]
+            [param: System.Runtime.InteropServices.InAttribute()]
+            [param: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)]
+            set;
+        }
         
         /// <summary>
         /// numDecimals is passed as a 32-bit integer and format as a BStr, and the component

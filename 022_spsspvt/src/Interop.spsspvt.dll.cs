@@ -8,7 +8,7 @@ namespace spsspvt
     ///   スパン見出しに関するプロパティを取得/設定します。
     /// </summary>
     [Guid("7A1D2E40-5281-11CF-8867-0020AFEE30B1"), ComImport, TypeLibType((short)0x1040)]
-    public interface ISpssLabels
+    public interface ISpssLabels : ISpssLabelValues
     {
         /// <summary>
         /// 
