@@ -269,7 +269,7 @@ Partial Public Class frmSPT_Elements
 				.Cursor = Cursors.Hand
 
 				.SelectionHandleSize = HandleSize.Small
-				.MouseAction = MouseAction.Select
+				.MouseAction = MouseAction.Selection
 				.CanMoveNode = False
 				.CanLabelEdit = False
 				.CanDrawNode = False
