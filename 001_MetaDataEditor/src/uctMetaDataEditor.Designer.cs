@@ -21,7 +21,7 @@ namespace MetaDataEditor
         private static bool IsSource = false;
         System.Data.DataTable oData = null;
         System.Xml.XmlDocument xd = new System.Xml.XmlDocument();
-        DI5_MetaDataEditor.frmBrowse frm;
+        MetaDataEditor.frmBrowse frm;
         System.Xml.XmlDocument dom;
         System.Xml.XmlNamespaceManager Manager;
 
@@ -785,10 +785,10 @@ namespace MetaDataEditor
                     string temp = "";
                     temp = xslt.Replace('\\', '/');
 
-                    string folder = xmlFile.Substring(0, xmlFile.LastIndexOf('\\'));
-                    System.IO.FileStream fs = System.IO.File.Create(folder + "\\md_temp.htm");
+                    string folder = xmlFile.Substring(0, xmlFile.LastIndexOf('/'));
+                    System.IO.FileStream fs = System.IO.File.Create(folder + "/md_temp.htm");
                     fs.Close();
-                    System.IO.StreamWriter sw = new System.IO.StreamWriter(folder + "\\md_temp.htm");
+                    System.IO.StreamWriter sw = new System.IO.StreamWriter(folder + "/md_temp.htm");
                     sw.WriteLine("<html>");
                     sw.WriteLine("<body>");
                     sw.WriteLine("<script type='text/javascript'>");
@@ -804,7 +804,7 @@ namespace MetaDataEditor
                     sw.WriteLine("</html>");
 
                     sw.Close();
-                    webBrowser1.Navigate(new System.Uri(folder + "\\md_temp.htm"));
+                    webBrowser1.Navigate(new System.Uri(folder + "/md_temp.htm"));
 
                 }
             }
@@ -1167,12 +1167,12 @@ namespace MetaDataEditor
                 lblName = lblDataName[index].Text;
             }
 
-            DI5_MetaDataEditor.frmBrowse ofrmBrowse = new DI5_MetaDataEditor.frmBrowse(lblName, rtbDataValue[index].Text);
+            MetaDataEditor.frmBrowse ofrmBrowse = new MetaDataEditor.frmBrowse(lblName, rtbDataValue[index].Text);
             ofrmBrowse.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent;
             ofrmBrowse.Size = this.ParentForm.Size;
             ofrmBrowse.MinimumSize = this.ParentForm.Size;
             ofrmBrowse.di_prp_Path = System.IO.Path.GetDirectoryName(this.xmlFile);
-            ofrmBrowse.di_prp_CaptionBrowse = sCaptionBrowseToolTip;
+            ofrmBrowse.di_prp_CaptionBrowse = sCaptionBrowse;
             ofrmBrowse.di_prp_CaptionOk = sCaptionOk;
             ofrmBrowse.di_prp_CaptionCancel = sCaptionCancel;
 			ofrmBrowse.di_prp_CaptionForm = CapFrom;
@@ -1319,20 +1319,20 @@ namespace MetaDataEditor
             this.components = new System.ComponentModel.Container();
             System.ComponentModel.ComponentResourceManager resources = new System.ComponentModel.ComponentResourceManager(typeof(uctMetaDataEditor));
             this.pnlMain = new System.Windows.Forms.Panel();
-            this.tabMetaData = new DI5_MetaDataEditor.classes.RTLTabControl();
+            this.tabMetaData = new Xml_Editor.RTLTabControl();
             this.tabForm = new System.Windows.Forms.TabPage();
-            this.pnlData = new DI5_MetaDataEditor.classes.RTLPanel();
+            this.pnlData = new Xml_Editor.RTLPanel();
             this.tabSource = new System.Windows.Forms.TabPage();
             this.uctXMLEditor1 = new XML_Editor.uctXMLEditor();
             this.tabXSLT = new System.Windows.Forms.TabPage();
             this.pnlXSLT = new System.Windows.Forms.Panel();
-            this.pnlSource = new DI5_MetaDataEditor.classes.RTLPanel();
+            this.pnlSource = new Xml_Editor.RTLPanel();
             this.rtbXSLT = new System.Windows.Forms.RichTextBox();
-            this.pnlBrowse = new DI5_MetaDataEditor.classes.RTLPanel();
+            this.pnlBrowse = new Xml_Editor.RTLPanel();
             this.btnBrowse = new System.Windows.Forms.Button();
             this.txtPath = new System.Windows.Forms.TextBox();
             this.tabPreview = new System.Windows.Forms.TabPage();
-            this.pnlPreview = new DI5_MetaDataEditor.classes.RTLPanel();
+            this.pnlPreview = new Xml_Editor.RTLPanel();
             this.webBrowser1 = new System.Windows.Forms.WebBrowser();
             this.openFileDialog1 = new System.Windows.Forms.OpenFileDialog();
             this.openImageFileDialog = new System.Windows.Forms.OpenFileDialog();
@@ -1561,18 +1561,18 @@ namespace MetaDataEditor
         #endregion
 
         private System.Windows.Forms.Panel pnlMain;
-        private DI5_MetaDataEditor.classes.RTLTabControl tabMetaData;
+        private Xml_Editor.RTLTabControl tabMetaData;
         private System.Windows.Forms.TabPage tabForm;
         private System.Windows.Forms.TabPage tabSource;
         private System.Windows.Forms.TabPage tabPreview;
-        private DI5_MetaDataEditor.classes.RTLPanel pnlPreview;
-        private DI5_MetaDataEditor.classes.RTLPanel pnlData;
+        private Xml_Editor.RTLPanel pnlPreview;
+        private Xml_Editor.RTLPanel pnlData;
         private XML_Editor.uctXMLEditor uctXMLEditor1;
         private System.Windows.Forms.TabPage tabXSLT;
         private System.Windows.Forms.Panel pnlXSLT;
-        private DI5_MetaDataEditor.classes.RTLPanel pnlSource;
+        private Xml_Editor.RTLPanel pnlSource;
         private System.Windows.Forms.RichTextBox rtbXSLT;
-        private DI5_MetaDataEditor.classes.RTLPanel pnlBrowse;
+        private Xml_Editor.RTLPanel pnlBrowse;
         private System.Windows.Forms.Button btnBrowse;
         private System.Windows.Forms.TextBox txtPath;
         private System.Windows.Forms.WebBrowser webBrowser1;
