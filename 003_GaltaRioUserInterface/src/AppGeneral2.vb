@@ -176,7 +176,7 @@ Module AppGeneral2
         ' Reopens the target database until its schema lists the new linked table. The only exit
         ' is the Return below.
         Do
-            oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, sTargetDatabase, "YOUR_DB_PASSWORD", "", "")
+            oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sTargetDatabase, "YOUR_DB_PASSWORD", "", "")
             dtTable = oDB.GetConnection.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables_Info, Nothing)
 
             For i As Integer = 0 To dtTable.Rows.Count - 1
@@ -314,7 +314,7 @@ Module AppGeneral2
         If Path.GetExtension(sSrcFile).ToLower = ".mdb" Then
             Try
                 Dim sTmpTplFile As String = Path.ChangeExtension(sSrcFile, ".tpl")
-                Dim oTplDB As DI5_DB.DataBase = New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, sTmpTplFile, "YOUR_DB_PASSWORD", "", "")
+                Dim oTplDB As DI5_DB.DataBase = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sTmpTplFile, "YOUR_DB_PASSWORD", "", "")
                 Dim sPrefix = oTplDB.ExecuteScalar(goDA_Queries.Import_Prefix()) & "_"
                 Dim dtLang As DataView = oTplDB.ExtractDataView(goDA_Queries.GetDefaultLanguages(sPrefix, False))
 
@@ -357,7 +357,7 @@ Module AppGeneral2
     Public Function IsGaltaRio4_Database(ByVal sSrcFile As String) As Boolean
         Dim bStatus As Boolean = True
         Try
-            Dim oDB As DI5_DB.DataBase = New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, sSrcFile, "YOUR_DB_PASSWORD", "", "")
+            Dim oDB As DI5_DB.DataBase = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrcFile, "YOUR_DB_PASSWORD", "", "")
 
             Try
                 If oDB.ExecuteScalar("SELECT Count(*) AS cc FROM [GUId] WHERE 1=1") Is Nothing Then bStatus = False : Return False
@@ -382,7 +382,7 @@ Module AppGeneral2
         Dim bStatus As Boolean = True
         Dim sTableName As String = ""
         Try
-            Dim oDI5DB As DI5_DB.DataBase = New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, sSrcFile, "YOUR_DB_PASSWORD", "", "")
+            Dim oDI5DB As DI5_DB.DataBase = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrcFile, "YOUR_DB_PASSWORD", "", "")
 
             Dim oDV As System.Data.DataView
             Dim sPrefix As Object = oDI5DB.ExecuteScalar(goDA_Queries.Import_Prefix()) & "_"
@@ -1178,7 +1178,7 @@ Module AppGeneral2
         Dim sFootnoteNid As String
         Dim ocdn As ChangedDataNids
         Try
-            oDI5DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, filename, "YOUR_DB_PASSWORD", "", "")
+            oDI5DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, filename, "YOUR_DB_PASSWORD", "", "")
             sPrefix = oDI5DB.ExecuteScalar(goDA_Queries.Import_Prefix()) & "_"
             dtVew = oDI5DB.ExtractDataView(goDA_Queries.GetDefaultLanguages(sPrefix, False))
 

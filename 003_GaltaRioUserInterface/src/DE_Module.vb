@@ -540,14 +540,14 @@ Module DE_Module
 
             Select Case iSelDBType
                 Case 0
-                    oDBasic = New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, sDBName, sPWD, sServer, sUID)
+                    oDBasic = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sDBName, sPWD, sServer, sUID)
                 Case 2
-                    oDBasic = New DI5_DB.DataBase(DI5_DB.DBServerType.MSSQL, sDBName, sPWD, sServer, sUID)
+                    oDBasic = New DI5_DB.DataBase(DI5_DB.DBServerType.SqlServer, sDBName, sPWD, sServer, sUID)
                 Case 3
-                    oDBasic = New DI5_DB.DataBase(DI5_DB.DBServerType.MYSQL, sDBName, sPWD, sServer, sUID)
+                    oDBasic = New DI5_DB.DataBase(DI5_DB.DBServerType.MySql, sDBName, sPWD, sServer, sUID)
 
                 Case 4
-                    oDBasic = New DI5_DB.DataBase(DI5_DB.DBServerType.ORACLE, sDBName, sPWD, sServer, sUID)
+                    oDBasic = New DI5_DB.DataBase(DI5_DB.DBServerType.Oracle, sDBName, sPWD, sServer, sUID)
 
             End Select
 

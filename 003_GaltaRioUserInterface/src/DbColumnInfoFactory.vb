@@ -29,7 +29,7 @@ Public Class DbColumnInfoFactory
         Dim oRestrictions(3) As Object
 
         Try
-            oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MDB, AppGeneral.gsFldrTemplates + "/New Template.tpl", "<TEMPLATE_DB_PASSWORD>", "", "")
+            oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, AppGeneral.gsFldrTemplates + "/New Template.tpl", "<TEMPLATE_DB_PASSWORD>", "", "")
             oConn = oDB.GetConnection()
 
             oRestrictions(0) = Nothing ' Catalog

@@ -946,7 +946,7 @@ Public Class frmDT_SG_Val
 
         Dim iEachsgv As Integer, ilooprow As Integer, oSrc_Dt_SubGroupVal As DataTable
         Dim iSrcNid As Integer
-        Dim oDb_SrcDb As New DI5_DB.DataBase(DI5_DB.DBServerType.DBSERVER_ACCESS, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
+        Dim oDb_SrcDb As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
 
         moDA_SrcQueries = New DI5_DAQuery.Queries
         ' Source queries use the source dataset's table prefix and the current language.

@@ -177,7 +177,7 @@ Public Class frmDCR_ReferenceDB
             AppGeneral.goDBConnection_DCR = Nothing
 
             If eLocation = DBLocation.offline Then
-                gDCR_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sDBName, "YOUR_DB_PASSWORD", "", "")
+                gDCR_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sDBName, "YOUR_DB_PASSWORD", "", "")
                 Try
                     oDV = gDCR_DB.ExecuteDataset(AppGeneral.goDCR_Queries.DE_GetDatabase()).Tables(0).DefaultView
                 Finally
@@ -196,7 +196,7 @@ Public Class frmDCR_ReferenceDB
                 .SelectedDbName = DI5_SelectionList.diprop_GetSelectedItems
                 .DBSource = mFilePath
                 .UserName = "admin"
-                .ServerType = Queries.DBServerType.ACCESS
+                .ServerType = DI5_DB.DBServerType.MsAccess
                 .Password = "YOUR_DB_PASSWORD"
                 ' Returning here skips clearing DE_Module.goDBConnection below.
                 If Me.isDatabaseAvailable() = False Then Exit Sub

@@ -389,7 +389,7 @@ Partial Public Class frmDCR_TargetDB
         Dim drDBRow As DataRow
         Dim dvDBView As System.Data.DataView
         If eLocation = DBLocation.offline Then
-            gDCR_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.gMsAccess, gDCR_TempDatabasePath, "YOUR_DB_PASSWORD", "", "")
+            gDCR_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDCR_TempDatabasePath, "YOUR_DB_PASSWORD", "", "")
             Try
                 dvDBView = gDCR_DB.ExecuteDataset(goDCR_Queries.DE_GetDatabase).Tables(0).DefaultView
             Finally
@@ -405,7 +405,7 @@ Partial Public Class frmDCR_TargetDB
             goUserSelection_DCR.SelectedDbName = DI5_SelectionList.diprop_GetSelectedItems
             goUserSelection_DCR.DBSource = mFilePath
             goUserSelection_DCR.UserName = "admin"
-            goUserSelection_DCR.ServerType = Devinfo.Userinterface.Queries.DBServerType.gMsAccess
+            goUserSelection_DCR.ServerType = DI5_DB.DBServerType.MsAccess
             goUserSelection_DCR.Password = "YOUR_DB_PASSWORD"
             If Not isDatabaseAvailable() Then
                 Exit Sub

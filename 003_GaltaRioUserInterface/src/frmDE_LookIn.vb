@@ -533,7 +533,7 @@ Public Class frmDE_LookIn
             mo_SelectedDB = Nothing
         End If
         Me.Cursor = Cursors.WaitCursor
-        mo_SelectedDB = New DataBase(DBServerType.ACCESS, mLastSelDB, "<DB_PASSWORD>", "", "")
+        mo_SelectedDB = New DataBase(DBServerType.MsAccess, mLastSelDB, "<DB_PASSWORD>", "", "")
         ' The prefix must be read first, because the language query and every later query are
         ' built with it.
         msPrefix = mo_SelectedDB.ExecuteScalar(moDA_Queries.Import_Prefix)

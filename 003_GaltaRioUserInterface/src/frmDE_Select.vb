@@ -558,7 +558,7 @@ Public Class frmDE_Select
 
 		If eLocation = DBLocation.offline Then
 
-			goDE_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MJET, gDE_TempDatabasePath, "<db-password>", "", "")
+			goDE_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDE_TempDatabasePath, "<db-password>", "", "")
 
 			Dim dv As DataView = goDE_DB.ExecuteDataset(goDE_Queries.DE_GetDatabase).Tables(0).DefaultView
 			' Only the first row is read. If the query returns no rows, Rows(0) throws.

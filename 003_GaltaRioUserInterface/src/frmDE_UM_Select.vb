@@ -160,7 +160,7 @@ Public Class frmDE_UM_Select
         goDBConnection = Nothing
 
         If eLocation = DE_Module.DBLocation.offline Then
-            goDE_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.SQLSERVER, gDE_TempDatabasePath, "<database-password>", "", "")
+            goDE_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDE_TempDatabasePath, "<database-password>", "", "")
 
             'Get the first record, 
             dv = goDE_DB.ExecuteDataset(goDE_Queries.DE_GetDatabase).Tables(0).DefaultView
@@ -171,7 +171,7 @@ Public Class frmDE_UM_Select
             goUserSelection.DbName = sDBName
             goUserSelection.DBSource = mFilePath
             goUserSelection.UserName = "admin"
-            goUserSelection.ServerType = Queries.DBServerType.SQLSERVER
+            goUserSelection.ServerType = DI5_DB.DBServerType.MsAccess
             goUserSelection.Password = "<database-password>"
 
             If Not DatabaseAvailable() Then
@@ -185,9 +185,9 @@ Public Class frmDE_UM_Select
             goUserSelection.DBSource = DIrf.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".data_source")
             goUserSelection.DataPrefix = SelectedOnlineDbTag
             goUserSelection.SelectedDbName = sDBName
-            goUserSelection.ServerType = CType(DIrf.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".data_type"), Queries.DBServerType)
+            goUserSelection.ServerType = CType(DIrf.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".data_type"), DI5_DB.DBServerType)
 
-            If goUserSelection.ServerType = Queries.DBServerType.ORACLE Then
+            If goUserSelection.ServerType = DI5_DB.DBServerType.Oracle Then
                 Dim sPort As String
                 sPort = DIrf.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".port")
 

@@ -69,7 +69,7 @@ Public Class frmDL_InfoEdit
         ' "English [en]", InStr gives 9, IndexOf gives 11, and Substring(9, 2) yields "en".
         msTrgLngCode = gDL_trglng.Substring(iColonPos, spos - iColonPos)
 
-        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.Ado, gDL_newCopiedFile, "<database-password>", "", "")
+        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "<database-password>", "", "")
 
         ' Determine available languages, set default language appropriately.
         moDL_Queries.TablePrefix = gDL_SrcDB.ExecuteScalar(goDA_Queries.Import_Prefix)
@@ -591,7 +591,7 @@ Public Class frmDL_InfoEdit
 
         ' getSrcLngName and getAndSet_Prefix dispose gDL_SrcDB during Load, so a new connection is
         ' opened before the update.
-        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.Ado, gDL_newCopiedFile, "<database-password>", "", "")
+        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "<database-password>", "", "")
         gDL_SrcDB.ExecuteNonQuery(moDL_Queries.UpdateMetadataInfo(miElementNId, msElementType, sXmlText))
 
         moDL_Queries.Language = Replace(sSaveLang, "_", "")
@@ -659,7 +659,7 @@ Public Class frmDL_InfoEdit
             Dim sql As String = moDl.get_languageName(selectedLanguage)
 
 
-            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.Ado, gDL_newCopiedFile, "<database-password>", "", "")
+            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "<database-password>", "", "")
 
 
             ' Rows(0) throws when the language code has no row. The error is shown and mSrcLngName
@@ -681,7 +681,7 @@ Public Class frmDL_InfoEdit
         Try
             sSql = moDBLayer.Import_Prefix
 
-            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.Ado, gDL_newCopiedFile, "<database-password>", "", "")
+            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "<database-password>", "", "")
 
             mTablePerfix = Convert.ToString(gDL_SrcDB.ExecuteDataset(sSql).Tables(0).Rows(0)(0))
 

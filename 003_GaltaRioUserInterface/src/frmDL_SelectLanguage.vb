@@ -248,7 +248,7 @@ Public Class frmDL_SelectLanguage
         Try
 
             sQuery = oDAQuery.Import_Prefix()
-            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.DEV_ACCESS_OLE, gDL_newCopiedFile, "<database-password>", "", "")
+            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "<database-password>", "", "")
             sTablePrefix = CStr(gDL_SrcDB.ExecuteDataset(sQuery).Tables(0).Rows(0).Item(0))
             oDAQuery.Language = sLanguage
             oDAQuery.TablePrefix = sTablePrefix
@@ -371,7 +371,7 @@ Public Class frmDL_SelectLanguage
 
     Sub fill_source()
         Dim DT_Language As New DataTable("Language")
-        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.DEV_ACCESS_OLE, gDL_newCopiedFile, "<database-password>", "", "")
+        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "<database-password>", "", "")
         Try
             Dim sTblLanguage As String
             Dim sTableName As String

@@ -155,7 +155,7 @@ Public Class frmDL_TopicIntro
 
             'Init DB Source
             'NB: Default is SQLAnywhere!
-            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(CType(CType(AppGeneral.DIDBServerType.SQLANYWHERE, Integer), Global.DI5_DB.DBServerType), AppGeneral.gDL_newCopiedFile, "<database-password>", "", "")
+            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(CType(CType(DI5_DB.DBServerType.MsAccess, Integer), Global.DI5_DB.DBServerType), AppGeneral.gDL_newCopiedFile, "<database-password>", "", "")
 
 
         Catch ex As Exception

@@ -316,7 +316,7 @@ Public Class frmDL_TransferTo
         Dim msPrefix As String
         Dim sSql As String
 
-        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.DBISIS, gDL_newCopiedFile, "DB_PASSWORD_PLACEHOLDER", "", "")
+        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "DB_PASSWORD_PLACEHOLDER", "", "")
 
         Try
             objQ = New DI5_DAQuery.Queries
@@ -501,7 +501,7 @@ Public Class frmDL_TransferTo
         Dim xmlReader As System.Xml.XmlTextReader
 
         Dim strDS2 As String
-        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.DBISIS, gDL_newCopiedFile, "DB_PASSWORD_PLACEHOLDER", "", "")
+        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "DB_PASSWORD_PLACEHOLDER", "", "")
 
         Dim sSql As String
 

@@ -167,7 +167,7 @@ Partial Public Class frmDL_TranslateLanguage
             Try
                 ' Each call opens its own connection to the copied database and disposes of it in
                 ' Finally.
-                gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, gDL_newCopiedFile, _
+                gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, _
                 "<database-password>", "", "")
                 For Each row As DataRow In oDT.Rows
                     ' Column 0 holds the record key and column 2 holds the translation. A null

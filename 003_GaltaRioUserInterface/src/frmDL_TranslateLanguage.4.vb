@@ -94,7 +94,7 @@ Partial Public Class frmDL_TranslateLanguage
                 If Not IsNothing(AppGeneral.gDL_SrcDB) Then
                     AppGeneral.gDL_SrcDB.Dispose()
                 End If
-                AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.Access, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
+                AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.MsAccess, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
 
                 sqlstring = moDA_SrcQueries.getNotExitsRecord_SrcTbl(tbl_name, tbl_nid_col, lang_code)
                 dt_tbl_not_exists = AppGeneral.gDL_SrcDB.ExecuteDataset(sqlstring).Tables(0)
@@ -175,7 +175,7 @@ Partial Public Class frmDL_TranslateLanguage
         mDataTable = New DataTable(AppGeneral.gDL_trglng & AppGeneral.gDL_srclng)
         AppGeneral.gdL_DataTable = New DataTable(AppGeneral.gDL_trglng & AppGeneral.gDL_srclng)
         Try
-            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.Access, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
+            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.MsAccess, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
             mDataTable = AppGeneral.gDL_SrcDB.ExecuteDataset(sql_string).Tables(0)
 
             mDataTable.TableName = AppGeneral.gDL_trglng & AppGeneral.gDL_srclng
@@ -260,7 +260,7 @@ Partial Public Class frmDL_TranslateLanguage
         End If
 
         Try
-            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.Access, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
+            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.MsAccess, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
 
             sqlstring = moDA_SrcQueries.check_language_exists(lang_code, "", False)
             check_table = CInt(AppGeneral.gDL_SrcDB.ExecuteScalar(sqlstring))
@@ -351,7 +351,7 @@ Partial Public Class frmDL_TranslateLanguage
             Dim sqlstring As String
             Dim dr As DataRow
             Dim updated_title As String
-            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.Access, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
+            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.MsAccess, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
             Try
                 For Each dr In mDataTable.Rows
                     ' DBNull target text is written as an empty string. Other text goes through
@@ -403,7 +403,7 @@ Partial Public Class frmDL_TranslateLanguage
             Dim sqlstring As String
             Dim dr As DataRow
             Dim updated_title As String
-            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.Access, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
+            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.MsAccess, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
             Try
                 For Each dr In AppGeneral.gdL_DataTable.Rows
                     If Not IsDBNull(dr(2)) Then
@@ -435,7 +435,7 @@ Partial Public Class frmDL_TranslateLanguage
         Dim DA_Queries As New DI5_DAQuery.Queries
         Try
             sqlstring = DA_Queries.Import_Prefix
-            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.Access, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
+            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.MsAccess, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
             ' This reads the first column of the first row. An empty result throws, the error is
             ' shown, and mTablePrefix keeps its old value.
             mTablePrefix = CStr(AppGeneral.gDL_SrcDB.ExecuteDataset(sqlstring).Tables(0).Rows(0)(0))
@@ -543,7 +543,7 @@ Partial Public Class frmDL_TranslateLanguage
             Dim importTable As DataTable
             ' This reassigns the shared AppGeneral.gDL_SrcDB to the import file, so any caller
             ' reading that field afterwards sees the import connection.
-            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.Access, import_filename, "<DB_PASSWORD>", "", "")
+            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.MsAccess, import_filename, "<DB_PASSWORD>", "", "")
             importTable = AppGeneral.gDL_SrcDB.ExecuteDataset(sql_string).Tables(0)
             Return importTable.DefaultView
         Catch ex As Exception
@@ -572,7 +572,7 @@ Partial Public Class frmDL_TranslateLanguage
         moDA_SrcQueries.Language = AppGeneral.gDL_srclng
         Try
 
-            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.Access, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
+            AppGeneral.gDL_SrcDB = New DI5_DB.DataBase(DBServerType.MsAccess, AppGeneral.gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
 
             prefix_sqlstring = moDA_SrcQueries.Import_Prefix
             ' The prefix is read from the copied database and then used for the query run against

@@ -206,7 +206,7 @@ Partial Public Class frmDL_TranslateLanguage
 
             ' Each call opens its own connection to the working copy, gDL_newCopiedFile, and
             ' disposes it in Finally.
-            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, gDL_newCopiedFile, "YOUR_DB_PASSWORD", "", "")
+            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "YOUR_DB_PASSWORD", "", "")
             drResult = gDL_SrcDB.ExtractDataView(searchSQL)
             gDL_SrcDB.Dispose()
             Return drResult
@@ -314,7 +314,7 @@ Partial Public Class frmDL_TranslateLanguage
         End If
 
         Try
-            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, gDL_newCopiedFile, "YOUR_DB_PASSWORD", "", "")
+            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "YOUR_DB_PASSWORD", "", "")
 
             moDA_SrcQueries = New Queries
             moDA_SrcQueries.TablePrefix = mTablePrefix
@@ -404,7 +404,7 @@ Partial Public Class frmDL_TranslateLanguage
             sTrgCode = gDL_trglng.Substring(iOpenBracket, iCloseBracket - iOpenBracket)
 
             sTrgAssistantTbl = mTablePrefix & "_ASSISTANT_" & sTrgCode
-            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, gDL_newCopiedFile, "YOUR_DB_PASSWORD", "", "")
+            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "YOUR_DB_PASSWORD", "", "")
             ' The target editor text goes through RemoveQuotes before it is placed in the UPDATE
             ' statement for the selected Assistant_Nid.
             sSQL = moDA_SrcQueries.UpdateBlankTopicRecord(sTrgAssistantTbl, RemoveQuotes(ucAssistantTRG.prp_GetValue.ToString), "", msAssistantNid)
@@ -437,7 +437,7 @@ Partial Public Class frmDL_TranslateLanguage
 
             moDA_SrcQueries = New Queries
             moDA_SrcQueries.TablePrefix = mTablePrefix
-            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, gDL_newCopiedFile, "YOUR_DB_PASSWORD", "", "")
+            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "YOUR_DB_PASSWORD", "", "")
 
             Try
                 sSrcAssistantTbl = mTablePrefix & "_ASSISTANT_" & gDL_srclng

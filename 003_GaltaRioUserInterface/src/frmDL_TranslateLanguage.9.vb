@@ -374,7 +374,7 @@ Partial Public Class frmDL_TranslateLanguage
         Dim tbl As DataTable = Nothing
         Try
 
-            gDL_SrcDB = New DataBase(DBServerType.SERVER_ACCESS, gDL_newCopiedFile, "<db-password>", "", "")
+            gDL_SrcDB = New DataBase(DBServerType.MsAccess, gDL_newCopiedFile, "<db-password>", "", "")
 
             tbl = gDL_SrcDB.ExecuteDataset(sql_string).Tables(0)
 

@@ -488,7 +488,7 @@ Public Class frmDRC_RangeCheckReport
             AppGeneral.goDRC_queies = New DI5_DAQuery.Queries
             AppGeneral.goDBConnection_DRC = Nothing
             If eLocation = DBLocation.offline Then
-                myDB = New DI5_DB.DataBase(DI5_DB.DBServerType.UseOLEDB, sDBName, "DB_PASSWORD_PLACEHOLDER", "", "")
+                myDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sDBName, "DB_PASSWORD_PLACEHOLDER", "", "")
                 Dim dr As System.Data.DataRow
                 Dim dv As System.Data.DataView
                 dv = myDB.ExecuteDataset(AppGeneral.goDRC_queies.DE_GetDatabase).Tables(0).DefaultView
@@ -502,7 +502,7 @@ Public Class frmDRC_RangeCheckReport
                 .SelectedDbName = Me.DI5_SelectionList.diprop_GetSelectedItems
                 .DBSource = mFilePath
                 .UserName = "admin"
-                .ServerType = Devinfo.Userinterface.Queries.DBServerType.useOLEDB
+                .ServerType = DI5_DB.DBServerType.MsAccess
                 .Password = "DB_PASSWORD_PLACEHOLDER"
 
                 ' The temporary connection is released once the metadata is read. The shared

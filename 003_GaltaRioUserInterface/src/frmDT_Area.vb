@@ -1229,7 +1229,7 @@ Public Class frmDT_Area
         Dim sMetadata As String
 
 
-        oDT_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, sSrc_DBName, "<DB_PASSWORD>")
+        oDT_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "<DB_PASSWORD>")
 
         moDA_SrcQueries = New DI5_DAQuery.Queries
         moDA_SrcQueries.TablePrefix = sDGPrefix

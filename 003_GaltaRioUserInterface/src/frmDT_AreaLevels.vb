@@ -312,7 +312,7 @@ Public Class frmDT_AreaLevels
         Dim dtSource As DataTable
         Dim icounter As Integer
         Dim iIDcounter As Integer
-        Dim goSrc_DB As New DI5_DB.DataBase(DI5_DB.DBServerType.diMicrosoftAccess, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
+        Dim goSrc_DB As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
 
         moDA_SrcQueries = New DI5_DAQuery.Queries
         ' The prefix makes the source queries read that dataset's tables in the source

@@ -506,7 +506,7 @@ Public Class frmDT_AreaMaps
         Dim oSrc_DB As DI5_DB.DataBase
         Dim lArea_Map_Layer_NId As Integer
         ' The source is always opened as an OLE DB database.
-        oSrc_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.OleDataBase, sSrc_DBName, "<DB_PASSWORD>", "", "")
+        oSrc_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "<DB_PASSWORD>", "", "")
 
 
         ' Source queries carry the source data set prefix and the application language, kept apart

@@ -926,7 +926,7 @@ Public Class frmDT_AreaNames
         End If
 
         ' Connect to source database so we can retrieve information
-        oDT_SrcDB = New DataBase(DBServerType.RDBMS_WIN95_REGISTRY_ONLY, sSrc_DBName, "<database-password>", "", "")
+        oDT_SrcDB = New DataBase(DBServerType.MsAccess, sSrc_DBName, "<database-password>", "", "")
         ' Instantiate SQL seriesquery object
         moDA_SrcQueries = New DI5_DAQuery.Queries
         With moDA_SrcQueries

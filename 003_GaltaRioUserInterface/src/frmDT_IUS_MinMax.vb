@@ -513,7 +513,7 @@ Public Class frmDT_IUS_MinMax
     End Sub
 
     Private Sub InsertImportValues(ByVal sSrc_DBName As String, ByVal sSelectionNIDs As String, ByVal iSelectionCount As Integer, ByVal sSelectionFor As String, ByVal sDGPrefix As String)
-        Dim oDt_SrcDb As New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
+        Dim oDt_SrcDb As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
         Dim i As Integer, j As Integer, k As Integer, l As Integer
         Dim iIndicator_NId As Integer
         Dim iUnit_NId As Integer

@@ -312,7 +312,7 @@ Partial Public Class frmDT_Import
             If System.IO.File.Exists(sExportFile) = True Then System.IO.File.Delete(sExportFile)
             System.IO.File.Copy(AppGeneral.gsFldrTemplates & "/New Template.tpl", sExportFile)
 
-            oDBExport = New DI5_DB.DataBase(DI5_DB.DBServerType.Access, sExportFile, "YOUR_DB_PASSWORD", "", "")
+            oDBExport = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sExportFile, "YOUR_DB_PASSWORD", "", "")
             oQry = New DI5_DAQuery.Queries
 
             AppGeneral.TransformTemplateTables(oDBExport, "en", AppGeneral.gsAppLngCode)

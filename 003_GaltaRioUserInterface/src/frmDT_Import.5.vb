@@ -79,7 +79,7 @@ Partial Public Class frmDT_Import
 
       ' Work is done on a copy of the template, so neither the template nor the source workbook
       ' is changed.
-      oDbTemp = New DI5_DB.DataBase(DI5_DB.DBServerType.Access, strTempImport, "YOUR_DB_PASSWORD", "", "")
+      oDbTemp = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, strTempImport, "YOUR_DB_PASSWORD", "", "")
       odaTemp = New DI5_DAQuery.Queries
 
       'Step - 1: Ensure that New Template is ready
@@ -298,7 +298,7 @@ Partial Public Class frmDT_Import
 
     Me.Cursor = Cursors.WaitCursor
 
-    mo_SelectedDB = New DI5_DB.DataBase(DI5_DB.DBServerType.Access, mLastSelDB, "YOUR_DB_PASSWORD", "", "")
+    mo_SelectedDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, mLastSelDB, "YOUR_DB_PASSWORD", "", "")
 
     msPrefix = Nothing
     Try

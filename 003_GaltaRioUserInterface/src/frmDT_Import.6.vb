@@ -47,7 +47,7 @@ Partial Public Class frmDT_Import
             End If
             System.IO.File.Copy(AppGeneral.gsFldrTemplates & "/New Template.tpl", sTempDBFlName)
             iProgressBar += 5 : AppGeneral.goStatusBar.progressBar.Value = iProgressBar
-            oDBDI5 = New DataBase(DBServerType.ACCESS, sTempDBFlName, "<DB_PASSWORD>", "", "")
+            oDBDI5 = New DataBase(DBServerType.MsAccess, sTempDBFlName, "<DB_PASSWORD>", "", "")
 
             oDAQuery = New DI5_DAQuery.Queries
 

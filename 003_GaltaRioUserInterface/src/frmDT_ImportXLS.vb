@@ -266,7 +266,7 @@ Public Class frmDT_ImportXLS
 
         File.Copy(sFileName, msDT_XLS_File)
 
-        moDT_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.admindb, msDT_XLS_File, "<template-db-password>", "", "")
+        moDT_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, msDT_XLS_File, "<template-db-password>", "", "")
 
         moDT_Qry = New DI5_DAQuery.Queries
 

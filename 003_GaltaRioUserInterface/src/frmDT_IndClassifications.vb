@@ -851,7 +851,7 @@ Public Class frmDT_IndClassifications
     End Sub
     Private Sub InsertImportValues(ByVal sSrc_DBName As String, ByVal sSelectionNIDs As String, ByVal iSelectionCount As Integer, ByVal sSelectionFor As String, ByVal sDGPrefix As String)
         Dim ilen As Integer
-        Dim oDT_SrcDB As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sSrc_DBName, "<SOURCE_DB_PASSWORD>", "", "")
+        Dim oDT_SrcDB As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "<SOURCE_DB_PASSWORD>", "", "")
 
         moDA_SrcQueries = New DI5_DAQuery.Queries
         moDA_SrcQueries.TablePrefix = sDGPrefix

@@ -542,7 +542,7 @@ Public Class frmDT_Indicator
 
         Dim strSQL As String
         Dim lCreatedNid_Ind, lCreatedNid_Unt As Integer
-        Dim oDT_SrcDB As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sSrc_DBName, "<db-password>", "", "")
+        Dim oDT_SrcDB As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "<db-password>", "", "")
         ' A separate query object holds the source database's table prefix, so source and
         ' destination queries stay apart.
         moDA_SrcQueries = New DI5_DAQuery.Queries

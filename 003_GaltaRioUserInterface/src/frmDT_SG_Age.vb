@@ -654,7 +654,7 @@ Public Class frmDT_SG_Age
                                     ByVal iSelectionCount As Integer, ByVal sSelectionFor As String, _
                                     ByVal sDGPrefix As String)
         Dim iCount As Integer, iRetval As Integer
-        Dim oSrcDB As New DI5_DB.DataBase(DI5_DB.DBServerType.MSAccess, sSrc_DBName, "<DB_PASSWORD>", "", "")
+        Dim oSrcDB As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "<DB_PASSWORD>", "", "")
         Dim oDT As DataTable
 
         ' This query object is separate from goDA_Queries so the source database's table prefix

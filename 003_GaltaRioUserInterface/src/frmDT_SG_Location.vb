@@ -441,7 +441,7 @@ Public Class frmDT_SG_Location
         Dim iCount As Integer
         Dim iImported As Integer
         Dim moSrcDB As DI5_DB.DataBase
-        moSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.DB_OleDb, sSrc_DBName, "<db-password>", "", "")
+        moSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "<db-password>", "", "")
 
         moDA_SrcQueries = New DI5_DAQuery.Queries
         moDA_SrcQueries.TablePrefix = sDGPrefix

@@ -504,7 +504,7 @@ Partial Public Class frmDT_SG_Others
         Dim i As Integer
         Dim iSubgroup As Integer
 
-        Dim oLocalDB As New DataBase(DBServerType.SERVER_NOTDEFINED, sSrc_DBName, "<DB_PASSWORD>", "", "")
+        Dim oLocalDB As New DataBase(DBServerType.MsAccess, sSrc_DBName, "<DB_PASSWORD>", "", "")
 
         moDA_SrcQueries = New Queries
         ' Source queries use the imported database's prefix and the current application language,

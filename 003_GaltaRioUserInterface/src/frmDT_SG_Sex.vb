@@ -564,7 +564,7 @@ Partial Public Class frmDT_SG_Sex
         Dim liLoopExcel As Integer
         Dim liImportedID As Integer
 
-        lo_Src_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.DBTYPE_ACCESS, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
+        lo_Src_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
         moDA_SrcQueries = New DI5_DAQuery.Queries()
         moDA_SrcQueries.TablePrefix = sDGPrefix
         moDA_SrcQueries.Language = gsAppLngCode

@@ -646,7 +646,7 @@ Public Class frmDT_Unit
 
         Dim iCnt, iNewNID As Integer
 
-        Dim oSrcDB As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
+        Dim oSrcDB As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
         moDA_SrcQueries = New DI5_DAQuery.Queries
         moDA_SrcQueries.TablePrefix = sDGPrefix
         moDA_SrcQueries.Language = gsAppLngCode

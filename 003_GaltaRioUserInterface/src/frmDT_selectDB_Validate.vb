@@ -342,7 +342,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
             Try
                 ' This first connection to the temp copy only serves GetLanguages; it is replaced
                 ' by the registry connection below.
-                moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MDB, msFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
+                moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, msFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
                 moDA_Queries = New DI5_DAQuery.Queries
             Catch ex As Exception
                 ShowErrorMessage(ex)
@@ -364,7 +364,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
             Try
                 ' The registry's own prefix can differ from the database's, so it is read
                 ' separately.
-                moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MDB, sLinkFile, "DB_PASSWORD_PLACEHOLDER", "", "")
+                moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sLinkFile, "DB_PASSWORD_PLACEHOLDER", "", "")
                 sRegTblPrefix = moVLD_SrcDB.ExecuteDataset(moDA_Queries.Import_Prefix).Tables(0).Rows(0).Item(0)
             Catch ex As Exception
                 ShowErrorMessage(ex)
@@ -551,7 +551,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
                                         moVLD_SrcDB.Dispose()
                                         moVLD_SrcDB = Nothing
                                     End If
-                                    moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MDB, sLinkFile, "DB_PASSWORD_PLACEHOLDER", "", "")
+                                    moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sLinkFile, "DB_PASSWORD_PLACEHOLDER", "", "")
                                     ' Probes the registry table for this language. A missing table
                                     ' throws, and the language is skipped without linking. Leaving
                                     ' the Try by GoTo still runs the Finally, so the registry
@@ -579,7 +579,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
                                 End If
                                 ' All checks run against the temp copy, which holds both the
                                 ' source tables and the link.
-                                moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MDB, msFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
+                                moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, msFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
                                 iRowNo = iRowNo + 1
                                 objWorkSheet.Cells(iRowNo, 1) = "Language Name"
                                 objWorkSheet.Cells(iRowNo, 2) = sLangName
@@ -763,7 +763,7 @@ SkipCode:
 
             tblValid = sRegTblPrefix & "Indicator" + sLangname
 
-            moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MDB, regFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
+            moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, regFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
             Try
                 ' Only the Indicator table is probed; Unit and Subgroup_vals for the language are
                 ' linked without a check.
@@ -799,7 +799,7 @@ SkipCode:
             xlWorkSheet.Range(xlWorkSheet.Cells(iRowNo, 1), xlWorkSheet.Cells(iRowNo, 2)).Font.Bold = True
 
             iRowNo = iRowNo + 2
-            moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MDB, msFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
+            moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, msFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
 
             'FindNew/deleted/duplicate IUS. Don't delete Lnk_IUS
 
@@ -879,7 +879,7 @@ SkipCode:
             moVLD_SrcDB.Dispose()
             moVLD_SrcDB = Nothing
         End If
-        moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MDB, msFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
+        moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, msFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
 
         xlWorkSheet.Cells(iRowNo, 1) = "Table Name"
         xlWorkSheet.Cells(iRowNo, 2) = "Total Number of Records "
@@ -980,7 +980,7 @@ SkipCode:
             moVLD_SrcDB.Dispose()
             moVLD_SrcDB = Nothing
         End If
-        moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MDB, msFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
+        moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, msFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
 
         tableName = "List duplicate rows in Data (excluding Data_value)"
         ' Executed as a statement, not read. The listing comes from the query further down, and
@@ -1037,7 +1037,7 @@ SkipCode:
             moVLD_SrcDB.Dispose()
             moVLD_SrcDB = Nothing
         End If
-        moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MDB, msFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
+        moVLD_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, msFilename, "DB_PASSWORD_PLACEHOLDER", "", "")
 
         ' 2. LIst all time periods that are not referenced in Data
         sSQL = moDA_Queries.Validate_TimePeriodNotInData(msTablePrefix)
@@ -1140,7 +1140,7 @@ SkipCode:
         Dim oDa As DI5_DAQuery.Queries
         Try
             Dim sFileName As String = cmbFile.Text + "\" + DI5_SelectionList1.diprop_GetSelectedItems
-            oDb = New DI5_DB.DataBase(DI5_DB.DBServerType.MDB, sFileName, "DB_PASSWORD_PLACEHOLDER", "", "")
+            oDb = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sFileName, "DB_PASSWORD_PLACEHOLDER", "", "")
             oDa = New DI5_DAQuery.Queries
             oDa.TablePrefix = GaltaRio.UserInterface.TALMENEX.Database.SetTablePrefix(oDb)
             GaltaRio.UserInterface.TALMENEX.clsTALMENEX.CreateTables(oDb, oDa, False)

@@ -45,7 +45,7 @@ Partial Public Class frmEXP_Process
         ActualPrefix = ActualPrefix.Substring(0, ActualPrefix.Length - 1)
         CurLanguage = AppGeneral.goUserSelection_EXP.DefaultLanguage
         CurLanguage = CurLanguage.Substring(1)
-        oConDB = New DataBase(DBServerType.Type_MSAccess, AppGeneral.goUserSelection_EXP.DbName, "<database-password>", "", "")
+        oConDB = New DataBase(DBServerType.MsAccess, AppGeneral.goUserSelection_EXP.DbName, "<database-password>", "", "")
         oQueries = New Queries()
         oQueries.TablePrefix = ActualPrefix : oQueries.Language = CurLanguage
         datRdr = CType(oConDB.ExecuteReader(oQueries.Get_IC_Info_Type(eICType, "", ""), CommandBehavior.Default), OleDbDataReader)

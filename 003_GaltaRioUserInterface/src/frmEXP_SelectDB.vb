@@ -310,7 +310,7 @@ Public Class frmEXP_SelectDB
 
         ' Only offline files are opened; for other locations the connection is just left cleared.
         If eLocation = DE_Module.DBLocation.offline Then
-            oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sDBName, "<database-password>", "", "")
+            oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sDBName, "<database-password>", "", "")
             Dim oDataView As DataView = oDB.ExecuteDataset(queries.DE_GetDatabase).Tables(0).DefaultView
             ' The query result must have at least one row; the table prefix is read from the first
             ' one.
@@ -323,7 +323,7 @@ Public Class frmEXP_SelectDB
             goUserSelection_EXP.SelectedDbName = Me.DI5_SelectionList.diprop_GetSelectedItems
             goUserSelection_EXP.DBSource = mFilePath
             goUserSelection_EXP.UserName = "admin"
-            goUserSelection_EXP.ServerType = Devinfo.Userinterface.Queries.DBServerType.ACCESS
+            goUserSelection_EXP.ServerType = DI5_DB.DBServerType.MsAccess
             goUserSelection_EXP.Password = "<database-password>"
 
             ' The availability check below does not use oDB, so the connection is released before
@@ -386,7 +386,7 @@ Public Class frmEXP_SelectDB
             Dim queries As DI5_DAQuery.Queries
             Try
                 sDatabase = goUserSelection_EXP.DbName
-                oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sDatabase, "<database-password>", "", "")
+                oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sDatabase, "<database-password>", "", "")
                 queries = New DI5_DAQuery.Queries
                 ' The table prefix must be set on the queries before the tables are created.
                 queries.TablePrefix = GaltaRio.UserInterface.TALMENEX.Database.SetTablePrefix(oDB)

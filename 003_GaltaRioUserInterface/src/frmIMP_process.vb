@@ -203,7 +203,7 @@ Public Class frmIMP_Process
                     lstFile.Items.Add(sSrcDBName)
                     lstFile.Refresh()
 
-                    DT_DB = New DataBase(DBServerType.Access, sSrcDBName, "<password>", "", "")
+                    DT_DB = New DataBase(DBServerType.MsAccess, sSrcDBName, "<password>", "", "")
 
                     ' The source's own prefix plus an underscore, e.g. a prefix of UT gives UT_,
                     ' which names tables such as UT_Indicator_en. This overwrites the initial
@@ -326,7 +326,7 @@ Public Class frmIMP_Process
                     ' table. ImpNotes may replace or clear DT_DB through ByRef, so it is checked
                     ' for Nothing before disposal.
                     If AppGeneral.gbPiSP2 Then
-                        DT_DB = New DataBase(DBServerType.Access, sSrcDBName, "<password>", "", "")
+                        DT_DB = New DataBase(DBServerType.MsAccess, sSrcDBName, "<password>", "", "")
                         If IsNotesTblExists(DT_DB, AppGeneral.goIMP_QueriesSource) Then
                             ImpNotes(sSrcDBName, sTblPrefix, DT_DB, AppGeneral.goIMP_QueriesSource)
                         End If
@@ -359,7 +359,7 @@ Public Class frmIMP_Process
                     ' Assistant content is imported after all data steps for this file, on a
                     ' separate source connection.
                     If AppGeneral.gbPiSP2 Then
-                        DT_DB = New DataBase(DBServerType.Access, sSrcDBName, "<password>", "", "")
+                        DT_DB = New DataBase(DBServerType.MsAccess, sSrcDBName, "<password>", "", "")
 
                         If IsAssistantTblExists(DT_DB) Then
                             ImportAssistant(DT_DB, AppGeneral.goIMP_QueriesSource)
@@ -498,7 +498,7 @@ Public Class frmIMP_Process
                             'Temp notes profile table for keeping Notes profile assciated with AP_NID
                             AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.IMP_CreateTemp_Notes_Profile)
                             bLnkCreated = True
-                            oDT_DB = New DataBase(DBServerType.Access, sSrcDB, "<password>", "", "")
+                            oDT_DB = New DataBase(DBServerType.MsAccess, sSrcDB, "<password>", "", "")
                         End If
 
                         sSql = AppGeneral.goIMP_QueriesTarget.IMP_Create_NotesTbl
@@ -600,7 +600,7 @@ Public Class frmIMP_Process
     ''' </summary>
     Private Sub CreateSrcConnection(ByRef odt_db As DataBase, ByVal sSrcDB As String)
         If IsNothing(odt_db) Then
-            odt_db = New DataBase(DBServerType.Access, sSrcDB, "<password>", "", "")
+            odt_db = New DataBase(DBServerType.MsAccess, sSrcDB, "<password>", "", "")
         End If
     End Sub
     ''' <summary>

@@ -202,7 +202,7 @@ Public Class frmImport_DES : Inherits RTLForm
         ' The import writes into a copy, leaving New Template.tpl as it was.
         System.IO.File.Copy(AppGeneral.gsFldrTemplates & "/New Template.tpl", lsTempDBPath)
 
-        moDT_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.DBSERVER_ACCESS, _
+        moDT_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, _
                   lsTempDBPath, _
                   "YOUR_DB_PASSWORD", "", "")
 

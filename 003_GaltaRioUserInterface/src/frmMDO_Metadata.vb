@@ -946,7 +946,7 @@ Public Class frmMDO_Metadata
         Dim dt As DataTable = New DataTable
         Dim sMetadataText As String = ""
         Dim dicValueMapper As New Dictionary(Of String, String)
-        Dim clsSrcDB As New DI5_DB.DataBase(DI5_DB.DBServerType.MSAccess, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
+        Dim clsSrcDB As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
         Dim clsSrcQrs As New DI5_DAQuery.Queries
         clsSrcQrs.TablePrefix = sDGPrefix
         clsSrcQrs.Language = gsAppLngCode

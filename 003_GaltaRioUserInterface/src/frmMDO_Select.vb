@@ -225,7 +225,7 @@ Public Class frmMDO_Select
         Dim oQuery As New DI5_DAQuery.Queries
 
         ' Only the temp copy is opened, never the source file chosen by the user.
-        goMD_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.DI_Access, gMD_TempDatabasePath, "<DB_PASSWORD>", "", "")
+        goMD_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gMD_TempDatabasePath, "<DB_PASSWORD>", "", "")
 
     End Sub
 

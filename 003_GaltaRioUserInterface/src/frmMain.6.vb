@@ -802,7 +802,7 @@ Partial Public Class frmMain
 
     'open the Access file
     ' If the template file name is TPL then also open TPL file as Access file
-    AppGeneral.goDT_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, AppGeneral.gsCurrentDT_DB_File, "YOUR_TEMPLATE_DB_PASSWORD")
+    AppGeneral.goDT_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, AppGeneral.gsCurrentDT_DB_File, "YOUR_TEMPLATE_DB_PASSWORD")
 
     AppGeneral.goDA_Queries.Language = AppGeneral.gsAppLngCode
     ' The prefix is read from the template itself. So the database must be open, and the query

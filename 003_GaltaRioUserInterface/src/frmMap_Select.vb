@@ -138,7 +138,7 @@ Public Class frmMap_Select
     End Sub
     Private Sub ChangeDatabase(ByVal eLocation As DBLocation, ByVal sDBName As String)
         ' Opens the temp working copy, not the file the user selected.
-        goMap_DB = New DI5_DB.DataBase(DBServerType.LOCAL_MAC, gsMap_TempDatabasePath, "DB_PASSWORD_PLACEHOLDER", "", "")
+        goMap_DB = New DI5_DB.DataBase(DBServerType.MsAccess, gsMap_TempDatabasePath, "DB_PASSWORD_PLACEHOLDER", "", "")
     End Sub
 
     Public Sub ApplyUserPreferences()

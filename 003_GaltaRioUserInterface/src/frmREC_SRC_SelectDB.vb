@@ -174,7 +174,7 @@ Public Class frmREC_SRC_SelectDB
         goDBConnection_REC_SRC = Nothing
 
         If eLocation = DE_Module.DBLocation.offline Then
-            gREC_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, gREC_SRC_TempDatabasePath, "DB_PASSWORD", "", "")
+            gREC_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gREC_SRC_TempDatabasePath, "DB_PASSWORD", "", "")
             Dim dr As DataRow
             Dim dv As DataView
             Try
@@ -195,7 +195,7 @@ Public Class frmREC_SRC_SelectDB
             goUserSelection_REC_SRC.SelectedDbName = DI5_SelectionList.diprop_GetSelectedItems
             goUserSelection_REC_SRC.DBSource = mFilePath
             goUserSelection_REC_SRC.UserName = "admin"
-            goUserSelection_REC_SRC.ServerType = Userinterface.Queries.DBServerType.edbtAccess_Jet_40
+            goUserSelection_REC_SRC.ServerType = DI5_DB.DBServerType.MsAccess
             goUserSelection_REC_SRC.Password = "DB_PASSWORD"
 
             If Not isDatabaseAvailable() Then
@@ -342,7 +342,7 @@ CheckSrcFileName:
 
                 ' DbName is the temp copy path passed in by ConnectDatabase, so the tables are
                 ' created in the copy, not in the source dataset.
-                oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sTempDBName, "DB_PASSWORD", "", "")
+                oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sTempDBName, "DB_PASSWORD", "", "")
                 oQuery = New DI5_DAQuery.Queries
                 oQuery.TablePrefix = UserInterface.TALMENEX.Database.SetTablePrefix(oDB)
                 UserInterface.TALMENEX.clsTALMENEX.CreateTables(oDB, oQuery, False)

@@ -168,7 +168,7 @@ Public Class frmSPL_CheckSpelling
     Private Sub connectTODatabase()
 
         moDA_Queries = New DI5_DAQuery.Queries
-        goSPL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, msFilename, "<DB_PASSWORD>", "", "")
+        goSPL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, msFilename, "<DB_PASSWORD>", "", "")
         Call GetLanguages()
 
     End Sub

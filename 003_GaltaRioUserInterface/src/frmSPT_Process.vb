@@ -399,7 +399,7 @@ Public Class frmSPT_Process
             msTablePrefix = goUserSelection_SPT.DataPrefix
             msLngCode = goUserSelection_SPT.DefaultLanguage
 
-            goSPT_SrcDB = New DI5_DB.DataBase(DBServerType.AccessServer, sNewdbFileName, "DB_PASSWORD_PLACEHOLDER", "", "")
+            goSPT_SrcDB = New DI5_DB.DataBase(DBServerType.MsAccess, sNewdbFileName, "DB_PASSWORD_PLACEHOLDER", "", "")
 
             moDA_SrcQueries = New DI5_DAQuery.Queries
 

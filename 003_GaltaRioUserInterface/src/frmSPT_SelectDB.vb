@@ -270,7 +270,7 @@ Public Class frmSPT_SelectDB
         goDBConnection_SPT = Nothing
 
         If eLocation = DBLocation.offline Then
-            oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.Ms_Access, sDBName, "DB_PASSWORD_PLACEHOLDER", "", "")
+            oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sDBName, "DB_PASSWORD_PLACEHOLDER", "", "")
             oViewDBInfo = oDB.ExecuteDataset(goDE_Queries.DE_GetDatabase()).Tables(0).DefaultView
             odrDBRow = oViewDBInfo.Table.Rows(0)
             ' The prefix gets a trailing underscore, so a stored prefix "UT" gives "UT_". If the
@@ -282,7 +282,7 @@ Public Class frmSPT_SelectDB
             goUserSelection_SPT.SelectedDbName = Me.DI5_SelectionList.diprop_GetSelectedItems
             goUserSelection_SPT.DBSource = mFilePath
             goUserSelection_SPT.UserName = "admin"
-            goUserSelection_SPT.ServerType = Devinfo.Userinterface.Queries.DBServerType.ACCESS
+            goUserSelection_SPT.ServerType = DI5_DB.DBServerType.MsAccess
             goUserSelection_SPT.Password = "DB_PASSWORD_PLACEHOLDER"
             oDB.Dispose()
             oDB = Nothing

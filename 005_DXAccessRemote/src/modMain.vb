@@ -340,7 +340,7 @@ Public Module modMain
                 sConnectionString = "Data Source=" & sServerName & ";Initial Catalog=" & sDBName & _
                                     ";User Id=" & sUserName & ";Password=" & sPassword & ";"
             Case ServerType.MY_SQL
-                sConnectionString = DataBase.GetConnectionString(DBServerType.MySQL, sDBName, sPassword, sServerName, sUserName)
+                sConnectionString = DataBase.GetConnectionString(DBServerType.MySql, sDBName, sPassword, sServerName, sUserName)
         End Select
         Return sConnectionString
     End Function

@@ -885,14 +885,14 @@ Module AppGeneral
         Try
             Select Case iSelDBType
 
-                Case CInt(DBServerType.MSSQLServer)
-                    oDb = New DataBase(DBServerType.MSSQLServer, sDBName, sPWD, sServer, sUID)
+                Case CInt(DBServerType.SqlServer)
+                    oDb = New DataBase(DBServerType.SqlServer, sDBName, sPWD, sServer, sUID)
 
                 Case CInt(DBServerType.Oracle)
                     oDb = New DataBase(DBServerType.Oracle, sDBName, sPWD, sServer, sUID)
 
-                Case CInt(DBServerType.MySQL)
-                    oDb = New DataBase(DBServerType.MySQL, sDBName, sPWD, sServer, sUID)
+                Case CInt(DBServerType.MySql)
+                    oDb = New DataBase(DBServerType.MySql, sDBName, sPWD, sServer, sUID)
 
                 Case CInt(DBServerType.Sybase)
                     oDb = New DataBase(DBServerType.Sybase, sDBName, sPWD, sServer, sUID)
@@ -926,7 +926,7 @@ Module AppGeneral
             If bOnlineDB Then
                 oDb = goDE_DB
             Else
-                oDb = New DataBase(DBServerType.MSAccess, sSrcFile, DB_PASSWORD, "", "")
+                oDb = New DataBase(DBServerType.MsAccess, sSrcFile, DB_PASSWORD, "", "")
             End If
             ' Any failure of this prefix query or of the count below returns False. An online
             ' check uses the shared goDE_DB, which is never disposed here.
@@ -983,7 +983,7 @@ Module AppGeneral
             If bForOnlineDB Then
                 oDb = goDE_DB
             Else
-                oDb = New DataBase(DBServerType.MSAccess, sSrcFile, DB_PASSWORD, "", "")
+                oDb = New DataBase(DBServerType.MsAccess, sSrcFile, DB_PASSWORD, "", "")
 
             End If
 
@@ -1068,7 +1068,7 @@ Module AppGeneral
             If bForOnlineDB Then
                 oDb = goDE_DB
             Else
-                oDb = New DataBase(DBServerType.MSAccess, sSrcFile, DB_PASSWORD, "", "")
+                oDb = New DataBase(DBServerType.MsAccess, sSrcFile, DB_PASSWORD, "", "")
 
             End If
 
@@ -1175,7 +1175,7 @@ Module AppGeneral
         '--------------------------------------------------------------------
         If geDBLocation <> DBLocation.online Then Exit Sub
         Dim sSQL As String = ""
-        If gsServerType = DBServerType.MySQL Then Exit Sub
+        If gsServerType = DBServerType.MySql Then Exit Sub
 
         ' BACKUP LOG ... WITH TRUNCATE_ONLY is SQL Server syntax, and the connection must be an
         ' OleDbConnection for the cast. Only online databases other than MySQL reach this line.
@@ -1722,7 +1722,7 @@ Module AppGeneral
 
         sSectionName = "database"
 
-        If geDBLocation = DBLocation.offline Then gsServerType = DBServerType.MSAccess
+        If geDBLocation = DBLocation.offline Then gsServerType = DBServerType.MsAccess
 
         If gsServerType = DBServerType.Sybase Then
 

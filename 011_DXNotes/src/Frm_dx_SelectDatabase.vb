@@ -453,7 +453,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
         IsDBChanged = True
         If eLocation = AppGeneral.DBLocation.offline Then
             AppGeneral.geDBLocation = AppGeneral.DBLocation.offline
-            goDE_DB = New DataBase(DBServerType.Access, gsTempDBFilepath, "<ACCESS_DB_PASSWORD>", "", "") ' D0827
+            goDE_DB = New DataBase(DBServerType.MsAccess, gsTempDBFilepath, "<ACCESS_DB_PASSWORD>", "", "") ' D0827
             OldDBFilepath = gsTempDBFilepath
         Else
             AppGeneral.geDBLocation = AppGeneral.DBLocation.online 'D0029
@@ -575,7 +575,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
             ShowErrorMessage(ex)
         End Try
         If geDBLocation = AppGeneral.DBLocation.offline Then
-            gsServerType = DBServerType.Access
+            gsServerType = DBServerType.MsAccess
             gsUserName = ""
             gsPassword = "<ACCESS_DB_PASSWORD>"
             gsLastSelectedFile = sSelectedDatabasePath

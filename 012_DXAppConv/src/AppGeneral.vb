@@ -342,7 +342,7 @@ Module AppGeneral
         ' fresh DataBase on the target and disposes it again if the table is not there.
         While (True)
 
-            Dim oDB As DataBase = New DataBase(DBServerType.Jet, sTargetDatabase, DB_PASSWORD, "", "")
+            Dim oDB As DataBase = New DataBase(DBServerType.MsAccess, sTargetDatabase, DB_PASSWORD, "", "")
 
             'Create connection object to access database
             dtUnita = CType(oDB.GetConnection, OleDbConnection).GetOleDbSchemaTable(OleDbSchemaGuid.Tables_Info, Nothing)
@@ -713,7 +713,7 @@ Module AppGeneral
         Dim bRet As Boolean = True
         Try
             Dim oDI5DB As DI5_DB.DataBase
-            oDI5DB = New DI5_DB.DataBase(DBServerType.Jet, sSrcFile, DB_PASSWORD, "", "")
+            oDI5DB = New DI5_DB.DataBase(DBServerType.MsAccess, sSrcFile, DB_PASSWORD, "", "")
             Try
 
                 ' The file counts as a DevInfo 4 database only if a count on [GUId] returns a

@@ -98,7 +98,7 @@ Public Class FrmDBCon_Subgroup
             Try
                 strSql = " select * from " & msPrefix & "_subgroup_vals_" & msLng & " where subgroup_val_nid=" & strSubgroupNID1
 
-                goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.CREMOVE_ACCESS2000, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
+                goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
                 objDs = goDBCSrcDB.ExtractDataView(strSql)
                 Str3 = objDs.Item(0).Item("Subgroup_val_age").ToString
                 Str4 = objDs.Item(0).Item("Subgroup_val_sex").ToString
@@ -337,7 +337,7 @@ Public Class FrmDBCon_Subgroup
                 System.IO.File.Delete(ofrmSaveFile.FileName)
             End If
             Try
-                goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.CREMOVE_ACCESS2000, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
+                goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
                 moDASrcQueries = New DI5_DAQuery.Queries
                 moDASrcQueries.TablePrefix = msTablePrefix.Substring(0, msTablePrefix.Length - 1)
                 msSqlString = moDASrcQueries.SPT_Insert_newDBName(System.IO.Path.GetFileName(ofrmSaveFile.FileName))
@@ -507,7 +507,7 @@ Public Class FrmDBCon_Subgroup
         msSqlString = "SELECT count(*) as SubgroupNameCount from " & msTablePrefix & "Subgroup_" & msSelectedLngCode _
                        & " WHERE Subgroup_Name='" & SubgroupName & "'"
         Try
-            goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.CREMOVE_ACCESS2000, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
+            goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
             bCount = Convert.ToInt32(goDBCSrcDB.ExecuteScalar(msSqlString))
         Catch ex As Exception
             ShowErrorMessage(ex)
@@ -527,7 +527,7 @@ Public Class FrmDBCon_Subgroup
         msSqlString = msSqlString & " Where Subgroup_Name='" & SubgroupName & "'"
         Dim iNID As String = "-1"
         Try
-            goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.CREMOVE_ACCESS2000, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
+            goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
             iNID = goDBCSrcDB.ExecuteScalar(msSqlString).ToString
         Catch ex As Exception
             ShowErrorMessage(ex)
@@ -594,7 +594,7 @@ Public Class FrmDBCon_Subgroup
                     " IIF(subgroup_val_location is NULL,0,subgroup_val_location) =0 " & _
                     " and " & _
                     " IIF(subgroup_val_others is NULL,0,subgroup_val_others) =0 "
-            goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.CREMOVE_ACCESS2000, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
+            goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
             mdtbSubpop = goDBCSrcDB.ExecuteDataset(msSqlString).Tables(0)
 
             InsertValueToList()
@@ -637,7 +637,7 @@ Public Class FrmDBCon_Subgroup
         Try
             moDASrcQueries = New DI5_DAQuery.Queries
             msSqlString = moDASrcQueries.GetDefaultLanguages(msTablePrefix, False)
-            goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.CREMOVE_ACCESS2000, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
+            goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
             mdtbLng = New DataTable
             mdtbLng = goDBCSrcDB.ExecuteDataset(msSqlString).Tables(0)
         Catch ex As Exception
@@ -680,7 +680,7 @@ Public Class FrmDBCon_Subgroup
         Try
             moDASrcQueries = New DI5_DAQuery.Queries
             Dim strSql As String = moDASrcQueries.Import_Prefix()
-            goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.CREMOVE_ACCESS2000, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
+            goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
             msTablePrefix = goDBCSrcDB.ExecuteDataset(strSql).Tables(0).Rows(0)(0).ToString
             msTablePrefix = msTablePrefix & "_"
         Catch ex As Exception
@@ -692,7 +692,7 @@ Public Class FrmDBCon_Subgroup
     End Sub
     Private Sub executeQuery(ByVal sqlString As String)
         Try
-            goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.CREMOVE_ACCESS2000, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
+            goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
             goDBCSrcDB.ExecuteNonQuery(sqlString)
         Catch ex As Exception
             ShowErrorMessage(ex)
@@ -941,7 +941,7 @@ Public Class FrmDBCon_Subgroup
             If IsNothing(moSelectedDB) = False Then moSelectedDB.Dispose()
             If IsNothing(moDAQueries) = False Then moDAQueries = Nothing
 
-            moSelectedDB = New DI5_DB.DataBase(DI5_DB.DBServerType.CREMOVE_ACCESS2000, sFilename, "YOUR_DB_PASSWORD", "", "")
+            moSelectedDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sFilename, "YOUR_DB_PASSWORD", "", "")
             moDAQueries = New DI5_DAQuery.Queries
 
             msPrefix = moSelectedDB.ExecuteScalar(moDAQueries.Import_Prefix()).ToString
@@ -1006,7 +1006,7 @@ Public Class FrmDBCon_Subgroup
             End Select
             sSel1 = sSel1 & subgroup_nid
             Try
-                goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.CREMOVE_ACCESS2000, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
+                goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
                 nCount = Convert.ToInt32(goDBCSrcDB.ExecuteScalar(sSel1))
             Catch ex As Exception
             Finally

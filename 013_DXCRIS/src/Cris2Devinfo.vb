@@ -117,7 +117,7 @@ Friend Class Cris2Devinfo
 
             oXMLNode = Nothing
 
-            Dim oConn As DataBase = New DataBase(DBServerType.ODBC, AppGeneral.gsAppTemplate & "\mapped.mdb", "", "", "")
+            Dim oConn As DataBase = New DataBase(DBServerType.MsAccess, AppGeneral.gsAppTemplate & "\mapped.mdb", "", "", "")
 
             Dim oDS As DataSet = oConn.ExecuteDataset("SELECT * FROM CRIS_DI_AREAS WHERE CRIS_AreaGId IN(" & String.Join(",", sMappedArea) & ")  ORDER BY DI_AreaID")
 
@@ -324,7 +324,7 @@ Friend Class Cris2Devinfo
     End Function
 
     Friend Function GetMappedAreas() As DataTable
-        Dim oConn As New DataBase(DBServerType.ODBC, AppGeneral.gsAppTemplate & "\mapped.mdb", "", "", "")
+        Dim oConn As New DataBase(DBServerType.MsAccess, AppGeneral.gsAppTemplate & "\mapped.mdb", "", "", "")
         Dim oRes As Object
         Dim oNode As XmlNode = moCRISFile.GetElementsByTagName("geoCodes").Item(0)
         Dim iCount1 As Integer
@@ -413,7 +413,7 @@ Friend Class Cris2Devinfo
 
     Friend Function UpdateMapping(ByVal iAreaNId As Integer, ByVal sAreaID As String, ByVal sAreaGID As String, ByVal sAreaName As String) As DataTable
 
-        Dim oCnMapped As New DataBase(DBServerType.ODBC, AppGeneral.gsAppTemplate & "\mapped.mdb", "", "", "")
+        Dim oCnMapped As New DataBase(DBServerType.MsAccess, AppGeneral.gsAppTemplate & "\mapped.mdb", "", "", "")
         Dim iAreaLevel As Integer
         Try
             iAreaLevel = sAreaID.Length / 3

@@ -145,7 +145,7 @@ Friend MustInherit Class DXCris
         ' the table prefix. Any exception disposes the connection and returns False. A null result
         ' returns False with the connection left open.
         Try
-            moConnection = New DataBase(DBServerType.Access97, sFileName, "<db-password>", "", "")
+            moConnection = New DataBase(DBServerType.MsAccess, sFileName, "<db-password>", "", "")
 
             Dim sSQL As String
             sSQL = "Select AvlDb_prefix from DB_Available_Databases"

@@ -543,7 +543,7 @@ Class DevInfo2Cris
 
             colC = Nothing
 
-            db = New DataBase(DBServerType.DBServerType_Access, gsAppTemplate & "\mapped.mdb", "", "", "")
+            db = New DataBase(DBServerType.MsAccess, gsAppTemplate & "\mapped.mdb", "", "", "")
             dsXLS = db.ExecuteDataset("SELECT * FROM CRIS_DI_AREAS ORDER BY DI_AreaID")
             dt = dsXLS.Tables(0).Copy
             dsXLS.Dispose()
@@ -613,7 +613,7 @@ Class DevInfo2Cris
 
         goFrmMain.EnableProgressBar(True, goProcess.GeoCodes.Rows.Count)
 
-        db = New DataBase(DBServerType.DBServerType_Access, gsAppTemplate & "\mapped.mdb", "", "", "")
+        db = New DataBase(DBServerType.MsAccess, gsAppTemplate & "\mapped.mdb", "", "", "")
         With db
 
             For iC = 0 To moGeoCodeDT.Rows.Count - 1

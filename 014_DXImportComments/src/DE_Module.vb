@@ -409,14 +409,14 @@ Public Module DE_Module
 
         Try
             Select Case iSelDBType
-                Case DI5_DB.DBServerType.SQL  '   SQL Server 
-                    oSelDB = New DI5_DB.DataBase(DI5_DB.DBServerType.SQL, sDBName, sPWD, sServer, sUID)
+                Case DI5_DB.DBServerType.SqlServer  '   SQL Server 
+                    oSelDB = New DI5_DB.DataBase(DI5_DB.DBServerType.SqlServer, sDBName, sPWD, sServer, sUID)
                 Case DI5_DB.DBServerType.DB2
                     oSelDB = New DI5_DB.DataBase(DI5_DB.DBServerType.DB2, sDBName, sPWD, sServer, sUID)
-                Case DI5_DB.DBServerType.ORACLE
-                    oSelDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ORACLE, sDBName, sPWD, sServer, sUID)
-                Case DI5_DB.DBServerType.MYSQL
-                    oSelDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MYSQL, sDBName, sPWD, sServer, sUID)
+                Case DI5_DB.DBServerType.Oracle
+                    oSelDB = New DI5_DB.DataBase(DI5_DB.DBServerType.Oracle, sDBName, sPWD, sServer, sUID)
+                Case DI5_DB.DBServerType.MySql
+                    oSelDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MySql, sDBName, sPWD, sServer, sUID)
             End Select
 
             If oSelDB Is Nothing Then Return Nothing

@@ -27,7 +27,7 @@ Public Class DbColumnInfoFactory
         Dim lMaxLength As Long = 0
 
         Try
-            oDBMain = New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, AppGeneral.gsFldrTemplates & "/New Template.tpl", DE_Module.gsMSACCESSPWD, "", "")
+            oDBMain = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, AppGeneral.gsFldrTemplates & "/New Template.tpl", DE_Module.gsMSACCESSPWD, "", "")
 
             oConnection = oDBMain.GetConnection
             restrictions(0) = Nothing

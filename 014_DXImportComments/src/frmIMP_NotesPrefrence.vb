@@ -280,7 +280,7 @@ Public Class frmIMP_NotesPrefrence
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_CreateTemp_Notes_Profile())
 
                             bcheckdone = True
-                            oDT_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.diMDB, sSrcDB, "<db-password>", "", "")
+                            oDT_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrcDB, "<db-password>", "", "")
                             sDeleteTbl = goIMP_QueriesTarget.IMP_Create_NotesTbl
                             goIMP_ConnectionTarget.ExecuteNonQuery(sDeleteTbl)
                         End If
@@ -350,7 +350,7 @@ Public Class frmIMP_NotesPrefrence
                         ShowErrorMessage(ex)
                     End Try
                 End If
-                oDT_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.diMDB, sSrcDB, "<db-password>", "", "")
+                oDT_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrcDB, "<db-password>", "", "")
             Next
         Catch ex As Exception
         Finally
@@ -372,7 +372,7 @@ Public Class frmIMP_NotesPrefrence
 
     Private Sub CreateSrcConnection(ByRef odt_db As DI5_DB.DataBase, ByVal sSrcDB As String)
         If IsNothing(odt_db) Then
-            odt_db = New DI5_DB.DataBase(DI5_DB.DBServerType.diMDB, sSrcDB, "<db-password>", "", "")
+            odt_db = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrcDB, "<db-password>", "", "")
         End If
     End Sub
 
@@ -1146,7 +1146,7 @@ Public Class frmIMP_NotesPrefrence
                         goIMP_QueriesSource = New DI5_DAQuery.Queries
 
                         s = tempindarray(iLineNo)
-                        ConnectionSource = New DI5_DB.DataBase(DI5_DB.DBServerType.diMDB, s, "<db-password>", "", "")
+                        ConnectionSource = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, s, "<db-password>", "", "")
                         sNodeName = ConnectionSource.ExecuteScalar(goIMP_QueriesSource.Import_Prefix) & "_"
                         LngDt = ConnectionSource.ExecuteDataset(goIMP_QueriesSource.GetDefaultLanguages(sNodeName, True)).Tables(0).DefaultView
                         If LngDt.Table.Select("Language_Code = '" & gsAppLngCode & "'").Length = 0 Then
@@ -1236,7 +1236,7 @@ Public Class frmIMP_NotesPrefrence
                         Next
 
                         If gbPiSP2 Then
-                            ConnectionSource = New DI5_DB.DataBase(DI5_DB.DBServerType.diMDB, s, "<db-password>", "", "")
+                            ConnectionSource = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, s, "<db-password>", "", "")
                             If IsNotesTblExists(ConnectionSource, goIMP_QueriesSource) Then
                                 ImpNotes(s, sNodeName, ConnectionSource, goIMP_QueriesSource)
                             End If
@@ -1265,7 +1265,7 @@ Public Class frmIMP_NotesPrefrence
                         giIMP_Log_Data = CInt(giIMP_Log_Data + goIMP_ConnectionTarget.ExecuteScalar(goIMP_QueriesTarget.GetIMP_Log_DataValues(False)))
                         goStatusBar.progressBar.Refresh()
                         If gbPiSP2 Then
-                            ConnectionSource = New DI5_DB.DataBase(DI5_DB.DBServerType.diMDB, s, "<db-password>", "", "")
+                            ConnectionSource = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, s, "<db-password>", "", "")
                             If IsAssistantTblExists(ConnectionSource) Then
                                 ImportAssistant(ConnectionSource, goIMP_QueriesSource)
                             End If

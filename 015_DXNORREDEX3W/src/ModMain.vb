@@ -331,13 +331,13 @@ Module ModMain
         Try
             Select Case iSelDBType
                 Case dbType.ACCESS
-                    oDB = New DataBase(DBServerType.ACCESS, sDBName, sPWD, sServer, sUID)
+                    oDB = New DataBase(DBServerType.MsAccess, sDBName, sPWD, sServer, sUID)
                 Case dbType.SQL
-                    oDB = New DataBase(DBServerType.SQL, sDBName, sPWD, sServer, sUID)
+                    oDB = New DataBase(DBServerType.SqlServer, sDBName, sPWD, sServer, sUID)
                 Case dbType.MySQL
                     ' MySQL takes the port joined to the server as "host:port". An empty port
                     ' still adds the colon.
-                    oDB = New DataBase(DBServerType.MySQL, sDBName, sPWD, sServer & ":" & sPort, sUID)
+                    oDB = New DataBase(DBServerType.MySql, sDBName, sPWD, sServer & ":" & sPort, sUID)
                 Case dbType.ORACLE
                     oDB = New DataBase(DBServerType.Oracle, sDBName, sPWD, sServer, sUID)
             End Select

@@ -656,7 +656,7 @@ Friend Module AppGeneral
         Dim sChk As String = ""
         Try
 
-            Dim oCheckDB As New DI5_DB.DataBase(DI5_DB.DBServerType.dbAccess, sSrcFile, DB_PASSWORD, "", "")
+            Dim oCheckDB As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrcFile, DB_PASSWORD, "", "")
             Dim sPrefix As Object = oCheckDB.ExecuteScalar((New DI5_DAQuery.Queries).Import_Prefix()) & "_"
             sChk = "DB_Available_Databases"
             Try
@@ -711,7 +711,7 @@ Friend Module AppGeneral
                 ShowErrorMessage(ex)
             End Try
 
-            goDE_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.dbAccess, gsTempDatabaseFile, DB_PASSWORD, "", "")
+            goDE_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gsTempDatabaseFile, DB_PASSWORD, "", "")
 
             Dim oDR As DataRow
             odvw = goDE_DB.ExecuteDataset(goDE_Queries.DE_GetDatabase).Tables(0).DefaultView

@@ -186,7 +186,7 @@ Public Class frmImport
         End If
 
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        mo_SelectedDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS_2000, sTempFile, "<DATABASE_PASSWORD>", "", "")
+        mo_SelectedDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sTempFile, "<DATABASE_PASSWORD>", "", "")
 
         ' TablePrefix and Language must be set before fillListView, because the query builder uses
         ' them to build its SQL.

@@ -65,12 +65,12 @@ Public Class DI5_RegistryUpdate
         ' Opens both databases and keeps them open in the module fields for UpdateNow. Must run
         ' before UpdateNow, or the connections are Nothing and miVersion stays -1.
         Dim iMyLocalDBVersion As Integer = -1
-        moLocalDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, msTDBName, "<LOCAL_DB_PASSWORD>", "", "")
+        moLocalDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, msTDBName, "<LOCAL_DB_PASSWORD>", "", "")
 
         iMyLocalDBVersion = CType(moLocalDB.ExecuteScalar(moDA_Queries.Get_RegistryVersion(True)), Integer)
 
         'Initialize Online database
-        moOnlineDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MSSQL, OL_DB_NAME, OL_DB_PWD, OL_DB_SERVER, OL_DB_UN)
+        moOnlineDB = New DI5_DB.DataBase(DI5_DB.DBServerType.SqlServer, OL_DB_NAME, OL_DB_PWD, OL_DB_SERVER, OL_DB_UN)
         miVersion = CType(moOnlineDB.ExecuteScalar(moDA_Queries.Get_RegistryVersion(True)), Integer)
 
         ' Strictly greater, so equal versions need no update. A local version ahead of the online

@@ -1,3 +1,4 @@
+Namespace DB_Utils
 ''' <summary>
 ''' Database column name and size; defaults are an empty name and 0.
 ''' </summary>
@@ -12,3 +13,4 @@ Public Class DbColumnInfo
 		Me.ColumnSize = columnSizeValue
 	End Sub
 End Class
+End Namespace
