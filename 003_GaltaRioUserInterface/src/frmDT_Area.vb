@@ -102,10 +102,10 @@ Public Class frmDT_Area
         SetListView(lstVWAreas)
         mePgOperation = PgOperation.ADD
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.dibtn_Save, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.dibtn_Delete, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.dibtn_ExportXML, False)
-            .diMet_ButtonsShow(clsButton.ButtonTypes.dibtn_Refresh, True)
+            .diMet_ButtonsShow(clsButton.ButtonTypes.RefreshRecord_Button, True)
             .diMet_LoadToolBarButtons()
         End With
         trvAreas.Nodes.Clear()
@@ -156,8 +156,8 @@ Public Class frmDT_Area
             If eButtonType <> clsButton.ButtonTypes.dibtn_Identify Then
                 .diprop_Checked(clsButton.ButtonTypes.dibtn_Identify) = False
             End If
-            If eButtonType <> clsButton.ButtonTypes.dibtn_Select Then
-                .diprop_Checked(clsButton.ButtonTypes.dibtn_Select) = False
+            If eButtonType <> clsButton.ButtonTypes.dibtn_SelectToHighlight Then
+                .diprop_Checked(clsButton.ButtonTypes.dibtn_SelectToHighlight) = False
             End If
             If eButtonType <> clsButton.ButtonTypes.dibtn_ClearSelect Then
                 .diprop_Checked(clsButton.ButtonTypes.dibtn_ClearSelect) = False
@@ -220,9 +220,9 @@ Public Class frmDT_Area
                     SetMapDefaut()
                 End If
             Case DI5_ToolBar.DI5_ToolBar.DIToolBar_ButtonLocation.dibtnloc_SelectToHighlight
-                If DI5_ToolBar2.diprop_Checked(clsButton.ButtonTypes.dibtn_Select) Then
+                If DI5_ToolBar2.diprop_Checked(clsButton.ButtonTypes.dibtn_SelectToHighlight) Then
                     eMapFunction = MapFunction.MapSelect
-                    UncheckAllBut(clsButton.ButtonTypes.dibtn_Select)
+                    UncheckAllBut(clsButton.ButtonTypes.dibtn_SelectToHighlight)
                     picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Select_to_highlight.CUR")
                 Else
                     SetMapDefaut()
@@ -401,7 +401,7 @@ Public Class frmDT_Area
     End Sub
     Private Sub cmdAddUpdate_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAddUpdate.Click
         If trvAreas.SelectedNode Is Nothing Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.None)
             Exit Sub
         End If
 
@@ -562,7 +562,7 @@ Public Class frmDT_Area
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim ret As DI5_MessageBox.frmMessage.Msg_Buttons
         ret = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
-        If ret = DI5_MessageBox.frmMessage.Msg_Buttons.BMP_BUTTON_YES Then
+        If ret = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
 
         End If
     End Sub
@@ -642,12 +642,12 @@ Public Class frmDT_Area
 
         If meAreaBy = AreaBy.NAME Then
             If Len(sAreaName) = 0 Then
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.None)
                 txtAreaName.Focus()
                 Exit Function
             End If
             If Len(sAreaId) = 0 Then
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.None)
                 txtAreaID.Focus()
                 Exit Function
             End If
@@ -663,7 +663,7 @@ Public Class frmDT_Area
             iSelNId = NEW_ITEM_NID
         Else
             If miSelNodeId = -1 Then
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.None)
                 Exit Function
             End If
             iParentNId = trvAreas.SelectedNode.Parent.Tag
@@ -839,9 +839,9 @@ Public Class frmDT_Area
         If trvAreas.SelectedNode Is Nothing Then Exit Sub
         If trvAreas.SelectedNode.Tag = -1 Then Exit Sub
         Dim retmsgbox As DI5_MessageBox.frmMessage.Msg_Buttons
-        retmsgbox = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo)
+        retmsgbox = ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.None, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo)
 
-        If retmsgbox = DI5_MessageBox.frmMessage.Msg_Buttons.BMP_BUTTON_YES Then
+        If retmsgbox = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             DeleteAreas(trvAreas.SelectedNode.Tag)
             trvAreas.Nodes.Remove(trvAreas.SelectedNode)
         End If
@@ -985,7 +985,7 @@ Public Class frmDT_Area
     Private Sub SetMappingToolBar(ByVal eBy As AreaBy)
         Dim oLangDom As System.Xml.XmlDocument = GetLanguageFile()
         With DI5_ToolBar2
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.dibar_CtrlMapingBar
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI_MAP
             .diprop_BackColor = Color.White
             .diprop_BigToolBar = False
             .diprop_ShowToolTips = True
@@ -1003,7 +1003,7 @@ Public Class frmDT_Area
             .diMet_ButtonsShow(clsButton.ButtonTypes.dibtn_AutoSynch, False)
             .diMet_ButtonsShow(clsButton.ButtonTypes.dibtn_ControlSettings, False)
             .diMet_ButtonsShow(clsButton.ButtonTypes.dibtn_ControlHelp, False)
-            .diMet_ButtonsText(clsButton.ButtonTypes.dibtn_Select, GetLngStringValue(oLangDom, "SELECT"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.dibtn_SelectToHighlight, GetLngStringValue(oLangDom, "SELECT"))
             .diMet_ButtonsText(clsButton.ButtonTypes.dibtn_FullExtent, GetLngStringValue(oLangDom, "EXTENT"))
             .diMet_ButtonsText(clsButton.ButtonTypes.dibtn_ZoomInbyRect, GetLngStringValue(oLangDom, "ZOOMINRUB"))
             .diMet_ButtonsText(clsButton.ButtonTypes.dibtn_ZoomIn, GetLngStringValue(oLangDom, "ZOOMIN"))
@@ -1511,7 +1511,7 @@ Public Class frmDT_Area
             ElseIf eOperation = PgOperation.ADD Then
                 If bDupExists = True Then
                     'Warn here
-                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly)
+                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.None)
                     Return -1 'Operation Failed
                 Else
                     goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Insert, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal))
@@ -1520,7 +1520,7 @@ Public Class frmDT_Area
             ElseIf eOperation = PgOperation.UPDATE Then
                 If bDupExists = True Then
                     'Warn here
-                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.OkOnly)
+                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.None)
                     Return -1 'Operation Failed
                 Else
                     goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Update, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal))

@@ -78,7 +78,7 @@ Public Class frmDT_AreaMapLayers
 
         With DI5_ToolBar1
             ' Disable the other buttons
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Back, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.tlbBack, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Forward, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.OpenDIDB, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpExcel, False)
@@ -86,7 +86,7 @@ Public Class frmDT_AreaMapLayers
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpWord, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpMIFMID, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpCSV, False)
-            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Help, True)
+            .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.Button_Help, True)
 
             .diMet_LoadToolBarButtons()
         End With
@@ -185,8 +185,8 @@ Public Class frmDT_AreaMapLayers
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         If ShowMsg(MessageStrings.Confirm_to_exit, _
-                        DI5_MessageBox.frmMessage.Msg_IconType.EnuQuestion, _
-                        DI5_MessageBox.frmMessage.Msg_ButtonType.enuYesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.enuYes Then
+                        DI5_MessageBox.frmMessage.Msg_IconType.Question, _
+                        DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             Exit Sub
         End If
     End Sub
@@ -294,13 +294,13 @@ Public Class frmDT_AreaMapLayers
     Private Sub SetToolBar()
         With DI5_ToolBar1
             ' Disable the other buttons
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Back, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.tlbBack, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Forward, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpCSV, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpHTML, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpExcel, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExpMIFMID, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
 
             .diMet_LoadToolBarButtons()
         End With

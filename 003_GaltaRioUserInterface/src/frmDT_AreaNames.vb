@@ -90,9 +90,9 @@ Public Class frmDT_AreaNames
         ' Set button images whenever the form gets focus
         ' This is to handle when the user changes CO or Application theme.
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.COPY_RECORD, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.GA_BUTTON_COPY, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.PASTE_RECORD, False)
-            .diMet_ButtonsShow(clsButton.ButtonTypes.CUT_RECORD, True)
+            .diMet_ButtonsShow(clsButton.ButtonTypes.GA_BUTTON_CUT, True)
             .diMet_LoadToolBarButtons()
         End With
 
@@ -158,7 +158,7 @@ Public Class frmDT_AreaNames
         ' Re-load the form records.
 
         If trvAreas.SelectedNode Is Nothing Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return
         End If
 
@@ -204,7 +204,7 @@ Public Class frmDT_AreaNames
 
         Select Case iButtonLocation
 
-            Case clsButton.ButtonTypes.NEW_RECORD
+            Case clsButton.ButtonTypes.New_button
                 SetNewMode()
                 panelCreateArea.Visible = True
                 Splitter2.Visible = True
@@ -212,11 +212,11 @@ Public Class frmDT_AreaNames
                 SetUpdateMode()
                 panelCreateArea.Visible = True
                 Splitter2.Visible = True
-            Case clsButton.ButtonTypes.SAVE_RECORD
+            Case clsButton.ButtonTypes.Save_button
                 gfrmMain.SaveDTApp()
-            Case clsButton.ButtonTypes.DELETE_RECORD
+            Case clsButton.ButtonTypes.Delete_button
                 SetDelete()
-            Case clsButton.ButtonTypes.INFORMATION
+            Case clsButton.ButtonTypes.Information_button
 
                 If lstVWAreas.SelectedItems.Count > 0 Then
                     odlgInformation = New frmDT_Information
@@ -230,10 +230,10 @@ Public Class frmDT_AreaNames
 
                 End If
 
-            Case clsButton.ButtonTypes.COPY_RECORD
+            Case clsButton.ButtonTypes.GA_BUTTON_COPY
                 ' Disabled this button - navigation bar has finish button
 
-            Case clsButton.ButtonTypes.PRINT
+            Case clsButton.ButtonTypes.Print_button
                 If lstVWAreas.Items.Count = 0 Then
                     Exit Select
                 End If
@@ -241,7 +241,7 @@ Public Class frmDT_AreaNames
                 ExportData.ExportDataValues(CType(lstVWAreas, Object), ExportData.DI5ExportType.PDF, "")
                 Me.Cursor = Cursors.Default
 
-            Case clsButton.ButtonTypes.IMPORT
+            Case clsButton.ButtonTypes.Import_button
                 Try
                     gfrmDTImport.SetCallingForm = Me.Name
                     gfrmDTImport.ShowDialog()
@@ -249,7 +249,7 @@ Public Class frmDT_AreaNames
                 Catch ex As Exception
                     ShowErrorMessage(ex)
                 End Try
-            Case clsButton.ButtonTypes.EXPORT
+            Case clsButton.ButtonTypes.Export_button
 
                 ' export selected areas 
                 If lstVWAreas.Items.Count = 0 Then
@@ -274,7 +274,7 @@ Public Class frmDT_AreaNames
                 End If
                 Me.Cursor = Cursors.Default
                 odlgDI5_Export.Dispose()
-            Case clsButton.ButtonTypes.FIND
+            Case clsButton.ButtonTypes.DIFix_Find_Record
                 FillAreaListView(-1, RemoveQuotes(DI5_ToolBar1.diprop_SearchValue).Replace("[", ""))
         End Select
 
@@ -296,7 +296,7 @@ Public Class frmDT_AreaNames
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.PROMPT_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.YES_NO, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.YES_BUTTON Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
 
@@ -397,14 +397,14 @@ Public Class frmDT_AreaNames
 
         ' Check if we have value in text box holding Area description
         If sAreaName.Trim.Length = 0 Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             txtAreaName.Focus()
             Exit Function
         End If
 
         ' Check if we have value in text box holding Area ID
         If sAreaId.Trim.Length = 0 Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             txtAreaID.Focus()
             Exit Function
         End If
@@ -421,7 +421,7 @@ Public Class frmDT_AreaNames
         Else
             ' Update
             If miSelNodeId = -1 Then
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Function
             End If
 
@@ -671,7 +671,7 @@ Public Class frmDT_AreaNames
             Exit Sub
         End If
 
-        If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.YES_NO, True, Nothing) <> DI5_MessageBox.frmMessage.Msg_Buttons.YES_BUTTON Then
+        If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) <> DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             Exit Sub
         End If
 
@@ -1178,7 +1178,7 @@ Public Class frmDT_AreaNames
             ElseIf eOperation = PgOperation.ADD Then
 
                 If bDup Then
-                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return -1
                 Else
                     ' Duplicate item not found, therefore insert new record and return newly inserted ID
@@ -1191,7 +1191,7 @@ Public Class frmDT_AreaNames
             ElseIf eOperation = PgOperation.UPDATE Then
 
                 If bDup Then
-                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION_ICON, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_ONLY, True, Nothing)
+                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return -1
                 Else
                     ' Duplicate NID not found, therefore update record and return original NID

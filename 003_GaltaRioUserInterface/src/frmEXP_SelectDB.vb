@@ -75,7 +75,7 @@ Public Class frmEXP_SelectDB
 
     Private Sub frmEXP_SelectDB_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' This is the first step, so Finish stays disabled and its handler does nothing.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         uc_DI5_NavigationBar1.diprop_SelectedItem = Me.Name
     End Sub
 
@@ -94,7 +94,7 @@ Public Class frmEXP_SelectDB
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim ResultToClose As DI5_MessageBox.frmMessage.Msg_Buttons
-        ResultToClose = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Yes_No, True, Nothing)
+        ResultToClose = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
         If ResultToClose = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' The process flag is cleared before the tab is removed.
             AppGeneral.gbEXP_StartProcess = False
@@ -250,18 +250,18 @@ Public Class frmEXP_SelectDB
 
     Private Sub EnableDisableToolBar()
         With Me.DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Open) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Cut) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Copy) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Paste) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Undo) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Help) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Map) = False
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties_Enable, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Undo, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Help, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Map, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub

@@ -61,8 +61,8 @@ Public Class frmMDO_Select
         Call SetSelection()
 
         ' Next and Goto are disabled again each time the form is activated.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnNext) = False
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnGoto) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GOTO_BUTTON) = False
 
         mbFormLoad = True
 
@@ -90,8 +90,8 @@ Public Class frmMDO_Select
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         If ShowMsg(MessageStrings.Confirm_to_exit, _
-                   Msg_IconType.msg_Icon_Exclamation, _
-                   Msg_ButtonType.msg_ButtonYesNo, True, Nothing) = Msg_Buttons.msg_Button_Yes Then
+                   Msg_IconType.Warning, _
+                   Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
 
             'Close the application without saving.
             CancelApplication()
@@ -201,18 +201,18 @@ Public Class frmMDO_Select
 
         With Me.DI5_ToolBar1
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnContentClassDetails) = False 'Disabled
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnContentClassSummary) = False  'Disabled
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnContentList) = False  'Disabled
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnCopy) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnCut) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnFind) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnHelp) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnNew) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnPaste) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnPrint) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnRedo) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnDelete) = False
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnContentClassDetails, False) 'Disabled
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnContentClassSummary, False)  'Disabled
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnContentList, False)  'Disabled
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Find_Record, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnhelp, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnRedo, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
             ' Buttons are loaded after all the enable flags have been set.
             .diMet_LoadToolBarButtons()
 
@@ -277,7 +277,7 @@ Public Class frmMDO_Select
 
         ' Without a selected file, the user is warned and the wizard stays on this step.
         If DI5_SelectionList.diprop_GetSelectedItems = "" Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.msg_Icon_Exclamation, Msg_ButtonType.msg_ButtonYesNo, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.Warning, Msg_ButtonType.YesNo, True, Nothing)
             Return False
         End If
 
@@ -298,7 +298,7 @@ Public Class frmMDO_Select
         gMD_TempDatabasePath = gsFldrTemp + "\MD_Temp.tpl"
 
         If Not AppGeneral2.IsDevInfo5Database(gMD_SrcDatabasePath) Then
-            ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.msg_Icon_Exclamation, Msg_ButtonType.msg_ButtonOK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
 

@@ -235,7 +235,7 @@ Partial Public Class frmMap_Area
         oDataView = goMap_DB.ExtractDataView(sQuery)
 
         If oDataView.Count > 0 Then
-            If DisplayPrompt Then ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+            If DisplayPrompt Then ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
             oDataView = Nothing
             Return False
         End If
@@ -282,7 +282,7 @@ Partial Public Class frmMap_Area
             Case 2 'Set AreaName
                 'validation to check blank value
                 If e.Row.Cells(2).Text.Trim = "" Then
-                    ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     e.Cancel = True
                 Else
 
@@ -296,7 +296,7 @@ Partial Public Class frmMap_Area
 
                 'validation to check blank value
                 If e.Row.Cells(3).Text.Trim = "" Then
-                    ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     e.Cancel = True
                 Else
 
@@ -309,7 +309,7 @@ Partial Public Class frmMap_Area
                 ' A negative LayerNId means the row has no layer, so there is no layer name to
                 ' rename.
                 If (e.Row.Cells(1).Text.StartsWith("-") Or e.Row.Cells(4).Text.Trim = "") Then
-                    ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     e.Cancel = True
                 Else
                     'Validate File Name column
@@ -323,7 +323,7 @@ Partial Public Class frmMap_Area
 
                     If oDataView.Count > 0 Then
                         'Display duplicate message
-                        ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                        ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                         e.Cancel = True
                     Else
                         ' The stored name is passed through MakeValidFileName, so it can
@@ -347,7 +347,7 @@ Partial Public Class frmMap_Area
                         If IsDate(e.Row.Cells(7).Value) Then
                             'Start Date is less than the end date
                             If CDate(e.Row.Cells(6).Value) > CDate(e.Row.Cells(7).Value) Then
-                                ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                                ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                                 e.Row.Cells(6).Selected = True
                                 Exit Sub
                             End If
@@ -379,7 +379,7 @@ Partial Public Class frmMap_Area
                         If IsDate(e.Row.Cells(6).Value) Then
                             'End Date is greater than the start date
                             If CDate(e.Row.Cells(6).Value) > CDate(e.Row.Cells(7).Value) Then
-                                ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.ErrorIcon, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                                ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                                 e.Row.Cells(7).Selected = True
                                 Exit Sub
                             End If
@@ -461,7 +461,7 @@ Partial Public Class frmMap_Area
                 If ugMapFile.Selected.Rows.Count > 0 Then
 
                     ' Confirm deletion
-                    If ShowMsg(MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.QuestionIcon, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.IDYES Then
+                    If ShowMsg(MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
 
                         Dim iAreaNId As Integer
                         Dim iLayerNId As Integer
@@ -540,45 +540,45 @@ Partial Public Class frmMap_Area
     ''' </summary>
     Private Sub ResetMapActionButton()
 
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Pointer) = False
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Zoom_Rect) = False
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Zoom_In_Once) = False
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Zoom_Out_Once) = False
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Pan) = False
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Info) = False
-        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Select_Shape) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_PointerMode) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify) = False
+        DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_SelectToHighlight) = False
 
         Select Case meMapAction
 
             Case MapAction.Pointer
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Pointer) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_PointerMode) = True
                 picMap.Cursor = Cursors.Default
 
             Case MapAction.ZoomToRectangle
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Zoom_Rect) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect) = True
                 picMap.Cursor = New Cursor(gsFldrImages & "\Zoom_rubber.CUR")
 
             Case MapAction.ZoomIn
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Zoom_In_Once) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn) = True
                 picMap.Cursor = New Cursor(gsFldrImages & "\Zoom_in.CUR")
 
             Case MapAction.ZoomOut
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Zoom_Out_Once) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut) = True
                 picMap.Cursor = New Cursor(gsFldrImages & "\Zoom_out.CUR")
 
             Case MapAction.Pan
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Pan) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan) = True
                 picMap.Cursor = New Cursor(gsFldrImages & "\pan_up.cur")
 
             Case MapAction.Info
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Info) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify) = True
                 picMap.Cursor = New Cursor(gsFldrImages & "\Information.CUR")
                 ' This replaces the Information cursor just loaded, so Info mode shows the
                 ' default cursor.
                 picMap.Cursor = Cursors.Default
 
             Case MapAction.SelectShape
-                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Bt_Select_Shape) = True
+                DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_SelectToHighlight) = True
                 picMap.Cursor = New Cursor(gsFldrImages & "\Select_to_highlight.CUR")
 
         End Select

@@ -33,7 +33,7 @@ Public Class frmSPL_CheckSpelling
 
     Private Sub frmSPL_load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call disableAllToolBarButtons(Me.DI5_ToolBar1)
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.eFinish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         ApplyUserPreferences()
         'Upgrade the color.
         SetControlGradientEffect(PnlToolBarBottom, GRAD_EffectFor.BOTTOM_LINE1)
@@ -93,8 +93,8 @@ Public Class frmSPL_CheckSpelling
 
         Dim lvw As ListView
         Dim oItem As ListViewItem
-        Dim RetValue As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.eQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.eYesNo, True, Nothing)
-        If (RetValue = DI5_MessageBox.frmMessage.Msg_Buttons.eYes) Then
+        Dim RetValue As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        If (RetValue = DI5_MessageBox.frmMessage.Msg_Buttons.Yes) Then
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If
 

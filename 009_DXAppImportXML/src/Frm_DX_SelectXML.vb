@@ -58,7 +58,7 @@ Public Class Frm_DX_SelectXML
             If IsValidXML(asFileNames(asFileNames.Length - 1)) Then
                 gsXMLfilePath = DI5_SelectionList1.diprop_GetFilenameWithPath
             Else
-                showMsg(geMessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.msgOK, True, Nothing)
+                showMsg(geMessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 DI5_SelectionList1.diprop_ClearSelectedItems = True
                 gsXMLfilePath = ""
             End If
@@ -136,7 +136,7 @@ Public Class Frm_DX_SelectXML
                 ' with the temporary paths.
                 gsXMLfilePath = DI5_SelectionList1.diprop_GetFilenameWithPath
             Else
-                showMsg(geMessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.msgOK, True, Nothing)
+                showMsg(geMessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 DI5_SelectionList1.diprop_ClearSelectedItems = True
                 gsXMLfilePath = ""
                 ' One invalid file clears the whole selection and stops the check before anything
@@ -359,7 +359,7 @@ Public Class Frm_DX_SelectXML
         setSelectionList(Nothing, DI5_SelectionList1)
 
         makeNavigationCombo(uc_DI5_NavigationBar1)
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
     End Sub
 

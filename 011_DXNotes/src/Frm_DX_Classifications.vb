@@ -53,7 +53,7 @@ Public Class Frm_DX_Classifications
         SetToolBar()
         AppGeneral2.SetControlGradientEffect(Me.pnlbottombar, AppGeneral2.GRAD_EffectFor.BOTTOM_LINE1)
         ' Finish stays disabled on this step of the wizard.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BTN_FINISH) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar1.DI_ToolBar_Button_Clicked
@@ -121,9 +121,9 @@ Public Class Frm_DX_Classifications
     End Sub
     Private Sub ToolDelete()
         Dim dlgResult As Integer
-        dlgResult = AppGeneral.showMsg(AppGeneral.geMessageStrings.CONFIRM_TO_DELETE, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Yes_No, True, Nothing)
+        dlgResult = AppGeneral.showMsg(AppGeneral.geMessageStrings.CONFIRM_TO_DELETE, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
         ' Answering Yes turns off mbShowConfMsg.
-        If dlgResult = frmMessage.Msg_Buttons.Msg_Button1 Then
+        If dlgResult = frmMessage.Msg_Buttons.Yes Then
             mbShowConfMsg = False
         End If
     End Sub
@@ -286,9 +286,9 @@ Public Class Frm_DX_Classifications
             End If
 
             Dim dlgResult As Integer
-            dlgResult = AppGeneral.showMsg(AppGeneral.geMessageStrings.CONFIRM_TO_DELETE, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Yes_No, True, Nothing)
+            dlgResult = AppGeneral.showMsg(AppGeneral.geMessageStrings.CONFIRM_TO_DELETE, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-            If dlgResult = frmMessage.Msg_Buttons.Msg_Button1 Then
+            If dlgResult = frmMessage.Msg_Buttons.Yes Then
                 Dim sCNIDSToBeDeleted As String = ""
                 Dim i As Integer = 0
                 Try
@@ -382,7 +382,7 @@ Public Class Frm_DX_Classifications
 
     Private Sub UltraGridInd_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles UltraGridInd.AfterRowUpdate
         If e.Row.Cells(1).Text.Trim.Length = 0 Then
-            AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
 
@@ -402,7 +402,7 @@ Public Class Frm_DX_Classifications
             Return False
         Else
             If e.Row.Cells(iCol).Text.Trim.Length = 0 And e.Row.Cells(iCol).Text.Length > 0 Then
-                AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 e.Cancel = True
                 e.Row.Selected = True
                 e.Row.Activated = True
@@ -419,7 +419,7 @@ Public Class Frm_DX_Classifications
         oRows = oDS.Tables(0).Select(e.Row.Cells(iCol).Column.ToString & "='" & RemoveQuotes(e.Row.Cells(iCol).Text) & "'")
 
         If oRows.Length >= 1 Then
-            AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Icon_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             e.Cancel = True
             e.Row.Selected = True
             e.Row.Activated = True
@@ -433,26 +433,26 @@ Public Class Frm_DX_Classifications
 
         With DI5_ToolBar1
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Vertical
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_ADD, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_SAVE, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
 
             If geDBLocation = DBLocation.offline Then
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_SAVE, True)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
             End If
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_DELETE, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, True)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_CUT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_COPY, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_RESET, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_EDIT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_VIEW_INFORMATION, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_EXPORT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_IMPORT, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_DELETE_Classification, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BTN_LOAD_CLASSIFICATIONS, False)
 

@@ -62,7 +62,7 @@ Public Class frmIMP_IndMatch
         setCount()
         ' Finish stays disabled on this step; the user leaves only through Next, Previous, form
         ' selection or Cancel.
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
     Private Sub BtnApply_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnApply.Click
         If Me.cmbAvalablelist.Text.Length = 0 Then
@@ -133,7 +133,7 @@ Public Class frmIMP_IndMatch
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         ' Exit only after the user confirms with Yes.
-        If AppGeneral.ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.MsgIcon_Question, Msg_ButtonType.MsgButton_YesNo, True, Nothing) = Msg_Buttons.Button_Yes Then
+        If AppGeneral.ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
             AppGeneral.CancelApplication()
         End If
     End Sub

@@ -111,7 +111,7 @@ Public Class frmIMP_Process
                     End If
                 Catch ex As Exception
                     Me.Cursor = Cursors.Default
-                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, Msg_IconType.MsgIcon_Exclamation, Msg_ButtonType.MsgButton_OK, True, Nothing)
+                    AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                     Exit Sub
                 End Try
 
@@ -184,7 +184,7 @@ Public Class frmIMP_Process
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 
         ' Resources are released only when the user confirms with Yes.
-        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, Msg_IconType.MsgIcon_Critical, Msg_ButtonType.MsgButton_YesNo, True, Nothing) = Msg_Buttons.Button_Yes Then
+        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, Msg_IconType.Error, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
 
             ' To release the resources if user click cancel button
             AppGeneral.CancelApplication()
@@ -226,7 +226,7 @@ Public Class frmIMP_Process
         AppGeneral.SetToolBarText(xnlLang, DI5_ToolBar1)
 
         ' Finish is enabled because this is the last step.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = True
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         uc_DI5_NavigationBar1.diprop_SetForms = AppGeneral.ArrayFormsName
 
         ' Set Navigationbar Text
@@ -247,9 +247,9 @@ Public Class frmIMP_Process
     Sub setToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.ImportBar
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save) = True
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
 
             ' Reflect the Property changes at run Time
             .diMet_LoadToolBarButtons()

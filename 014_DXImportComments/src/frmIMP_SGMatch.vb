@@ -90,7 +90,7 @@ Public Class frmIMP_SGMatch
         FormatList()
 
         'Some how disable the save as button. [using tool bar seems to enable it by default!]
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.SaveAs) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
     End Sub
 
@@ -111,7 +111,7 @@ Public Class frmIMP_SGMatch
         ' ask to confirm cancel 
         Select Case AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit)
             ' Only Yes ends the application. Any other answer leaves the form as it was.
-            Case DI5_MessageBox.frmMessage.Msg_Buttons.Button_Yes
+            Case DI5_MessageBox.frmMessage.Msg_Buttons.Yes
                 'yes so exit
                 CancelApplication()
         End Select

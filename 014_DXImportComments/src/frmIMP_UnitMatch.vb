@@ -84,7 +84,7 @@ Public Class frmIMP_UnitMatch
 		FormatList()
 		setCount()
 		' This step never finishes the wizard, so Finish stays disabled.
-		uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+		uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 	End Sub
 
 	Private Sub uc_DI5_NavigationBar1_DINav_Next_Clicked() Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
@@ -99,7 +99,7 @@ Public Class frmIMP_UnitMatch
 
 	Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 
-		If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Type_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Type_YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.VbYes Then
+		If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
 			CancelApplication()
 		End If
 

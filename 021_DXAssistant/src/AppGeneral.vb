@@ -341,7 +341,7 @@ Module AppGeneral
             ' Both the Data Admin path and the user interface path are needed. Without either one
             ' the application stops before any form is loaded.
             If gsDAAppPath = "" Or gsDI5Path = "" Then
-                ShowMsg(geMessageStrings.PATH_NOT_FOUND, Msg_IconType.Ico_Information, Msg_ButtonType.Btn_OK)
+                ShowMsg(geMessageStrings.PATH_NOT_FOUND, Msg_IconType.Information, Msg_ButtonType.OK)
                 Exit Sub
             End If
 
@@ -594,11 +594,11 @@ Module AppGeneral
 
             .dimet_SetCaptions(DI5_SelListCaptionFor.RemoveAllButton, _
                                 GetLngStringValue(oXML, "REMOVEALL"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.RemoveButton, _
+            .dimet_SetCaptions(DI5_SelListCaptionFor.RemoveHighlighted, _
                                 GetLngStringValue(oXML, "REMOVEHIGHLIGHTED"))
             .dimet_SetCaptions(DI5_SelListCaptionFor.SelectAllButton, _
                                 GetLngStringValue(oXML, "SELECTALL"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.SelectButton, _
+            .dimet_SetCaptions(DI5_SelListCaptionFor.SelectHighlighted, _
                                 GetLngStringValue(oXML, "SELECTHIGHLIGHTED"))
             .SetListsLayout()
         End With
@@ -609,20 +609,20 @@ Module AppGeneral
 
         With oUC_DI5_ToolBar
 
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Big
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
 
-            .diMet_ButtonsShow(ButtonTypes.tlbSearch, True)
+            .diMet_ButtonsShow(ButtonTypes.Search_button, True)
 
-            .diMet_ButtonsText(ButtonTypes.tlbTBNew, GetLngStringValue(oXML, "New"))
-            .diMet_ButtonsText(ButtonTypes.tlbTBEdit, GetLngStringValue(oXML, "EDIT"))
-            .diMet_ButtonsText(ButtonTypes.tlbTBDelete, GetLngStringValue(oXML, "Delete"))
-            .diMet_ButtonsText(ButtonTypes.tlbTBSave, GetLngStringValue(oXML, "SAVE"))
+            .diMet_ButtonsText(ButtonTypes.New_button, GetLngStringValue(oXML, "New"))
+            .diMet_ButtonsText(ButtonTypes.Edit_button, GetLngStringValue(oXML, "EDIT"))
+            .diMet_ButtonsText(ButtonTypes.Delete_button, GetLngStringValue(oXML, "Delete"))
+            .diMet_ButtonsText(ButtonTypes.Save_button, GetLngStringValue(oXML, "SAVE"))
             .diMet_ButtonsText(ButtonTypes.tlbTBhelp, GetLngStringValue(oXML, "Information"))
             .diMet_ButtonsText(ButtonTypes.tlbTBMove, GetLngStringValue(oXML, "Sort"))
             .diMet_ButtonsText(ButtonTypes.tlbTBprint, GetLngStringValue(oXML, "Print"))
-            .diMet_ButtonsText(ButtonTypes.tlbTBImport, GetLngStringValue(oXML, "Import"))
-            .diMet_ButtonsText(ButtonTypes.tlbTBExport, GetLngStringValue(oXML, "Export"))
-            .diMet_ButtonsText(ButtonTypes.tlbSearch, GetLngStringValue(oXML, "SEARCH"))
+            .diMet_ButtonsText(ButtonTypes.Import_button, GetLngStringValue(oXML, "Import"))
+            .diMet_ButtonsText(ButtonTypes.Export_button, GetLngStringValue(oXML, "Export"))
+            .diMet_ButtonsText(ButtonTypes.Search_button, GetLngStringValue(oXML, "SEARCH"))
             .diMet_ButtonsText(ButtonTypes.tlbTBShift, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
 
             .diprop_ShowToolTips = True
@@ -756,21 +756,21 @@ Module AppGeneral
     Public Sub DisableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Big
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(ButtonTypes.tlbTBNew, False)
+            .diMet_ButtonsEnable(ButtonTypes.New_button, False)
             ' Save is the only button left enabled.
-            .diMet_ButtonsEnable(ButtonTypes.tlbTBSave, True)
-            .diMet_ButtonsEnable(ButtonTypes.tlbTBEdit, False)
+            .diMet_ButtonsEnable(ButtonTypes.Save_button, True)
+            .diMet_ButtonsEnable(ButtonTypes.Edit_button, False)
             .diMet_ButtonsEnable(ButtonTypes.tlbTBhelp, False)
-            .diMet_ButtonsEnable(ButtonTypes.tlbTBDelete, False)
+            .diMet_ButtonsEnable(ButtonTypes.Delete_button, False)
             .diMet_ButtonsEnable(ButtonTypes.tlbTBprint, False)
             .diMet_ButtonsEnable(ButtonTypes.tlbTBMove, False)
             .diMet_ButtonsEnable(ButtonTypes.tlbTBShift, False)
-            .diMet_ButtonsEnable(ButtonTypes.tlbTBExport, False)
-            .diMet_ButtonsEnable(ButtonTypes.tlbTBImport, False)
-            .diMet_ButtonsEnable(ButtonTypes.tlbReport, False)
-            .diMet_ButtonsEnable(ButtonTypes.tlbSearch, False)
+            .diMet_ButtonsEnable(ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(ButtonTypes.Import_button, False)
+            .diMet_ButtonsEnable(ButtonTypes.btnReport, False)
+            .diMet_ButtonsEnable(ButtonTypes.Search_button, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub
@@ -794,7 +794,7 @@ Module AppGeneral
 
 
         ' When the user answers No, nothing is closed and the function returns the default False.
-        If ShowMsg(geMessageStrings.CONFIRM_TO_EXIT, Msg_IconType.Ico_Question, Msg_ButtonType.Btn_YesNo) = Msg_Buttons.Btn_Yes Then
+        If ShowMsg(geMessageStrings.CONFIRM_TO_EXIT, Msg_IconType.Question, Msg_ButtonType.YesNo) = Msg_Buttons.Yes Then
 
             goFrmMain.Cursor = Cursors.WaitCursor
             CloseDI5UI()
@@ -1323,7 +1323,7 @@ Module AppGeneral
         Dim bRetVal As Boolean = True
 
         If goDE_DB Is Nothing Then
-            ShowMsg(geMessageStrings.SELECT_DATABASE, Msg_IconType.Ico_Information, Msg_ButtonType.Btn_OK)
+            ShowMsg(geMessageStrings.SELECT_DATABASE, Msg_IconType.Information, Msg_ButtonType.OK)
             Return False
         End If
 
@@ -1503,10 +1503,10 @@ Module AppGeneral
     End Sub
 
     Public Sub ShowErrorMessage(ByVal ex As Exception)
-        ShowMsg(geMessageStrings.APPLICATION_ERROR, Msg_IconType.Ico_Critical, Msg_ButtonType.Btn_OK, False, ex)
+        ShowMsg(geMessageStrings.APPLICATION_ERROR, Msg_IconType.Error, Msg_ButtonType.OK, False, ex)
     End Sub
 
-    Public Function ShowMsg(ByVal eMessageString As geMessageStrings, Optional ByVal eIconType As Msg_IconType = Msg_IconType.Ico_Information, Optional ByVal eButtonType As Msg_ButtonType = Msg_ButtonType.Btn_YesNo, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As Msg_Buttons
+    Public Function ShowMsg(ByVal eMessageString As geMessageStrings, Optional ByVal eIconType As Msg_IconType = Msg_IconType.Information, Optional ByVal eButtonType As Msg_ButtonType = Msg_ButtonType.YesNo, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As Msg_Buttons
 
         Dim bShowEmail As Boolean
         Dim oMsgBox As New DI5_MessageBox.frmMessage

@@ -78,7 +78,7 @@ Public Class frmContent
         LoadDevInfoUserInterface()
         goFrmMain.SetToRight()
         ucDI5NavigationBar.diprop_SelectedItem = Name
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnNext) = True
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
         lblTopic.Text = gsTopicName
         lblIndicator.Text = gsIndicatorOrIUS
 
@@ -266,10 +266,10 @@ Public Class frmContent
 
         With udtToolbarObj
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.ttbAssistant
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ttbCancel, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ttbDelete, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, True)
             .diMet_LoadToolBarButtons()
         End With
     End Sub
@@ -309,7 +309,7 @@ Public Class frmContent
         End Try
 
         If bConfirmToDelete Then
-            If ShowMsg(geMessageStrings.CONFIRM_TO_DELETE, Msg_IconType.Mit_Information, Msg_ButtonType.Mbt_YESNO, True, Nothing) = Msg_Buttons.Mb_Yes Then
+            If ShowMsg(geMessageStrings.CONFIRM_TO_DELETE, Msg_IconType.Information, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
                 bCanDelete = True
             Else
                 bCanDelete = False
@@ -519,7 +519,7 @@ Public Class frmContent
 
             ' Only imports ask before overwriting; ordinary saves overwrite without asking.
             If bForImport Then 'this is specially when importing info.
-                If ShowMsg(geMessageStrings.OVERWRITE, Msg_IconType.Mit_Warning, Msg_ButtonType.Mbt_YESNO, True, Nothing) = Msg_Buttons.Mb_Yes Then
+                If ShowMsg(geMessageStrings.OVERWRITE, Msg_IconType.Warning, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
                     bCanSend = True
                 Else
                     bCanSend = False

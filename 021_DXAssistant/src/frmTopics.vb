@@ -33,7 +33,7 @@ Public Class frmTopics
 
     Private Sub Frm_SelectTemplate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.WindowState = FormWindowState.Normal
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnCancel) = True
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = True
         ' All buttons are disabled first, so only the four enabled in SetToolBarButtons are
         ' active.
         AppGeneral.DisableAllToolBarButtons(ucDI5ToolBar)
@@ -66,7 +66,7 @@ Public Class frmTopics
 
         ' Moving forward needs a selected topic; Previous does not check.
         If ucDI5SelectionList.diprop_GetSelectedItems.Length = 0 Then
-            AppGeneral.ShowMsg(AppGeneral.geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Info, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return
         End If
         AppGeneral.FindAndDisplayThisAppForm(AppGeneral.GetNavigationForm(AppGeneral.gsFormsArray, Me.Name, "NEXT"))
@@ -93,7 +93,7 @@ Public Class frmTopics
                 AppGeneral.FindAndDisplayThisAppForm(sFormName)
             Else
                 If ucDI5SelectionList.diprop_GetSelectedItems.Length = 0 Then
-                    AppGeneral.ShowMsg(AppGeneral.geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Info, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    AppGeneral.ShowMsg(AppGeneral.geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     ' Puts the bar back on this step after refusing the change.
                     ucDI5NavigationBar.diprop_SelectedItem = Me.Name
                     Return
@@ -173,7 +173,7 @@ Public Class frmTopics
             ' Reloads even after a failed update so the list matches the database.
             loadTopics()
         Else
-            AppGeneral.ShowMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Info, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
     End Sub
 
@@ -187,7 +187,7 @@ Public Class frmTopics
             AppGeneral.InsertTopicInDB(sTopic, "", "")
             loadTopics()
         Else
-            AppGeneral.ShowMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Info, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            AppGeneral.ShowMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
     End Sub
 
@@ -296,13 +296,13 @@ Public Class frmTopics
     Public Sub SetToolBarButtons()
         With ucDI5ToolBar
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Custom
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.AddNew, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, True)
 
             .diMet_LoadToolBarButtons()
         End With

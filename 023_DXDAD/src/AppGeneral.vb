@@ -142,20 +142,20 @@ Module AppGeneral
     Sub disableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.CW
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.NEW_DOCUMENT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.New_button, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.OPEN_FOLDER, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.SAVE, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.PRINT, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.CUT, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.COPY, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.PASTE, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.PASTE_RECORD, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.EXTRACT, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.EDITSELECTED, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.DELETESELECTED, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.IMPORT, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.EXPORT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Export_button, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub
@@ -290,7 +290,7 @@ Module AppGeneral
             goFrmMain.Cursor = Cursors.WaitCursor
             Application.Exit()
         Else
-            If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.msg_Icon_Question, frmMessage.Msg_ButtonType.msg_btn_YesNo, True) = frmMessage.Msg_Buttons.msg_btn_YES Then
+            If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True) = frmMessage.Msg_Buttons.Yes Then
                 goFrmMain.Cursor = Cursors.WaitCursor
                 Application.Exit()
             End If
@@ -453,13 +453,13 @@ Module AppGeneral
 
     Sub SetSelectionList(ByRef oXML As XmlDocument, ByVal oUC_DI5SelectionList As DI5_SelectionList.DI5_SelectionList)
         With oUC_DI5SelectionList
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DISLIST_AVAILABLE, "Available")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DISLIST_SELECTED, "Selected")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DISLIST_FILES, "Files")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DISLIST_REMOVE_ALL, "Remove all")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DISLIST_REMOVE_HILITED, "Remove highlighted")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DISLIST_SELECT_ALL, "Select all")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.DISLIST_SELECT_HILITED, "Select highlighted")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, "Available")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, "Selected")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FileList, "Files")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, "Remove all")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, "Remove highlighted")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, "Select all")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, "Select highlighted")
             .SetListsLayout()
         End With
     End Sub
@@ -480,7 +480,7 @@ Module AppGeneral
 #Region "error handeling: public"
 
     Sub ShowErrorMessage(ByVal ex As System.Exception)
-        ShowMsg(MessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.msg_Icon_error, frmMessage.Msg_ButtonType.msg_btnRepMail, False, ex)
+        ShowMsg(MessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
 
 #End Region
@@ -488,7 +488,7 @@ Module AppGeneral
 #Region "show message: public"
 
 
-    Function ShowMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As frmMessage.Msg_IconType = frmMessage.Msg_IconType.msg_Icon_None, Optional ByVal eButtonType As frmMessage.Msg_ButtonType = frmMessage.Msg_ButtonType.msg_Btn_OK, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As frmMessage.Msg_Buttons
+    Function ShowMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As frmMessage.Msg_IconType = frmMessage.Msg_IconType.None, Optional ByVal eButtonType As frmMessage.Msg_ButtonType = frmMessage.Msg_ButtonType.OK, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As frmMessage.Msg_Buttons
         Dim objMsgBox As New frmMessage()
         Dim bHasError As Boolean = False
         Dim sCaption As String = ""

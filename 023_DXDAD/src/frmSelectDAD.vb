@@ -24,7 +24,7 @@ Public Class frmSelectDAD
 
     Private Sub Frm_SelectSPSS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Finish stays off because its handler does nothing here.
-        ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = False
+        ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         ucDI5_SelectionList.diprop_Extension = ".htm"
         GetMRU(MRU_KEY.HTML_MRU, cmbFile, True)
         If cmbFile.Text <> "" Then
@@ -71,7 +71,7 @@ Public Class frmSelectDAD
                 ' Going to frmDefault also needs slot 1 to pass SaveAndCheckFilename. The CType
                 ' throws InvalidCastException if that slot holds another form type.
                 If Not CType(oFormsArray(1), frmSelectTemplate).SaveAndCheckFilename(False) Then
-                    ShowMsg(MessageStrings.Select_Database, Msg_IconType.WARNING, Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Select_Database, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                     ucDI5_NavigationBar1.diprop_SelectedItem = Me.Name
                     Exit Sub
                 End If
@@ -91,7 +91,7 @@ Public Class frmSelectDAD
         If gsDADFileName <> (gsDADFilePath & "\" & ucDI5_SelectionList.diprop_GetSelectedItems) Then
             gsDADFileName = gsDADFilePath & "\" & ucDI5_SelectionList.diprop_GetSelectedItems
             If Not File.Exists(gsDADFileName) Then
-                ShowMsg(MessageStrings.Enter_FileName, Msg_IconType.WARNING, Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Enter_FileName, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                 ' On failure the stored file is cleared, so the next call re-checks, and the title
                 ' drops the old name.
                 gsDADFileName = ""
@@ -130,7 +130,7 @@ Public Class frmSelectDAD
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles ucDI5_ToolBar1.DI_ToolBar_Button_Clicked
         Dim sFileNme As String
         Select Case iButtonLocation
-            Case DI5_ToolBar.clsButton.ButtonTypes.INFO
+            Case DI5_ToolBar.clsButton.ButtonTypes.Information_button
                 sFileNme = gsDADFilePath & "\" & mSelectedAVL
                 ' Under Option Strict Off a nonzero Length counts as True, so an empty selection
                 ' shows no info.
@@ -162,7 +162,7 @@ Public Class frmSelectDAD
     End Sub
     Sub SetToolBar(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.INFO, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, True)
             .diMet_LoadToolBarButtons()
         End With
     End Sub
