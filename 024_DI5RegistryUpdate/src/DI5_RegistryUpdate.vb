@@ -45,7 +45,7 @@ Public Class DI5_RegistryUpdate
 
 #Region "Constructor"
     ''' <summary>
-    ''' Only stores the target path; no connection is opened until UpdateRequired runs.
+    ''' Only stores the target path and its password; no connection is opened until UpdateRequired runs.
     ''' </summary>
     Sub New(ByVal sTrgtDb As String, ByVal sTrgtDbPwd As String)
         msTDBName = sTrgtDb
@@ -65,12 +65,12 @@ Public Class DI5_RegistryUpdate
         ' Opens both databases and keeps them open in the module fields for UpdateNow. Must run
         ' before UpdateNow, or the connections are Nothing and miVersion stays -1.
         Dim iMyLocalDBVersion As Integer = -1
-        moLocalDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, msTDBName, "<LOCAL_DB_PASSWORD>", "", "")
+        moLocalDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, msTDBName, msTDBPwd, "", "")
 
         iMyLocalDBVersion = CType(moLocalDB.ExecuteScalar(moDA_Queries.Get_RegistryVersion(True)), Integer)
 
         'Initialize Online database
-        moOnlineDB = New DI5_DB.DataBase(DI5_DB.DBServerType.SqlServer, OL_DB_NAME, OL_DB_PWD, OL_DB_SERVER, OL_DB_UN)
+        moOnlineDB = New DI5_DB.DataBase(DI5_DB.DBServerType.SqlServer, OL_DB_NAME, OL_DB_PWD, OnlineServer(), OL_DB_UN)
         miVersion = CType(moOnlineDB.ExecuteScalar(moDA_Queries.Get_RegistryVersion(True)), Integer)
 
         ' Strictly greater, so equal versions need no update. A local version ahead of the online
@@ -80,6 +80,16 @@ Public Class DI5_RegistryUpdate
         Else : Return False
         End If
 
+    End Function
+
+    ''' <summary>
+    ''' The online server: the host program's setting OL_DB_SERVER (appSettings of its .config),
+    ''' else the constant OL_DB_SERVER.
+    ''' </summary>
+    Private Shared Function OnlineServer() As String
+        Dim sServer As String = System.Configuration.ConfigurationManager.AppSettings("OL_DB_SERVER")
+        If String.IsNullOrEmpty(sServer) Then sServer = OL_DB_SERVER
+        Return sServer
     End Function
 
     ''****************************************************
