@@ -412,7 +412,7 @@ Public Class FrmDE_AddSource
         'create parent
         If bCreateParent Then
             For ai_lan = 0 To prevMeta_Data.Length - 1
-                sMeta_Data = AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.INSERT_SOURCE, sPublisherName, "", "", GetGUID().ToUpper(), 0, -1, "_" & prevMeta_Data(ai_lan))
+                sMeta_Data = AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, sPublisherName, "", "", GetGUID().ToUpper(), 0, -1, "_" & prevMeta_Data(ai_lan))
                 AppGeneral.goDE_DB.ExecuteNonQuery(sMeta_Data)
             Next
             ' Read the parent's node id here, straight after the publisher inserts and before any
@@ -425,7 +425,7 @@ Public Class FrmDE_AddSource
             ' new text through Update_Node_Text.
             If Not bNew Then
                 For a = 0 To prevMeta_Data.Length - 1
-                    sMeta_Data = AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.UPDATE_SOURCE, "", sPublisherName, "", "", nParentNId, -1, "_" & prevMeta_Data(a))
+                    sMeta_Data = AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Update, "", sPublisherName, "", "", nParentNId, -1, "_" & prevMeta_Data(a))
                     AppGeneral.goDE_DB.ExecuteNonQuery(sMeta_Data)
                 Next
                 ' > If the publisher is to be updated, then we should update it
@@ -439,12 +439,12 @@ Public Class FrmDE_AddSource
         If nSourceNId = -1 Then ' > -1 == false; Publisher does not exist. Add it.
             If bNew Then
                 For ai_lan = 0 To prevMeta_Data.Length - 1
-                    sMeta_Data = AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.INSERT_SOURCE, sPublisherName, sSrcName, "", GetGUID().ToUpper(), nParentNId, -1, "_" & prevMeta_Data(ai_lan))
+                    sMeta_Data = AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, sPublisherName, sSrcName, "", GetGUID().ToUpper(), nParentNId, -1, "_" & prevMeta_Data(ai_lan))
                     AppGeneral.goDE_DB.ExecuteNonQuery(sMeta_Data)
                 Next
             Else
                 For ai_lan = 0 To prevMeta_Data.Length - 1
-                    sMeta_Data = AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.UPDATE_SOURCE, sPublisherName, sSrcName, "", GetGUID().ToUpper(), CInt(Me.m_CurrentTag), -1, "_" & prevMeta_Data(ai_lan))
+                    sMeta_Data = AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Update, sPublisherName, sSrcName, "", GetGUID().ToUpper(), CInt(Me.m_CurrentTag), -1, "_" & prevMeta_Data(ai_lan))
                     AppGeneral.goDE_DB.ExecuteNonQuery(sMeta_Data)
                 Next
             End If

@@ -488,7 +488,7 @@ Partial Public Class FrmDE_DataEntry
                     sChangedDataNids &= "," & drResult(0).ToString
                 End If
 
-                sQuery = AppGeneral.goDE_Queries.Save_Data(DI5_DAQuery.Queries.QueryType.Upd, _
+                sQuery = AppGeneral.goDE_Queries.Save_Data(DI5_DAQuery.Queries.QueryType.Update, _
                                                             sIUSid, _
                                                             sTimeId, _
                                                             sAreaID, _
@@ -506,7 +506,7 @@ Partial Public Class FrmDE_DataEntry
             Else
                 AppGeneral2.TruncateTransactionLog()
 
-                sQuery = AppGeneral.goDE_Queries.Save_Data(DI5_DAQuery.Queries.QueryType.Add, _
+                sQuery = AppGeneral.goDE_Queries.Save_Data(DI5_DAQuery.Queries.QueryType.Insert, _
                                                 sIUSid, _
                                                 sTimeId, _
                                                 sAreaID, _

@@ -191,7 +191,7 @@ Partial Public Class FrmDE_DataEntry
                                             If dtTemp.Rows.Count > 0 Then
                                                 strValue = dtTemp.Rows(0).Item(0)
                                             Else
-                                                AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_InsertUpdate_Time(DI5_DAQuery.Queries.QueryType.AddNew, RemoveQuotes(strArea), ""))
+                                                AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_InsertUpdate_Time(DI5_DAQuery.Queries.QueryType.Insert, RemoveQuotes(strArea), ""))
                                                 strValue = AppGeneral.goDE_DB.ExecuteScalar("SELECT @@IDENTITY")
                                                 Call TruncateTransactionLog()
                                             End If
@@ -330,7 +330,7 @@ Partial Public Class FrmDE_DataEntry
                                                     Else
 
                                                         AppGeneral.goDE_DB.ExecuteNonQuery(
-                                                        AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.AddNew,
+                                                        AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert,
                                                         strSourceSplit(0),
                                                          strSourceSplit(1),
                                                          "",
@@ -346,7 +346,7 @@ Partial Public Class FrmDE_DataEntry
                                                     dtTemp.Dispose()
                                                     dtTemp = Nothing
                                                     AppGeneral.goDE_DB.ExecuteNonQuery(
-                                                    AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.AddNew,
+                                                    AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert,
                                                   strSourceSplit(0),
                                                   strArea,
                                                   "",
@@ -369,12 +369,12 @@ Partial Public Class FrmDE_DataEntry
                                                     Else
                                                         'We need not bother about HID and UHID as they are not required at this stage.
 
-                                                        AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.AddNew, "Global", "", "", GetGUID().ToUpper(), 0, -1, ""))
+                                                        AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "", "", GetGUID().ToUpper(), 0, -1, ""))
                                                         strSubjectID = AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT @@IDENTITY")
 
                                                     End If ' Parent Subjec ID
 
-                                                    AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.AddNew, "Global", "Global_" & strArea, "", GetGUID().ToUpper(), strSubjectID, -1, ""))
+                                                    AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "Global_" & strArea, "", GetGUID().ToUpper(), strSubjectID, -1, ""))
 
                                                     dtTemp.Dispose()
                                                     dtTemp = Nothing

@@ -498,7 +498,7 @@ Public Class frmDT_SG_Val
         End If
 
         ' New values always get a fresh GUID as their GID and are inserted as non-global.
-        goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.DB_INSERT, sSubValCon, GetGUID(), False, _
+        goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.Insert, sSubValCon, GetGUID(), False, _
             iAgeNid, iSexNID, iLocationNid, iOthersNid, "", ""))
     End Sub
 
@@ -1050,12 +1050,12 @@ Public Class frmDT_SG_Val
         ' copy is global and the incoming one is not: keep the local copy. It does not exist:
         ' insert it.
         If bVarExists And (bDestglobal = False Or bGlobal = True) Then
-            goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.DB_UPDATE, RemoveQuotes(sSGVName), sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
+            goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.Update, RemoveQuotes(sSGVName), sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
         ElseIf bVarExists And bDestglobal = True And bGlobal = False Then
             'Do nothing
         ElseIf bVarExists = False Then
 
-            goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.DB_INSERT, RemoveQuotes(sSGVName), sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
+            goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.Insert, RemoveQuotes(sSGVName), sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
 
             ' This must run right after the insert, because @@IDENTITY returns the last
             ' identity value generated. The new NID is then used for the icon import below.

@@ -74,14 +74,14 @@ Module Import_LookIn
 
         If bExists And (Not bindgGlobal Or bGlobal) Then
             'update indicator  
-            TargetDB.ExecuteNonQuery(TargetQurey.DB_InsertUpdate_Indicator(DI5_DAQuery.Queries.QueryType.UPDATE, sIndName, sIndGID, sIndInfo, bGlobal, "Indicator_NId", CStr(iIndNId)))
+            TargetDB.ExecuteNonQuery(TargetQurey.DB_InsertUpdate_Indicator(DI5_DAQuery.Queries.QueryType.Update, sIndName, sIndGID, sIndInfo, bGlobal, "Indicator_NId", CStr(iIndNId)))
         ElseIf bExists And bindgGlobal And Not bGlobal Then
 
             'This condition is just to skip the part
         ElseIf Not bExists Then 'first time
 
             'insert indicator
-            TargetDB.ExecuteNonQuery(TargetQurey.DB_InsertUpdate_Indicator(DI5_DAQuery.Queries.QueryType.NEW1, sIndName, sIndGID, sIndInfo, bGlobal, "", ""))
+            TargetDB.ExecuteNonQuery(TargetQurey.DB_InsertUpdate_Indicator(DI5_DAQuery.Queries.QueryType.Insert, sIndName, sIndGID, sIndInfo, bGlobal, "", ""))
 
             'get added indicator's id
             iIndNId = CInt(TargetDB.ExecuteScalar("SELECT @@IDENTITY"))
@@ -167,14 +167,14 @@ Module Import_LookIn
         If bExists And (Not bUnitGlobal Or bGlobal) Then
 
             'update Unit
-            TargetDB.ExecuteNonQuery(TargetQurey.DB_InsertUpdate_Unit(DI5_DAQuery.Queries.QueryType.UPDATE, sUnitName, sUnitGID, bGlobal, "Cstr(Unit_NId)", CStr(iRetVal)))
+            TargetDB.ExecuteNonQuery(TargetQurey.DB_InsertUpdate_Unit(DI5_DAQuery.Queries.QueryType.Update, sUnitName, sUnitGID, bGlobal, "Cstr(Unit_NId)", CStr(iRetVal)))
 
         ElseIf bExists And bUnitGlobal And Not bGlobal Then
             'to add new detail element
 
         ElseIf Not bExists Then
             'insert Unit
-            TargetDB.ExecuteNonQuery(TargetQurey.DB_InsertUpdate_Unit(DI5_DAQuery.Queries.QueryType.NEW1, sUnitName, sUnitGID, bGlobal, "", ""))
+            TargetDB.ExecuteNonQuery(TargetQurey.DB_InsertUpdate_Unit(DI5_DAQuery.Queries.QueryType.Insert, sUnitName, sUnitGID, bGlobal, "", ""))
 
             'get added Unit's id
             iRetVal = CInt(TargetDB.ExecuteScalar("SELECT @@IDENTITY"))
@@ -233,14 +233,14 @@ Module Import_LookIn
 
         If bExists And (Not bSubGroupGlobal Or bGlobal) Then
             'update SubGroup
-            oDB.ExecuteNonQuery(oDQry.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.UPDATE, AppGeneral2.RemoveQuotes(sSubName), sSubGID, bGlobal, iSubGroupType, "Cstr(Subgroup_NId)", CStr(iRetVal)))
+            oDB.ExecuteNonQuery(oDQry.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.Update, AppGeneral2.RemoveQuotes(sSubName), sSubGID, bGlobal, iSubGroupType, "Cstr(Subgroup_NId)", CStr(iRetVal)))
 
         ElseIf bExists And bSubGroupGlobal And Not bGlobal Then
 
             'to add new detail element
         ElseIf Not bExists Then 'first time
             'insert SubGroup
-            oDB.ExecuteNonQuery(oDQry.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.NEW1, AppGeneral2.RemoveQuotes(sSubName), sSubGID, bGlobal, iSubGroupType, "", ""))
+            oDB.ExecuteNonQuery(oDQry.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.Insert, AppGeneral2.RemoveQuotes(sSubName), sSubGID, bGlobal, iSubGroupType, "", ""))
 
             'get added SubGroup id
             iSubGroupNId = CInt(oDB.ExecuteScalar("SELECT @@IDENTITY"))
@@ -338,12 +338,12 @@ Module Import_LookIn
 
         If bExists And (Not bSubgroup_Val_Global Or bGlobal) Then
             'update Subgroup_Val
-            oDt_SrcDb.ExecuteNonQuery(moDA_SrcQueries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.UPDATE, sSGVName, sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
+            oDt_SrcDb.ExecuteNonQuery(moDA_SrcQueries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.Update, sSGVName, sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
         ElseIf bExists And bSubgroup_Val_Global And Not bGlobal Then
             'to add new detail element
         ElseIf Not bExists Then 'first time
             'insert Subgroup_Val
-            oDt_SrcDb.ExecuteNonQuery(moDA_SrcQueries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.NEW1, sSGVName, sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
+            oDt_SrcDb.ExecuteNonQuery(moDA_SrcQueries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.Insert, sSGVName, sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
 
             'get added Subgroup_Val id
             iSubgroup_Val_NId = CInt(oDt_SrcDb.ExecuteScalar("SELECT @@IDENTITY"))

@@ -542,10 +542,10 @@ Public Class frmDT_AreaBlocks
 
 			If eOperation = PgOperation.ANY Then
 				If bDuplicate Then
-					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.UpdateData, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
+					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.Update, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
 					Return iAreaNId
 				Else
-					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.InsertData, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
+					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.Insert, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
 					' @@IDENTITY reads the last identity value generated on this connection.
 					' It must follow the insert with no other insert in between.
 					Return goDT_DB.ExecuteScalar("SELECT @@IDENTITY")
@@ -555,7 +555,7 @@ Public Class frmDT_AreaBlocks
 					ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OKButton, True, Nothing)
 					Return -1
 				Else
-					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.InsertData, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
+					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.Insert, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
 					Return goDT_DB.ExecuteScalar("SELECT @@IDENTITY")
 				End If
 
@@ -564,7 +564,7 @@ Public Class frmDT_AreaBlocks
 					ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OKButton, True, Nothing)
 					Return -1
 				Else
-					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.UpdateData, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
+					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.Update, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
 					Return iAreaNId
 				End If
 			End If

@@ -1164,12 +1164,12 @@ Public Class frmDT_AreaNames
             If eOperation = PgOperation.ANY Then
                 If bDup Then
                     ' Duplicate item found therefore update record just in case values are different
-                    goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.UPDATE, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
+                    goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Update, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
                     CreateArea = iAreaNId
 
                 Else
                     ' Duplicate item not found, therefore insert new record and return newly inserted ID
-                    goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.INSERT, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
+                    goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Insert, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
                     ' Get new NID
                     iAreaNId = CInt(goDT_DB.ExecuteScalar("SELECT @@IDENTITY"))
                     CreateArea = iAreaNId
@@ -1182,7 +1182,7 @@ Public Class frmDT_AreaNames
                     Return -1
                 Else
                     ' Duplicate item not found, therefore insert new record and return newly inserted ID
-                    goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.INSERT, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
+                    goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Insert, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
                     ' Get new NID
                     iAreaNId = CInt(goDT_DB.ExecuteScalar("SELECT @@IDENTITY"))
                     CreateArea = iAreaNId
@@ -1195,7 +1195,7 @@ Public Class frmDT_AreaNames
                     Return -1
                 Else
                     ' Duplicate NID not found, therefore update record and return original NID
-                    goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.UPDATE, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
+                    goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Update, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
                     CreateArea = iAreaNId
                 End If
 

@@ -194,11 +194,11 @@ Public Class frmDT_IUS_MinMax
             Me.SuspendLayout()
             moDS_IUS = New DataSet()
             If sItmSort.Length > 0 Then
-                moDA_IUS = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_IUSInfo_Ids("", DI5_DAQuery.Queries.LightHeavy.Lite, "", sItmSort), AppGeneral.goDT_DB.GetConnection)
+                moDA_IUS = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_IUSInfo_Ids("", DI5_DAQuery.Queries.LightHeavy.Light, "", sItmSort), AppGeneral.goDT_DB.GetConnection)
             ElseIf sSearch.Length > 0 Then
-                moDA_IUS = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_IUSInfo_Ids("", DI5_DAQuery.Queries.LightHeavy.Lite, sSearch, ""), AppGeneral.goDT_DB.GetConnection)
+                moDA_IUS = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_IUSInfo_Ids("", DI5_DAQuery.Queries.LightHeavy.Light, sSearch, ""), AppGeneral.goDT_DB.GetConnection)
             Else
-                moDA_IUS = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_IUSInfo_Ids("", DI5_DAQuery.Queries.LightHeavy.Lite, "", ""), AppGeneral.goDT_DB.GetConnection)
+                moDA_IUS = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_IUSInfo_Ids("", DI5_DAQuery.Queries.LightHeavy.Light, "", ""), AppGeneral.goDT_DB.GetConnection)
             End If
             moDA_IUS.Fill(moDS_IUS, DATA_SET_TBL_NAME)
        

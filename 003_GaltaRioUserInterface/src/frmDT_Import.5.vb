@@ -122,10 +122,10 @@ Partial Public Class frmDT_Import
             iICType = DI5_DAQuery.Queries.ClassificationType.Goal '1
           Case ForType.Convention
             intStartRow = 3
-            iICType = DI5_DAQuery.Queries.ClassificationType.ConventionResolution '6
+            iICType = DI5_DAQuery.Queries.ClassificationType.Convention '6
           Case ForType.Institution
             intStartRow = 2
-            iICType = DI5_DAQuery.Queries.ClassificationType.Organisation '5
+            iICType = DI5_DAQuery.Queries.ClassificationType.Institution '5
           Case ForType.Theme
             intStartRow = 1
             iICType = DI5_DAQuery.Queries.ClassificationType.Theme '3
@@ -141,9 +141,9 @@ Partial Public Class frmDT_Import
           Case ForType.Goal
             iICType = DI5_DAQuery.Queries.ClassificationType.Goal '1
           Case ForType.Convention
-            iICType = DI5_DAQuery.Queries.ClassificationType.ConventionResolution '6
+            iICType = DI5_DAQuery.Queries.ClassificationType.Convention '6
           Case ForType.Institution
-            iICType = DI5_DAQuery.Queries.ClassificationType.Organisation '5
+            iICType = DI5_DAQuery.Queries.ClassificationType.Institution '5
           Case ForType.Theme
             iICType = DI5_DAQuery.Queries.ClassificationType.Theme '3
         End Select

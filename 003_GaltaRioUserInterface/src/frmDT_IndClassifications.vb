@@ -687,7 +687,7 @@ Public Class frmDT_IndClassifications
 
             If ePgOperation = PgOperation.ADD Then
 
-                goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_IC(DI5_DAQuery.Queries.QueryType.Add, RemoveQuotes(sCFText), ITEM_NOT_CHECKED, GetGUID, NEW_ITEM_NID, -1, False, DI5_DAQuery.Queries.ClassificationType.CF))
+                goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_IC(DI5_DAQuery.Queries.QueryType.Insert, RemoveQuotes(sCFText), ITEM_NOT_CHECKED, GetGUID, NEW_ITEM_NID, -1, False, DI5_DAQuery.Queries.ClassificationType.CF))
                 Return goDT_DB.ExecuteScalar("SELECT @@IDENTITY")
             ElseIf ePgOperation = PgOperation.UPDATE Then
                 goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_IC(DI5_DAQuery.Queries.QueryType.Update, RemoveQuotes(sCFText), ITEM_NOT_CHECKED, GetGUID, CInt(moCurrentCFItem.Url), -1, False, DI5_DAQuery.Queries.ClassificationType.CF))
@@ -1023,7 +1023,7 @@ Public Class frmDT_IndClassifications
                 goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_IC(DI5_DAQuery.Queries.QueryType.Update, sICName, sICInfo, sICGid, iICNId, iParentNId, bGlobal, miSelClsf))
                 iNewNid = iICNId
             Else
-                goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_IC(DI5_DAQuery.Queries.QueryType.Add, sICName, sICInfo, sICGid, iICNId, iParentNId, bGlobal, miSelClsf))
+                goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_IC(DI5_DAQuery.Queries.QueryType.Insert, sICName, sICInfo, sICGid, iICNId, iParentNId, bGlobal, miSelClsf))
                 ' @@IDENTITY gives the last identity made on the connection, so it has to be read
                 ' right after the insert, with no other insert between.
                 iICNId = goDT_DB.ExecuteScalar("SELECT @@IDENTITY")
@@ -1035,7 +1035,7 @@ Public Class frmDT_IndClassifications
                 ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return NEW_ITEM_NID
             End If
-            goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_IC(DI5_DAQuery.Queries.QueryType.Add, sICName, sICInfo, sICGid, iICNId, iParentNId, bGlobal, miSelClsf))
+            goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_IC(DI5_DAQuery.Queries.QueryType.Insert, sICName, sICInfo, sICGid, iICNId, iParentNId, bGlobal, miSelClsf))
             iICNId = goDT_DB.ExecuteScalar("SELECT @@IDENTITY")
             iNewNid = goDT_DB.ExecuteScalar("SELECT @@IDENTITY")
         ElseIf eOperation = PgOperation.UPDATE Then

@@ -496,7 +496,7 @@ Public Class frmDT_SG_Age
                         ' isSubgroupExists shows its own "already exists" message and returns True
                         ' if its query fails, so a failed lookup never leads to an insert.
                         If Not isSubgroupExists(sGlobalAge) Then
-                            goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.INSERT, _
+                            goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.Insert, _
                                                 sGlobalAge, AppGeneral2.GetGUID(), False, 3, "", ""))
                         End If
                     Catch ex As Exception
@@ -517,7 +517,7 @@ Public Class frmDT_SG_Age
                     If drAge.Length = 0 Then
                         Try
                             If Not isSubgroupExists(sGlobalAge) Then
-                                goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.UPDATE, _
+                                goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.Update, _
                                                    sGlobalAge, msSelGID, mbGlobal, 3, "", ""))
 
                                 UltraGridAge.ActiveRow.Cells(1).Value = sGlobalAge

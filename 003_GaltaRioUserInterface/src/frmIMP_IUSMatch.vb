@@ -270,7 +270,7 @@ Public Class frmIMP_IUSMatch
         For Each dr In dt.Rows
             ' Each mapped row is saved with -1 and empty strings for the unused arguments, and the
             ' fourth column as the last argument.
-            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.Import_Save_Data(DI5_DAQuery.Queries.QueryType.Add, RemoveQuotes(dr(0)), RemoveQuotes(dr(1)), RemoveQuotes(dr(2)), -1, -1, -1, "", "", "", "", "", "", "", "", "", CStr(dr(3))))
+            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.Import_Save_Data(DI5_DAQuery.Queries.QueryType.Insert, RemoveQuotes(dr(0)), RemoveQuotes(dr(1)), RemoveQuotes(dr(2)), -1, -1, -1, "", "", "", "", "", "", "", "", "", CStr(dr(3))))
         Next
 
     End Sub

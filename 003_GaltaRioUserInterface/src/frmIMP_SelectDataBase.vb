@@ -774,7 +774,7 @@ Public Class frmIMP_SelectDataBase
                       If dtCheck.Rows.Count > 0 Then
                         iTimeNid = CInt(dtCheck.Rows(0)(0))
                       Else
-                        AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_InsertUpdate_Time(DI5_DAQuery.Queries.QueryType.DB_INSERT, sCellValue, ""))
+                        AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_InsertUpdate_Time(DI5_DAQuery.Queries.QueryType.Insert, sCellValue, ""))
                         ' SELECT @@IDENTITY returns the last identity created on this connection.
                         ' It must run straight after the insert, on the same connection, with no
                         ' other insert in between.
@@ -884,7 +884,7 @@ Public Class frmIMP_SelectDataBase
                             sTempSource = CStr(dtParentSource.Rows(0)(0))
                           Else
                             For irc = 0 To aLangCode.Length - 1
-                              AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.DB_INSERT, sFirstVal(0), sFirstVal(1), "", AppGeneral2.GetGUID.ToUpper(), 0, -1, "_" & aLangCode(irc)))
+                              AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, sFirstVal(0), sFirstVal(1), "", AppGeneral2.GetGUID.ToUpper(), 0, -1, "_" & aLangCode(irc)))
                             Next
                             ' The NId is read once after the language loop, so it is the identity
                             ' of the insert made for the last language code. The same holds for
@@ -893,7 +893,7 @@ Public Class frmIMP_SelectDataBase
                           End If
 
                           For irc = 0 To aLangCode.Length - 1
-                            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.DB_INSERT, sFirstVal(0), sCellValue, "", AppGeneral2.GetGUID.ToUpper(), CInt(sTempSource), -1, "_" & aLangCode(irc)))
+                            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, sFirstVal(0), sCellValue, "", AppGeneral2.GetGUID.ToUpper(), CInt(sTempSource), -1, "_" & aLangCode(irc)))
                           Next
                           iSourceNId = CInt(AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT @@IDENTITY"))
                           dtParentSource.Dispose()
@@ -907,7 +907,7 @@ Public Class frmIMP_SelectDataBase
                           Else
                             'Add in Source Table (+ languag selected in Template/Database - in Language table)) For Insert in Language For Other ID variable
                             For irc = 0 To aLangCode.Length - 1
-                              AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.DB_INSERT, "Global", "", "", AppGeneral2.GetGUID.ToUpper(), 0, -1, "_" & aLangCode(irc)))
+                              AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "", "", AppGeneral2.GetGUID.ToUpper(), 0, -1, "_" & aLangCode(irc)))
                             Next
                             sTempSource = CStr(AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT @@IDENTITY"))
                           End If
@@ -919,7 +919,7 @@ Public Class frmIMP_SelectDataBase
                           Else
                             'Add in Source Table (+ languag selected in Template/Database - in Language table)) For Insert in Language For Other ID variable
                             For irc = 0 To aLangCode.Length - 1
-                              AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.DB_INSERT, "Global", "Global_" & sCellValue, "", AppGeneral2.GetGUID.ToUpper(), CInt(sTempSource), -1, "_" & aLangCode(irc)))
+                              AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "Global_" & sCellValue, "", AppGeneral2.GetGUID.ToUpper(), CInt(sTempSource), -1, "_" & aLangCode(irc)))
                             Next
                             iSourceNId = CInt(AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT @@IDENTITY"))
                           End If
@@ -1116,7 +1116,7 @@ Public Class frmIMP_SelectDataBase
             ' Here giIMP_Log_Time counts only newly inserted time periods. The Excel import logs
             ' every distinct time text instead.
             AppGeneral.giIMP_Log_Time = AppGeneral.giIMP_Log_Time + 1
-            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_InsertUpdate_Time(DI5_DAQuery.Queries.QueryType.DB_INSERT, sTimePeriod, ""))
+            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_InsertUpdate_Time(DI5_DAQuery.Queries.QueryType.Insert, sTimePeriod, ""))
             iTimeNid = CInt(AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT @@IDENTITY"))
           End If
           dtCheck.Dispose()
@@ -1141,12 +1141,12 @@ Public Class frmIMP_SelectDataBase
                 sTempSource = CStr(dtSourceCheck.Rows(0)(0))
               Else
                 For irc = 0 To aLangCode.Length - 1
-                  AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.DB_INSERT, sSRCName(0), sSRCName(1), "", AppGeneral2.GetGUID.ToUpper(), 0, -1, "_" & aLangCode(irc)))
+                  AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, sSRCName(0), sSRCName(1), "", AppGeneral2.GetGUID.ToUpper(), 0, -1, "_" & aLangCode(irc)))
                 Next
                 sTempSource = CStr(AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT @@IDENTITY"))
               End If
               For irc = 0 To aLangCode.Length - 1
-                AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.DB_INSERT, sSRCName(0), sSource, "", AppGeneral2.GetGUID.ToUpper(), CInt(sTempSource), -1, "_" & aLangCode(irc)))
+                AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, sSRCName(0), sSource, "", AppGeneral2.GetGUID.ToUpper(), CInt(sTempSource), -1, "_" & aLangCode(irc)))
               Next
               iSourceNid = CInt(AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT @@IDENTITY"))
               dtSourceCheck.Dispose()
@@ -1160,13 +1160,13 @@ Public Class frmIMP_SelectDataBase
               Else
                 'Add in Source Table (+ languag selected in Template/Database - in Language table)) For Insert in Language For Other ID variable
                 For irc = 0 To aLangCode.Length - 1
-                  AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.DB_INSERT, "Global", "", "", AppGeneral2.GetGUID.ToUpper(), 0, -1, "_" & aLangCode(irc)))
+                  AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "", "", AppGeneral2.GetGUID.ToUpper(), 0, -1, "_" & aLangCode(irc)))
                 Next
                 sTempSource = CStr(AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT @@IDENTITY"))
               End If
               'Add in Source Table (+ languag selected in Template/Database - in Language table)) For Insert in Language For Other ID variable
               For irc = 0 To aLangCode.Length - 1
-                AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.DB_INSERT, "Global", "Global_" & sSource, "", AppGeneral2.GetGUID.ToUpper(), CInt(sTempSource), -1, "_" & aLangCode(irc)))
+                AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "Global_" & sSource, "", AppGeneral2.GetGUID.ToUpper(), CInt(sTempSource), -1, "_" & aLangCode(irc)))
               Next
               iSourceNid = CInt(AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT @@IDENTITY"))
               dtSourceCheck.Dispose()
@@ -1296,7 +1296,7 @@ Public Class frmIMP_SelectDataBase
         Dim dt As DataTable
         dt = AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.GetallIUS(True)).Tables(0)
         For Each dr As DataRow In dt.Rows
-            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.Import_Save_Data(DI5_DAQuery.Queries.QueryType.DB_UPDATE, AppGeneral2.RemoveQuotes(CStr(dr(0))), AppGeneral2.RemoveQuotes(CStr(dr(1))), AppGeneral2.RemoveQuotes(CStr(dr(2))), -1, -1, -1, "", "", "", "", "", "", "", "", "", CStr(dr(3))))
+            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.Import_Save_Data(DI5_DAQuery.Queries.QueryType.Update, AppGeneral2.RemoveQuotes(CStr(dr(0))), AppGeneral2.RemoveQuotes(CStr(dr(1))), AppGeneral2.RemoveQuotes(CStr(dr(2))), -1, -1, -1, "", "", "", "", "", "", "", "", "", CStr(dr(3))))
         Next
 
     End Sub
@@ -1320,7 +1320,7 @@ Public Class frmIMP_SelectDataBase
                 If dtCheck.Rows.Count > 0 Then ' Update (Replace) data as per duplicate field's value
                     AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.IMP_CheckUpdate_Duplicate_Data(sIndicatorNAme, sUnitName, sSubgroupName, sArea_Id, sTimeId, sSOurceid, sDAta, CStr(iFootnote), sDenominator, False))
                 Else ' Insert data from temp table to DB
-                    AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.Import_Save_Data(DI5_DAQuery.Queries.QueryType.DB_INSERT, _
+                    AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.Import_Save_Data(DI5_DAQuery.Queries.QueryType.Insert, _
                     sIndicatorNAme, sUnitName, sSubgroupName, iIndNid, iUnitnid, isubnid, sTimeId, sTimePeriod, sArea_NId, sArea_Id, sSOurceid, sSOurce, _
                     sDAta, sDenominator, CStr(iFootnote), sIUSId))
                 End If
@@ -1357,9 +1357,9 @@ Public Class frmIMP_SelectDataBase
       dtCheck = AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.Check_Existance(CStr(IUSNId), CStr(TimePeriod_NId), CStr(Area_NId), CStr(Source_NId))).Tables(0)
       If dtCheck.Rows.Count > 0 Then
         iDNid = CLng(dtCheck.Rows(0)("Data_NId"))
-        sSql = AppGeneral.goIMP_QueriesTarget.Save_Data(DI5_DAQuery.Queries.QueryType.DB_UPDATE, CStr(IUSNId), CStr(TimePeriod_NId), CStr(Area_NId), CStr(Source_NId), Data_Value, "", "", Data_Denominator, FootNote_NId, CStr(iDNid))
+        sSql = AppGeneral.goIMP_QueriesTarget.Save_Data(DI5_DAQuery.Queries.QueryType.Update, CStr(IUSNId), CStr(TimePeriod_NId), CStr(Area_NId), CStr(Source_NId), Data_Value, "", "", Data_Denominator, FootNote_NId, CStr(iDNid))
       Else
-        sSql = AppGeneral.goIMP_QueriesTarget.Save_Data(DI5_DAQuery.Queries.QueryType.DB_INSERT, CStr(IUSNId), CStr(TimePeriod_NId), CStr(Area_NId), CStr(Source_NId), Data_Value, "", "", Data_Denominator, FootNote_NId, "")
+        sSql = AppGeneral.goIMP_QueriesTarget.Save_Data(DI5_DAQuery.Queries.QueryType.Insert, CStr(IUSNId), CStr(TimePeriod_NId), CStr(Area_NId), CStr(Source_NId), Data_Value, "", "", Data_Denominator, FootNote_NId, "")
       End If
       dtCheck.Dispose()
       AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(sSql)
@@ -1594,7 +1594,7 @@ Public Class frmIMP_SelectDataBase
                 iTempSource = CInt(dtCheck.Rows(0)(0))
               Else
                 For irc = 0 To sLanguages.Length - 1
-                  AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.DB_INSERT, AppGeneral2.RemoveQuotes(sSrcName(0)), sSrcName(1), "", AppGeneral2.GetGUID.ToUpper(), 0, -1, "_" & sLanguages(irc)))
+                  AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, AppGeneral2.RemoveQuotes(sSrcName(0)), sSrcName(1), "", AppGeneral2.GetGUID.ToUpper(), 0, -1, "_" & sLanguages(irc)))
                 Next
                 ' Identity of the insert for the last language code, used as the parent NId for
                 ' the rows added below.
@@ -1602,7 +1602,7 @@ Public Class frmIMP_SelectDataBase
               End If
 
               For irc = 0 To sLanguages.Length - 1
-                AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.DB_INSERT, sSrcName(0), AppGeneral2.RemoveQuotes(sTempSource), "", AppGeneral2.GetGUID.ToUpper(), iTempSource, -1, "_" & sLanguages(irc)))
+                AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, sSrcName(0), AppGeneral2.RemoveQuotes(sTempSource), "", AppGeneral2.GetGUID.ToUpper(), iTempSource, -1, "_" & sLanguages(irc)))
               Next
               dtCheck.Dispose()
               dtCheck = Nothing
@@ -1612,13 +1612,13 @@ Public Class frmIMP_SelectDataBase
                 iTempSource = CInt(dtCheck.Rows(0)(0))
               Else
                 For irc = 0 To sLanguages.Length - 1
-                  AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.DB_INSERT, "Global", "", "", AppGeneral2.GetGUID.ToUpper(), 0, -1, "_" & sLanguages(irc)))
+                  AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "", "", AppGeneral2.GetGUID.ToUpper(), 0, -1, "_" & sLanguages(irc)))
                 Next
                 iTempSource = CInt(AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT @@IDENTITY"))
               End If
 
               For irc = 0 To sLanguages.Length - 1
-                AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.DB_INSERT, "Global", AppGeneral2.RemoveQuotes("Global_" & sTempSource), "", AppGeneral2.GetGUID.ToUpper(), iTempSource, -1, "_" & sLanguages(irc)))
+                AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", AppGeneral2.RemoveQuotes("Global_" & sTempSource), "", AppGeneral2.GetGUID.ToUpper(), iTempSource, -1, "_" & sLanguages(irc)))
               Next
               dtCheck.Dispose()
               dtCheck = Nothing

@@ -424,9 +424,9 @@ Public Class frmIMP_Process
             Dim tmpQuery As String
             If AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.Check_Existance(sIUSid, sTimeId, sAreaID, sSourceId)).Tables(0).Rows.Count > 0 Then
                 oDT_row = AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.Check_Existance(sIUSid, sTimeId, sAreaID, sSourceId)).Tables(0).Rows(0)
-                tmpQuery = AppGeneral.goIMP_QueriesTarget.Save_Data(Queries.QueryType.Modify, sIUSid, sTimeId, sAreaID, sSourceId, sData, "", "", CStr(IIf(IsDBNull(sDenominator), "", sDenominator)), CInt(sFootnote), CStr(oDT_row(0)))
+                tmpQuery = AppGeneral.goIMP_QueriesTarget.Save_Data(Queries.QueryType.Update, sIUSid, sTimeId, sAreaID, sSourceId, sData, "", "", CStr(IIf(IsDBNull(sDenominator), "", sDenominator)), CInt(sFootnote), CStr(oDT_row(0)))
             Else
-                tmpQuery = AppGeneral.goIMP_QueriesTarget.Save_Data(Queries.QueryType.Create, sIUSid, sTimeId, sAreaID, sSourceId, sData, "", "", CStr(IIf(IsDBNull(sDenominator), "", sDenominator)), CInt(sFootnote), "")
+                tmpQuery = AppGeneral.goIMP_QueriesTarget.Save_Data(Queries.QueryType.Insert, sIUSid, sTimeId, sAreaID, sSourceId, sData, "", "", CStr(IIf(IsDBNull(sDenominator), "", sDenominator)), CInt(sFootnote), "")
             End If
             AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(tmpQuery)
         Catch ex As System.Exception

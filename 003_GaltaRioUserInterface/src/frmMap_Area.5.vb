@@ -125,7 +125,7 @@ Partial Public Class frmMap_Area
                     End If
                     ' The parent comes from the selected tree node's Tag, so a node must be
                     ' selected; the new area sits one level below the parent.
-                    goMap_DB.ExecuteNonQuery(moQueries.DB_InsertUpdate_Area(Queries.QueryType.INSERT, -1, CInt(tvArea.SelectedNode.Tag), AppGeneral2.RemoveQuotes(sAreaID), AppGeneral2.RemoveQuotes(sAreaName), AppGeneral2.GetGUID(), miParentLevel + 1, AppGeneral2.RemoveQuotes(sShpFileName), "", False, ""))
+                    goMap_DB.ExecuteNonQuery(moQueries.DB_InsertUpdate_Area(Queries.QueryType.Insert, -1, CInt(tvArea.SelectedNode.Tag), AppGeneral2.RemoveQuotes(sAreaID), AppGeneral2.RemoveQuotes(sAreaName), AppGeneral2.GetGUID(), miParentLevel + 1, AppGeneral2.RemoveQuotes(sShpFileName), "", False, ""))
                     ' This must follow the insert directly, since @@IDENTITY gives the last
                     ' identity generated on the connection.
                     iAreaNId = CInt(goMap_DB.ExecuteScalar("SELECT @@IDENTITY"))

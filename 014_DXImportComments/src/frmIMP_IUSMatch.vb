@@ -212,7 +212,7 @@ Public Class frmIMP_IUSMatch
 
             ' Columns 0 to 2 of each mapped row are passed with quotes removed, and column 3 is
             ' passed unchanged as the last argument.
-            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.Import_Save_Data(QueryType.IndSubgroupMapping, _
+            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.Import_Save_Data(QueryType.Insert, _
                                                                       RemoveQuotes(dr(0)), _
                                                                       RemoveQuotes(dr(1)), _
                                                                       RemoveQuotes(dr(2)), _

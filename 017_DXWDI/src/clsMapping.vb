@@ -820,7 +820,7 @@ Partial Public Class clsMapping
                 dt.Dispose()
                 AppGeneral.goDE_DB.ExecuteNonQuery(sSQLQuery)
             Else
-                sSQLQuery = AppGeneral.goDE_Queries.WDI_Save_Data(DI5_DAQuery.Queries.QueryType.Add, IUSNId, TimePeriod_NId, Area_NId, Source_NId, Data_Value, "", "", Data_Denominator, FootNote_NId, "")
+                sSQLQuery = AppGeneral.goDE_Queries.WDI_Save_Data(DI5_DAQuery.Queries.QueryType.Insert, IUSNId, TimePeriod_NId, Area_NId, Source_NId, Data_Value, "", "", Data_Denominator, FootNote_NId, "")
                 dt.Dispose()
                 AppGeneral.goDE_DB.ExecuteNonQuery(sSQLQuery)
                 ' @@IDENTITY is read straight after the insert on the same connection. Any other
@@ -968,12 +968,12 @@ Partial Public Class clsMapping
                         ' loop is the nid of the last language's insert, and that nid is passed to
                         ' the child inserts below.
                         For iCounter = 0 To arrLanguage.Length - 1
-                            AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Add, arrSourceTable(0), arrSourceTable(1), "", GetGUID.ToUpper, 0, -1, "_" & arrLanguage(iCounter)))
+                            AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, arrSourceTable(0), arrSourceTable(1), "", GetGUID.ToUpper, 0, -1, "_" & arrLanguage(iCounter)))
                         Next
                         sFrmSource_Nid = AppGeneral.goDE_DB.ExecuteScalar("SELECT @@IDENTITY")
                     End If
                     For iCounter = 0 To arrLanguage.Length - 1
-                        AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Add, arrSourceTable(0), sTempSource, "", GetGUID.ToUpper, sFrmSource_Nid, -1, "_" & arrLanguage(iCounter)))
+                        AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, arrSourceTable(0), sTempSource, "", GetGUID.ToUpper, sFrmSource_Nid, -1, "_" & arrLanguage(iCounter)))
                     Next
                     sSource_Nid = AppGeneral.goDE_DB.ExecuteScalar("SELECT @@IDENTITY")
                     dt1.Dispose()
@@ -989,7 +989,7 @@ Partial Public Class clsMapping
 
                         For iSource_nid = 0 To arrLanguage.Length - 1
 
-                            AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Add, "Global", "", "", GetGUID.ToUpper, 0, -1, "_" & arrLanguage(iSource_nid)))
+                            AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "", "", GetGUID.ToUpper, 0, -1, "_" & arrLanguage(iSource_nid)))
 
                         Next
                         sFrmSource_Nid = AppGeneral.goDE_DB.ExecuteScalar("SELECT @@IDENTITY")
@@ -1001,7 +1001,7 @@ Partial Public Class clsMapping
                         sSource_Nid = dt3.Rows(0).Item("IC_Nid")
                     Else
                         For iSource_nid = 0 To arrLanguage.Length - 1
-                            AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Add, "Global", "Global_" & sTempSource, "", GetGUID.ToUpper, CInt(sFrmSource_Nid), -1, "_" & arrLanguage(iSource_nid)))
+                            AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "Global_" & sTempSource, "", GetGUID.ToUpper, CInt(sFrmSource_Nid), -1, "_" & arrLanguage(iSource_nid)))
                         Next
                         sSource_Nid = AppGeneral.goDE_DB.ExecuteScalar("SELECT @@IDENTITY")
                     End If
@@ -1105,7 +1105,7 @@ Partial Public Class clsMapping
                         ' A period missing from the database is inserted and its new nid read with
                         ' @@IDENTITY; an existing period keeps its stored nid.
                         If AppGeneral.goDE_DB.ExtractDataView(AppGeneral.goDE_Queries.GetTimePeriod(sTimeperiod, DI5_DAQuery.Queries.IDType.LongDesc)).Count = 0 Then
-                            AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_InsertUpdate_Time(DI5_DAQuery.Queries.QueryType.Add, sTimeperiod, ""))
+                            AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_InsertUpdate_Time(DI5_DAQuery.Queries.QueryType.Insert, sTimeperiod, ""))
                             dr.Item(COL_TIMEPERIOD_NID) = AppGeneral.goDE_DB.ExecuteScalar("SELECT @@IDENTITY")
                         Else
                             dr.Item(COL_TIMEPERIOD_NID) = _

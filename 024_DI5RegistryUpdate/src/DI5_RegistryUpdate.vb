@@ -228,7 +228,7 @@ Public Class DI5_RegistryUpdate
                             End If
                             If sMode = "UPD" Then
                                 moLocalDB.ExecuteNonQuery( _
-                                    moDA_Queries.DB_InsertUpdate_Indicator(DI5_DAQuery.Queries.QueryType.UPD, _
+                                    moDA_Queries.DB_InsertUpdate_Indicator(DI5_DAQuery.Queries.QueryType.Update, _
                                                                             oOnlineDR("Indicator_Name"), _
                                                                             oOnlineDR("Indicator_GId"), _
                                                                             sIndInfo, _
@@ -236,7 +236,7 @@ Public Class DI5_RegistryUpdate
                                                                             "", ""))
                             Else
                                 moLocalDB.ExecuteNonQuery( _
-                                    moDA_Queries.DB_InsertUpdate_Indicator(DI5_DAQuery.Queries.QueryType.NEW_, _
+                                    moDA_Queries.DB_InsertUpdate_Indicator(DI5_DAQuery.Queries.QueryType.Insert, _
                                                                             oOnlineDR("Indicator_Name"), _
                                                                             oOnlineDR("Indicator_GId"), _
                                                                             sIndInfo, _
@@ -316,14 +316,14 @@ Public Class DI5_RegistryUpdate
 
                             If sMode = "UPD" Then
                                 moLocalDB.ExecuteNonQuery( _
-                                    moDA_Queries.DB_InsertUpdate_Unit(DI5_DAQuery.Queries.QueryType.UPD, _
+                                    moDA_Queries.DB_InsertUpdate_Unit(DI5_DAQuery.Queries.QueryType.Update, _
                                                                             oOnlineDR("Unit_Name"), _
                                                                             oOnlineDR("Unit_GId"), _
                                                                             oOnlineDR("Unit_Global"), _
                                                                             "", ""))
                             Else
                                 moLocalDB.ExecuteNonQuery( _
-                                    moDA_Queries.DB_InsertUpdate_Unit(DI5_DAQuery.Queries.QueryType.NEW_, _
+                                    moDA_Queries.DB_InsertUpdate_Unit(DI5_DAQuery.Queries.QueryType.Insert, _
                                                                             oOnlineDR("Unit_Name"), _
                                                                             oOnlineDR("Unit_GId"), _
                                                                             oOnlineDR("Unit_Global"), _
@@ -502,9 +502,9 @@ Public Class DI5_RegistryUpdate
         oDV = Nothing
 
         If bExist = True Then 'If exists, then update
-            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.UPD, sSGVName, sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
+            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.Update, sSGVName, sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
         ElseIf bExist = False Then 'If doesn't exists then really insert
-            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.INS, sSGVName, sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
+            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.Insert, sSGVName, sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
         End If
 
         ' This is the NId found before the write. For a newly inserted row it stays 0.
@@ -538,9 +538,9 @@ Public Class DI5_RegistryUpdate
         End Try
 
         If bExist = True Then
-            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.UPD, sSubName, sSubGID, bGlobal, iSubGroupType, "", ""))
+            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.Update, sSubName, sSubGID, bGlobal, iSubGroupType, "", ""))
         ElseIf bExist = False Then
-            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.INS, sSubName, sSubGID, bGlobal, iSubGroupType, "", ""))
+            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.Insert, sSubName, sSubGID, bGlobal, iSubGroupType, "", ""))
             ' Must stay right after the insert on the same connection, since @@IDENTITY returns
             ' the last identity generated there.
             iSGNId = moLocalDB.ExecuteScalar("SELECT @@IDENTITY")
@@ -595,7 +595,7 @@ Public Class DI5_RegistryUpdate
                                 ' Only a NEW row sends the online Area_Parent_NId; UPD passes -1
                                 ' in its place.
                                 moLocalDB.ExecuteNonQuery( _
-                                    moDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.UPD, _
+                                    moDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Update, _
                                                                             -1, _
                                                                             -1, _
                                                                             oOnlineDR("Area_ID"), _
@@ -608,7 +608,7 @@ Public Class DI5_RegistryUpdate
                                                                             oOnlineDR("Area_GId"))) 'Area_NId for UT is set to be equal to Area_GId
                             Else
                                 moLocalDB.ExecuteNonQuery( _
-                                    moDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.NEW_, _
+                                    moDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Insert, _
                                                                             -1, _
                                                                             oOnlineDR("Area_Parent_NId"), _
                                                                             oOnlineDR("Area_ID"), _
