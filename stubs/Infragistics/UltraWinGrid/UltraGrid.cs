@@ -1,0 +1,749 @@
+// Stands in for Infragistics NetAdvantage: UltraGrid, a data grid over a DataGridView that binds DataTable, DataView and DataSet
+// sources, edits, sorts and selects rows and raises the grid events that the parts handle.
+using System;
+using System.Collections;
+using System.ComponentModel;
+using System.Data;
+using System.Drawing;
+using System.Linq;
+using System.Runtime.CompilerServices;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    public class UltraGrid : Control, ISupportInitialize
+    {
+        internal readonly InnerGrid Grid;
+        private readonly ConditionalWeakTable<DataGridViewRow, UltraGridRow> rowWrappers = new ConditionalWeakTable<DataGridViewRow, UltraGridRow>();
+        private object dataSource;
+        private string dataMember = "";
+        private IBindingList boundList;
+        private int lastRowIndex = -1;
+        private bool binding, deleting;
+
+        public UltraGrid()
+        {
+            Grid = new InnerGrid(this)
+            {
+                Dock = DockStyle.Fill,
+                AllowUserToAddRows = false,
+                AllowUserToDeleteRows = false,
+                AutoGenerateColumns = true,
+                BackgroundColor = SystemColors.Window,
+                RowHeadersWidth = 24,
+                SelectionMode = DataGridViewSelectionMode.RowHeaderSelect,
+                EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2,
+            };
+            BindingContext = new BindingContext();
+            Controls.Add(Grid);
+            DisplayLayout = new UltraGridLayout(this);
+            Rows = new RowsCollection(this);
+            Selected = new Selected(this);
+            KeyActionMappings = new GridKeyActionMappings();
+            WireGridEvents();
+        }
+
+        // ---- properties the parts use ----
+        public UltraGridLayout DisplayLayout { get; }
+        public RowsCollection Rows { get; }
+        public Selected Selected { get; }
+        public GridKeyActionMappings KeyActionMappings { get; }
+        public bool FlatMode { get; set; }
+        public bool UseFlatMode { get; set; }
+        public bool SupportThemes { get; set; }
+        public UpdateMode UpdateMode { get; set; }
+        public bool Mirrored { get; set; }
+        public object DataSource { get => dataSource; set => SetDataBinding(value, dataMember); }
+        public string DataMember { get => dataMember; set => SetDataBinding(dataSource, value); }
+
+        public UltraGridRow ActiveRow
+        {
+            get
+            {
+                var row = Grid.CurrentCell == null ? null : Grid.Rows[Grid.CurrentCell.RowIndex];
+                return row == null || row.IsNewRow ? null : RowFor(row);
+            }
+            set
+            {
+                if (value == null) { TrySetCurrent(null); return; }
+                var current = Grid.CurrentCell;
+                int col = current != null && Grid.Columns[current.ColumnIndex].Visible ? current.ColumnIndex : FirstVisibleColumn();
+                if (col >= 0) TrySetCurrent(value.GridRow.Cells[col]);
+            }
+        }
+
+        public UltraGridCell ActiveCell
+        {
+            get => Grid.CurrentCell == null || Grid.CurrentCell.OwningRow.IsNewRow ? null : CellFor(Grid.CurrentCell);
+            set => TrySetCurrent(value?.GridCell);
+        }
+
+        public UltraGridState CurrentState
+        {
+            get
+            {
+                UltraGridState s = 0;
+                if (Grid.CurrentCell != null) s |= UltraGridState.Cell | UltraGridState.Row;
+                if (Grid.IsCurrentCellInEditMode) s |= UltraGridState.InEdit | UltraGridState.EditorInEditMode;
+                else s |= UltraGridState.CellEditModeIsNotActive;
+                if (Grid.CurrentCell is DataGridViewCheckBoxCell) s |= UltraGridState.IsCheckbox;
+                if (!Grid.AllowUserToAddRows) s |= UltraGridState.AddRowUIElementIsNotAvailable;
+                if (Grid.CurrentCell != null)
+                {
+                    if (Grid.CurrentCell.RowIndex == 0) s |= UltraGridState.RowFirst;
+                    if (Grid.CurrentCell.RowIndex == Rows.Count - 1) s |= UltraGridState.RowLast;
+                    if (Grid.CurrentCell.ColumnIndex == FirstVisibleColumn()) s |= UltraGridState.CellFirst;
+                    if (Grid.CurrentCell.OwningRow.IsNewRow) s |= UltraGridState.AddRow;
+                }
+                return s;
+            }
+        }
+
+        // ---- events ----
+        public event InitializeLayoutEventHandler InitializeLayout;
+        public event InitializeRowEventHandler InitializeRow;
+        public event CancelableRowEventHandler BeforeRowUpdate;
+        public event RowEventHandler AfterRowUpdate;
+        public event RowEventHandler AfterRowInsert;
+        public event BeforeRowsDeletedEventHandler BeforeRowsDeleted;
+        public event EventHandler AfterRowsDeleted;
+        public event CancelableRowEventHandler BeforeRowActivate;
+        public event EventHandler AfterRowActivate;
+        public event CancelableCellEventHandler BeforeCellActivate;
+        public event EventHandler AfterCellActivate;
+        public event BeforeCellUpdateEventHandler BeforeCellUpdate;
+        public event CellEventHandler AfterCellUpdate;
+        public event CellEventHandler CellChange;
+        public event CellEventHandler ClickCellButton;
+        public event DoubleClickCellEventHandler DoubleClickCell;
+        public event DoubleClickRowEventHandler DoubleClickRow;
+        public event DoubleClickHeaderEventHandler DoubleClickHeader;
+        public event AfterSelectChangeEventHandler AfterSelectChange;
+        public event BandEventHandler AfterSortChange;
+        public event ErrorEventHandler Error;
+
+        public void BeginInit() { }
+        public void EndInit() { }
+
+        // ---- binding ----
+        public void SetDataBinding(object source, string member)
+        {
+            if (Grid.IsCurrentCellInEditMode) Grid.CancelEdit();
+            if (boundList != null) boundList.ListChanged -= OnListChanged;
+            dataSource = source;
+            dataMember = member ?? "";
+            var band0 = DisplayLayout.Bands[0];
+            object list = ResolveList(source, dataMember, out DataTable childTable);
+            binding = true;
+            try
+            {
+                Grid.DataSource = null;
+                Grid.DataSource = list;
+            }
+            finally { binding = false; }
+            boundList = list as IBindingList;
+            if (boundList != null) boundList.ListChanged += OnListChanged;
+            SyncColumns(band0);
+            DisplayLayout.Bands.Trim(childTable == null ? 1 : 2);
+            if (childTable != null) SyncSettingsColumns(DisplayLayout.Bands[1], childTable);
+            ApplyOverride();
+            lastRowIndex = -1;
+            if (list != null) InitializeLayout?.Invoke(this, new InitializeLayoutEventArgs(DisplayLayout));
+            foreach (UltraGridRow row in Rows) InitializeRow?.Invoke(this, new InitializeRowEventArgs(row, false));
+        }
+
+        private static object ResolveList(object source, string member, out DataTable childTable)
+        {
+            childTable = null;
+            DataTable table = null;
+            switch (source)
+            {
+                case null: return null;
+                case DataSet ds:
+                    table = !string.IsNullOrEmpty(member) && ds.Tables.Contains(member) ? ds.Tables[member] : ds.Tables.Count > 0 ? ds.Tables[0] : null;
+                    if (table == null) return null;
+                    if (table.ChildRelations.Count > 0) childTable = table.ChildRelations[0].ChildTable;
+                    return table.DefaultView;
+                case DataTable dt:
+                    if (dt.ChildRelations.Count > 0) childTable = dt.ChildRelations[0].ChildTable;
+                    return dt.DefaultView;
+                case DataView dv: return dv;
+                case IListSource ls: return ls.GetList();
+                default: return source;
+            }
+        }
+
+        // Band 0's columns follow the DataGridView's columns; settings of a column with the same key are kept.
+        private void SyncColumns(UltraGridBand band)
+        {
+            var old = band.Columns.List.ToList();
+            band.Columns.List.Clear();
+            foreach (DataGridViewColumn gc in Grid.Columns.Cast<DataGridViewColumn>().OrderBy(c => c.Index))
+            {
+                string key = string.IsNullOrEmpty(gc.DataPropertyName) ? gc.Name : gc.DataPropertyName;
+                var col = old.Find(c => string.Equals(c.Key, key, StringComparison.OrdinalIgnoreCase) && (c.GridColumn == null || c.GridColumn == gc || string.IsNullOrEmpty(gc.DataPropertyName) == !c.IsBound))
+                          ?? new UltraGridColumn(key);
+                old.Remove(col);
+                col.Band = band;
+                col.GridColumn = gc;
+                band.Columns.List.Add(col);
+                gc.SortMode = DataGridViewColumnSortMode.Automatic;
+                if (col.Style != ColumnStyle.Default || col.ValueList != null) ReplaceColumnKind(col);
+                col.Apply();
+            }
+            ApplySortModes();
+            ApplyColumnFit();
+        }
+
+        private static void SyncSettingsColumns(UltraGridBand band, DataTable table)
+        {
+            foreach (DataColumn dc in table.Columns)
+                if (!band.Columns.Exists(dc.ColumnName)) band.Columns.List.Add(new UltraGridColumn(dc.ColumnName) { Band = band });
+        }
+
+        internal void AttachUnbound(UltraGridColumn column)
+        {
+            var gc = new DataGridViewTextBoxColumn { Name = column.Key, HeaderText = column.Header.Caption, SortMode = DataGridViewColumnSortMode.NotSortable };
+            Grid.Columns.Add(gc);
+            column.GridColumn = gc;
+            column.Apply();
+        }
+
+        // A button or value-list column gets the matching DataGridView column kind.
+        internal void ReplaceColumnKind(UltraGridColumn column)
+        {
+            var old = column.GridColumn;
+            if (old == null) return;
+            DataGridViewColumn fresh;
+            if (column.Style == ColumnStyle.Button || column.Style == ColumnStyle.EditButton)
+                fresh = old is DataGridViewButtonColumn ? null : new DataGridViewButtonColumn();
+            else if (column.ValueList != null)
+            {
+                var combo = old as DataGridViewComboBoxColumn ?? new DataGridViewComboBoxColumn { DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing, FlatStyle = FlatStyle.Flat };
+                combo.DataSource = null;
+                combo.ValueMember = "DataValue";
+                combo.DisplayMember = "DisplayText";
+                combo.DataSource = column.ValueList.ValueListItems.List.ToList();
+                fresh = old is DataGridViewComboBoxColumn ? null : combo;
+            }
+            else if (column.Style == ColumnStyle.CheckBox)
+                fresh = old is DataGridViewCheckBoxColumn ? null : new DataGridViewCheckBoxColumn();
+            else
+                fresh = old is DataGridViewTextBoxColumn || old is DataGridViewCheckBoxColumn ? null : new DataGridViewTextBoxColumn();
+            if (fresh == null) return;
+            fresh.Name = old.Name;
+            fresh.DataPropertyName = old.DataPropertyName;
+            fresh.HeaderText = old.HeaderText;
+            fresh.Width = old.Width;
+            fresh.Visible = old.Visible;
+            fresh.ReadOnly = old.ReadOnly;
+            fresh.SortMode = old.SortMode;
+            fresh.ValueType = old.ValueType;
+            int index = old.Index;
+            var values = string.IsNullOrEmpty(old.DataPropertyName) ? Grid.Rows.Cast<DataGridViewRow>().Select(r => r.Cells[index].Value).ToArray() : null;
+            Grid.Columns.RemoveAt(index);
+            Grid.Columns.Insert(index, fresh);
+            if (values != null) for (int i = 0; i < values.Length; i++) Grid.Rows[i].Cells[index].Value = values[i];
+            column.GridColumn = fresh;
+            column.Apply();
+        }
+
+        internal void ReplaceCellKind(UltraGridCell cell)
+        {
+            var old = cell.GridCell;
+            if (old == null) return;
+            DataGridViewCell fresh = null;
+            if ((cell.Style == ColumnStyle.Button || cell.Style == ColumnStyle.EditButton) && !(old is DataGridViewButtonCell)) fresh = new DataGridViewButtonCell();
+            else if (cell.Style == ColumnStyle.Default && old.GetType() != old.OwningColumn.CellTemplate.GetType()) fresh = (DataGridViewCell)old.OwningColumn.CellTemplate.Clone();
+            if (fresh == null) return;
+            object value = string.IsNullOrEmpty(old.OwningColumn.DataPropertyName) ? old.Value : null;
+            cell.Row.GridRow.Cells[old.ColumnIndex] = fresh;
+            if (value != null) fresh.Value = value;
+        }
+
+        internal void ApplyOverride()
+        {
+            var o = DisplayLayout.Override;
+            var a = o.AllowAddNew;
+            Grid.AllowUserToAddRows = (a == AllowAddNew.Yes || a == AllowAddNew.TemplateOnBottom || a == AllowAddNew.TemplateOnTop || a == AllowAddNew.FixedAddRowOnTop || a == AllowAddNew.FixedAddRowOnBottom || a == AllowAddNew.TemplateOnTopWithTabRepeat)
+                                      && boundList != null && boundList.AllowNew;
+            Grid.ReadOnly = o.AllowUpdate == DefaultableBoolean.False;
+            Grid.RowHeadersVisible = o.RowSelectors != DefaultableBoolean.False;
+            Grid.DefaultCellStyle.WrapMode = o.CellMultiLine == DefaultableBoolean.True ? DataGridViewTriState.True : DataGridViewTriState.False;
+            Grid.SelectionMode = o.CellClickAction == CellClickAction.RowSelect ? DataGridViewSelectionMode.FullRowSelect
+                : o.CellClickAction == CellClickAction.CellSelect ? DataGridViewSelectionMode.CellSelect : DataGridViewSelectionMode.RowHeaderSelect;
+            Grid.EditMode = o.CellClickAction == CellClickAction.Edit || o.CellClickAction == CellClickAction.EditAndSelectText
+                ? DataGridViewEditMode.EditOnEnter : DataGridViewEditMode.EditOnKeystrokeOrF2;
+            Grid.Invalidate();
+        }
+
+        internal void ApplySortModes()
+        {
+            var action = DisplayLayout.Override.HeaderClickAction;
+            foreach (UltraGridColumn c in DisplayLayout.Bands[0].Columns)
+                if (c.GridColumn != null)
+                    c.GridColumn.SortMode = c.SortIndicator == SortIndicator.Disabled || action == HeaderClickAction.Select ? DataGridViewColumnSortMode.NotSortable
+                        : action == HeaderClickAction.ExternalSortSingle || action == HeaderClickAction.ExternalSortMulti || !c.IsBound ? DataGridViewColumnSortMode.Programmatic
+                        : DataGridViewColumnSortMode.Automatic;
+        }
+
+        internal void ApplySort(UltraGridColumn column)
+        {
+            ApplySortModes();
+            if (column.GridColumn == null || Grid.DataSource == null || !column.IsBound) return;
+            if (column.SortIndicator == SortIndicator.Ascending) Grid.Sort(column.GridColumn, ListSortDirection.Ascending);
+            else if (column.SortIndicator == SortIndicator.Descending) Grid.Sort(column.GridColumn, ListSortDirection.Descending);
+        }
+
+        internal void ApplyColumnFit()
+        {
+            var style = DisplayLayout.AutoFitStyle;
+            var visible = Grid.Columns.Cast<DataGridViewColumn>().Where(c => c.Visible).OrderBy(c => c.DisplayIndex).ToList();
+            foreach (var c in Grid.Columns.Cast<DataGridViewColumn>())
+                c.AutoSizeMode = style == AutoFitStyle.ResizeAllColumns ? DataGridViewAutoSizeColumnMode.Fill : DataGridViewAutoSizeColumnMode.NotSet;
+            if (style == AutoFitStyle.ExtendLastColumn && visible.Count > 0) visible[visible.Count - 1].AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill;
+        }
+
+        // ---- rows and cells ----
+        internal UltraGridRow RowFor(DataGridViewRow row) => rowWrappers.GetValue(row, r => new UltraGridRow(this, r));
+
+        internal UltraGridCell CellFor(DataGridViewCell cell)
+        {
+            var column = DisplayLayout.Bands[0].Columns.List.Find(c => c.GridColumn == cell.OwningColumn);
+            return column == null ? null : RowFor(cell.OwningRow).CellFor(column);
+        }
+
+        private int FirstVisibleColumn()
+        {
+            var c = Grid.Columns.GetFirstColumn(DataGridViewElementStates.Visible);
+            return c?.Index ?? -1;
+        }
+
+        private void TrySetCurrent(DataGridViewCell cell)
+        {
+            try { Grid.CurrentCell = cell; }
+            catch (InvalidOperationException) { }
+        }
+
+        internal void SetCellValue(UltraGridCell cell, object value)
+        {
+            var gc = cell.GridCell;
+            if (gc == null) return;
+            if (gc.IsInEditMode) Grid.CancelEdit();
+            object v = value ?? DBNull.Value;
+            if (cell.Column.IsBound && cell.Row.ListObject is DataRowView drv)
+            {
+                // The value goes to the bound row as a pending edit, as an edit typed into the cell does.
+                if (!drv.IsEdit && !drv.IsNew) drv.BeginEdit();
+                drv[cell.Column.GridColumn.DataPropertyName] = v;
+                cell.Row.DataChanged = true;
+                Grid.InvalidateCell(gc);
+            }
+            else
+            {
+                gc.Value = v;
+                if (cell.Column.IsBound) cell.Row.DataChanged = true;
+            }
+        }
+
+        // Commits a row's pending edits; BeforeRowUpdate may cancel. Returns False when cancelled.
+        internal bool CommitRow(UltraGridRow row)
+        {
+            if (row == null || row.GridRow.Index < 0) return true;
+            if (Grid.IsCurrentCellInEditMode && Grid.CurrentCell.RowIndex == row.Index)
+            {
+                if (!Grid.EndEdit()) return false;
+            }
+            var drv = row.ListObject as DataRowView;
+            bool pending = row.DataChanged || (drv != null && (drv.IsEdit || drv.IsNew));
+            if (!pending) return true;
+            var args = new CancelableRowEventArgs(row);
+            BeforeRowUpdate?.Invoke(this, args);
+            if (args.Cancel) return false;
+            row.DataChanged = false;
+            try { drv?.EndEdit(); }
+            catch (Exception ex)
+            {
+                if (!RaiseError(ex.Message, ex)) MessageBox.Show(ex.Message, "Data Error", MessageBoxButtons.OK, MessageBoxIcon.Error);
+                return false;
+            }
+            AfterRowUpdate?.Invoke(this, new RowEventArgs(row));
+            return true;
+        }
+
+        internal void CancelRow(UltraGridRow row)
+        {
+            if (Grid.IsCurrentCellInEditMode) Grid.CancelEdit();
+            (row.ListObject as DataRowView)?.CancelEdit();
+            row.DataChanged = false;
+            Grid.InvalidateRow(row.Index);
+        }
+
+        public void UpdateData()
+        {
+            if (Grid.IsCurrentCellInEditMode) Grid.EndEdit();
+            var row = ActiveRow;
+            if (row != null) CommitRow(row);
+        }
+
+        // Deletes rows after BeforeRowsDeleted (which may cancel or turn off the prompt); raises AfterRowsDeleted.
+        internal bool DeleteRows(UltraGridRow[] rows, bool displayPrompt)
+        {
+            rows = rows.Where(r => r != null && r.Index >= 0 && !r.IsAddRow).ToArray();
+            if (rows.Length == 0 || deleting) return false;
+            var args = new BeforeRowsDeletedEventArgs(rows, displayPrompt);
+            BeforeRowsDeleted?.Invoke(this, args);
+            if (args.Cancel) return false;
+            if (args.DisplayPromptMsg && MessageBox.Show(this, "You have selected " + rows.Length + " row(s) for deletion.\nChoose Yes to delete the row(s) or No to exit.",
+                    "Delete Rows", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) != DialogResult.Yes)
+                return false;
+            deleting = true;
+            try
+            {
+                if (Grid.IsCurrentCellInEditMode) Grid.CancelEdit();
+                foreach (var r in rows.OrderByDescending(r => r.Index))
+                {
+                    if (r.GridRow.Index < 0) continue;
+                    if (r.ListObject is DataRowView drv) { drv.CancelEdit(); drv.Delete(); }
+                    else if (r.ListObject is object item && Grid.DataSource is IList list && !list.IsReadOnly) list.Remove(item);
+                    else if (Grid.DataSource == null) Grid.Rows.Remove(r.GridRow);
+                }
+            }
+            finally { deleting = false; }
+            AfterRowsDeleted?.Invoke(this, EventArgs.Empty);
+            return true;
+        }
+
+        private UltraGridRow AppendRow()
+        {
+            if (boundList == null || !boundList.AllowNew) return null;
+            var current = ActiveRow;
+            if (current != null && !CommitRow(current)) return null;
+            object item = boundList.AddNew();
+            int index = boundList.IndexOf(item);
+            if (index < 0 || index >= Grid.Rows.Count) return null;
+            var row = RowFor(Grid.Rows[index]);
+            ActiveRow = row;
+            row.DataChanged = true;
+            AfterRowInsert?.Invoke(this, new RowEventArgs(row));
+            return row;
+        }
+
+        private bool RaiseError(string text, Exception ex)
+        {
+            if (Error == null) return false;
+            var args = new ErrorEventArgs(text, ex);
+            Error(this, args);
+            return true;
+        }
+
+        // Carries out one of the grid's keyboard or toolbar actions.
+        public bool PerformAction(UltraGridAction action)
+        {
+            var cell = Grid.CurrentCell;
+            int row = cell?.RowIndex ?? -1, col = cell?.ColumnIndex ?? FirstVisibleColumn();
+            switch (action)
+            {
+                case UltraGridAction.EnterEditMode:
+                    return cell != null && Grid.BeginEdit(true);
+                case UltraGridAction.ExitEditMode:
+                    return !Grid.IsCurrentCellInEditMode || Grid.EndEdit();
+                case UltraGridAction.CommitRow:
+                    return CommitRow(ActiveRow);
+                case UltraGridAction.UndoCell:
+                case UltraGridAction.UndoRow:
+                    if (ActiveRow != null) CancelRow(ActiveRow);
+                    return true;
+                case UltraGridAction.AppendRow:
+                    return AppendRow() != null;
+                case UltraGridAction.DeleteRows:
+                    var rows = Selected.Rows.Cast<UltraGridRow>().ToArray();
+                    if (rows.Length == 0 && ActiveRow != null) rows = new[] { ActiveRow };
+                    return DeleteRows(rows, true);
+                case UltraGridAction.ToggleCheckbox:
+                    if (cell is DataGridViewCheckBoxCell && !cell.ReadOnly) { var c = CellFor(cell); c.Value = !(c.Value is bool b && b); }
+                    return true;
+                case UltraGridAction.AboveCell:
+                case UltraGridAction.PrevRow:
+                    return MoveTo(row - 1, col);
+                case UltraGridAction.BelowCell:
+                case UltraGridAction.NextRow:
+                    return MoveTo(row + 1, col);
+                case UltraGridAction.FirstCellInRow:
+                    return MoveTo(row, FirstVisibleColumn());
+                case UltraGridAction.LastCellInRow:
+                    return MoveTo(row, Grid.Columns.GetLastColumn(DataGridViewElementStates.Visible, DataGridViewElementStates.None)?.Index ?? -1);
+                case UltraGridAction.FirstRowInGrid:
+                    return MoveTo(0, col);
+                case UltraGridAction.LastRowInGrid:
+                    return MoveTo(Rows.Count - 1, col);
+                case UltraGridAction.FirstRowFirstCell:
+                    return MoveTo(0, FirstVisibleColumn());
+                case UltraGridAction.LastRowFirstCell:
+                    return MoveTo(Rows.Count - 1, FirstVisibleColumn());
+                case UltraGridAction.NextCell:
+                case UltraGridAction.NextCellByTab:
+                    return MoveBy(+1);
+                case UltraGridAction.PrevCell:
+                case UltraGridAction.PrevCellByTab:
+                    return MoveBy(-1);
+                case UltraGridAction.ActivateCell:
+                    return cell != null;
+            }
+            return false;
+        }
+
+        private bool MoveTo(int row, int col)
+        {
+            if (row < 0 || row >= Grid.Rows.Count || col < 0 || !Grid.Rows[row].Visible) return false;
+            if (Grid.IsCurrentCellInEditMode && !Grid.EndEdit()) return false;
+            TrySetCurrent(Grid.Rows[row].Cells[col]);
+            return Grid.CurrentCell?.RowIndex == row;
+        }
+
+        private bool MoveBy(int step)
+        {
+            var cols = Grid.Columns.Cast<DataGridViewColumn>().Where(c => c.Visible).OrderBy(c => c.DisplayIndex).Select(c => c.Index).ToList();
+            if (cols.Count == 0) return false;
+            var cell = Grid.CurrentCell;
+            if (cell == null) return MoveTo(0, cols[0]);
+            int pos = cols.IndexOf(cell.ColumnIndex) + step, row = cell.RowIndex;
+            if (pos >= cols.Count) { pos = 0; row++; }
+            if (pos < 0) { pos = cols.Count - 1; row--; }
+            if (row >= Grid.Rows.Count && DisplayLayout.TabNavigation == TabNavigation.NextControlOnLastCell)
+                return Parent?.SelectNextControl(this, true, true, true, true) ?? false;
+            return MoveTo(row, cols[pos]);
+        }
+
+        // A key with a mapping runs the mapped action; returns True when one ran.
+        internal bool ProcessMappedKey(Keys keyData)
+        {
+            Keys key = keyData & Keys.KeyCode;
+            SpecialKeys pressed = ((keyData & Keys.Shift) != 0 ? SpecialKeys.Shift : 0) | ((keyData & Keys.Control) != 0 ? SpecialKeys.Ctrl : 0) | ((keyData & Keys.Alt) != 0 ? SpecialKeys.Alt : 0);
+            var mapping = KeyActionMappings.Find(key, pressed, CurrentState);
+            if (mapping == null) return false;
+            PerformAction(mapping.ActionCode);
+            return true;
+        }
+
+        // ---- DataGridView events turned into grid events ----
+        private void WireGridEvents()
+        {
+            Grid.KeyDown += (s, e) =>
+            {
+                OnKeyDown(e);
+                if (!e.Handled && e.KeyCode == Keys.Delete && !Grid.IsCurrentCellInEditMode && Selected.Rows.Count > 0
+                    && DisplayLayout.Override.AllowDelete != DefaultableBoolean.False && !Grid.ReadOnly)
+                {
+                    PerformAction(UltraGridAction.DeleteRows);
+                    e.Handled = true;
+                }
+            };
+            Grid.KeyUp += (s, e) => OnKeyUp(e);
+            Grid.KeyPress += (s, e) => OnKeyPress(e);
+            Grid.MouseDown += (s, e) => OnMouseDown(e);
+            Grid.MouseUp += (s, e) => OnMouseUp(e);
+            Grid.MouseMove += (s, e) => OnMouseMove(e);
+            Grid.Click += (s, e) => OnClick(e);
+            Grid.DoubleClick += (s, e) => OnDoubleClick(e);
+            Grid.Enter += (s, e) => OnEnter(e);
+            Grid.Leave += (s, e) => { if (UpdateMode == UpdateMode.OnRowChangeOrLostFocus || UpdateMode == UpdateMode.OnCellChangeOrLostFocus) UpdateData(); };
+            Grid.GotFocus += (s, e) => OnGotFocus(e);
+
+            Grid.EditingControlShowing += (s, e) =>
+            {
+                var ctl = e.Control;
+                if (ctl.Tag as string == "wired") return;
+                ctl.Tag = "wired";
+                ctl.KeyDown += (o, k) => OnKeyDown(k);
+                ctl.KeyUp += (o, k) => OnKeyUp(k);
+                ctl.KeyPress += (o, k) => OnKeyPress(k);
+                ctl.TextChanged += (o, k) => { if (Grid.IsCurrentCellInEditMode && ActiveCell != null) CellChange?.Invoke(this, new CellEventArgs(ActiveCell)); };
+            };
+            Grid.CurrentCellDirtyStateChanged += (s, e) =>
+            {
+                // A tick box or list choice changes at once, as a typed edit does per keystroke.
+                if (Grid.IsCurrentCellDirty && !(Grid.EditingControl is TextBoxBase) && ActiveCell != null)
+                {
+                    CellChange?.Invoke(this, new CellEventArgs(ActiveCell));
+                    if (Grid.CurrentCell is DataGridViewCheckBoxCell) Grid.CommitEdit(DataGridViewDataErrorContexts.Commit);
+                }
+            };
+            Grid.CellValidating += (s, e) =>
+            {
+                if (binding || e.RowIndex < 0 || !Grid.IsCurrentCellInEditMode || !Grid.IsCurrentCellDirty) return;
+                var cell = CellFor(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex]);
+                if (cell == null) return;
+                var args = new BeforeCellUpdateEventArgs(cell, e.FormattedValue);
+                BeforeCellUpdate?.Invoke(this, args);
+                if (args.Cancel) { e.Cancel = true; Grid.CancelEdit(); }
+            };
+            Grid.CellValueChanged += (s, e) =>
+            {
+                if (binding || e.RowIndex < 0 || e.ColumnIndex < 0 || Grid.Rows[e.RowIndex].IsNewRow) return;
+                var row = RowFor(Grid.Rows[e.RowIndex]);
+                row.DataChanged = true;
+                var cell = CellFor(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex]);
+                if (cell != null) AfterCellUpdate?.Invoke(this, new CellEventArgs(cell));
+                if (UpdateMode == UpdateMode.OnCellChange || UpdateMode == UpdateMode.OnCellChangeOrLostFocus) BeginInvokeIfCreated(() => CommitRow(row));
+            };
+            Grid.RowValidating += (s, e) =>
+            {
+                if (binding || deleting || e.RowIndex < 0 || e.RowIndex >= Grid.Rows.Count || Grid.Rows[e.RowIndex].IsNewRow) return;
+                var row = RowFor(Grid.Rows[e.RowIndex]);
+                if (!CommitRow(row)) e.Cancel = true;
+            };
+            Grid.UserAddedRow += (s, e) =>
+            {
+                int index = e.Row.Index - 1;
+                if (index < 0) return;
+                var row = RowFor(Grid.Rows[index]);
+                row.DataChanged = true;
+                AfterRowInsert?.Invoke(this, new RowEventArgs(row));
+            };
+            Grid.CurrentCellChanged += (s, e) =>
+            {
+                if (binding || Grid.CurrentCell == null) return;
+                int rowIndex = Grid.CurrentCell.RowIndex;
+                bool rowChanged = rowIndex != lastRowIndex;
+                lastRowIndex = rowIndex;
+                var cell = ActiveCell;
+                if (cell == null) return;
+                if (rowChanged) BeforeRowActivate?.Invoke(this, new CancelableRowEventArgs(cell.Row));
+                var args = new CancelableCellEventArgs(cell);
+                BeforeCellActivate?.Invoke(this, args);
+                if (args.Cancel) Grid.CurrentCell.ReadOnly = true;
+                if (rowChanged) AfterRowActivate?.Invoke(this, EventArgs.Empty);
+                AfterCellActivate?.Invoke(this, EventArgs.Empty);
+            };
+            Grid.SelectionChanged += (s, e) => { if (!binding) AfterSelectChange?.Invoke(this, new AfterSelectChangeEventArgs(typeof(UltraGridRow))); };
+            Grid.CellContentClick += (s, e) =>
+            {
+                if (e.RowIndex < 0 || e.ColumnIndex < 0 || !(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex] is DataGridViewButtonCell)) return;
+                var cell = CellFor(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex]);
+                if (cell != null) ClickCellButton?.Invoke(this, new CellEventArgs(cell));
+            };
+            Grid.CellDoubleClick += (s, e) =>
+            {
+                if (e.RowIndex < 0 || Grid.Rows[e.RowIndex].IsNewRow) return;
+                var row = RowFor(Grid.Rows[e.RowIndex]);
+                if (e.ColumnIndex >= 0)
+                {
+                    var cell = CellFor(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex]);
+                    if (cell != null) DoubleClickCell?.Invoke(this, new DoubleClickCellEventArgs(cell));
+                }
+                DoubleClickRow?.Invoke(this, new DoubleClickRowEventArgs(row, e.ColumnIndex >= 0 ? RowArea.Cell : RowArea.RowSelector));
+            };
+            Grid.ColumnHeaderMouseDoubleClick += (s, e) =>
+            {
+                var column = DisplayLayout.Bands[0].Columns.List.Find(c => c.GridColumn == Grid.Columns[e.ColumnIndex]);
+                if (column != null) DoubleClickHeader?.Invoke(this, new DoubleClickHeaderEventArgs(column.Header));
+            };
+            Grid.ColumnHeaderMouseClick += (s, e) =>
+            {
+                var column = DisplayLayout.Bands[0].Columns.List.Find(c => c.GridColumn == Grid.Columns[e.ColumnIndex]);
+                if (column == null || column.GridColumn.SortMode != DataGridViewColumnSortMode.Programmatic || column.SortIndicator == SortIndicator.Disabled) return;
+                var glyph = column.GridColumn.HeaderCell.SortGlyphDirection == SortOrder.Ascending ? SortOrder.Descending : SortOrder.Ascending;
+                foreach (DataGridViewColumn c in Grid.Columns) c.HeaderCell.SortGlyphDirection = SortOrder.None;
+                column.GridColumn.HeaderCell.SortGlyphDirection = glyph;
+                AfterSortChange?.Invoke(this, new BandEventArgs(column.Band));
+            };
+            Grid.Sorted += (s, e) => AfterSortChange?.Invoke(this, new BandEventArgs(DisplayLayout.Bands[0]));
+            Grid.DataError += (s, e) =>
+            {
+                e.ThrowException = false;
+                if (!RaiseError(e.Exception?.Message, e.Exception)) e.Cancel = true;
+            };
+            Grid.CellFormatting += OnCellFormatting;
+            Grid.CellPainting += OnCellPainting;
+        }
+
+        private void BeginInvokeIfCreated(Action action)
+        {
+            if (IsHandleCreated) BeginInvoke(action); else action();
+        }
+
+        private void OnListChanged(object sender, ListChangedEventArgs e)
+        {
+            if (binding) return;
+            if (e.ListChangedType == ListChangedType.Reset)
+            {
+                BeginInvokeIfCreated(() => { foreach (UltraGridRow row in Rows) InitializeRow?.Invoke(this, new InitializeRowEventArgs(row, true)); });
+                return;
+            }
+            if ((e.ListChangedType == ListChangedType.ItemAdded || e.ListChangedType == ListChangedType.ItemChanged)
+                && e.NewIndex >= 0 && e.NewIndex < Grid.Rows.Count && !Grid.Rows[e.NewIndex].IsNewRow)
+                InitializeRow?.Invoke(this, new InitializeRowEventArgs(RowFor(Grid.Rows[e.NewIndex]), e.ListChangedType == ListChangedType.ItemChanged));
+        }
+
+        // Appearances (grid override, column, row, cell) apply when a cell is drawn.
+        private void OnCellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
+        {
+            if (e.RowIndex < 0 || e.ColumnIndex < 0) return;
+            var gridRow = Grid.Rows[e.RowIndex];
+            var o = DisplayLayout.Override;
+            Apply(e.CellStyle, o.RowAppearance);
+            Apply(e.CellStyle, o.CellAppearance);
+            var column = DisplayLayout.Bands[0].Columns.List.Find(c => c.GridColumn == Grid.Columns[e.ColumnIndex]);
+            if (column != null)
+            {
+                Apply(e.CellStyle, column.CellAppearance);
+                var list = column.ValueList;
+                if (list != null && !(Grid.Columns[e.ColumnIndex] is DataGridViewComboBoxColumn) && e.Value != null)
+                {
+                    string text = list.GetText(e.Value);
+                    if (text != null) { e.Value = text; e.FormattingApplied = true; }
+                }
+            }
+            if (gridRow.IsNewRow) { Apply(e.CellStyle, o.TemplateAddRowAppearance); return; }
+            var row = RowFor(gridRow);
+            Apply(e.CellStyle, row.Appearance);
+            if (column != null) Apply(e.CellStyle, row.CellFor(column).Appearance);
+            if (Grid.CurrentCell != null && Grid.CurrentCell.RowIndex == e.RowIndex) Apply(e.CellStyle, o.ActiveRowAppearance);
+            if (!o.SelectedRowAppearance.BackColor.IsEmpty) e.CellStyle.SelectionBackColor = o.SelectedRowAppearance.BackColor;
+            if (!o.SelectedRowAppearance.ForeColor.IsEmpty) e.CellStyle.SelectionForeColor = o.SelectedRowAppearance.ForeColor;
+            else if (!o.SelectedRowAppearance.BackColor.IsEmpty) e.CellStyle.SelectionForeColor = e.CellStyle.ForeColor;
+        }
+
+        private static void Apply(DataGridViewCellStyle style, Appearance a)
+        {
+            if (a == null) return;
+            if (!a.BackColor.IsEmpty) style.BackColor = a.BackColor;
+            if (!a.ForeColor.IsEmpty) style.ForeColor = a.ForeColor;
+            if (a.TextHAlign == HAlign.Left) style.Alignment = DataGridViewContentAlignment.MiddleLeft;
+            else if (a.TextHAlign == HAlign.Center) style.Alignment = DataGridViewContentAlignment.MiddleCenter;
+            else if (a.TextHAlign == HAlign.Right) style.Alignment = DataGridViewContentAlignment.MiddleRight;
+            var font = a.MakeFont(style.Font ?? SystemFonts.DefaultFont);
+            if (font != null) style.Font = font;
+        }
+
+        // A cell whose appearance carries an image shows it at the cell's left.
+        private void OnCellPainting(object sender, DataGridViewCellPaintingEventArgs e)
+        {
+            if (e.RowIndex < 0 || e.ColumnIndex < 0 || Grid.Rows[e.RowIndex].IsNewRow) return;
+            var column = DisplayLayout.Bands[0].Columns.List.Find(c => c.GridColumn == Grid.Columns[e.ColumnIndex]);
+            if (column == null) return;
+            var image = RowFor(Grid.Rows[e.RowIndex]).CellFor(column).Appearance.Image as Image ?? column.CellAppearance.Image as Image;
+            if (image == null) return;
+            e.Paint(e.CellBounds, DataGridViewPaintParts.All);
+            int size = Math.Min(image.Height, e.CellBounds.Height - 2);
+            e.Graphics.DrawImage(image, e.CellBounds.Left + 2, e.CellBounds.Top + (e.CellBounds.Height - size) / 2, size * image.Width / Math.Max(1, image.Height), size);
+            e.Handled = true;
+        }
+
+        protected override void OnFontChanged(EventArgs e) { base.OnFontChanged(e); Grid.Font = Font; }
+
+        // The DataGridView inside the grid; mapped keys go to the grid's actions before the DataGridView sees them.
+        internal class InnerGrid : DataGridView
+        {
+            private readonly UltraGrid owner;
+            public InnerGrid(UltraGrid owner) { this.owner = owner; }
+
+            protected override bool ProcessCmdKey(ref Message msg, Keys keyData)
+            {
+                if (owner.ProcessMappedKey(keyData)) return true;
+                return base.ProcessCmdKey(ref msg, keyData);
+            }
+        }
+    }
+}
