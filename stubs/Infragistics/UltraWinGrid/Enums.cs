@@ -31,12 +31,14 @@ namespace Infragistics.Win.UltraWinGrid
     public enum ViewStyleBand { Vertical, Horizontal, OutlookGroupBy }
     public enum Compatibility { None }
     public enum RowArea { Cell, RowSelector, Other }
+    public enum SiblingRow { First, Last, Next, Previous }
 
     public enum UltraGridAction
     {
         None, NextCell, PrevCell, NextCellByTab, PrevCellByTab, AboveCell, BelowCell, NextRow, PrevRow, FirstCellInRow,
         LastCellInRow, FirstRowInGrid, LastRowInGrid, FirstRowFirstCell, LastRowFirstCell, EnterEditMode, ExitEditMode,
-        UndoCell, UndoRow, DeleteRows, AppendRow, CommitRow, ToggleCheckbox, ActivateCell
+        UndoCell, UndoRow, DeleteRows, AppendRow, CommitRow, CommitRowUpdate, ToggleCheckbox, ToggleCellSel, ActivateCell,
+        AboveRow, BelowRow, BelowFirstRowInCol
     }
 
     [System.Flags]

@@ -202,6 +202,7 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraGridOverride Override { get; }
         public SortedColumnsCollection SortedColumns { get; }
         public int ColHeaderLines { get; set; } = 1;
+        public bool HeaderVisible { get; set; }
         public bool Hidden { get; set; }
         public bool ColHeadersVisible
         {
@@ -352,6 +353,7 @@ namespace Infragistics.Win.UltraWinGrid
         public string Format { get => format; set { format = value; Apply(); } }
         public string NullText { get => nullText; set { nullText = value; Apply(); } }
         public DefaultableBoolean CellMultiLine { get; set; }
+        public bool IsVisibleInLayout => !hidden;
         public bool TabStop { get; set; } = true;
         public bool LockedWidth { get; set; }
         public ButtonDisplayStyle ButtonDisplayStyle { get; set; }

@@ -24,6 +24,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
         public UltraGridBand Band => grid.DisplayLayout.Bands[0];
+        public object[] All => Enumerable.Range(0, GridCount).Select(i => this[i]).ToArray();
         public bool Contains(UltraGridRow row) => row != null && row.Grid == grid && row.Index >= 0;
         public IEnumerator GetEnumerator()
         {
@@ -87,6 +88,21 @@ namespace Infragistics.Win.UltraWinGrid
                 if (value) grid.ActiveRow = this;
                 else if (Activated) grid.ActiveRow = null;
             }
+        }
+
+        public bool HasNextSibling() => Index >= 0 && Index < grid.Rows.Count - 1;
+        public bool HasPrevSibling() => Index > 0;
+        public UltraGridRow GetSibling(SiblingRow sibling)
+        {
+            int count = grid.Rows.Count, target;
+            switch (sibling)
+            {
+                case SiblingRow.First: target = 0; break;
+                case SiblingRow.Last: target = count - 1; break;
+                case SiblingRow.Next: target = Index + 1; break;
+                default: target = Index - 1; break;
+            }
+            return target >= 0 && target < count ? grid.Rows[target] : null;
         }
 
         // Commits the row's pending edits, raising BeforeRowUpdate and AfterRowUpdate.

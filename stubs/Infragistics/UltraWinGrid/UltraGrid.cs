@@ -52,7 +52,6 @@ namespace Infragistics.Win.UltraWinGrid
         public bool UseFlatMode { get; set; }
         public bool SupportThemes { get; set; }
         public UpdateMode UpdateMode { get; set; }
-        public bool Mirrored { get; set; }
         public object DataSource { get => dataSource; set => SetDataBinding(value, dataMember); }
         public string DataMember { get => dataMember; set => SetDataBinding(dataSource, value); }
 
@@ -107,7 +106,7 @@ namespace Infragistics.Win.UltraWinGrid
         public event RowEventHandler AfterRowInsert;
         public event BeforeRowsDeletedEventHandler BeforeRowsDeleted;
         public event EventHandler AfterRowsDeleted;
-        public event CancelableRowEventHandler BeforeRowActivate;
+        public event RowEventHandler BeforeRowActivate;
         public event EventHandler AfterRowActivate;
         public event CancelableCellEventHandler BeforeCellActivate;
         public event EventHandler AfterCellActivate;
@@ -449,6 +448,7 @@ namespace Infragistics.Win.UltraWinGrid
                 case UltraGridAction.ExitEditMode:
                     return !Grid.IsCurrentCellInEditMode || Grid.EndEdit();
                 case UltraGridAction.CommitRow:
+                case UltraGridAction.CommitRowUpdate:
                     return CommitRow(ActiveRow);
                 case UltraGridAction.UndoCell:
                 case UltraGridAction.UndoRow:
@@ -460,14 +460,21 @@ namespace Infragistics.Win.UltraWinGrid
                     var rows = Selected.Rows.Cast<UltraGridRow>().ToArray();
                     if (rows.Length == 0 && ActiveRow != null) rows = new[] { ActiveRow };
                     return DeleteRows(rows, true);
+                case UltraGridAction.ToggleCellSel:
+                    if (cell != null) cell.Selected = !cell.Selected;
+                    return cell != null;
                 case UltraGridAction.ToggleCheckbox:
                     if (cell is DataGridViewCheckBoxCell && !cell.ReadOnly) { var c = CellFor(cell); c.Value = !(c.Value is bool b && b); }
                     return true;
                 case UltraGridAction.AboveCell:
                 case UltraGridAction.PrevRow:
+                case UltraGridAction.AboveRow:
                     return MoveTo(row - 1, col);
                 case UltraGridAction.BelowCell:
                 case UltraGridAction.NextRow:
+                case UltraGridAction.BelowRow:
+                    return MoveTo(row + 1, col);
+                case UltraGridAction.BelowFirstRowInCol:
                     return MoveTo(row + 1, col);
                 case UltraGridAction.FirstCellInRow:
                     return MoveTo(row, FirstVisibleColumn());
@@ -492,6 +499,11 @@ namespace Infragistics.Win.UltraWinGrid
             }
             return false;
         }
+
+        public bool PerformAction(UltraGridAction action, bool shift, bool ctrl) => PerformAction(action);
+
+        // Binds the data source again, as after a change of DataSource.
+        public void DataBind() => SetDataBinding(dataSource, dataMember);
 
         private bool MoveTo(int row, int col)
         {
@@ -609,7 +621,7 @@ namespace Infragistics.Win.UltraWinGrid
                 lastRowIndex = rowIndex;
                 var cell = ActiveCell;
                 if (cell == null) return;
-                if (rowChanged) BeforeRowActivate?.Invoke(this, new CancelableRowEventArgs(cell.Row));
+                if (rowChanged) BeforeRowActivate?.Invoke(this, new RowEventArgs(cell.Row));
                 var args = new CancelableCellEventArgs(cell);
                 BeforeCellActivate?.Invoke(this, args);
                 if (args.Cancel) Grid.CurrentCell.ReadOnly = true;
