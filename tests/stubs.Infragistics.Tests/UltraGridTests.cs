@@ -46,6 +46,16 @@ namespace Infragistics.Tests
                 Assert.Equal("Number", grid.Rows[1].Cells["unit_name"].Text);
                 Assert.Equal(1, grid.Rows[0].Cells[0].Value);
                 Assert.Equal(1, grid.DisplayLayout.Bands[0].Columns["Unit_Name"].Index);
+
+                // Settings made before the form shows stay when the grid makes its columns again.
+                grid.DisplayLayout.Bands[0].Columns[0].Hidden = true;
+                grid.DisplayLayout.Bands[0].Columns[1].Width = 300;
+                grid.Rows[1].Appearance.ForeColor = System.Drawing.Color.Blue;
+                form.Show();
+                Application.DoEvents();
+                Assert.True(grid.DisplayLayout.Bands[0].Columns[0].Hidden);
+                Assert.Equal(300, grid.DisplayLayout.Bands[0].Columns[1].Width);
+                Assert.Equal(System.Drawing.Color.Blue, grid.Rows[1].Appearance.ForeColor);
             }
         }
 

@@ -187,7 +187,7 @@ namespace Infragistics.Win.UltraWinGrid
             this.layout = layout;
             Key = key;
             ParentIndex = parentIndex;
-            Columns = new ColumnsCollection(this);
+            columns = new ColumnsCollection(this);
             Override = new UltraGridOverride(layout);
             SortedColumns = new SortedColumnsCollection(this);
         }
@@ -198,7 +198,8 @@ namespace Infragistics.Win.UltraWinGrid
         internal bool IsShown => Grid != null && Index == 0;
         public string Key { get; set; }
         public int Index => layout == null ? 0 : Math.Max(0, ParentIndex + 1);
-        public ColumnsCollection Columns { get; }
+        private readonly ColumnsCollection columns;
+        public ColumnsCollection Columns { get { if (IsShown) Grid.EnsureColumns(); return columns; } }
         public UltraGridOverride Override { get; }
         public SortedColumnsCollection SortedColumns { get; }
         public int ColHeaderLines { get; set; } = 1;

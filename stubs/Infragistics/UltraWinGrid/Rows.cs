@@ -35,16 +35,32 @@ namespace Infragistics.Win.UltraWinGrid
     public class UltraGridRow
     {
         private readonly UltraGrid grid;
-        internal readonly DataGridViewRow GridRow;
+        private readonly object key;
+        private DataGridViewRow gridRow;
         private readonly Dictionary<UltraGridColumn, UltraGridCell> cells = new Dictionary<UltraGridColumn, UltraGridCell>();
         private Activation activation;
 
-        internal UltraGridRow(UltraGrid grid, DataGridViewRow row)
+        // A row is known by its data item (the DataRow of a DataRowView), so it keeps its settings
+        // when the DataGridView makes its rows again after a sort or a new binding.
+        internal UltraGridRow(UltraGrid grid, object key, DataGridViewRow row)
         {
             this.grid = grid;
-            GridRow = row;
+            this.key = key;
+            gridRow = row;
             Cells = new CellsCollection(this);
-            Appearance.Changed += (s, e) => grid.Grid.InvalidateRow(Index);
+            Appearance.Changed += (s, e) => { if (Index >= 0) grid.Grid.InvalidateRow(Index); };
+        }
+
+        internal DataGridViewRow GridRow
+        {
+            get
+            {
+                if (grid.Holds(gridRow) && grid.KeyOf(gridRow) == key) return gridRow;
+                var found = grid.FindGridRow(key);
+                if (found != null) gridRow = found;
+                return gridRow;
+            }
+            set => gridRow = value;
         }
 
         internal UltraGrid Grid => grid;
@@ -55,7 +71,7 @@ namespace Infragistics.Win.UltraWinGrid
             return cell;
         }
 
-        public int Index => GridRow.Index;
+        public int Index { get { var r = GridRow; return grid.Holds(r) ? r.Index : -1; } }
         public int ListIndex => Index;
         public UltraGridBand Band => grid.DisplayLayout.Bands[0];
         public CellsCollection Cells { get; }

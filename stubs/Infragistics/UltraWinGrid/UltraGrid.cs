@@ -14,12 +14,14 @@ namespace Infragistics.Win.UltraWinGrid
     public class UltraGrid : Control, ISupportInitialize
     {
         internal readonly InnerGrid Grid;
-        private readonly ConditionalWeakTable<DataGridViewRow, UltraGridRow> rowWrappers = new ConditionalWeakTable<DataGridViewRow, UltraGridRow>();
+        private readonly ConditionalWeakTable<object, UltraGridRow> rowWrappers = new ConditionalWeakTable<object, UltraGridRow>();
         private object dataSource;
         private string dataMember = "";
         private IBindingList boundList;
         private int lastRowIndex = -1;
-        private bool binding, deleting;
+        private bool binding, deleting, syncing, columnsDirty;
+        private readonly System.Collections.Generic.Dictionary<string, UltraGridColumn> retired =
+            new System.Collections.Generic.Dictionary<string, UltraGridColumn>(StringComparer.OrdinalIgnoreCase);
 
         public UltraGrid()
         {
@@ -172,26 +174,43 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
-        // Band 0's columns follow the DataGridView's columns; settings of a column with the same key are kept.
+        // Band 0's columns follow the DataGridView's columns; settings of a column with the same key are kept,
+        // also when the DataGridView makes its columns again (Mono does so when the grid is first shown).
         private void SyncColumns(UltraGridBand band)
         {
-            var old = band.Columns.List.ToList();
-            band.Columns.List.Clear();
-            foreach (DataGridViewColumn gc in Grid.Columns.Cast<DataGridViewColumn>().OrderBy(c => c.Index))
+            if (syncing) return;
+            syncing = true;
+            columnsDirty = false;
+            try
             {
-                string key = string.IsNullOrEmpty(gc.DataPropertyName) ? gc.Name : gc.DataPropertyName;
-                var col = old.Find(c => string.Equals(c.Key, key, StringComparison.OrdinalIgnoreCase) && (c.GridColumn == null || c.GridColumn == gc || string.IsNullOrEmpty(gc.DataPropertyName) == !c.IsBound))
-                          ?? new UltraGridColumn(key);
-                old.Remove(col);
-                col.Band = band;
-                col.GridColumn = gc;
-                band.Columns.List.Add(col);
-                gc.SortMode = DataGridViewColumnSortMode.Automatic;
-                if (col.Style != ColumnStyle.Default || col.ValueList != null) ReplaceColumnKind(col);
-                col.Apply();
+                var old = band.Columns.List.ToList();
+                var present = new System.Collections.Generic.HashSet<DataGridViewColumn>(Grid.Columns.Cast<DataGridViewColumn>());
+                foreach (var c in old) if (c.GridColumn == null || !present.Contains(c.GridColumn)) retired[c.Key] = c;
+                old.RemoveAll(c => c.GridColumn == null || !present.Contains(c.GridColumn));
+                band.Columns.List.Clear();
+                foreach (DataGridViewColumn gc in Grid.Columns.Cast<DataGridViewColumn>().OrderBy(c => c.Index).ToList())
+                {
+                    string key = string.IsNullOrEmpty(gc.DataPropertyName) ? gc.Name : gc.DataPropertyName;
+                    var col = old.Find(c => c.GridColumn == gc);
+                    if (col == null && retired.TryGetValue(key, out var kept)) { col = kept; retired.Remove(key); }
+                    col = col ?? new UltraGridColumn(key);
+                    old.Remove(col);
+                    col.Band = band;
+                    col.GridColumn = gc;
+                    band.Columns.List.Add(col);
+                    if (col.Style != ColumnStyle.Default || col.ValueList != null) ReplaceColumnKind(col);
+                    col.Apply();
+                }
+                foreach (var c in old) retired[c.Key] = c;
             }
+            finally { syncing = false; }
             ApplySortModes();
             ApplyColumnFit();
+        }
+
+        internal void EnsureColumns()
+        {
+            if (columnsDirty && !syncing && !binding) { SyncColumns(DisplayLayout.Bands[0]); ApplyOverride(); }
         }
 
         private static void SyncSettingsColumns(UltraGridBand band, DataTable table)
@@ -203,7 +222,8 @@ namespace Infragistics.Win.UltraWinGrid
         internal void AttachUnbound(UltraGridColumn column)
         {
             var gc = new DataGridViewTextBoxColumn { Name = column.Key, HeaderText = column.Header.Caption, SortMode = DataGridViewColumnSortMode.NotSortable };
-            Grid.Columns.Add(gc);
+            syncing = true;
+            try { Grid.Columns.Add(gc); } finally { syncing = false; }
             column.GridColumn = gc;
             column.Apply();
         }
@@ -240,8 +260,14 @@ namespace Infragistics.Win.UltraWinGrid
             fresh.ValueType = old.ValueType;
             int index = old.Index;
             var values = string.IsNullOrEmpty(old.DataPropertyName) ? Grid.Rows.Cast<DataGridViewRow>().Select(r => r.Cells[index].Value).ToArray() : null;
-            Grid.Columns.RemoveAt(index);
-            Grid.Columns.Insert(index, fresh);
+            bool wasSyncing = syncing;
+            syncing = true;
+            try
+            {
+                Grid.Columns.RemoveAt(index);
+                Grid.Columns.Insert(index, fresh);
+            }
+            finally { syncing = wasSyncing; }
             if (values != null) for (int i = 0; i < values.Length; i++) Grid.Rows[i].Cells[index].Value = values[i];
             column.GridColumn = fresh;
             column.Apply();
@@ -271,8 +297,6 @@ namespace Infragistics.Win.UltraWinGrid
             Grid.DefaultCellStyle.WrapMode = o.CellMultiLine == DefaultableBoolean.True ? DataGridViewTriState.True : DataGridViewTriState.False;
             Grid.SelectionMode = o.CellClickAction == CellClickAction.RowSelect ? DataGridViewSelectionMode.FullRowSelect
                 : o.CellClickAction == CellClickAction.CellSelect ? DataGridViewSelectionMode.CellSelect : DataGridViewSelectionMode.RowHeaderSelect;
-            Grid.EditMode = o.CellClickAction == CellClickAction.Edit || o.CellClickAction == CellClickAction.EditAndSelectText
-                ? DataGridViewEditMode.EditOnEnter : DataGridViewEditMode.EditOnKeystrokeOrF2;
             Grid.Invalidate();
         }
 
@@ -304,7 +328,29 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         // ---- rows and cells ----
-        internal UltraGridRow RowFor(DataGridViewRow row) => rowWrappers.GetValue(row, r => new UltraGridRow(this, r));
+        internal UltraGridRow RowFor(DataGridViewRow row)
+        {
+            object key = KeyOf(row);
+            var wrapper = rowWrappers.GetValue(key, k => new UltraGridRow(this, k, row));
+            wrapper.GridRow = row;
+            return wrapper;
+        }
+
+        internal object KeyOf(DataGridViewRow row)
+        {
+            object item = row.Index >= 0 ? row.DataBoundItem : null;
+            return (item as DataRowView)?.Row ?? item ?? row;
+        }
+
+        internal bool Holds(DataGridViewRow row) => row.Index >= 0 && row.Index < Grid.Rows.Count && Grid.Rows.SharedRow(row.Index) == row;
+
+        internal DataGridViewRow FindGridRow(object key)
+        {
+            if (key is DataGridViewRow r) return Holds(r) ? r : null;
+            for (int i = 0; i < Grid.Rows.Count; i++)
+                if (KeyOf(Grid.Rows[i]) == key) return Grid.Rows[i];
+            return null;
+        }
 
         internal UltraGridCell CellFor(DataGridViewCell cell)
         {
@@ -659,6 +705,22 @@ namespace Infragistics.Win.UltraWinGrid
                 foreach (DataGridViewColumn c in Grid.Columns) c.HeaderCell.SortGlyphDirection = SortOrder.None;
                 column.GridColumn.HeaderCell.SortGlyphDirection = glyph;
                 AfterSortChange?.Invoke(this, new BandEventArgs(column.Band));
+            };
+            DataGridViewColumnEventHandler columnsChanged = (s, e) =>
+            {
+                if (binding || syncing) return;
+                columnsDirty = true;
+                if (IsHandleCreated) BeginInvoke((Action)EnsureColumns);
+            };
+            Grid.ColumnAdded += columnsChanged;
+            Grid.ColumnRemoved += columnsChanged;
+            Grid.DataBindingComplete += (s, e) => EnsureColumns();
+            Grid.CellClick += (s, e) =>
+            {
+                var action = DisplayLayout.Override.CellClickAction;
+                if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && (action == CellClickAction.Edit || action == CellClickAction.EditAndSelectText)
+                    && !Grid.IsCurrentCellInEditMode && !Grid.CurrentCell.ReadOnly)
+                    Grid.BeginEdit(action == CellClickAction.EditAndSelectText);
             };
             Grid.Sorted += (s, e) => AfterSortChange?.Invoke(this, new BandEventArgs(DisplayLayout.Bands[0]));
             Grid.DataError += (s, e) =>
