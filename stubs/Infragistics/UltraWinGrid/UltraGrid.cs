@@ -150,7 +150,7 @@ namespace Infragistics.Win.UltraWinGrid
             ApplyOverride();
             lastRowIndex = -1;
             if (list != null) InitializeLayout?.Invoke(this, new InitializeLayoutEventArgs(DisplayLayout));
-            foreach (UltraGridRow row in Rows) InitializeRow?.Invoke(this, new InitializeRowEventArgs(row, false));
+            foreach (UltraGridRow row in Rows) RaiseInitializeRow(row, false);
         }
 
         private static object ResolveList(object source, string member, out DataTable childTable)
@@ -653,7 +653,7 @@ namespace Infragistics.Win.UltraWinGrid
             };
             Grid.UserAddedRow += (s, e) =>
             {
-                int index = e.Row.Index - 1;
+                int index = e.Row.IsNewRow ? e.Row.Index - 1 : e.Row.Index;
                 if (index < 0) return;
                 var row = RowFor(Grid.Rows[index]);
                 row.DataChanged = true;
@@ -737,17 +737,27 @@ namespace Infragistics.Win.UltraWinGrid
             if (IsHandleCreated) BeginInvoke(action); else action();
         }
 
+        // A handler that changes a cell of the row it initializes does not start InitializeRow again.
+        private bool initializingRow;
+        private void RaiseInitializeRow(UltraGridRow row, bool reInitialize)
+        {
+            if (initializingRow || InitializeRow == null) return;
+            initializingRow = true;
+            try { InitializeRow(this, new InitializeRowEventArgs(row, reInitialize)); }
+            finally { initializingRow = false; }
+        }
+
         private void OnListChanged(object sender, ListChangedEventArgs e)
         {
             if (binding) return;
             if (e.ListChangedType == ListChangedType.Reset)
             {
-                BeginInvokeIfCreated(() => { foreach (UltraGridRow row in Rows) InitializeRow?.Invoke(this, new InitializeRowEventArgs(row, true)); });
+                BeginInvokeIfCreated(() => { foreach (UltraGridRow row in Rows) RaiseInitializeRow(row, true); });
                 return;
             }
             if ((e.ListChangedType == ListChangedType.ItemAdded || e.ListChangedType == ListChangedType.ItemChanged)
                 && e.NewIndex >= 0 && e.NewIndex < Grid.Rows.Count && !Grid.Rows[e.NewIndex].IsNewRow)
-                InitializeRow?.Invoke(this, new InitializeRowEventArgs(RowFor(Grid.Rows[e.NewIndex]), e.ListChangedType == ListChangedType.ItemChanged));
+                RaiseInitializeRow(RowFor(Grid.Rows[e.NewIndex]), e.ListChangedType == ListChangedType.ItemChanged);
         }
 
         // Appearances (grid override, column, row, cell) apply when a cell is drawn.
