@@ -143,6 +143,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
             finally { binding = false; }
             boundList = list as IBindingList;
+            lastSort = (boundList as DataView)?.Sort;
             if (boundList != null) boundList.ListChanged += OnListChanged;
             SyncColumns(band0);
             DisplayLayout.Bands.Trim(childTable == null ? 1 : 2);
@@ -739,6 +740,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         // A handler that changes a cell of the row it initializes does not start InitializeRow again.
         private bool initializingRow;
+        private string lastSort;
         private void RaiseInitializeRow(UltraGridRow row, bool reInitialize)
         {
             if (initializingRow || InitializeRow == null) return;
@@ -752,6 +754,9 @@ namespace Infragistics.Win.UltraWinGrid
             if (binding) return;
             if (e.ListChangedType == ListChangedType.Reset)
             {
+                // A new sort order shows the same rows, which are not initialized again.
+                string sort = (boundList as DataView)?.Sort;
+                if (sort != lastSort) { lastSort = sort; return; }
                 BeginInvokeIfCreated(() => { foreach (UltraGridRow row in Rows) RaiseInitializeRow(row, true); });
                 return;
             }
