@@ -778,7 +778,7 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 Apply(e.CellStyle, column.CellAppearance);
                 var list = column.ValueList;
-                if (list != null && !(Grid.Columns[e.ColumnIndex] is DataGridViewComboBoxColumn) && e.Value != null)
+                if (list != null && e.Value != null)
                 {
                     string text = list.GetText(e.Value);
                     if (text != null) { e.Value = text; e.FormattingApplied = true; }
