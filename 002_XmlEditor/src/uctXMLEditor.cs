@@ -4,6 +4,7 @@ using System.Data;
 using System.Drawing;
 using System.Windows.Forms;
 using System.Xml;
+using Infragistics.Win.UltraWinGrid;
 using Microsoft.Win32;
 
 namespace XML_Editor
