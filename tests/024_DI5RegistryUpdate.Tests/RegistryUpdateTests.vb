@@ -97,6 +97,17 @@ Public Class RegistryUpdateTests
         Assert.Equal(2, CInt(moLocal.ExecuteScalar("SELECT Reg_Version FROM DB_Registry_Version")))
     End Sub
 
+    <Fact> ' J024.2: a DEL row removes the local subgroup values by the GId read online
+    Public Sub UpdateNowDeletesTheSubgroupValuesOfADelRowByGId()
+        moOnline.ExecuteNonQuery("INSERT INTO UT_Registry VALUES (3, 'UT_SG', 'DEL', '7', 'en')")
+        moLocal.ExecuteNonQuery("INSERT INTO UT_Subgroup_Vals_en VALUES (4, 'Female 0-4 yr', 'F_0_4', 1, 1, 1, -1, -1), (5, 'Male', 'M', 1, -1, 1, -1, -1)")
+
+        Connected(3).UpdateNow()
+
+        Assert.Equal("M", moLocal.ExecuteScalar("SELECT GROUP_CONCAT(Subgroup_Val_GId) FROM UT_Subgroup_Vals_en"))
+        Assert.Equal(3, CInt(moLocal.ExecuteScalar("SELECT Reg_Version FROM DB_Registry_Version")))
+    End Sub
+
     <Fact> ' J024.3
     Public Sub CreateSubgroupUpdatesAnExistingNameAndInsertsANewOne()
         Dim oUpdate As DI5_RegistryUpdate.DI5_RegistryUpdate = Connected(2)
