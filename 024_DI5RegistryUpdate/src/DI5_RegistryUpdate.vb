@@ -45,7 +45,7 @@ Public Class DI5_RegistryUpdate
 
 #Region "Constructor"
     ''' <summary>
-    ''' Only stores the target path; no connection is opened until UpdateRequired runs.
+    ''' Only stores the target path and its password; no connection is opened until UpdateRequired runs.
     ''' </summary>
     Sub New(ByVal sTrgtDb As String, ByVal sTrgtDbPwd As String)
         msTDBName = sTrgtDb
@@ -65,12 +65,12 @@ Public Class DI5_RegistryUpdate
         ' Opens both databases and keeps them open in the module fields for UpdateNow. Must run
         ' before UpdateNow, or the connections are Nothing and miVersion stays -1.
         Dim iMyLocalDBVersion As Integer = -1
-        moLocalDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, msTDBName, "<LOCAL_DB_PASSWORD>", "", "")
+        moLocalDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, msTDBName, msTDBPwd, "", "")
 
         iMyLocalDBVersion = CType(moLocalDB.ExecuteScalar(moDA_Queries.Get_RegistryVersion(True)), Integer)
 
         'Initialize Online database
-        moOnlineDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MSSQL, OL_DB_NAME, OL_DB_PWD, OL_DB_SERVER, OL_DB_UN)
+        moOnlineDB = New DI5_DB.DataBase(DI5_DB.DBServerType.SqlServer, OL_DB_NAME, OL_DB_PWD, OnlineServer(), OL_DB_UN)
         miVersion = CType(moOnlineDB.ExecuteScalar(moDA_Queries.Get_RegistryVersion(True)), Integer)
 
         ' Strictly greater, so equal versions need no update. A local version ahead of the online
@@ -80,6 +80,16 @@ Public Class DI5_RegistryUpdate
         Else : Return False
         End If
 
+    End Function
+
+    ''' <summary>
+    ''' The online server: the host program's setting OL_DB_SERVER (appSettings of its .config),
+    ''' else the constant OL_DB_SERVER.
+    ''' </summary>
+    Private Shared Function OnlineServer() As String
+        Dim sServer As String = System.Configuration.ConfigurationManager.AppSettings("OL_DB_SERVER")
+        If String.IsNullOrEmpty(sServer) Then sServer = OL_DB_SERVER
+        Return sServer
     End Function
 
     ''****************************************************
@@ -228,7 +238,7 @@ Public Class DI5_RegistryUpdate
                             End If
                             If sMode = "UPD" Then
                                 moLocalDB.ExecuteNonQuery( _
-                                    moDA_Queries.DB_InsertUpdate_Indicator(DI5_DAQuery.Queries.QueryType.UPD, _
+                                    moDA_Queries.DB_InsertUpdate_Indicator(DI5_DAQuery.Queries.QueryType.Update, _
                                                                             oOnlineDR("Indicator_Name"), _
                                                                             oOnlineDR("Indicator_GId"), _
                                                                             sIndInfo, _
@@ -236,7 +246,7 @@ Public Class DI5_RegistryUpdate
                                                                             "", ""))
                             Else
                                 moLocalDB.ExecuteNonQuery( _
-                                    moDA_Queries.DB_InsertUpdate_Indicator(DI5_DAQuery.Queries.QueryType.NEW_, _
+                                    moDA_Queries.DB_InsertUpdate_Indicator(DI5_DAQuery.Queries.QueryType.Insert, _
                                                                             oOnlineDR("Indicator_Name"), _
                                                                             oOnlineDR("Indicator_GId"), _
                                                                             sIndInfo, _
@@ -316,14 +326,14 @@ Public Class DI5_RegistryUpdate
 
                             If sMode = "UPD" Then
                                 moLocalDB.ExecuteNonQuery( _
-                                    moDA_Queries.DB_InsertUpdate_Unit(DI5_DAQuery.Queries.QueryType.UPD, _
+                                    moDA_Queries.DB_InsertUpdate_Unit(DI5_DAQuery.Queries.QueryType.Update, _
                                                                             oOnlineDR("Unit_Name"), _
                                                                             oOnlineDR("Unit_GId"), _
                                                                             oOnlineDR("Unit_Global"), _
                                                                             "", ""))
                             Else
                                 moLocalDB.ExecuteNonQuery( _
-                                    moDA_Queries.DB_InsertUpdate_Unit(DI5_DAQuery.Queries.QueryType.NEW_, _
+                                    moDA_Queries.DB_InsertUpdate_Unit(DI5_DAQuery.Queries.QueryType.Insert, _
                                                                             oOnlineDR("Unit_Name"), _
                                                                             oOnlineDR("Unit_GId"), _
                                                                             oOnlineDR("Unit_Global"), _
@@ -459,7 +469,7 @@ Public Class DI5_RegistryUpdate
 
         Try
             ' If this lookup throws, bExist stays False and the value is inserted.
-            oDV = moLocalDB.ExtractDataView(moDA_Queries.Get_SubgroupValInfo_Ids("'" & Replace(sSGVName, "'", "''") & "'", DI5_DAQuery.Queries.IDType.MULTIPLE))
+            oDV = moLocalDB.ExtractDataView(moDA_Queries.Get_SubgroupValInfo_Ids("'" & Replace(sSGVName, "'", "''") & "'", DI5_DAQuery.Queries.IDType.Name))
             bExist = False
             If oDV.Count > 0 Then
                 bExist = True
@@ -473,7 +483,7 @@ Public Class DI5_RegistryUpdate
         Dim oRowView As DataRowView
         ' The four online IDs are joined with commas, e.g. "3,1,-1,-1" when location and others
         ' are NULL.
-        oDV = moOnlineDB.ExtractDataView(moDA_Queries.Get_SubgroupInfo_Ids(iSubgroup_Val_Age & "," & iSubgroup_Val_Sex & "," & iSubgroup_Val_Location & "," & iSubgroup_Val_Others, DI5_DAQuery.Queries.IDType.SINGLE, "", True))
+        oDV = moOnlineDB.ExtractDataView(moDA_Queries.Get_SubgroupInfo_Ids(iSubgroup_Val_Age & "," & iSubgroup_Val_Sex & "," & iSubgroup_Val_Location & "," & iSubgroup_Val_Others, DI5_DAQuery.Queries.IDType.NId, "", True))
         With oDV
             For Each oRowView In oDV
                 ' Each referenced subgroup is created or updated locally first, so its local NId
@@ -502,9 +512,9 @@ Public Class DI5_RegistryUpdate
         oDV = Nothing
 
         If bExist = True Then 'If exists, then update
-            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.UPD, sSGVName, sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
+            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.Update, sSGVName, sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
         ElseIf bExist = False Then 'If doesn't exists then really insert
-            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.INS, sSGVName, sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
+            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.Insert, sSGVName, sSGVGID, bGlobal, iSubgroup_Val_Age, iSubgroup_Val_Sex, iSubgroup_Val_Location, iSubgroup_Val_Others, "", ""))
         End If
 
         ' This is the NId found before the write. For a newly inserted row it stays 0.
@@ -525,7 +535,7 @@ Public Class DI5_RegistryUpdate
 
         Try
             Dim oDV As DataView
-            oDV = moLocalDB.ExtractDataView(moDA_Queries.Get_SubgroupInfo_Ids("'" & Replace(sSubName, "'", "''") & "'", DI5_DAQuery.Queries.IDType.MULTIPLE, "", True))
+            oDV = moLocalDB.ExtractDataView(moDA_Queries.Get_SubgroupInfo_Ids("'" & Replace(sSubName, "'", "''") & "'", DI5_DAQuery.Queries.IDType.Name, "", True))
             bExist = False
             If oDV.Count > 0 Then
                 bExist = True
@@ -538,9 +548,9 @@ Public Class DI5_RegistryUpdate
         End Try
 
         If bExist = True Then
-            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.UPD, sSubName, sSubGID, bGlobal, iSubGroupType, "", ""))
+            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.Update, sSubName, sSubGID, bGlobal, iSubGroupType, "", ""))
         ElseIf bExist = False Then
-            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.INS, sSubName, sSubGID, bGlobal, iSubGroupType, "", ""))
+            moLocalDB.ExecuteNonQuery(moDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.Insert, sSubName, sSubGID, bGlobal, iSubGroupType, "", ""))
             ' Must stay right after the insert on the same connection, since @@IDENTITY returns
             ' the last identity generated there.
             iSGNId = moLocalDB.ExecuteScalar("SELECT @@IDENTITY")
@@ -595,7 +605,7 @@ Public Class DI5_RegistryUpdate
                                 ' Only a NEW row sends the online Area_Parent_NId; UPD passes -1
                                 ' in its place.
                                 moLocalDB.ExecuteNonQuery( _
-                                    moDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.UPD, _
+                                    moDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Update, _
                                                                             -1, _
                                                                             -1, _
                                                                             oOnlineDR("Area_ID"), _
@@ -608,7 +618,7 @@ Public Class DI5_RegistryUpdate
                                                                             oOnlineDR("Area_GId"))) 'Area_NId for UT is set to be equal to Area_GId
                             Else
                                 moLocalDB.ExecuteNonQuery( _
-                                    moDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.NEW_, _
+                                    moDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Insert, _
                                                                             -1, _
                                                                             oOnlineDR("Area_Parent_NId"), _
                                                                             oOnlineDR("Area_ID"), _
