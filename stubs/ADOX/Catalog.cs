@@ -7,7 +7,7 @@ namespace ADOX
 {
     public class Catalog
     {
-        public Catalog() { Tables = new Tables(this); }
+        public Catalog() { Tables = new Tables(); }
 
         /// <summary>The open ADODB.Connection the catalog works on.</summary>
         public object ActiveConnection { get; set; }
@@ -18,7 +18,6 @@ namespace ADOX
     public class Tables : IEnumerable
     {
         private readonly List<Table> _tables = new List<Table>();
-        internal Tables(Catalog catalog) { }
 
         /// <summary>Creating a table, linked or not, is Jet's work (MS Access); no Jet engine runs on this machine.</summary>
         public void Append(object Item)

@@ -10,5 +10,4 @@ namespace JRO
             throw new NotSupportedException("Compacting an Access database needs the MS Access (Jet) engine, which is not installed here.");
         }
     }
-
 }
