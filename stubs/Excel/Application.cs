@@ -34,7 +34,6 @@ namespace Microsoft.Office.Interop.Excel
         public object ActiveSheet { get { return _activeWorkbook == null ? null : _activeWorkbook.ActiveSheet; } }
         public Sheets Worksheets { get { return ActiveBook().Worksheets; } }
         public Sheets Charts { get { return ActiveBook().Charts; } }
-        public Range Cells { get { return ((Worksheet)ActiveBook().ActiveSheet).Cells; } }
 
         public Range Range(object Cell1, object Cell2 = null)
         {
@@ -83,12 +82,6 @@ namespace Microsoft.Office.Interop.Excel
         {
             get
             {
-                if (Index is string)
-                {
-                    Workbook named = _books.Find(b => string.Equals(b.Name, (string)Index, StringComparison.OrdinalIgnoreCase));
-                    if (named == null) throw new COMException("No open workbook is named " + Index + ".");
-                    return named;
-                }
                 int i = Convert.ToInt32(Index);
                 if (i < 1 || i > _books.Count) throw new COMException("Workbook index " + i + " is out of range.");
                 return _books[i - 1];
@@ -112,11 +105,6 @@ namespace Microsoft.Office.Interop.Excel
             Workbook book = Workbook.Load(_application, Filename, Workbook.Given(ReadOnly) && Convert.ToBoolean(ReadOnly));
             Opened(book);
             return book;
-        }
-
-        public void Close()
-        {
-            foreach (Workbook book in Snapshot()) book.Close(false);
         }
 
         public IEnumerator GetEnumerator() { return Snapshot().GetEnumerator(); }

@@ -49,21 +49,6 @@ namespace Microsoft.Office.Interop.Excel
             get { return Current.Color == Colors.Automatic ? (object)(int)XlColorIndex.xlColorIndexAutomatic : Current.Color - 7; }
             set { short v = Colors.Indexed(value); Change("colorindex=" + v, f => f.Color = v); }
         }
-        public object Color
-        {
-            get { return Colors.FromIndexed(_range.Owner.Book, Current.Color); }
-            set
-            {
-                int rgb = Convert.ToInt32(value);
-                Workbook book = _range.Owner;
-                Change("color=" + rgb, f =>
-                {
-                    if (f is XSSFFont) ((XSSFFont)f).SetColor(new XSSFColor(Colors.Rgb(rgb)));
-                    else f.Color = book.PaletteIndex(rgb);
-                });
-            }
-        }
-
         private void Change(string change, Action<IFont> apply)
         {
             Workbook book = _range.Owner;
@@ -125,9 +110,7 @@ namespace Microsoft.Office.Interop.Excel
 
         private Border All { get { return new Border(_range, null); } }
         public object LineStyle { get { return All.LineStyle; } set { All.LineStyle = value; } }
-        public object Weight { get { return All.Weight; } set { All.Weight = value; } }
         public object ColorIndex { get { return All.ColorIndex; } set { All.ColorIndex = value; } }
-        public object Color { get { return All.Color; } set { All.Color = value; } }
     }
 
     public class Border
@@ -162,11 +145,6 @@ namespace Microsoft.Office.Interop.Excel
             set { short color = Colors.Indexed(value); Apply("color=" + color, (s, side) => SetColor(s, side, color)); }
         }
 
-        public object Color
-        {
-            get { return 0; }
-            set { short color = _range.Owner.PaletteIndex(Convert.ToInt32(value)); Apply("color=" + color, (s, side) => SetColor(s, side, color)); }
-        }
 
         private static BorderStyle ToStyle(int line, int weight)
         {

@@ -29,7 +29,6 @@ namespace Microsoft.Office.Interop.Excel
 
         private Workbook Book { get { return _sheet.Workbook; } }
 
-        public Worksheet Worksheet { get { return _sheet; } }
         public int Row { get { return R1; } }
         public int Column { get { return C1; } }
         public Range Cells { get { return With(RangeKind.Cells); } }
@@ -106,13 +105,6 @@ namespace Microsoft.Office.Interop.Excel
         public object Value
         {
             get { return Read(false); }
-            set { Write(value); }
-        }
-
-        /// <summary>As Value, but dates stay serial numbers.</summary>
-        public object Value2
-        {
-            get { return Read(true); }
             set { Write(value); }
         }
 

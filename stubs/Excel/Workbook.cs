@@ -102,7 +102,7 @@ namespace Microsoft.Office.Interop.Excel
             string extension = Path.GetExtension(fileName).ToLowerInvariant();
             if (format == XlFileFormat.xlWebArchive || extension == ".mht" || extension == ".mhtml")
             {
-                File.WriteAllText(fileName, WebArchive.Write(this), Encoding.UTF8);
+                File.WriteAllText(fileName, WebArchive.Write(this), new UTF8Encoding(false));
             }
             else
             {
@@ -250,13 +250,6 @@ namespace Microsoft.Office.Interop.Excel
 
         public object this[object Index]
         {
-            get
-            {
-                HSSFWorkbook hssf = _workbook.Book as HSSFWorkbook;
-                if (hssf == null) return 0;
-                byte[] rgb = hssf.GetCustomPalette().GetColor((short)(Convert.ToInt32(Index) + 7)).RGB;
-                return rgb[0] + rgb[1] * 256 + rgb[2] * 65536;
-            }
             set
             {
                 HSSFWorkbook hssf = _workbook.Book as HSSFWorkbook;
