@@ -27,7 +27,6 @@ namespace Microsoft.Office.Interop.Word
 
         public Documents Documents { get; private set; }
         public Dialogs Dialogs { get; private set; }
-        public bool Visible { get; set; }
         public Document ActiveDocument { get { return _activeDocument; } }
         public Selection Selection { get { return new Selection(this); } }
 

@@ -19,15 +19,11 @@ namespace Microsoft.Office.Interop.Word
     public class Dialog
     {
         private readonly Application _application;
-        private string _chosen;
 
         internal Dialog(Application application, WdWordDialog type)
         {
             _application = application;
-            Type = type;
         }
-
-        public WdWordDialog Type { get; private set; }
 
         /// <summary>Lists the installed hunspell dictionaries; returns -1 when OK is pressed, 0 when cancelled.</summary>
         public int Show(object TimeOut = null)
@@ -46,16 +42,9 @@ namespace Microsoft.Office.Interop.Word
                 form.AcceptButton = ok;
                 form.CancelButton = cancel;
                 if (form.ShowDialog() != DialogResult.OK) return 0;
-                if (list.SelectedItem != null) _chosen = Path.Combine(folder, list.SelectedItem + ".dic");
-                Execute();
+                if (list.SelectedItem != null) _application.Dictionary = Path.Combine(folder, list.SelectedItem + ".dic");
                 return -1;
             }
-        }
-
-        /// <summary>Applies the language chosen in the dialog.</summary>
-        public void Execute()
-        {
-            if (_chosen != null) _application.Dictionary = _chosen;
         }
 
         public void Update() { }

@@ -8,8 +8,6 @@ using System.Text.RegularExpressions;
 
 namespace Microsoft.Office.Interop.Word
 {
-    public enum WdSaveFormat { wdFormatDocument = 0, wdFormatText = 2, wdFormatRTF = 6, wdFormatUnicodeText = 7, wdFormatHTML = 8 }
-
     public interface _Document
     {
         void Close(object SaveChanges = null, object OriginalFormat = null, object RouteDocument = null);
@@ -29,7 +27,6 @@ namespace Microsoft.Office.Interop.Word
         }
 
         internal string Text { get; set; }
-        public string FullName { get { return _fullName; } }
         public Window ActiveWindow { get; private set; }
         public Range Content { get { return new Range(_application, Text); } }
 
