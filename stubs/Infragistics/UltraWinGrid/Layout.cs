@@ -216,10 +216,12 @@ namespace Infragistics.Win.UltraWinGrid
             Key = other.Key;
             foreach (UltraGridColumn c in other.Columns)
                 Columns.Adopt(c);
-            if (other.Override.AllowAddNew != AllowAddNew.Default) layout.Override.AllowAddNew = other.Override.AllowAddNew;
-            if (other.Override.AllowDelete != DefaultableBoolean.Default) layout.Override.AllowDelete = other.Override.AllowDelete;
-            if (other.Override.AllowUpdate != DefaultableBoolean.Default) layout.Override.AllowUpdate = other.Override.AllowUpdate;
-            if (other.Override.CellClickAction != CellClickAction.Default) layout.Override.CellClickAction = other.Override.CellClickAction;
+            Override.AllowAddNew = other.Override.AllowAddNew;
+            Override.AllowDelete = other.Override.AllowDelete;
+            Override.AllowUpdate = other.Override.AllowUpdate;
+            Override.CellClickAction = other.Override.CellClickAction;
+            Override.HeaderClickAction = other.Override.HeaderClickAction;
+            Override.RowSelectors = other.Override.RowSelectors;
         }
     }
 

@@ -287,23 +287,32 @@ namespace Infragistics.Win.UltraWinGrid
             if (value != null) fresh.Value = value;
         }
 
+        // A band's own override setting wins over the layout's.
+        private UltraGridOverride BandOverride => DisplayLayout.Bands[0].Override;
+        private AllowAddNew EffectiveAllowAddNew => BandOverride.AllowAddNew != AllowAddNew.Default ? BandOverride.AllowAddNew : DisplayLayout.Override.AllowAddNew;
+        private CellClickAction EffectiveCellClickAction => BandOverride.CellClickAction != CellClickAction.Default ? BandOverride.CellClickAction : DisplayLayout.Override.CellClickAction;
+        private HeaderClickAction EffectiveHeaderClickAction => BandOverride.HeaderClickAction != HeaderClickAction.Default ? BandOverride.HeaderClickAction : DisplayLayout.Override.HeaderClickAction;
+        private static DefaultableBoolean Pick(DefaultableBoolean band, DefaultableBoolean layout) => band != DefaultableBoolean.Default ? band : layout;
+
         internal void ApplyOverride()
         {
             var o = DisplayLayout.Override;
-            var a = o.AllowAddNew;
-            Grid.AllowUserToAddRows = (a == AllowAddNew.Yes || a == AllowAddNew.TemplateOnBottom || a == AllowAddNew.TemplateOnTop || a == AllowAddNew.FixedAddRowOnTop || a == AllowAddNew.FixedAddRowOnBottom || a == AllowAddNew.TemplateOnTopWithTabRepeat)
-                                      && boundList != null && boundList.AllowNew;
-            Grid.ReadOnly = o.AllowUpdate == DefaultableBoolean.False;
-            Grid.RowHeadersVisible = o.RowSelectors != DefaultableBoolean.False;
-            Grid.DefaultCellStyle.WrapMode = o.CellMultiLine == DefaultableBoolean.True ? DataGridViewTriState.True : DataGridViewTriState.False;
-            Grid.SelectionMode = o.CellClickAction == CellClickAction.RowSelect ? DataGridViewSelectionMode.FullRowSelect
-                : o.CellClickAction == CellClickAction.CellSelect ? DataGridViewSelectionMode.CellSelect : DataGridViewSelectionMode.RowHeaderSelect;
+            var b = BandOverride;
+            var a = EffectiveAllowAddNew;
+            Grid.AllowUserToAddRows = a != AllowAddNew.Default && a != AllowAddNew.No && boundList != null && boundList.AllowNew;
+            Grid.ReadOnly = Pick(b.AllowUpdate, o.AllowUpdate) == DefaultableBoolean.False;
+            Grid.RowHeadersVisible = Pick(b.RowSelectors, o.RowSelectors) != DefaultableBoolean.False;
+            Grid.DefaultCellStyle.WrapMode = Pick(b.CellMultiLine, o.CellMultiLine) == DefaultableBoolean.True ? DataGridViewTriState.True : DataGridViewTriState.False;
+            var click = EffectiveCellClickAction;
+            Grid.SelectionMode = click == CellClickAction.RowSelect ? DataGridViewSelectionMode.FullRowSelect
+                : click == CellClickAction.CellSelect ? DataGridViewSelectionMode.CellSelect : DataGridViewSelectionMode.RowHeaderSelect;
+            ApplySortModes();
             Grid.Invalidate();
         }
 
         internal void ApplySortModes()
         {
-            var action = DisplayLayout.Override.HeaderClickAction;
+            var action = EffectiveHeaderClickAction;
             foreach (UltraGridColumn c in DisplayLayout.Bands[0].Columns)
                 if (c.GridColumn != null)
                     c.GridColumn.SortMode = c.SortIndicator == SortIndicator.Disabled || action == HeaderClickAction.Select ? DataGridViewColumnSortMode.NotSortable
@@ -592,7 +601,7 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 OnKeyDown(e);
                 if (!e.Handled && e.KeyCode == Keys.Delete && !Grid.IsCurrentCellInEditMode && Selected.Rows.Count > 0
-                    && DisplayLayout.Override.AllowDelete != DefaultableBoolean.False && !Grid.ReadOnly)
+                    && Pick(BandOverride.AllowDelete, DisplayLayout.Override.AllowDelete) != DefaultableBoolean.False && !Grid.ReadOnly)
                 {
                     PerformAction(UltraGridAction.DeleteRows);
                     e.Handled = true;
@@ -718,7 +727,7 @@ namespace Infragistics.Win.UltraWinGrid
             Grid.DataBindingComplete += (s, e) => EnsureColumns();
             Grid.CellClick += (s, e) =>
             {
-                var action = DisplayLayout.Override.CellClickAction;
+                var action = EffectiveCellClickAction;
                 if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && (action == CellClickAction.Edit || action == CellClickAction.EditAndSelectText)
                     && !Grid.IsCurrentCellInEditMode && !Grid.CurrentCell.ReadOnly)
                     Grid.BeginEdit(action == CellClickAction.EditAndSelectText);
