@@ -20,6 +20,7 @@ namespace Infragistics.Win.UltraWinGrid
         private IBindingList boundList;
         private int lastRowIndex = -1;
         private bool binding, deleting, syncing, columnsDirty;
+        private readonly System.Collections.Generic.List<string> unboundOrder = new System.Collections.Generic.List<string>();
         private readonly System.Collections.Generic.Dictionary<string, UltraGridColumn> retired =
             new System.Collections.Generic.Dictionary<string, UltraGridColumn>(StringComparer.OrdinalIgnoreCase);
 
@@ -30,7 +31,7 @@ namespace Infragistics.Win.UltraWinGrid
                 Dock = DockStyle.Fill,
                 AllowUserToAddRows = false,
                 AllowUserToDeleteRows = false,
-                AutoGenerateColumns = true,
+                AutoGenerateColumns = false,
                 BackgroundColor = SystemColors.Window,
                 RowHeadersWidth = 24,
                 SelectionMode = DataGridViewSelectionMode.RowHeaderSelect,
@@ -139,6 +140,7 @@ namespace Infragistics.Win.UltraWinGrid
             try
             {
                 Grid.DataSource = null;
+                MakeBoundColumns(list);
                 Grid.DataSource = list;
             }
             finally { binding = false; }
@@ -152,6 +154,31 @@ namespace Infragistics.Win.UltraWinGrid
             lastRowIndex = -1;
             if (list != null) InitializeLayout?.Invoke(this, new InitializeLayoutEventArgs(DisplayLayout));
             foreach (UltraGridRow row in Rows) RaiseInitializeRow(row, false);
+        }
+
+        // The grid makes the bound columns itself, in the data's order and ahead of unbound ones, so that
+        // the DataGridView never makes them again on its own (Mono does so when the grid is first shown).
+        private void MakeBoundColumns(object list)
+        {
+            var props = list == null ? new PropertyDescriptor[0] : ListBindingHelper.GetListItemProperties(list).Cast<PropertyDescriptor>().ToArray();
+            foreach (var gc in Grid.Columns.Cast<DataGridViewColumn>().ToList())
+                if (!string.IsNullOrEmpty(gc.DataPropertyName) && !props.Any(p => p.Name == gc.DataPropertyName)) Grid.Columns.Remove(gc);
+            for (int i = 0; i < props.Length; i++)
+            {
+                var p = props[i];
+                if (Grid.Columns.Cast<DataGridViewColumn>().Any(c => c.DataPropertyName == p.Name)) continue;
+                var type = Nullable.GetUnderlyingType(p.PropertyType) ?? p.PropertyType;
+                DataGridViewColumn gc = type == typeof(bool) ? new DataGridViewCheckBoxColumn()
+                    : type == typeof(byte[]) || typeof(Image).IsAssignableFrom(type) ? (DataGridViewColumn)new DataGridViewImageColumn()
+                    : new DataGridViewTextBoxColumn();
+                gc.Name = p.Name;
+                gc.DataPropertyName = p.Name;
+                gc.HeaderText = p.DisplayName;
+                gc.ValueType = type;
+                gc.ReadOnly = p.IsReadOnly;
+                gc.SortMode = DataGridViewColumnSortMode.Automatic;
+                Grid.Columns.Insert(Math.Min(i, Grid.Columns.Count), gc);
+            }
         }
 
         private static object ResolveList(object source, string member, out DataTable childTable)
@@ -200,9 +227,21 @@ namespace Infragistics.Win.UltraWinGrid
                     col.GridColumn = gc;
                     band.Columns.List.Add(col);
                     if (col.Style != ColumnStyle.Default || col.ValueList != null) ReplaceColumnKind(col);
-                    col.Apply();
                 }
                 foreach (var c in old) retired[c.Key] = c;
+                // Bound columns keep the data's order and unbound ones follow in the order they were added,
+                // however the DataGridView happens to hold them.
+                var props = Grid.DataSource == null ? new System.Collections.Generic.List<string>()
+                    : ListBindingHelper.GetListItemProperties(Grid.DataSource).Cast<PropertyDescriptor>().Select(p => p.Name).ToList();
+                int Rank(UltraGridColumn c)
+                {
+                    int i = c.IsBound ? props.FindIndex(n => string.Equals(n, c.GridColumn.DataPropertyName, StringComparison.OrdinalIgnoreCase)) : -1;
+                    return i >= 0 ? i : props.Count + Math.Max(0, unboundOrder.FindIndex(k => string.Equals(k, c.Key, StringComparison.OrdinalIgnoreCase)));
+                }
+                var ordered = band.Columns.List.Select((c, i) => (c, i)).OrderBy(t => Rank(t.c)).ThenBy(t => t.i).Select(t => t.c).ToList();
+                band.Columns.List.Clear();
+                band.Columns.List.AddRange(ordered);
+                foreach (var c in ordered) c.Apply();
             }
             finally { syncing = false; }
             ApplySortModes();
@@ -225,6 +264,9 @@ namespace Infragistics.Win.UltraWinGrid
             var gc = new DataGridViewTextBoxColumn { Name = column.Key, HeaderText = column.Header.Caption, SortMode = DataGridViewColumnSortMode.NotSortable };
             syncing = true;
             try { Grid.Columns.Add(gc); } finally { syncing = false; }
+            unboundOrder.Remove(column.Key);
+            unboundOrder.Add(column.Key);
+            ApplyColumnFit();
             column.GridColumn = gc;
             column.Apply();
         }
@@ -235,7 +277,7 @@ namespace Infragistics.Win.UltraWinGrid
             var old = column.GridColumn;
             if (old == null) return;
             DataGridViewColumn fresh;
-            if (column.Style == ColumnStyle.Button || column.Style == ColumnStyle.EditButton)
+            if (column.Style == ColumnStyle.Button)
                 fresh = old is DataGridViewButtonColumn ? null : new DataGridViewButtonColumn();
             else if (column.ValueList != null)
             {
@@ -278,9 +320,11 @@ namespace Infragistics.Win.UltraWinGrid
         {
             var old = cell.GridCell;
             if (old == null) return;
+            if (old.RowIndex >= 0) Grid.InvalidateCell(old);
             DataGridViewCell fresh = null;
-            if ((cell.Style == ColumnStyle.Button || cell.Style == ColumnStyle.EditButton) && !(old is DataGridViewButtonCell)) fresh = new DataGridViewButtonCell();
-            else if (cell.Style == ColumnStyle.Default && old.GetType() != old.OwningColumn.CellTemplate.GetType()) fresh = (DataGridViewCell)old.OwningColumn.CellTemplate.Clone();
+            if (cell.Style == ColumnStyle.Button && !(old is DataGridViewButtonCell)) fresh = new DataGridViewButtonCell();
+            else if (cell.Style != ColumnStyle.Button && old.GetType() != old.OwningColumn.CellTemplate.GetType())
+                fresh = (DataGridViewCell)old.OwningColumn.CellTemplate.Clone();
             if (fresh == null) return;
             object value = string.IsNullOrEmpty(old.OwningColumn.DataPropertyName) ? old.Value : null;
             cell.Row.GridRow.Cells[old.ColumnIndex] = fresh;
@@ -740,6 +784,15 @@ namespace Infragistics.Win.UltraWinGrid
             };
             Grid.CellFormatting += OnCellFormatting;
             Grid.CellPainting += OnCellPainting;
+            Grid.CellMouseClick += (s, e) =>
+            {
+                // The button of an edit-button cell sits at the cell's right edge.
+                if (e.RowIndex < 0 || e.ColumnIndex < 0 || Grid.Rows[e.RowIndex].IsNewRow) return;
+                var cell = CellFor(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex]);
+                if (cell == null || !HasEditButton(cell)) return;
+                var bounds = Grid.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, false);
+                if (e.X >= bounds.Width - EditButtonWidth(bounds)) ClickCellButton?.Invoke(this, new CellEventArgs(cell));
+            };
         }
 
         private void BeginInvokeIfCreated(Action action)
@@ -815,17 +868,37 @@ namespace Infragistics.Win.UltraWinGrid
             if (font != null) style.Font = font;
         }
 
-        // A cell whose appearance carries an image shows it at the cell's left.
+        private static bool HasEditButton(UltraGridCell cell) =>
+            cell.Style == ColumnStyle.EditButton || (cell.Style == ColumnStyle.Default && cell.Column.Style == ColumnStyle.EditButton);
+        private static int EditButtonWidth(Rectangle bounds) => Math.Min(18, bounds.Height);
+
+        // A cell whose appearance carries an image shows it at the cell's left; an edit-button cell
+        // shows its button (with the override's button image) at the right.
         private void OnCellPainting(object sender, DataGridViewCellPaintingEventArgs e)
         {
             if (e.RowIndex < 0 || e.ColumnIndex < 0 || Grid.Rows[e.RowIndex].IsNewRow) return;
             var column = DisplayLayout.Bands[0].Columns.List.Find(c => c.GridColumn == Grid.Columns[e.ColumnIndex]);
             if (column == null) return;
-            var image = RowFor(Grid.Rows[e.RowIndex]).CellFor(column).Appearance.Image as Image ?? column.CellAppearance.Image as Image;
-            if (image == null) return;
+            var cell = RowFor(Grid.Rows[e.RowIndex]).CellFor(column);
+            var image = cell.Appearance.Image as Image ?? column.CellAppearance.Image as Image;
+            bool button = HasEditButton(cell);
+            if (image == null && !button) return;
             e.Paint(e.CellBounds, DataGridViewPaintParts.All);
-            int size = Math.Min(image.Height, e.CellBounds.Height - 2);
-            e.Graphics.DrawImage(image, e.CellBounds.Left + 2, e.CellBounds.Top + (e.CellBounds.Height - size) / 2, size * image.Width / Math.Max(1, image.Height), size);
+            if (image != null)
+            {
+                int size = Math.Min(image.Height, e.CellBounds.Height - 2);
+                e.Graphics.DrawImage(image, e.CellBounds.Left + 2, e.CellBounds.Top + (e.CellBounds.Height - size) / 2, size * image.Width / Math.Max(1, image.Height), size);
+            }
+            if (button)
+            {
+                int w = EditButtonWidth(e.CellBounds);
+                var r = new Rectangle(e.CellBounds.Right - w - 1, e.CellBounds.Top + 1, w, e.CellBounds.Height - 3);
+                ControlPaint.DrawButton(e.Graphics, r, ButtonState.Normal);
+                if (DisplayLayout.Override.CellButtonAppearance.Image is Image icon)
+                    e.Graphics.DrawImage(icon, r.Left + (r.Width - Math.Min(icon.Width, r.Width)) / 2, r.Top + (r.Height - Math.Min(icon.Height, r.Height)) / 2, Math.Min(icon.Width, r.Width), Math.Min(icon.Height, r.Height));
+                else
+                    TextRenderer.DrawText(e.Graphics, "...", Grid.Font, r, SystemColors.ControlText);
+            }
             e.Handled = true;
         }
 
