@@ -169,6 +169,27 @@ namespace Infragistics.Tests
         }
 
         [Fact]
+        public void UnboundCellsKeepTheirValuesAndStylesWhenTheRowsAreSorted()
+        {
+            // The unit, indicator and subgroup lists of 003 keep an icon column ("IMAGE") beside the table's columns.
+            using (var form = new Form())
+            {
+                var grid = Grid(Table(), form);
+                grid.DisplayLayout.Bands[0].Columns.Add("IMAGE");
+                grid.Rows[0].Cells["IMAGE"].Value = "...";
+                grid.Rows[0].Cells["IMAGE"].Activation = Activation.NoEdit;
+                form.Show();
+                grid.DisplayLayout.Bands[0].Columns["Unit_Name"].SortIndicator = SortIndicator.Ascending;
+                Application.DoEvents();
+
+                Assert.Equal("Percent", grid.Rows[1].Cells[1].Text);
+                Assert.Equal("...", grid.Rows[1].Cells["IMAGE"].Text);
+                Assert.Equal("", grid.Rows[0].Cells["IMAGE"].Text);
+                Assert.Equal(2, grid.Rows[1].Cells["IMAGE"].Column.Index);
+            }
+        }
+
+        [Fact]
         public void KeyMappingsCanBeAddedWhileTheyAreWalked()
         {
             // 011 and 014 copy each Tab mapping to Enter inside the loop over the mappings.

@@ -57,10 +57,28 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 if (grid.Holds(gridRow) && grid.KeyOf(gridRow) == key) return gridRow;
                 var found = grid.FindGridRow(key);
-                if (found != null) gridRow = found;
+                if (found != null) GridRow = found;
                 return gridRow;
             }
-            set => gridRow = value;
+            set
+            {
+                if (value == gridRow) return;
+                gridRow = value;
+                Restore();
+            }
+        }
+
+        private bool? hidden;
+        private int height;
+
+        // A DataGridView row made again (after a sort or a refill) gets the settings and unbound values
+        // that the grid's row and cells hold.
+        private void Restore()
+        {
+            if (activation != Activation.AllowEdit) gridRow.ReadOnly = true;
+            if (hidden.HasValue) Hidden = hidden.Value;
+            if (height > 0) Height = height;
+            foreach (var cell in cells.Values) cell.Restore();
         }
 
         internal UltraGrid Grid => grid;
@@ -83,9 +101,9 @@ namespace Infragistics.Win.UltraWinGrid
         public bool Hidden
         {
             get => !GridRow.Visible;
-            set { try { GridRow.Visible = !value; } catch (InvalidOperationException) { } }
+            set { hidden = value; try { GridRow.Visible = !value; } catch (InvalidOperationException) { } }
         }
-        public int Height { get => GridRow.Height; set => GridRow.Height = Math.Max(value, GridRow.MinimumHeight); }
+        public int Height { get => GridRow.Height; set { height = value; GridRow.Height = Math.Max(value, GridRow.MinimumHeight); } }
         public Activation Activation
         {
             get => activation;
@@ -167,7 +185,22 @@ namespace Infragistics.Win.UltraWinGrid
         public Appearance ButtonAppearance { get; set; } = new Appearance();
         public ValueList ValueList { get; set; }
         public bool IgnoreRowColActivation { get; set; }
-        public object Tag { get => GridCell?.Tag; set { if (GridCell != null) GridCell.Tag = value; } }
+        public object Tag { get; set; }
+
+        // An unbound cell's value, kept here because the DataGridView drops it when it makes its rows again.
+        private object unboundValue;
+        private bool hasUnboundValue;
+        internal void KeepUnbound(object value) { unboundValue = value; hasUnboundValue = true; }
+
+        internal void Restore()
+        {
+            var cell = GridCell;
+            if (cell == null) return;
+            if (style != ColumnStyle.Default) Grid.ReplaceCellKind(this);
+            cell = GridCell;
+            if (activation != Activation.AllowEdit) cell.ReadOnly = true;
+            if (hasUnboundValue && !Column.IsBound) Grid.WithoutEvents(() => cell.Value = unboundValue);
+        }
 
         public object Value
         {

@@ -442,6 +442,7 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 gc.Value = v;
                 if (cell.Column.IsBound) cell.Row.DataChanged = true;
+                else cell.KeepUnbound(v);
             }
         }
 
@@ -694,8 +695,9 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 if (binding || e.RowIndex < 0 || e.ColumnIndex < 0 || Grid.Rows[e.RowIndex].IsNewRow) return;
                 var row = RowFor(Grid.Rows[e.RowIndex]);
-                row.DataChanged = true;
                 var cell = CellFor(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex]);
+                if (cell != null && !cell.Column.IsBound) { cell.KeepUnbound(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value); return; }
+                row.DataChanged = true;
                 if (cell != null) AfterCellUpdate?.Invoke(this, new CellEventArgs(cell));
                 if (UpdateMode == UpdateMode.OnCellChange || UpdateMode == UpdateMode.OnCellChangeOrLostFocus) BeginInvokeIfCreated(() => CommitRow(row));
             };
@@ -768,7 +770,12 @@ namespace Infragistics.Win.UltraWinGrid
             };
             Grid.ColumnAdded += columnsChanged;
             Grid.ColumnRemoved += columnsChanged;
-            Grid.DataBindingComplete += (s, e) => EnsureColumns();
+            Grid.DataBindingComplete += (s, e) =>
+            {
+                EnsureColumns();
+                // Rows made again take back what the grid's rows hold.
+                if (!binding) for (int i = 0; i < Grid.Rows.Count; i++) if (!Grid.Rows.SharedRow(i).IsNewRow) RowFor(Grid.Rows[i]);
+            };
             Grid.CellClick += (s, e) =>
             {
                 var action = EffectiveCellClickAction;
@@ -793,6 +800,13 @@ namespace Infragistics.Win.UltraWinGrid
                 var bounds = Grid.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, false);
                 if (e.X >= bounds.Width - EditButtonWidth(bounds)) ClickCellButton?.Invoke(this, new CellEventArgs(cell));
             };
+        }
+
+        internal void WithoutEvents(Action action)
+        {
+            bool was = binding;
+            binding = true;
+            try { action(); } finally { binding = was; }
         }
 
         private void BeginInvokeIfCreated(Action action)
