@@ -29,7 +29,6 @@ namespace Infragistics.Win.UltraWinGrid
     public enum UpdateMode { OnRowChange, OnCellChange, OnUpdate, OnRowChangeOrLostFocus, OnCellChangeOrLostFocus }
     public enum ViewStyle { MultiBand, SingleBand }
     public enum ViewStyleBand { Vertical, Horizontal, OutlookGroupBy }
-    public enum Compatibility { None }
     public enum RowArea { Cell, RowSelector, Other }
     public enum SiblingRow { First, Last, Next, Previous }
 

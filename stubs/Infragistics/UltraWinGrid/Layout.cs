@@ -42,7 +42,6 @@ namespace Infragistics.Win.UltraWinGrid
         public ViewStyle ViewStyle { get; set; }
         public TabNavigation TabNavigation { get; set; }
         public DefaultableBoolean CaptionVisible { get; set; }
-        public int InterBandSpacing { get; set; }
         public UIElementBorderStyle BorderStyle
         {
             get => borderStyle;
@@ -118,8 +117,6 @@ namespace Infragistics.Win.UltraWinGrid
         public RowSelectorNumberStyle RowSelectorNumberStyle { get; set; }
         public UIElementButtonStyle ButtonStyle { get; set; }
         public SelectType SelectTypeCell { get; set; }
-        public SelectType SelectTypeRow { get; set; }
-        public SelectType SelectTypeCol { get; set; }
         public RowSizing RowSizing { get; set; }
         public RowSizingArea RowSizingArea { get; set; }
         public ColumnSizingArea ColumnSizingArea { get; set; }
@@ -139,7 +136,6 @@ namespace Infragistics.Win.UltraWinGrid
         public Appearance GroupByRowAppearance { get; set; } = new Appearance();
         public Appearance CardAreaAppearance { get; set; } = new Appearance();
         public Appearance CellButtonAppearance { get; set; } = new Appearance();
-        public Appearance RowAlternateAppearance { get; set; } = new Appearance();
     }
 
     public class BandsCollection : IEnumerable
@@ -283,10 +279,6 @@ namespace Infragistics.Win.UltraWinGrid
                 column.GridColumn.DataGridView.Columns.Remove(column.GridColumn);
             column.GridColumn = null;
         }
-        public void ClearUnbound()
-        {
-            foreach (var c in columns.FindAll(x => !x.IsBound)) Remove(c);
-        }
         public IEnumerator GetEnumerator() => columns.GetEnumerator();
 
         internal UltraGridColumn Find(string key) => columns.Find(c => string.Equals(c.Key, key, StringComparison.OrdinalIgnoreCase));
@@ -315,7 +307,6 @@ namespace Infragistics.Win.UltraWinGrid
         internal int SetPosition => visiblePosition;
         public bool Fixed { get; set; }
         public Appearance Appearance { get; } = new Appearance();
-        public string ToolTipText { get; set; }
     }
 
     public class UltraGridColumn
@@ -362,8 +353,6 @@ namespace Infragistics.Win.UltraWinGrid
         public ButtonDisplayStyle ButtonDisplayStyle { get; set; }
         public ColumnAutoSizeMode AutoSizeMode { get; set; }
         public object MaxValue { get; set; }
-        public object MinValue { get; set; }
-        public object DefaultCellValue { get; set; }
         public object Tag { get; set; }
         public override string ToString() => Key;
 

@@ -90,14 +90,11 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         public int Index { get { var r = GridRow; return grid.Holds(r) ? r.Index : -1; } }
-        public int ListIndex => Index;
         public UltraGridBand Band => grid.DisplayLayout.Bands[0];
         public CellsCollection Cells { get; }
         public Appearance Appearance { get; set; } = new Appearance();
-        public object ListObject => GridRow.DataBoundItem;
-        public bool IsAddRow => GridRow.IsNewRow;
+        internal object ListObject => GridRow.DataBoundItem;
         public object Tag { get; set; }
-        public string Description { get; set; }
         public bool Hidden
         {
             get => !GridRow.Visible;
@@ -125,7 +122,6 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         public bool HasNextSibling() => Index >= 0 && Index < grid.Rows.Count - 1;
-        public bool HasPrevSibling() => Index > 0;
         public UltraGridRow GetSibling(SiblingRow sibling)
         {
             int count = grid.Rows.Count, target;
@@ -182,7 +178,6 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraGridColumn Column { get; }
         public UltraGridBand Band => Column.Band;
         public Appearance Appearance { get; set; } = new Appearance();
-        public Appearance ButtonAppearance { get; set; } = new Appearance();
         public ValueList ValueList { get; set; }
         public bool IgnoreRowColActivation { get; set; }
         public object Tag { get; set; }
@@ -266,7 +261,6 @@ namespace Infragistics.Win.UltraWinGrid
         public bool IsInEditMode => GridCell?.IsInEditMode ?? false;
         private TextBoxBase Editor => IsInEditMode ? Grid.Grid.EditingControl as TextBoxBase : null;
         public int SelStart { get => Editor?.SelectionStart ?? 0; set { if (Editor != null) Editor.SelectionStart = value; } }
-        public int SelLength { get => Editor?.SelectionLength ?? 0; set { if (Editor != null) Editor.SelectionLength = value; } }
         public string SelText { get => Editor?.SelectedText ?? ""; set { if (Editor != null) Editor.SelectedText = value; } }
         public void Refresh() => Grid.Grid.InvalidateRow(Row.Index);
         public override string ToString() => Text;

@@ -52,11 +52,8 @@ namespace Infragistics.Win.UltraWinGrid
         public Selected Selected { get; }
         public GridKeyActionMappings KeyActionMappings { get; }
         public bool FlatMode { get; set; }
-        public bool UseFlatMode { get; set; }
-        public bool SupportThemes { get; set; }
         public UpdateMode UpdateMode { get; set; }
         public object DataSource { get => dataSource; set => SetDataBinding(value, dataMember); }
-        public string DataMember { get => dataMember; set => SetDataBinding(dataSource, value); }
 
         public UltraGridRow ActiveRow
         {
@@ -80,7 +77,7 @@ namespace Infragistics.Win.UltraWinGrid
             set => TrySetCurrent(value?.GridCell);
         }
 
-        public UltraGridState CurrentState
+        internal UltraGridState CurrentState
         {
             get
             {
@@ -114,7 +111,6 @@ namespace Infragistics.Win.UltraWinGrid
         public event CancelableCellEventHandler BeforeCellActivate;
         public event EventHandler AfterCellActivate;
         public event BeforeCellUpdateEventHandler BeforeCellUpdate;
-        public event CellEventHandler AfterCellUpdate;
         public event CellEventHandler CellChange;
         public event CellEventHandler ClickCellButton;
         public event DoubleClickCellEventHandler DoubleClickCell;
@@ -153,7 +149,7 @@ namespace Infragistics.Win.UltraWinGrid
             ApplyOverride();
             lastRowIndex = -1;
             if (list != null) InitializeLayout?.Invoke(this, new InitializeLayoutEventArgs(DisplayLayout));
-            foreach (UltraGridRow row in Rows) RaiseInitializeRow(row, false);
+            foreach (UltraGridRow row in Rows) RaiseInitializeRow(row);
         }
 
         // The grid makes the bound columns itself, in the data's order and ahead of unbound ones, so that
@@ -489,7 +485,7 @@ namespace Infragistics.Win.UltraWinGrid
         // Deletes rows after BeforeRowsDeleted (which may cancel or turn off the prompt); raises AfterRowsDeleted.
         internal bool DeleteRows(UltraGridRow[] rows, bool displayPrompt)
         {
-            rows = rows.Where(r => r != null && r.Index >= 0 && !r.IsAddRow).ToArray();
+            rows = rows.Where(r => r != null && r.Index >= 0 && !r.GridRow.IsNewRow).ToArray();
             if (rows.Length == 0 || deleting) return false;
             var args = new BeforeRowsDeletedEventArgs(rows, displayPrompt);
             BeforeRowsDeleted?.Invoke(this, args);
@@ -698,7 +694,6 @@ namespace Infragistics.Win.UltraWinGrid
                 var cell = CellFor(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex]);
                 if (cell != null && !cell.Column.IsBound) { cell.KeepUnbound(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value); return; }
                 row.DataChanged = true;
-                if (cell != null) AfterCellUpdate?.Invoke(this, new CellEventArgs(cell));
                 if (UpdateMode == UpdateMode.OnCellChange || UpdateMode == UpdateMode.OnCellChangeOrLostFocus) BeginInvokeIfCreated(() => CommitRow(row));
             };
             Grid.RowValidating += (s, e) =>
@@ -817,11 +812,11 @@ namespace Infragistics.Win.UltraWinGrid
         // A handler that changes a cell of the row it initializes does not start InitializeRow again.
         private bool initializingRow;
         private string lastSort;
-        private void RaiseInitializeRow(UltraGridRow row, bool reInitialize)
+        private void RaiseInitializeRow(UltraGridRow row)
         {
             if (initializingRow || InitializeRow == null) return;
             initializingRow = true;
-            try { InitializeRow(this, new InitializeRowEventArgs(row, reInitialize)); }
+            try { InitializeRow(this, new InitializeRowEventArgs(row)); }
             finally { initializingRow = false; }
         }
 
@@ -833,12 +828,12 @@ namespace Infragistics.Win.UltraWinGrid
                 // A new sort order shows the same rows, which are not initialized again.
                 string sort = (boundList as DataView)?.Sort;
                 if (sort != lastSort) { lastSort = sort; return; }
-                BeginInvokeIfCreated(() => { foreach (UltraGridRow row in Rows) RaiseInitializeRow(row, true); });
+                BeginInvokeIfCreated(() => { foreach (UltraGridRow row in Rows) RaiseInitializeRow(row); });
                 return;
             }
             if ((e.ListChangedType == ListChangedType.ItemAdded || e.ListChangedType == ListChangedType.ItemChanged)
                 && e.NewIndex >= 0 && e.NewIndex < Grid.Rows.Count && !Grid.Rows[e.NewIndex].IsNewRow)
-                RaiseInitializeRow(RowFor(Grid.Rows[e.NewIndex]), e.ListChangedType == ListChangedType.ItemChanged);
+                RaiseInitializeRow(RowFor(Grid.Rows[e.NewIndex]));
         }
 
         // Appearances (grid override, column, row, cell) apply when a cell is drawn.

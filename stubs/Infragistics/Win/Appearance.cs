@@ -13,18 +13,14 @@ namespace Infragistics.Win
         private readonly FontData fontData;
 
         public Appearance() { fontData = new FontData(this); }
-        public Appearance(string key) : this() { Key = key; }
 
         internal event EventHandler Changed;
         internal void OnChanged() { Changed?.Invoke(this, EventArgs.Empty); }
 
-        public string Key { get; set; }
         public Color BackColor { get => backColor; set { backColor = value; OnChanged(); } }
         public Color BackColor2 { get => backColor2; set { backColor2 = value; OnChanged(); } }
         public Color ForeColor { get => foreColor; set { foreColor = value; OnChanged(); } }
         public Color BorderColor { get => borderColor; set { borderColor = value; OnChanged(); } }
-        public Color BackColorDisabled { get; set; }
-        public Color ForeColorDisabled { get; set; }
         public GradientStyle BackGradientStyle { get; set; }
         public GradientAlignment BackGradientAlignment { get; set; }
         public HAlign TextHAlign { get => textHAlign; set { textHAlign = value; OnChanged(); } }
@@ -32,22 +28,19 @@ namespace Infragistics.Win
         public TextTrimming TextTrimming { get; set; }
         public object Image { get => image; set { image = value; OnChanged(); } }
         public HAlign ImageHAlign { get; set; }
-        public VAlign ImageVAlign { get; set; }
-        public object ImageBackground { get; set; }
         public FontData FontData => fontData;
 
         // Font of the given base font with this appearance's FontData applied; null when nothing is set.
         internal Font MakeFont(Font baseFont)
         {
             if (fontData.Bold == DefaultableBoolean.Default && fontData.Italic == DefaultableBoolean.Default
-                && fontData.Underline == DefaultableBoolean.Default && string.IsNullOrEmpty(fontData.Name) && fontData.SizeInPoints <= 0)
+                && fontData.Underline == DefaultableBoolean.Default)
                 return null;
             FontStyle style = baseFont.Style;
             style = Apply(style, FontStyle.Bold, fontData.Bold);
             style = Apply(style, FontStyle.Italic, fontData.Italic);
             style = Apply(style, FontStyle.Underline, fontData.Underline);
-            return new Font(string.IsNullOrEmpty(fontData.Name) ? baseFont.FontFamily.Name : fontData.Name,
-                fontData.SizeInPoints > 0 ? fontData.SizeInPoints : baseFont.SizeInPoints, style);
+            return new Font(baseFont, style);
         }
 
         private static FontStyle Apply(FontStyle style, FontStyle flag, DefaultableBoolean value)
@@ -62,15 +55,11 @@ namespace Infragistics.Win
     {
         private readonly Appearance owner;
         private DefaultableBoolean bold, italic, underline;
-        private string name;
-        private float sizeInPoints;
 
         internal FontData(Appearance owner) { this.owner = owner; }
 
         public DefaultableBoolean Bold { get => bold; set { bold = value; owner.OnChanged(); } }
         public DefaultableBoolean Italic { get => italic; set { italic = value; owner.OnChanged(); } }
         public DefaultableBoolean Underline { get => underline; set { underline = value; owner.OnChanged(); } }
-        public string Name { get => name; set { name = value; owner.OnChanged(); } }
-        public float SizeInPoints { get => sizeInPoints; set { sizeInPoints = value; owner.OnChanged(); } }
     }
 }
