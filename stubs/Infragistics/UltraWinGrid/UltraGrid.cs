@@ -52,7 +52,7 @@ namespace Infragistics.Win.UltraWinGrid
         public Selected Selected { get; }
         public GridKeyActionMappings KeyActionMappings { get; }
         public bool FlatMode { get; set; }
-        public UpdateMode UpdateMode { get; set; }
+        public UpdateMode UpdateMode { get; set; } = UpdateMode.OnRowChangeOrLostFocus;
         public object DataSource { get => dataSource; set => SetDataBinding(value, dataMember); }
 
         public UltraGridRow ActiveRow
