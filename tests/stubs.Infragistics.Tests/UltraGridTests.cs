@@ -81,6 +81,27 @@ namespace Infragistics.Tests
         }
 
         [Fact]
+        public void MovingToAnotherRowCommitsTheEditedRow()
+        {
+            using (var form = new Form())
+            {
+                var table = Table();
+                var grid = Grid(table, form);
+                form.Show();
+                var updated = new List<int>();
+                grid.AfterRowUpdate += (s, e) => updated.Add(e.Row.Index);
+                grid.Rows[0].Cells[1].Activated = true;
+                grid.ActiveCell.Value = "Rate";
+
+                grid.Rows[1].Activated = true;
+
+                Assert.Equal(new[] { 0 }, updated);
+                Assert.Equal(1, grid.ActiveRow.Index);
+                Assert.Equal(DataRowState.Modified, table.Rows[0].RowState);
+            }
+        }
+
+        [Fact]
         public void ACancelledBeforeRowUpdateLeavesTheTableUnchanged()
         {
             using (var form = new Form())

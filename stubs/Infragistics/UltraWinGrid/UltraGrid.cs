@@ -20,6 +20,7 @@ namespace Infragistics.Win.UltraWinGrid
         private IBindingList boundList;
         private int lastRowIndex = -1;
         private bool binding, deleting, syncing, columnsDirty;
+        private UltraGridRow leavingRow, committingRow;
         private readonly System.Collections.Generic.List<string> unboundOrder = new System.Collections.Generic.List<string>();
         private readonly System.Collections.Generic.Dictionary<string, UltraGridColumn> retired =
             new System.Collections.Generic.Dictionary<string, UltraGridColumn>(StringComparer.OrdinalIgnoreCase);
@@ -414,8 +415,12 @@ namespace Infragistics.Win.UltraWinGrid
             return c?.Index ?? -1;
         }
 
+        // Activating a cell of another row commits the row left first; a cancelled commit keeps it active.
         private void TrySetCurrent(DataGridViewCell cell)
         {
+            var current = Grid.CurrentCell;
+            if (current != null && (cell == null || cell.RowIndex != current.RowIndex) && !current.OwningRow.IsNewRow && !binding && !deleting)
+                if (!CommitRow(RowFor(current.OwningRow))) return;
             try { Grid.CurrentCell = cell; }
             catch (InvalidOperationException) { }
         }
@@ -453,8 +458,11 @@ namespace Infragistics.Win.UltraWinGrid
             var drv = row.ListObject as DataRowView;
             bool pending = row.DataChanged || (drv != null && (drv.IsEdit || drv.IsNew));
             if (!pending) return true;
+            if (committingRow == row) return true;
             var args = new CancelableRowEventArgs(row);
-            BeforeRowUpdate?.Invoke(this, args);
+            committingRow = row;
+            try { BeforeRowUpdate?.Invoke(this, args); }
+            finally { committingRow = null; }
             if (args.Cancel) return false;
             row.DataChanged = false;
             try { drv?.EndEdit(); }
@@ -698,9 +706,24 @@ namespace Infragistics.Win.UltraWinGrid
             };
             Grid.RowValidating += (s, e) =>
             {
+                leavingRow = null;
                 if (binding || deleting || e.RowIndex < 0 || e.RowIndex >= Grid.Rows.Count || Grid.Rows[e.RowIndex].IsNewRow) return;
                 var row = RowFor(Grid.Rows[e.RowIndex]);
                 if (!CommitRow(row)) e.Cancel = true;
+            };
+            // Mono's DataGridView raises RowLeave but no RowValidating: the row left is then committed
+            // afterwards, and a cancelled commit brings the user back to it.
+            Grid.RowLeave += (s, e) =>
+            {
+                if (binding || deleting || e.RowIndex < 0 || e.RowIndex >= Grid.Rows.Count || Grid.Rows[e.RowIndex].IsNewRow) return;
+                var row = RowFor(Grid.Rows[e.RowIndex]);
+                leavingRow = row;
+                BeginInvokeIfCreated(() =>
+                {
+                    if (leavingRow != row) return;
+                    leavingRow = null;
+                    if (!CommitRow(row) && row.Index >= 0) row.Activated = true;
+                });
             };
             Grid.UserAddedRow += (s, e) =>
             {
