@@ -48,7 +48,7 @@ Public MustInherit Class dbConnect
     MustOverride Function GetTableData(ByVal sTableName As String) As IDataReader
     MustOverride Function GetPrimaryKeyColumn(ByVal sTableName As String) As String()
     MustOverride Function GetColumns(ByVal sTableName As String, ByVal bOnlyColumnName As Boolean) As String()
-    MustOverride Function ShowConnectionUI(ByVal oForm As DI5_SelectionList.frmBase) As String
+    MustOverride Function ShowConnectionUI(ByVal oForm As frmBase) As String
     MustOverride Function TestConnection(ByVal sConnectionString As String, Optional ByVal bSource As Boolean = False) As Boolean
     'get s and set for nonserver-related parameters
     ' will call upon SetConnection for server related params in SetConnection but

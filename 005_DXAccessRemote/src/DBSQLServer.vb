@@ -7,7 +7,7 @@ Imports System.Windows.Forms
 Public Class dbSQLServer
     Inherits dbConnect
 
-    Private msSqlScriptPath As String = Application.StartupPath & "\bin\SqlScripts"
+    Private msSqlScriptPath As String = Application.StartupPath & "/bin/SqlScripts"
     Private WithEvents moSqlBulkInsert As Data.SqlClient.SqlBulkCopy
     Private moConnection As Data.SqlClient.SqlConnection
 
@@ -119,7 +119,7 @@ Public Class dbSQLServer
             sModuleName = sTableName
         End If
         'Create The Tables
-        oStreamRead = File.OpenText(Replace(msSqlScriptPath & "\" & sModuleName & ".sql", "\\", "\"))
+        oStreamRead = File.OpenText(Replace(msSqlScriptPath & "/" & sModuleName & ".sql", "//", "/"))
         sModuleName = oStreamRead.ReadToEnd()
         oStreamRead.Close()
         oStreamRead = Nothing
@@ -341,7 +341,7 @@ GetTables:
         Dim sTable As String
         Dim oStreamRead As StreamReader
         Dim bChk As Boolean
-        oStreamRead = File.OpenText(msSqlScriptPath & "\DB_Available_Databases.sql")
+        oStreamRead = File.OpenText(msSqlScriptPath & "/DB_Available_Databases.sql")
         sResult = oStreamRead.ReadToEnd()
         oStreamRead.Close()
         oStreamRead = Nothing

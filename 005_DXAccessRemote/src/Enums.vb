@@ -48,6 +48,22 @@ Public Enum ServerType
     MY_SQL = 3
 
 End Enum
+''' <summary>
+''' Recent-list keys; modMain.findMRUString maps each to its section in the preference file.
+''' </summary>
+Public Enum MRU_KEY
+    MRU_DATABASES
+    MRU_TEMPLATES
+    MRU_SPREADSHEETS
+    MRU_DI4_DATABASES
+    MRU_LANGUAGE
+    MRU_REPORTS
+    MRU_SPS
+    MRU_SPO
+    MRU_CRIS
+    DX_SOURCE
+    Destination_Connection
+End Enum
 
 
 #End Region

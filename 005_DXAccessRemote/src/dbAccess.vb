@@ -10,7 +10,7 @@ Public Class dbAccess
     ''' Scripts are read from a folder below the executable, one file per base table name, e.g.
     ''' "Indicator.sql".
     ''' </summary>
-    Dim msAccessScriptPath As String = Application.StartupPath & "\bin\accessscripts"
+    Dim msAccessScriptPath As String = Application.StartupPath & "/bin/accessscripts"
     Dim mbExitTransform As Boolean = False
     Private moConnection As OleDbConnection
     Private sBlob() As String
@@ -448,7 +448,7 @@ Public Class dbAccess
             sTableCreatorName = sTableName
         End If
         ' Collapses a doubled separator in case the script path already ends with "\".
-        Dim oSR As IO.StreamReader = IO.File.OpenText(Replace(msAccessScriptPath & "\" & sTableCreatorName & ".sql", "\\", "\"))
+        Dim oSR As IO.StreamReader = IO.File.OpenText(Replace(msAccessScriptPath & "/" & sTableCreatorName & ".sql", "//", "/"))
         sTableCreatorName = oSR.ReadToEnd
         oSR.Close()
         oSR = Nothing
@@ -498,7 +498,7 @@ Public Class dbAccess
         If moConnection.State = ConnectionState.Closed Then moConnection.Open()
 
         Dim oSR As IO.StreamReader
-        oSR = File.OpenText(msAccessScriptPath + "\DB_Available_Databases.sql")
+        oSR = File.OpenText(msAccessScriptPath + "/DB_Available_Databases.sql")
         sSQL = oSR.ReadToEnd
         oSR.Close()
         oSR = Nothing

@@ -13,11 +13,11 @@ Imports System.Text
 ''' </summary>
 Public Class dbMySQLServer
     Inherits dbConnect
-    Private mySqlScriptPath As String = Application.StartupPath & "\bin\MySqlScripts"
+    Private mySqlScriptPath As String = Application.StartupPath & "/bin/MySqlScripts"
     Private WithEvents moSqlBulkInsert As SqlClient.SqlBulkCopy
     Private moConnection As MySqlConnection
     Private moSchemaConnection As MySqlConnection
-    Private oSrcReader As System.Data.OleDb.OleDbDataReader
+    Private oSrcReader As IDataReader
     Private sBlob() As String
     ''' <summary>
     ''' Count of tables in sBlob that hold VARBINARY columns still waiting for their bytes.
@@ -185,7 +185,7 @@ Public Class dbMySQLServer
         Else
             sScriptLoad = sTableName
         End If
-        Dim oReader As StreamReader = File.OpenText(Replace(mySqlScriptPath & "\" & sScriptLoad & ".sql", "\\", "\"))
+        Dim oReader As StreamReader = File.OpenText(Replace(mySqlScriptPath & "/" & sScriptLoad & ".sql", "//", "/"))
         sScriptLoad = oReader.ReadToEnd
         oReader.Close()
         oReader = Nothing
@@ -327,15 +327,15 @@ Public Class dbMySQLServer
                 'Here is a table which starts with the current application prefix
                 'Check if the table has table name identical to the prefix 
                 If tableName.ToUpper.StartsWith(msPrefix) Then
-                    ' The remaining name is upper case without the prefix; for example
-                    ' "ab_Indicator_en" with prefix "AB" becomes "INDICATOR_EN".
-                    tableName = tableName.ToUpper.Replace(msPrefix & "_", "")
+                    ' The remaining name keeps its case without the prefix; for example
+                    ' "AB_Indicator_en" with prefix "AB" becomes "Indicator_en".
+                    tableName = tableName.Substring(msPrefix.Length + 1)
                     hasPrefix = True
                 Else
                     hasPrefix = False
                 End If
                 ' A "_" third from the end marks a two-letter language code, which becomes the
-                ' Language column; for example "INDICATOR_EN" gives "EN". A name shorter than
+                ' Language column; for example "Indicator_en" gives "en". A name shorter than
                 ' three characters would throw here.
                 If tableName(tableName.Length - 3) = "_" Then
                     cutPrefix = True
@@ -497,7 +497,7 @@ Public Class dbMySQLServer
 
         ' This script is run without String.Format, so the shared table is created without a
         ' prefix.
-        Dim sr As StreamReader = File.OpenText(mySqlScriptPath & "\" & "DB_Available_Databases.sql")
+        Dim sr As StreamReader = File.OpenText(mySqlScriptPath & "/" & "DB_Available_Databases.sql")
         sInsertSql = sr.ReadToEnd
         sr.Close()
         sr = Nothing

@@ -140,8 +140,8 @@ Public Class frmAbout
         Dim VPage As Process
         Dim VInfo As ProcessStartInfo
 
-        If File.Exists(gsDAAppPath & "\da.xml") = True Then
-            oDIIniFile = New DI5_IniFileReader(gsDAAppPath & "\da.xml")
+        If File.Exists(gsDAAppPath & "/da.xml") = True Then
+            oDIIniFile = New DI5_IniFileReader(gsDAAppPath & "/da.xml")
             sUrl = oDIIniFile.GetIniValue("locations", "version_site")
             oDIIniFile = Nothing
 

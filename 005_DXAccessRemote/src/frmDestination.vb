@@ -38,9 +38,9 @@ Public Class frmDestination
             Dim dbDestination As String
             Dim sPath As String
             Dim sBlank As String
-            sPath = Application.StartupPath() & "\bin\template"
-            sBlank = sPath & "\blank.mdb"
-            dbDestination = Application.StartupPath() & "\bin\temp\temp.mdb"
+            sPath = Application.StartupPath() & "/bin/template"
+            sBlank = sPath & "/blank.mdb"
+            dbDestination = Application.StartupPath() & "/bin/temp/temp.mdb"
 
             ' Only when Destination is not ready, so returning to this step keeps the temp
             ' database built earlier.
@@ -195,10 +195,10 @@ Public Class frmDestination
     End Sub
     Private Sub initializeControlDBOnline()
         ' The language file path is fixed to the English file under gsDAAppPath.
-        DI5_DBConnectOnline1.LanguageFileNameWPath = modMain.gsDAAppPath + "\Language\DI_English [en].xml"
+        DI5_DBConnectOnline1.LanguageFileNameWPath = modMain.gsDAAppPath + "/language/DI_English [en].xml"
         DI5_DBConnectOnline1.IsDxSQl_Module = True
         DI5_DBConnectOnline1.DaAppPath = modMain.gsDAAppPath
-        DI5_DBConnectOnline1.ApplicationPath = modMain.gsAppPath + "\bin"
+        DI5_DBConnectOnline1.ApplicationPath = modMain.gsAppPath + "/bin"
         DI5_DBConnectOnline1.IsDA_Module = True
         DI5_DBConnectOnline1.DisplayUserIdPassword = False
     End Sub

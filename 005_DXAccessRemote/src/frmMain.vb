@@ -112,8 +112,8 @@ Public Class frmMain
         loAbout.ApplicaitonName = gsAppName
         loAbout.ApplicationPath = gsAppPath
         loAbout.ApplicationVersion = "5.0"
-        loAbout.DAXmlFilePath = gsDAAppPath + "\da.xml"
-        Dim lsXMLPath As String = gsDAAppPath + "\Language\DI_English [en].xml"
+        loAbout.DAXmlFilePath = gsDAAppPath + "/da.xml"
+        Dim lsXMLPath As String = gsDAAppPath + "/language/DI_English [en].xml"
         loXMLLANG.Load(lsXMLPath)
         loAbout.XmlLanguageFile = loXMLLANG
         loAbout.ShowDialog()

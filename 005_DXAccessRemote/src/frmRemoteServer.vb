@@ -1,5 +1,5 @@
 Imports DI5_MessageBox.frmMessage
-Imports Enum_DI_X.MessageStrings
+Imports DX_Access_Remote.MessageStrings
 Public Class frmRemoteServer
 
 #Region "Constructor..."

@@ -105,7 +105,7 @@ Public Class frmSource
                         Else
                             ' The Access path is the folder in the combo plus the picked file
                             ' name. For example, "C:\Data" and "a.mdb" give "C:\Data\a.mdb".
-                            dbase.DatabaseName = txtConnectionName.Text & "\" & uc_Selectionlist.diprop_GetSelectedItems.ToString
+                            dbase.DatabaseName = txtConnectionName.Text & "/" & uc_Selectionlist.diprop_GetSelectedItems.ToString
                             If dbase.TestConnection(GetConnectionString(DX_Access_Remote.ServerType.ACCESS, _
                                 dbase.DatabaseName, dbase.ServerName, dbase.UserName, dbase.password), True) Then
                                 goApplication.Source.Prefix = dbase.GetPrefix
@@ -122,7 +122,7 @@ Public Class frmSource
                     End If
                 Else
                     If (uc_Selectionlist.diprop_GetSelectedItems.Length > 0) Then
-                        dbase.DatabaseName = txtConnectionName.Text & "\" & uc_Selectionlist.diprop_GetSelectedItems.ToString
+                        dbase.DatabaseName = txtConnectionName.Text & "/" & uc_Selectionlist.diprop_GetSelectedItems.ToString
                         If dbase.TestConnection(GetConnectionString(DX_Access_Remote.ServerType.ACCESS, _
                             dbase.DatabaseName, dbase.ServerName, dbase.UserName, dbase.password), True) Then
                             goApplication.Source.Prefix = dbase.GetPrefix

@@ -46,11 +46,11 @@ Public Module modMain
 
     Sub LoadSystemFile()
         ' An empty gsDAAppPath after this call means da.xml was not found.
-        If File.Exists(gsDAAppPath & "\" & DA_APP_SYS_FILE) = False Then
+        If File.Exists(gsDAAppPath & "/" & DA_APP_SYS_FILE) = False Then
             gsDAAppPath = ""
             Exit Sub
         End If
-        Dim pReader As New DI5_IniFileReader(gsDAAppPath & "\" & DA_APP_SYS_FILE)
+        Dim pReader As New DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_SYS_FILE)
         pReader = Nothing
     End Sub
 
@@ -91,6 +91,10 @@ Public Module modMain
                 ssMRU = "mru_spss_spo"
             Case MRU_KEY.MRU_CRIS
                 ssMRU = "mru_cris"
+            Case MRU_KEY.DX_SOURCE
+                ssMRU = "mru_dx_source"
+            Case MRU_KEY.Destination_Connection
+                ssMRU = "mru_destination_connection"
         End Select
         Return ssMRU
     End Function
@@ -233,7 +237,7 @@ Public Module modMain
             .ConnectionName = pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".connection_name")
             ' CInt throws if the stored type is empty or not numeric.
             .ServerType = CInt(pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".data_type"))
-            If .ServerType = DI5_DBConnectOnline.ServerType.MY_SQL Then
+            If .ServerType = ServerType.MY_SQL Then
                 .Port = CInt(pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".port"))
                 ' For MySQL the port is joined to the host, e.g. "dbhost" and 3306 give
                 ' "dbhost:3306".
@@ -295,8 +299,8 @@ Public Module modMain
         ' If counting fails, iCount stays 0 and the entry is written as db1.
         iCount += 1
         With oSourceValue
-            pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".name", .ServerName)
-            pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".data_source", .DatabaseName)
+            pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".name", .DatabaseName)
+            pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".data_source", .ServerName)
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".data_prefix", .Prefix)
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".connection_name", .ConnectionName)
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".data_type", (4).ToString)
