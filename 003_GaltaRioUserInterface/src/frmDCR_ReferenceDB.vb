@@ -42,7 +42,7 @@ Public Class frmDCR_ReferenceDB
                 mbProcessing = True
                 uc_DI5_NavigationBar1.diprop_SelectedItem = "frmDCR_ReferenceDB"
                 mbProcessing = False
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
         Else
             SavePrefrences()
@@ -59,7 +59,7 @@ Public Class frmDCR_ReferenceDB
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim iRetVal As DI5_MessageBox.frmMessage.Msg_Buttons
         iRetVal = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
-        If iRetVal = DI5_MessageBox.frmMessage.Msg_Buttons.btn_YES Then
+        If iRetVal = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' Only a Yes answer closes the tab; No leaves the step as it is.
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
@@ -89,7 +89,7 @@ Public Class frmDCR_ReferenceDB
         ' is 456, so a combo starting at 8 ends at 464.
         Me.cmbFilePath.Width = btnopen.Left - 15
         ' Finish stays disabled on this step; the user moves on with Next.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         Me.mbProcessing = False
 
     End Sub
@@ -113,7 +113,7 @@ Public Class frmDCR_ReferenceDB
             mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
 
         Catch ex As Exception
-            Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error_Renamed, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+            Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
     End Sub
 
@@ -127,7 +127,7 @@ Public Class frmDCR_ReferenceDB
                     ' only if SetMRU made it the current entry.
                     DI5_SelectionList.diprop_Address = cmbFilePath.Text
                 Catch ex As Exception
-                    Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error_Renamed, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+                    Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End Try
             End If
         End With
@@ -143,7 +143,7 @@ Public Class frmDCR_ReferenceDB
             ' Clearing the selection makes ChangeView refuse to advance, since it needs a selected
             ' item.
             DI5_SelectionList.diprop_ClearSelectedItems = True
-            Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+            Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
 
@@ -153,11 +153,11 @@ Public Class frmDCR_ReferenceDB
         With DI5_ToolBar1
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NewReference, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SavePage, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.LockUnlockPage, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EmailPage, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GoTo_Renamed, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.CheckSpelling, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.CustomizeCells, False)
@@ -177,7 +177,7 @@ Public Class frmDCR_ReferenceDB
             AppGeneral.goDBConnection_DCR = Nothing
 
             If eLocation = DBLocation.offline Then
-                gDCR_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sDBName, "YOUR_DB_PASSWORD", "", "")
+                gDCR_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sDBName, "YOUR_DB_PASSWORD", "", "")
                 Try
                     oDV = gDCR_DB.ExecuteDataset(AppGeneral.goDCR_Queries.DE_GetDatabase()).Tables(0).DefaultView
                 Finally
@@ -196,7 +196,7 @@ Public Class frmDCR_ReferenceDB
                 .SelectedDbName = DI5_SelectionList.diprop_GetSelectedItems
                 .DBSource = mFilePath
                 .UserName = "admin"
-                .ServerType = Queries.DBServerType.ACCESS
+                .ServerType = DI5_DB.DBServerType.MsAccess
                 .Password = "YOUR_DB_PASSWORD"
                 ' Returning here skips clearing DE_Module.goDBConnection below.
                 If Me.isDatabaseAvailable() = False Then Exit Sub

@@ -31,14 +31,14 @@ Partial Public Class frmDCR_TargetDB
     'Do not modify it using the code editor.
     Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
     Friend WithEvents FolderBrowserDialog As System.Windows.Forms.FolderBrowserDialog
-    Friend WithEvents PnlTop As DevInfo.RTLPanel
-    Friend WithEvents PnlMain As DevInfo.RTLPanel
-    Friend WithEvents PnlSelectPath As DevInfo.RTLPanel
+    Friend WithEvents PnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents PnlSelectPath As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents btnopen As System.Windows.Forms.Button
     Friend WithEvents cmbFilePath As System.Windows.Forms.ComboBox
-    Friend WithEvents PnlSelectedFile As DevInfo.RTLPanel
+    Friend WithEvents PnlSelectedFile As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents DI5_SelectionList As DI5_SelectionList.DI5_SelectionList
-    Friend WithEvents Pnltopbarbottom As DevInfo.RTLPanel
+    Friend WithEvents Pnltopbarbottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Private bCombofilled As Boolean
@@ -50,14 +50,14 @@ Partial Public Class frmDCR_TargetDB
     Private Sub InitializeComponent()
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar()
         Me.FolderBrowserDialog = New System.Windows.Forms.FolderBrowserDialog()
-        Me.PnlTop = New DevInfo.RTLPanel()
+        Me.PnlTop = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar()
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar()
-        Me.Pnltopbarbottom = New DevInfo.RTLPanel()
-        Me.PnlMain = New DevInfo.RTLPanel()
-        Me.PnlSelectedFile = New DevInfo.RTLPanel()
+        Me.Pnltopbarbottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.PnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.PnlSelectedFile = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.DI5_SelectionList = New DI5_SelectionList.DI5_SelectionList()
-        Me.PnlSelectPath = New DevInfo.RTLPanel()
+        Me.PnlSelectPath = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.btnopen = New System.Windows.Forms.Button()
         Me.cmbFilePath = New System.Windows.Forms.ComboBox()
         Me.PnlTop.SuspendLayout()
@@ -244,8 +244,8 @@ Partial Public Class frmDCR_TargetDB
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         ' Only Yes closes the hosting tab; No leaves the wizard as it was.
-        Dim NavResult As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.msgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
-        If NavResult = DI5_MessageBox.frmMessage.Msg_Buttons.btnYes Then
+        Dim NavResult As DI5_MessageBox.frmMessage.Msg_Buttons = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        If NavResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -268,7 +268,7 @@ Partial Public Class frmDCR_TargetDB
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
 
         Else
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.msgExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
     End Sub
 #End Region
@@ -291,7 +291,7 @@ Partial Public Class frmDCR_TargetDB
         ' at 464, 7 px short of the button.
         cmbFilePath.Width = btnopen.Left - 15
         ' Finish is enabled from the start; the inputs are checked only when it is clicked.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = True
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
     End Sub
 
     Private Sub frmDCR_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
@@ -319,7 +319,7 @@ Partial Public Class frmDCR_TargetDB
             ' give "C:\Data\a.mdb".
             mFilePath = cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
         Catch ex
-            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 
         End Try
 
@@ -339,7 +339,7 @@ Partial Public Class frmDCR_TargetDB
                 ' left in cmbFilePath.
                 DI5_SelectionList.diprop_Address = Me.cmbFilePath.Text
             Catch ex
-                ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.msgError, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End Try
         End If
         ' This clears only the local reference; the form's FolderBrowserDialog field still
@@ -351,7 +351,7 @@ Partial Public Class frmDCR_TargetDB
         ' invalid pick is cleared, so the selection check in Finish then refuses it.
         If IsDevInfo5Database(cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems) = False Then
             DI5_SelectionList.diprop_ClearSelectedItems = True
-            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.msgExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         Else
 
@@ -389,7 +389,7 @@ Partial Public Class frmDCR_TargetDB
         Dim drDBRow As DataRow
         Dim dvDBView As System.Data.DataView
         If eLocation = DBLocation.offline Then
-            gDCR_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.gMsAccess, gDCR_TempDatabasePath, "YOUR_DB_PASSWORD", "", "")
+            gDCR_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDCR_TempDatabasePath, "YOUR_DB_PASSWORD", "", "")
             Try
                 dvDBView = gDCR_DB.ExecuteDataset(goDCR_Queries.DE_GetDatabase).Tables(0).DefaultView
             Finally
@@ -405,7 +405,7 @@ Partial Public Class frmDCR_TargetDB
             goUserSelection_DCR.SelectedDbName = DI5_SelectionList.diprop_GetSelectedItems
             goUserSelection_DCR.DBSource = mFilePath
             goUserSelection_DCR.UserName = "admin"
-            goUserSelection_DCR.ServerType = Devinfo.Userinterface.Queries.DBServerType.gMsAccess
+            goUserSelection_DCR.ServerType = DI5_DB.DBServerType.MsAccess
             goUserSelection_DCR.Password = "YOUR_DB_PASSWORD"
             If Not isDatabaseAvailable() Then
                 Exit Sub

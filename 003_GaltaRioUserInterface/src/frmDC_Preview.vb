@@ -73,7 +73,7 @@ Public Class frmDC_Preview
     Private Sub frm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Finish starts disabled and the toolbar is blocked while this step is shown;
         ' gbDC_AppSaved is cleared on every load.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FinishButton) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         AppGeneral.disableAllToolBarButtons(Me.DI5_ToolBar1)
         AppGeneral.gbDC_AppSaved = False
@@ -177,9 +177,9 @@ Public Class frmDC_Preview
 
         Dim iResult As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        iResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.DIMSG_INFO, DI5_MessageBox.frmMessage.Msg_ButtonType.YES_NO, True, Nothing)
+        iResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-        If iResult = DI5_MessageBox.frmMessage.Msg_Buttons.DIMSGBTN_YES Then
+        If iResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             DisposeHomePageButtonscontrol()
             ' Closes the wizard tab only after the user confirms with Yes.
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)

@@ -52,7 +52,7 @@ Public Class frmDL_TransferTo
             Me.DI5_SelectionList.diprop_MultiSelect = False
             gDL_trglng = ""
             ' This step never finishes the wizard.
-            Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+            Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
         End Try
@@ -112,7 +112,7 @@ Public Class frmDL_TransferTo
             Else
                 ' Cleared so that a language stored by an earlier Next is not kept.
                 gDL_trglng = ""
-                ShowMsg(MessageStrings.Select_Language, frmMessage.Msg_IconType.is_Warning, frmMessage.Msg_ButtonType.btnOK, True, Nothing)
+                ShowMsg(MessageStrings.Select_Language, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
         End If
     End Sub
@@ -122,8 +122,8 @@ Public Class frmDL_TransferTo
         '* PURPOSE: Cancel Button Code
         '************************************************************************
         Dim iRes As frmMessage.Msg_Buttons
-        iRes = ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.is_Question, frmMessage.Msg_ButtonType.btnYesNo, True, Nothing)
-        If iRes = frmMessage.Msg_Buttons.btn_Yes Then
+        iRes = ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        If iRes = frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -158,7 +158,7 @@ Public Class frmDL_TransferTo
                     gDL_trglng = ""
                     ' Puts the navigation bar back on this step, since the jump was refused.
                     Me.uc_DI5_NavigationBar1.diprop_SelectedItem = "frmDL_TransferTo"
-                    ShowMsg(MessageStrings.Select_Language, frmMessage.Msg_IconType.is_Warning, frmMessage.Msg_ButtonType.btnOK, True, Nothing)
+                    ShowMsg(MessageStrings.Select_Language, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End If
             End If
         Else
@@ -238,30 +238,30 @@ Public Class frmDL_TransferTo
         objToolbar = DI5_ToolBar1
         With objToolbar
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.ImageOnly
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
 
             ' New, rename and delete are enabled only outside OPEN mode.
             If gsCurrentDL_Operation = "OPEN" Then
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnNewDS) = False
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnRekeyStart) = False
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnDelete) = False
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnNewDS, False)
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnRekeyStart, False)
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, False)
             Else
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnNewDS) = True
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnRekeyStart) = True
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnDelete) = True
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnNewDS, True)
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.btnRekeyStart, True)
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, True)
             End If
 
-            .diMet_ButtonsShow(clsButton.ButtonTypes.btnSpel) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnLanguageList) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnOpenDS) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnLabelSearch) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnEditSrv) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnArchives) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnConfirm) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnCntrySerial) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnSpel) = False
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnDebug) = False
+            .diMet_ButtonsShow(clsButton.ButtonTypes.btnSpel, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnLanguageList, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnOpenDS, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnLabelSearch, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnEditSrv, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnArchives, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnConfirm, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnCntrySerial, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnSpel, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnDebug, False)
             ' Called only after every flag above is set.
             .diMet_LoadToolBarButtons()
 
@@ -285,7 +285,7 @@ Public Class frmDL_TransferTo
                     frmNewLanguage.languageName = mslngName
                     frmNewLanguage.ShowDialog()
                 End If
-            Case clsButton.ButtonTypes.btnDelete
+            Case clsButton.ButtonTypes.Delete_button
                 If mslngName IsNot Nothing Then
                     deleteLngInfo()
                 End If
@@ -316,7 +316,7 @@ Public Class frmDL_TransferTo
         Dim msPrefix As String
         Dim sSql As String
 
-        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.DBISIS, gDL_newCopiedFile, "DB_PASSWORD_PLACEHOLDER", "", "")
+        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "DB_PASSWORD_PLACEHOLDER", "", "")
 
         Try
             objQ = New DI5_DAQuery.Queries
@@ -501,7 +501,7 @@ Public Class frmDL_TransferTo
         Dim xmlReader As System.Xml.XmlTextReader
 
         Dim strDS2 As String
-        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.DBISIS, gDL_newCopiedFile, "DB_PASSWORD_PLACEHOLDER", "", "")
+        gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "DB_PASSWORD_PLACEHOLDER", "", "")
 
         Dim sSql As String
 

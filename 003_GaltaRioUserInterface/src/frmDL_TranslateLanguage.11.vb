@@ -167,7 +167,7 @@ Partial Public Class frmDL_TranslateLanguage
             Try
                 ' Each call opens its own connection to the copied database and disposes of it in
                 ' Finally.
-                gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, gDL_newCopiedFile, _
+                gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, _
                 "<database-password>", "", "")
                 For Each row As DataRow In oDT.Rows
                     ' Column 0 holds the record key and column 2 holds the translation. A null
@@ -324,7 +324,7 @@ Partial Public Class frmDL_TranslateLanguage
             xlSheet = xlworksheet
             ' The sheet must be named after the table, ignoring case, or nothing is read from it.
             If xlSheet.Name.ToUpper <> CType(sTableName.ToUpper, String) Then
-                ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Critical, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return ImportResult.SHEETNAME_NOT_MATCHED
             End If
             Dim sSrcTrg As String

@@ -29,11 +29,11 @@ Partial Public Class frmDL_TranslateLanguage
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
         Me.pnlToolBarBottom = New System.Windows.Forms.Panel
         Me.PnlMain = New RTLPanel
-        Me.pnlAssistant = New Xml_Editor.RTLPanel
-        Me.pnlTrg = New Xml_Editor.RTLPanel
+        Me.pnlAssistant = New GaltaRio.Lib.DI_LibRTL.RTLPanel
+        Me.pnlTrg = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.ucAssistantTRG = New DI5_Assistant.DI5_Assistant
-        Me.RtlSplitter1 = New Xml_Editor.RTLSplitter
-        Me.pnlSrc = New Xml_Editor.RTLPanel
+        Me.RtlSplitter1 = New GaltaRio.Lib.DI_LibRTL.RTLSplitter
+        Me.pnlSrc = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.ucAssistantSRC = New DI5_Assistant.DI5_Assistant
         Me.Splitter1 = New RTLSplitter
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
@@ -432,9 +432,9 @@ Partial Public Class frmDL_TranslateLanguage
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
 
         ' Only Yes removes the tab. Any other answer leaves the wizard open on this step.
-        Select Case AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.msg_Error_Icon _
-          , DI5_MessageBox.frmMessage.Msg_ButtonType.msg_YesNo_Button, True, Nothing)
-            Case DI5_MessageBox.frmMessage.Msg_Buttons.msg_Bttn_Yes
+        Select Case AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Error _
+          , DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+            Case DI5_MessageBox.frmMessage.Msg_Buttons.Yes
                 AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End Select
 

@@ -122,7 +122,7 @@ Public Class frmDT_IUS_MinMax
                     DeleteRowOption()
                 End If
                 mbShowConfMsg = True
-            Case DI5_ToolBar.clsButton.ButtonTypes.btnImport
+            Case DI5_ToolBar.clsButton.ButtonTypes.Import_button
                 AppGeneral.gfrmDTImport.SetCallingForm = Me.Name
                 AppGeneral.gfrmDTImport.ShowDialog()
                 Me.Refresh()
@@ -173,7 +173,7 @@ Public Class frmDT_IUS_MinMax
         Call AppGeneral.FindAndDisplayThisAppForm("DT", AppGeneral.GetNavigationForm(AppGeneral.garrDTForms, Me.Name, "NEXT"))
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgYesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
+        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -410,7 +410,7 @@ Public Class frmDT_IUS_MinMax
                 Next
             End If
             If sCellValue.Length > 0 Then
-                If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgYesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.YesToAll Then
+                If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.YesToAll Then
                     AppGeneral.goDT_DB.ExecuteNonQuery(AppGeneral.goDA_Queries.DB_DeleteIUSSubGroup(sCellValue))
                 End If
             End If
@@ -473,12 +473,12 @@ Public Class frmDT_IUS_MinMax
     
         ' Enable Buttons that are necessary
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnAdd, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnEdit, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnSave, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnDelete, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnLink, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnImport, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
             .diMet_LoadToolBarButtons()
         End With
         ' Reclaim Memory
@@ -513,7 +513,7 @@ Public Class frmDT_IUS_MinMax
     End Sub
 
     Private Sub InsertImportValues(ByVal sSrc_DBName As String, ByVal sSelectionNIDs As String, ByVal iSelectionCount As Integer, ByVal sSelectionFor As String, ByVal sDGPrefix As String)
-        Dim oDt_SrcDb As New DI5_DB.DataBase(DI5_DB.DBServerType.MSACCESS, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
+        Dim oDt_SrcDb As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
         Dim i As Integer, j As Integer, k As Integer, l As Integer
         Dim iIndicator_NId As Integer
         Dim iUnit_NId As Integer

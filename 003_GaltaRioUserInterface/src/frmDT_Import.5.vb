@@ -79,7 +79,7 @@ Partial Public Class frmDT_Import
 
       ' Work is done on a copy of the template, so neither the template nor the source workbook
       ' is changed.
-      oDbTemp = New DI5_DB.DataBase(DI5_DB.DBServerType.Access, strTempImport, "YOUR_DB_PASSWORD", "", "")
+      oDbTemp = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, strTempImport, "YOUR_DB_PASSWORD", "", "")
       odaTemp = New DI5_DAQuery.Queries
 
       'Step - 1: Ensure that New Template is ready
@@ -298,7 +298,7 @@ Partial Public Class frmDT_Import
 
     Me.Cursor = Cursors.WaitCursor
 
-    mo_SelectedDB = New DI5_DB.DataBase(DI5_DB.DBServerType.Access, mLastSelDB, "YOUR_DB_PASSWORD", "", "")
+    mo_SelectedDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, mLastSelDB, "YOUR_DB_PASSWORD", "", "")
 
     msPrefix = Nothing
     Try
@@ -335,7 +335,7 @@ Partial Public Class frmDT_Import
       iLngCount = mo_SelectedDB.ExecuteScalar(moDA_Queries.check_language_exists(msLng, "", True))
       If iLngCount <= 0 Then
         Me.Cursor = Cursors.Default
-        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Language_file_not_found, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Error_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Ok_Button, True, Nothing)
+        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Language_file_not_found, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         txtDBSelection.Text = ""
         Exit Sub
       End If
@@ -357,7 +357,7 @@ Partial Public Class frmDT_Import
       ' When the language is missing, the selection, checkboxes and connection are all cleared.
       If iLngCount <= 0 Then
         Me.Cursor = Cursors.Default
-        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Language_file_not_found, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Error_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Ok_Button, True, Nothing)
+        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Language_file_not_found, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         txtDBSelection.Text = ""
         chkRegistry.Checked = False
         chkSelectAll.Checked = False

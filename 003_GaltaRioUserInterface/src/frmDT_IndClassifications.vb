@@ -142,7 +142,7 @@ Public Class frmDT_IndClassifications
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.MsgNext, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.MsgPrevious, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Info, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Maximize, True)
 
             .diMet_ButtonsShow(DI5_ToolBar.clsButton.ButtonTypes.ImportvalueIndUS, True)
@@ -240,7 +240,7 @@ Public Class frmDT_IndClassifications
                     'In ADD mode after finishing ADD, add another node for the new entry.
                     If mePgOperation = PgOperation.ADD Then
                         mbAfterAutoNodeAdd = True
-                        DI5_ToolBar1_DI_ToolBar_Button_Clicked(DI5_ToolBar.clsButton.ButtonTypes.Add)
+                        DI5_ToolBar1_DI_ToolBar_Button_Clicked(DI5_ToolBar.clsButton.ButtonTypes.New_button)
                     End If
 
                 End If
@@ -278,9 +278,9 @@ Public Class frmDT_IndClassifications
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar1.DI_ToolBar_Button_Clicked
 
         Select Case iButtonLocation
-            Case DI5_ToolBar.clsButton.ButtonTypes.Add
+            Case DI5_ToolBar.clsButton.ButtonTypes.New_button
                 SetNewMode()
-            Case DI5_ToolBar.clsButton.ButtonTypes.Update
+            Case DI5_ToolBar.clsButton.ButtonTypes.UPDATE_RECORD
                 If trvClassification.SelectedNode Is Nothing Then Exit Sub
 
                 'If no items or invalid item is selected then return from here
@@ -300,16 +300,16 @@ Public Class frmDT_IndClassifications
                     End If
                 End If
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.Print
+            Case DI5_ToolBar.clsButton.ButtonTypes.Print_button
                 gfrmMain.SaveDTApp(False)
-            Case DI5_ToolBar.clsButton.ButtonTypes.Delete
+            Case DI5_ToolBar.clsButton.ButtonTypes.Delete_button
                 If miSelClsf = CLSF_CF Then
                     DeleteSelectedCF()
                 Else
                     SetDelete()
                 End If
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.Info
+            Case DI5_ToolBar.clsButton.ButtonTypes.Information_button
                 'Show current record information
                 ShowInformation()
 
@@ -380,7 +380,7 @@ Public Class frmDT_IndClassifications
                 End If
                 oExportOption.Dispose()
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.Search
+            Case DI5_ToolBar.clsButton.ButtonTypes.Search_button
                 FillIUS(RemoveQuotes(Me.DI5_ToolBar1.diprop_SearchValue).Replace("[", ""))
 
             Case Else
@@ -542,7 +542,7 @@ Public Class frmDT_IndClassifications
 #Region "Link Events"
     Private Sub lnkGroup_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkSector.LinkClicked, lnkGoal.LinkClicked, lnkCF.LinkClicked, lnkTheme.LinkClicked, lnkInstitution.LinkClicked, lnkConvention.LinkClicked
 
-        Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, True)
+        Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
         Me.DI5_ToolBar1.diMet_LoadToolBarButtons()
         Dim oICTypeVDPair As Object
         Select Case CType(sender, LinkLabel).Name.ToLower
@@ -557,7 +557,7 @@ Public Class frmDT_IndClassifications
             Case "lnkcf"
                 msTreeSelected = "CF"
                 oICTypeVDPair = New ValueDescriptionPair("CF", CLSF_CF)
-                Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, False)
+                Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
                 Me.DI5_ToolBar1.diMet_LoadToolBarButtons()
                 'Framework
             Case "lnktheme"
@@ -592,7 +592,7 @@ Public Class frmDT_IndClassifications
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Confirmation, DI5_MessageBox.frmMessage.Msg_ButtonType.Yes_No, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.bYes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -628,7 +628,7 @@ Public Class frmDT_IndClassifications
             If moCurrentCFItem Is Nothing Then Exit Sub
             If AddFlow1.SelectedItems.Count = 0 Then Exit Sub
 
-            If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Confirmation, DI5_MessageBox.frmMessage.Msg_ButtonType.Yes_No, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.bYes Then
+            If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                 ' The IC row goes first, then the diagram node. The save afterwards drops the node
                 ' from the stored XML.
                 goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_IC(CInt(moCurrentCFItem.Url)))
@@ -677,7 +677,7 @@ Public Class frmDT_IndClassifications
         Try
 
             If moCurrentCFItem Is Nothing Then
-                ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Critical, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Function
             End If
 
@@ -851,7 +851,7 @@ Public Class frmDT_IndClassifications
     End Sub
     Private Sub InsertImportValues(ByVal sSrc_DBName As String, ByVal sSelectionNIDs As String, ByVal iSelectionCount As Integer, ByVal sSelectionFor As String, ByVal sDGPrefix As String)
         Dim ilen As Integer
-        Dim oDT_SrcDB As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sSrc_DBName, "<SOURCE_DB_PASSWORD>", "", "")
+        Dim oDT_SrcDB As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "<SOURCE_DB_PASSWORD>", "", "")
 
         moDA_SrcQueries = New DI5_DAQuery.Queries
         moDA_SrcQueries.TablePrefix = sDGPrefix
@@ -1238,7 +1238,7 @@ Public Class frmDT_IndClassifications
             Me.trvClassification.Visible = False
             Me.trvClassification.Dock = DockStyle.None
 
-            Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, False)
+            Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
 
             Me.DI5_ToolBar1.diMet_LoadToolBarButtons()
 
@@ -1291,7 +1291,7 @@ Public Class frmDT_IndClassifications
         Else
             panelCF.Dock = DockStyle.None
             panelCF.Visible = False
-            Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, True)
+            Me.DI5_ToolBar1.diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
 
             Me.DI5_ToolBar1.diMet_LoadToolBarButtons()
             trvClassification.Visible = True
@@ -1438,7 +1438,7 @@ Public Class frmDT_IndClassifications
         If trvClassification.SelectedNode.Tag = -1 Then Exit Sub
 
         'Change DeleteMode
-        If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Confirmation, DI5_MessageBox.frmMessage.Msg_ButtonType.Yes_No, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.bYes Then
+        If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' The database delete must run before the tree node is removed.
             ' RemoveIUSRelationForParent reads trvClassification.SelectedNode to find the
             ' ancestors.

@@ -82,8 +82,8 @@ Public Class frmDT_UpdateRegistry
         Try
             objFTP.Login()
         Catch ex As Exception
-            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
-            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
+            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
             Exit Sub
 
         End Try
@@ -93,8 +93,8 @@ Public Class frmDT_UpdateRegistry
             DownloadThread.Start()
             UpdatePrefFile()
         Else
-            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
-            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
+            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         End If
 
         objFTP = Nothing
@@ -118,16 +118,16 @@ Public Class frmDT_UpdateRegistry
                 objFTP.Download(txtFileName.Text, gsAppPath & "\" & msRegistryLocation & "\" & txtFileName.Text, True)
             End If
         Catch ex As System.IO.IOException
-            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
-            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
+            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         Catch ex As System.Net.Sockets.SocketException
-            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 
-            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
+            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         Catch ex As System.Threading.ThreadAbortException
-            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = True
+            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         Catch ex As Exception
-            ShowMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.FATAL, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, ex)
+            ShowMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, ex)
         End Try
 
 
@@ -141,7 +141,7 @@ Public Class frmDT_UpdateRegistry
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub FTPDownloadComplete()
-        ShowMsg(MessageStrings.Registry_Updated, DI5_MessageBox.frmMessage.Msg_IconType.INFORMATION, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+        ShowMsg(MessageStrings.Registry_Updated, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         DownloadThread = Nothing
         gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
 
@@ -201,17 +201,17 @@ Public Class frmDT_UpdateRegistry
 #Region "Set toolbar according to this form"
     Private Sub SetToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NEW_FILE) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.OPEN_FILE) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SAVE_FILE) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PRINT_FILE) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PROPERTIES) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PROPERTIES_TEXT) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DELETE) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BOLD) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ITALIC) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.UNDERLINE) = False
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SEARCH) = False
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties_Enable, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PROPERTIES_TEXT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.BOLD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ITALIC, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.UNDERLINE, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
 
             .diMet_LoadToolBarButtons()
         End With
@@ -226,9 +226,9 @@ Public Class frmDT_UpdateRegistry
     ''' <remarks></remarks>
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim iReply As DI5_MessageBox.frmMessage.Msg_Buttons
-        iReply = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.WARNING, DI5_MessageBox.frmMessage.Msg_ButtonType.YESNOCANCEL, True, Nothing)
+        iReply = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing)
 
-        If iReply = DI5_MessageBox.frmMessage.Msg_Buttons.YES Then
+        If iReply = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             If IsNothing(DownloadThread) = False Then
                 If DownloadThread.IsAlive Then
                     DownloadThread.Abort()
@@ -246,7 +246,7 @@ Public Class frmDT_UpdateRegistry
     ''' <remarks></remarks>
     Private Sub uc_DI5_NavigationBar1_DINav_Finish_Clicked() Handles uc_DI5_NavigationBar1.DINav_Finish_Clicked
         Me.Cursor = Cursors.WaitCursor
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         DownloadFile()
 
@@ -261,8 +261,8 @@ Public Class frmDT_UpdateRegistry
 #Region "Load form"
     Private Sub frmDT_UpdateRegistry_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ApplyUserPrefrences()
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT) = False
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BACK) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = False
         ReadFTPSettings()
         Dim xmlDocLang As Xml.XmlDocument
 

@@ -219,7 +219,7 @@ Partial Public Class frmEXP_Process
     End Sub
 
     Private Sub frmEXP_Process_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = True
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         ' Navigation works by form name, so Me.Name must match this step's entry in
         ' garrEXPForms.
         uc_DI5_NavigationBar1.diprop_SelectedItem = Me.Name
@@ -273,10 +273,10 @@ Partial Public Class frmEXP_Process
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim iRes As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        iRes = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.MsgWarning, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgYesNo, True, Nothing)
+        iRes = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
         ' Only Yes closes the wizard tab. Any other answer leaves the user on this step.
-        If iRes = DI5_MessageBox.frmMessage.Msg_Buttons.MsgYes Then
+        If iRes = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -318,20 +318,20 @@ Partial Public Class frmEXP_Process
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.FileAndPrint
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_New, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Open, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Save, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Delete, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Print, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Refresh, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.RefreshRecord_Button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_MoveFirst, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_MovePrevious, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_MoveNext, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_MoveLast, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Help, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.File_Properties, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Help, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties_Enable, False)
 
             'Load toolbar after above settings
             .diMet_LoadToolBarButtons()

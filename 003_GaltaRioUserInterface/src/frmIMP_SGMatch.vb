@@ -64,7 +64,7 @@ Public Class frmIMP_SGMatch
         FillLinkList()
         setCount() : FormatList()
         ' Back is disabled on this step.
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.navPrevious) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = False
     End Sub
 
 #End Region
@@ -85,7 +85,7 @@ Public Class frmIMP_SGMatch
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         ' The tab closes only when the first button of the Yes/No confirmation is chosen.
-        If (ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.MsgIconType_Question, frmMessage.Msg_ButtonType.MsgButton_YesNo, True, Nothing) = frmMessage.Msg_Buttons.Button1) Then
+        If (ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Yes) Then
             CancelApplication()
         End If
     End Sub

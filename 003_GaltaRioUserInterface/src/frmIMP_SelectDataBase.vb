@@ -87,7 +87,7 @@ Public Class frmIMP_SelectDataBase
       AppGeneral.disableAllToolBarButtons(DI5_ToolBar1)
       setToolBarButtons(DI5_ToolBar1)
       ' Disable Finish button initially
-      uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH) = False
+      uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
     End Sub
 #End Region
@@ -112,7 +112,7 @@ Public Class frmIMP_SelectDataBase
         DI5_SelectionList1.diprop_Address = cmbFile.Text
         mFilePath = cmbFile.Text & "\" & DI5_SelectionList1.diprop_GetSelectedItems
       Catch ex As Exception
-        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.ICON_ERROR, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
       End Try
     End Sub
 
@@ -140,7 +140,7 @@ Public Class frmIMP_SelectDataBase
       AppGeneral.gbIMP_ChangeSelectionFile = False
       AppGeneral.gsIMP_Path = cmbFile.Text & "/" & DI5_SelectionList1.diprop_GetSelectedItems
       If AppGeneral2.IsDevInfo5Database(AppGeneral.gsIMP_Path) = False Then
-        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.ICON_ERROR, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         DI5_SelectionList1.diprop_ClearSelectedItems = True
         AppGeneral.gsIMP_Path = ""
         Exit Sub
@@ -168,7 +168,7 @@ Public Class frmIMP_SelectDataBase
       ' gsExcelfilePath holds the source files chosen in the previous step. When it is empty the
       ' user is sent back there.
       If (AppGeneral.gsExcelfilePath.Length = 0) Then
-        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.ICON_WARNING, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         DI5_SelectionList1.diprop_ClearSelectedItems = True
         AppGeneral.FindAndDisplayThisAppForm("IMP", "frmimp_selectfile")
         Return False
@@ -177,7 +177,7 @@ Public Class frmIMP_SelectDataBase
       Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
       If Not ConnectDatabase() Then
         Me.Cursor = System.Windows.Forms.Cursors.Default
-        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.ICON_WARNING, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Return False
       End If
@@ -244,8 +244,8 @@ Public Class frmIMP_SelectDataBase
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
       Dim iResult As DI5_MessageBox.frmMessage.Msg_Buttons = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, _
-                DI5_MessageBox.frmMessage.Msg_IconType.ICON_QUESTION, DI5_MessageBox.frmMessage.Msg_ButtonType.YES_NO, True, Nothing)
-      If iResult = DI5_MessageBox.frmMessage.Msg_Buttons.YES Then
+                DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+      If iResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
         CancelApplication()
       End If
     End Sub
@@ -1773,7 +1773,7 @@ Public Class frmIMP_SelectDataBase
     Public Sub setToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
       With oCtrl
         .diprop_BigToolBar = True
-        .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI_IMP_TOOLBAR
+        .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
         .diprop_ShowToolTips = True
         .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.TB_MAP_IND_SCR_SEL_BROWSE, True)
         .diMet_LoadToolBarButtons()

@@ -83,7 +83,7 @@ Public Class frmIMP_Process
         AppGeneral.FindAndDisplayThisAppForm("IMP", AppGeneral.GetNavigationForm(AppGeneral.garrIMPForms, Me.Name, "NEXT"))
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Question, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.btnYes Then
+        If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -107,7 +107,7 @@ Public Class frmIMP_Process
                 End If
             Catch ex As Exception
                 Me.Cursor = Cursors.Default
-                AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Information, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Sub
             End Try
 
@@ -158,9 +158,9 @@ Public Class frmIMP_Process
     Public Sub setToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.ImageAndText
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
             .diMet_LoadToolBarButtons()
         End With
     End Sub
@@ -203,7 +203,7 @@ Public Class frmIMP_Process
                     lstFile.Items.Add(sSrcDBName)
                     lstFile.Refresh()
 
-                    DT_DB = New DataBase(DBServerType.Access, sSrcDBName, "<password>", "", "")
+                    DT_DB = New DataBase(DBServerType.MsAccess, sSrcDBName, "<password>", "", "")
 
                     ' The source's own prefix plus an underscore, e.g. a prefix of UT gives UT_,
                     ' which names tables such as UT_Indicator_en. This overwrites the initial
@@ -326,7 +326,7 @@ Public Class frmIMP_Process
                     ' table. ImpNotes may replace or clear DT_DB through ByRef, so it is checked
                     ' for Nothing before disposal.
                     If AppGeneral.gbPiSP2 Then
-                        DT_DB = New DataBase(DBServerType.Access, sSrcDBName, "<password>", "", "")
+                        DT_DB = New DataBase(DBServerType.MsAccess, sSrcDBName, "<password>", "", "")
                         If IsNotesTblExists(DT_DB, AppGeneral.goIMP_QueriesSource) Then
                             ImpNotes(sSrcDBName, sTblPrefix, DT_DB, AppGeneral.goIMP_QueriesSource)
                         End If
@@ -359,7 +359,7 @@ Public Class frmIMP_Process
                     ' Assistant content is imported after all data steps for this file, on a
                     ' separate source connection.
                     If AppGeneral.gbPiSP2 Then
-                        DT_DB = New DataBase(DBServerType.Access, sSrcDBName, "<password>", "", "")
+                        DT_DB = New DataBase(DBServerType.MsAccess, sSrcDBName, "<password>", "", "")
 
                         If IsAssistantTblExists(DT_DB) Then
                             ImportAssistant(DT_DB, AppGeneral.goIMP_QueriesSource)
@@ -498,7 +498,7 @@ Public Class frmIMP_Process
                             'Temp notes profile table for keeping Notes profile assciated with AP_NID
                             AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.IMP_CreateTemp_Notes_Profile)
                             bLnkCreated = True
-                            oDT_DB = New DataBase(DBServerType.Access, sSrcDB, "<password>", "", "")
+                            oDT_DB = New DataBase(DBServerType.MsAccess, sSrcDB, "<password>", "", "")
                         End If
 
                         sSql = AppGeneral.goIMP_QueriesTarget.IMP_Create_NotesTbl
@@ -600,7 +600,7 @@ Public Class frmIMP_Process
     ''' </summary>
     Private Sub CreateSrcConnection(ByRef odt_db As DataBase, ByVal sSrcDB As String)
         If IsNothing(odt_db) Then
-            odt_db = New DataBase(DBServerType.Access, sSrcDB, "<password>", "", "")
+            odt_db = New DataBase(DBServerType.MsAccess, sSrcDB, "<password>", "", "")
         End If
     End Sub
     ''' <summary>

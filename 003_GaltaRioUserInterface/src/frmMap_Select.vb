@@ -88,7 +88,7 @@ Public Class frmMap_Select
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.msg_Icon_Question, Msg_ButtonType.msg_btnType_YesNo, True, Nothing) = Msg_Buttons.msg_btn_yes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
             CancelApplication()
         End If
     End Sub
@@ -119,26 +119,26 @@ Public Class frmMap_Select
     End Sub
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.[New], False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Open, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Cut, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Undo, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Undo, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.OrderUDC, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.FillTable, False)
 
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SelectLayer, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EditCopyMapSetting, False)
             .diMet_LoadToolBarButtons()
         End With
     End Sub
     Private Sub ChangeDatabase(ByVal eLocation As DBLocation, ByVal sDBName As String)
         ' Opens the temp working copy, not the file the user selected.
-        goMap_DB = New DI5_DB.DataBase(DBServerType.LOCAL_MAC, gsMap_TempDatabasePath, "DB_PASSWORD_PLACEHOLDER", "", "")
+        goMap_DB = New DI5_DB.DataBase(DBServerType.MsAccess, gsMap_TempDatabasePath, "DB_PASSWORD_PLACEHOLDER", "", "")
     End Sub
 
     Public Sub ApplyUserPreferences()
@@ -168,7 +168,7 @@ Public Class frmMap_Select
 
         'If no database is selected then exit
         If Me.DI5_SelectionList.diprop_GetSelectedItems() = "" Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.msg_Icon_Question, Msg_ButtonType.msg_btnType_YesNo, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing)
             Return False
         End If
 
@@ -189,7 +189,7 @@ Public Class frmMap_Select
 
         'Check if selected file is of proper database type -DIV5.0
         If IsDevInfo5Database(gsMap_SrcDatabasePath) = False Then
-            ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.msg_Icon_Question, Msg_ButtonType.msg_btnType_OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.Question, Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
 

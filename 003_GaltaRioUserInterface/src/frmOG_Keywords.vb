@@ -29,7 +29,7 @@ Public Class frmOG_Keywords
         ApplyUserPreferences()
         EnableDisableToolBar()
         '
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnFinish) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
 
@@ -130,17 +130,17 @@ Public Class frmOG_Keywords
     '''-----------------------------------------------------------------------------
     Private Sub EnableDisableToolBar()
         With Me.DI5_ToolBar1
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Copy, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Cut, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.New_Doc, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Open, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Paste, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Button_Open, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.PASTE_RECORD, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.Spell, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.LastVisited, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Find, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Search, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DIFix_Find_Record, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Search_button, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.PrintTable, False)
             ' Buttons must be flagged before loading so that the disabled ones take effect.
             .diMet_LoadToolBarButtons()
@@ -185,7 +185,7 @@ Public Class frmOG_Keywords
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.ico_Question, frmMessage.Msg_ButtonType.btnYesNo, True, Nothing) = frmMessage.Msg_Buttons.btnYes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
             mbClosing = True
             Excel_Navigation()
 

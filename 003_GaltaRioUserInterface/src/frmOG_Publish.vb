@@ -47,10 +47,10 @@ Public Class frmOG_Publish
     EnableDisableToolBar()
 
     ' Navigation stays locked while the build runs. PublishComplete_Sink unlocks it.
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Goto_Enable) = False
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next_Enable) = False
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish_Enable) = False
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Cancel_Enable) = False
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GOTO_BUTTON) = False
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = False
     ' DoEvents repaints the disabled buttons and runs pending messages, which may close the form.
     ' That is why mbClosing is checked again below.
     Application.DoEvents()
@@ -115,13 +115,13 @@ Public Class frmOG_Publish
   Private Sub EnableDisableToolBar()
 
     With DI5_ToolBar1
-      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_Enable, False)
-      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Open_Enable, False)
-      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_Enable, False)
+      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Button_Open, False)
+      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
       .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Close_Enable, False)
       .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SaveAs_Enable, False)
       .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Properties_Enable, False)
-      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_Enable, False)
+      .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
       .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.IndicatorLibrary_Enable, False)
       .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ExportDBs_Enable, False)
       .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ConnectDestination_Enable, False)
@@ -196,11 +196,11 @@ Public Class frmOG_Publish
     'the user would gets confused (earlier on successfull finish the form would close by default
     'bring the 'Design Gallery' form in front).
     Me.lstProgress.Items.Add(AppGeneral2.GetLngStringValue(oXmlLngFile, "MSG_20"))
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Goto_Enable) = True
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next_Enable) = True
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GOTO_BUTTON) = True
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
     ' After completion Finish stays disabled, while Goto, Next and Cancel are enabled.
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish_Enable) = False
-    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Cancel_Enable) = True
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
+    uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = True
 
     Me.Cursor = Cursors.Default
     AppGeneral.goStatusBar.progressBar.Visible = False

@@ -68,7 +68,7 @@ Public Class frmREC_SRC_SelectDB
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim selection As Msg_Buttons
-        selection = ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.msgQuestion, Msg_ButtonType.OKCancel, True, Nothing)
+        selection = ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.OKCancel, True, Nothing)
         If selection = Msg_Buttons.OK Then
             ' OK closes the whole wizard tab; Cancel leaves the form as it is.
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
@@ -102,7 +102,7 @@ Public Class frmREC_SRC_SelectDB
         cmbFilePath.Width = btnopen.Left - 15
 
         ' Finish is not offered on this step.
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
     End Sub
 
@@ -115,7 +115,7 @@ Public Class frmREC_SRC_SelectDB
             SetMRU(MRU_KEY.kMRU_RECODE_SRCFILE, cmbFilePath.Text, cmbFilePath, False)
             mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
         Catch exp As Exception
-            ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.msgError, Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
         End Try
 
     End Sub
@@ -128,7 +128,7 @@ Public Class frmREC_SRC_SelectDB
                 Try
                     DI5_SelectionList.diprop_Address = cmbFilePath.Text
                 Catch exp As Exception
-                    ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.msgError, Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
                 End Try
             End If
         End With
@@ -141,25 +141,25 @@ Public Class frmREC_SRC_SelectDB
             Exit Sub
         End If
         DI5_SelectionList.diprop_ClearSelectedItems = True
-        ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.msgWarning, Msg_ButtonType.OK, True, Nothing)
+        ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
     End Sub
 
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Browse, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Refresh, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.RefreshRecord_Button, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Back, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.tlbBack, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Forward, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GoTo_Spreadsheet, False)
 
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Undo, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Cut, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Copy, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Paste, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Undo, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
         End With
     End Sub
 
@@ -174,7 +174,7 @@ Public Class frmREC_SRC_SelectDB
         goDBConnection_REC_SRC = Nothing
 
         If eLocation = DE_Module.DBLocation.offline Then
-            gREC_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, gREC_SRC_TempDatabasePath, "DB_PASSWORD", "", "")
+            gREC_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gREC_SRC_TempDatabasePath, "DB_PASSWORD", "", "")
             Dim dr As DataRow
             Dim dv As DataView
             Try
@@ -195,7 +195,7 @@ Public Class frmREC_SRC_SelectDB
             goUserSelection_REC_SRC.SelectedDbName = DI5_SelectionList.diprop_GetSelectedItems
             goUserSelection_REC_SRC.DBSource = mFilePath
             goUserSelection_REC_SRC.UserName = "admin"
-            goUserSelection_REC_SRC.ServerType = Userinterface.Queries.DBServerType.edbtAccess_Jet_40
+            goUserSelection_REC_SRC.ServerType = DI5_DB.DBServerType.MsAccess
             goUserSelection_REC_SRC.Password = "DB_PASSWORD"
 
             If Not isDatabaseAvailable() Then
@@ -342,7 +342,7 @@ CheckSrcFileName:
 
                 ' DbName is the temp copy path passed in by ConnectDatabase, so the tables are
                 ' created in the copy, not in the source dataset.
-                oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sTempDBName, "DB_PASSWORD", "", "")
+                oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sTempDBName, "DB_PASSWORD", "", "")
                 oQuery = New DI5_DAQuery.Queries
                 oQuery.TablePrefix = UserInterface.TALMENEX.Database.SetTablePrefix(oDB)
                 UserInterface.TALMENEX.clsTALMENEX.CreateTables(oDB, oQuery, False)

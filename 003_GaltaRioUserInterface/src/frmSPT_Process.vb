@@ -121,7 +121,7 @@ Public Class frmSPT_Process
         FindAndDisplayThisAppForm("SPT", GetNavigationForm(garrSPTForms, Me.Name, "NEXT"))
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Confirmation, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
+        If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
@@ -399,7 +399,7 @@ Public Class frmSPT_Process
             msTablePrefix = goUserSelection_SPT.DataPrefix
             msLngCode = goUserSelection_SPT.DefaultLanguage
 
-            goSPT_SrcDB = New DI5_DB.DataBase(DBServerType.AccessServer, sNewdbFileName, "DB_PASSWORD_PLACEHOLDER", "", "")
+            goSPT_SrcDB = New DI5_DB.DataBase(DBServerType.MsAccess, sNewdbFileName, "DB_PASSWORD_PLACEHOLDER", "", "")
 
             moDA_SrcQueries = New DI5_DAQuery.Queries
 
@@ -1708,12 +1708,12 @@ Public Class frmSPT_Process
         With DI5_ToolBar1
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SORTASCENDING, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SORTDESCENDING, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.CUT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.COPY, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DELETE, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.INFO, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.FIND, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_CUT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PASTE_RECORD, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DIFix_Find_Record, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.REPLACE, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.CUSTOM3, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.CUSTOM6, False)

@@ -413,7 +413,7 @@ Module [Global]
             End If
         Else
             bRetValue = False
-            showMsg(MessageStrings.Invalid_Page_No, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+            showMsg(MessageStrings.Invalid_Page_No, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
         End If
         Return bRetValue
     End Function
@@ -810,7 +810,7 @@ Module [Global]
             End If
 
             If gDBConnection Is Nothing Then
-                showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+                showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                 Exit Function
             End If
         End If
@@ -818,7 +818,7 @@ Module [Global]
 
             Case "FRMSELECTFONT"
                 If gDBConnection Is Nothing Then
-                    showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+                    showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                     Exit Function
                 Else
                     If gbNewFile Then
@@ -842,7 +842,7 @@ Module [Global]
                 End If
             Case "FRMQUESTIONS"
                 If gDBConnection Is Nothing Then
-                    showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+                    showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                     Exit Function
                 Else
                     iCurrentFormIndex = 4
@@ -851,7 +851,7 @@ Module [Global]
 
             Case "FRMREQUIREDQUESTIONS"
                 If gDBConnection Is Nothing Then
-                    showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+                    showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                     Exit Function
                 Else
                     iCurrentFormIndex = 3
@@ -870,12 +870,12 @@ Module [Global]
         Dim bRetVal As Boolean = True
         If bXML Then
             If gsXMLFilePath.Length = 0 Then
-                showMsg(MessageStrings.Select_XML, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+                showMsg(MessageStrings.Select_XML, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                 Return False
             End If
         Else
             If gDBConnection Is Nothing Then
-                showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly)
+                showMsg(MessageStrings.Select_Database, , DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                 Return False
             End If
 
@@ -892,11 +892,11 @@ Module [Global]
     ''' </summary>
     Public Function clearObjects(ByVal bConditional As Boolean) As Boolean
         Dim bRetVal As Boolean = True
-        If bConditional AndAlso showMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.IconQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.btnNo Then
+        If bConditional AndAlso showMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.No Then
             Return False
         End If
         If gbSaved = False Then
-            If showMsg(MessageStrings.Save_File, DI5_MessageBox.frmMessage.Msg_IconType.IconQuestion, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.btnYes Then
+            If showMsg(MessageStrings.Save_File, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                 saveFile()
             End If
         End If
@@ -910,20 +910,20 @@ Module [Global]
     Public Sub disableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Blue
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.NEW, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SAVE, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.EDIT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.INFO, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DELETE, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.PRINT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SORT, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DOCKHORIZONTALLY, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.IMPORT, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ENTERKEY, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SEARCH, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False)
             .diMet_LoadToolBarButtons()
         End With
 
@@ -984,13 +984,13 @@ Module [Global]
     Public Sub setSelectionList(ByRef oXML As XmlDocument, ByVal oUC_DI5SelectionList As DI5_SelectionList.DI5_SelectionList)
         If IsNothing(oXML) Then oXML = GetLanguageFile()
         With oUC_DI5SelectionList
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.tvAvaialbleCap, GetLngString(oXML, "AVAILABLE"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.tvSelectedCap, GetLngString(oXML, "SELECTED"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.tvTitleCap, GetLngString(oXML, "FILES"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.tbUnselectAllCap, GetLngString(oXML, "REMOVEALL"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.tbUnselectOneCap, GetLngString(oXML, "REMOVEHIGHLIGHTED"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.tbSelectAllCap, GetLngString(oXML, "SELECTALL"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.tbSelectOneCap, GetLngString(oXML, "SELECTHIGHLIGHTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngString(oXML, "AVAILABLE"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngString(oXML, "SELECTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngString(oXML, "FILES"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngString(oXML, "REMOVEALL"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngString(oXML, "REMOVEHIGHLIGHTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngString(oXML, "SELECTALL"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngString(oXML, "SELECTHIGHLIGHTED"))
             .SetListsLayout()
         End With
     End Sub
@@ -1202,7 +1202,7 @@ Module [Global]
 #End Region
 #Region "MessageString Handling section"
     Public Sub showErrorMessage(ByVal ex As Exception)
-        showMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.IconError, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly, False, ex)
+        showMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
     ''' <summary>
     ''' Language-based messages use the key "MSG_" plus the enum number. Question_Text,
@@ -1210,7 +1210,7 @@ Module [Global]
     ''' values, such as Connection_Failed, show empty text. gFrmMain must exist because its font is
     ''' used.
     ''' </summary>
-    Public Function showMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.iconInformaiton, Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As DI5_MessageBox.frmMessage.Msg_Buttons
+    Public Function showMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.Information, Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As DI5_MessageBox.frmMessage.Msg_Buttons
         Dim oMsg As New DI5_MessageBox.frmMessage
         Dim bFlag As Boolean = False
         Dim caption As String = ""
@@ -1581,17 +1581,17 @@ Module [Global]
         If IsNothing(oXML) Then oXML = GetLanguageFile()
         With oUC_DI5_ToolBar
             .diprop_RTL = RTL
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.NEW, GetLngString(oXML, "New"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.EDIT, GetLngString(oXML, "EDIT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DELETE, GetLngString(oXML, "Delete"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SAVE, GetLngString(oXML, "SAVE"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.INFO, GetLngString(oXML, "Information"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SORT, GetLngString(oXML, "Sort"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.PRINT, GetLngString(oXML, "Print"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.IMPORT, GetLngString(oXML, "Import"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export, GetLngString(oXML, "Export"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SEARCH, GetLngString(oXML, "SEARCH"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DOCKHORIZONTALLY, GetLngString(oXML, "DOCKHORIZONTALLY"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.New_button, GetLngString(oXML, "New"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, GetLngString(oXML, "EDIT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, GetLngString(oXML, "Delete"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Save_button, GetLngString(oXML, "SAVE"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Information_button, GetLngString(oXML, "Information"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Sort_button, GetLngString(oXML, "Sort"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Print_button, GetLngString(oXML, "Print"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Import_button, GetLngString(oXML, "Import"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export_button, GetLngString(oXML, "Export"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Search_button, GetLngString(oXML, "SEARCH"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, GetLngString(oXML, "DOCKHORIZONTALLY"))
             .diprop_ShowToolTips = True
         End With
     End Sub

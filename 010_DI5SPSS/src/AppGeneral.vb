@@ -398,20 +398,20 @@ Module AppGeneral
     Public Sub DisableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Normal
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Add, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Identify, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SortList, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.SelectAll, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search, False) ' Disable search button by default.
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Search_button, False) ' Disable search button by default.
             .diMet_LoadToolBarButtons()
         End With
     End Sub
@@ -933,12 +933,12 @@ Module AppGeneral
 
     Public Sub SetSelectionList(ByRef oXML As XmlDocument, ByVal oUC_DI5SelectionList As DI5_SelectionList.DI5_SelectionList)
         With oUC_DI5SelectionList
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.Available, GetLngStringValue(oXML, "Available"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.Selected, GetLngStringValue(oXML, "Selected"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.Files, GetLngStringValue(oXML, "Files"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAll, GetLngStringValue(oXML, "Remove all"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "Available"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "Selected"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "Files"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oXML, "Remove all"))
             .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oXML, "Remove highlighted"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAll, GetLngStringValue(oXML, "Select all"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oXML, "Select all"))
             .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oXML, "Select highlighted"))
 
             .SetListsLayout()
@@ -963,13 +963,13 @@ Module AppGeneral
     Public Sub ShowErrorMessage(ByVal ex As Exception)
         ' The text is the exception's source, message and stack trace, shown with the email button
         ' and no language lookup.
-        ShowMsg(geMessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error_Renamed, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgBox, False, ex)
+        ShowMsg(geMessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
 
     '''<exclude/>
     Public Function ShowMsg(ByVal eMessageString As geMessageStrings, _
                             Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.Information, _
-                            Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.OkCancel, _
+                            Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, _
                             Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As _
                             DI5_MessageBox.frmMessage.Msg_Buttons
         Dim ofrmMessageBox As New DI5_MessageBox.frmMessage
@@ -1087,17 +1087,17 @@ Module AppGeneral
     End Sub
     Public Sub SetToolBarText(ByRef oXML As XmlDocument, ByVal oUC_DI5_ToolBar As DI5_ToolBar.DI5_ToolBar)
         With oUC_DI5_ToolBar
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Add, GetLngStringValue(oXML, "New"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Edit, GetLngStringValue(oXML, "EDIT"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Delete, GetLngStringValue(oXML, "Delete"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Save, GetLngStringValue(oXML, "SAVE"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Identify, GetLngStringValue(oXML, "IDENTIFY"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.New_button, GetLngStringValue(oXML, "New"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, GetLngStringValue(oXML, "EDIT"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, GetLngStringValue(oXML, "Delete"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Save_button, GetLngStringValue(oXML, "SAVE"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify, GetLngStringValue(oXML, "IDENTIFY"))
             .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.SortList, GetLngStringValue(oXML, "Sort"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Print, GetLngStringValue(oXML, "Print"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Import, GetLngStringValue(oXML, "Import"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export, GetLngStringValue(oXML, "Export"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Search, GetLngStringValue(oXML, "SEARCH"))
-            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Print_button, GetLngStringValue(oXML, "Print"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Import_button, GetLngStringValue(oXML, "Import"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Export_button, GetLngStringValue(oXML, "Export"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.Search_button, GetLngStringValue(oXML, "SEARCH"))
+            .diMet_ButtonsText(DI5_ToolBar.clsButton.ButtonTypes.DockHorizontal_button, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
             .diprop_ShowToolTips = True
             ' This takes RTL as it is now, so SetRtl must run first for the setting to apply.
             .diprop_RTL = AppGeneral.RTL

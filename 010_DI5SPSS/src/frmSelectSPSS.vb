@@ -265,8 +265,8 @@ Public Class frmSelectSPSS
 
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Horizontal
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information) = bEnableInformation
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, bEnableInformation)
             .diMet_LoadToolBarButtons()
         End With
 
@@ -403,7 +403,7 @@ Public Class frmSelectSPSS
                         ' runs it. True means a .sav file is still missing.
                         If ChangeSavPath() = True Then
                             AppGeneral.goFrmMain.Cursor = Cursors.Default
-                            ucDI5SelectionList.diprop_SelectValueInSelectedList = System.IO.Path.GetFileName(lsFileName)
+                            ucDI5SelectionList.diprop_SetSelectedItems = System.IO.Path.GetFileName(lsFileName)
                             MsgBox(".sav file for '" & System.IO.Path.GetFileName(lsFileName) & "' not found. Please remove this file from the selection list.", , "DX App SPSS")
                             AppGeneral.gsSPS_Filename = ""
                             AppGeneral.gsLastSelectedFile = ""

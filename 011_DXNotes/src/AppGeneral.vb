@@ -317,7 +317,7 @@ Module AppGeneral
                 ' Returning here ends main before Application.Run, so the program closes after the
                 ' message.
                 If gsDAAppPath = "" Or gsDI5Path = "" Then
-                    showMsg(geMessageStrings.INVALID_VALUE, frmMessage.Msg_IconType.msg_Information, frmMessage.Msg_ButtonType.msg_OK_Button)
+                    showMsg(geMessageStrings.INVALID_VALUE, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK)
                     Return
                 End If
                 If Not Directory.Exists(gsDAAppPath) Then
@@ -344,7 +344,7 @@ Module AppGeneral
                 End If
 
                 If gsDAAppPath.Trim.Length = 0 Then
-                    showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.msg_Critical, frmMessage.Msg_ButtonType.msg_OK_Button)
+                    showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
                     Application.Exit()
                 End If
 
@@ -591,18 +591,18 @@ Module AppGeneral
         '--------------------------------------------------------------------
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.BIG
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.[New], False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.SAVE, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Editbtn, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.INFORMATION, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.DELETE, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.PRINT, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Sort, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.DOCKHORIZONTALLY, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Export, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.New_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Edit_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Information_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Print_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Sort_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DockHorizontal_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Export_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import_button, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.CLEARSORT, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.SearchDelete, False)
             .diMet_LoadToolBarButtons()
@@ -617,20 +617,20 @@ Module AppGeneral
         '--------------------------------------------------------------------
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.BIG
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.[New], True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.New_button, True)
             ' Save stays disabled for online databases. Buttons not named here keep whatever state
             ' they already had.
             If geDBLocation = DBLocation.online Then
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.SAVE, False)
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
             Else
-                .diMet_ButtonsEnable(clsButton.ButtonTypes.SAVE, True)
+                .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, True)
             End If
 
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Editbtn, True)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.DELETE, True)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Edit_button, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Delete_button, True)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Import_button, True)
             .diMet_LoadToolBarButtons()
         End With
     End Sub
@@ -645,21 +645,21 @@ Module AppGeneral
         '--------------------------------------------------------------------
         With oUC_DI5_ToolBar
 
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.BIG
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             'TO BE SHOWN ON FRM_MAIN'
             .diMet_ButtonsShow(clsButton.ButtonTypes.SearchDelete, True)
-            .diMet_ButtonsText(clsButton.ButtonTypes.[New], GetLngStringValue(oXML, "New"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Editbtn, GetLngStringValue(oXML, "EDIT"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Delete, GetLngStringValue(oXML, "Delete"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.New_button, GetLngStringValue(oXML, "New"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Edit_button, GetLngStringValue(oXML, "EDIT"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Delete_button, GetLngStringValue(oXML, "Delete"))
 
-            .diMet_ButtonsText(clsButton.ButtonTypes.Save, GetLngStringValue(oXML, "SAVE"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Information, GetLngStringValue(oXML, "Information"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Sort, GetLngStringValue(oXML, "Sort"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.PRINT, GetLngStringValue(oXML, "Print"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Import, GetLngStringValue(oXML, "Import"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.Export, GetLngStringValue(oXML, "Export"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Save_button, GetLngStringValue(oXML, "SAVE"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Information_button, GetLngStringValue(oXML, "Information"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Sort_button, GetLngStringValue(oXML, "Sort"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Print_button, GetLngStringValue(oXML, "Print"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Import_button, GetLngStringValue(oXML, "Import"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.Export_button, GetLngStringValue(oXML, "Export"))
             .diMet_ButtonsText(clsButton.ButtonTypes.SearchDelete, GetLngStringValue(oXML, "SEARCH"))
-            .diMet_ButtonsText(clsButton.ButtonTypes.DockHorizontally, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
+            .diMet_ButtonsText(clsButton.ButtonTypes.DockHorizontal_button, GetLngStringValue(oXML, "DOCKHORIZONTALLY"))
 
             .diprop_ShowToolTips = True
             .diprop_BigToolBar = True
@@ -692,7 +692,7 @@ Module AppGeneral
             Return True
         Else
 
-            If showMsg(geMessageStrings.CONFIRM_TO_EXIT, frmMessage.Msg_IconType.msg_Warning, frmMessage.Msg_ButtonType.msg_YesNoCancel_Button) = frmMessage.Msg_Buttons.msg_Yes Then
+            If showMsg(geMessageStrings.CONFIRM_TO_EXIT, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.YesNoCancel) = frmMessage.Msg_Buttons.Yes Then
                 Dim bDIClosed As Boolean = False
                 'CLOSE THE USER INTERFACE IF IT IS RUNNING
                 Try
@@ -885,14 +885,14 @@ Module AppGeneral
         Try
             Select Case iSelDBType
 
-                Case CInt(DBServerType.MSSQLServer)
-                    oDb = New DataBase(DBServerType.MSSQLServer, sDBName, sPWD, sServer, sUID)
+                Case CInt(DBServerType.SqlServer)
+                    oDb = New DataBase(DBServerType.SqlServer, sDBName, sPWD, sServer, sUID)
 
                 Case CInt(DBServerType.Oracle)
                     oDb = New DataBase(DBServerType.Oracle, sDBName, sPWD, sServer, sUID)
 
-                Case CInt(DBServerType.MySQL)
-                    oDb = New DataBase(DBServerType.MySQL, sDBName, sPWD, sServer, sUID)
+                Case CInt(DBServerType.MySql)
+                    oDb = New DataBase(DBServerType.MySql, sDBName, sPWD, sServer, sUID)
 
                 Case CInt(DBServerType.Sybase)
                     oDb = New DataBase(DBServerType.Sybase, sDBName, sPWD, sServer, sUID)
@@ -926,7 +926,7 @@ Module AppGeneral
             If bOnlineDB Then
                 oDb = goDE_DB
             Else
-                oDb = New DataBase(DBServerType.MSAccess, sSrcFile, DB_PASSWORD, "", "")
+                oDb = New DataBase(DBServerType.MsAccess, sSrcFile, DB_PASSWORD, "", "")
             End If
             ' Any failure of this prefix query or of the count below returns False. An online
             ' check uses the shared goDE_DB, which is never disposed here.
@@ -983,7 +983,7 @@ Module AppGeneral
             If bForOnlineDB Then
                 oDb = goDE_DB
             Else
-                oDb = New DataBase(DBServerType.MSAccess, sSrcFile, DB_PASSWORD, "", "")
+                oDb = New DataBase(DBServerType.MsAccess, sSrcFile, DB_PASSWORD, "", "")
 
             End If
 
@@ -1068,7 +1068,7 @@ Module AppGeneral
             If bForOnlineDB Then
                 oDb = goDE_DB
             Else
-                oDb = New DataBase(DBServerType.MSAccess, sSrcFile, DB_PASSWORD, "", "")
+                oDb = New DataBase(DBServerType.MsAccess, sSrcFile, DB_PASSWORD, "", "")
 
             End If
 
@@ -1143,7 +1143,7 @@ Module AppGeneral
         Dim bValue As Boolean = True
 
         ' Shows the select-database message and returns False when no connection is open.
-        If goDE_DB Is Nothing Then showMsg(geMessageStrings.SELECT_DATABASE, frmMessage.Msg_IconType.msg_Information, frmMessage.Msg_ButtonType.msg_OK_Button) : Return False
+        If goDE_DB Is Nothing Then showMsg(geMessageStrings.SELECT_DATABASE, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK) : Return False
         Return bValue
     End Function
     ''' <summary>
@@ -1175,7 +1175,7 @@ Module AppGeneral
         '--------------------------------------------------------------------
         If geDBLocation <> DBLocation.online Then Exit Sub
         Dim sSQL As String = ""
-        If gsServerType = DBServerType.MySQL Then Exit Sub
+        If gsServerType = DBServerType.MySql Then Exit Sub
 
         ' BACKUP LOG ... WITH TRUNCATE_ONLY is SQL Server syntax, and the connection must be an
         ' OleDbConnection for the cast. Only online databases other than MySQL reach this line.
@@ -1256,7 +1256,7 @@ Module AppGeneral
 
             Case "Frm_DX_Classifications"
                 If gsProfileNId = "" Then
-                    showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.msg_Critical, frmMessage.Msg_ButtonType.msg_OK_Button)
+                    showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
                     iCurrentFormIndex = 1
                 Else
                     frmMain.ResetMDIForm()
@@ -1269,10 +1269,10 @@ Module AppGeneral
             Case "Frm_DX_Notes"
                 CType(oFrmArray(2), Frm_DX_Classifications).GetClassifications("")
                 If gsProfileNId = "" Then
-                    showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.msg_Critical, frmMessage.Msg_ButtonType.msg_OK_Button)
+                    showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
                     iCurrentFormIndex = 1
                 ElseIf CType(oFrmArray(2), Frm_DX_Classifications).UltraGridInd.Rows.Count < 1 Then
-                    showMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, frmMessage.Msg_IconType.msg_Critical, frmMessage.Msg_ButtonType.msg_OK_Button)
+                    showMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
                     iCurrentFormIndex = 2
                 Else
                     frmMain.SetToRight()
@@ -1349,20 +1349,20 @@ Module AppGeneral
 
         With oUC_DI5SelectionList
             'SET THE CAPTIONS
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.txtAvailable, GetLngStringValue(oXML1, "Available"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.txtSelected, GetLngStringValue(oXML1, "Selected"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.txtFiles, GetLngStringValue(oXML1, "Files"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnRemoveAll, GetLngStringValue(oXML1, "Remove all"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML1, "Available"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML1, "Selected"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML1, "Files"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oXML1, "Remove all"))
             If GetLngStringValue(oXML1, "REMOVEHIGHLIGHTED").Length = 0 Then
-                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.BtnRemove, "#Remove highlighted")
+                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, "#Remove highlighted")
             Else
-                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.BtnRemove, GetLngStringValue(oXML1, "REMOVEHIGHLIGHTED"))
+                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oXML1, "REMOVEHIGHLIGHTED"))
             End If
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnSelectAll, GetLngStringValue(oXML1, "Select all"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oXML1, "Select all"))
             If GetLngStringValue(oXML1, "SELECTHIGHLIGHTED").Length = 0 Then
-                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.BtnSelect, "#Select highlighted")
+                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, "#Select highlighted")
             Else
-                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.BtnSelect, GetLngStringValue(oXML1, "SELECTHIGHLIGHTED"))
+                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oXML1, "SELECTHIGHLIGHTED"))
             End If
 
 
@@ -1390,7 +1390,7 @@ Module AppGeneral
         ' PURPOSE: Show the error message to the user
         ' PARAMETERS: ex 
         '--------------------------------------------------------------------
-        showMsg(geMessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msg_OK_Button, False, ex)
+        showMsg(geMessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, False, ex)
 
     End Sub
     ''' <summary>
@@ -1722,7 +1722,7 @@ Module AppGeneral
 
         sSectionName = "database"
 
-        If geDBLocation = DBLocation.offline Then gsServerType = DBServerType.MSAccess
+        If geDBLocation = DBLocation.offline Then gsServerType = DBServerType.MsAccess
 
         If gsServerType = DBServerType.Sybase Then
 
@@ -1795,10 +1795,10 @@ Module AppGeneral
         If mbDI5UILoaded Then Exit Sub
         If Not IsNothing(goDI5UIProc) Then Exit Sub
         If Not File.Exists(sFldr & "Language\" & gsAppLng & ".xml") Then
-            showMsg(geMessageStrings.LANGUAGE_FILE_NOT_FOUND, frmMessage.Msg_IconType.msg_Error, frmMessage.Msg_ButtonType.msg_OK_Button)
+            showMsg(geMessageStrings.LANGUAGE_FILE_NOT_FOUND, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
             ' When the language file is missing, the DIInfo navigation button is enabled again and
             ' no process starts.
-            CType(oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.DIInfo) = True
+            CType(oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
             Exit Sub
         End If
 

@@ -498,7 +498,7 @@ Class DevInfo2Cris
         sLang = Nothing
         ConversionComplete()
 
-        ShowMsg(MessageStrings.Database_Transformed_Sucessfully, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+        ShowMsg(MessageStrings.Database_Transformed_Sucessfully, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
     End Sub
 
     ''' <summary>
@@ -543,7 +543,7 @@ Class DevInfo2Cris
 
             colC = Nothing
 
-            db = New DataBase(DBServerType.DBServerType_Access, gsAppTemplate & "\mapped.mdb", "", "", "")
+            db = New DataBase(DBServerType.MsAccess, gsAppTemplate & "\mapped.mdb", "", "", "")
             dsXLS = db.ExecuteDataset("SELECT * FROM CRIS_DI_AREAS ORDER BY DI_AreaID")
             dt = dsXLS.Tables(0).Copy
             dsXLS.Dispose()
@@ -582,7 +582,7 @@ Class DevInfo2Cris
         If iStepNumber > 2 Then
             If msDevInfo.Length <= 0 Then
                 iStepNumber = 2
-                ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Select_Database, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
         End If
 
@@ -613,7 +613,7 @@ Class DevInfo2Cris
 
         goFrmMain.EnableProgressBar(True, goProcess.GeoCodes.Rows.Count)
 
-        db = New DataBase(DBServerType.DBServerType_Access, gsAppTemplate & "\mapped.mdb", "", "", "")
+        db = New DataBase(DBServerType.MsAccess, gsAppTemplate & "\mapped.mdb", "", "", "")
         With db
 
             For iC = 0 To moGeoCodeDT.Rows.Count - 1

@@ -174,7 +174,7 @@ Module ModMain
     Public Sub disableAllToolBarButtons(ByVal oCtrl As DI5_ToolBar.DI5_ToolBar)
         With oCtrl
             .diprop_BigToolBar = True
-            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.tbrTool
+            .diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5
             .diprop_ShowToolTips = True
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnFileOpen, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.btnFileSave, False)
@@ -331,13 +331,13 @@ Module ModMain
         Try
             Select Case iSelDBType
                 Case dbType.ACCESS
-                    oDB = New DataBase(DBServerType.ACCESS, sDBName, sPWD, sServer, sUID)
+                    oDB = New DataBase(DBServerType.MsAccess, sDBName, sPWD, sServer, sUID)
                 Case dbType.SQL
-                    oDB = New DataBase(DBServerType.SQL, sDBName, sPWD, sServer, sUID)
+                    oDB = New DataBase(DBServerType.SqlServer, sDBName, sPWD, sServer, sUID)
                 Case dbType.MySQL
                     ' MySQL takes the port joined to the server as "host:port". An empty port
                     ' still adds the colon.
-                    oDB = New DataBase(DBServerType.MySQL, sDBName, sPWD, sServer & ":" & sPort, sUID)
+                    oDB = New DataBase(DBServerType.MySql, sDBName, sPWD, sServer & ":" & sPort, sUID)
                 Case dbType.ORACLE
                     oDB = New DataBase(DBServerType.Oracle, sDBName, sPWD, sServer, sUID)
             End Select
@@ -369,7 +369,7 @@ Module ModMain
 
             Application.Exit()
         Else
-            If ShowMsg("Confirm to exit", DI5_MessageBox.frmMessage.Msg_IconType.iExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.bYesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
+            If ShowMsg("Confirm to exit", DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                 goFrmMain.Cursor = Cursors.WaitCursor
                 If Not IsNothing(goApplication) Then goApplication.Dispose()
 
@@ -400,7 +400,7 @@ Module ModMain
 #End Region
 
 #Region " Show Message Function...."
-    Public Function ShowMsg(ByVal sMessage As String, Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.iNoIcon, Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.bOKOnly, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As DI5_MessageBox.frmMessage.Msg_Buttons
+    Public Function ShowMsg(ByVal sMessage As String, Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.None, Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.OK, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As DI5_MessageBox.frmMessage.Msg_Buttons
         Dim frmMsg As DI5_MessageBox.frmMessage = New DI5_MessageBox.frmMessage
         Dim bDontAskMeAgain As Boolean = False
         Dim MsgBoxResult As DI5_MessageBox.frmMessage.Msg_Buttons

@@ -167,18 +167,18 @@ Public Class frmMain
 #Region "ToolBar Section"
     Private Sub SetToolBar()
         With Me.uc_ToolBar
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbSave, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbSearch, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Save_button, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Search_button, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbHome, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbBack, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbUp, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbFindData, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbBackColor, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbHelp, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbFind, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbProperties, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Button_Help, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.DIFix_Find_Record, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.Properties_Enable, False)
             .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbDelink, False)
-            .diMet_ButtonsEnable(clsButton.ButtonTypes.tlbLink, False)
+            .diMet_ButtonsEnable(clsButton.ButtonTypes.btnLink, False)
             .diMet_LoadToolBarButtons()
             .PerformLayout()
         End With
@@ -346,11 +346,11 @@ Public Class frmMain
     End Sub
     Private Sub uc_NavigationBar_DINav_Next_Clicked() Handles uc_NavigationBar.DINav_Next_Clicked
         If Me.cmbOnlineDB.SelectedIndex = -1 Then
-            ModMain.ShowMsg("Select Connection", Msg_IconType.MsgIcon_Warning, Msg_ButtonType.MsgButton_OK, False, Nothing)
+            ModMain.ShowMsg("Select Connection", Msg_IconType.Warning, Msg_ButtonType.OK, False, Nothing)
             Me.cmbOnlineDB.Focus()
             Exit Sub
         ElseIf Me.txtDatabase.Text.Trim = "" Then
-            ModMain.ShowMsg("Enter Database Name", Msg_IconType.MsgIcon_Warning, Msg_ButtonType.MsgButton_OK, False, Nothing)
+            ModMain.ShowMsg("Enter Database Name", Msg_IconType.Warning, Msg_ButtonType.OK, False, Nothing)
             Me.txtDatabase.Focus()
             Exit Sub
         Else
@@ -374,12 +374,12 @@ Public Class frmMain
         ' connection and file name checks as Next.
         If sFormName <> Me.Name Then
             If Me.cmbOnlineDB.SelectedIndex = -1 Then
-                ModMain.ShowMsg("Select Connection", Msg_IconType.MsgIcon_Warning, Msg_ButtonType.MsgButton_OK, False, Nothing)
+                ModMain.ShowMsg("Select Connection", Msg_IconType.Warning, Msg_ButtonType.OK, False, Nothing)
                 Me.cmbOnlineDB.Focus()
                 Me.uc_NavigationBar.diprop_SelectedItem = Me.Name
                 Exit Sub
             ElseIf Me.txtDatabase.Text.Trim = "" Then
-                ModMain.ShowMsg("Enter Database Name", Msg_IconType.MsgIcon_Warning, Msg_ButtonType.MsgButton_OK, False, Nothing)
+                ModMain.ShowMsg("Enter Database Name", Msg_IconType.Warning, Msg_ButtonType.OK, False, Nothing)
                 Me.txtDatabase.Focus()
                 Me.uc_NavigationBar.diprop_SelectedItem = Me.Name
                 Exit Sub
@@ -417,7 +417,7 @@ Public Class frmMain
                                     ";Pwd=" & tmpINI.GetIniValue("onlinedb", "db" & iIndex & ".pwd") & ";"
                 .Open()
             Catch ex As Exception
-                ModMain.ShowMsg("Connection Failed.", Msg_IconType.MsgIcon_Warning, Msg_ButtonType.MsgButton_OK, True, Nothing)
+                ModMain.ShowMsg("Connection Failed.", Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                 ' On failure the connection is disposed and False is returned, so the caller stays
                 ' on this step.
                 .Dispose()
@@ -432,7 +432,7 @@ Public Class frmMain
                 ' True only when both steps succeed.
                 .StartImport()
             Catch ex As Exception
-                ModMain.ShowMsg(ex.Message, Msg_IconType.MsgIcon_Warning, Msg_ButtonType.MsgButton_OK, True, Nothing)
+                ModMain.ShowMsg(ex.Message, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                 .Dispose()
                 Return False
             End Try

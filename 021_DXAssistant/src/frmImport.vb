@@ -104,7 +104,7 @@ Public Class frmImport
 
             Me.cmdApply.Enabled = False
             If Not IsDevInfo5Database(sTempFile) Then
-                ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Error_Icon, DI5_MessageBox.frmMessage.Msg_ButtonType.OK_Only, True, Nothing)
+                ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Me.chkSelectAll.Enabled = False
                 Me.lstImportIUS.Enabled = False
                 Exit Sub
@@ -186,7 +186,7 @@ Public Class frmImport
         End If
 
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-        mo_SelectedDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS_2000, sTempFile, "<DATABASE_PASSWORD>", "", "")
+        mo_SelectedDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sTempFile, "<DATABASE_PASSWORD>", "", "")
 
         ' TablePrefix and Language must be set before fillListView, because the query builder uses
         ' them to build its SQL.

@@ -39,7 +39,7 @@ Public Class frmSelectTemplate
         ApplyUserPreferences()
 
         ' Finish stays disabled on this step.
-        ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.cmdFinish) = False
+        ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         rbnDatabase.Checked = True
         ' The radio handler is wired to Click, so setting Checked in code does not run it. It is
@@ -104,7 +104,7 @@ Public Class frmSelectTemplate
                 If SaveAndCheckFilename() Then
                     FindAndDisplayThisAppForm(sFormName, Me)
                 Else
-                    ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.cmdFinish) = False
+                    ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
                 End If
             Else
                 FindAndDisplayThisAppForm(sFormName, Me)
@@ -221,7 +221,7 @@ Public Class frmSelectTemplate
         ElseIf Me.ucDI5_SelectionList2.diprop_GetSelectedItems = "" Then
             ' Passing bShowMsg = False suppresses the prompt, but the call still returns False.
             If bShowMsg Then
-                ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Msg_IconExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_ButtonOK, True, Nothing)
+                ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
             Return False
         End If
@@ -241,7 +241,7 @@ Public Class frmSelectTemplate
                         Return True
                     Else
                         If bShowMsg Then
-                            ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Msg_IconExclamation, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_ButtonOK, True, Nothing)
+                            ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         End If
                         Return False
                     End If

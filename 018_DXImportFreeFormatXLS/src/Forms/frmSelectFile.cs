@@ -62,7 +62,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             this.PCombo.SuspendLayout();
             this.SuspendLayout();
 
-            this.ucDI5_ToolBar.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.Wizard;
+            this.ucDI5_ToolBar.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.DI5;
             this.ucDI5_ToolBar.diprop_BigToolBar = true;
             this.ucDI5_ToolBar.diprop_HorizontalSpacing = 12;
 
@@ -274,7 +274,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             //if File is not selected and opened
             if (!IsFileSelected())
             {
-                DX_Import_Free_Format_XLS.Common.DIMessageBox.ShowMsg(DX_Import_Free_Format_XLS.Common.DIMessageBox.DIMessage.SELECT_FILE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly);
+                DX_Import_Free_Format_XLS.Common.DIMessageBox.ShowMsg(DX_Import_Free_Format_XLS.Common.DIMessageBox.DIMessage.SELECT_FILE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK);
                 this.DI5_SelectionList.diprop_ClearSelectedItems = true;
                 e.Cancel = true;
                 return;
