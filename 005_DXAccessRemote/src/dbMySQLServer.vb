@@ -17,7 +17,7 @@ Public Class dbMySQLServer
     Private WithEvents moSqlBulkInsert As SqlClient.SqlBulkCopy
     Private moConnection As MySqlConnection
     Private moSchemaConnection As MySqlConnection
-    Private oSrcReader As IDataReader
+    Private oSrcReader As System.Data.OleDb.OleDbDataReader
     Private sBlob() As String
     ''' <summary>
     ''' Count of tables in sBlob that hold VARBINARY columns still waiting for their bytes.
