@@ -212,7 +212,7 @@ Public Class frmIMP_IUSMatch
 
             ' Columns 0 to 2 of each mapped row are passed with quotes removed, and column 3 is
             ' passed unchanged as the last argument.
-            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.Import_Save_Data(QueryType.IndSubgroupMapping, _
+            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.Import_Save_Data(QueryType.Insert, _
                                                                       RemoveQuotes(dr(0)), _
                                                                       RemoveQuotes(dr(1)), _
                                                                       RemoveQuotes(dr(2)), _
@@ -264,7 +264,7 @@ Public Class frmIMP_IUSMatch
 
         Call ApplyUserPreferences()
         ' Finish is disabled on every activation of this step, and its handler is empty.
-        Me.uc_DI5_NavigationBar1.diprop_EnableButton(ButtonType.NavigationBar_Finish) = False
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(ButtonType.FINISH_BUTTON) = False
 
         ' Lists are loaded only while an import is in progress. BtnApply is enabled under the same
         ' flag.
