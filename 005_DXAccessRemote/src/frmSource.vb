@@ -20,13 +20,13 @@ Public Class frmSource
     Public Overrides Sub InitUI()
 
         With uc_Selectionlist
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, "Available")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, "Selected")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FileList, "Files")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, "Remove All")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, "Remove Highlighted")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, "Select All")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, "Select Highlighted")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, "Available")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, "Selected")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, "Files")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, "Remove All")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, "Remove Highlighted")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, "Select All")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, "Select Highlighted")
             ' ValidateStep reads diprop_GetSelectedItems as a single database name, so only one
             ' item may be selected.
             .diprop_MultiSelect = False
