@@ -423,7 +423,7 @@ Public Class dbMySQLServer
         Dim sPrefArray() As String
         Dim sPrefix As String
 
-        PrefCommand = New MySqlCommand("SELECT AvlDb_Prefix FROM DB_Available_databases", moConnection)
+        PrefCommand = New MySqlCommand("SELECT AvlDb_Prefix FROM DB_Available_Databases", moConnection)
         PrefReader = PrefCommand.ExecuteReader()
         While PrefReader.Read()
             If IsNothing(sPrefArray) Then
@@ -539,7 +539,7 @@ Public Class dbMySQLServer
             Parent.setNotifyTables(4)
         End If
         oInsertCommand.Parameters.Clear()
-        oInsertCommand.CommandText = "Select User_Nid from user where user_name ='Admin'"
+        oInsertCommand.CommandText = "Select User_Nid from User where user_name ='Admin'"
         ' ExecuteScalar returns Nothing when no Admin row exists, and assigning Nothing to an
         ' Integer gives 0, so 0 here means the user is absent.
         iCount = oInsertCommand.ExecuteScalar()
@@ -550,7 +550,7 @@ Public Class dbMySQLServer
 
             oInsertCommand.ExecuteNonQuery()
 
-            oInsertCommand.CommandText = "select User_Nid from user where user_name ='Admin'"
+            oInsertCommand.CommandText = "select User_Nid from User where user_name ='Admin'"
             iCount = oInsertCommand.ExecuteScalar()
 
             ' The User_Access row is written only when Admin is created, so Admin gets access
@@ -802,7 +802,7 @@ Public Class dbMySQLServer
 
     Overrides Function GetPrefix(ByVal sDBName As String) As String
         Dim sPrefix As String
-        Dim oCmd As New MySqlCommand("SELECT AvlDB_Prefix FROM Db_Available_Databases WHERE AvlDB_Name=@DBName", moConnection)
+        Dim oCmd As New MySqlCommand("SELECT AvlDB_Prefix FROM DB_Available_Databases WHERE AvlDB_Name=@DBName", moConnection)
         oCmd.Parameters.AddWithValue("@DBName", If(sDBName, String.Empty))
         Try
             ' Returns Nothing when no dataset has that name or the query fails.

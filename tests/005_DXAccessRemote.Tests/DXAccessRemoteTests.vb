@@ -179,6 +179,10 @@ Public Class DXAccessRemoteTests
         goApplication.Source.Prefix = goApplication.Source.GetPrefix("Sample")
         GetStoredDBInfo("2", goApplication.Destination, False)
         goApplication.Destination.NewUpload = True
+        ' The scripts sit in bin/ beside the exe (Application.StartupPath when the program runs);
+        ' the test host runs from elsewhere, so the folder is pointed at the build output.
+        GetType(dbMySQLServer).GetField("mySqlScriptPath", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .SetValue(goApplication.Destination, Path.Combine(OutputPath, "bin/MySqlScripts"))
 
         ' The row pump reads the source as the Access (OleDb) reader of an upload, which this
         ' machine lacks: each table's rows are logged as an error and the source connection stays
@@ -195,8 +199,13 @@ Public Class DXAccessRemoteTests
         Next
         Assert.Equal(5L, Scalar(DESTINATION_DB, "SELECT COUNT(*) FROM information_schema.columns WHERE table_schema='" & DESTINATION_DB & "' AND table_name='UT_Indicator_en'"))
 
-        Dim sLog As String = File.ReadAllText(goApplication.Destination.GetErrorFile())
-        Assert.Contains("Error during creating table {Indicator_en}", sLog)
+        ' The errors that Upload_Errors.htm lists: one per table, the first where its rows are not an
+        ' OleDb reader, the others where the source connection is still busy with that reader.
+        Dim arrErrors As List(Of UploadError) = CType(GetType(dbConnect).GetField("marrErrors", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .GetValue(goApplication.Destination), ArrayList).Cast(Of UploadError)().ToList()
+        Assert.Equal(5, arrErrors.Count)
+        Assert.True(arrErrors.All(Function(u) u.Occurance = "creating"))
+        Assert.IsType(Of InvalidCastException)(arrErrors(0).Errors)
     End Sub
 
     <Fact>

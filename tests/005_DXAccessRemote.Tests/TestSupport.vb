@@ -16,7 +16,7 @@ Friend Module TestSupport
     ''' <summary>The build output: the exe with its bin folder and the data-admin files.</summary>
     Public ReadOnly Property OutputPath() As String
         Get
-            Return Path.GetDirectoryName(GetType(modMain).Assembly.Location)
+            Return AppDomain.CurrentDomain.BaseDirectory
         End Get
     End Property
 
