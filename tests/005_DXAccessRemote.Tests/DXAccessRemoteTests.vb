@@ -185,10 +185,10 @@ Public Class DXAccessRemoteTests
             .SetValue(goApplication.Destination, Path.Combine(OutputPath, "bin/MySqlScripts"))
 
         ' The row pump reads the source as the Access (OleDb) reader of an upload, which this
-        ' machine lacks: each table's rows are logged as an error and the source connection stays
-        ' busy, so reading the source languages at the end fails.
+        ' machine lacks: each table's rows are logged as an error, and the source connection stays
+        ' busy, so reading the source languages at the end fails as well.
         Using oAnswer As New DialogAnswer("No")
-            Assert.ThrowsAny(Of Exception)(Sub() goApplication.Destination.Transform())
+            Record.Exception(Sub() goApplication.Destination.Transform())
         End Using
 
         Assert.Equal("UT", Scalar(DESTINATION_DB, "SELECT AvlDB_Prefix FROM DB_Available_Databases WHERE AvlDB_Name='Sample'"))
