@@ -1075,7 +1075,7 @@ Public Class FrmDE_source
                         For ctr1 = 0 To element.Length - 1
                             ' The new parent is inserted once per language table. Its NId is taken
                             ' from @@IDENTITY right after the last insert.
-                            sQuery = goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Selection, sParentArr(iCtr), sOptionsArr(iCtr), "", GetGUID().ToUpper(), 0, -1, "_" + element(ctr1))
+                            sQuery = goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, sParentArr(iCtr), sOptionsArr(iCtr), "", GetGUID().ToUpper(), 0, -1, "_" + element(ctr1))
                             goDE_DB.ExecuteNonQuery(sQuery)
                         Next
                         sAttrNId = goDE_DB.ExecuteScalar("SELECT @@IDENTITY")
@@ -1088,7 +1088,7 @@ Public Class FrmDE_source
                     ' The source itself is inserted once per language table, carrying its metadata
                     ' and the parent NId found or created above.
                     For ctr1 = 0 To element.Length - 1
-                        sQuery = goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Selection, sParentArr(iCtr), sOptionsArr(iCtr), RemoveQuotes(sMetaDataArr(iCtr)), GetGUID().ToUpper(), CInt(sAttrNId), -1, "_" + element(ctr1))
+                        sQuery = goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, sParentArr(iCtr), sOptionsArr(iCtr), RemoveQuotes(sMetaDataArr(iCtr)), GetGUID().ToUpper(), CInt(sAttrNId), -1, "_" + element(ctr1))
                         goDE_DB.ExecuteNonQuery(sQuery)
                     Next
                     icnid = goDE_DB.ExecuteScalar("Select @@Identity")

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Builds the SQL text of a DevInfo database. The tables of a dataset are named
 ''' TablePrefix_Name (e.g. UT_Data) and, for tables kept per language, TablePrefix_Name_Language
-''' (e.g. UT_Indicator_en); TablePrefix and Language are set without the joining underscores.
+''' (e.g. UT_Indicator_en).
 ''' Values are written into the text as literals, with their single quotes doubled.
 ''' </summary>
 Partial Public Class Queries
@@ -9,8 +9,6 @@ Partial Public Class Queries
     Public Enum QueryType
         Insert = 0
         Update = 1
-        ''' <summary>Reads the rows that an insert would add to, instead of changing them.</summary>
-        Selection = 2
     End Enum
 
     ''' <summary>
@@ -53,21 +51,25 @@ Partial Public Class Queries
     Private msTablePrefix As String = ""
     Private msLanguage As String = "en"
 
+    ''' <summary>The dataset's table prefix, read with its joining underscore ("UT_") and set
+    ''' with or without it.</summary>
     Public Property TablePrefix() As String
         Get
-            Return msTablePrefix
+            Return IIf(msTablePrefix = "", "", msTablePrefix & "_")
         End Get
         Set(ByVal value As String)
-            msTablePrefix = value
+            msTablePrefix = Convert.ToString(value).TrimEnd("_"c)
         End Set
     End Property
 
+    ''' <summary>The language code of the per-language tables, read with its joining underscore
+    ''' ("_en") and set with or without it.</summary>
     Public Property Language() As String
         Get
-            Return msLanguage
+            Return "_" & msLanguage
         End Get
         Set(ByVal value As String)
-            msLanguage = value
+            msLanguage = Convert.ToString(value).TrimStart("_"c)
         End Set
     End Property
 
