@@ -464,7 +464,7 @@ namespace DX_Import_Free_Format_XLS.BussinessLogic
 
         public DataTable SearchArea(string search)
         {
-            string query = SqlQueries.DxXLSGetArea(search, Queries.IDType.NameStartsWith);
+            string query = SqlQueries.DxXLSGetArea(search, Queries.IDType.Search);
             return DataFacade.ExecuteDataTable(ConnectionString, query, DatabaseType.Access);
         }
 
@@ -474,7 +474,7 @@ namespace DX_Import_Free_Format_XLS.BussinessLogic
         /// </summary>
         public DataTable GetParentArea(short iParentNId)
         {
-            string query = SqlQueries.DxXLSGetArea(iParentNId.ToString(),Queries.IDType.ParentNid);
+            string query = SqlQueries.DxXLSGetArea(iParentNId.ToString(),Queries.IDType.NId);
             return DataFacade.ExecuteDataTable(ConnectionString, query, DatabaseType.Access);
         }
 
