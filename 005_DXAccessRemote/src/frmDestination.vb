@@ -195,7 +195,7 @@ Public Class frmDestination
     End Sub
     Private Sub initializeControlDBOnline()
         ' The language file path is fixed to the English file under gsDAAppPath.
-        DI5_DBConnectOnline1.LanguageFileNameWPath = modMain.gsDAAppPath + "/language/DI_English [en].xml"
+        DI5_DBConnectOnline1.LanguageFileNameWPath = modMain.gsDAAppPath + "/Language/DI_English [en].xml"
         DI5_DBConnectOnline1.IsDxSQl_Module = True
         DI5_DBConnectOnline1.DaAppPath = modMain.gsDAAppPath
         DI5_DBConnectOnline1.ApplicationPath = modMain.gsAppPath + "/bin"

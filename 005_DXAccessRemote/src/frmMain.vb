@@ -113,7 +113,7 @@ Public Class frmMain
         loAbout.ApplicationPath = gsAppPath
         loAbout.ApplicationVersion = "5.0"
         loAbout.DAXmlFilePath = gsDAAppPath + "/da.xml"
-        Dim lsXMLPath As String = gsDAAppPath + "/language/DI_English [en].xml"
+        Dim lsXMLPath As String = gsDAAppPath + "/Language/DI_English [en].xml"
         loXMLLANG.Load(lsXMLPath)
         loAbout.XmlLanguageFile = loXMLLANG
         loAbout.ShowDialog()
