@@ -447,7 +447,7 @@ Public Class dbAccess
         Else
             sTableCreatorName = sTableName
         End If
-        ' Collapses a doubled separator in case the script path already ends with "\".
+        ' Collapses a doubled separator in case the script path already ends with "/".
         Dim oSR As IO.StreamReader = IO.File.OpenText(Replace(msAccessScriptPath & "/" & sTableCreatorName & ".sql", "//", "/"))
         sTableCreatorName = oSR.ReadToEnd
         oSR.Close()

@@ -104,7 +104,7 @@ Public Class frmSource
                         If uc_Selectionlist.diprop_GetSelectedItems.ToUpper = goApplication.Source.GetDatasetName.ToUpper Then
                         Else
                             ' The Access path is the folder in the combo plus the picked file
-                            ' name. For example, "C:\Data" and "a.mdb" give "C:\Data\a.mdb".
+                            ' name. For example, "/data" and "a.mdb" give "/data/a.mdb".
                             dbase.DatabaseName = txtConnectionName.Text & "/" & uc_Selectionlist.diprop_GetSelectedItems.ToString
                             If dbase.TestConnection(GetConnectionString(DX_Access_Remote.ServerType.ACCESS, _
                                 dbase.DatabaseName, dbase.ServerName, dbase.UserName, dbase.password), True) Then
