@@ -186,4 +186,14 @@ Partial Public Class Queries
         Return "INSERT INTO " & Tbl("Area") & " (Area_Parent_NId, Area_ID, Area_Name, Area_GId, Area_Level, Area_Map, Area_Block, Area_Global) VALUES (" & _
                N(iParentNId) & ", " & Q(sAreaID) & ", " & Q(sName) & ", " & Q(sGId) & ", " & N(iLevel) & ", " & Q(sMap) & ", " & Q(sBlock) & ", " & B(bGlobal) & ")"
     End Function
+
+    ''' <summary>Unlinks IUS (a list of IUSNIds) from their classifications.</summary>
+    Public Function DB_DeleteIUSSubGroup(ByVal sIUSNIds As String) As String
+        Return "DELETE FROM " & Tbl("Indicator_Classifications_IUS", False) & " WHERE IUSNId IN (" & sIUSNIds & ")"
+    End Function
+
+    ''' <summary>Deletes IUS (a list of IUSNIds).</summary>
+    Public Function DB_Delete_IUS(ByVal sIUSNIds As String) As String
+        Return "DELETE FROM " & Tbl("Indicator_Unit_Subgroup", False) & " WHERE IUSNId IN (" & sIUSNIds & ")"
+    End Function
 End Class

@@ -511,4 +511,8 @@ Partial Public Class Queries
         Return "UPDATE _IUS M INNER JOIN " & e.Table & " E ON M.M" & sPart & "SrcNId = E.SrcNId SET M.M" & sPart & "NId = E." & e.NIdCol
     End Function
 
+    ''' <summary>Sets the target area of the spreadsheet values of an Area_ID.</summary>
+    Public Function UpdateDataArea(ByVal sAreaID As String, ByVal iAreaNId As Integer) As String
+        Return "UPDATE _Data SET Area_NId = " & N(iAreaNId) & " WHERE Area_ID = " & Q(sAreaID)
+    End Function
 End Class
