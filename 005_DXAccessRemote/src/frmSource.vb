@@ -20,13 +20,13 @@ Public Class frmSource
     Public Overrides Sub InitUI()
 
         With uc_Selectionlist
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, "Available")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, "Selected")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FileList, "Files")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, "Remove All")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, "Remove Highlighted")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, "Select All")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, "Select Highlighted")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, "Available")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, "Selected")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, "Files")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, "Remove All")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, "Remove Highlighted")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, "Select All")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, "Select Highlighted")
             ' ValidateStep reads diprop_GetSelectedItems as a single database name, so only one
             ' item may be selected.
             .diprop_MultiSelect = False
@@ -104,8 +104,8 @@ Public Class frmSource
                         If uc_Selectionlist.diprop_GetSelectedItems.ToUpper = goApplication.Source.GetDatasetName.ToUpper Then
                         Else
                             ' The Access path is the folder in the combo plus the picked file
-                            ' name. For example, "C:\Data" and "a.mdb" give "C:\Data\a.mdb".
-                            dbase.DatabaseName = txtConnectionName.Text & "\" & uc_Selectionlist.diprop_GetSelectedItems.ToString
+                            ' name. For example, "/data" and "a.mdb" give "/data/a.mdb".
+                            dbase.DatabaseName = txtConnectionName.Text & "/" & uc_Selectionlist.diprop_GetSelectedItems.ToString
                             If dbase.TestConnection(GetConnectionString(DX_Access_Remote.ServerType.ACCESS, _
                                 dbase.DatabaseName, dbase.ServerName, dbase.UserName, dbase.password), True) Then
                                 goApplication.Source.Prefix = dbase.GetPrefix
@@ -122,7 +122,7 @@ Public Class frmSource
                     End If
                 Else
                     If (uc_Selectionlist.diprop_GetSelectedItems.Length > 0) Then
-                        dbase.DatabaseName = txtConnectionName.Text & "\" & uc_Selectionlist.diprop_GetSelectedItems.ToString
+                        dbase.DatabaseName = txtConnectionName.Text & "/" & uc_Selectionlist.diprop_GetSelectedItems.ToString
                         If dbase.TestConnection(GetConnectionString(DX_Access_Remote.ServerType.ACCESS, _
                             dbase.DatabaseName, dbase.ServerName, dbase.UserName, dbase.password), True) Then
                             goApplication.Source.Prefix = dbase.GetPrefix
