@@ -1,0 +1,5 @@
+CREATE TABLE `{0}` (
+  `AgePeriod_NId` INT NOT NULL AUTO_INCREMENT,
+  `AgePeriod` VARCHAR(255) NULL,
+  PRIMARY KEY (`AgePeriod_NId`)
+)

@@ -1,0 +1,7 @@
+CREATE TABLE IF NOT EXISTS `DB_Available_Databases` (
+  `AvlDB_NId` INT NOT NULL AUTO_INCREMENT,
+  `AvlDB_Name` VARCHAR(255) NULL,
+  `AvlDB_Prefix` VARCHAR(255) NULL,
+  `AvlDB_Default` TINYINT(1) NULL,
+  PRIMARY KEY (`AvlDB_NId`)
+)

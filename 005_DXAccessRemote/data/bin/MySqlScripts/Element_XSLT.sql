@@ -1,0 +1,7 @@
+CREATE TABLE `{0}` (
+  `Element_XSLT_NId` INT NOT NULL AUTO_INCREMENT,
+  `Element_NId` INT NULL,
+  `Element_Type` VARCHAR(255) NULL,
+  `XSLT_NId` INT NULL,
+  PRIMARY KEY (`Element_XSLT_NId`)
+)

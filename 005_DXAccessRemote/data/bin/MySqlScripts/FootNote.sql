@@ -1,0 +1,6 @@
+CREATE TABLE `{0}` (
+  `FootNote_NId` INT NOT NULL AUTO_INCREMENT,
+  `FootNote` LONGTEXT NULL,
+  `FootNote_GId` VARCHAR(255) NULL,
+  PRIMARY KEY (`FootNote_NId`)
+)

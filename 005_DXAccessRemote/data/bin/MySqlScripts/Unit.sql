@@ -1,0 +1,7 @@
+CREATE TABLE `{0}` (
+  `Unit_NId` INT NOT NULL AUTO_INCREMENT,
+  `Unit_Name` VARCHAR(255) NULL,
+  `Unit_GId` VARCHAR(255) NULL,
+  `Unit_Global` TINYINT(1) NULL,
+  PRIMARY KEY (`Unit_NId`)
+)

@@ -1,0 +1,5 @@
+CREATE TABLE [{0}] (
+  [IC_IUSNId] [int] IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [IC_NId] [int] NULL,
+  [IUSNId] [int] NULL
+)

@@ -1,0 +1,1 @@
+CREATE TABLE [{0}] ([AgePeriod_NId] COUNTER PRIMARY KEY, [AgePeriod] TEXT(255))

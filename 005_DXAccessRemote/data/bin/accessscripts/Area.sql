@@ -1,0 +1,1 @@
+CREATE TABLE [{0}] ([Area_NId] COUNTER PRIMARY KEY, [Area_Parent_NId] LONG, [Area_ID] TEXT(255), [Area_Name] TEXT(255), [Area_GId] TEXT(255), [Area_Level] LONG, [Area_Map] TEXT(255), [Area_Block] MEMO, [Area_Global] BIT)

@@ -1,0 +1,1 @@
+CREATE TABLE [{0}] ([Layer_NId] COUNTER PRIMARY KEY, [Layer_Size] TEXT(255), [Layer_Shp] LONGBINARY, [Layer_Shx] LONGBINARY, [Layer_Dbf] LONGBINARY, [Layer_Type] LONG, [Start_Date] DATETIME, [End_Date] DATETIME)

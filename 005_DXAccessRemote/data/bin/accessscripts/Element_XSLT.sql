@@ -1,0 +1,1 @@
+CREATE TABLE [{0}] ([Element_XSLT_NId] COUNTER PRIMARY KEY, [Element_NId] LONG, [Element_Type] TEXT(255), [XSLT_NId] LONG)

@@ -1,0 +1,1 @@
+CREATE TABLE [{0}] ([FootNote_NId] COUNTER PRIMARY KEY, [FootNote] MEMO, [FootNote_GId] TEXT(255))

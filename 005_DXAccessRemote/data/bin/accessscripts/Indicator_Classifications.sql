@@ -1,0 +1,1 @@
+CREATE TABLE [{0}] ([IC_NId] COUNTER PRIMARY KEY, [IC_Parent_NId] LONG, [IC_GId] TEXT(255), [IC_Name] TEXT(255), [IC_Global] BIT, [IC_Info] MEMO, [IC_Type] TEXT(255))

@@ -1,0 +1,1 @@
+CREATE TABLE [{0}] ([Subgroup_Val_NId] COUNTER PRIMARY KEY, [Subgroup_Val] TEXT(255), [Subgroup_Val_GId] TEXT(255), [Subgroup_Val_Global] BIT, [Subgroup_Val_Age] LONG, [Subgroup_Val_Sex] LONG, [Subgroup_Val_Location] LONG, [Subgroup_Val_Others] LONG)

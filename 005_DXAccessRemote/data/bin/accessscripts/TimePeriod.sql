@@ -1,0 +1,1 @@
+CREATE TABLE [{0}] ([TimePeriod_NId] COUNTER PRIMARY KEY, [TimePeriod] TEXT(255))
