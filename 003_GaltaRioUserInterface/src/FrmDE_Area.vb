@@ -1,5 +1,5 @@
 Imports Devinfo.Userinterface.Commands
-Imports Devinfo.Userinterface.Mapping
+Imports GaltaRio.UserInterface.Mapping
 Imports DI5_INIFile
 Imports DI5_MessageBox.frmMessage
 Imports System.Data
@@ -160,10 +160,10 @@ Partial Public Class FrmDE_Area
         ' before that point.
         lblName_Click(lblName, Nothing)
         mbByName = True
-        moMap = New Devinfo.Userinterface.Mapping.Map
+        moMap = New GaltaRio.UserInterface.Mapping.Map
         moMap.Width = picMap.Width
         moMap.Height = picMap.Height
-        Dim dt As New Devinfo.Userinterface.Mapping.Theme
+        Dim dt As New GaltaRio.UserInterface.Mapping.Theme
         moMap.Themes.Add(dt)
 
         ' Colours are read as HTML colour text from the "graphics" section of da.xml, for

@@ -313,8 +313,8 @@ Public Class frmDE_Information
 
         ' Layers was cleared above, so index 0 is the shape file just added.
         With moMap.Layers(0)
-            .FillStyle = Mapping.FillStyle.V6_CROSS_FILL_STYLE38
-            .LayerType = Mapping.ShapeType.V10_shpPolygon
+            .FillStyle = Mapping.FillStyle.Cross
+            .LayerType = Mapping.ShapeType.Polygon
             .LabelVisible = False
             .FillColor = Color.White
         End With

@@ -72,7 +72,7 @@ Public Class frmDT_Area
     Private moMapFillClr As System.Drawing.Color
     Private moMapBorderClr As System.Drawing.Color
     Private moMapSelClr As System.Drawing.Color
-    Private moMap As Devinfo.Userinterface.Mapping.Map
+    Private moMap As GaltaRio.UserInterface.Mapping.Map
     Private mbShowMap As Boolean
     Private mbShowMapLabel As Boolean = False
     Private mbDrawMapRect As Boolean
@@ -92,8 +92,8 @@ Public Class frmDT_Area
         End With
 
         ''Initialize Map
-        moMap = New Devinfo.Userinterface.Mapping.Map
-        Dim theme As New Devinfo.Userinterface.Mapping.Theme
+        moMap = New GaltaRio.UserInterface.Mapping.Map
+        Dim theme As New GaltaRio.UserInterface.Mapping.Theme
         moMap.Themes.Add(theme)
         oINIFile = Nothing
 
@@ -390,7 +390,7 @@ Public Class frmDT_Area
             sStartShapeFile = CStr(txtShpFile.Tag)
             sStartShapeFileName = txtShpFile.Text
             sNewShapeFileName = MakeValidFileName(txtAreaName.Text)
-            Devinfo.Userinterface.Mapping.ShapeFileReader.CreateShapeFile(txtAreaID.Text, System.IO.Path.GetDirectoryName(sStartShapeFile), System.IO.Path.GetFileNameWithoutExtension(sStartShapeFile), gsFldrTemp, sNewShapeFileName)
+            GaltaRio.UserInterface.Mapping.ShapeFileReader.CreateShapeFile(txtAreaID.Text, System.IO.Path.GetDirectoryName(sStartShapeFile), System.IO.Path.GetFileNameWithoutExtension(sStartShapeFile), gsFldrTemp, sNewShapeFileName)
             txtShpFile.Tag = gsFldrTemp & "/" & sNewShapeFileName & ".shp"
             txtShpFile.Text = sNewShapeFileName
 
@@ -863,17 +863,17 @@ Public Class frmDT_Area
 
         ''Initialize Map
         If moMap Is Nothing Then
-            moMap = New Devinfo.Userinterface.Mapping.Map
+            moMap = New GaltaRio.UserInterface.Mapping.Map
         End If
 
         moMap.Width = picMap.Width
         moMap.Height = picMap.Height
 
-        Dim o As Devinfo.Userinterface.Mapping.Layer
+        Dim o As GaltaRio.UserInterface.Mapping.Layer
         o = moMap.Layers.AddShapeFile(sPath, sFldName)
 
         With moMap.Layers(0)
-            .FillStyle = Mapping.FillStyle.msFillTransparent
+            .FillStyle = Mapping.FillStyle.Hollow
             .LabelVisible = mbShowMapLabel
             .LabelMultirow = False
             .LabelField = "1"
@@ -911,15 +911,15 @@ Public Class frmDT_Area
         mbShowMap = True
         'Initialize Map
         If moMap Is Nothing Then
-            moMap = New Devinfo.Userinterface.Mapping.Map
+            moMap = New GaltaRio.UserInterface.Mapping.Map
         End If
         moMap.Layers.Clear()
         moMap.Width = picMap.Width
         moMap.Height = picMap.Height
         moMap.Layers.AddShapeFile(System.IO.Path.GetDirectoryName(sTempMapShapeFile), System.IO.Path.GetFileNameWithoutExtension(sTempMapShapeFile))
         With moMap.Layers(0)
-            .FillStyle = Mapping.FillStyle.msFillTransparent
-            .LayerType = Mapping.ShapeType.msGeoUnit
+            .FillStyle = Mapping.FillStyle.Hollow
+            .LayerType = Mapping.ShapeType.Polygon
             .LabelVisible = mbShowMapLabel
             .LabelMultirow = False
             .LabelField = "1"

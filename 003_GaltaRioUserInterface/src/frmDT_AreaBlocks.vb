@@ -1,8 +1,8 @@
 Imports System.Data.OleDb
 Imports System.IO
 Imports DI5_DAQuery
-Imports Devinfo.Userinterface.Mapping
-Imports Devinfo.Userinterface.Mapping.ShapeFileReader
+Imports GaltaRio.UserInterface.Mapping
+Imports GaltaRio.UserInterface.Mapping.ShapeFileReader
 Imports Infragistics.Win.UltraWinGrid
 Imports System.Windows.Forms.DockStyle
 Imports DI5_MessageBox.frmMessage
@@ -475,7 +475,7 @@ Public Class frmDT_AreaBlocks
 			' The returned path and the name given to CreateShapeFile are both built from the
 			' block name text box, so the two must stay in step.
 			sShapeFileName = gsFldrTemp & "\" & MakeValidFileName(Me.txtAreaName.Text) & ".shp"
-			CreateShapeFile(hsShapeFiles, gsFldrTemp, MakeValidFileName(Me.txtAreaName.Text), ShapeFileReader.ShapeType.POLYGON)
+			CreateShapeFile(hsShapeFiles, gsFldrTemp, MakeValidFileName(Me.txtAreaName.Text), ShapeType.Polygon)
 			Return sShapeFileName
 		Catch ex As Exception
 			ShowErrorMessage(ex)
@@ -880,7 +880,7 @@ Public Class frmDT_AreaBlocks
 		moDI5Map.Width = CSng(Me.picMap.Width)
 		moDI5Map.Height = CSng(Me.picMap.Height)
 		Dim oLayer As Layer = moDI5Map.Layers.AddShapeFile(sFolder, sName)
-		oLayer.LayerType = Mapping.ShapeType.POLYGON
+		oLayer.LayerType = Mapping.ShapeType.Polygon
 		moDI5Map.SetFullExtent()
 		mbShowMap = True
 		Me.picMap.Refresh()
@@ -927,7 +927,7 @@ Public Class frmDT_AreaBlocks
 
 		' The layers were cleared just above, so index 0 is the layer just added.
 		With oDI5Map.Layers.Item(0)
-			.FillStyle = FillStyle.FILL_STYLE_1000
+			.FillStyle = FillStyle.Solid
 			.LabelVisible = True
 			.LabelMultirow = False
 			.LabelField = "1"

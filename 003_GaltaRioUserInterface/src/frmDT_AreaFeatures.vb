@@ -1058,9 +1058,9 @@ Public Class frmDT_AreaFeatures
             ' Fill colour depends on the geometry type: point, line, or polygon for any other
             ' type.
             Select Case .LayerType
-                Case Mapping.ShapeType.clsPoint
+                Case Mapping.ShapeType.Point
                     .FillColor = moMapPtFillClr
-                Case Mapping.ShapeType.clsPolyline
+                Case Mapping.ShapeType.Polyline
                     .FillColor = moMapLnFillClr
                 Case Else  '.clsPolygon
                     .FillColor = moMapFillClr
@@ -1185,9 +1185,9 @@ Public Class frmDT_AreaFeatures
             .BorderColor = moMapBorderClr
 
             Select Case .LayerType
-                Case Mapping.ShapeType.clsPoint
+                Case Mapping.ShapeType.Point
                     .FillColor = moMapPtFillClr
-                Case Mapping.ShapeType.clsPolyline
+                Case Mapping.ShapeType.Polyline
                     .BorderColor = moMapLnFillClr
                 Case Else  'Mapping.clsPolygon
                     .FillColor = moMapFillClr

@@ -18,7 +18,7 @@ Public Class frmDT_AreaMapLayers
     Dim mLevelText As String = ""
     Dim miSelLevel As Integer
 
-    Dim moMap As Galtario.Userinterface.Mapping.Map
+    Dim moMap As GaltaRio.UserInterface.Mapping.Map
     Dim mbShowMap As Boolean = False
     Dim moMapCanvasClr As Color
     Dim moMapFillClr As Color
@@ -65,8 +65,8 @@ Public Class frmDT_AreaMapLayers
         End With
         ' Nothing is drawn until a layer is selected and ShowMap finds its shape file.
         mbShowMap = False
-        moMap = New Galtario.Userinterface.Mapping.Map
-        Dim oTheme As New Galtario.Userinterface.Mapping.Theme
+        moMap = New GaltaRio.UserInterface.Mapping.Map
+        Dim oTheme As New GaltaRio.UserInterface.Mapping.Theme
         moMap.Themes.Add(oTheme)
         oINI = Nothing
 
@@ -371,7 +371,7 @@ Public Class frmDT_AreaMapLayers
         If sShapeDir.Length = 0 Then Exit Sub
         mbShowMap = True
 
-        If moMap Is Nothing Then moMap = New Galtario.Userinterface.Mapping.Map
+        If moMap Is Nothing Then moMap = New GaltaRio.UserInterface.Mapping.Map
         moMap.Layers.Clear()
 
         ' The map is sized to picMap before the layer is added and the extent is set.
@@ -381,8 +381,8 @@ Public Class frmDT_AreaMapLayers
         moMap.Layers.AddShapeFile(Path.GetDirectoryName(sShapeDir), Path.GetFileNameWithoutExtension(sShapeDir))
         ' Layers(0) is the shape file just added, because the layers were cleared above.
         With moMap.Layers(0)
-            .FillStyle = Galtario.Userinterface.Mapping.FillStyle.Record
-            .LayerType = Galtario.Userinterface.Mapping.ShapeType.Chloropleth
+            .FillStyle = GaltaRio.UserInterface.Mapping.FillStyle.Solid
+            .LayerType = GaltaRio.UserInterface.Mapping.ShapeType.Polygon
             .LabelVisible = True
             .LabelMultirow = False
             .LabelField = "1"

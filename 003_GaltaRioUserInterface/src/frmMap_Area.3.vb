@@ -1,4 +1,4 @@
-Imports Devinfo.Userinterface.Mapping
+Imports GaltaRio.UserInterface.Mapping
 Imports Lassalle.Flow
 Imports TXTextControl
 Imports DI5_DAQuery

@@ -3,7 +3,7 @@ Imports GaltaRio.Lib.DI_LibBAL
 Imports System.IO
 Imports System.ComponentModel
 Imports Infragistics.Win.UltraWinGrid
-Imports Devinfo.Userinterface.Mapping
+Imports GaltaRio.UserInterface.Mapping
 Imports System.Text
 
 #End Region 'Imports

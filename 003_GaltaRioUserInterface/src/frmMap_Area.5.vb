@@ -20,7 +20,7 @@ Partial Public Class frmMap_Area
         sLayerDir = IO.Path.GetDirectoryName(ShapeFilePath)
         sLayerName = IO.Path.GetFileNameWithoutExtension(ShapeFilePath)
         If moMap Is Nothing Then
-            moMap = New Devinfo.Userinterface.Mapping.Map()
+            moMap = New GaltaRio.UserInterface.Mapping.Map()
         End If
         moMap.Width = picMap.Width
         moMap.Height = picMap.Height
@@ -29,14 +29,14 @@ Partial Public Class frmMap_Area
         moMap.Layers.Clear()
         With moMap.Layers.AddShapeFile(sLayerDir, sLayerName)
             .LayerPath = ShapeFilePath
-            .FillStyle = Devinfo.Userinterface.Mapping.FillStyle.SolidStyle
+            .FillStyle = GaltaRio.UserInterface.Mapping.FillStyle.Solid
             ' Label visibility follows the Labels button on the toolbar.
             .LabelVisible = DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Labels)
             .LabelMultirow = False
             .LabelField = "01"
             .LabelMultirow = True
             Select Case .LayerType
-                Case Devinfo.Userinterface.Mapping.ShapeType.Point, Devinfo.Userinterface.Mapping.ShapeType.Polyline, Devinfo.Userinterface.Mapping.ShapeType.Point3D, Devinfo.Userinterface.Mapping.ShapeType.Polyline3D, Devinfo.Userinterface.Mapping.ShapeType.PointM, Devinfo.Userinterface.Mapping.ShapeType.PolylineM
+                Case GaltaRio.UserInterface.Mapping.ShapeType.Point, GaltaRio.UserInterface.Mapping.ShapeType.Polyline, GaltaRio.UserInterface.Mapping.ShapeType.Point3D, GaltaRio.UserInterface.Mapping.ShapeType.Polyline3D, GaltaRio.UserInterface.Mapping.ShapeType.PointM, GaltaRio.UserInterface.Mapping.ShapeType.PolylineM
                     .FillColor = Color.LightGray
                     .BorderColor = Color.Black
                 Case Else
@@ -50,7 +50,7 @@ Partial Public Class frmMap_Area
         dt = New DataTable("tblMapArea")
 
         ' The attributes come from the .dbf beside the shape file, with the same base name.
-        dt = Devinfo.Userinterface.Mapping.ShapeFileReader.GetDbfTable(sLayerDir & "\" & sLayerName & ".dbf")
+        dt = GaltaRio.UserInterface.Mapping.ShapeFileReader.GetDbfTable(sLayerDir & "\" & sLayerName & ".dbf")
         dt.DefaultView.AllowNew = False
         dt.DefaultView.AllowDelete = False
         ' The first column becomes the key, so duplicate or empty values in it make setting
@@ -213,14 +213,14 @@ Partial Public Class frmMap_Area
         oAdapter.MissingSchemaAction = MissingSchemaAction.AddWithKey
         oAdapter.Fill(oDS, moQueries.TablePrefix & "Area_Map_Layer")
         oDR = oDS.Tables(0).NewRow
-        Dim shapeReader As New Devinfo.Userinterface.Mapping.ShapeFileReader
+        Dim shapeReader As New GaltaRio.UserInterface.Mapping.ShapeFileReader
         Dim sLayerName, sLayerDir As String
         sLayerDir = IO.Path.GetDirectoryName(sFile)
         sLayerName = IO.Path.GetFileNameWithoutExtension(sFile)
-        Dim shapeInfo As Devinfo.Userinterface.Mapping.ShapeInfo
+        Dim shapeInfo As GaltaRio.UserInterface.Mapping.ShapeInfo
         Try
-            shapeInfo = Devinfo.Userinterface.Mapping.ShapeFileReader.GetShapeInfo(sLayerDir, sLayerName)
-            shapeInfo.SourceType = Devinfo.Userinterface.Mapping.SourceType.Local
+            shapeInfo = GaltaRio.UserInterface.Mapping.ShapeFileReader.GetShapeInfo(sLayerDir, sLayerName)
+            shapeInfo.SourceType = GaltaRio.UserInterface.Mapping.SourceType.File
             Try
                 If Not IsNothing(shapeInfo) Then
                     Dim fStream As System.IO.FileStream

@@ -177,7 +177,7 @@ Partial Public Class frmMap_Area
                                 lsShpName = lsShpName.Substring(0, 56)
                             End If
 
-                            Devinfo.Userinterface.Mapping.ShapeFileReader.CreateShapeFile(lsAreaID, lsFolder, lsFile, lsTempFolder, lsShpName)
+                            GaltaRio.UserInterface.Mapping.ShapeFileReader.CreateShapeFile(lsAreaID, lsFolder, lsFile, lsTempFolder, lsShpName)
 
                             'If layer is already in database,delete it and insert again with the changes in shape file
                             loDV = goMap_DB.ExtractDataView("SELECT Layer_NId FROM " & moQueries.TablePrefix & "Area_Map_Metadata" & moQueries.Language & " WHERE Layer_Name = '" & RemoveQuotes(lsShpName) & "'")
@@ -190,7 +190,7 @@ Partial Public Class frmMap_Area
                                     ' + 20 keeps the name within 56.
                                     lsShpName = CType(lsArea.Substring(0, 36) & "_" & Now.Month & "_" & Now.Day & "_" & Now.Year & "_" & Now.Hour & "_" & Now.Minute & "_" & Now.Second, String)
                                 End If
-                                Devinfo.Userinterface.Mapping.ShapeFileReader.CreateShapeFile(lsAreaID, lsFolder, lsFile, lsTempFolder, lsShpName)
+                                GaltaRio.UserInterface.Mapping.ShapeFileReader.CreateShapeFile(lsAreaID, lsFolder, lsFile, lsTempFolder, lsShpName)
                             End If
                             ' The layer is registered from the split copy in the temp folder,
                             ' not from the source map.
@@ -347,7 +347,7 @@ Partial Public Class frmMap_Area
                 ' '12,15,20'.
                 lsAllBlockAreaNID = "'" & lsAllBlockAreaNID & "'"
 
-                Devinfo.Userinterface.Mapping.ShapeFileReader.CreateBlockFile(txtLevelName.Text.Trim(), txtBlockName.Text.Trim(), lhtblock, lsTempFolder, lsShpName, Devinfo.Userinterface.Mapping.ShapeFileReader.ShapeType.Polygon)
+                GaltaRio.UserInterface.Mapping.ShapeFileReader.CreateBlockFile(txtLevelName.Text.Trim(), txtBlockName.Text.Trim(), lhtblock, lsTempFolder, lsShpName, GaltaRio.UserInterface.Mapping.ShapeType.Polygon)
 
                 lnLayerId = InsertLayer(lsTempFolder & "\" & lsShpName & ".shp", False)
                 If lnLayerId <> -1 Then
@@ -403,7 +403,7 @@ Partial Public Class frmMap_Area
             lsMapFilePath = moMap.Layers(0).LayerPath
             lsFolder = Path.GetDirectoryName(lsMapFilePath)
             lsFile = Path.GetFileNameWithoutExtension(lsMapFilePath)
-            Devinfo.Userinterface.Mapping.ShapeFileReader.SetDbfTable(CType(ugMapArea.DataSource, DataTable), lsFolder & "\" & lsFile & ".dbf")
+            GaltaRio.UserInterface.Mapping.ShapeFileReader.SetDbfTable(CType(ugMapArea.DataSource, DataTable), lsFolder & "\" & lsFile & ".dbf")
         End If
     End Sub
 

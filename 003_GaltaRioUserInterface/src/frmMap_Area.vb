@@ -29,7 +29,7 @@ Partial Public Class frmMap_Area
     Private msEndDate As String = ""
     Private msLevelText As String = ""
     Private msLevelName As String = ""
-    Private moMap As Devinfo.Userinterface.Mapping.Map
+    Private moMap As GaltaRio.UserInterface.Mapping.Map
     Private mi_MouseX As Integer
     Private mi_MouseY As Integer
     Private mbShpTextLostFocus As Boolean

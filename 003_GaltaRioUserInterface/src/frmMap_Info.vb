@@ -1,4 +1,4 @@
-Imports Galtario.Userinterface.Mapping
+Imports GaltaRio.UserInterface.Mapping
 
 ''' <summary>
 ''' Dialog that shows the stored metadata of one indicator, area or source, with a thumbnail map for

@@ -280,13 +280,13 @@ Partial Friend Class DBTranform
             End If
         End While
         MapReader.Close()
-        Dim maLayer As Devinfo.Userinterface.Mapping.ShapeInfo
+        Dim maLayer As GaltaRio.UserInterface.Mapping.ShapeInfo
         Dim BinaryReader As IO.FileStream
         Dim iBuffer, iShxBuffer, iDbfBuffer As Byte()
 
         RaiseEvent InitProgresbar(MapFileList.Count)
 
-        Dim oReader As New Devinfo.Userinterface.Mapping.ShapeFileReader
+        Dim oReader As New GaltaRio.UserInterface.Mapping.ShapeFileReader
         MapCMD.CommandText = "DELETE * FROM " & m_TablePrefix & "_Area_Map_Layer"
         MapCMD.ExecuteNonQuery()
         MapCMD.CommandText = "DELETE * FROM " & m_TablePrefix & "_Area_Map"
@@ -326,7 +326,7 @@ Partial Friend Class DBTranform
                 Try
 
                     maLayer = oReader.GetShapeInfo(g_MapFolder, MapFileName)
-                    maLayer.SourceType = Devinfo.Userinterface.Mapping.SourceType.File
+                    maLayer.SourceType = GaltaRio.UserInterface.Mapping.SourceType.File
                 Catch ex As Exception
                     WriteToLog("File reading error: " & MapFileName)
                 End Try

@@ -1,6 +1,6 @@
 #Region " Imports "
 
-Imports Devinfo.Userinterface.Mapping
+Imports GaltaRio.UserInterface.Mapping
 Imports System.IO
 Imports System.Collections
 Imports System.Data.OleDb
@@ -258,7 +258,7 @@ Public Class frmArea
 
         Dim sMapPath As String = cmbMapFolder.Text
         Dim oLayer As ShapeInfo
-        Dim oShapeFileReader As Devinfo.Userinterface.Mapping.ShapeFileReader
+        Dim oShapeFileReader As GaltaRio.UserInterface.Mapping.ShapeFileReader
         Dim oLanguageCode As String
         Dim oDataTable As DataRow
         Dim oDataSet As DataSet
@@ -314,7 +314,7 @@ Public Class frmArea
         End If
 
         oCommand = goApplication.DevInfoConnection.CreateCommand()
-        oShapeFileReader = New Devinfo.Userinterface.Mapping.ShapeFileReader()
+        oShapeFileReader = New GaltaRio.UserInterface.Mapping.ShapeFileReader()
 
         ' Both tables are emptied and then refilled from the grid, so every import rewrites the
         ' whole set of layers and links.
@@ -356,8 +356,8 @@ Public Class frmArea
                 sDBFFileStream.Close()
 
                 Try
-                    oLayer = Devinfo.Userinterface.Mapping.ShapeFileReader.GetShapeInfo(sMapPath, sLayer)
-                    oLayer.SourceType = Devinfo.Userinterface.Mapping.SourceType.FromDB
+                    oLayer = GaltaRio.UserInterface.Mapping.ShapeFileReader.GetShapeInfo(sMapPath, sLayer)
+                    oLayer.SourceType = GaltaRio.UserInterface.Mapping.SourceType.FromDB
                 Catch ex As Exception
 
                 End Try
