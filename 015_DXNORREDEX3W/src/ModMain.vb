@@ -71,7 +71,7 @@ Module ModMain
     ''' <summary>
     ''' The trailing backslash lets file names be appended directly.
     ''' </summary>
-    Friend gsAppBinPath As String = Application.StartupPath & "\bin\"
+    Friend gsAppBinPath As String = Application.StartupPath & "/bin/"
 
     Public goHtMapping As New Hashtable
     Public gsFldrMap As String = ""
@@ -280,10 +280,10 @@ Module ModMain
     Public Sub LoadSystemFile()
         Dim objIniReader As DI5_IniFileReader
 
-        If System.IO.File.Exists(gsDAAppPath & "\" & DA_APP_SYS_FILE) = False Then
+        If System.IO.File.Exists(gsDAAppPath & "/" & DA_APP_SYS_FILE) = False Then
             gsDAAppPath = ""
         Else
-            objIniReader = New DI5_IniFileReader(gsDAAppPath & "\" & DA_APP_SYS_FILE)
+            objIniReader = New DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_SYS_FILE)
 
             With objIniReader
             End With
@@ -326,6 +326,14 @@ Module ModMain
 #End Region
 
 #Region " ConnectDB Function......"
+    ''' <summary>Server types of a saved connection (DX_Pref.xml data_type); frmRemote offers MySQL only.</summary>
+    Public Enum dbType
+        SQL = 0
+        ACCESS = 1
+        ORACLE = 2
+        MySQL = 3
+    End Enum
+
     Public Function ConnectDB(ByVal iSelDBType As Integer, ByVal sServer As String, ByVal sDBName As String, ByVal sUID As String, ByVal sPWD As String, Optional ByVal sPort As String = "") As Object
         Dim oDB As DataBase
         Try

@@ -113,7 +113,7 @@ Friend Class NORREDEX3W
 
 		Dim sTempPath As String
 
-		sTempPath = gsAppBinPath & "temp\"
+		sTempPath = gsAppBinPath & "temp/"
 
 		'Ensure that data folder exists for temporary database creation.
 		If Not Directory.Exists(sTempPath) Then
@@ -128,7 +128,7 @@ Friend Class NORREDEX3W
 		End If
 
 		'Copy new database to data directory.
-		File.Copy(gsAppBinPath & "Template\New Template.tpl", m_DatabaseFile)
+		File.Copy(gsAppBinPath & "Template/New Template.tpl", m_DatabaseFile)
 
 		'Open connection
 		moDevInfoConnection = New OleDb.OleDbConnection("Provider = Microsoft.Jet.OLEDB.4.0;Data source =" & m_DatabaseFile & ";Jet OLEDB:Database Password=<DATABASE_PASSWORD>;Persist Security Info=False;")

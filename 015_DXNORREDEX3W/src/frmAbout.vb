@@ -116,10 +116,10 @@ Public Class frmAbout
         Dim psi As ProcessStartInfo
 
         'exit if da.xml doesn't exists
-        If Not File.Exists(ModMain.gsDAAppPath & "\da.xml") Then Exit Sub
+        If Not File.Exists(ModMain.gsDAAppPath & "/da.xml") Then Exit Sub
 
         ' Reached only when da.xml exists under gsDAAppPath. Otherwise the click does nothing.
-        DA_INI_Path = ModMain.gsDAAppPath & "\da.xml"
+        DA_INI_Path = ModMain.gsDAAppPath & "/da.xml"
         Dim objDI5_FileReader As New DI5_IniFileReader(DA_INI_Path)
         ' The version_site value under locations is handed straight to Process.Start. The shell
         ' then opens it with its default handler, for example a browser for a URL.

@@ -167,7 +167,7 @@ Public Class frmArea
                                 sShapeFile = goHtMapping(sAreaId).ToString
                                 ' A stored file is shown only if it still exists in gsFldrMap.
                                 ' Otherwise the cell stays Nothing and counts as unassigned.
-                                If (File.Exists(gsFldrMap & "\" & sShapeFile)) Then
+                                If (File.Exists(gsFldrMap & "/" & sShapeFile)) Then
                                     .Cells("ShapeFile").Value = sShapeFile
                                 End If
                             End If
