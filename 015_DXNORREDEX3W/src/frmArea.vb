@@ -82,7 +82,7 @@ Public Class frmArea
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             .DefaultCellStyle.NullValue = ""
             ' Hidden, but ImportShapeFile reads Area_NId from it to build the link rows.
-            .Width = 0
+            .Width = .MinimumWidth
             .SortMode = DataGridViewColumnSortMode.NotSortable
             .ReadOnly = True
             .Visible = False

@@ -49,6 +49,9 @@ Public Class frmFinal
         lstProcess.Items.Clear()
         SetProgressbar(0, 5)
         Try
+            ' Step 1 gave countries without a code their name as Area Id; the list says so, unticked.
+            If Not goApplication.isCountryCodeValid Then lstProcess.Items.Add("Country codes missing: country names used as Area Ids", False)
+
             lstProcess.Items.Add("Importing Maps", True)
             CType(oFormsArray(1), frmArea).ImportShapeFile()
             SetMappingInfo(goHtMapping)
