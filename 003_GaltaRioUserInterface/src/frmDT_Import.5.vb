@@ -79,7 +79,7 @@ Partial Public Class frmDT_Import
 
       ' Work is done on a copy of the template, so neither the template nor the source workbook
       ' is changed.
-      oDbTemp = New DI5_DB.DataBase(DI5_DB.DBServerType.Access, strTempImport, "YOUR_DB_PASSWORD", "", "")
+      oDbTemp = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, strTempImport, "YOUR_DB_PASSWORD", "", "")
       odaTemp = New DI5_DAQuery.Queries
 
       'Step - 1: Ensure that New Template is ready
@@ -122,10 +122,10 @@ Partial Public Class frmDT_Import
             iICType = DI5_DAQuery.Queries.ClassificationType.Goal '1
           Case ForType.Convention
             intStartRow = 3
-            iICType = DI5_DAQuery.Queries.ClassificationType.ConventionResolution '6
+            iICType = DI5_DAQuery.Queries.ClassificationType.Convention '6
           Case ForType.Institution
             intStartRow = 2
-            iICType = DI5_DAQuery.Queries.ClassificationType.Organisation '5
+            iICType = DI5_DAQuery.Queries.ClassificationType.Institution '5
           Case ForType.Theme
             intStartRow = 1
             iICType = DI5_DAQuery.Queries.ClassificationType.Theme '3
@@ -141,9 +141,9 @@ Partial Public Class frmDT_Import
           Case ForType.Goal
             iICType = DI5_DAQuery.Queries.ClassificationType.Goal '1
           Case ForType.Convention
-            iICType = DI5_DAQuery.Queries.ClassificationType.ConventionResolution '6
+            iICType = DI5_DAQuery.Queries.ClassificationType.Convention '6
           Case ForType.Institution
-            iICType = DI5_DAQuery.Queries.ClassificationType.Organisation '5
+            iICType = DI5_DAQuery.Queries.ClassificationType.Institution '5
           Case ForType.Theme
             iICType = DI5_DAQuery.Queries.ClassificationType.Theme '3
         End Select
@@ -298,7 +298,7 @@ Partial Public Class frmDT_Import
 
     Me.Cursor = Cursors.WaitCursor
 
-    mo_SelectedDB = New DI5_DB.DataBase(DI5_DB.DBServerType.Access, mLastSelDB, "YOUR_DB_PASSWORD", "", "")
+    mo_SelectedDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, mLastSelDB, "YOUR_DB_PASSWORD", "", "")
 
     msPrefix = Nothing
     Try
