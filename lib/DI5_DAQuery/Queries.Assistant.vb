@@ -16,7 +16,7 @@ Partial Public Class Queries
     End Function
 
     Public Function CreateAssistantEBookTbl(ByVal sTable As String, ByVal bOnline As Boolean) As String
-        Return "CREATE TABLE " & sTable & " (EBook_NId " & AutoKey(bOnline, 0) & ", EBook " & IIf(bOnline, "IMAGE", "LONGBINARY") & ")"
+        Return "CREATE TABLE " & sTable & " (EBook_NId " & AutoKey(bOnline, 0) & ", EBook " & If(bOnline, "IMAGE", "LONGBINARY") & ")"
     End Function
 
     ''' <summary>The rows of an assistant table, with a WHERE (and ORDER BY) clause of the caller's.</summary>
@@ -36,7 +36,7 @@ Partial Public Class Queries
 
     ''' <summary>Assistant_NId of the texts of a topic, of one type when sType is given.</summary>
     Public Function GetAssistantNid(ByVal sTable As String, ByVal iTopicNId As Integer, ByVal sType As String) As String
-        Return "SELECT Assistant_NId FROM " & sTable & " WHERE Topic_NId = " & N(iTopicNId) & IIf(sType = "", "", " AND Assistant_Type = " & Q(sType))
+        Return "SELECT Assistant_NId FROM " & sTable & " WHERE Topic_NId = " & N(iTopicNId) & If(sType = "", "", " AND Assistant_Type = " & Q(sType))
     End Function
 
     ''' <summary>Topics: all columns (bAllColumns) or NId and name, of one name when sTopicName is
@@ -45,15 +45,15 @@ Partial Public Class Queries
                                  ByVal bByIndicator As Boolean, ByVal bByName As Boolean) As String
         Dim sOrder As String = ""
         If bByIndicator Then sOrder = "Indicator_GId"
-        If bByName Then sOrder &= IIf(sOrder = "", "", ", ") & "Topic_Name"
-        Return "SELECT " & IIf(bAllColumns, "*", "Topic_NId, Topic_Name") & " FROM " & sTable & _
-               IIf(sTopicName = "", "", " WHERE Topic_Name = " & Q(sTopicName)) & IIf(sOrder = "", " ORDER BY Topic_NId", " ORDER BY " & sOrder)
+        If bByName Then sOrder &= If(sOrder = "", "", ", ") & "Topic_Name"
+        Return "SELECT " & If(bAllColumns, "*", "Topic_NId, Topic_Name") & " FROM " & sTable & _
+               If(sTopicName = "", "", " WHERE Topic_Name = " & Q(sTopicName)) & If(sOrder = "", " ORDER BY Topic_NId", " ORDER BY " & sOrder)
     End Function
 
     ''' <summary>A topic by name, or by NId when sTopicNId is given.</summary>
     Public Function GetTopicIntro(ByVal sTable As String, ByVal sTopicName As String, ByVal sTopicNId As String) As String
         Return "SELECT Topic_NId, Topic_Name, Topic_Intro, Indicator_GId FROM " & sTable & _
-               IIf(sTopicNId = "", " WHERE Topic_Name = " & Q(sTopicName), " WHERE Topic_NId = " & N(sTopicNId))
+               If(sTopicNId = "", " WHERE Topic_Name = " & Q(sTopicName), " WHERE Topic_NId = " & N(sTopicNId))
     End Function
 
     Public Function InsertTopicInfo(ByVal sTable As String, ByVal sTopicName As String, ByVal sIndicatorGId As String, ByVal sTopicIntro As String) As String
@@ -72,8 +72,8 @@ Partial Public Class Queries
     ''' with NId sTopicNId, or else of the one named sTopicName.</summary>
     Public Function UpdateTopicIntro(ByVal sTable As String, ByVal sTopicIntro As String, ByVal sTopicName As String, _
                                      ByVal sIndicatorGId As String, ByVal sTopicNId As String) As String
-        Return "UPDATE " & sTable & " SET Topic_Intro = " & Q(sTopicIntro) & IIf(sIndicatorGId = "", "", ", Indicator_GId = " & Q(sIndicatorGId)) & _
-               IIf(sTopicNId = "", " WHERE Topic_Name = " & Q(sTopicName), " WHERE Topic_NId = " & N(sTopicNId))
+        Return "UPDATE " & sTable & " SET Topic_Intro = " & Q(sTopicIntro) & If(sIndicatorGId = "", "", ", Indicator_GId = " & Q(sIndicatorGId)) & _
+               If(sTopicNId = "", " WHERE Topic_Name = " & Q(sTopicName), " WHERE Topic_NId = " & N(sTopicNId))
     End Function
 
     Public Function DeleteAssistantTopic(ByVal sTable As String, ByVal sTopicNId As String) As String
@@ -90,7 +90,7 @@ Partial Public Class Queries
 
     ''' <summary>Rewrites the text (and the type when given) of the assistant row iAssistantNId.</summary>
     Public Function UpdateBlankTopicRecord(ByVal sTable As String, ByVal sText As String, ByVal sType As String, ByVal iAssistantNId As Integer) As String
-        Return "UPDATE " & sTable & " SET Assistant = " & Q(sText) & IIf(sType = "", "", ", Assistant_Type = " & Q(sType)) & " WHERE Assistant_NId = " & N(iAssistantNId)
+        Return "UPDATE " & sTable & " SET Assistant = " & Q(sText) & If(sType = "", "", ", Assistant_Type = " & Q(sType)) & " WHERE Assistant_NId = " & N(iAssistantNId)
     End Function
 
     Public Function UpdateViewSequence(ByVal sTable As String, ByVal iOrder As Integer, ByVal sTopicNId As String, ByVal sAssistantNId As String) As String

@@ -19,9 +19,9 @@ Partial Public Class Queries
     Public Function Save_Data(ByVal eQueryType As QueryType, ByVal sIUSNId As String, ByVal sTimePeriodNId As String, ByVal sAreaNId As String, _
                               ByVal sSourceNId As String, ByVal sDataValue As String, ByVal sStartDate As String, ByVal sEndDate As String, _
                               ByVal sDenominator As String, ByVal iFootnoteNId As Integer, ByVal sDataNId As String) As String
-        Dim sStart As String = IIf(sStartDate = "", "NULL", Q(sStartDate))
-        Dim sEnd As String = IIf(sEndDate = "", "NULL", Q(sEndDate))
-        Dim sDenom As String = IIf(Convert.ToString(sDenominator) = "", "NULL", Q(sDenominator))
+        Dim sStart As String = If(sStartDate = "", "NULL", Q(sStartDate))
+        Dim sEnd As String = If(sEndDate = "", "NULL", Q(sEndDate))
+        Dim sDenom As String = If(Convert.ToString(sDenominator) = "", "NULL", Q(sDenominator))
         If eQueryType = QueryType.Update Then
             Dim sSet As String = ""
             If Convert.ToString(sIUSNId) <> "" Then
@@ -78,7 +78,7 @@ Partial Public Class Queries
     ''' <summary>Footnotes (FootNote, FootNote_NId, FootNote_GId) by NId or by their text (Name).</summary>
     Public Function Get_Footnotes(ByVal sValue As String, ByVal eIDType As IDType) As String
         Return "SELECT FootNote, FootNote_NId, FootNote_GId FROM " & Tbl("FootNote") & _
-               IIf(eIDType = IDType.NId, " WHERE FootNote_NId = " & N(sValue), " WHERE FootNote = " & Q(sValue))
+               If(eIDType = IDType.NId, " WHERE FootNote_NId = " & N(sValue), " WHERE FootNote = " & Q(sValue))
     End Function
 
     ''' <summary>Adds a footnote to the language table sLanguageSuffix ("_fr", or "" for Language),
@@ -94,7 +94,7 @@ Partial Public Class Queries
     ''' IC_NId comes first.</summary>
     Public Function DB_SelectSource(ByVal sName As String, ByVal bForParent As Boolean) As String
         Return "SELECT IC_NId, IC_Name, IC_Parent_NId, IC_GId, IC_Info FROM " & Tbl("Indicator_Classifications") & " WHERE IC_Type = 'SR' AND IC_Name = " & Q(sName) & _
-               IIf(bForParent, " AND IC_Parent_NId = -1", " AND IC_Parent_NId <> -1")
+               If(bForParent, " AND IC_Parent_NId = -1", " AND IC_Parent_NId <> -1")
     End Function
 
     ''' <summary>Adds a publisher (iParentNId 0: named sPublisher) or a source below publisher
@@ -107,9 +107,9 @@ Partial Public Class Queries
         If eQueryType = QueryType.Update Then
             Return "UPDATE " & sTable & " SET IC_Name = " & Q(sSourceName) & " WHERE IC_NId = " & N(iParentNId)
         End If
-        Dim sName As String = IIf(iParentNId <= 0, sPublisher, sSourceName)
+        Dim sName As String = If(iParentNId <= 0, sPublisher, sSourceName)
         Return "INSERT INTO " & sTable & " (IC_Parent_NId, IC_Name, IC_GId, IC_Info, IC_Global, IC_Type) VALUES (" & _
-               IIf(iParentNId <= 0, "-1", N(iParentNId)) & ", " & Q(sName) & ", " & Q(sGId) & ", " & Q(sInfo) & ", " & B(iGlobal) & ", 'SR')"
+               If(iParentNId <= 0, "-1", N(iParentNId)) & ", " & Q(sName) & ", " & Q(sGId) & ", " & Q(sInfo) & ", " & B(iGlobal) & ", 'SR')"
     End Function
 
     ''' <summary>Every area (Area_NId, Area_Parent_NId, Area_ID, Area_Name, Area_GId, Area_Level, ...).</summary>

@@ -22,7 +22,7 @@ Partial Public Class Queries
     Private Shared Function Where(ByVal ParamArray sConditions() As String) As String
         Dim sWhere As String = ""
         For Each sCondition As String In sConditions
-            If sCondition <> "" Then sWhere &= IIf(sWhere = "", " WHERE ", " AND ") & sCondition
+            If sCondition <> "" Then sWhere &= If(sWhere = "", " WHERE ", " AND ") & sCondition
         Next
         Return sWhere
     End Function
@@ -35,14 +35,14 @@ Partial Public Class Queries
         Dim sFilter As String
         Select Case eIDType
             Case IDType.SEARCH_NOTIN
-                sFilter = Where(IdFilter(sIds, IDType.Search, "", "", "Indicator_Name"), IIf(sNotIn = "", "", "Indicator_NId NOT IN (" & sNotIn & ")"))
+                sFilter = Where(IdFilter(sIds, IDType.Search, "", "", "Indicator_Name"), If(sNotIn = "", "", "Indicator_NId NOT IN (" & sNotIn & ")"))
             Case IDType.FILTER_NOTIN
-                sFilter = Where(IIf(sIds = "", "", "Indicator_NId NOT IN (" & sIds & ")"))
+                sFilter = Where(If(sIds = "", "", "Indicator_NId NOT IN (" & sIds & ")"))
             Case Else
                 sFilter = Where(IdFilter(sIds, eIDType, "Indicator_NId", "Indicator_GId", "Indicator_Name"))
         End Select
         Return "SELECT Indicator_NId, Indicator_Name, Indicator_GId, Indicator_Info, Indicator_Global FROM " & Tbl("Indicator") & _
-               sFilter & IIf(bSortByName, " ORDER BY Indicator_Name", " ORDER BY Indicator_NId")
+               sFilter & If(bSortByName, " ORDER BY Indicator_Name", " ORDER BY Indicator_NId")
     End Function
 
     ''' <summary>Units (Unit_NId, Unit_Name, Unit_GId, Unit_Global), by name.</summary>
@@ -74,16 +74,16 @@ Partial Public Class Queries
                 sFilter = Where(IdFilter(sIds, eIDType, "Subgroup_NId", "Subgroup_GId", "Subgroup_Name"))
         End Select
         Return "SELECT Subgroup_NId, Subgroup_Name, Subgroup_GId, Subgroup_Global, Subgroup_Type FROM " & Tbl("Subgroup") & _
-               sFilter & IIf(bSortByName, " ORDER BY Subgroup_Name", " ORDER BY Subgroup_NId")
+               sFilter & If(bSortByName, " ORDER BY Subgroup_Name", " ORDER BY Subgroup_NId")
     End Function
 
     ''' <summary>The IUSNIds of the given indicator, unit and subgroup value NIds; an empty list
     ''' does not filter.</summary>
     Public Function Get_IUS_Ids_IUS(ByVal sIndicatorNIds As String, ByVal sUnitNIds As String, ByVal sSubgroupValNIds As String) As String
         Return "SELECT IUSNId FROM " & Tbl("Indicator_Unit_Subgroup", False) & _
-               Where(IIf(sIndicatorNIds = "", "", "Indicator_NId IN (" & sIndicatorNIds & ")"), _
-                     IIf(sUnitNIds = "", "", "Unit_NId IN (" & sUnitNIds & ")"), _
-                     IIf(sSubgroupValNIds = "", "", "Subgroup_Val_NId IN (" & sSubgroupValNIds & ")"))
+               Where(If(sIndicatorNIds = "", "", "Indicator_NId IN (" & sIndicatorNIds & ")"), _
+                     If(sUnitNIds = "", "", "Unit_NId IN (" & sUnitNIds & ")"), _
+                     If(sSubgroupValNIds = "", "", "Subgroup_Val_NId IN (" & sSubgroupValNIds & ")"))
     End Function
 
     ''' <summary>The IUS with their indicator, unit and subgroup value (NIds, names, GIds, Global,
@@ -112,8 +112,8 @@ Partial Public Class Queries
                " INNER JOIN " & Tbl("Indicator") & " I ON IUS.Indicator_NId = I.Indicator_NId)" & _
                " INNER JOIN " & Tbl("Unit") & " U ON IUS.Unit_NId = U.Unit_NId)" & _
                " INNER JOIN " & Tbl("Subgroup_Vals") & " S ON IUS.Subgroup_Val_NId = S.Subgroup_Val_NId" & _
-               Where(IIf(sIUSNIds = "", "", "IUS.IUSNId IN (" & sIUSNIds & ")"), sSearchFilter) & _
-               " ORDER BY " & IIf(sOrderBy = "", "I.Indicator_Name, U.Unit_Name, S.Subgroup_Val", sOrderBy)
+               Where(If(sIUSNIds = "", "", "IUS.IUSNId IN (" & sIUSNIds & ")"), sSearchFilter) & _
+               " ORDER BY " & If(sOrderBy = "", "I.Indicator_Name, U.Unit_Name, S.Subgroup_Val", sOrderBy)
     End Function
 
     ''' <summary>The key of an update: sKeyField = sKeyValue when a key field is given, else the GId.</summary>
@@ -178,10 +178,10 @@ Partial Public Class Queries
                                          ByVal sName As String, ByVal sGId As String, ByVal iLevel As Integer, ByVal sMap As String, ByVal sBlock As String, _
                                          ByVal bGlobal As Boolean, Optional ByVal sKeyGId As String = "") As String
         If eQueryType = QueryType.Update Then
-            Return "UPDATE " & Tbl("Area") & " SET " & IIf(iParentNId = -1, "", "Area_Parent_NId = " & N(iParentNId) & ", ") & _
+            Return "UPDATE " & Tbl("Area") & " SET " & If(iParentNId = -1, "", "Area_Parent_NId = " & N(iParentNId) & ", ") & _
                    "Area_ID = " & Q(sAreaID) & ", Area_Name = " & Q(sName) & ", Area_GId = " & Q(sGId) & ", Area_Level = " & N(iLevel) & _
                    ", Area_Map = " & Q(sMap) & ", Area_Block = " & Q(sBlock) & ", Area_Global = " & B(bGlobal) & _
-                   IIf(sKeyGId = "", " WHERE Area_NId = " & N(iAreaNId), " WHERE Area_GId = " & Q(sKeyGId))
+                   If(sKeyGId = "", " WHERE Area_NId = " & N(iAreaNId), " WHERE Area_GId = " & Q(sKeyGId))
         End If
         Return "INSERT INTO " & Tbl("Area") & " (Area_Parent_NId, Area_ID, Area_Name, Area_GId, Area_Level, Area_Map, Area_Block, Area_Global) VALUES (" & _
                N(iParentNId) & ", " & Q(sAreaID) & ", " & Q(sName) & ", " & Q(sGId) & ", " & N(iLevel) & ", " & Q(sMap) & ", " & Q(sBlock) & ", " & B(bGlobal) & ")"

@@ -59,13 +59,13 @@ Partial Public Class Queries
     Public Function Create_TempBlankTable(ByVal sKind As String) As String
         Dim e As ImpElement = Element(sKind)
         Return "CREATE TABLE " & e.Table & "UM (SrcNId INT, " & e.GIdCol & " VARCHAR(255), " & e.NameCol & " VARCHAR(255), " & _
-               IIf(e.Table = "_Area", "Area_ID VARCHAR(255), Area_Level INT, ", "") & "MMapTO VARCHAR(255), MMapNId INT)"
+               If(e.Table = "_Area", "Area_ID VARCHAR(255), Area_Level INT, ", "") & "MMapTO VARCHAR(255), MMapNId INT)"
     End Function
 
     ''' <summary>Creates _IUS (bMatched) or _IUSUM. bFromDatabase: the source is a database
     ''' (the tables are the same either way).</summary>
     Public Function Create_TempTableIUS(ByVal bMatched As Boolean, ByVal bFromDatabase As Boolean) As String
-        Return "CREATE TABLE " & IIf(bMatched, "_IUS", "_IUSUM") & " (IUSNId INT, SrcIUSNId INT, MIndName VARCHAR(255), MUnitName VARCHAR(255), " & _
+        Return "CREATE TABLE " & If(bMatched, "_IUS", "_IUSUM") & " (IUSNId INT, SrcIUSNId INT, MIndName VARCHAR(255), MUnitName VARCHAR(255), " & _
                "MSGName VARCHAR(255), MIndGId VARCHAR(255), MUnitGId VARCHAR(255), MSGGId VARCHAR(255), MIndNId INT, MUnitNId INT, MSGNId INT, " & _
                "MIndSrcNId INT, MUnitSrcNId INT, MSGSrcNId INT, MMapIUSNId INT, SrcDBName VARCHAR(255))"
     End Function
@@ -82,7 +82,7 @@ Partial Public Class Queries
 
     ''' <summary>Empties a work table ("_IndicatorUM"), or drops it when bDrop.</summary>
     Public Function ClearValues(ByVal sTable As String, ByVal bDrop As Boolean) As String
-        Return IIf(bDrop, "DROP TABLE ", "DELETE FROM ") & sTable
+        Return If(bDrop, "DROP TABLE ", "DELETE FROM ") & sTable
     End Function
 
     ''' <summary>Drops a work table by its code (IND, UNIT, SUB, AREA, IUS, INDUM, UNITUM, SUBUM,
@@ -109,26 +109,26 @@ Partial Public Class Queries
         Dim e As ImpElement = Element(sKind)
         Dim sGlobal As String = e.GIdCol.Replace("_GId", "_Global")
         Return "SELECT " & e.NameCol & ", " & e.GIdCol & ", " & sGlobal & ", " & e.NIdCol & " FROM " & e.Target & _
-               " WHERE " & IIf(iBy = 1, e.GIdCol, e.NameCol) & " = " & Q(sValue)
+               " WHERE " & If(iBy = 1, e.GIdCol, e.NameCol) & " = " & Q(sValue)
     End Function
 
     ''' <summary>Records a source element matched to the target element sNId.</summary>
     Public Function InsertTable(ByVal sNId As String, ByVal sKind As String, ByVal sSrcNId As String, ByVal sGId As String, ByVal sName As String) As String
         Dim e As ImpElement = Element(sKind)
         Return "INSERT INTO " & e.Table & " (" & e.NIdCol & ", " & e.GIdCol & ", " & e.NameCol & ", SrcNId) VALUES (" & N(sNId) & ", " & _
-               Q(sGId) & ", " & Q(sName) & ", " & IIf(sSrcNId = "", "NULL", N(sSrcNId)) & ")"
+               Q(sGId) & ", " & Q(sName) & ", " & If(sSrcNId = "", "NULL", N(sSrcNId)) & ")"
     End Function
 
     ''' <summary>Records a source element that matched no target element.</summary>
     Public Function InsertTableBlank(ByVal sKind As String, ByVal sSrcNId As String, ByVal sGId As String, ByVal sName As String) As String
         Dim e As ImpElement = Element(sKind)
-        Return "INSERT INTO " & e.Table & "UM (SrcNId, " & e.GIdCol & ", " & e.NameCol & ") VALUES (" & IIf(sSrcNId = "", "NULL", N(sSrcNId)) & ", " & _
-               IIf(sGId = "", "NULL", Q(sGId)) & ", " & Q(sName) & ")"
+        Return "INSERT INTO " & e.Table & "UM (SrcNId, " & e.GIdCol & ", " & e.NameCol & ") VALUES (" & If(sSrcNId = "", "NULL", N(sSrcNId)) & ", " & _
+               If(sGId = "", "NULL", Q(sGId)) & ", " & Q(sName) & ")"
     End Function
 
     ''' <summary>The target areas with this Area_ID (bByID) or GId: Area_NId, Area_Name.</summary>
     Public Function CompareArea(ByVal sKey As String, ByVal bByID As Boolean) As String
-        Return "SELECT Area_NId, Area_Name, Area_ID, Area_Level FROM " & Tbl("Area") & " WHERE " & IIf(bByID, "Area_ID", "Area_GId") & " = " & Q(sKey)
+        Return "SELECT Area_NId, Area_Name, Area_ID, Area_Level FROM " & Tbl("Area") & " WHERE " & If(bByID, "Area_ID", "Area_GId") & " = " & Q(sKey)
     End Function
 
     ''' <summary>Records a source area matched to the target area iAreaNId.</summary>
@@ -138,7 +138,7 @@ Partial Public Class Queries
 
     ''' <summary>Records a source area that matched no target area.</summary>
     Public Function InsertBlankTable(ByVal sName As String, ByVal sAreaID As String, ByVal sGId As String) As String
-        Return "INSERT INTO _AreaUM (Area_Name, Area_ID, Area_GId) VALUES (" & Q(sName) & ", " & Q(sAreaID) & ", " & IIf(sGId = "", "NULL", Q(sGId)) & ")"
+        Return "INSERT INTO _AreaUM (Area_Name, Area_ID, Area_GId) VALUES (" & Q(sName) & ", " & Q(sAreaID) & ", " & If(sGId = "", "NULL", Q(sGId)) & ")"
     End Function
 
     ''' <summary>The target IUSNId of an indicator, unit and subgroup value given by names.</summary>
@@ -174,8 +174,8 @@ Partial Public Class Queries
             Case "AREA" : sThird = "Area_ID"
             Case Else : sThird = "''"
         End Select
-        Return "SELECT " & e.GIdCol & ", " & sGlobal & ", " & sThird & IIf(sThird = "''", " AS Info", "") & ", " & e.NIdCol & ", " & e.NameCol & _
-               IIf(e.Table = "_Area", ", Area_Level", "") & " FROM " & e.Target & " WHERE " & e.NIdCol & " NOT IN (SELECT MMapNId FROM " & e.Table & _
+        Return "SELECT " & e.GIdCol & ", " & sGlobal & ", " & sThird & If(sThird = "''", " AS Info", "") & ", " & e.NIdCol & ", " & e.NameCol & _
+               If(e.Table = "_Area", ", Area_Level", "") & " FROM " & e.Target & " WHERE " & e.NIdCol & " NOT IN (SELECT MMapNId FROM " & e.Table & _
                "UM WHERE MMapNId IS NOT NULL) ORDER BY " & e.NameCol
     End Function
 
@@ -186,7 +186,7 @@ Partial Public Class Queries
         If iWhich = 1 Then
             Return "SELECT " & e.NameCol & ", MMapTO FROM " & e.Table & "UM WHERE MMapTO IS NOT NULL ORDER BY " & e.NameCol
         End If
-        Return "SELECT " & e.NameCol & ", " & e.GIdCol & IIf(e.Table = "_Area", ", Area_ID, Area_Level", "") & " FROM " & e.Table & _
+        Return "SELECT " & e.NameCol & ", " & e.GIdCol & If(e.Table = "_Area", ", Area_ID, Area_Level", "") & " FROM " & e.Table & _
                "UM WHERE MMapTO IS NULL ORDER BY " & e.NameCol
     End Function
 
@@ -194,28 +194,28 @@ Partial Public Class Queries
     ''' areas) to a target element, shown by sMapTo.</summary>
     Public Function UpdateStatus(ByVal sKind As String, ByVal sKey As String, ByVal sMapTo As String, ByVal bByGId As Boolean) As String
         Dim e As ImpElement = Element(sKind)
-        Dim sKeyCol As String = IIf(e.Table = "_Area", "Area_ID", IIf(bByGId, e.GIdCol, e.NameCol))
+        Dim sKeyCol As String = If(e.Table = "_Area", "Area_ID", If(bByGId, e.GIdCol, e.NameCol))
         Return "UPDATE " & e.Table & "UM SET MMapTO = " & Q(sMapTo) & " WHERE " & sKeyCol & " = " & Q(sKey)
     End Function
 
     ''' <summary>Sets the target NId that the unmatched source element sName is mapped to.</summary>
     Public Function LinkIndicator(ByVal sKind As String, ByVal sName As String, ByVal iTargetNId As Integer, ByVal bByGId As Boolean) As String
         Dim e As ImpElement = Element(sKind)
-        Return "UPDATE " & e.Table & "UM SET MMapNId = " & N(iTargetNId) & " WHERE " & IIf(bByGId, e.GIdCol, e.NameCol) & " = " & Q(sName)
+        Return "UPDATE " & e.Table & "UM SET MMapNId = " & N(iTargetNId) & " WHERE " & If(bByGId, e.GIdCol, e.NameCol) & " = " & Q(sName)
     End Function
 
     ''' <summary>Sets, in _IUS (or _IUSUM when bUnmatched), the target NId of the indicator
     ''' (iElement 0), unit (1) or subgroup value (2) named sName.</summary>
     Public Function UpdateIUSUM(ByVal sName As String, ByVal iTargetNId As Integer, ByVal iElement As Integer, ByVal bByName As Boolean, ByVal bUnmatched As Boolean) As String
         Dim sPart As String = Choose(iElement + 1, "Ind", "Unit", "SG")
-        Return "UPDATE " & IIf(bUnmatched, "_IUSUM", "_IUS") & " SET M" & sPart & "NId = " & N(iTargetNId) & _
-               " WHERE " & IIf(bByName, "M" & sPart & "Name", "M" & sPart & "GId") & " = " & Q(sName)
+        Return "UPDATE " & If(bUnmatched, "_IUSUM", "_IUS") & " SET M" & sPart & "NId = " & N(iTargetNId) & _
+               " WHERE " & If(bByName, "M" & sPart & "Name", "M" & sPart & "GId") & " = " & Q(sName)
     End Function
 
     ''' <summary>Sets the target IUSNId of the rows of _IUS (or _IUSUM when bUnmatched) whose three
     ''' target NIds form a target IUS.</summary>
     Public Function UpdateIUSUM_IUSNID(ByVal bUnmatched As Boolean) As String
-        Return "UPDATE " & IIf(bUnmatched, "_IUSUM", "_IUS") & " M INNER JOIN " & Tbl("Indicator_Unit_Subgroup", False) & " IUS ON (M.MIndNId = IUS.Indicator_NId" & _
+        Return "UPDATE " & If(bUnmatched, "_IUSUM", "_IUS") & " M INNER JOIN " & Tbl("Indicator_Unit_Subgroup", False) & " IUS ON (M.MIndNId = IUS.Indicator_NId" & _
                " AND M.MUnitNId = IUS.Unit_NId AND M.MSGNId = IUS.Subgroup_Val_NId) SET M.IUSNId = IUS.IUSNId"
     End Function
 
@@ -255,7 +255,7 @@ Partial Public Class Queries
     ''' <summary>The unmatched source IUS mapped by the user (bMapped) or not: the three names and
     ''' the target IUSNId.</summary>
     Public Function IUSMapped(ByVal bMapped As Boolean) As String
-        Return "SELECT MIndName, MUnitName, MSGName, MMapIUSNId FROM _IUSUM WHERE MMapIUSNId IS " & IIf(bMapped, "NOT NULL", "NULL")
+        Return "SELECT MIndName, MUnitName, MSGName, MMapIUSNId FROM _IUSUM WHERE MMapIUSNId IS " & If(bMapped, "NOT NULL", "NULL")
     End Function
 
     ''' <summary>The unmatched IUS of database sources, by GIds and names.</summary>
@@ -272,7 +272,7 @@ Partial Public Class Queries
     ''' <summary>Target IUS of spreadsheet values: with bWithNId the names and IUSNId of the IUS
     ''' that _IUS found, else the names of all of _IUS.</summary>
     Public Function GetallIUS(ByVal bWithNId As Boolean) As String
-        Return "SELECT MIndName, MUnitName, MSGName, IUSNId FROM _IUS" & IIf(bWithNId, " WHERE IUSNId IS NOT NULL", "")
+        Return "SELECT MIndName, MUnitName, MSGName, IUSNId FROM _IUS" & If(bWithNId, " WHERE IUSNId IS NOT NULL", "")
     End Function
 
     ''' <summary>Stores a spreadsheet value in _Data; with no element NIds (-1) or on update, sets
@@ -290,7 +290,7 @@ Partial Public Class Queries
                "Area_NId, Area_ID, Source_NId, IC_Name, Data_Value, Data_Denominator, FootNote_NId, IUSNId, Imported) VALUES (" & _
                Q(sIndicator) & ", " & Q(sUnit) & ", " & Q(sSubgroupVal) & ", " & N(iIndicatorNId) & ", " & N(iUnitNId) & ", " & N(iSubgroupValNId) & ", " & _
                NumOrNull(sTimePeriodNId) & ", " & Q(sTimePeriod) & ", " & NumOrNull(sAreaNId) & ", " & Q(sAreaID) & ", " & NumOrNull(sSourceNId) & ", " & _
-               Q(sSource) & ", " & Q(sDataValue) & ", " & IIf(sDenominator = "", "NULL", Q(sDenominator)) & ", " & NumOrNull(sFootnoteNId) & ", " & _
+               Q(sSource) & ", " & Q(sDataValue) & ", " & If(sDenominator = "", "NULL", Q(sDenominator)) & ", " & NumOrNull(sFootnoteNId) & ", " & _
                NumOrNull(sIUSNId) & ", False)"
     End Function
 
@@ -308,7 +308,7 @@ Partial Public Class Queries
                                " AND Area_ID = " & Q(sAreaID) & " AND TimePeriod_NId = " & N(sTimePeriodNId) & " AND Source_NId = " & N(sSourceNId)
         If bCheck Then Return "SELECT * FROM _Data" & sWhere
         Return "UPDATE _Data SET Data_Value = " & Q(sDataValue) & ", FootNote_NId = " & NumOrNull(sFootnoteNId) & ", Data_Denominator = " & _
-               IIf(sDenominator = "", "NULL", Q(sDenominator)) & sWhere
+               If(sDenominator = "", "NULL", Q(sDenominator)) & sWhere
     End Function
 
     ''' <summary>A source table of the import in its file: [;DATABASE=file].[UT_TimePeriod].</summary>
@@ -418,7 +418,7 @@ Partial Public Class Queries
     ''' the source IUS left without a target IUS (MIndName, MUnitName, MSGName, SrcDBName).</summary>
     Public Function GetIMP_LogInfotmation(ByVal sKind As String, ByVal bFromDatabase As Boolean) As String
         If sKind.ToUpper() = "IUS" Then
-            Return "SELECT MIndName, MUnitName, MSGName, SrcDBName FROM " & IIf(bFromDatabase, "_IUS WHERE IUSNId IS NULL", "_IUSUM WHERE MMapIUSNId IS NULL")
+            Return "SELECT MIndName, MUnitName, MSGName, SrcDBName FROM " & If(bFromDatabase, "_IUS WHERE IUSNId IS NULL", "_IUSUM WHERE MMapIUSNId IS NULL")
         End If
         Dim e As ImpElement = Element(sKind)
         Return "SELECT " & e.NameCol & ", MMapTO FROM " & e.Table & "UM ORDER BY " & e.NameCol
@@ -434,7 +434,7 @@ Partial Public Class Queries
                    " M.MUnitNId = U.Unit_NId, M.MSGNId = S.Subgroup_Val_NId"
         End If
         Dim e As ImpElement = Element(sKind)
-        Dim sKey As String = IIf(bArea, "Area_ID", e.GIdCol)
+        Dim sKey As String = If(bArea, "Area_ID", e.GIdCol)
         Return "INSERT INTO " & e.Table & " (" & e.NIdCol & ", " & e.GIdCol & ", " & e.NameCol & ", SrcNId) SELECT T." & e.NIdCol & ", T." & e.GIdCol & _
                ", T." & e.NameCol & ", L." & e.NIdCol & " FROM " & sLink & " L INNER JOIN " & e.Target & " T ON L." & sKey & " = T." & sKey
     End Function
@@ -467,9 +467,9 @@ Partial Public Class Queries
                 Return "INSERT INTO _FootNote (SrcNId, FootNote, SrcDBName) SELECT FootNote_NId, FootNote, " & Q(sFile) & " FROM " & sLink
         End Select
         Dim e As ImpElement = Element(sKind)
-        Dim sKey As String = IIf(bArea, "Area_ID", e.GIdCol)
-        Return "INSERT INTO " & e.Table & "UM (SrcNId, " & e.GIdCol & ", " & e.NameCol & IIf(bArea, ", Area_ID, Area_Level", "") & ") SELECT L." & e.NIdCol & _
-               ", L." & e.GIdCol & ", L." & e.NameCol & IIf(bArea, ", L.Area_ID, L.Area_Level", "") & " FROM " & sLink & " L WHERE L." & sKey & _
+        Dim sKey As String = If(bArea, "Area_ID", e.GIdCol)
+        Return "INSERT INTO " & e.Table & "UM (SrcNId, " & e.GIdCol & ", " & e.NameCol & If(bArea, ", Area_ID, Area_Level", "") & ") SELECT L." & e.NIdCol & _
+               ", L." & e.GIdCol & ", L." & e.NameCol & If(bArea, ", L.Area_ID, L.Area_Level", "") & " FROM " & sLink & " L WHERE L." & sKey & _
                " NOT IN (SELECT " & sKey & " FROM " & e.Target & " WHERE " & sKey & " IS NOT NULL)"
     End Function
 
@@ -487,7 +487,7 @@ Partial Public Class Queries
                 Return "UPDATE _FootNote S INNER JOIN " & Tbl("FootNote") & " T ON S.FootNote = T.FootNote SET S.FootNote_NId = T.FootNote_NId"
         End Select
         Dim e As ImpElement = Element(sKind)
-        Dim sKey As String = IIf(bArea, "Area_ID", e.NameCol)
+        Dim sKey As String = If(bArea, "Area_ID", e.NameCol)
         Return "INSERT INTO " & e.Table & " (" & e.NIdCol & ", " & e.GIdCol & ", " & e.NameCol & ", SrcNId) SELECT T." & e.NIdCol & ", T." & e.GIdCol & _
                ", T." & e.NameCol & ", U.SrcNId FROM " & e.Table & "UM U INNER JOIN " & e.Target & " T ON U." & sKey & " = T." & sKey
     End Function

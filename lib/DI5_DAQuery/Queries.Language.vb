@@ -5,7 +5,7 @@ Partial Public Class Queries
     ''' has; bDefaultOnly counts only the default language.</summary>
     Public Function check_language_exists(ByVal sLanguage As String, ByVal sLanguage2 As String, ByVal bDefaultOnly As Boolean) As String
         Return "SELECT COUNT(*) FROM " & Tbl("Language", False) & " WHERE Language_Code IN (" & Q(sLanguage.TrimStart("_"c)) & _
-               IIf(sLanguage2 = "", "", ", " & Q(sLanguage2.TrimStart("_"c))) & ")" & IIf(bDefaultOnly, " AND Language_Default = True", "")
+               If(sLanguage2 = "", "", ", " & Q(sLanguage2.TrimStart("_"c))) & ")" & If(bDefaultOnly, " AND Language_Default = True", "")
     End Function
 
     ''' <summary>Makes the table sTable of language sNewLanguage as a copy of the one in Language.</summary>

@@ -5,7 +5,7 @@ Partial Public Class Queries
 
     ''' <summary>The registry version of the database; bLatest reads the highest one.</summary>
     Public Function Get_RegistryVersion(ByVal bLatest As Boolean) As String
-        Return "SELECT " & IIf(bLatest, "MAX(Reg_Version)", "Reg_Version") & " FROM DB_Registry_Version"
+        Return "SELECT " & If(bLatest, "MAX(Reg_Version)", "Reg_Version") & " FROM DB_Registry_Version"
     End Function
 
     ''' <summary>The changes of one registry version.</summary>

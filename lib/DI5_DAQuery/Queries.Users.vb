@@ -15,7 +15,7 @@ Partial Public Class Queries
 
     ''' <summary>Stamps the login time (bLogin) or the logout time of a user on a dataset.</summary>
     Public Function User_UpdateSessionTime(ByVal sUserNId As String, ByVal sDBPrefix As String, ByVal bLogin As Boolean) As String
-        Return "UPDATE User_Access SET " & IIf(bLogin, "Last_Login", "Last_Logout") & " = " & NowLiteral() & _
+        Return "UPDATE User_Access SET " & If(bLogin, "Last_Login", "Last_Logout") & " = " & NowLiteral() & _
                " WHERE User_NId = " & N(sUserNId) & " AND DB_Prefix = " & Q(sDBPrefix)
     End Function
 
@@ -24,7 +24,7 @@ Partial Public Class Queries
     End Function
 
     Public Function User_LogStatus(ByVal iUserNId As Integer, ByVal bLoggedIn As Boolean) As String
-        Return "UPDATE User SET isLoggedIn = " & IIf(bLoggedIn, "1", "0") & " WHERE User_NId = " & N(iUserNId)
+        Return "UPDATE User SET isLoggedIn = " & If(bLoggedIn, "1", "0") & " WHERE User_NId = " & N(iUserNId)
     End Function
 
     ''' <summary>User_NId and isAdmin of an administrator with this name and password.</summary>

@@ -73,7 +73,7 @@ Partial Public Class Queries
     ''' starts with the text (Search), or below a parent NId (NId).</summary>
     Public Function DxXLSGetArea(ByVal sValue As String, ByVal eIDType As IDType) As String
         Return "SELECT Area_NId, Area_ID, Area_Name, Area_Parent_NId, Area_Level FROM " & Tbl("Area") & _
-               IIf(eIDType = IDType.Search, " WHERE Area_Name LIKE " & Q(sValue & "%"), " WHERE Area_Parent_NId = " & N(sValue)) & " ORDER BY Area_Name"
+               If(eIDType = IDType.Search, " WHERE Area_Name LIKE " & Q(sValue & "%"), " WHERE Area_Parent_NId = " & N(sValue)) & " ORDER BY Area_Name"
     End Function
 
     Public Function DxXLSDeleteFromDatatable() As String

@@ -55,7 +55,7 @@ Partial Public Class Queries
     ''' with or without it.</summary>
     Public Property TablePrefix() As String
         Get
-            Return IIf(msTablePrefix = "", "", msTablePrefix & "_")
+            Return If(msTablePrefix = "", "", msTablePrefix & "_")
         End Get
         Set(ByVal value As String)
             msTablePrefix = Convert.ToString(value).TrimEnd("_"c)
@@ -75,7 +75,7 @@ Partial Public Class Queries
 
     ''' <summary>The name of a dataset table, with the language suffix when bLanguage.</summary>
     Private Function Tbl(ByVal sName As String, Optional ByVal bLanguage As Boolean = True) As String
-        Return msTablePrefix & "_" & sName & IIf(bLanguage, "_" & msLanguage, "")
+        Return msTablePrefix & "_" & sName & If(bLanguage, "_" & msLanguage, "")
     End Function
 
     ''' <summary>A quoted SQL string literal.</summary>
@@ -85,7 +85,7 @@ Partial Public Class Queries
 
     ''' <summary>A SQL boolean literal.</summary>
     Private Shared Function B(ByVal oValue As Object) As String
-        Return IIf(CBool(oValue), "True", "False")
+        Return If(CBool(oValue), "True", "False")
     End Function
 
     ''' <summary>A SQL number literal.</summary>
@@ -122,6 +122,6 @@ Partial Public Class Queries
     ''' bDefaultFirst puts the default language first.</summary>
     Public Function GetDefaultLanguages(ByVal sPrefix As String, ByVal bDefaultFirst As Boolean) As String
         If sPrefix = "" Then sPrefix = msTablePrefix & "_"
-        Return "SELECT * FROM " & sPrefix & "Language" & IIf(bDefaultFirst, " ORDER BY ABS(Language_Default) DESC, Language_Name", " ORDER BY Language_Name")
+        Return "SELECT * FROM " & sPrefix & "Language" & If(bDefaultFirst, " ORDER BY ABS(Language_Default) DESC, Language_Name", " ORDER BY Language_Name")
     End Function
 End Class

@@ -41,7 +41,7 @@ Public Class DataBase
                     sHost = sServer.Substring(0, sServer.IndexOf(":"))
                     sPort = sServer.Substring(sServer.IndexOf(":") + 1)
                 End If
-                Return "server=" & sHost & IIf(sPort.Length > 0, ";port=" & sPort, "") & ";database=" & sDataBase & _
+                Return "server=" & sHost & If(sPort.Length > 0, ";port=" & sPort, "") & ";database=" & sDataBase & _
                        ";uid=" & sUser & ";pwd=" & sPassword
             Case DBServerType.Oracle
                 Return "Driver={Microsoft ODBC for Oracle};Server=" & sServer & ";Uid=" & sUser & ";Pwd=" & sPassword & ";"

@@ -8,7 +8,7 @@ Public Class MariaDbFixture
     Public Const Server As String = "127.0.0.1"
     Public Const User As String = "devinfo"
     Public Const Password As String = "devinfo"
-    Public ReadOnly Name As String = "lib_data_tests_" & Process.GetCurrentProcess().Id
+    Public ReadOnly Name As String = "lib_data_tests_" & Guid.NewGuid().ToString("N").Substring(0, 12)
 
     Public Sub New()
         Using oServer As New DI5_DB.DataBase(DI5_DB.DBServerType.MySql, "mysql", Password, Server, User)
