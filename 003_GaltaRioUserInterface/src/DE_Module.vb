@@ -1,6 +1,6 @@
 Imports System.Xml
 Imports System.Windows.Forms
-Imports Devinfo.Userinterface.Queries
+Imports GaltaRio.UserInterface.Queries
 
 
 Module DE_Module

@@ -154,3 +154,22 @@ Public Class DataGridGlobalTextBoxColumn
     End Sub
 
 End Class
+
+''' <summary>
+''' The cell that DataGridGlobalTextBoxColumn asks about in CheckCellGlobal: the handler may turn
+''' EnableValue off or give the cell its own font.
+''' </summary>
+Public Class DataGridEnableEventArgs
+    Inherits EventArgs
+    Public ReadOnly Row As Integer
+    Public ReadOnly Column As Integer
+    Public EnableValue As Boolean
+    Public ApplyCustomFont As Boolean
+    Public TextFont As Font
+
+    Public Sub New(ByVal iRow As Integer, ByVal iColumn As Integer, ByVal bEnableValue As Boolean)
+        Row = iRow
+        Column = iColumn
+        EnableValue = bEnableValue
+    End Sub
+End Class

@@ -10,6 +10,7 @@ Partial Module ExportData
         InterfaceString = 0
         Template        'this is fixed text in a template, such as Re-Use Data and Export Images, these are fixed set of words
         Database        'this is the string stored in the language database, such as reports, maps, tables and metadata frame names. values can vary
+        None = -1       'no translation of the exported names
         'TABLE=tblLanguages
     End Enum
 

@@ -31,7 +31,7 @@ Partial Friend Module ExportData
     End Function
 
     Public Function ExportDataValues(Optional ByRef oDataObject As Object = Nothing, _
-                                Optional ByVal eExportType As DI5ExportType = DI5ExportType.MSWord, _
+                                Optional ByVal eExportType As DI5ExportType = DI5ExportType.XLS, _
                                 Optional ByVal sMapGlobal As String = "", _
                                 Optional ByVal bLaunchFile As Boolean = True, _
                                 Optional ByVal oDT As DataTable = Nothing, _

@@ -1,4 +1,4 @@
-Imports Devinfo.Userinterface.Commands
+Imports GaltaRio.UserInterface.Commands
 Imports GaltaRio.UserInterface.Mapping
 Imports DI5_INIFile
 Imports DI5_MessageBox.frmMessage
@@ -1412,7 +1412,7 @@ Partial Public Class FrmDE_Area
         Try
             frmInfo.DBConnection = goDE_DB
             frmInfo.DBQuery = goDE_Queries
-            frmInfo.SetParams(Devinfo.Userinterface.Queries.InformationSheets.Area, -1, AreaNid, -1, -1, True)
+            frmInfo.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.Area, -1, AreaNid, -1, -1, True)
             frmInfo.ShowDialog()
             frmInfo = Nothing
         Catch ex As Exception

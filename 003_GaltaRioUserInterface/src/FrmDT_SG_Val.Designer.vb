@@ -26,7 +26,7 @@ Partial Class frmDT_SG_Val
     Friend WithEvents pnlbottombar As RTLPanel
     Friend WithEvents lstvwtotal As RTLListView
     Friend WithEvents pnlgrid As RTLPanel
-    Friend WithEvents ultragridsubval As RTLGrid
+    Friend WithEvents ultragridsubval As Xml_Editor.RTLGrid
     Friend WithEvents Splitter1 As RTLSplitter
     Friend WithEvents OpenFileDialog1 As OpenFileDialog
 
@@ -48,7 +48,7 @@ Partial Class frmDT_SG_Val
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar()
         Me.pnlbottombar = New RTLPanel()
         Me.pnlgrid = New RTLPanel()
-        Me.ultragridsubval = New RTLGrid()
+        Me.ultragridsubval = New Xml_Editor.RTLGrid()
         Me.Splitter1 = New RTLSplitter()
         Me.OpenFileDialog1 = New OpenFileDialog
         Me.panelListViews.SuspendLayout()

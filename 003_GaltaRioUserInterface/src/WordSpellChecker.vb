@@ -846,4 +846,10 @@ Partial Public Class WordSpellChecker
 #End Region
 
 
+    ''' <summary>Releases the data view it checked; the Word application belongs to the caller.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If moDV IsNot Nothing Then moDV.Dispose()
+        moDV = Nothing
+        moWord = Nothing
+    End Sub
 End Class

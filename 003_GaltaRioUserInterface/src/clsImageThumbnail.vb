@@ -121,6 +121,21 @@ End Enum
 
 #Region "Interface IShellFolder"
 
+''' <summary>The Windows shell folder (COM), in its vtable order; the thumbnail calls three of its methods.</summary>
+<ComImport(), Guid("000214E6-0000-0000-C000-000000000046"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown)> _
+Public Interface IShellFolder
+    Sub ParseDisplayName(ByVal hwnd As IntPtr, ByVal pbc As IntPtr, <MarshalAs(UnmanagedType.LPWStr)> ByVal pszDisplayName As String, ByRef pchEaten As Integer, ByRef ppidl As IntPtr, ByRef pdwAttributes As Integer)
+    Sub EnumObjects(ByVal hwnd As IntPtr, ByVal grfFlags As Integer, ByRef ppenumIDList As IntPtr)
+    Sub BindToObject(ByVal pidl As IntPtr, ByVal pbc As IntPtr, ByRef riid As Guid, ByRef ppv As IShellFolder)
+    Sub BindToStorage(ByVal pidl As IntPtr, ByVal pbc As IntPtr, ByRef riid As Guid, ByRef ppv As IntPtr)
+    <PreserveSig()> Function CompareIDs(ByVal lParam As IntPtr, ByVal pidl1 As IntPtr, ByVal pidl2 As IntPtr) As Integer
+    Sub CreateViewObject(ByVal hwndOwner As IntPtr, ByRef riid As Guid, ByRef ppv As IntPtr)
+    Sub GetAttributesOf(ByVal cidl As Integer, ByRef apidl As IntPtr, ByRef rgfInOut As Integer)
+    Sub GetUIObjectOf(ByVal hwndOwner As IntPtr, ByVal cidl As Integer, ByRef apidl As IntPtr, ByRef riid As Guid, ByVal rgfReserved As Integer, ByRef ppv As IExtractImage)
+    Sub GetDisplayNameOf(ByVal pidl As IntPtr, ByVal uFlags As Integer, ByVal pName As IntPtr)
+    Sub SetNameOf(ByVal hwnd As IntPtr, ByVal pidl As IntPtr, <MarshalAs(UnmanagedType.LPWStr)> ByVal pszName As String, ByVal uFlags As Integer, ByRef ppidlOut As IntPtr)
+End Interface
+
 #End Region
 
 #Region "ShellInterop class"
@@ -183,6 +198,13 @@ End Enum
 #End Region
 
 #Region "Interface IExtractImage"
+
+''' <summary>The shell's thumbnail extractor (COM): where the thumbnail is, then the bitmap.</summary>
+<ComImport(), Guid("BB2E617C-0920-11d1-9A0B-00C04FC2D6C1"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown)> _
+Public Interface IExtractImage
+    Sub GetLocation(ByVal pszPathBuffer As IntPtr, ByVal cch As Integer, ByRef pdwPriority As Integer, ByRef prgSize As Size, ByVal dwRecClrDepth As Integer, ByRef pdwFlags As Integer)
+    Sub Extract(ByRef phBmpThumbnail As IntPtr)
+End Interface
 
 #End Region
 

@@ -78,7 +78,7 @@ Public Class frmDCR_ReferenceDB
         ' Each load starts in offline mode, so ChangeView takes the file-check path.
         geDBLocation_DCR = DBLocation.offline
         ApplyUserPreferences()
-        Call GetMRU(MRU_KEY.RECENT_REFERENCE_DB_FILE, cmbFilePath)
+        Call GetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath)
         Call ApplyLanguageSettings()
         SetDEToolBar(DI5_ToolBar1)
         Me.EnableDisableToolBar()
@@ -108,7 +108,7 @@ Public Class frmDCR_ReferenceDB
         mFilePath = ""
         Try
             DI5_SelectionList.diprop_Address = cmbFilePath.Text
-            Call SetMRU(MRU_KEY.RECENT_REFERENCE_DB_FILE, cmbFilePath.Text, cmbFilePath, False)
+            Call SetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath.Text, cmbFilePath, False)
             ' With no item selected this ends in a backslash, e.g. "C:\Data" gives "C:\Data\".
             mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
 
@@ -121,7 +121,7 @@ Public Class frmDCR_ReferenceDB
         With FolderBrowserDialog
             .SelectedPath = GetDefaultFolders(DefaultFolders.DATABASE, gfrmMain.savetplFile.InitialDirectory)
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Call SetMRU(MRU_KEY.RECENT_REFERENCE_DB_FILE, .SelectedPath, cmbFilePath, True)
+                Call SetMRU(MRU_KEY.MRU_DATABASES, .SelectedPath, cmbFilePath, True)
                 Try
                     ' The list reads the combo text, not SelectedPath, so it shows the new folder
                     ' only if SetMRU made it the current entry.
@@ -134,7 +134,7 @@ Public Class frmDCR_ReferenceDB
     End Sub
 
     Private Sub DI5_SelectionList_DoubleClickAVL() Handles DI5_SelectionList.DoubleClickAVL
-        If IsDevInfo5Database(cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) Then
+        If IsGaltaRio5Database(cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) Then
             Me.Cursor = Cursors.WaitCursor
             geDBLocation_DCR = DBLocation.offline
             ConnectDatabase()

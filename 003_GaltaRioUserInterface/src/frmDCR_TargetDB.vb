@@ -280,7 +280,7 @@ Partial Public Class frmDCR_TargetDB
         geDBLocation_DCR = DBLocation.offline
         ' Captions and navigation forms are set before the MRU list fills the combo.
         ApplyUserPreferences()
-        GetMRU(MRU_KEY.DCRCLONETARGETDBNAME, cmbFilePath)
+        GetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath)
         ApplyLanguageSettings()
         SetDEToolBar(DI5_ToolBar1)
         EnableDisableToolBar()
@@ -314,7 +314,7 @@ Partial Public Class frmDCR_TargetDB
             ' Setting the address can throw for an unusable folder. That case is reported as
             ' an invalid file selection instead of propagating.
             DI5_SelectionList.diprop_Address = Me.cmbFilePath.Text
-            SetMRU(MRU_KEY.DCRCLONETARGETDBNAME, Me.cmbFilePath.Text, Me.cmbFilePath, False)
+            SetMRU(MRU_KEY.MRU_DATABASES, Me.cmbFilePath.Text, Me.cmbFilePath, False)
             ' Folder and selected item are joined with a backslash, e.g. "C:\Data" and "a.mdb"
             ' give "C:\Data\a.mdb".
             mFilePath = cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
@@ -333,7 +333,7 @@ Partial Public Class frmDCR_TargetDB
         ' template dialog's initial directory.
         Dialog.SelectedPath = GetDefaultFolders(DefaultFolders.DATABASE, gfrmMain.savetplFile.InitialDirectory)
         If Dialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-            SetMRU(MRU_KEY.DCRCLONETARGETDBNAME, Dialog.SelectedPath, Me.cmbFilePath, True)
+            SetMRU(MRU_KEY.MRU_DATABASES, Dialog.SelectedPath, Me.cmbFilePath, True)
             Try
                 ' The list address is read back from the combo, so it follows whatever SetMRU
                 ' left in cmbFilePath.
@@ -349,7 +349,7 @@ Partial Public Class frmDCR_TargetDB
     Private Sub DI5_SelectionList_DoubleClickAVL() Handles DI5_SelectionList.DoubleClickAVL
         ' Double-click checks the folder plus the selected item as a DevInfo 5 database. An
         ' invalid pick is cleared, so the selection check in Finish then refuses it.
-        If IsDevInfo5Database(cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems) = False Then
+        If IsGaltaRio5Database(cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems) = False Then
             DI5_SelectionList.diprop_ClearSelectedItems = True
             ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub

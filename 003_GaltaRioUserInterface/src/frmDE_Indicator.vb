@@ -1382,7 +1382,7 @@ Partial Public Class frmDE_Indicator
     End Function
 
     Public Sub ShowInformation()
-        Dim oInfo As Devinfo.Userinterface.frmDE_Information
+        Dim oInfo As GaltaRio.UserInterface.frmDE_Information
 
         ' For a tree, nothing is shown unless a node is selected. The checks are wrapped so
         ' that a control of another type just falls through.
@@ -1407,43 +1407,43 @@ Partial Public Class frmDE_Indicator
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
                 ' The root node (Tag -1) has no information sheet.
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
-                oInfo = New Devinfo.Userinterface.frmDE_Information
+                oInfo = New GaltaRio.UserInterface.frmDE_Information
                 oInfo.SetParams(Queries.InformationSheets.Indicator, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
 
             Case Is = "tvwgoal"
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
-                oInfo = New Devinfo.Userinterface.frmDE_Information
+                oInfo = New GaltaRio.UserInterface.frmDE_Information
                 oInfo.SetParams(Queries.InformationSheets.Indicator, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
 
             Case Is = "tvwtheme"
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
-                oInfo = New Devinfo.Userinterface.frmDE_Information
+                oInfo = New GaltaRio.UserInterface.frmDE_Information
                 oInfo.SetParams(Queries.InformationSheets.Indicator, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
 
             Case Is = "tvwinstitution"
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
-                oInfo = New Devinfo.Userinterface.frmDE_Information
+                oInfo = New GaltaRio.UserInterface.frmDE_Information
                 oInfo.SetParams(Queries.InformationSheets.Indicator, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
 
             Case Is = "tvwconvention"
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
-                oInfo = New Devinfo.Userinterface.frmDE_Information
+                oInfo = New GaltaRio.UserInterface.frmDE_Information
                 oInfo.SetParams(Queries.InformationSheets.Indicator, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
 
             Case Is = "tvwframework"
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
-                oInfo = New Devinfo.Userinterface.frmDE_Information
+                oInfo = New GaltaRio.UserInterface.frmDE_Information
                 oInfo.SetParams(Queries.InformationSheets.Indicator, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
 
             Case Is = "tvwsource"
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
-                oInfo = New Devinfo.Userinterface.frmDE_Information
+                oInfo = New GaltaRio.UserInterface.frmDE_Information
                 ' Source nodes open the Source sheet with the id in the fourth argument. The
                 ' other trees open the Indicator sheet with it in the second.
                 oInfo.SetParams(Queries.InformationSheets.Source, -1, -1, CInt(oTvw.SelectedNode.Tag), -1, True)

@@ -298,7 +298,7 @@ Public Class frmDE_LookIn
         If eResult = DialogResult.OK Then
             chkSelectAll.Checked = False
             sDBFile = DB_Open_Dialog.FileName
-            If Not IsDevInfo5Database(sDBFile) Then
+            If Not IsGaltaRio5Database(sDBFile) Then
                 ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, , , True, Nothing)
             Else
                 ' ".tpl" is marked TPL and every other extension is marked MDB. Both are opened as

@@ -57,11 +57,11 @@ Public Class frmDE_Select
 
 			Case "NEW"
 				Me.DI5_SelectionList.diprop_Extension = ".tpl"
-				Call AppGeneral2.GetMRU(AppGeneral2.MRU_KEY.DATAENTRY_NEW, Me.cmbFilePath)
+				Call AppGeneral2.GetMRU(AppGeneral2.MRU_KEY.MRU_DATABASES, Me.cmbFilePath)
 
 			Case "OPEN"
 				Me.DI5_SelectionList.diprop_Extension = ".mdb"
-				Call AppGeneral2.GetMRU(AppGeneral2.MRU_KEY.DATAENTRY_OPEN, Me.cmbFilePath)
+				Call AppGeneral2.GetMRU(AppGeneral2.MRU_KEY.MRU_DATABASES, Me.cmbFilePath)
 
 		End Select
 
@@ -87,10 +87,10 @@ Public Class frmDE_Select
 			Select Case AppGeneral.gsCurrentDE_Operation.ToUpper
 
 				Case "NEW"
-					Call AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.DATAENTRY_NEW, Me.cmbFilePath.Text, Me.cmbFilePath, False)
+					Call AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.MRU_DATABASES, Me.cmbFilePath.Text, Me.cmbFilePath, False)
 
 				Case "OPEN"
-					Call AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.DATAENTRY_OPEN, Me.cmbFilePath.Text, Me.cmbFilePath, False)
+					Call AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.MRU_DATABASES, Me.cmbFilePath.Text, Me.cmbFilePath, False)
 
 			End Select
 
@@ -113,11 +113,11 @@ Public Class frmDE_Select
 
 					Case "NEW"
 						Me.DI5_SelectionList.diprop_Extension = ".tpl"
-						Call AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.DATAENTRY_NEW, .SelectedPath, Me.cmbFilePath, True)
+						Call AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.MRU_DATABASES, .SelectedPath, Me.cmbFilePath, True)
 
 					Case "OPEN"
 						Me.DI5_SelectionList.diprop_Extension = ".mdb"
-						Call AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.DATAENTRY_OPEN, .SelectedPath, Me.cmbFilePath, True)
+						Call AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.MRU_DATABASES, .SelectedPath, Me.cmbFilePath, True)
 
 				End Select
 
@@ -384,7 +384,7 @@ Public Class frmDE_Select
 		Init_DE_Objects()
 
 		' An invalid file only clears the list selection. No working copy is made here.
-		If Not IsDevInfo5Database(mFilePath & Me.DI5_SelectionList.diprop_GetSelectedItems) Then
+		If Not IsGaltaRio5Database(mFilePath & Me.DI5_SelectionList.diprop_GetSelectedItems) Then
 
 			ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
 			Me.DI5_SelectionList.diprop_ClearSelectedItems = True
@@ -549,7 +549,7 @@ Public Class frmDE_Select
 	Private Sub ChangeDatabase(ByVal eLocation As DBLocation, ByVal sDBName As String)
 
 		' Kept before the reset so a failed online connection can put it back at 576.
-		Dim goOldUserSelection As Devinfo.Userinterface.Queries.UserSelections = goUserSelection
+		Dim goOldUserSelection As GaltaRio.UserInterface.Queries.UserSelections = goUserSelection
 
 		goUserSelection.InitializeValues()
 		goUserSelection.ResetData()
@@ -778,7 +778,7 @@ Public Class frmDE_Select
 	Private Function isDatabaseAvailable() As Boolean
 
 		Dim objLanguages As DataView
-		Dim objQuery As Devinfo.Userinterface.Queries.QueryBase
+		Dim objQuery As GaltaRio.UserInterface.Queries.QueryBase
 		Dim SavedLangRow() As DataRow
 
 		Try

@@ -1,4 +1,4 @@
-Imports Devinfo.Userinterface
+Imports GaltaRio.UserInterface
 Imports GaltaRio.UserInterface.DI_ENUMS
 Imports DI5_INIFile
 Imports DI5_MessageBox
@@ -147,7 +147,7 @@ Public Class frmDE_UM_Select
     End Sub
 
     Private Sub ChangeDatabase(ByVal eLocation As DE_Module.DBLocation, ByVal sDBName As String)
-        Dim prevUserSelection As Devinfo.Userinterface.Queries.UserSelections = goUserSelection
+        Dim prevUserSelection As GaltaRio.UserInterface.Queries.UserSelections = goUserSelection
         Dim dv As DataView
         Dim dr As DataRow
 

@@ -177,7 +177,7 @@ Partial Public Class frmDL_TranslateLanguage
     ' get child node information for passed id
     Private Function getTreeChildRecords(ByVal Parent_ID As Integer, Optional ByVal sClassifciationType As String = "", Optional ByVal tblName As String = "") As DataView
         Try
-            moDA_SrcQueries = New Queries()
+            moDA_SrcQueries = New DI5_DAQuery.Queries()
             moDA_SrcQueries.TablePrefix = mTablePrefix
             moDA_SrcQueries.Language = gDL_srclng
             Dim searchSQL As String
@@ -226,7 +226,7 @@ Partial Public Class frmDL_TranslateLanguage
     ''' This ByRef parameter shadows the moDA_SrcQueries field, so the caller's Queries instance is
     ''' used here, not the field.
     ''' </summary>
-    Private Sub CreateAssistantTbl(ByVal sSrcLngCode As String, ByVal sTrgLngCode As String, ByRef moDA_SrcQueries As Queries)
+    Private Sub CreateAssistantTbl(ByVal sSrcLngCode As String, ByVal sTrgLngCode As String, ByRef moDA_SrcQueries As DI5_DAQuery.Queries)
         Dim mdvAssistantLng As DataView
         Dim sAssistantNameC0 As String
         Dim sSrcAssistantTbl As String
@@ -316,7 +316,7 @@ Partial Public Class frmDL_TranslateLanguage
         Try
             gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "YOUR_DB_PASSWORD", "", "")
 
-            moDA_SrcQueries = New Queries
+            moDA_SrcQueries = New DI5_DAQuery.Queries
             moDA_SrcQueries.TablePrefix = mTablePrefix
 
             Dim strTopicSQL As String
@@ -391,7 +391,7 @@ Partial Public Class frmDL_TranslateLanguage
         ' and ClearAssistantControls. Until then there is nothing to save and no SQL runs.
         If msAssistantNid = "" Then Exit Sub
         Try
-            moDA_SrcQueries = New Queries
+            moDA_SrcQueries = New DI5_DAQuery.Queries
             moDA_SrcQueries.TablePrefix = mTablePrefix
 
             iOpenBracket = InStr(gDL_trglng, "[") '1 to 3
@@ -435,7 +435,7 @@ Partial Public Class frmDL_TranslateLanguage
             ' the same target table name.
             sTrgCode = gDL_trglng.Substring(iOpenBracket, iCloseBracket - iOpenBracket)
 
-            moDA_SrcQueries = New Queries
+            moDA_SrcQueries = New DI5_DAQuery.Queries
             moDA_SrcQueries.TablePrefix = mTablePrefix
             gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "YOUR_DB_PASSWORD", "", "")
 

@@ -337,7 +337,7 @@ Public Class frmDL_TranslateOption
         ' Only template and database files are checked on double-click. An invalid pick is
         ' cleared, so set_values then rejects the empty selection.
         If Not AppGeneral.gDL_TranslationType = TranslationType.InterfaceString AndAlso Not Me.DI5_SelectionList.diprop_GetSelectedItems = "" Then
-            If Not AppGeneral2.IsDevInfo5Database(Me.cmbFile.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems) Then
+            If Not AppGeneral2.IsGaltaRio5Database(Me.cmbFile.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems) Then
                 AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Me.DI5_SelectionList.diprop_ClearSelectedItems = True
             End If

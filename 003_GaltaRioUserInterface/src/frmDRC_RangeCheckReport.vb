@@ -464,7 +464,7 @@ Public Class frmDRC_RangeCheckReport
         sFileName = mFilePath & Me.DI5_SelectionList.diprop_GetSelectedItems
         AppGeneral.gsDSR_Filename = System.IO.Path.GetFileName(sFileName)
 
-        If AppGeneral2.IsDevInfo5Database(sFileName) Then
+        If AppGeneral2.IsGaltaRio5Database(sFileName) Then
             ChangeDatabase(DBLocation.offline, Trim(sFileName))
         Else
             AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error)

@@ -40,7 +40,7 @@ Public Class frmDSR_DataSummaryReport
         DI5_SelectionList.diprop_gradColor_2 = GaltaRio.UserInterface.goGradColor_2
         DI5_SelectionList.diprop_gradColor_bg = GaltaRio.UserInterface.goGradColor_bg
         SetControlGradientEffect(PnlToolBarBottom, GRAD_EffectFor.BOTTOM_LINE1, Nothing)
-        GetMRU(MRU_KEY.sKEY_DSR_DB, cmbFile)
+        GetMRU(MRU_KEY.MRU_DATABASES, cmbFile)
         Me.Cursor = Cursors.Default
     End Sub
 
@@ -106,7 +106,7 @@ Public Class frmDSR_DataSummaryReport
         If DI5_SelectionList.diprop_GetSelectedItems <> "" Then
             ' Folder and item are joined with "\" the same way here, in createDataSummaryReport
             ' and in getAndSet_Prefix.
-            If Not IsDevInfo5Database(cmbFile.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) Then
+            If Not IsGaltaRio5Database(cmbFile.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) Then
                 ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 DI5_SelectionList.diprop_ClearSelectedItems = True
             End If
@@ -118,7 +118,7 @@ Public Class frmDSR_DataSummaryReport
             ' Changing the folder reloads the selection list from it and records it in the
             ' recent-folder list.
             DI5_SelectionList.diprop_Address = cmbFile.Text
-            SetMRU(MRU_KEY.sKEY_DSR_DB, cmbFile.Text, cmbFile, False)
+            SetMRU(MRU_KEY.MRU_DATABASES, cmbFile.Text, cmbFile, False)
         Catch ex As Exception
             ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
@@ -131,7 +131,7 @@ Public Class frmDSR_DataSummaryReport
         With FolderBrowserDialog1
             Dim diaresult As System.Windows.Forms.DialogResult = .ShowDialog()
             If diaresult = Windows.Forms.DialogResult.OK Then
-                SetMRU(MRU_KEY.sKEY_DSR_DB, .SelectedPath, cmbFile, True)
+                SetMRU(MRU_KEY.MRU_DATABASES, .SelectedPath, cmbFile, True)
                 Try
                     DI5_SelectionList.diprop_Address = cmbFile.Text
                 Catch ex As Exception

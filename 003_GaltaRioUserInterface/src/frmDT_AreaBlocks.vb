@@ -542,10 +542,10 @@ Public Class frmDT_AreaBlocks
 
 			If eOperation = PgOperation.ANY Then
 				If bDuplicate Then
-					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.Update, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
+					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Update, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
 					Return iAreaNId
 				Else
-					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.Insert, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
+					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Insert, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
 					' @@IDENTITY reads the last identity value generated on this connection.
 					' It must follow the insert with no other insert in between.
 					Return goDT_DB.ExecuteScalar("SELECT @@IDENTITY")
@@ -555,7 +555,7 @@ Public Class frmDT_AreaBlocks
 					ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
 					Return -1
 				Else
-					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.Insert, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
+					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Insert, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
 					Return goDT_DB.ExecuteScalar("SELECT @@IDENTITY")
 				End If
 
@@ -564,7 +564,7 @@ Public Class frmDT_AreaBlocks
 					ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
 					Return -1
 				Else
-					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(Queries.QueryType.Update, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
+					goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Update, iAreaNId, iParentNId, sAreaID, sAreaName, sAreaGid, iAreaLevel, sShpFileName, sAreaBlock, bGlobal, ""))
 					Return iAreaNId
 				End If
 			End If
@@ -852,13 +852,13 @@ Public Class frmDT_AreaBlocks
 			iLayerNId = oDT.Rows(0)("Layer_NId")
 		End If
 		oDT.Dispose()
-		goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(Queries.TableType.AREA_MAP, iAreaNId, -1))
+		goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.AREA_MAP, iAreaNId, -1))
 		If iLayerNId Then
 			'Check if Layer_NId is still there in Area_Map table
 			oDT = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaMapInfo_IDs(iLayerNId, DI5_DAQuery.Queries.IDType.AreaLayerAssoc, "")).Tables(0)
 			If oDT.Rows.Count <= 0 Then
-				goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(Queries.TableType.TABLE_LAYERS, iLayerNId, -1))
-				goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(Queries.TableType.TABLE_DATA, iLayerNId, -1))
+				goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.TABLE_LAYERS, iLayerNId, -1))
+				goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.TABLE_DATA, iLayerNId, -1))
 			End If
 		End If
 	End Sub
@@ -947,7 +947,7 @@ Public Class frmDT_AreaBlocks
 	Private Function SetAreaInformation(ByVal iAreaNId As Integer) As String
 		Dim oDR As OleDbDataReader
 
-		oDR = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, Queries.IDType.AreaNId, False), CommandBehavior.Default)
+		oDR = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.AreaNId, False), CommandBehavior.Default)
 		If oDR.Read Then
 			miSelGId = oDR("Area_GId")
 			mbSelGlobal = oDR("Area_Global")

@@ -144,7 +144,7 @@ Public Class frmDT_AreaMaps
                 If lstVWAreas.SelectedItems.Count > 0 Then
                     Dim frmDT_Info As frmDT_Information = New frmDT_Information
                     ' The first selected row's Tag is its area NId.
-                    frmDT_Info.SetParams(Devinfo.Userinterface.Queries.InformationSheets.Areas, -1, Me.lstVWAreas.SelectedItems(0).Tag, -1, -1, True)
+                    frmDT_Info.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.Areas, -1, Me.lstVWAreas.SelectedItems(0).Tag, -1, -1, True)
                     If frmDT_Info Is Nothing Then Exit Sub
                     frmDT_Info.ShowDialog()
                 End If

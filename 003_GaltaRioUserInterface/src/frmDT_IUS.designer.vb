@@ -23,7 +23,7 @@ Partial Class frmDT_IUS
         Me.lstvw_Unit = New RTLListView
         Me.Panel1 = New RTLPanel
         Me.pnlIUS = New RTLPanel
-        Me.UltraGridIUS = New RTLGrid
+        Me.UltraGridIUS = New Xml_Editor.RTLGrid
         Me.pnlTop = New RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
@@ -239,7 +239,7 @@ Partial Class frmDT_IUS
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
     Friend WithEvents pnlbottombar As RTLPanel
     Friend WithEvents Splitter1 As RTLSplitter
-    Friend WithEvents UltraGridIUS As RTLGrid
+    Friend WithEvents UltraGridIUS As Xml_Editor.RTLGrid
     Friend WithEvents Panel1 As RTLPanel
     Friend WithEvents Panel2 As RTLPanel
     Friend WithEvents Splitter2 As RTLSplitter

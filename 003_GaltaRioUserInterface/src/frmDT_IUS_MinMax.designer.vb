@@ -16,7 +16,7 @@ Partial Class frmDT_IUS_MinMax
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
     Friend WithEvents pnlbottombar As System.Windows.Forms.Panel
-    Friend WithEvents UltraGridIUS As GaltaRio.UserInterface.RTLGrid
+    Friend WithEvents UltraGridIUS As Xml_Editor.RTLGrid
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
@@ -28,7 +28,7 @@ Partial Class frmDT_IUS_MinMax
     Private Sub InitializeComponent()
         Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
         Me.pnlIUS = New System.Windows.Forms.Panel
-        Me.UltraGridIUS = New GaltaRio.UserInterface.RTLGrid
+        Me.UltraGridIUS = New Xml_Editor.RTLGrid
         Me.pnlTop = New System.Windows.Forms.Panel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar

@@ -20,7 +20,7 @@ Partial Class frmDT_Indicator
     Friend WithEvents pnlMain As RTLPanel
     Friend WithEvents pnlTop As RTLPanel
     Friend WithEvents pnlbottombar As RTLPanel
-    Friend WithEvents UltraGridInd As RTLGrid
+    Friend WithEvents UltraGridInd As Xml_Editor.RTLGrid
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
 
     'NOTE: The following procedure is required by the Windows Form Designer
@@ -45,7 +45,7 @@ Partial Class frmDT_Indicator
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
         Me.pnlbottombar = New RTLPanel
         Me.pnlMain = New RTLPanel
-        Me.UltraGridInd = New RTLGrid
+        Me.UltraGridInd = New Xml_Editor.RTLGrid
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.pnlTop.SuspendLayout()
         Me.pnlMain.SuspendLayout()

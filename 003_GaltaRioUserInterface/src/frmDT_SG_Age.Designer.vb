@@ -22,7 +22,7 @@ Partial Class frmDT_SG_Age
     Friend WithEvents pnlTop As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents pnlbottombar As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents pnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
-    Friend WithEvents UltraGridAge As GaltaRio.UserInterface.RTLGrid
+    Friend WithEvents UltraGridAge As Xml_Editor.RTLGrid
     Friend WithEvents nump1 As System.Windows.Forms.NumericUpDown
     Friend WithEvents nump3 As System.Windows.Forms.NumericUpDown
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
@@ -41,7 +41,7 @@ Partial Class frmDT_SG_Age
         Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.nump3 = New System.Windows.Forms.NumericUpDown
         Me.nump1 = New System.Windows.Forms.NumericUpDown
-        Me.UltraGridAge = New GaltaRio.UserInterface.RTLGrid
+        Me.UltraGridAge = New Xml_Editor.RTLGrid
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.pnlTop.SuspendLayout()
         Me.pnlMain.SuspendLayout()

@@ -21,7 +21,7 @@ Partial Class frmDT_SG_Location
 	Friend WithEvents pnlTop As RTLPanel
 	Friend WithEvents pnlbottombar As RTLPanel
 	Friend WithEvents pnlMain As RTLPanel
-	Friend WithEvents UltraGridLoc As RTLGrid
+	Friend WithEvents UltraGridLoc As Xml_Editor.RTLGrid
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.  
 	'Do not modify it using the code editor.
@@ -45,7 +45,7 @@ Partial Class frmDT_SG_Location
            Me.pnlTop = New RTLPanel
            Me.pnlbottombar = New RTLPanel
            Me.pnlMain = New RTLPanel
-           Me.UltraGridLoc = New RTLGrid
+           Me.UltraGridLoc = New Xml_Editor.RTLGrid
            Me.pnlTop.SuspendLayout()
            Me.pnlMain.SuspendLayout()
            CType(Me.UltraGridLoc, System.ComponentModel.ISupportInitialize).BeginInit()

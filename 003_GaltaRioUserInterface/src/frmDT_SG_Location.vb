@@ -371,7 +371,7 @@ Public Class frmDT_SG_Location
 
             UltraGridLoc.DataSource = moDS_Loc.Tables(DATA_SET_TBL_NAME)
 
-            UltraGridLoc = CType(AppGeneral2.ApplyUltraGridLayout(UltraGridLoc), RTLGrid)
+            UltraGridLoc = CType(AppGeneral2.ApplyUltraGridLayout(UltraGridLoc), Xml_Editor.RTLGrid)
 
             With UltraGridLoc
                 .DisplayLayout.Bands(0).Columns(COL_NID).Hidden = True

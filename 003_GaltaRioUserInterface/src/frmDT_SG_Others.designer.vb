@@ -19,7 +19,7 @@ Partial Class frmDT_SG_Others
     Friend WithEvents pnltop As RTLPanel
     Friend WithEvents pnlmain As RTLPanel
     Friend WithEvents pnlbottombar As RTLPanel
-    Friend WithEvents UltraGridOthers As RTLGrid
+    Friend WithEvents UltraGridOthers As Xml_Editor.RTLGrid
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
@@ -43,7 +43,7 @@ Partial Class frmDT_SG_Others
         Me.pnltop = New RTLPanel
         Me.pnlbottombar = New RTLPanel
         Me.pnlmain = New RTLPanel
-        Me.UltraGridOthers = New RTLGrid
+        Me.UltraGridOthers = New Xml_Editor.RTLGrid
         Me.pnltop.SuspendLayout()
         Me.pnlmain.SuspendLayout()
         CType(Me.UltraGridOthers, System.ComponentModel.ISupportInitialize).BeginInit()

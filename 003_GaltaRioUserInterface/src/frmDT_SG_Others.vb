@@ -5,7 +5,7 @@ Imports System.Xml
 Partial Public Class frmDT_SG_Others
     Inherits RTLForm
 
-    Private moDA_SrcQueries As Queries
+    Private moDA_SrcQueries As DI5_DAQuery.Queries
     Private moDS_other As DataSet
     Private moDA_other As OleDb.OleDbDataAdapter
     Private cmd_other As OleDb.OleDbCommandBuilder
@@ -506,7 +506,7 @@ Partial Public Class frmDT_SG_Others
 
         Dim oLocalDB As New DataBase(DBServerType.MsAccess, sSrc_DBName, "<DB_PASSWORD>", "", "")
 
-        moDA_SrcQueries = New Queries
+        moDA_SrcQueries = New DI5_DAQuery.Queries
         ' Source queries use the imported database's prefix and the current application language,
         ' not the template's.
         moDA_SrcQueries.TablePrefix = sDGPrefix

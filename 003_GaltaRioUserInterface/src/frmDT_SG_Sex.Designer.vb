@@ -14,7 +14,7 @@ Partial Class frmDT_SG_Sex
     Friend WithEvents pnlTop As RTLPanel
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents uc_DI5_CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents UltraGridSex As RTLGrid
+    Friend WithEvents UltraGridSex As Xml_Editor.RTLGrid
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
@@ -42,7 +42,7 @@ Partial Class frmDT_SG_Sex
         Me.pnlTop = New RTLPanel
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
-        Me.UltraGridSex = New RTLGrid
+        Me.UltraGridSex = New Xml_Editor.RTLGrid
         Me.pnlMain.SuspendLayout()
         Me.pnlTop.SuspendLayout()
         CType(Me.UltraGridSex, System.ComponentModel.ISupportInitialize).BeginInit()

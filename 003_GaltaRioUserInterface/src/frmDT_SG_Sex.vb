@@ -499,7 +499,7 @@ Partial Public Class frmDT_SG_Sex
             UltraGridSex.DataSource = moDS_Sex.Tables(DATA_SET_TBL_NAME)
 
             'Modify grid
-            UltraGridSex = DirectCast(ApplyUltraGridLayout(UltraGridSex), RTLGrid)
+            UltraGridSex = DirectCast(ApplyUltraGridLayout(UltraGridSex), Xml_Editor.RTLGrid)
 
             With UltraGridSex
                 .DisplayLayout.Bands(0).Columns(COL_NID).Hidden = True

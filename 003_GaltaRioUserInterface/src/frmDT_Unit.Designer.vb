@@ -34,7 +34,7 @@ Partial Class frmDT_Unit
         Me.pnlTop = New RTLPanel
         Me.pnlbottombar = New RTLPanel
         Me.pnlMain = New RTLPanel
-        Me.UltraGridUnit = New RTLGrid
+        Me.UltraGridUnit = New Xml_Editor.RTLGrid
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.pnlTop.SuspendLayout()
         Me.pnlMain.SuspendLayout()
@@ -208,7 +208,7 @@ Partial Class frmDT_Unit
     Friend WithEvents pnlTop As RTLPanel
     Friend WithEvents pnlbottombar As RTLPanel
     Friend WithEvents pnlMain As RTLPanel
-    Friend WithEvents UltraGridUnit As RTLGrid
+    Friend WithEvents UltraGridUnit As Xml_Editor.RTLGrid
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
 
 End Class

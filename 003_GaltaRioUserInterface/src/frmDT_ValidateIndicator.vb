@@ -4,7 +4,7 @@ Imports ADODB
 
 Public Class frmDT_ValidateIndicator
 
-	Private moDA_Queries As New Queries
+	Private moDA_Queries As New DI5_DAQuery.Queries
 	Private msTablePrefix As String
 	Private msLngCode As String
 	Private mSqlString As String

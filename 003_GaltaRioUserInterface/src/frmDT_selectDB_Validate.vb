@@ -46,9 +46,9 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
         ' applied on load.
         RdDatabase.Checked = True
         If RdDatabase.Checked Then
-            GetMRU(MRU_KEY.MRU_DATABASE, cmbFile)
+            GetMRU(MRU_KEY.MRU_DATABASES, cmbFile)
         Else
-            GetMRU(MRU_KEY.MRU_TPL, cmbFile)
+            GetMRU(MRU_KEY.MRU_TEMPLATES, cmbFile)
         End If
     End Sub
 
@@ -155,10 +155,10 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
 
         If Rdtemplate.Checked Then
             DI5_SelectionList1.diprop_Extension = ".tpl"
-            SetMRU(MRU_KEY.MRU_TPL, cmbFile.Text, cmbFile, False)
+            SetMRU(MRU_KEY.MRU_TEMPLATES, cmbFile.Text, cmbFile, False)
         ElseIf RdDatabase.Checked Then
             DI5_SelectionList1.diprop_Extension = ".mdb"
-            SetMRU(MRU_KEY.MRU_DATABASE, cmbFile.Text, cmbFile, False)
+            SetMRU(MRU_KEY.MRU_DATABASES, cmbFile.Text, cmbFile, False)
         Else
             Exit Sub
         End If
@@ -175,7 +175,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
         gbIMP_SelectedDatabase = True
         DI5_SelectionList1.diprop_Extension = ".mdb"
         Try
-            GetMRU(MRU_KEY.MRU_DATABASE, cmbFile)
+            GetMRU(MRU_KEY.MRU_DATABASES, cmbFile)
             DI5_SelectionList1.diprop_Address = cmbFile.Text
         Catch ex As Exception
             ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)
@@ -186,7 +186,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
         gbIMP_SelectedDatabase = False
         DI5_SelectionList1.diprop_Extension = ".tpl"
         Try
-            GetMRU(MRU_KEY.MRU_TPL, cmbFile)
+            GetMRU(MRU_KEY.MRU_TEMPLATES, cmbFile)
             DI5_SelectionList1.diprop_Address = cmbFile.Text
         Catch ex As Exception
             ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)
@@ -198,9 +198,9 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
         oFldrBrwse.SelectedPath = GetDefaultFolders(DefaultFolders.DATABASE, gfrmMain.savetplFile.InitialDirectory)
         If oFldrBrwse.ShowDialog() = DialogResult.OK Then
             If RdDatabase.Checked Then
-                SetMRU(MRU_KEY.MRU_DATABASE, oFldrBrwse.SelectedPath, cmbFile, True)
+                SetMRU(MRU_KEY.MRU_DATABASES, oFldrBrwse.SelectedPath, cmbFile, True)
             Else
-                SetMRU(MRU_KEY.MRU_TPL, oFldrBrwse.SelectedPath, cmbFile, True)
+                SetMRU(MRU_KEY.MRU_TEMPLATES, oFldrBrwse.SelectedPath, cmbFile, True)
             End If
             ' Assumes SetMRU leaves at least one item in the list.
             cmbFile.Text = cmbFile.Items(0)
@@ -214,13 +214,13 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
     End Sub
 
     ''' <summary>
-    ''' A double-clicked entry is kept only if it passes IsDevInfo5Database; otherwise both the
+    ''' A double-clicked entry is kept only if it passes IsGaltaRio5Database; otherwise both the
     ''' selection and the path are cleared.
     ''' </summary>
     Private Sub DI5_SelectionList1_DoubleClickAVL() Handles DI5_SelectionList1.DoubleClickAVL
         If DI5_SelectionList1.diprop_GetSelectedItems <> "" Then
             gsVLD_TemplateFile = cmbFile.Text + "\" + DI5_SelectionList1.diprop_GetSelectedItems
-            If IsDevInfo5Database(gsVLD_TemplateFile) = False Then
+            If IsGaltaRio5Database(gsVLD_TemplateFile) = False Then
                 DI5_SelectionList1.diprop_ClearSelectedItems = True
                 gsVLD_TemplateFile = ""
                 ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)

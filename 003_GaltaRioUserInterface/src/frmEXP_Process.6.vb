@@ -18,7 +18,7 @@ Partial Public Class frmEXP_Process
         Dim intCntr1 As Integer
         Dim icRow As DataRow
         Dim icRows() As DataRow
-        Dim oQueries As Queries
+        Dim oQueries As DI5_DAQuery.Queries
         Dim oConDB As DataBase
         Dim datRdr As OleDbDataReader
         Dim dvICInfo As DataView
@@ -46,7 +46,7 @@ Partial Public Class frmEXP_Process
         CurLanguage = AppGeneral.goUserSelection_EXP.DefaultLanguage
         CurLanguage = CurLanguage.Substring(1)
         oConDB = New DataBase(DBServerType.MsAccess, AppGeneral.goUserSelection_EXP.DbName, "<database-password>", "", "")
-        oQueries = New Queries()
+        oQueries = New DI5_DAQuery.Queries()
         oQueries.TablePrefix = ActualPrefix : oQueries.Language = CurLanguage
         datRdr = CType(oConDB.ExecuteReader(oQueries.Get_IC_Info_Type(eICType, "", ""), CommandBehavior.Default), OleDbDataReader)
         While datRdr.Read()

@@ -54,9 +54,9 @@ Public Class frmEXP_SelectDB
         Rdtemplate_Click(Nothing, Nothing)
         ' Template was just checked, so this takes the template branch.
         If RdDatabase.Checked Then
-            GetMRU(MRU_KEY.EXPORT_DATABASE, cmbFilePath)
+            GetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath)
         Else
-            GetMRU(MRU_KEY.EXPORT_TEMPLATE, cmbFilePath)
+            GetMRU(MRU_KEY.MRU_TEMPLATES, cmbFilePath)
         End If
 
         setselection()
@@ -144,9 +144,9 @@ Public Class frmEXP_SelectDB
             DI5_SelectionList.diprop_Address = cmbFilePath.Text
             mFilePath = cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
             If RdDatabase.Checked = True Then
-                SetMRU(MRU_KEY.EXPORT_DATABASE, cmbFilePath.Text, cmbFilePath, False)
+                SetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath.Text, cmbFilePath, False)
             ElseIf Rdtemplate.Checked = True Then
-                SetMRU(MRU_KEY.EXPORT_TEMPLATE, cmbFilePath.Text, cmbFilePath, False)
+                SetMRU(MRU_KEY.MRU_TEMPLATES, cmbFilePath.Text, cmbFilePath, False)
             End If
         Catch ex As Exception
             Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
@@ -162,9 +162,9 @@ Public Class frmEXP_SelectDB
             If .ShowDialog = DialogResult.OK Then
 
                 If RdDatabase.Checked = True Then
-                    SetMRU(MRU_KEY.EXPORT_DATABASE, .SelectedPath, cmbFilePath, True)
+                    SetMRU(MRU_KEY.MRU_DATABASES, .SelectedPath, cmbFilePath, True)
                 Else
-                    SetMRU(MRU_KEY.EXPORT_TEMPLATE, .SelectedPath, cmbFilePath, True)
+                    SetMRU(MRU_KEY.MRU_TEMPLATES, .SelectedPath, cmbFilePath, True)
                 End If
                 Try
                     ' Lists whatever folder the combo shows after the MRU update.
@@ -196,11 +196,11 @@ Public Class frmEXP_SelectDB
     Private Sub Rdtemplate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Rdtemplate.Click, RdDatabase.Click
         If Rdtemplate.Checked Then
             AppGeneral.gbEXP_SelectedDatabase = False
-            GetMRU(MRU_KEY.EXPORT_TEMPLATE, cmbFilePath)
+            GetMRU(MRU_KEY.MRU_TEMPLATES, cmbFilePath)
             DI5_SelectionList.diprop_Extension = ".tpl"
         ElseIf RdDatabase.Checked Then
             AppGeneral.gbEXP_SelectedDatabase = True
-            GetMRU(MRU_KEY.EXPORT_DATABASE, cmbFilePath)
+            GetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath)
             DI5_SelectionList.diprop_Extension = ".mdb"
         End If
         ' Any mode change marks the export process as started again.
@@ -286,7 +286,7 @@ Public Class frmEXP_SelectDB
         gsExp_Filename = Path.GetFileName(sDatabaseName)
         ' Only files that pass the DevInfo 5 check are opened. Others show a message and clear the
         ' selection.
-        If AppGeneral2.IsDevInfo5Database(sDatabaseName) Then
+        If AppGeneral2.IsGaltaRio5Database(sDatabaseName) Then
             ChangeDatabase(DE_Module.DBLocation.offline, Trim(sDatabaseName))
         Else
             Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
@@ -297,7 +297,7 @@ Public Class frmEXP_SelectDB
     End Function
 
     Private Sub ChangeDatabase(ByVal eLocation As DE_Module.DBLocation, ByVal sDBName As String)
-        Dim UserSel As Devinfo.Userinterface.Queries.UserSelections = goUserSelection_EXP
+        Dim UserSel As GaltaRio.UserInterface.Queries.UserSelections = goUserSelection_EXP
         Dim oDB As DI5_DB.DataBase
         Dim queries As Object
 

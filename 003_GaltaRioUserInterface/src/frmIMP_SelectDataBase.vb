@@ -78,10 +78,10 @@ Public Class frmIMP_SelectDataBase
       DI5_SelectionList1.diprop_MultiSelect = False
       If Rdtemplate.Checked Then
         DI5_SelectionList1.diprop_Extension = ".tpl"
-        AppGeneral2.GetMRU(AppGeneral2.MRU_KEY.MRU_IMPORT_TEMPLATE, cmbFile)
+        AppGeneral2.GetMRU(AppGeneral2.MRU_KEY.MRU_TEMPLATES, cmbFile)
       ElseIf RdDatabase.Checked Then
         DI5_SelectionList1.diprop_Extension = ".mdb"
-        AppGeneral2.GetMRU(AppGeneral2.MRU_KEY.MRU_IMPORT_MDB, cmbFile)
+        AppGeneral2.GetMRU(AppGeneral2.MRU_KEY.MRU_DATABASES, cmbFile)
       End If
 
       AppGeneral.disableAllToolBarButtons(DI5_ToolBar1)
@@ -100,10 +100,10 @@ Public Class frmIMP_SelectDataBase
       mFilePath = ""
       If Rdtemplate.Checked Then
         DI5_SelectionList1.diprop_Extension = ".tpl"
-        AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.MRU_IMPORT_TEMPLATE, cmbFile.Text, cmbFile, False)
+        AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.MRU_TEMPLATES, cmbFile.Text, cmbFile, False)
       ElseIf RdDatabase.Checked Then
         DI5_SelectionList1.diprop_Extension = ".mdb"
-        AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.MRU_IMPORT_MDB, cmbFile.Text, cmbFile, False)
+        AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.MRU_DATABASES, cmbFile.Text, cmbFile, False)
       Else
         Exit Sub
       End If
@@ -117,14 +117,14 @@ Public Class frmIMP_SelectDataBase
     End Sub
 
     Private Sub RdDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RdDatabase.Click
-      AppGeneral2.GetMRU(AppGeneral2.MRU_KEY.MRU_IMPORT_MDB, cmbFile)
+      AppGeneral2.GetMRU(AppGeneral2.MRU_KEY.MRU_DATABASES, cmbFile)
       AppGeneral.gbIMP_SelectedDatabase = True
       DI5_SelectionList1.diprop_Extension = ".mdb"
       DI5_SelectionList1.diprop_Address = cmbFile.Text
     End Sub
 
     Private Sub RdTemplate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Rdtemplate.Click
-      AppGeneral2.GetMRU(AppGeneral2.MRU_KEY.MRU_IMPORT_TEMPLATE, cmbFile)
+      AppGeneral2.GetMRU(AppGeneral2.MRU_KEY.MRU_TEMPLATES, cmbFile)
       AppGeneral.gbIMP_SelectedDatabase = False
       DI5_SelectionList1.diprop_Extension = ".tpl"
       DI5_SelectionList1.diprop_Address = cmbFile.Text
@@ -132,14 +132,14 @@ Public Class frmIMP_SelectDataBase
 
     ''' <summary>
     ''' A new selection drops the open target connection, so the next move forward imports again. A
-    ''' file that fails IsDevInfo5Database is deselected and gsIMP_Path is cleared.
+    ''' file that fails IsGaltaRio5Database is deselected and gsIMP_Path is cleared.
     ''' </summary>
     Private Sub DI5_SelectionList1_DoubleClickAVL() Handles DI5_SelectionList1.DoubleClickAVL
       Removeconnection()
       AppGeneral.gbIMP_Process = True
       AppGeneral.gbIMP_ChangeSelectionFile = False
       AppGeneral.gsIMP_Path = cmbFile.Text & "/" & DI5_SelectionList1.diprop_GetSelectedItems
-      If AppGeneral2.IsDevInfo5Database(AppGeneral.gsIMP_Path) = False Then
+      If AppGeneral2.IsGaltaRio5Database(AppGeneral.gsIMP_Path) = False Then
         AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         DI5_SelectionList1.diprop_ClearSelectedItems = True
         AppGeneral.gsIMP_Path = ""
@@ -216,10 +216,10 @@ Public Class frmIMP_SelectDataBase
         If (.ShowDialog() = DialogResult.OK) Then
           If Rdtemplate.Checked Then
             DI5_SelectionList1.diprop_Extension = ".tpl"
-            AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.MRU_IMPORT_TEMPLATE, .SelectedPath, cmbFile, True)
+            AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.MRU_TEMPLATES, .SelectedPath, cmbFile, True)
           ElseIf RdDatabase.Checked Then
             DI5_SelectionList1.diprop_Extension = ".mdb"
-            AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.MRU_IMPORT_MDB, .SelectedPath, cmbFile, True)
+            AppGeneral2.SetMRU(AppGeneral2.MRU_KEY.MRU_DATABASES, .SelectedPath, cmbFile, True)
           End If
 
           DI5_SelectionList1.diprop_Address = cmbFile.Text

@@ -50,12 +50,12 @@ Public Class frmIMP_SelectFile
         If RdSpreadsheet.Checked = True Then
             DI5_SelectionList1.diprop_SetTextFormat = "Data_"
             DI5_SelectionList1.diprop_Extension = ".xls"
-            Call GetMRU(MRU_KEY.MRU_Imp_xls, cmbFile)
+            Call GetMRU(MRU_KEY.MRU_SPREADSHEETS, cmbFile)
             gbExcelorMDB = False
         ElseIf RdDatabase.Checked = True Then
             DI5_SelectionList1.diprop_SetTextFormat = "mdb"
             DI5_SelectionList1.diprop_Extension = ".mdb"
-            Call GetMRU(MRU_KEY.MRU_Imp_mdb, cmbFile)
+            Call GetMRU(MRU_KEY.MRU_DATABASES, cmbFile)
             gbExcelorMDB = True
             gbXmlFile = False
         End If
@@ -71,12 +71,12 @@ Public Class frmIMP_SelectFile
                 DI5_SelectionList1.diprop_SetTextFormat = "Data_"
                 DI5_SelectionList1.diprop_Extension = ".xls"
                 gbExcelorMDB = False
-                Call SetMRU(MRU_KEY.MRU_Imp_xls, cmbFile.Text, cmbFile, False)
+                Call SetMRU(MRU_KEY.MRU_SPREADSHEETS, cmbFile.Text, cmbFile, False)
             ElseIf RdDatabase.Checked = True Then
                 DI5_SelectionList1.diprop_SetTextFormat = "mdb"
                 DI5_SelectionList1.diprop_Extension = ".mdb"
                 gbExcelorMDB = True
-                Call SetMRU(MRU_KEY.MRU_Imp_mdb, cmbFile.Text, cmbFile, False)
+                Call SetMRU(MRU_KEY.MRU_DATABASES, cmbFile.Text, cmbFile, False)
             End If
         Catch e1 As Exception
             ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
@@ -135,7 +135,7 @@ Public Class frmIMP_SelectFile
         ' True.
         If RdDatabase.Checked Then
             For ipos = 0 To s.Length - 1
-                If IsDevInfo5Database(s(ipos)) = False Then
+                If IsGaltaRio5Database(s(ipos)) = False Then
                     ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     DI5_SelectionList1.diprop_ClearSelectedItems = True
                     gsExcelfilePath = ""
@@ -170,12 +170,12 @@ Public Class frmIMP_SelectFile
                 If RdSpreadsheet.Checked = True Then
                     DI5_SelectionList1.diprop_SetTextFormat = "Data_"
                     DI5_SelectionList1.diprop_Extension = ".xls"
-                    Call SetMRU(MRU_KEY.MRU_Imp_xls, .SelectedPath, cmbFile, True)
+                    Call SetMRU(MRU_KEY.MRU_SPREADSHEETS, .SelectedPath, cmbFile, True)
                     gbExcelorMDB = False
                 ElseIf RdDatabase.Checked = True Then
                     DI5_SelectionList1.diprop_SetTextFormat = "mdb"
                     DI5_SelectionList1.diprop_Extension = ".mdb"
-                    Call SetMRU(MRU_KEY.MRU_Imp_mdb, .SelectedPath, cmbFile, True)
+                    Call SetMRU(MRU_KEY.MRU_DATABASES, .SelectedPath, cmbFile, True)
                     gbExcelorMDB = True
                     gbXmlFile = False
                 End If
@@ -197,7 +197,7 @@ Public Class frmIMP_SelectFile
         DI5_SelectionList1.diprop_Extension = ".mdb"
         ' The combo is reloaded with the database folder history before its text is used as the
         ' list address.
-        Call GetMRU(MRU_KEY.MRU_Imp_mdb, cmbFile)
+        Call GetMRU(MRU_KEY.MRU_DATABASES, cmbFile)
         DI5_SelectionList1.diprop_Address = cmbFile.Text
     End Sub
 
@@ -207,7 +207,7 @@ Public Class frmIMP_SelectFile
         gbXmlFile = False
         DI5_SelectionList1.diprop_SetTextFormat = "Data_"
         DI5_SelectionList1.diprop_Extension = ".xls"
-        Call GetMRU(MRU_KEY.MRU_Imp_xls, cmbFile)
+        Call GetMRU(MRU_KEY.MRU_SPREADSHEETS, cmbFile)
         DI5_SelectionList1.diprop_Address = cmbFile.Text
     End Sub
 

@@ -198,7 +198,7 @@ Public Class frmIMP_Process
                     If Not AppGeneral.goIMP_QueriesSource Is Nothing Then
                         AppGeneral.goIMP_QueriesSource = Nothing
                     End If
-                    AppGeneral.goIMP_QueriesSource = New Queries()
+                    AppGeneral.goIMP_QueriesSource = New DI5_DAQuery.Queries()
                     sSrcDBName = sArr(iCounter)
                     lstFile.Items.Add(sSrcDBName)
                     lstFile.Refresh()
@@ -424,9 +424,9 @@ Public Class frmIMP_Process
             Dim tmpQuery As String
             If AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.Check_Existance(sIUSid, sTimeId, sAreaID, sSourceId)).Tables(0).Rows.Count > 0 Then
                 oDT_row = AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.Check_Existance(sIUSid, sTimeId, sAreaID, sSourceId)).Tables(0).Rows(0)
-                tmpQuery = AppGeneral.goIMP_QueriesTarget.Save_Data(Queries.QueryType.Update, sIUSid, sTimeId, sAreaID, sSourceId, sData, "", "", CStr(IIf(IsDBNull(sDenominator), "", sDenominator)), CInt(sFootnote), CStr(oDT_row(0)))
+                tmpQuery = AppGeneral.goIMP_QueriesTarget.Save_Data(DI5_DAQuery.Queries.QueryType.Update, sIUSid, sTimeId, sAreaID, sSourceId, sData, "", "", CStr(IIf(IsDBNull(sDenominator), "", sDenominator)), CInt(sFootnote), CStr(oDT_row(0)))
             Else
-                tmpQuery = AppGeneral.goIMP_QueriesTarget.Save_Data(Queries.QueryType.Insert, sIUSid, sTimeId, sAreaID, sSourceId, sData, "", "", CStr(IIf(IsDBNull(sDenominator), "", sDenominator)), CInt(sFootnote), "")
+                tmpQuery = AppGeneral.goIMP_QueriesTarget.Save_Data(DI5_DAQuery.Queries.QueryType.Insert, sIUSid, sTimeId, sAreaID, sSourceId, sData, "", "", CStr(IIf(IsDBNull(sDenominator), "", sDenominator)), CInt(sFootnote), "")
             End If
             AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(tmpQuery)
         Catch ex As System.Exception
@@ -457,7 +457,7 @@ Public Class frmIMP_Process
 
     End Sub
 
-    Private Sub ImpNotes(ByVal sSrcDB As String, ByVal sSrcDB_Prefix As String, ByRef oDT_DB As DataBase, ByRef oDA_Queries As Queries)
+    Private Sub ImpNotes(ByVal sSrcDB As String, ByVal sSrcDB_Prefix As String, ByRef oDT_DB As DataBase, ByRef oDA_Queries As DI5_DAQuery.Queries)
         Dim TRGLngCode As String = ""
         Dim TRGSrcLangCode As String = ""
         Dim bAlreadyExistsNotesDataTbl As Boolean = False
@@ -618,7 +618,7 @@ Public Class frmIMP_Process
     ''' Creates target notes data and profile tables, then notes and notes classification tables for
     ''' each target language present in the source, and removes unmatched notes.
     ''' </summary>
-    Private Sub CreateNotesTableForAllLngs(ByVal sSrcDB As String, ByVal sTRGTblPrefix As String, ByVal sSrcDB_Prefix As String, ByRef oDT_DB As DataBase, ByRef oDA_Queries As Queries)
+    Private Sub CreateNotesTableForAllLngs(ByVal sSrcDB As String, ByVal sTRGTblPrefix As String, ByVal sSrcDB_Prefix As String, ByRef oDT_DB As DataBase, ByRef oDA_Queries As DI5_DAQuery.Queries)
         Dim oDv As DataView
         Dim sLngCode As String = ""
         Try
@@ -716,7 +716,7 @@ Public Class frmIMP_Process
     ''' Probes the source Notes table for its first listed language with COUNT(*). A missing table
     ''' throws and gives False. When the source lists no languages, the result stays True.
     ''' </summary>
-    Function IsNotesTblExists(ByRef oDT_DB As DataBase, ByRef oDA_Queries As Queries) As Boolean
+    Function IsNotesTblExists(ByRef oDT_DB As DataBase, ByRef oDA_Queries As DI5_DAQuery.Queries) As Boolean
         Dim _isExists As Boolean = False
         Dim oObj As Object
         Dim sNotesTbl As String = ""
@@ -761,7 +761,7 @@ Public Class frmIMP_Process
         Dim sTblPrefix As String = ""
 
         Try
-            Dim oDA_Queries As New Queries
+            Dim oDA_Queries As New DI5_DAQuery.Queries
             sTblPrefix = oDT_DB.ExecuteScalar(oDA_Queries.Import_Prefix()) & "_"
             oDV_OtherLngs = oDT_DB.ExtractDataView(oDA_Queries.GetDefaultLanguages(Convert.ToString(sTblPrefix), False))
             If oDV_OtherLngs.Count > 0 Then
@@ -795,7 +795,7 @@ Public Class frmIMP_Process
     ''' For each target language present in the source, this ensures the assistant tables exist,
     ''' copies the eBook and merges topics and assistant rows by topic name.
     ''' </summary>
-    Private Sub ImportAssistant(ByRef oDT_DB As DataBase, ByRef oDA_Queries As Queries)
+    Private Sub ImportAssistant(ByRef oDT_DB As DataBase, ByRef oDA_Queries As DI5_DAQuery.Queries)
         Dim oDV_OtherLngs As DataView
 
         Dim AssistntNid As String = "Assistant_Nid"
@@ -993,13 +993,13 @@ Public Class frmIMP_Process
         sGID = "'" & Replace(sGID, "'", "''") & "'"
         Select Case eQueryType
             Case meQueryType.Indicator
-                sSQL = AppGeneral.goIMP_QueriesTarget.Get_IndicatorInfo_Ids(sGID, Queries.IDType.GId, "", False)
+                sSQL = AppGeneral.goIMP_QueriesTarget.Get_IndicatorInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GId, "", False)
                 sFieldName = "Indicator_NID"
             Case meQueryType.Unit
-                sSQL = AppGeneral.goIMP_QueriesTarget.Get_UnitInfo_IDs(sGID, Queries.IDType.GId)
+                sSQL = AppGeneral.goIMP_QueriesTarget.Get_UnitInfo_IDs(sGID, DI5_DAQuery.Queries.IDType.GId)
                 sFieldName = "Unit_NID"
             Case meQueryType.Subgroup_val
-                sSQL = AppGeneral.goIMP_QueriesTarget.Get_SubgroupValInfo_Ids(sGID, Queries.IDType.GId)
+                sSQL = AppGeneral.goIMP_QueriesTarget.Get_SubgroupValInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GId)
                 sFieldName = "Subgroup_Val_NID"
         End Select
 
@@ -1023,7 +1023,7 @@ Public Class frmIMP_Process
     ''' <summary>
     ''' Replaces the target eBook for this language with the first eBook row of the source.
     ''' </summary>
-    Private Sub ImportEBook(ByRef oDT_DB As DataBase, ByRef oDA_Queries As Queries, ByVal sLngCode As String)
+    Private Sub ImportEBook(ByRef oDT_DB As DataBase, ByRef oDA_Queries As DI5_DAQuery.Queries, ByVal sLngCode As String)
         Dim sTargetImportdata As String = ""
         Dim sTargetTable As String = ""
         Dim sSourceTable As String = ""

@@ -297,7 +297,7 @@ Public Class frmMDO_Select
         ' file replaces the previous copy.
         gMD_TempDatabasePath = gsFldrTemp + "\MD_Temp.tpl"
 
-        If Not AppGeneral2.IsDevInfo5Database(gMD_SrcDatabasePath) Then
+        If Not AppGeneral2.IsGaltaRio5Database(gMD_SrcDatabasePath) Then
             ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
             Return False
         End If

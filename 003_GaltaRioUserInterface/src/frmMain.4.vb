@@ -448,7 +448,7 @@ Partial Public Class frmMain
 
 
             ' None means the map module is not open yet, so it is simply started.
-            If leCurMapType = MapLink.None Then
+            If leCurMapType = MapLink.NoneType Then
                 gbMAP_AppSaved = True
                 RunThisApplication("MAP")
             Else

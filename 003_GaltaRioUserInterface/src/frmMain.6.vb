@@ -551,9 +551,9 @@ Partial Public Class frmMain
         ' A new template has no file location yet. The location returned by the save becomes
         ' gsDTOpenFileLoc, so later saves go to that file.
         If AppGeneral.gsCurrentDT_Operation = "NEW" Then
-          AppGeneral.gsDTOpenFileLoc = AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File)
+          AppGeneral.gsDTOpenFileLoc = AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File, "", ".tpl")
         Else
-          AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File, AppGeneral.gsDTOpenFileLoc)
+          AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File, AppGeneral.gsDTOpenFileLoc, ".tpl")
         End If
 
       ElseIf sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Or _

@@ -369,7 +369,7 @@ Partial Public Class frmMain
         System.Threading.Thread.Sleep(1000)
 
         'Check for this before invoking the exe
-        If Not File.Exists(gsFldrExchange & "\" & CType(sender, LinkLabel).Name) Then
+        If Not File.Exists(gsFldrExchange & CType(sender, LinkLabel).Name) Then
             Exit Sub
         End If
         Dim oProcess As New System.Diagnostics.Process()

@@ -115,7 +115,7 @@ Partial Public Class frmMap_Area
 
 
         'Get Area Level for current level
-        oDv = goMap_DB.ExtractDataView(moQueries.Get_AreaInfo_IDs("'" & AppGeneral2.RemoveQuotes(sAreaID) & "'", Queries.IDType.NotApplicable, False))
+        oDv = goMap_DB.ExtractDataView(moQueries.Get_AreaInfo_IDs("'" & AppGeneral2.RemoveQuotes(sAreaID) & "'", DI5_DAQuery.Queries.IDType.NotApplicable, False))
         If oDv.Count = 0 Then
             If sAreaID.Trim <> vbNullString Then
                 Try
@@ -125,7 +125,7 @@ Partial Public Class frmMap_Area
                     End If
                     ' The parent comes from the selected tree node's Tag, so a node must be
                     ' selected; the new area sits one level below the parent.
-                    goMap_DB.ExecuteNonQuery(moQueries.DB_InsertUpdate_Area(Queries.QueryType.Insert, -1, CInt(tvArea.SelectedNode.Tag), AppGeneral2.RemoveQuotes(sAreaID), AppGeneral2.RemoveQuotes(sAreaName), AppGeneral2.GetGUID(), miParentLevel + 1, AppGeneral2.RemoveQuotes(sShpFileName), "", False, ""))
+                    goMap_DB.ExecuteNonQuery(moQueries.DB_InsertUpdate_Area(DI5_DAQuery.Queries.QueryType.Insert, -1, CInt(tvArea.SelectedNode.Tag), AppGeneral2.RemoveQuotes(sAreaID), AppGeneral2.RemoveQuotes(sAreaName), AppGeneral2.GetGUID(), miParentLevel + 1, AppGeneral2.RemoveQuotes(sShpFileName), "", False, ""))
                     ' This must follow the insert directly, since @@IDENTITY gives the last
                     ' identity generated on the connection.
                     iAreaNId = CInt(goMap_DB.ExecuteScalar("SELECT @@IDENTITY"))
@@ -170,7 +170,7 @@ Partial Public Class frmMap_Area
                            ByVal bFeatureLayer As Boolean, _
                            ByVal iFeatureTypeNId As Integer)
         Dim bFound As Boolean
-        Dim oDv As DataView = goMap_DB.ExtractDataView(moQueries.Get_AreaMapInfo_IDs(CStr(iAreaNId), Queries.IDType.AreaNId, ""))
+        Dim oDv As DataView = goMap_DB.ExtractDataView(moQueries.Get_AreaMapInfo_IDs(CStr(iAreaNId), DI5_DAQuery.Queries.IDType.AreaNId, ""))
 
         If Not IsNothing(oDv) Then
             If oDv.Count <> 0 Then

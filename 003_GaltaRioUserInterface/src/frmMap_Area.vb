@@ -17,7 +17,7 @@ Partial Public Class frmMap_Area
     ''' </summary>
     Private WithEvents mFrmFindAndReplace As New frmFindAndReplace
     Private WithEvents mDataTable As DataTable
-    Private mugc As RTLGrid
+    Private mugc As Xml_Editor.RTLGrid
     Private mfindTxtIndex As Integer
     Private msArea As String
     Private msAreaId As String
@@ -123,7 +123,7 @@ Partial Public Class frmMap_Area
     Friend WithEvents lblEndDate As System.Windows.Forms.Label
     Friend WithEvents chkSplit As System.Windows.Forms.CheckBox
     Friend WithEvents cmdShapeBrowse As System.Windows.Forms.Button
-    Friend WithEvents ugMapFile As RTLGrid
+    Friend WithEvents ugMapFile As Xml_Editor.RTLGrid
 	Friend WithEvents tpMap As RTLTabPage
     Friend WithEvents tpName As RTLTabPage
     Friend WithEvents FileOpenDlg As System.Windows.Forms.OpenFileDialog
@@ -135,6 +135,6 @@ Partial Public Class frmMap_Area
     Friend WithEvents picMap As System.Windows.Forms.PictureBox
     Friend WithEvents DI5_ToolBar2 As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents TabPage2 As RTLTabPage
-    Friend WithEvents ugMapArea As RTLGrid
+    Friend WithEvents ugMapArea As Xml_Editor.RTLGrid
 #End Region
 End Class

@@ -37,7 +37,7 @@ Public Class frmMap_Select
         ' The MRU folder list is loaded only while no source database is chosen, so returning to
         ' this step keeps the current folder.
         If gsMap_SrcDatabasePath Is Nothing OrElse gsMap_SrcDatabasePath = "" Then
-            Call GetMRU(MRU_KEY.PathTemplate, cmbFilePath)
+            Call GetMRU(MRU_KEY.MRU_TEMPLATES, cmbFilePath)
         End If
 
         SetDEToolBar(DI5_ToolBar1)
@@ -54,7 +54,7 @@ Public Class frmMap_Select
         ' Cleared first so an empty path or an exception leaves no stale file path behind.
         mFilePath = ""
         Try
-            SetMRU(MRU_KEY.PathTemplate, cmbFilePath.Text, cmbFilePath, False)
+            SetMRU(MRU_KEY.MRU_TEMPLATES, cmbFilePath.Text, cmbFilePath, False)
             If cmbFilePath.Text <> "" Then
                 Me.DI5_SelectionList.diprop_Address = cmbFilePath.Text
                 mFilePath = cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
@@ -66,7 +66,7 @@ Public Class frmMap_Select
         With FolderBrowserDialog
             .SelectedPath = GetDefaultFolders(DefaultFolders.DATABASE, gfrmMain.savetplFile.InitialDirectory)
             If .ShowDialog() = DialogResult.OK Then
-                SetMRU(MRU_KEY.PathTemplate, .SelectedPath, cmbFilePath, True)
+                SetMRU(MRU_KEY.MRU_TEMPLATES, .SelectedPath, cmbFilePath, True)
                 Me.DI5_SelectionList.diprop_Address = cmbFilePath.Text
             End If
         End With
@@ -188,7 +188,7 @@ Public Class frmMap_Select
         gsMap_TempDatabasePath = gsFldrTemp & "\Map_Temp.tpl"
 
         'Check if selected file is of proper database type -DIV5.0
-        If IsDevInfo5Database(gsMap_SrcDatabasePath) = False Then
+        If IsGaltaRio5Database(gsMap_SrcDatabasePath) = False Then
             ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.Question, Msg_ButtonType.OK, True, Nothing)
             Return False
         End If

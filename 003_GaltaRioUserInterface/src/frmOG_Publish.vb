@@ -72,9 +72,9 @@ Public Class frmOG_Publish
 
   Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
     Dim oResult As DI5_MessageBox.frmMessage.Msg_Buttons
-    oResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, AppGeneral.DI_MessageIcon.Icon_Question, AppGeneral.DI_MessageButton.Button_YesNo, True, Nothing)
+    oResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-    If oResult = AppGeneral.DI_MessageBoxResult.Result_Yes Then
+    If oResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
       ' The flag is set before the tab is removed, so any Activated raised meanwhile exits early.
       mbClosing = True
       'Added following lines to dispose
@@ -97,7 +97,7 @@ Public Class frmOG_Publish
       AppGeneral.goOnlineGallery.Dispose()
       AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
     Catch ex As Exception
-      AppGeneral.ShowMsg(AppGeneral.MessageStrings.APPLICATION_ERROR, AppGeneral.DI_MessageIcon.Icon_Error, AppGeneral.DI_MessageButton.Button_OK, True, Nothing)
+      AppGeneral.ShowMsg(AppGeneral.MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
     End Try
   End Sub
 

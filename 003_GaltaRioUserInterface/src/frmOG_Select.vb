@@ -111,7 +111,7 @@ Partial Public Class frmOG_Select
             .SelectedPath = cmbFilePath.Text
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 mbClosing = True
-                SetMRU(MRU_KEY.DefFileOpenPath, .SelectedPath, cmbFilePath, True)
+                SetMRU(MRU_KEY.MRU_PRESENTATIONS, .SelectedPath, cmbFilePath, True)
                 mbClosing = False
             End If
         End With
@@ -160,7 +160,7 @@ Partial Public Class frmOG_Select
 
         ' GetMRU fills the combo, and the guard keeps that from being written back through SetMRU.
         mbClosing = True
-        GetMRU(MRU_KEY.DefFileOpenPath, cmbFilePath)
+        GetMRU(MRU_KEY.MRU_PRESENTATIONS, cmbFilePath)
         mbClosing = False
         Try
             Dim sFileName As String
@@ -183,7 +183,7 @@ Partial Public Class frmOG_Select
     Private Sub cmbFilePath_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbFilePath.SelectedIndexChanged
         If mbClosing = False Then
             mbClosing = True
-            SetMRU(MRU_KEY.DefFileOpenPath, cmbFilePath.Text, cmbFilePath, True)
+            SetMRU(MRU_KEY.MRU_PRESENTATIONS, cmbFilePath.Text, cmbFilePath, True)
             mbClosing = False
 
         End If

@@ -82,7 +82,7 @@ Public Class frmREC_SRC_SelectDB
     Private Sub frmDT_Indicator_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         geDBLocation_REC_SRC = DE_Module.DBLocation.offline
         ApplyUserPreferences()
-        GetMRU(MRU_KEY.kMRU_RECODE_SRCFILE, cmbFilePath)
+        GetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath)
         ApplyLanguageSettings()
         Dim DE_Toolbar As DI5_ToolBar.DI5_ToolBar
         DE_Toolbar = DI5_ToolBar1
@@ -112,7 +112,7 @@ Public Class frmREC_SRC_SelectDB
         mFilePath = ""
         Try
             DI5_SelectionList.diprop_Address = cmbFilePath.Text
-            SetMRU(MRU_KEY.kMRU_RECODE_SRCFILE, cmbFilePath.Text, cmbFilePath, False)
+            SetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath.Text, cmbFilePath, False)
             mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
         Catch exp As Exception
             ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
@@ -124,7 +124,7 @@ Public Class frmREC_SRC_SelectDB
         With FolderBrowserDialog
             .SelectedPath = GetDefaultFolders(DefaultFolders.DATABASE, gfrmMain.savetplFile.InitialDirectory)
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                SetMRU(MRU_KEY.kMRU_RECODE_SRCFILE, .SelectedPath, cmbFilePath, True)
+                SetMRU(MRU_KEY.MRU_DATABASES, .SelectedPath, cmbFilePath, True)
                 Try
                     DI5_SelectionList.diprop_Address = cmbFilePath.Text
                 Catch exp As Exception
@@ -135,9 +135,9 @@ Public Class frmREC_SRC_SelectDB
     End Sub
 
     Private Sub DI5_SelectionList_DoubleClickAVL() Handles DI5_SelectionList.DoubleClickAVL
-        ' Only a file that IsDevInfo5Database accepts stays selected. Anything else is cleared, so
+        ' Only a file that IsGaltaRio5Database accepts stays selected. Anything else is cleared, so
         ' Next cannot proceed with it.
-        If IsDevInfo5Database(cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) Then
+        If IsGaltaRio5Database(cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) Then
             Exit Sub
         End If
         DI5_SelectionList.diprop_ClearSelectedItems = True
@@ -165,7 +165,7 @@ Public Class frmREC_SRC_SelectDB
 
     Private Sub ChangeDatabase(ByVal eLocation As DE_Module.DBLocation, ByVal sDBName As String)
 
-        Dim oSelections As Devinfo.Userinterface.Queries.UserSelections
+        Dim oSelections As GaltaRio.UserInterface.Queries.UserSelections
         oSelections = goUserSelection_REC_SRC
         ' Reset before loading so values from a previously chosen dataset are not carried over.
         goUserSelection_REC_SRC.InitializeValues()

@@ -23,7 +23,7 @@ Public Class frmSPT_Options
         uc_DI5_CaptionBar.diprop_RTL = gbRTL
     End Sub
 
-    Dim moDA_SrcQueries As Queries
+    Dim moDA_SrcQueries As DI5_DAQuery.Queries
 
     Dim msTablePrefix As String
     Dim msLngCode As String
@@ -37,7 +37,7 @@ Public Class frmSPT_Options
         ' Cleared before GetMRU fills cmbFile, so any entry it selects differs from the stored
         ' path and is taken as the save folder.
         gsSPT_SaveFldrPath = ""
-        GetMRU(MRU_KEY.DATABASE, cmbFile)
+        GetMRU(MRU_KEY.MRU_DATABASES, cmbFile)
 
     End Sub
 
@@ -155,7 +155,7 @@ Public Class frmSPT_Options
         Try
             If Not gsSPT_SaveFldrPath = cmbFile.Text Then
                 gsSPT_SaveFldrPath = cmbFile.Text
-                SetMRU(MRU_KEY.DATABASE, cmbFile.Text, cmbFile, False)
+                SetMRU(MRU_KEY.MRU_DATABASES, cmbFile.Text, cmbFile, False)
                 gbSPT_StartSplitProcess = True
             End If
         Catch ex As Exception
@@ -169,7 +169,7 @@ Public Class frmSPT_Options
         With gfrmMain.FldrBrwDlg
             .SelectedPath = CStr(GetDefaultFolders(DefaultFolders.DATABASE, gfrmMain.savetplFile.InitialDirectory))
             If .ShowDialog() = DialogResult.OK Then
-                SetMRU(MRU_KEY.DATABASE, .SelectedPath, cmbFile, True)
+                SetMRU(MRU_KEY.MRU_DATABASES, .SelectedPath, cmbFile, True)
                 gbSPT_StartSplitProcess = True
                 Try
                     ' Read back from cmbFile after SetMRU, so the stored path is whatever
@@ -192,7 +192,7 @@ Public Class frmSPT_Options
             msTablePrefix = goUserSelection_SPT.DataPrefix
             msLngCode = goUserSelection_SPT.DefaultLanguage
             goSPT_SrcDB = New DataBase(DBServerType.MsAccess, gsSPT_DbFldrPath, "unitednations2000", "", "")
-            moDA_SrcQueries = New Queries()
+            moDA_SrcQueries = New DI5_DAQuery.Queries()
             ' Drops the last character of the data prefix, e.g. "ab_" becomes "ab". A failure
             ' anywhere in this Try leaves iMaxLevel at 1, so the list still gets one level.
             msTablePrefix = msTablePrefix.Substring(0, msTablePrefix.Length - 1)

@@ -207,7 +207,7 @@ Public Class frmSPT_Process
             goDBConnection_SPT = Nothing
         End If
 
-        DevInfo.DE_Module.geDBLocation = DevInfo.DE_Module.DBLocation.NONE
+        GaltaRio.UserInterface.DE_Module.geDBLocation = GaltaRio.UserInterface.DE_Module.DBLocation.NONE
         If (goDataView_SPT IsNot Nothing) Then
             goDataView_SPT = Nothing
         End If
@@ -232,7 +232,7 @@ Public Class frmSPT_Process
         If gsSPT_SelectedValues.Length > 1 Then
             Dim sSepArateByField As String = ""
 
-            sSepArateByField = DevInfo.DE_Module.MakeValidFileName(System.IO.Path.GetFileNameWithoutExtension(gsSPT_LastselectedPath)) & "_"
+            sSepArateByField = GaltaRio.UserInterface.DE_Module.MakeValidFileName(System.IO.Path.GetFileNameWithoutExtension(gsSPT_LastselectedPath)) & "_"
 
             '--split the selection 
             arrExcelFile = Split(gsSPT_SelectedValues, "{[~]}")
@@ -250,7 +250,7 @@ Public Class frmSPT_Process
                 Next
 
                 Try
-                    sNewDBfileName = DevInfo.DE_Module.MakeValidFileName(arrExcelFile(0)) & ".mdb"
+                    sNewDBfileName = GaltaRio.UserInterface.DE_Module.MakeValidFileName(arrExcelFile(0)) & ".mdb"
                     ' The combined file is named after the source database name plus the last
                     ' selected tab.
                     sNewDBfileName = sSepArateByField & gsSPT_lastTabSelected & ".mdb"
@@ -282,9 +282,9 @@ Public Class frmSPT_Process
                 For index = 0 To arrExcelFile.Length - 1
                     Try
                         If index = 0 Then
-                            sNewDBfileName = DevInfo.DE_Module.MakeValidFileName(arrExcelFile(index)) & ".mdb"
+                            sNewDBfileName = GaltaRio.UserInterface.DE_Module.MakeValidFileName(arrExcelFile(index)) & ".mdb"
                         Else
-                            sNewDBfileName = DevInfo.DE_Module.MakeValidFileName(arrExcelFile(index)) & ".mdb"
+                            sNewDBfileName = GaltaRio.UserInterface.DE_Module.MakeValidFileName(arrExcelFile(index)) & ".mdb"
                         End If
                         sNewDBfileName = sSepArateByField & sNewDBfileName
                         If sNewDBfileName.Length > 245 Then
@@ -344,9 +344,9 @@ Public Class frmSPT_Process
             ' (combined mode) and bare names (separate mode) from msExcelFiles therefore lead
             ' to the same file.
             srcFilename = System.IO.Path.GetFileNameWithoutExtension(srcFilename)
-            Dim temp_File As String = DevInfo.DE_Module.MakeValidFileName(srcFilename) & "_temp.mdb"
+            Dim temp_File As String = GaltaRio.UserInterface.DE_Module.MakeValidFileName(srcFilename) & "_temp.mdb"
             temp_File = msSaveFldr & "\" & temp_File
-            srcFilename = DevInfo.DE_Module.MakeValidFileName(srcFilename) & ".mdb"
+            srcFilename = GaltaRio.UserInterface.DE_Module.MakeValidFileName(srcFilename) & ".mdb"
             srcFilename = msSaveFldr & "\" & srcFilename
 
             ' File.Move throws when the destination exists, so a leftover temp file from an

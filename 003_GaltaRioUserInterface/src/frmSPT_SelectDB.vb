@@ -35,7 +35,7 @@ Public Class frmSPT_SelectDB
         gsSPT_TableSelected = ""
         gbSPT_SeparateDatabase = True
         gsSPT_lastTabSelected = ""
-        GetMRU(MRU_KEY.SPT_MRU, cmbFilePath)
+        GetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath)
         setselection()
         Call EnableDisableToolBar()
         Me.Refresh()
@@ -130,7 +130,7 @@ Public Class frmSPT_SelectDB
         Try
             Me.DI5_SelectionList.diprop_Address = Me.cmbFilePath.Text
 
-            SetMRU(MRU_KEY.SPT_MRU, Me.cmbFilePath.Text, Me.cmbFilePath, False)
+            SetMRU(MRU_KEY.MRU_DATABASES, Me.cmbFilePath.Text, Me.cmbFilePath, False)
 
             mFilePath = Me.cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
         Catch ex As Exception
@@ -148,7 +148,7 @@ Public Class frmSPT_SelectDB
 
             ' The list address is read back from the combo below, so this relies on SetMRU making
             ' the chosen folder the combo's text.
-            SetMRU(MRU_KEY.SPT_MRU, dlg.SelectedPath, Me.cmbFilePath, True)
+            SetMRU(MRU_KEY.MRU_DATABASES, dlg.SelectedPath, Me.cmbFilePath, True)
 
             Try
                 Me.DI5_SelectionList.diprop_Address = Me.cmbFilePath.Text
@@ -172,7 +172,7 @@ Public Class frmSPT_SelectDB
         Me.Cursor = Cursors.WaitCursor
         ' Only a valid database is opened. Otherwise the path and the list selection are cleared
         ' so Next shows the missing-file warning.
-        If IsDevInfo5Database(gsSPT_DbFldrPath) Then
+        If IsGaltaRio5Database(gsSPT_DbFldrPath) Then
 
             geDBLocation = DBLocation.offline
             Call ConnectDatabase()
@@ -258,7 +258,7 @@ Public Class frmSPT_SelectDB
         Dim oDB As DI5_DB.DataBase
         Dim oViewDBInfo As System.Data.DataView
 
-        Dim oUserSelection As Devinfo.Userinterface.Queries.UserSelections = goUserSelection_SPT
+        Dim oUserSelection As GaltaRio.UserInterface.Queries.UserSelections = goUserSelection_SPT
 
         ' Clear the previous database's selections and queries before opening another, so none of
         ' its state leaks into the new one.
@@ -338,7 +338,7 @@ Public Class frmSPT_SelectDB
         Dim oDTLangViewDBTable As System.Data.DataView
         Dim bAvailableFlag As Boolean
         Dim odrLngRow() As DataRow
-        Dim oQuerybase As Devinfo.Userinterface.Queries.QueryBase
+        Dim oQuerybase As GaltaRio.UserInterface.Queries.QueryBase
 
         Try
 

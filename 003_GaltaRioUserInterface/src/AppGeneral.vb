@@ -71,6 +71,7 @@ Module AppGeneral
 #End Region
 
 #Region "Enums"
+#If DX_IMPORT_COMMENTS Then
     Public Enum MRU_KEY
         MRU_DATABASES = 0
         MRU_TEMPLATES = 1
@@ -83,6 +84,7 @@ Module AppGeneral
         MRU_DX_LANGUAGE = 8
         MRU_WDI = 9
     End Enum
+#End If
 
     Public Enum DefaultFolders
         DATABASE = 1
@@ -149,8 +151,8 @@ Module AppGeneral
 #Region "Common ADO Objects"
 
     Public IMPDataset As DataSet
-    Public goIMP_QueriesSource As Queries
-    Public goIMP_QueriesTarget As Queries
+    Public goIMP_QueriesSource As DI5_DAQuery.Queries
+    Public goIMP_QueriesTarget As DI5_DAQuery.Queries
     Public goIMP_ConnectionTarget As DataBase
     Public goIMP_ConnectionSource As DataBase
 
@@ -240,7 +242,7 @@ Module AppGeneral
 
     Public gsButtonFont As String
     Public giButtonFontSize As Integer
-    Public giButtonFontStyle As Integer
+    Public giButtonFontStyle As FontStyle
 
 #End Region
 
@@ -253,12 +255,12 @@ Module AppGeneral
 #Region "COMMON DataBase objects"
 
     Public goDT_DB As DataBase ' Dev info database creation
-    Public goDA_Queries As Queries ' Dev info database queries generation
+    Public goDA_Queries As DI5_DAQuery.Queries ' Dev info database queries generation
 
     Public goDE_DB As DataBase ' Dev info language database creation
-    Public goDE_Queries As Queries ' Dev info language database queries generation
+    Public goDE_Queries As DI5_DAQuery.Queries ' Dev info language database queries generation
 
-    Public goDRC_queies As Queries ' Data Review And Correction queries generation
+    Public goDRC_queies As DI5_DAQuery.Queries ' Data Review And Correction queries generation
 #End Region
 
 #Region "Current Operation Variables"
@@ -305,7 +307,7 @@ Module AppGeneral
     Public gsAppLng As String
     Public gsAppLngCode As String
     Public gsAppFontName As String
-    Public giAppFontStyle As Integer
+    Public giAppFontStyle As FontStyle
     Public giAppFontSize As Integer
     Public goGlobalColor As Drawing.Color
     Public gbGlobalColorShow As Boolean
@@ -350,10 +352,15 @@ Module AppGeneral
 
 #End Region
 
+#If DX_IMPORT_COMMENTS Then
     Public gsAppName As String = "DX Import Comments"
+#Else
+    Public gsAppName As String
+#End If
 
 #Region " Subs and Functions"
 
+#If DX_IMPORT_COMMENTS Then
     <STAThread()> _
     Sub main()
         Dim sArgAppString() As String
@@ -460,6 +467,7 @@ Module AppGeneral
         Application.Run(goFrmMain)
 
     End Sub
+#End If
 
     Public Sub CheckTemperoryFolder()
         If Not Directory.Exists(TempFolderPath) Then
@@ -467,6 +475,7 @@ Module AppGeneral
         End If
     End Sub
 
+#If DX_IMPORT_COMMENTS Then
     ''' <summary>
     ''' Only six keys have a section name. MRU_SPS, MRU_SPO, MRU_DX_LANGUAGE and MRU_WDI fall
     ''' through and return "".
@@ -592,9 +601,11 @@ Module AppGeneral
         oIniFile = Nothing
 
     End Sub
+#End If
 
 #End Region
 
+#If DX_IMPORT_COMMENTS Then
 #Region "GetOrSetDxLanguage"
 
     ''' <summary>
@@ -645,10 +656,12 @@ Module AppGeneral
     End Sub
 
 #End Region
+#End If
 
 
 #Region "For Dx Form "
 
+#If DX_IMPORT_COMMENTS Then
     Private Sub LoadForms()
         Dim iCount As Integer
         Dim xmlLngDoc As XmlDocument = GetLanguageFile("")
@@ -682,6 +695,7 @@ Module AppGeneral
             ArrayForms(iCount).FormBorderStyle = Windows.Forms.FormBorderStyle.None
         Next
     End Sub
+#End If
 
     ''' <summary>
     ''' Walks arrForms in order and returns the name after sCurtFrmName for "NEXT", or the name
@@ -713,6 +727,7 @@ Module AppGeneral
         End If
     End Function
 
+#If DX_IMPORT_COMMENTS Then
     Public Sub FindAndDisplayThisAppForm(ByVal sFrmName As String)
         Dim iCount As Integer
         ' A name not listed leaves CurrentFormIndex at its previous value, so the previous step is
@@ -756,9 +771,11 @@ Module AppGeneral
         ArrayForms(CurrentFormIndex).Show()
         ArrayForms(CurrentFormIndex).BringToFront()
     End Sub
+#End If
 
 #End Region
 
+#If DX_IMPORT_COMMENTS Then
     Public Function ClearObjects(Optional ByVal bAskToSave As Boolean = True) As Boolean
         ' Exits without asking when bAskToSave is False.
         If Not bAskToSave Then
@@ -776,8 +793,10 @@ Module AppGeneral
             Return True
         End If
     End Function
+#End If
 
 #Region "Load Pref & System File"
+#If DX_IMPORT_COMMENTS Then
 
     ''' <summary>
     ''' A missing da.xml clears DAApplicationPath. A failed CInt shows the error, and the settings
@@ -847,6 +866,9 @@ Module AppGeneral
         oIniFile = Nothing
     End Sub
 
+#Else
+    ' Part 003 reads its settings in LoadSystemFile and LoadPrefrences further down.
+#End If
 
 #End Region
 
@@ -1038,13 +1060,13 @@ Module AppGeneral
         ' The font comes from the preference values, so LoadPrefrences must have run.
         With oUC_DI5SelectionList
             .diprop_Font = New Font(gsAppFontName, giAppFontSize, CType(giAppFontStyle, FontStyle))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "AVAILABLE"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "SELECTED"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "FILES"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oXML, "REMOVEALL"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oXML, "REMOVEHIGHLIGHTED"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oXML, "SELECTALL"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oXML, "SELECTHIGHLIGHTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "AVAILABLE"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "SELECTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "FILES"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oXML, "REMOVEALL"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oXML, "REMOVEHIGHLIGHTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oXML, "SELECTALL"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oXML, "SELECTHIGHLIGHTED"))
 
             .SetListsLayout()
         End With
@@ -1460,7 +1482,7 @@ Module AppGeneral
         Try
 
             'to get the sgvals information for subgroup
-            oDTable = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupValInfo_Ids("", Queries.IDType.NId)).Tables(0)
+            oDTable = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupValInfo_Ids("", DI5_DAQuery.Queries.IDType.NId)).Tables(0)
             With oDTable
                 ' The IN list matches the NId in any of the four dimension columns.
                 oDRows = .Select(" Subgroup_Val_Sex in (" & sSubgroup_Nid & ") or Subgroup_Val_Age in (" & sSubgroup_Nid & ") " & _
@@ -1477,16 +1499,16 @@ Module AppGeneral
                     sOthers = ""
                     sLocation = ""
                     If iSex > 0 Then
-                        sSex = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupInfo_Ids(CStr(iSex), Queries.IDType.NId, "", True)).Tables(0).Rows(0).Item("Subgroup_Name").ToString
+                        sSex = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupInfo_Ids(CStr(iSex), DI5_DAQuery.Queries.IDType.NId, "", True)).Tables(0).Rows(0).Item("Subgroup_Name").ToString
                     End If
                     If iAge > 0 Then
-                        sAge = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupInfo_Ids(CStr(iAge), Queries.IDType.NId, "", True)).Tables(0).Rows(0).Item("Subgroup_Name").ToString
+                        sAge = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupInfo_Ids(CStr(iAge), DI5_DAQuery.Queries.IDType.NId, "", True)).Tables(0).Rows(0).Item("Subgroup_Name").ToString
                     End If
                     If iLocation > 0 Then
-                        sLocation = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupInfo_Ids(CStr(iLocation), Queries.IDType.NId, "", True)).Tables(0).Rows(0).Item("Subgroup_Name").ToString
+                        sLocation = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupInfo_Ids(CStr(iLocation), DI5_DAQuery.Queries.IDType.NId, "", True)).Tables(0).Rows(0).Item("Subgroup_Name").ToString
                     End If
                     If iOthers > 0 Then
-                        sOthers = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupInfo_Ids(CStr(iOthers), Queries.IDType.NId, "", True)).Tables(0).Rows(0).Item("Subgroup_Name").ToString
+                        sOthers = goDT_DB.ExecuteDataset(goDA_Queries.Get_SubgroupInfo_Ids(CStr(iOthers), DI5_DAQuery.Queries.IDType.NId, "", True)).Tables(0).Rows(0).Item("Subgroup_Name").ToString
                     End If
                     Dim oXmlDoc As XmlDocument
                     sFirstText = ""
@@ -1538,7 +1560,7 @@ Module AppGeneral
                     sSqText = LTrim(sSqText)
                     sSqText = RTrim(sSqText)
                     'Update the query
-                    sQuery = goDA_Queries.DB_InsertUpdate_SubGroupVal(Queries.QueryType.Update, RemoveQuotes(sSqText), oDRow.Item("Subgroup_Val_GId").ToString, CBool(oDRow.Item("Subgroup_Val_Global")), -1, -1, -1, -1, "Subgroup_Val_NId", oDRow.Item("Subgroup_Val_NId").ToString)
+                    sQuery = goDA_Queries.DB_InsertUpdate_SubGroupVal(DI5_DAQuery.Queries.QueryType.Update, RemoveQuotes(sSqText), oDRow.Item("Subgroup_Val_GId").ToString, CBool(oDRow.Item("Subgroup_Val_Global")), -1, -1, -1, -1, "Subgroup_Val_NId", oDRow.Item("Subgroup_Val_NId").ToString)
                     goDT_DB.ExecuteNonQuery(sQuery)
 
                 Next
@@ -1804,5 +1826,549 @@ Module AppGeneral
         Application.Exit()
     End Sub
 #End Region
+
+#If Not DX_IMPORT_COMMENTS Then
+#Region "Data Admin (part 003)"
+
+#Region "Enums"
+    Public Enum MetadataType
+        Indicator = 0
+        Map = 1
+        Source = 2
+        Sector = 3
+        Goal = 4
+        CF = 5
+        Theme = 6
+        Institution = 7
+        Convention = 8
+    End Enum
+
+    ''' <summary>Which kind of area link the Mapping module edits (Mapping task box links).</summary>
+    Public Enum MapLink
+        NoneType = 0
+        Area = 1
+        Features = 2
+        Blocks = 3
+    End Enum
+
+    ''' <summary>The kind of source a language translation reads.</summary>
+    Public Enum enumDL_Type
+        MDB = 0
+        SPREADSHEET = 1
+        XML = 2
+    End Enum
+#End Region
+
+#Region "Global forms and folders"
+    Public gfrmMain As frmMain
+    Public gfrmDTImport As frmDT_Import
+    Public gfrmDELookin As frmDE_LookIn
+    Public gfrmDEFootnote As frmDE_Footnotes
+    Public gfrmSort As frmSort
+
+    Public gsFldrTemp As String
+#End Region
+
+#Region "Module step arrays (form name, caption)"
+    Public garrDTForms(,) As String
+    Public garrDEForms(,) As String
+    Public garrDLForms(,) As String
+    Public garrDCForms(,) As String
+    Public garrDGForms(,) As String
+    Public garrDUForms(,) As String
+    Public garrDSRForms(,) As String
+    Public garrDRCForms(,) As String
+    Public garrDCRForms(,) As String
+    Public garrEXPForms(,) As String
+    Public garrIMPForms(,) As String
+    Public garrMAPForms(,) As String
+    Public garrMDOForms(,) As String
+    Public garrOGForms(,) As String
+    Public garrREGForms(,) As String
+    Public garrSdmxREGForm(,) As String
+    Public garrREC_SRCForms(,) As String
+    Public garrSPLForms(,) As String
+    Public garrSPTForms(,) As String
+    Public garrVALIDForms(,) As String
+#End Region
+
+#Region "Module variables"
+    ' Data Entry
+    Public gDE_TempDatabasePath As String
+    Public gDE_TempFileIndex As Integer = 1
+    Public gsDE_Filename As String
+    Public gbde_Selectionchange As Boolean
+    Public giUser_Nid As Integer
+    Public gdv_AvailableDatabases As DataView
+
+    ' Language
+    Public gDL_SrcDB As DataBase
+    Public gDL_TranslationType As Integer
+    Public gDL_newCopiedFile As String
+    Public gDL_srclng As String
+    Public gDL_trglng As String
+    Public gDL_xmlLanguage_file As String
+    Public gDL_bDatabaseChange As Boolean
+    Public gdL_DataTable As DataTable
+    Public gdL_SelectedTblName As String
+    Public gdL_selectedFile As String
+    Public gdL_lastSelectedPath As String
+    Public gdl_NewLanguage As String
+
+    ' Customization
+    Public gsDC_NewCustomization As String
+    Public gsDC_DefaultDBFileWPath As String
+    Public gsDC_ProductName As String
+    Public gsDC_ProductVersion As String
+    Public gbDC_ClassicVewAval As Boolean
+
+    ' Export
+    Public goUserSelection_EXP As Queries.UserSelections
+    Public goDBConnection_EXP As Queries.QueryBase
+    Public gbEXP_SelectedDatabase As Boolean
+    Public gbEXP_StartProcess As Boolean
+    Public gbEXP_ShowGUID As Boolean
+    Public gbExportData As Boolean
+    Public gbExportBlankDSE As Boolean
+    Public gbExp_OneWorkbook As Boolean
+    Public gsEXP_Sort As String = ""
+    Public gsExp_OtherSpreadsheets As String = ""
+    Public gsEXP_SaveFldrPath As String
+    Public gsEXP_StartTime As String
+    Public gsExp_Filename As String
+
+    ' Split
+    Public goUserSelection_SPT As Queries.UserSelections
+    Public goDBConnection_SPT As Queries.QueryBase
+    Public goSPT_SrcDB As DataBase
+    Public goDataView_SPT As DataView
+    Public gbSPT_SeparateDatabase As Boolean
+    Public gbSPT_StartSplitProcess As Boolean
+    Public giSPT_Area_Level As Integer
+    Public gsSPT_DbFldrPath As String
+    Public gsSPT_LastselectedPath As String
+    Public gsSPT_SaveFldrPath As String
+    Public gsSPT_SelectedValues As String
+    Public gsSPT_StartTime As String
+    Public gsSPT_TableSelected As String
+    Public gsSPT_lastTabSelected As String
+
+    ' Recommended sources, comparison and range check reports
+    Public goUserSelection_REC_SRC As Queries.UserSelections
+    Public goDBConnection_REC_SRC As Queries.QueryBase
+    Public goREC_SRC_Queries As DI5_DAQuery.Queries
+    Public gREC_SrcDB As DataBase
+    Public gREC_SRC_TempDatabasePath As String
+    Public gREC_SRC_TempFileIndex As Integer = 1
+    Public geDBLocation_REC_SRC As DE_Module.DBLocation
+    Public gsOrgDatabase As String
+    Public goUserSelection_DCR As Queries.UserSelections
+    Public goDBConnection_DCR As Queries.QueryBase
+    Public goDCR_Queries As DI5_DAQuery.Queries
+    Public gDCR_DB As DataBase
+    Public gDCR_TempDatabasePath As String
+    Public geDBLocation_DCR As DE_Module.DBLocation
+    Public goUserSelection_DRC As Queries.UserSelections
+    Public goDBConnection_DRC As Queries.QueryBase
+    Public gsDSR_Filename As String
+
+    ' Spell checker, validation, find and replace
+    Public goSPL_SrcDB As DataBase
+    Public gsSPL_Tables As String = ""
+    Public gsSPL_TemplateFile As String
+    Public gbSPL_DatabaseChanged As Boolean
+    Public gbSPL_StartSpellCheck As Boolean
+    Public gsVLD_TemplateFile As String
+    Public gsarrFindStrings() As String
+    Public gsarrReplaceStrings() As String
+
+    ' Mapping and metadata
+    Public geMapLink As MapLink = MapLink.NoneType
+    Public goMap_DB As DataBase
+    Public gsMap_CurrentFile As String
+    Public gsMap_SrcDatabasePath As String
+    Public gsMap_TempDatabasePath As String
+    Public goMD_DB As DataBase
+    Public gsMD_CurrentFile As String
+    Public gMD_SrcDatabasePath As String
+    Public gMD_TempDatabasePath As String
+
+    ' Online gallery
+    Public goOnlineGallery As OnlineGallery
+    Public gbOGMainAppClosing As Boolean
+#End Region
+
+#Region "Start: system file and preferences"
+    ''' <summary>
+    ''' Reads da.xml beside the program: the application name and version, the folders (names under
+    ''' the program folder; the paths end with a separator) and the command-button font.
+    ''' </summary>
+    Public Sub LoadSystemFile()
+        Dim oIniFile As DI5_IniFileReader
+        If Not IO.File.Exists(gsAppPath & "/da.xml") Then Exit Sub
+        oIniFile = New DI5_IniFileReader(gsAppPath & "/da.xml")
+        With oIniFile
+            Try
+                gsAppName = .GetIniValue("application", "app_name")
+                gsAppVer = .GetIniValue("application", "app_version")
+                gsFldrTemplates = FolderOf(.GetIniValue("locations", "templates"))
+                gsFldrImages = FolderOf(.GetIniValue("locations", "images"))
+                gsFldrStock = FolderOf(.GetIniValue("locations", "stock"))
+                gsFldrGall = FolderOf(.GetIniValue("locations", "gallery"))
+                gsFldrReports = FolderOf(.GetIniValue("locations", "reports"))
+                gsFldrDefData = FolderOf(.GetIniValue("locations", "def_data_folder"))
+                gsFldrDefSpreadsheets = FolderOf(.GetIniValue("locations", "def_spreadsheet_folder"))
+                gsFldrExchange = FolderOf(.GetIniValue("locations", "exchange"))
+                gsFldrContent = FolderOf(.GetIniValue("locations", "content"))
+                gsFldrAdaptation = FolderOf(.GetIniValue("locations", "adaptation"))
+                gsFldrSysFiles = FolderOf(.GetIniValue("locations", "system"))
+                gsFldrTemp = gsAppPath & "/" & .GetIniValue("locations", "temp")
+                gsDAModFile = .GetIniValue("file_names", "damod_file")
+                gsIMPMappingFile = gsFldrSysFiles & .GetIniValue("file_names", "imp_mapping_file")
+                gsButtonFont = .GetIniValue("command_buttons", "font")
+                giButtonFontSize = CInt(.GetIniValue("command_buttons", "size"))
+                giButtonFontStyle = CInt(.GetIniValue("command_buttons", "style"))
+                If Not Directory.Exists(gsFldrTemp) Then Directory.CreateDirectory(gsFldrTemp)
+            Catch ex As System.Exception
+                ShowErrorMessage(ex)
+            Finally
+                oIniFile = Nothing
+            End Try
+        End With
+    End Sub
+
+    ''' <summary>A folder named in da.xml: under the program folder, ending with a separator.</summary>
+    Private Function FolderOf(ByVal sName As String) As String
+        Return gsAppPath & "/" & sName & "/"
+    End Function
+
+    ''' <summary>
+    ''' Reads pref.xml: the product switches [pi], the module switches [module] mod_avl, and the
+    ''' general, language, indicator and dataview settings into AppGeneral and DE_Module; then the
+    ''' right-to-left setting of the language file.
+    ''' </summary>
+    Public Sub LoadPrefrences()
+        Dim oIniFile As DI5_INIFile.DI5_IniFileReader
+        Dim sPrefFile As String = gsAppPath & "/pref.xml"
+
+        If DE_Module.goUserSelection Is Nothing Then DE_Module.goUserSelection = New Queries.UserSelections
+        If Not IO.File.Exists(sPrefFile) Then
+            goGlobalColor = Color.Black
+            Exit Sub
+        End If
+        oIniFile = New DI5_INIFile.DI5_IniFileReader(sPrefFile)
+        With oIniFile
+            Try
+                gbPiSP2 = PrefFlag(.GetIniValue("pi", "pisp2"), gbPiSP2)
+                gbPiSpellChecker = PrefFlag(.GetIniValue("pi", "pispellchecker"), gbPiSpellChecker)
+                gbPiFindAndReplace = PrefFlag(.GetIniValue("pi", "pifindandreplace"), gbPiFindAndReplace)
+                gbPiOnlineGallery = PrefFlag(.GetIniValue("pi", "pionlinegallery"), gbPiOnlineGallery)
+                gbSDMX = PrefFlag(.GetIniValue("pi", "pisdmx"), gbSDMX)
+                If .GetIniValue("module", "mod_avl").Length > 0 Then DE_Module.gsAvlMod = .GetIniValue("module", "mod_avl")
+
+                DE_Module.gbUseAutoselect = PrefFlag(.GetIniValue("general", "use_autoselect"), False)
+                DE_Module.goUserSelection.SortByAreaID = PrefFlag(.GetIniValue("general", "areatreebyareaid"), False)
+                gbGlobalColorShow = PrefFlag(.GetIniValue("general", "show_global_color"), False)
+                DE_Module.gbShowGlobalColor = gbGlobalColorShow
+                goGlobalColor = ColorTranslator.FromHtml(.GetIniValue("general", "global_color"))
+                DE_Module.gbSupressPaging = PrefFlag(.GetIniValue("general", "supress_paging"), False)
+                gbBigToolBar = PrefFlag(.GetIniValue("general", "big_toolbar"), False)
+                DE_Module.gbClassicView = PrefFlag(.GetIniValue("general", "classic_view"), False)
+                If IsNumeric(.GetIniValue("general", "page_size")) Then DE_Module.goUserSelection.PageSize = CInt(.GetIniValue("general", "page_size"))
+                If IsNumeric(.GetIniValue("general", "presentation_mode")) Then DE_Module.gePresentationMode = CInt(.GetIniValue("general", "presentation_mode"))
+
+                gsAppLng = .GetIniValue("language", "app_lng")
+                ' "DI_English [en]" gives the code "en".
+                gsAppLngCode = Mid(gsAppLng, InStr(1, gsAppLng, "["))
+                gsAppLngCode = gsAppLngCode.Replace("[", "").Replace("]", "").Replace(".xml", "")
+                gsAppFontName = .GetIniValue("language", "fontname")
+                giAppFontStyle = CInt(.GetIniValue("language", "fontstyle"))
+                giAppFontSize = CInt(.GetIniValue("language", "fontsize"))
+                DE_Module.gsLngName = gsAppLng
+
+                If IsNumeric(.GetIniValue("indicator", "default_tree")) Then DE_Module.geDefaultTree = CInt(.GetIniValue("indicator", "default_tree"))
+                DE_Module.gsVisibleTrees = .GetIniValue("indicator", "treeviews")
+                DE_Module.goUserSelection.ShowIUS = PrefFlag(.GetIniValue("indicator", "showIUS"), False)
+
+                DE_Module.gsDataViewCols = .GetIniValue("dataview", "dataview_cols")
+                DE_Module.gbDataViewShowAltColor = PrefFlag(.GetIniValue("dataview", "dataview_showaltclr"), False)
+                DE_Module.goDataViewAltColor = ColorTranslator.FromHtml(.GetIniValue("dataview", "dataview_altclr"))
+            Catch ex As Exception
+                ShowErrorMessage(ex)
+            End Try
+        End With
+        oIniFile = Nothing
+        GetRTL()
+    End Sub
+
+    ''' <summary>A pref.xml True/False value; an empty or missing one keeps bDefault.</summary>
+    Private Function PrefFlag(ByVal sValue As String, ByVal bDefault As Boolean) As Boolean
+        If sValue Is Nothing OrElse sValue.Length = 0 Then Return bDefault
+        Return CBool(sValue)
+    End Function
+#End Region
+
+#Region "Module forms and tabs"
+    ''' <summary>
+    ''' Fills each module's step array: the form names in the order of the module's wizard and the
+    ''' step captions from the language file.
+    ''' </summary>
+    Public Sub SetFormsCollection()
+        Dim oXml As XmlDocument = GetLanguageFile()
+        garrDTForms = Steps(oXml, "frmDT_Indicator", "DT_STEP_1", "frmDT_Unit", "DT_STEP_2", "frmDT_SG_Sex", "DT_STEP_3", _
+            "frmDT_SG_Location", "DT_STEP_4", "frmDT_SG_Age", "DT_STEP_5", "frmDT_SG_Others", "DT_STEP_6", "FrmDT_SG_Val", "DT_STEP_7", _
+            "frmDT_IUS", "DT_STEP_8", "frmDT_IUS_MinMax", "DT_STEP_9", "frmDT_IndClassifications", "DT_STEP_10", _
+            "frmDT_AreaNames", "DT_STEP_11", "frmDT_AreaMaps", "DT_STEP_12", "frmDT_AreaLevels", "DT_STEP_13", "frmDT_AreaMapLayers", "DT_STEP_14")
+        garrDEForms = Steps(oXml, "frmDE_Select", "DE_STEP_1a", "frmDE_Indicator", "DE_STEP_2", "frmDE_Time", "DE_STEP_3", _
+            "FrmDE_Area", "DE_STEP_4", "FrmDE_source", "DE_STEP_5", "FrmDE_DataEntry", "DE_STEP_6")
+        garrDLForms = Steps(oXml, "frmDL_TranslateOption", "DL_STEP_1", "frmDL_SelectLanguage", "DL_STEP_2", _
+            "frmDL_TransferTo", "DL_STEP_3", "frmDL_TranslateLanguage", "DL_STEP_4")
+        garrDCForms = Steps(oXml, "frmDC_ProductInfo", "DC_STEP_1", "frmDC_HomePage", "DC_STEP_2", "frmDC_HomePage2", "DC_STEP_3", _
+            "frmDC_HomeFlash", "DC_STEP_4", "frmDC_HomePageDevInfo", "DC_STEP_5", "frmDC_HomeFlash_New", "DC_STEP_6", _
+            "frmDC_Language", "DC_STEP_7", "frmDC_Indicator", "DC_STEP_8", "frmDC_Misc", "DC_STEP_9", "frmDC_Contents", "DC_STEP_10", _
+            "frmDC_Preview", "DC_STEP_11")
+        garrDGForms = Steps(oXml, "frmDG_NewGallery", "DG_STEP_1")
+        garrDUForms = Steps(oXml, "frmDE_UM_Select", "DE_STEP_1B", "frmDE_UM_Manage", "DU_STEP_2")
+        garrDSRForms = Steps(oXml, "frmDSR_DataSummaryReport", "DSR_STEP_1")
+        garrDRCForms = Steps(oXml, "frmDRC_RangeCheckReport", "DRC_STEP_1")
+        garrDCRForms = Steps(oXml, "frmDCR_ReferenceDB", "DCR_STEP_1", "frmDCR_TargetDB", "DCR_STEP_2")
+        garrEXPForms = Steps(oXml, "frmEXP_SelectDB", "EXP_STEP_1", "frmEXP_Elements", "EXP_STEP_2", "frmEXP_Options", "EXP_STEP_3", _
+            "frmEXP_Sort", "EXP_STEP_4", "frmEXP_Process", "EXP_STEP_5")
+        garrIMPForms = Steps(oXml, "frmIMP_SelectFile", "IMP_STEP_1", "frmIMP_SelectDataBase", "IMP_STEP_2", "frmIMP_IndMatch", "IMP_STEP_3", _
+            "frmIMP_UnitMatch", "IMP_STEP_4", "frmIMP_SGMatch", "IMP_STEP_5", "frmIMP_IUSMatch", "IMP_STEP_6", _
+            "frmIMP_AreaMatch", "IMP_STEP_7", "frmIMP_process", "IMP_STEP_8")
+        garrMAPForms = Steps(oXml, "frmMap_Select", "MAP_STEP_1", "frmMap_Area", "MAP_STEP_2A")
+        garrMDOForms = Steps(oXml, "frmMDO_Select", "MDO_STEP_1", "frmMDO_Metadata", "MDO_STEP_2")
+        garrOGForms = Steps(oXml, "frmOG_Select", "OG_STEP_1", "frmOG_Keywords", "OG_STEP_2", "frmOG_Destination", "OG_STEP_3", _
+            "frmOG_Publish", "OG_STEP_4")
+        garrREGForms = Steps(oXml, "frmDT_UpdateRegistry", "REG_STEP_1")
+        garrSdmxREGForm = Steps(oXml, "frmSDMXRegistryMaster", "REG_STEP_1", "frmSDMXRegistryUpdate", "REG_STEP_2")
+        garrREC_SRCForms = Steps(oXml, "frmREC_SRC_SelectDB", "DE_STEP_1b", "frmREC_SRC_Change", "REC_SRC_STEP_2")
+        garrSPLForms = Steps(oXml, "frmSPL_SelectDatabase", "DSR_STEP_1", "frmSPL_SelectTables", "SPL_STEP_2", _
+            "frmSPL_CheckSpelling", "SPL_STEP_3")
+        garrSPTForms = Steps(oXml, "frmSPT_SelectDB", "SPT_STEP_1", "frmSPT_Elements", "EXP_STEP_2", "frmSPT_Options", "SPT_STEP_3", _
+            "frmSPT_Process", "SPT_STEP_4")
+        garrVALIDForms = Steps(oXml, "frmDT_selectDB_Validate", "VALID_STEP_1", "frmDT_ValidateIndicator", "VALID_STEP_2", _
+            "frmDT_ValidateLanguage", "VALID_STEP_3")
+    End Sub
+
+    ''' <summary>Pairs of (form name, caption key) to a step array of (form name, caption).</summary>
+    Private Function Steps(ByVal oXml As XmlDocument, ByVal ParamArray sPairs() As String) As String(,)
+        Dim arr(sPairs.Length \ 2 - 1, 1) As String
+        Dim i As Integer
+        For i = 0 To sPairs.Length \ 2 - 1
+            arr(i, 0) = sPairs(2 * i)
+            arr(i, 1) = GetLngStringValue(oXml, sPairs(2 * i + 1))
+        Next
+        Return arr
+    End Function
+
+    ''' <summary>The step array of a module code (the Tag of its tab).</summary>
+    Private Function FormsOfApp(ByVal sAppName As String) As String(,)
+        Select Case sAppName
+            Case "DT" : Return garrDTForms
+            Case "DE" : Return garrDEForms
+            Case "DL" : Return garrDLForms
+            Case "DC" : Return garrDCForms
+            Case "DG" : Return garrDGForms
+            Case "DU" : Return garrDUForms
+            Case "DSR" : Return garrDSRForms
+            Case "DRC" : Return garrDRCForms
+            Case "DCR" : Return garrDCRForms
+            Case "EXP" : Return garrEXPForms
+            Case "IMP" : Return garrIMPForms
+            Case "MAP" : Return garrMAPForms
+            Case "MDO" : Return garrMDOForms
+            Case "OG" : Return garrOGForms
+            Case "REG" : If gbSDMX Then Return garrSdmxREGForm Else Return garrREGForms
+            Case "REC_SRC" : Return garrREC_SRCForms
+            Case "SPL" : Return garrSPLForms
+            Case "SPT" : Return garrSPTForms
+            Case "VALID" : Return garrVALIDForms
+        End Select
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' The module's last shown form (gs[code]_LastActiveForm); "" when the module has shown none.
+    ''' </summary>
+    Public Function GetCurrentFormForThisApp(ByVal sAppName As String) As String
+        Dim sName As String = ""
+        Select Case sAppName
+            Case "DT" : sName = gsDT_LastActiveForm
+            Case "DE" : sName = gsDE_LastActiveForm
+            Case "DL" : sName = gsDL_LastActiveForm
+            Case "DC" : sName = gsDC_LastActiveForm
+            Case "DG" : sName = gsDG_LastActiveForm
+            Case "DU" : sName = gsDU_LastActiveForm
+            Case "DSR" : sName = gsDSR_LastActiveForm
+            Case "DRC" : sName = gsDRC_LastActiveForm
+            Case "DCR" : sName = gsDCR_LastActiveForm
+            Case "EXP" : sName = gsEXP_LastActiveForm
+            Case "IMP" : sName = gsIMP_LastActiveForm
+            Case "MAP" : sName = gsMAP_LastActiveForm
+            Case "MDU" : sName = gsMDU_LastActiveForm
+            Case "MDO" : sName = gsMDO_LastActiveForm
+            Case "OG" : sName = gsOG_LastActiveForm
+            Case "REG" : sName = gsREG_LastActiveForm
+            Case "REC_SRC" : sName = gsREC_SRC_LastActiveForm
+            Case "SPL" : sName = gsSPL_LastActiveForm
+            Case "SPT" : sName = gsSPT_LastActiveForm
+            Case "UPLOAD" : sName = gsUPLD_LastActiveForm
+            Case "VALID" : sName = gsVALID_LastActiveForm
+        End Select
+        If sName Is Nothing Then sName = ""
+        Return sName
+    End Function
+
+    Private Sub SetCurrentFormForThisApp(ByVal sAppName As String, ByVal sFrmName As String)
+        Select Case sAppName
+            Case "DT" : gsDT_LastActiveForm = sFrmName
+            Case "DE" : gsDE_LastActiveForm = sFrmName
+            Case "DL" : gsDL_LastActiveForm = sFrmName
+            Case "DC" : gsDC_LastActiveForm = sFrmName
+            Case "DG" : gsDG_LastActiveForm = sFrmName
+            Case "DU" : gsDU_LastActiveForm = sFrmName
+            Case "DSR" : gsDSR_LastActiveForm = sFrmName
+            Case "DRC" : gsDRC_LastActiveForm = sFrmName
+            Case "DCR" : gsDCR_LastActiveForm = sFrmName
+            Case "EXP" : gsEXP_LastActiveForm = sFrmName
+            Case "IMP" : gsIMP_LastActiveForm = sFrmName
+            Case "MAP" : gsMAP_LastActiveForm = sFrmName
+            Case "MDU" : gsMDU_LastActiveForm = sFrmName
+            Case "MDO" : gsMDO_LastActiveForm = sFrmName
+            Case "OG" : gsOG_LastActiveForm = sFrmName
+            Case "REG" : gsREG_LastActiveForm = sFrmName
+            Case "REC_SRC" : gsREC_SRC_LastActiveForm = sFrmName
+            Case "SPL" : gsSPL_LastActiveForm = sFrmName
+            Case "SPT" : gsSPT_LastActiveForm = sFrmName
+            Case "UPLOAD" : gsUPLD_LastActiveForm = sFrmName
+            Case "VALID" : gsVALID_LastActiveForm = sFrmName
+        End Select
+    End Sub
+
+    ''' <summary>The first form of a module: the first of its step array.</summary>
+    Public Function GetFirstFormForThisApp(ByVal sAppName As String) As String
+        Dim arr(,) As String = FormsOfApp(sAppName)
+        If arr Is Nothing Then Return ""
+        Return arr(0, 0)
+    End Function
+
+    ''' <summary>The open MDI child of the main window with this name (any case), or Nothing.</summary>
+    Public Function IsFormLoaded(ByVal sFrmName As String) As Form
+        Dim oForm As Form
+        If gfrmMain Is Nothing Then Return Nothing
+        For Each oForm In gfrmMain.MdiChildren
+            If String.Compare(oForm.Name, sFrmName, True) = 0 Then Return oForm
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Opens a tab for the module code, captioned from the language file, and selects it.
+    ''' </summary>
+    Public Sub AddNewTabFor(ByVal sAppName As String)
+        Dim oTabPage As New RTLTabPage
+        Dim sKey As String = sAppName
+        Select Case sAppName
+            Case "DT" : sKey = "TEMPLATE"
+            Case "DE" : sKey = "DATAENTRY"
+            Case "DL" : sKey = "LANGUAGE"
+            Case "DC" : sKey = "CUSTOMIZE"
+            Case "DU" : sKey = "MANAGEUSER"
+            Case "DG" : sKey = "GAL_STD"
+            Case "OG" : sKey = "GAL_ADV"
+            Case "DSR" : sKey = "SUMMARY_REPORT"
+            Case "DRC" : sKey = "RANGECHECKREPORT"
+            Case "DCR" : sKey = "COMPARISONREPORT"
+            Case "VALID" : sKey = "VALIDATE"
+            Case "EXP" : sKey = "EXPORT"
+            Case "SPT" : sKey = "SPLIT"
+            Case "IMP" : sKey = "IMPORT"
+            Case "UPLOAD" : sKey = "UPLOAD"
+            Case "REC_SRC" : sKey = "RECOMMENDED_SOURCES"
+            Case "SPL" : sKey = "SPELLING"
+            Case "MAP" : sKey = "MAPPING"
+            Case "MDO", "MDU" : sKey = "META_DATA"
+            Case "REG" : sKey = "UPDATE_REGISTRY"
+        End Select
+        oTabPage.Text = GetLngStringValue(GetLanguageFile(), sKey)
+        If oTabPage.Text.Length = 0 Then oTabPage.Text = sAppName
+        oTabPage.Tag = sAppName
+        oTabPage.Mirrored = gbRTL
+        oTabPage.Font = New Font(gsAppFontName, giAppFontSize, CType(giAppFontStyle, FontStyle))
+        gfrmMain.AddTabPage(oTabPage)
+    End Sub
+
+    ''' <summary>
+    ''' Puts a form inside the main window for the current module (its Tag), filling the client
+    ''' area without a border. With bShow it is shown and becomes the module's current form;
+    ''' without, it is loaded and stays hidden until the module's steps reach it.
+    ''' </summary>
+    Public Sub AddThisChildForm(ByVal oForm As Form, ByVal bShow As Boolean)
+        If oForm Is Nothing Then Exit Sub
+        oForm.Tag = gsCurrentApp
+        oForm.MdiParent = gfrmMain
+        oForm.FormBorderStyle = Windows.Forms.FormBorderStyle.None
+        oForm.Dock = DockStyle.Fill
+        If bShow Then
+            SetCurrentFormForThisApp(gsCurrentApp, oForm.Name)
+            oForm.Show()
+            oForm.BringToFront()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows a module's form by name: the loaded one if there is one, else a new one. It becomes
+    ''' the module's current form, and the module's other forms are hidden.
+    ''' </summary>
+    Public Sub FindAndDisplayThisAppForm(ByVal sAppName As String, ByVal sFrmName As String)
+        Dim oForm As Form
+        If sFrmName Is Nothing OrElse sFrmName.Length = 0 Then Exit Sub
+        gsCurrentApp = sAppName
+        oForm = IsFormLoaded(sFrmName)
+        If oForm Is Nothing Then
+            Dim oType As Type = GetType(AppGeneral).Assembly.GetType("GaltaRio.UserInterface." & sFrmName, False, True)
+            If oType Is Nothing Then Exit Sub
+            oForm = CType(Activator.CreateInstance(oType), Form)
+            AddThisChildForm(oForm, False)
+        End If
+        HideAppForms(sAppName, oForm)
+        SetCurrentFormForThisApp(sAppName, oForm.Name)
+        oForm.Show()
+        oForm.BringToFront()
+    End Sub
+
+    ''' <summary>Shows a loaded form by name (switching tabs), hiding the other modules' forms.</summary>
+    Public Sub ShowThisChildForm(ByVal sFrmName As String)
+        Dim oForm As Form = IsFormLoaded(sFrmName)
+        Dim oChild As Form
+        If oForm Is Nothing Then Exit Sub
+        For Each oChild In gfrmMain.MdiChildren
+            If oChild IsNot oForm AndAlso oChild.Name <> "frmHome" Then oChild.Hide()
+        Next
+        oForm.Show()
+        oForm.BringToFront()
+    End Sub
+
+    Private Sub HideAppForms(ByVal sAppName As String, ByVal oKeep As Form)
+        Dim oChild As Form
+        For Each oChild In gfrmMain.MdiChildren
+            If oChild IsNot oKeep AndAlso CStr(oChild.Tag) = sAppName Then oChild.Hide()
+        Next
+    End Sub
+
+    ''' <summary>Closes every form of a module (those tagged with its code).</summary>
+    Public Sub CloseThisApp(ByVal sAppName As String)
+        Dim oChild As Form
+        For Each oChild In gfrmMain.MdiChildren
+            If CStr(oChild.Tag) = sAppName Then oChild.Close()
+        Next
+        If gsCurrentApp = sAppName Then gsCurrentApp = ""
+    End Sub
+#End Region
+
+#End Region
+#End If
 
 End Module
