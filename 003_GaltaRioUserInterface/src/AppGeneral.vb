@@ -1923,7 +1923,7 @@ Module AppGeneral
     Public gbDC_ClassicVewAval As Boolean
 
     ' Export
-    Public goUserSelection_EXP As Queries.UserSelections
+    Public goUserSelection_EXP As New Queries.UserSelections
     Public goDBConnection_EXP As Queries.QueryBase
     Public gbEXP_SelectedDatabase As Boolean
     Public gbEXP_StartProcess As Boolean
@@ -1938,7 +1938,7 @@ Module AppGeneral
     Public gsExp_Filename As String
 
     ' Split
-    Public goUserSelection_SPT As Queries.UserSelections
+    Public goUserSelection_SPT As New Queries.UserSelections
     Public goDBConnection_SPT As Queries.QueryBase
     Public goSPT_SrcDB As DataBase
     Public goDataView_SPT As DataView
@@ -1954,7 +1954,7 @@ Module AppGeneral
     Public gsSPT_lastTabSelected As String
 
     ' Recommended sources, comparison and range check reports
-    Public goUserSelection_REC_SRC As Queries.UserSelections
+    Public goUserSelection_REC_SRC As New Queries.UserSelections
     Public goDBConnection_REC_SRC As Queries.QueryBase
     Public goREC_SRC_Queries As DI5_DAQuery.Queries
     Public gREC_SrcDB As DataBase
@@ -1962,13 +1962,13 @@ Module AppGeneral
     Public gREC_SRC_TempFileIndex As Integer = 1
     Public geDBLocation_REC_SRC As DE_Module.DBLocation
     Public gsOrgDatabase As String
-    Public goUserSelection_DCR As Queries.UserSelections
+    Public goUserSelection_DCR As New Queries.UserSelections
     Public goDBConnection_DCR As Queries.QueryBase
     Public goDCR_Queries As DI5_DAQuery.Queries
     Public gDCR_DB As DataBase
     Public gDCR_TempDatabasePath As String
     Public geDBLocation_DCR As DE_Module.DBLocation
-    Public goUserSelection_DRC As Queries.UserSelections
+    Public goUserSelection_DRC As New Queries.UserSelections
     Public goDBConnection_DRC As Queries.QueryBase
     Public gsDSR_Filename As String
 
@@ -2367,6 +2367,180 @@ Module AppGeneral
         If gsCurrentApp = sAppName Then gsCurrentApp = ""
     End Sub
 #End Region
+
+#Region "Module objects and saving"
+    Public Sub Init_DT_Objects()
+        If goDT_DB IsNot Nothing Then goDT_DB.Dispose()
+        goDT_DB = Nothing
+        gbDT_AppSaved = False
+    End Sub
+
+    Public Sub Init_DE_Objects()
+        If goDE_DB IsNot Nothing Then goDE_DB.Dispose()
+        goDE_DB = Nothing
+        goDE_Queries = New DI5_DAQuery.Queries
+        gbDE_AppSaved = False
+    End Sub
+
+    Public Sub Init_DL_Objects()
+        If gDL_SrcDB IsNot Nothing Then gDL_SrcDB.Dispose()
+        gDL_SrcDB = Nothing
+        gdL_DataTable = Nothing
+        gbDL_AppSaved = False
+    End Sub
+
+    Public Sub Init_DRC_Objects()
+        If goDBConnection_DRC IsNot Nothing Then goDBConnection_DRC.Dispose()
+        goDBConnection_DRC = Nothing
+        goUserSelection_DRC = New Queries.UserSelections
+        goDRC_queies = New DI5_DAQuery.Queries
+    End Sub
+
+    Public Sub Init_DCR_Objects()
+        If gDCR_DB IsNot Nothing Then gDCR_DB.Dispose()
+        gDCR_DB = Nothing
+        If goDBConnection_DCR IsNot Nothing Then goDBConnection_DCR.Dispose()
+        goDBConnection_DCR = Nothing
+        goUserSelection_DCR = New Queries.UserSelections
+        goDCR_Queries = New DI5_DAQuery.Queries
+    End Sub
+
+    Public Sub Init_MD_Objects()
+        If goMD_DB IsNot Nothing Then goMD_DB.Dispose()
+        goMD_DB = Nothing
+    End Sub
+
+    Public Sub Init_REC_SRC_Objects()
+        If gREC_SrcDB IsNot Nothing Then gREC_SrcDB.Dispose()
+        gREC_SrcDB = Nothing
+        If goDBConnection_REC_SRC IsNot Nothing Then goDBConnection_REC_SRC.Dispose()
+        goDBConnection_REC_SRC = Nothing
+        goUserSelection_REC_SRC = New Queries.UserSelections
+        goREC_SRC_Queries = New DI5_DAQuery.Queries
+    End Sub
+
+    Public Sub Init_SPT_Objects()
+        If goSPT_SrcDB IsNot Nothing Then goSPT_SrcDB.Dispose()
+        goSPT_SrcDB = Nothing
+        If goDBConnection_SPT IsNot Nothing Then goDBConnection_SPT.Dispose()
+        goDBConnection_SPT = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Renames the language tables of a template (the gArrDI5Tables_Lng names under the template's
+    ''' prefix) from sSrcLng to sTrgLng and gives its Language row the new code.
+    ''' </summary>
+    Public Sub TransformTemplateTables(ByVal oDB As DataBase, ByVal sSrcLng As String, ByVal sTrgLng As String)
+        Dim sTable As String
+        Dim sPrefix As String = goDA_Queries.TablePrefix
+        If sSrcLng = sTrgLng Then Exit Sub
+        For Each sTable In gArrDI5Tables_Lng
+            If sTable Is Nothing Then Continue For
+            sTable = sPrefix & sTable.Substring(0, sTable.Length - 3)
+            oDB.ExecuteNonQuery("SELECT * INTO " & sTable & "_" & sTrgLng & " FROM " & sTable & "_" & sSrcLng)
+            oDB.ExecuteNonQuery("DROP TABLE " & sTable & "_" & sSrcLng)
+        Next
+        Using oCmd As New OleDbCommand("UPDATE " & sPrefix & "Language SET Language_Code = ? WHERE Language_Code = ?", CType(oDB.GetConnection, OleDbConnection))
+            oCmd.Parameters.AddWithValue("@trg", sTrgLng)
+            oCmd.Parameters.AddWithValue("@src", sSrcLng)
+            oCmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Writes the Data Entry working copy back: to sFileName when given (Save As, which then
+    ''' becomes the database of the module), else to the database it was opened from.
+    ''' </summary>
+    Public Sub DE_SaveData(Optional ByVal sFileName As String = "", Optional ByVal bSaveAs As Boolean = False)
+        Dim sDest As String = sFileName
+        Try
+            If sDest.Length = 0 Then sDest = DE_Module.goUserSelection.DBSource & DE_Module.goUserSelection.SelectedDbName
+            If goDE_DB IsNot Nothing Then goDE_DB.Dispose()
+            File.Copy(gDE_TempDatabasePath, sDest, True)
+            goDE_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDE_TempDatabasePath, "<db-password>", "", "")
+            If sFileName.Length > 0 Then
+                DE_Module.goUserSelection.DBSource = Path.GetDirectoryName(sDest) & Path.DirectorySeparatorChar
+                DE_Module.goUserSelection.SelectedDbName = Path.GetFileName(sDest)
+                gsDE_Filename = Path.GetFileName(sDest)
+            End If
+            gbDE_AppSaved = True
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Saves a customization: the files of the working folder (temp\customization) go to the Info
+    ''' folder of the opened customization, or of a new one named gsDC_NewCustomization in the
+    ''' adaptation folder.
+    ''' </summary>
+    Public Function DC_SaveValues() As Boolean
+        Dim sWork As String = gsFldrTemp & "\customization\"
+        Dim sDest As String
+        Dim sFile As String
+        Try
+            If gsCurrentDC_Operation = "OPEN" AndAlso Not String.IsNullOrEmpty(gsFldrEditAdaptation) Then
+                sDest = gsFldrEditAdaptation
+            Else
+                sDest = gsFldrAdaptation & gsDC_NewCustomization & "/Info/"
+            End If
+            Directory.CreateDirectory(sDest)
+            For Each sFile In Directory.GetFiles(sWork)
+                File.Copy(sFile, sDest & Path.GetFileName(sFile), True)
+            Next
+            gbDC_AppSaved = True
+            Return True
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>Writes the Mapping working copy back to the database it was opened from.</summary>
+    Public Sub MAP_SaveData()
+        Try
+            MAP_Removeconnection()
+            File.Copy(gsMap_TempDatabasePath, gsMap_SrcDatabasePath, True)
+            goMap_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gsMap_TempDatabasePath, "<db-password>", "", "")
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+        End Try
+    End Sub
+
+    Public Sub MAP_Removeconnection()
+        If goMap_DB IsNot Nothing Then goMap_DB.Dispose()
+        goMap_DB = Nothing
+    End Sub
+
+    ''' <summary>Writes the Metadata working copy back to the database it was opened from.</summary>
+    Public Function MD_SaveData() As Boolean
+        Try
+            MD_Removeconnection()
+            File.Copy(gMD_TempDatabasePath, gMD_SrcDatabasePath, True)
+            goMD_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gMD_TempDatabasePath, "<db-password>", "", "")
+            Return True
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+            Return False
+        End Try
+    End Function
+
+    Public Sub MD_Removeconnection()
+        If goMD_DB IsNot Nothing Then goMD_DB.Dispose()
+        goMD_DB = Nothing
+    End Sub
+
+    ''' <summary>Closes the online gallery's Excel and its workbooks.</summary>
+    Public Sub RemoveExcel()
+        If goOnlineGallery Is Nothing Then Exit Sub
+        Try
+            goOnlineGallery.ExcelApp.Close()
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+        End Try
+    End Sub
+#End Region
+
 
 #End Region
 #End If

@@ -74,7 +74,7 @@ Module AppGeneral2
     End Function
 
     Public Sub CheckUpdateCall()
-        Dim oPref As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\pref.xml")
+        Dim oPref As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/pref.xml")
 
         Dim sValue As String = ""
         gbDoAutoUpdate = False
@@ -96,11 +96,11 @@ Module AppGeneral2
                 If (sValue.Length = 0) OrElse ((CDate(sValue).Month <> Date.Now.Month) Or (CDate(sValue).Day <> Date.Now.Day) Or (CDate(sValue).Year <> Date.Now.Year)) Then
                     UpdateClient(False)
                     '' Set the PI lastauto update date
-                    oPref = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\pref.xml")
+                    oPref = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/pref.xml")
                     ' The date is stored even when UpdateClient returned early or the updater
                     ' failed, so no second attempt is made that day.
                     oPref.SetIniValue("pi", "pilaudt", CStr(Date.Now))
-                    oPref.OutputFilename = gsAppPath & "\pref.xml"
+                    oPref.OutputFilename = gsAppPath & "/pref.xml"
                     oPref.Save()
                 End If
             End If
@@ -119,9 +119,9 @@ Module AppGeneral2
 
         Dim sUpdateClientPath As String = Application.StartupPath
         ' Returns silently when the updater is not beside the executable.
-        If Not File.Exists(sUpdateClientPath & "\DI5_Update_Client.exe") Then Exit Sub
+        If Not File.Exists(sUpdateClientPath & "/DI5_Update_Client.exe") Then Exit Sub
 
-        startInfo = New ProcessStartInfo(sUpdateClientPath & "\DI5_Update_Client.exe")
+        startInfo = New ProcessStartInfo(sUpdateClientPath & "/DI5_Update_Client.exe")
         sFileName = Path.GetFileName(gsAppPath)
 
         startInfo.WindowStyle = ProcessWindowStyle.Normal
@@ -276,7 +276,7 @@ Module AppGeneral2
         Dim sLngCode As String = ""
 
         Try
-            oPref = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\da.xml")
+            oPref = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/da.xml")
             sFile_Name = oPref.GetIniValue("file_names", sFile_KeyName)
             sExt = oPref.GetIniValue("file_names", sExt_KeyName)
             sENDefaultFileName = "English [en].xml"

@@ -908,6 +908,18 @@ Public Class OnlineGallery
         MoveDirectoryContents(msWebTemplate, msTempFolder)
     End Sub
 
+    ''' <summary>Copies the files and subfolders of sSource into sDest (the web template into the
+    ''' gallery's temp folder).</summary>
+    Private Shared Sub MoveDirectoryContents(ByVal sSource As String, ByVal sDest As String)
+        Directory.CreateDirectory(sDest)
+        For Each sFile As String In Directory.GetFiles(sSource)
+            File.Copy(sFile, Path.Combine(sDest, Path.GetFileName(sFile)), True)
+        Next
+        For Each sDir As String In Directory.GetDirectories(sSource)
+            MoveDirectoryContents(sDir, Path.Combine(sDest, Path.GetFileName(sDir)))
+        Next
+    End Sub
+
     Private Shared Function EncodeJsString(ByVal sValue As String) As String
         If sValue Is Nothing Then Return ""
         Dim sb As New System.Text.StringBuilder(sValue.Length)

@@ -190,7 +190,7 @@ Public Class frmAbout
     Private Sub lblAppVersion_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblAppVersion.LinkClicked
         ' The version page address is read from da.xml in the application folder on each
         ' click.
-        Dim IniFile As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\da.xml")
+        Dim IniFile As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/da.xml")
         Dim sWebSite As String = IniFile.GetIniValue("locations", "version_site")
         IniFile = Nothing
         Dim sProcess As New System.Diagnostics.ProcessStartInfo(sWebSite)

@@ -212,7 +212,7 @@ Partial Public Class frmProperties
 
     Private Sub SaveProperties()
         Dim iniObj As DI5_INIFile.DI5_IniFileReader
-        iniObj = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\Pref.xml")
+        iniObj = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/pref.xml")
 
         Dim sSection As String = "general"
 
@@ -265,7 +265,7 @@ Partial Public Class frmProperties
         gsAvlMod = GetModuleSettings()
         iniObj.SetIniValue(sSection, "mod_avl", gsAvlMod)
 
-        iniObj.OutputFilename = gsAppPath & "\Pref.xml"
+        iniObj.OutputFilename = gsAppPath & "/pref.xml"
         iniObj.Save()
 
         iniObj = Nothing
@@ -454,20 +454,20 @@ Partial Public Class frmProperties
                 .FileName = Path.GetFileName(fileBrowser.FileName)
                 If .IsFileNameValid Then
                     'check duplicate entry
-                    If File.Exists(gsFldrLanguages + "\" + Path.GetFileName(fileBrowser.FileName)) Then
+                    If File.Exists(gsFldrLanguages + Path.GetFileName(fileBrowser.FileName)) Then
                         ' An existing file is replaced only when the user agrees. The name is
                         ' already listed, so it is not added again.
                         If ShowMsg(MessageStrings.Entry_already_exists, _
                                   DI5_MessageBox.frmMessage.Msg_IconType.Question, _
                                   DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
-                            File.Copy(fileBrowser.FileName, gsFldrLanguages + "\" + Path.GetFileName(fileBrowser.FileName), True)
+                            File.Copy(fileBrowser.FileName, gsFldrLanguages + Path.GetFileName(fileBrowser.FileName), True)
 
                             cmbLanguages.Text = Path.GetFileNameWithoutExtension(fileBrowser.FileName)
                         End If
                     Else
                         ' The file is new to the folder, so it is copied without overwrite and
                         ' added to the list before it is selected.
-                        File.Copy(fileBrowser.FileName, gsFldrLanguages + "\" + Path.GetFileName(fileBrowser.FileName))
+                        File.Copy(fileBrowser.FileName, gsFldrLanguages + Path.GetFileName(fileBrowser.FileName))
                         cmbLanguages.Items.Add(Path.GetFileNameWithoutExtension(fileBrowser.FileName))
                         cmbLanguages.Text = Path.GetFileNameWithoutExtension(fileBrowser.FileName)
                     End If

@@ -30,7 +30,7 @@ system.Diagnostics.Process.GetCurrentProcess.ProcessName).Length > 1 Then
             Exit Sub
         End If
         AppGeneral.gsAppPath = Application.StartupPath
-        AppGeneral.gsFldrLanguages = AppGeneral.gsAppPath & "/language"
+        AppGeneral.gsFldrLanguages = AppGeneral.gsAppPath & "/Language/"
 
         AppGeneral2.CheckUpdateCall()
 
@@ -38,14 +38,14 @@ system.Diagnostics.Process.GetCurrentProcess.ProcessName).Length > 1 Then
         AppGeneral.LoadSystemFile()
 
         'Check & Update DAMOD file
-        If System.IO.File.Exists(AppGeneral.gsAppPath & "\" & AppGeneral.gsDAModFile) Then
+        If System.IO.File.Exists(AppGeneral.gsAppPath & "/" & AppGeneral.gsDAModFile) Then
             Dim oIniRdr As DI5_INIFile.DI5_IniFileReader
 
             Dim sDA As String
             Dim objStreamReader As System.IO.StreamReader
 
             'Load the Module Settings
-            objStreamReader = System.IO.File.OpenText(AppGeneral.gsAppPath & "\" & AppGeneral.gsDAModFile)
+            objStreamReader = System.IO.File.OpenText(AppGeneral.gsAppPath & "/" & AppGeneral.gsDAModFile)
 
             'Now, read the INI file 
             sDA = objStreamReader.ReadLine()
@@ -59,19 +59,19 @@ system.Diagnostics.Process.GetCurrentProcess.ProcessName).Length > 1 Then
             objStreamReader.Close()
             objStreamReader = Nothing
 
-            oIniRdr = New DI5_INIFile.DI5_IniFileReader(AppGeneral.gsAppPath & "\pref.xml")
+            oIniRdr = New DI5_INIFile.DI5_IniFileReader(AppGeneral.gsAppPath & "/pref.xml")
 
             'Update the value in xml DA file
             oIniRdr.SetIniValue("module", "mod_avl", sDA)
 
-            oIniRdr.OutputFilename = AppGeneral.gsAppPath & "\pref.xml"
+            oIniRdr.OutputFilename = AppGeneral.gsAppPath & "/pref.xml"
 
             'Save xml file
             oIniRdr.Save()
             oIniRdr = Nothing
 
             'Delete the DAMOD file
-            System.IO.File.Delete(AppGeneral.gsAppPath & "\" & AppGeneral.gsDAModFile)
+            System.IO.File.Delete(AppGeneral.gsAppPath & "/" & AppGeneral.gsDAModFile)
         End If
 
         AppGeneral.LoadPrefrences()

@@ -10,7 +10,7 @@ Public Class DI5_FileNameCheck
     Public ReadOnly Property IsFileNameValid() As Boolean
         Get
             If FileName Is Nothing OrElse FileName.IndexOfAny(IO.Path.GetInvalidFileNameChars()) >= 0 Then Return False
-            Return Text.RegularExpressions.Regex.IsMatch(FileName, "^\S.* \[[A-Za-z]+(-[A-Za-z]+)?\]$")
+            Return Text.RegularExpressions.Regex.IsMatch(FileName, "^\S.* \[[A-Za-z]+(-[A-Za-z]+)?\](\.[Xx][Mm][Ll])?$")
         End Get
     End Property
 
