@@ -33,11 +33,11 @@ Partial Module ExportData
         If TypeOf oDataObject Is UltraGrid Then
             With CType(oDataObject, UltraGrid)
                 Dim oDocDimension As New iTextSharp.text.Rectangle(101.0F, 601.0F)
-                oDocDimension.BackgroundColor = New Color(0, 128, 255)
+                oDocDimension.BackgroundColor = New BaseColor(0, 128, 255)
 
                 Dim myDocument As New Document(oDocDimension)
                 ' Setting the page size and Document
-                Dim pgSize As New PageSize
+                Dim pgSize As PageSize
                 ' A3 page with margins of 55 left, 72 right, 25 top and 101 bottom, in points.
                 Dim myDoc As New iTextSharp.text.Document(PageSize.A3, 55, 72, 25, 101)
 
@@ -62,10 +62,10 @@ Partial Module ExportData
                     Dim fontNormal As New Font(unicodeFont, giAppFontSize)
                     ' Heading sizes are relative to the application size. For example, a base of 8
                     ' gives 11 for column headings and 10 for header text.
-                    Dim fontBold As New Font(unicodeFont, giAppFontSize + 3, Font.BOLD, Color.BLACK)
-                    Dim fontHead As New Font(unicodeFont, giAppFontSize + 2, Font.BOLD, Color.BLACK)
+                    Dim fontBold As New Font(unicodeFont, giAppFontSize + 3, Font.BOLD, BaseColor.Black)
+                    Dim fontHead As New Font(unicodeFont, giAppFontSize + 2, Font.BOLD, BaseColor.Black)
 
-                    Dim oColor As New Color(goGlobalColor.R, goGlobalColor.G, goGlobalColor.B)
+                    Dim oColor As New BaseColor(goGlobalColor.R, goGlobalColor.G, goGlobalColor.B)
                     Dim fontNormal_Blue As New Font(unicodeFont, giAppFontSize, Font.BOLD, oColor)
 
                     myDoc.AddTitle(gsAppName & " " & gsAppVer)
@@ -119,7 +119,7 @@ Partial Module ExportData
                                 myCellHead = New Cell(New Phrase(sHeaderTextDetail, fontHead))
                                 myCellHead.VerticalAlignment = 4
                                 myCellHead.Border = 0
-                                myCellHead.BorderColor = Color.GRAY
+                                myCellHead.BorderColor = BaseColor.Gray
                                 TableHeader.AddCell(myCellHead)
 
 
@@ -131,13 +131,13 @@ Partial Module ExportData
                         myCellHead = New Cell(New Phrase(" ", fontHead))
                         myCellHead.VerticalAlignment = 4
                         myCellHead.Border = 0
-                        myCellHead.BorderColor = Color.GRAY
+                        myCellHead.BorderColor = BaseColor.Gray
                         TableHeader.AddCell(myCellHead)
 
-                        TableHeader.WidthPercentage = 100.0F
+                        TableHeader.Width = 100.0F
                         TableHeader.Cellpadding = 2
                         TableHeader.Border = 0
-                        TableHeader.BackgroundColor = Color.LIGHT_GRAY
+                        TableHeader.BackgroundColor = BaseColor.LightGray
                         TableHeader.AutoFillEmptyCells = True
                         myDoc.Add(TableHeader)
 
@@ -225,7 +225,7 @@ Partial Module ExportData
                         Next
 
                         TableReport.Widths = arrColWidth
-                        TableReport.WidthPercentage = 100.0F
+                        TableReport.Width = 100.0F
                         TableReport.AutoFillEmptyCells = True
 
                         Dim arrMapGlobal As Object = Nothing
@@ -304,11 +304,11 @@ Partial Module ExportData
                         TableReport.Cellpadding = 1
                         TableReport.Cellspacing = 0
                         TableReport.BorderWidth = 1
-                        TableReport.BorderColor = Color.BLUE
+                        TableReport.BorderColor = BaseColor.Blue
                         TableReport.Alignment = 1 ' Center Align
-                        TableReport.WidthPercentage = Convert.ToSingle(100)
+                        TableReport.Width = Convert.ToSingle(100)
                         TableReport.Border = 1
-                        TableReport.BorderColor = Color.BLUE
+                        TableReport.BorderColor = BaseColor.Blue
 
                         myDoc.Add(TableReport)
 
@@ -326,11 +326,11 @@ Partial Module ExportData
             Try
                 With CType(oDataObject, RTLListView)
                     Dim oDocDimension As New iTextSharp.text.Rectangle(101.0F, 601.0F)
-                    oDocDimension.BackgroundColor = New Color(0, 128, 255)
+                    oDocDimension.BackgroundColor = New BaseColor(0, 128, 255)
 
                     Dim myDocument As New Document(oDocDimension)
                     ' Setting the page size and Document
-                    Dim pgSize As New PageSize
+                    Dim pgSize As PageSize
                     Dim myDoc As New iTextSharp.text.Document(PageSize.A3, 55, 72, 25, 101)
 
                     Try
@@ -347,10 +347,10 @@ Partial Module ExportData
                         End If
 
                         Dim fontNormal As New Font(unicodeFont, giAppFontSize)
-                        Dim fontBold As New Font(unicodeFont, giAppFontSize + 3, Font.BOLD, Color.BLACK)
-                        Dim fontHead As New Font(unicodeFont, giAppFontSize + 2, Font.BOLD, Color.BLACK)
+                        Dim fontBold As New Font(unicodeFont, giAppFontSize + 3, Font.BOLD, BaseColor.Black)
+                        Dim fontHead As New Font(unicodeFont, giAppFontSize + 2, Font.BOLD, BaseColor.Black)
 
-                        Dim oColor As New Color(goGlobalColor.R, goGlobalColor.G, goGlobalColor.B)
+                        Dim oColor As New BaseColor(goGlobalColor.R, goGlobalColor.G, goGlobalColor.B)
                         Dim fontNormal_Blue As New Font(unicodeFont, giAppFontSize, Font.BOLD, oColor)
 
                         myDoc.AddTitle(gsAppName & " " & gsAppVer)
@@ -396,7 +396,7 @@ Partial Module ExportData
                                     myCellHead = New Cell(New Phrase(sHeaderTextDetail, fontHead))
                                     myCellHead.VerticalAlignment = 4
                                     myCellHead.Border = 0
-                                    myCellHead.BorderColor = Color.GRAY
+                                    myCellHead.BorderColor = BaseColor.Gray
                                     TableHeader.AddCell(myCellHead)
 
 
@@ -406,13 +406,13 @@ Partial Module ExportData
                             myCellHead = New Cell(New Phrase(" ", fontHead))
                             myCellHead.VerticalAlignment = 4
                             myCellHead.Border = 0
-                            myCellHead.BorderColor = Color.GRAY
+                            myCellHead.BorderColor = BaseColor.Gray
                             TableHeader.AddCell(myCellHead)
 
-                            TableHeader.WidthPercentage = 100.0F
+                            TableHeader.Width = 100.0F
                             TableHeader.Cellpadding = 2
                             TableHeader.Border = 0
-                            TableHeader.BackgroundColor = Color.LIGHT_GRAY
+                            TableHeader.BackgroundColor = BaseColor.LightGray
                             TableHeader.AutoFillEmptyCells = True
                             myDoc.Add(TableHeader)
 
@@ -439,7 +439,7 @@ Partial Module ExportData
                         Next
                         ReDim Preserve arrColWidth(UBound(arrColWidth) - 1)
                         TableReport.Widths = arrColWidth
-                        TableReport.WidthPercentage = 100.0F
+                        TableReport.Width = 100.0F
                         TableReport.AutoFillEmptyCells = True
 
                         Dim myCell_1 As iTextSharp.text.Cell
@@ -463,11 +463,11 @@ Partial Module ExportData
                         TableReport.Cellpadding = 1
                         TableReport.Cellspacing = 0
                         TableReport.BorderWidth = 1
-                        TableReport.BorderColor = Color.BLUE
+                        TableReport.BorderColor = BaseColor.Blue
                         TableReport.Alignment = 1 ' Center Align
-                        TableReport.WidthPercentage = Convert.ToSingle(100)
+                        TableReport.Width = Convert.ToSingle(100)
                         TableReport.Border = 1
-                        TableReport.BorderColor = Color.BLUE
+                        TableReport.BorderColor = BaseColor.Blue
 
                         myDoc.Add(TableReport)
 
@@ -482,11 +482,11 @@ Partial Module ExportData
         ElseIf TypeOf oDataObject Is DataTable Then
 
             Dim oDocDimension As New iTextSharp.text.Rectangle(101.0F, 601.0F)
-            oDocDimension.BackgroundColor = New Color(0, 128, 255)
+            oDocDimension.BackgroundColor = New BaseColor(0, 128, 255)
 
             Dim myDocument As New Document(oDocDimension)
             ' Setting the page size and Document
-            Dim pgSize As New PageSize
+            Dim pgSize As PageSize
             Dim myDoc As New iTextSharp.text.Document(PageSize.A3, 55, 72, 25, 101)
 
             Try
@@ -503,10 +503,10 @@ Partial Module ExportData
                 End If
 
                 Dim fontNormal As New Font(unicodeFont, giAppFontSize)
-                Dim fontBold As New Font(unicodeFont, giAppFontSize + 3, Font.BOLD, Color.BLACK)
-                Dim fontHead As New Font(unicodeFont, giAppFontSize + 2, Font.BOLD, Color.BLACK)
+                Dim fontBold As New Font(unicodeFont, giAppFontSize + 3, Font.BOLD, BaseColor.Black)
+                Dim fontHead As New Font(unicodeFont, giAppFontSize + 2, Font.BOLD, BaseColor.Black)
 
-                Dim oColor As New Color(goGlobalColor.R, goGlobalColor.G, goGlobalColor.B)
+                Dim oColor As New BaseColor(goGlobalColor.R, goGlobalColor.G, goGlobalColor.B)
                 Dim fontNormal_Blue As New Font(unicodeFont, giAppFontSize, Font.BOLD, oColor)
 
                 myDoc.AddTitle(gsAppName & " " & gsAppVer)
@@ -575,7 +575,7 @@ Partial Module ExportData
                 Next
 
                 TableReport.Widths = arrColWidth
-                TableReport.WidthPercentage = 100.0F
+                TableReport.Width = 100.0F
                 TableReport.AutoFillEmptyCells = True
 
                 Dim arrMapGlobal As Object = Nothing
@@ -633,11 +633,11 @@ Partial Module ExportData
                 TableReport.Cellpadding = 1
                 TableReport.Cellspacing = 0
                 TableReport.BorderWidth = 1
-                TableReport.BorderColor = Color.BLUE
+                TableReport.BorderColor = BaseColor.Blue
                 TableReport.Alignment = 1 ' Center Align
-                TableReport.WidthPercentage = Convert.ToSingle(100)
+                TableReport.Width = Convert.ToSingle(100)
                 TableReport.Border = 1
-                TableReport.BorderColor = Color.BLUE
+                TableReport.BorderColor = BaseColor.Blue
 
                 myDoc.Add(TableReport)
 

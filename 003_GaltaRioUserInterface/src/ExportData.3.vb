@@ -294,7 +294,7 @@ Partial Module ExportData
     Private Sub AddLogo(ByVal _document As iTextSharp.text.Document, ByVal bfComic As iTextSharp.text.pdf.BaseFont)
         Dim cell As iTextSharp.text.Cell
         ' The name is drawn bold, two points above the application font size.
-        Dim ComicFont As New iTextSharp.text.Font(bfComic, CInt(AppGeneral.giAppFontSize) + 2, iTextSharp.text.Font.BOLD, iTextSharp.text.Color.BLACK)
+        Dim ComicFont As New iTextSharp.text.Font(bfComic, CInt(AppGeneral.giAppFontSize) + 2, iTextSharp.text.Font.BOLD, iTextSharp.text.BaseColor.BLACK)
         Dim table As iTextSharp.text.Table
         ' The table has two columns and one row: the banner on the left and the database name
         ' on the right.
@@ -324,7 +324,7 @@ Partial Module ExportData
         cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
         cell.VerticalAlignment = iTextSharp.text.Element.ALIGN_CENTER
         table.AddCell(cell)
-        table.WidthPercentage = 100
+        table.Width = 100
         table.Cellpadding = 0
         table.Border = 0
         _document.Add(table)
