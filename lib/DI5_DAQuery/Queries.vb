@@ -26,6 +26,36 @@ Partial Public Class Queries
         SEARCH_NOTIN = 5
         ''' <summary>Every row but the NIds of the list.</summary>
         FILTER_NOTIN = 6
+        ''' <summary>The children of the areas in the list.</summary>
+        Parent_NId = 7
+        ''' <summary>The areas on the level of the areas in the list.</summary>
+        SameLevelAreas = 8
+        ''' <summary>A comma list of quoted Area_IDs.</summary>
+        Area_ID = 9
+        ''' <summary>Map rows and layers of the areas in the list.</summary>
+        Area = 10
+        ''' <summary>Map rows and areas of the layers in the list.</summary>
+        Layer = 11
+        ''' <summary>Map rows of a feature type NId, for one area.</summary>
+        MapFeature_NId = 12
+        ''' <summary>Feature types by their quoted names.</summary>
+        Feature_Type = 13
+        ''' <summary>Layer information (and not the areas' own).</summary>
+        MapLayer = 14
+    End Enum
+
+    ''' <summary>The map tables that DB_Delete_Area_Map_Layer deletes from: an area's map rows
+    ''' (Area_Map), a layer (Area_Map_Layer) or a layer's metadata (Area_Map_Metadata).</summary>
+    Public Enum TableType
+        AREA_MAP = 0
+        TABLE_LAYERS = 1
+        MapMetaData = 2
+    End Enum
+
+    ''' <summary>Feature layers or the grid (area) layers of the map rows.</summary>
+    Public Enum LayerType
+        GridLayer = 0
+        FeatureLayer = 1
     End Enum
 
     ''' <summary>Light: IUS NIds with the indicator, unit and subgroup names; Heavy: also their
