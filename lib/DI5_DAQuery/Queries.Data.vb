@@ -52,9 +52,9 @@ Partial Public Class Queries
         Return "INSERT INTO " & Tbl("Indicator_Classifications_IUS", False) & " (IC_NId, IUSNId) VALUES (" & N(iICNId) & ", " & N(iIUSNId) & ")"
     End Function
 
-    ''' <summary>The publisher (parent) NId of a source.</summary>
-    Public Function SPT_GetParent_IC_NID_SR_TYPE_IndicatorClassifications(ByVal iSourceNId As Integer) As String
-        Return "SELECT IC_Parent_NId FROM " & Tbl("Indicator_Classifications") & " WHERE IC_NId = " & N(iSourceNId) & " AND IC_Type = 'SR'"
+    ''' <summary>The publisher (parent) NIds of sources (one NId or a list).</summary>
+    Public Function SPT_GetParent_IC_NID_SR_TYPE_IndicatorClassifications(ByVal sSourceNIds As String) As String
+        Return "SELECT IC_Parent_NId FROM " & Tbl("Indicator_Classifications") & " WHERE IC_NId IN (" & sSourceNIds & ") AND IC_Type = 'SR'"
     End Function
 
     ''' <summary>Time periods (TimePeriod_NId, TimePeriod): all of them, by NId or by the period text (Name).</summary>

@@ -147,11 +147,11 @@ Partial Public Class Queries
         Return "SELECT * FROM DB_Available_Databases ORDER BY ABS(AvlDB_Default) DESC, AvlDB_Name"
     End Function
 
-    ''' <summary>The languages of a dataset (Language_Code, Language_Name, Language_Default).
+    ''' <summary>The languages of a dataset (Language_NId, Language_Code, Language_Name, Language_Default).
     ''' sPrefix is the table prefix with its underscore ("UT_"), or empty for TablePrefix;
     ''' bDefaultFirst puts the default language first.</summary>
     Public Function GetDefaultLanguages(ByVal sPrefix As String, ByVal bDefaultFirst As Boolean) As String
         If sPrefix = "" Then sPrefix = msTablePrefix & "_"
-        Return "SELECT * FROM " & sPrefix & "Language" & If(bDefaultFirst, " ORDER BY ABS(Language_Default) DESC, Language_Name", " ORDER BY Language_Name")
+        Return "SELECT Language_NId, Language_Code, Language_Name, Language_Default FROM " & sPrefix & "Language" & If(bDefaultFirst, " ORDER BY ABS(Language_Default) DESC, Language_Name", " ORDER BY Language_Name")
     End Function
 End Class
