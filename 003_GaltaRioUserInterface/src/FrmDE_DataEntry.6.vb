@@ -186,7 +186,7 @@ Partial Public Class FrmDE_DataEntry
                                 Select Case c1
                                     Case 1
                                         If dhIUS_Time(strArea) Is Nothing Then
-                                            strSQL = AppGeneral.goDE_Queries.GetTimePeriod(RemoveQuotes(strArea), DI5_DAQuery.Queries.IDType.idTypeName)
+                                            strSQL = AppGeneral.goDE_Queries.GetTimePeriod(RemoveQuotes(strArea), DI5_DAQuery.Queries.IDType.Name)
                                             dtTemp = AppGeneral.goDE_DB.ExecuteDataset(strSQL).Tables(0)
                                             If dtTemp.Rows.Count > 0 Then
                                                 strValue = dtTemp.Rows(0).Item(0)
@@ -202,7 +202,7 @@ Partial Public Class FrmDE_DataEntry
 
                                     Case 2
                                         If dhIUS_Gids_Area(strArea) Is Nothing Then
-                                            strSQL = AppGeneral.goDE_Queries.Get_AreaInfo_IDs("'" & RemoveQuotes(strArea) & "'", DI5_DAQuery.Queries.IDType.idTypeAreaName, False)
+                                            strSQL = AppGeneral.goDE_Queries.Get_AreaInfo_IDs("'" & RemoveQuotes(strArea) & "'", DI5_DAQuery.Queries.IDType.Name, False)
                                             dtTemp = AppGeneral.goDE_DB.ExecuteDataset(strSQL).Tables(0)
                                             If dtTemp.Rows.Count > 0 Then
                                                 strValue = dtTemp.Rows(0).Item(0)
@@ -278,7 +278,7 @@ Partial Public Class FrmDE_DataEntry
                                                 If dtTemp.Rows.Count > 0 Then
                                                     strValue = dtTemp.Rows(0).Item(0)
                                                 Else
-                                                    strSQL = AppGeneral.goDE_Queries.Get_OnlyIUS_Names(strInd_Name, strUnit_Name, RemoveQuotes(sVal(r, 5).ToString()), DI5_DAQuery.Queries.IDType.idTypeName)
+                                                    strSQL = AppGeneral.goDE_Queries.Get_OnlyIUS_Names(strInd_Name, strUnit_Name, RemoveQuotes(sVal(r, 5).ToString()), DI5_DAQuery.Queries.IDType.Name)
                                                     dtTemp = AppGeneral.goDE_DB.ExecuteDataset(strSQL).Tables(0)
 
                                                     If dtTemp.Rows.Count > 0 Then
@@ -401,7 +401,7 @@ Partial Public Class FrmDE_DataEntry
 
                                         If dhIUS_Gids_Footnotes(strArea) Is Nothing Then
                                             If Trim(strArea).Length <> 0 Then
-                                                strSQL = AppGeneral.goDE_Queries.Get_Footnotes(strArea, DI5_DAQuery.Queries.IDType.idTypeName)
+                                                strSQL = AppGeneral.goDE_Queries.Get_Footnotes(strArea, DI5_DAQuery.Queries.IDType.Name)
                                                 dtTemp = AppGeneral.goDE_DB.ExecuteDataset(strSQL).Tables(0)
                                                 If dtTemp.Rows.Count > 0 Then
                                                     strValue = dtTemp.Rows(0).Item(1)

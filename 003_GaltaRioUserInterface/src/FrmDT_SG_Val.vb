@@ -490,7 +490,7 @@ Public Class frmDT_SG_Val
         Dim iEachSubGrpVal As Object
 
         'Check that value is already entered else loop
-        iEachSubGrpVal = goDT_DB.ExecuteScalar(goDA_Queries.Get_SubgroupValInfo_Ids("'" & sSubValCon & "'", DI5_DAQuery.Queries.IDType.GlobalID))
+        iEachSubGrpVal = goDT_DB.ExecuteScalar(goDA_Queries.Get_SubgroupValInfo_Ids("'" & sSubValCon & "'", DI5_DAQuery.Queries.IDType.Name))
         If Not IsNothing(iEachSubGrpVal) Then
             If CInt(iEachSubGrpVal) > 0 Then
                 Exit Sub
@@ -561,7 +561,7 @@ Public Class frmDT_SG_Val
 
         lstvw_Sex.Items.Clear()
 
-        Dim lOleDbDataReader As Object = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupInfo_Ids(1, DI5_DAQuery.Queries.IDType.SubGroupTypeId, "", True), CommandBehavior.Default)
+        Dim lOleDbDataReader As Object = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupInfo_Ids(1, DI5_DAQuery.Queries.IDType.All, "", True), CommandBehavior.Default)
 
         Do While lOleDbDataReader.Read
 
@@ -590,7 +590,7 @@ Public Class frmDT_SG_Val
         Dim oSgViewLst As ListViewItem
         lstvw_loc.Items.Clear()
 
-        Dim lOleDbDataReader As Object = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupInfo_Ids(2, DI5_DAQuery.Queries.IDType.SubGroupTypeId, "", True), CommandBehavior.Default)
+        Dim lOleDbDataReader As Object = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupInfo_Ids(2, DI5_DAQuery.Queries.IDType.All, "", True), CommandBehavior.Default)
 
         Do While lOleDbDataReader.Read
 
@@ -615,7 +615,7 @@ Public Class frmDT_SG_Val
         'PURPOSE: TO FILL AGE SUBGROUPS IN THE RESPECTIVE LIST VIEW
         Dim oAgeLst As ListViewItem
         lstvw_age.Items.Clear()
-        Dim lOleDbDataReader As Object = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupInfo_Ids(3, DI5_DAQuery.Queries.IDType.SubGroupTypeId, "", True), CommandBehavior.Default)
+        Dim lOleDbDataReader As Object = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupInfo_Ids(3, DI5_DAQuery.Queries.IDType.All, "", True), CommandBehavior.Default)
 
         Do While lOleDbDataReader.Read
 
@@ -641,7 +641,7 @@ Public Class frmDT_SG_Val
 
         Dim oOtherssgLst As ListViewItem
         lstvw_other.Items.Clear()
-        Dim lOleDbDataReader As Object = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupInfo_Ids(4, DI5_DAQuery.Queries.IDType.SubGroupTypeId, "", True), CommandBehavior.Default)
+        Dim lOleDbDataReader As Object = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupInfo_Ids(4, DI5_DAQuery.Queries.IDType.All, "", True), CommandBehavior.Default)
 
         Do While lOleDbDataReader.Read
 
@@ -962,7 +962,7 @@ Public Class frmDT_SG_Val
                     oSrc_Dt_SubGroupVal = oDb_SrcDb.ExecuteDataset(moDA_SrcQueries.Get_SubgroupValInfo_Ids("", DI5_DAQuery.Queries.IDType.All)).Tables(0)
                 Else
 
-                    oSrc_Dt_SubGroupVal = oDb_SrcDb.ExecuteDataset(moDA_SrcQueries.Get_SubgroupValInfo_Ids(sSelectionNIDs, DI5_DAQuery.Queries.IDType.All)).Tables(0)
+                    oSrc_Dt_SubGroupVal = oDb_SrcDb.ExecuteDataset(moDA_SrcQueries.Get_SubgroupValInfo_Ids(sSelectionNIDs, DI5_DAQuery.Queries.IDType.NId)).Tables(0)
                 End If
 
                 With oSrc_Dt_SubGroupVal.Rows
@@ -1004,7 +1004,7 @@ Public Class frmDT_SG_Val
         Try
 
             ' Looks the value up in this database by its name, quoted and with quotes removed.
-            loRs = CType(goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupValInfo_Ids("'" & RemoveQuotes(sSGVName) & "'", DI5_DAQuery.Queries.IDType.GlobalID), CommandBehavior.Default), OleDb.OleDbDataReader)
+            loRs = CType(goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupValInfo_Ids("'" & RemoveQuotes(sSGVName) & "'", DI5_DAQuery.Queries.IDType.Name), CommandBehavior.Default), OleDb.OleDbDataReader)
 
             bVarExists = False
             If loRs.Read Then
@@ -1025,7 +1025,7 @@ Public Class frmDT_SG_Val
         ' The four source subgroup NIDs go in one comma list, with -1 for any missing, e.g.
         ' "3,1,-1,-1". Each subgroup found is created or matched in this database, and its
         ' local NID replaces the source NID by type.
-        loRs = CType(oDt_SrcDb.ExecuteReader(moDA_SrcQueries.Get_SubgroupInfo_Ids(iSubgroup_Val_Age & "," & iSubgroup_Val_Sex & "," & iSubgroup_Val_Location & "," & iSubgroup_Val_Others, DI5_DAQuery.Queries.IDType.All, "", True), CommandBehavior.Default), OleDb.OleDbDataReader)
+        loRs = CType(oDt_SrcDb.ExecuteReader(moDA_SrcQueries.Get_SubgroupInfo_Ids(iSubgroup_Val_Age & "," & iSubgroup_Val_Sex & "," & iSubgroup_Val_Location & "," & iSubgroup_Val_Others, DI5_DAQuery.Queries.IDType.NId, "", True), CommandBehavior.Default), OleDb.OleDbDataReader)
 
         With loRs
             Do While .Read

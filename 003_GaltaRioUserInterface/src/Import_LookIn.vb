@@ -55,7 +55,7 @@ Module Import_LookIn
             Dim rdtmp As OleDb.OleDbDataReader
 
             'check if indicator already exists
-            rdtmp = TargetDB.ExecuteReader(TargetQurey.Get_IndicatorInfo_Ids("'" & sIndName & "'", DI5_DAQuery.Queries.IDType.NameAll, , True), CommandBehavior.Default)
+            rdtmp = TargetDB.ExecuteReader(TargetQurey.Get_IndicatorInfo_Ids("'" & sIndName & "'", DI5_DAQuery.Queries.IDType.Name, , True), CommandBehavior.Default)
 
             bExists = False
             If rdtmp.Read Then
@@ -120,9 +120,9 @@ Module Import_LookIn
         'update indicator 
 
         If (sIndGID.Length > 0) Then
-            DBConnection.ExecuteNonQuery(Qureies.DB_Update_Indicator_Info(AppGeneral2.RemoveQuotes(sInfo), sIndGID, DI5_DAQuery.Queries.IDType.GID))
+            DBConnection.ExecuteNonQuery(Qureies.DB_Update_Indicator_Info(AppGeneral2.RemoveQuotes(sInfo), sIndGID, DI5_DAQuery.Queries.IDType.GId))
         Else
-            DBConnection.ExecuteNonQuery(Qureies.DB_Update_Indicator_Info(AppGeneral2.RemoveQuotes(sInfo), iIndNId, DI5_DAQuery.Queries.IDType.NIDFromGUI))
+            DBConnection.ExecuteNonQuery(Qureies.DB_Update_Indicator_Info(AppGeneral2.RemoveQuotes(sInfo), iIndNId, DI5_DAQuery.Queries.IDType.NId))
         End If
 
     End Function
@@ -147,7 +147,7 @@ Module Import_LookIn
             'check if Unit already exists
             Dim rdtmp As OleDb.OleDbDataReader
 
-            rdtmp = TargetDB.ExecuteReader(TargetQurey.Get_UnitInfo_IDs("'" & sUnitName & "'", DI5_DAQuery.Queries.IDType.NameAll), CommandBehavior.Default)
+            rdtmp = TargetDB.ExecuteReader(TargetQurey.Get_UnitInfo_IDs("'" & sUnitName & "'", DI5_DAQuery.Queries.IDType.Name), CommandBehavior.Default)
 
             bExists = False
             If rdtmp.Read Then
@@ -215,7 +215,7 @@ Module Import_LookIn
             'check if SubGroup already exists
             Dim rdtmp As OleDb.OleDbDataReader
 
-            rdtmp = oDB.ExecuteReader(oDQry.Get_SubgroupInfo_Ids("'" & AppGeneral2.RemoveQuotes(sSubName) & "'", DI5_DAQuery.Queries.IDType.NameAll, , True), CommandBehavior.Default)
+            rdtmp = oDB.ExecuteReader(oDQry.Get_SubgroupInfo_Ids("'" & AppGeneral2.RemoveQuotes(sSubName) & "'", DI5_DAQuery.Queries.IDType.Name, , True), CommandBehavior.Default)
 
             bExists = False
             If rdtmp.Read Then
@@ -296,7 +296,7 @@ Module Import_LookIn
         Try
             'check if Subgroup_Val already exists
 
-            oRdr = oDt_SrcDb.ExecuteReader(moDA_SrcQueries.Get_SubgroupValInfo_Ids("'" & sSGVName & "'", DI5_DAQuery.Queries.IDType.NameAll), CommandBehavior.Default)
+            oRdr = oDt_SrcDb.ExecuteReader(moDA_SrcQueries.Get_SubgroupValInfo_Ids("'" & sSGVName & "'", DI5_DAQuery.Queries.IDType.Name), CommandBehavior.Default)
 
             bExists = False
             If oRdr.Read Then
@@ -316,7 +316,7 @@ Module Import_LookIn
         'Get the Ids of Age Sex Location Others.
         'In case if Age/Sex/Locations/Others donot exists then create the default one
         '****************************************************************************************************
-        oRdr_GET_SG_VALS_NOT_IN_MasterFile = oDt_SrcDb.ExecuteReader(moDA_SrcQueries.Get_SubgroupInfo_Ids(iSubgroup_Val_Age & "," & iSubgroup_Val_Sex & "," & iSubgroup_Val_Location & "," & iSubgroup_Val_Others, DI5_DAQuery.Queries.IDType.NIDFromGUI, , True), CommandBehavior.Default)
+        oRdr_GET_SG_VALS_NOT_IN_MasterFile = oDt_SrcDb.ExecuteReader(moDA_SrcQueries.Get_SubgroupInfo_Ids(iSubgroup_Val_Age & "," & iSubgroup_Val_Sex & "," & iSubgroup_Val_Location & "," & iSubgroup_Val_Others, DI5_DAQuery.Queries.IDType.NId, , True), CommandBehavior.Default)
         While oRdr_GET_SG_VALS_NOT_IN_MasterFile.Read
             iNewSG_Id = CreateSubgroup(oRdr_GET_SG_VALS_NOT_IN_MasterFile.Item("Subgroup_Name"), oRdr_GET_SG_VALS_NOT_IN_MasterFile.Item("Subgroup_GId").ToString(), CBool(oRdr_GET_SG_VALS_NOT_IN_MasterFile("Subgroup_Global")), CInt(oRdr_GET_SG_VALS_NOT_IN_MasterFile("Subgroup_Type")))
             If (oRdr_GET_SG_VALS_NOT_IN_MasterFile("Subgroup_Type") = 1) Then

@@ -540,7 +540,7 @@ Public Class frmDT_Area
                 If Not (frmExport.IsCanceled) Then
                     Me.Cursor = Cursors.WaitCursor
                     If frmExport.GetExportOption = ExportData.DI5ExportType.XML Then
-                        ExportData.ExportDataValues(lstVWAreas, frmExport.GetExportOption, , , goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(CStr(trvAreas.SelectedNode.Tag), DI5_DAQuery.Queries.IDType.Next_Level_Info)).Tables(0))
+                        ExportData.ExportDataValues(lstVWAreas, frmExport.GetExportOption, , , goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(CStr(trvAreas.SelectedNode.Tag), DI5_DAQuery.Queries.IDType.Parent_NId)).Tables(0))
                     Else
                         ExportData.ExportDataValues(lstVWAreas, frmExport.GetExportOption)
                     End If
@@ -1068,7 +1068,7 @@ Public Class frmDT_Area
 
         Dim oChildAreaDataView As DataView
         Dim oDataRowView As DataRowView
-        oChildAreaDataView = goDT_DB.ExtractDataView(goDA_Queries.Get_AreaInfo_IDs(CInt(p_ParentNode.Tag), DI5_DAQuery.Queries.IDType.Next_Level_Info))
+        oChildAreaDataView = goDT_DB.ExtractDataView(goDA_Queries.Get_AreaInfo_IDs(CInt(p_ParentNode.Tag), DI5_DAQuery.Queries.IDType.Parent_NId))
 
         For Each oDataRowView In oChildAreaDataView
             AddNode(oDataRowView("Area_Name").ToString(), oDataRowView("Area_NID").ToString(), oDataRowView("Area_GLOBAL"), p_ParentNode)
@@ -1084,7 +1084,7 @@ Public Class frmDT_Area
             .FullRowSelect = True
         End With
         Dim drDataReader As OleDb.OleDbDataReader
-        drDataReader = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.Next_Level_Info), CommandBehavior.Default)
+        drDataReader = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.Parent_NId), CommandBehavior.Default)
 
         While drDataReader.Read
             Dim objListItem As New ListViewItem
@@ -1110,7 +1110,7 @@ Public Class frmDT_Area
         cmbAreas.Items.Clear()
         Dim iCount As Integer
         Dim odatatable As DataTable
-        odatatable = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(iParentNId, DI5_DAQuery.Queries.IDType.Next_Level_Info, True)).Tables(0)
+        odatatable = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(iParentNId, DI5_DAQuery.Queries.IDType.Parent_NId, True)).Tables(0)
         With odatatable.Rows
             For iCount = 0 To .Count - 1
                 If IsDBNull(.Item(iCount)("Area_Map")) = False Then
@@ -1158,7 +1158,7 @@ Public Class frmDT_Area
     End Sub
     Private Function SetAreaInformation(ByVal iAreaNId As Integer) As String
         Dim drDataReader As OleDb.OleDbDataReader
-        drDataReader = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.NID, False), CommandBehavior.Default)
+        drDataReader = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.NId, False), CommandBehavior.Default)
         If drDataReader.Read Then
             miSelGId = drDataReader.Item("Area_GId")
             mbSelGlobal = drDataReader.Item("Area_Global")
@@ -1238,9 +1238,9 @@ Public Class frmDT_Area
         Try
 
             If iSelectionCount = -1 Then
-                oDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaInfo_IDs("", DI5_DAQuery.Queries.IDType.NID)).Tables(0)
+                oDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaInfo_IDs("", DI5_DAQuery.Queries.IDType.NId)).Tables(0)
             Else
-                oDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaInfo_IDs(sSelectionNIDs, DI5_DAQuery.Queries.IDType.NID)).Tables(0)
+                oDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaInfo_IDs(sSelectionNIDs, DI5_DAQuery.Queries.IDType.NId)).Tables(0)
             End If
 
             With oDataTable.Rows
@@ -1286,9 +1286,9 @@ Public Class frmDT_Area
             sTypeIds = ""
 
             If iSelectionCount = -1 Then
-                oDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaMapLayerInfo_IDs("", DI5_DAQuery.Queries.IDType.NID, DI5_DAQuery.Queries.IDType.Layer_FeaureNIDs, DI5_DAQuery.Queries.LightHeavy.Light)).Tables(0)
+                oDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaMapLayerInfo_IDs("", DI5_DAQuery.Queries.IDType.NId, DI5_DAQuery.Queries.IDType.MapLayer, DI5_DAQuery.Queries.LightHeavy.Light)).Tables(0)
             Else
-                oDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaMapLayerInfo_IDs(sSelectionNIDs, DI5_DAQuery.Queries.IDType.Layer_AreaNID, DI5_DAQuery.Queries.IDType.Layer_FeaureNIDs, DI5_DAQuery.Queries.LightHeavy.Light)).Tables(0)
+                oDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaMapLayerInfo_IDs(sSelectionNIDs, DI5_DAQuery.Queries.IDType.Area, DI5_DAQuery.Queries.IDType.MapLayer, DI5_DAQuery.Queries.LightHeavy.Light)).Tables(0)
             End If
 
             With oDataTable.Rows
@@ -1302,7 +1302,7 @@ Public Class frmDT_Area
                         bNewLayer = True
                     End If
                     'Get the NID corresponding to the current GId
-                    odtareaid = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs("'" & RemoveQuotes(.Item(i).Item("Area_GId")) & "'", DI5_DAQuery.Queries.IDType.GID_NO_QUOTES)).Tables(0)
+                    odtareaid = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs("'" & RemoveQuotes(.Item(i).Item("Area_GId")) & "'", DI5_DAQuery.Queries.IDType.GId)).Tables(0)
                     If odtareaid.Rows.Count > 0 Then
                         iAreaNId_New = odtareaid.Rows(0)("Area_NId")
                     Else
@@ -1354,16 +1354,16 @@ Public Class frmDT_Area
                             End Try
                             bIsAreaFeature = .Item(i).Item("Feature_Layer")
                             If bIsAreaFeature = True Then
-                                oDataTableLayer = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaFeat_IDs(.Item(i).Item("Feature_Type_NId"), DI5_DAQuery.Queries.IDType.NID)).Tables(0)
+                                oDataTableLayer = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaFeat_IDs(.Item(i).Item("Feature_Type_NId"), DI5_DAQuery.Queries.IDType.NId)).Tables(0)
                                 If oDataTableLayer.Rows.Count > 0 Then
                                     sTypeIds = oDataTableLayer.Rows(0)("Feature_Type")
                                     oDataTableLayer.Dispose()
-                                    oDataTableLayer = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaFeat_IDs("'" & RemoveQuotes(sTypeIds) & "'", DI5_DAQuery.Queries.IDType.FeatureNIds)).Tables(0)
+                                    oDataTableLayer = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaFeat_IDs("'" & RemoveQuotes(sTypeIds) & "'", DI5_DAQuery.Queries.IDType.Feature_Type)).Tables(0)
                                     If oDataTableLayer.Rows.Count > 0 Then
                                         iNewAreaFeatureId = oDataTableLayer.Rows(0)("Feature_Type_NId")
                                         oDataTableLayer = goDT_DB.ExecuteDataset(goDA_Queries.Get_Area_Feat_Duplicate(iAreaNId_New, iNewAreaFeatureId)).Tables(0)
                                         If oDataTableLayer.Rows.Count > 0 Then
-                                            goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.Area_Layer_Feature, iAreaNId_New, iNewAreaFeatureId))
+                                            goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.AREA_MAP, iAreaNId_New, iNewAreaFeatureId))
                                         End If
                                     Else
                                         'Add new area feature 
@@ -1415,7 +1415,7 @@ Public Class frmDT_Area
                 iParentNId = CreateArea(PgOperation.ANY, iSrcAreaNId, iSrcParentNId, sSrcAreaID, sSrcAreaName, sSrcAreaGId,
                                         iSrcAreaLevel, sSrcAreaMap, sSrcAreaBlock, bGlobal)
             Else
-                oChildAreaDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaInfo_IDs(iSrcParentNId, DI5_DAQuery.Queries.IDType.NID)).Tables(0)
+                oChildAreaDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaInfo_IDs(iSrcParentNId, DI5_DAQuery.Queries.IDType.NId)).Tables(0)
                 With oChildAreaDataTable.Rows
                     iSrcTempPrId = CreateAreaChainFromExtDB(.Item(0).Item("Area_NId"), .Item(0).Item("Area_Parent_NId"),
                                   .Item(0).Item("Area_ID").ToString, .Item(0).Item("Area_Name").ToString, .Item(0).Item("Area_GId").ToString,
@@ -1440,7 +1440,7 @@ Public Class frmDT_Area
         If Len(sSrcAreaBlock.Trim) Then
             Dim oDataReader As OleDb.OleDbDataReader
             Dim sTmpBlock As String = ""
-            oDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaInfo_IDs(sSrcAreaBlock, DI5_DAQuery.Queries.IDType.NID)).Tables(0)
+            oDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaInfo_IDs(sSrcAreaBlock, DI5_DAQuery.Queries.IDType.NId)).Tables(0)
 
             With oDataTable.Rows
                 sTmpBlock = ""
@@ -1453,7 +1453,7 @@ Public Class frmDT_Area
                 Next
             End With
             If sTmpBlock.Length > 0 Then
-                oDataTable = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(sTmpBlock, DI5_DAQuery.Queries.IDType.GID_NO_QUOTES)).Tables(0)
+                oDataTable = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(sTmpBlock, DI5_DAQuery.Queries.IDType.GId)).Tables(0)
                 sTmpBlock = ""
                 With oDataTable.Rows
                     For i = 0 To .Count - 1

@@ -847,7 +847,7 @@ Public Class frmDT_AreaBlocks
 		Dim iLayerNId As Integer, oDT As DataTable
 
 		iLayerNId = 0
-		oDT = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaMapInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.AreaNidAssoc, "")).Tables(0)
+		oDT = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaMapInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.Area, "")).Tables(0)
 		If oDT.Rows.Count > 0 Then
 			iLayerNId = oDT.Rows(0)("Layer_NId")
 		End If
@@ -855,10 +855,10 @@ Public Class frmDT_AreaBlocks
 		goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(Queries.TableType.AREA_MAP, iAreaNId, -1))
 		If iLayerNId Then
 			'Check if Layer_NId is still there in Area_Map table
-			oDT = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaMapInfo_IDs(iLayerNId, DI5_DAQuery.Queries.IDType.AreaLayerAssoc, "")).Tables(0)
+			oDT = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaMapInfo_IDs(iLayerNId, DI5_DAQuery.Queries.IDType.Layer, "")).Tables(0)
 			If oDT.Rows.Count <= 0 Then
 				goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(Queries.TableType.TABLE_LAYERS, iLayerNId, -1))
-				goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(Queries.TableType.TABLE_DATA, iLayerNId, -1))
+				goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(Queries.TableType.MapMetaData, iLayerNId, -1))
 			End If
 		End If
 	End Sub
@@ -947,7 +947,7 @@ Public Class frmDT_AreaBlocks
 	Private Function SetAreaInformation(ByVal iAreaNId As Integer) As String
 		Dim oDR As OleDbDataReader
 
-		oDR = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, Queries.IDType.AreaNId, False), CommandBehavior.Default)
+		oDR = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, Queries.IDType.NId, False), CommandBehavior.Default)
 		If oDR.Read Then
 			miSelGId = oDR("Area_GId")
 			mbSelGlobal = oDR("Area_Global")

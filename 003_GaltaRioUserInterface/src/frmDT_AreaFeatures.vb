@@ -1013,14 +1013,14 @@ Public Class frmDT_AreaFeatures
         oDt.Dispose()
 
         'Remove all reference from the Area_Map table
-        goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.Map, CStr(iAreaNId), iFeatNId))
+        goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.AREA_MAP, CStr(iAreaNId), iFeatNId))
 
         'If Layer is existing then only remove the layer associated with Metadata and Layer tables.
         If (Not (iLayerNId = 0) And (((mePgOperation = PgOperation.UPDATE) And Not (CStr(txtFeatFile.Tag).Length = 0)) Or (mePgOperation = PgOperation.ADD))) Then
             ' Check if this Layer is associated with any other Area then Don't delete it
             oDt = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaMapInfo_IDs(CStr(iLayerNId), DI5_DAQuery.Queries.IDType.Layer, "")).Tables(0)
             If (oDt.Rows.Count <= 0) Then
-                goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.Mapdata, CStr(iLayerNId), -1))
+                goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.TABLE_LAYERS, CStr(iLayerNId), -1))
                 goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.MapMetaData, CStr(iLayerNId), -1))
             End If
         End If

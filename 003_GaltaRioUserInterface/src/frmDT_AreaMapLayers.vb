@@ -338,7 +338,7 @@ Public Class frmDT_AreaMapLayers
         Dim oDataRecordRowView As DataRowView
         Dim oItem As ListViewItem
 
-        oDataView = goDT_DB.ExtractDataView(goDA_Queries.Get_AreaNameLayerInfo_IDs(CStr(iLayerNId), DI5_DAQuery.Queries.IDType.LayerNId))
+        oDataView = goDT_DB.ExtractDataView(goDA_Queries.Get_AreaNameLayerInfo_IDs(CStr(iLayerNId), DI5_DAQuery.Queries.IDType.Layer))
 
         For Each oDataRecordRowView In oDataView
             oItem = New ListViewItem()

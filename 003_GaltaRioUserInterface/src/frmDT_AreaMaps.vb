@@ -181,7 +181,7 @@ Public Class frmDT_AreaMaps
                     ' while other formats export only the list contents. A tree node must be
                     ' selected here.
                     If frmExportOptions.GetExportOption = ExportData.DI5ExportType.XML Then
-                        ExportData.ExportDataValues(Me.lstVWAreas, frmExportOptions.GetExportOption, "", True, AppGeneral.goDT_DB.ExecuteDataset(AppGeneral.goDA_Queries.Get_AreaInfo_IDs(trvAreas.SelectedNode.Tag, DI5_DAQuery.Queries.IDType.AreaLevel, False)).Tables(0), "", ExportData.TranslationType.None, "")
+                        ExportData.ExportDataValues(Me.lstVWAreas, frmExportOptions.GetExportOption, "", True, AppGeneral.goDT_DB.ExecuteDataset(AppGeneral.goDA_Queries.Get_AreaInfo_IDs(trvAreas.SelectedNode.Tag, DI5_DAQuery.Queries.IDType.Parent_NId, False)).Tables(0), "", ExportData.TranslationType.None, "")
 
                     Else
                         ExportData.ExportDataValues(Me.lstVWAreas, frmExportOptions.GetExportOption, "", True, Nothing, "", ExportData.TranslationType.None, "")
@@ -336,7 +336,7 @@ Public Class frmDT_AreaMaps
         End If
 
         Dim oDR As DataRowView
-        Dim oDV As DataView = AppGeneral.goDT_DB.ExtractDataView(AppGeneral.goDA_Queries.Get_AreaInfo_IDs(CInt(p_ParentNode.Tag), DI5_DAQuery.Queries.IDType.AreaLevel, False))
+        Dim oDV As DataView = AppGeneral.goDT_DB.ExtractDataView(AppGeneral.goDA_Queries.Get_AreaInfo_IDs(CInt(p_ParentNode.Tag), DI5_DAQuery.Queries.IDType.Parent_NId, False))
         For Each oDR In oDV
             ' The Area_NID text is converted implicitly to the Integer parameter.
             AddNode(oDR.Item("Area_Name").ToString(), oDR.Item("Area_NID").ToString(), CBool(oDR.Item("Area_GLOBAL")), p_ParentNode)
@@ -390,7 +390,7 @@ Public Class frmDT_AreaMaps
 
         ' Each area under iAreaNId becomes one list row per map layer, or one row with blank layer
         ' columns when it has none.
-        Dim dvAreaLevels As DataView = AppGeneral.goDT_DB.ExtractDataView(AppGeneral.goDA_Queries.Get_AreaInfoLevels_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.AreaLevel))
+        Dim dvAreaLevels As DataView = AppGeneral.goDT_DB.ExtractDataView(AppGeneral.goDA_Queries.Get_AreaInfoLevels_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.Parent_NId))
         For Each oEachDataRowView In dvAreaLevels
             ' The parameter is reused for the current area, so each row's Tag carries that area's
             ' NId, which the information sheet button reads.
@@ -409,7 +409,7 @@ Public Class frmDT_AreaMaps
             sTempArr(0) = sItem
 
             Dim dvAreaMapLayer As DataView
-            dvAreaMapLayer = AppGeneral.goDT_DB.ExtractDataView(AppGeneral.goDA_Queries.Get_AreaMapLayerInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.Areamap, DI5_DAQuery.Queries.IDType.MapLayer, DI5_DAQuery.Queries.LightHeavy.Heavy))
+            dvAreaMapLayer = AppGeneral.goDT_DB.ExtractDataView(AppGeneral.goDA_Queries.Get_AreaMapLayerInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.Area, DI5_DAQuery.Queries.IDType.MapLayer, DI5_DAQuery.Queries.LightHeavy.Heavy))
 
             Dim bIs_MapLayer_Exists As Boolean = False
 
@@ -536,8 +536,8 @@ Public Class frmDT_AreaMaps
                     oDT_FL = oSrc_DB.ExecuteDataset(moDA_SrcQueries.DT_GetAreaMapLayerInfo("", DI5_DAQuery.Queries.IDType.NId, DI5_DAQuery.Queries.IDType.MapLayer, DI5_DAQuery.Queries.LightHeavy.Light)).Tables(0)
                     oDT_MetaData = oSrc_DB.ExecuteDataset(moDA_SrcQueries.DT_GetLayerInfo("", DI5_DAQuery.Queries.IDType.NId, DI5_DAQuery.Queries.IDType.MapLayer)).Tables(0)
                 Else
-                    oDT_FL = oSrc_DB.ExecuteDataset(moDA_SrcQueries.DT_GetAreaMapLayerInfo(sSelectionNIDs, DI5_DAQuery.Queries.IDType.Areamap, DI5_DAQuery.Queries.IDType.MapLayer, DI5_DAQuery.Queries.LightHeavy.Light)).Tables(0)
-                    oDT_MetaData = oSrc_DB.ExecuteDataset(moDA_SrcQueries.DT_GetLayerInfo(sSelectionNIDs, DI5_DAQuery.Queries.IDType.Areamap, DI5_DAQuery.Queries.IDType.MapLayer)).Tables(0)
+                    oDT_FL = oSrc_DB.ExecuteDataset(moDA_SrcQueries.DT_GetAreaMapLayerInfo(sSelectionNIDs, DI5_DAQuery.Queries.IDType.Area, DI5_DAQuery.Queries.IDType.MapLayer, DI5_DAQuery.Queries.LightHeavy.Light)).Tables(0)
+                    oDT_MetaData = oSrc_DB.ExecuteDataset(moDA_SrcQueries.DT_GetLayerInfo(sSelectionNIDs, DI5_DAQuery.Queries.IDType.Area, DI5_DAQuery.Queries.IDType.MapLayer)).Tables(0)
                 End If
             Catch ex As Exception
                 AppGeneral.ShowErrorMessage(ex)
@@ -561,7 +561,7 @@ Public Class frmDT_AreaMaps
                     Dim oDT As DataTable
                     ' Source areas are matched to target areas by Area_Id text, not by NId. Single
                     ' quotes are doubled so an ID like O'B stays one SQL literal.
-                    oDT = AppGeneral.goDT_DB.ExecuteDataset(AppGeneral.goDA_Queries.Get_AreaInfo_IDs("'" & Replace(.Item(i)("Area_Id").ToString(), "'", "''") & "'", DI5_DAQuery.Queries.IDType.Map, False)).Tables(0)
+                    oDT = AppGeneral.goDT_DB.ExecuteDataset(AppGeneral.goDA_Queries.Get_AreaInfo_IDs("'" & Replace(.Item(i)("Area_Id").ToString(), "'", "''") & "'", DI5_DAQuery.Queries.IDType.Area_ID, False)).Tables(0)
 
                     Dim lAreaIDNID As Integer
                     If oDT.Rows.Count > 0 Then
@@ -648,7 +648,7 @@ Public Class frmDT_AreaMaps
                                     sFeature_Type = oDTFeaturelayer.Rows(0)("Feature_Type")
                                     oDTFeaturelayer.Dispose()
 
-                                    oDTFeaturelayer = AppGeneral.goDT_DB.ExecuteDataset(AppGeneral.goDA_Queries.Get_AreaFeat_IDs("'" & Replace(sFeature_Type, "'", "''") & "'", DI5_DAQuery.Queries.IDType.SearchedFeature)).Tables(0)
+                                    oDTFeaturelayer = AppGeneral.goDT_DB.ExecuteDataset(AppGeneral.goDA_Queries.Get_AreaFeat_IDs("'" & Replace(sFeature_Type, "'", "''") & "'", DI5_DAQuery.Queries.IDType.Feature_Type)).Tables(0)
                                     'This code will have to put in to consideration while importing layer in Language case
                                     If oDTFeaturelayer.Rows.Count > 0 Then
                                         '' It means there is duplication 
@@ -658,7 +658,7 @@ Public Class frmDT_AreaMaps
 
                                         If oDTFeaturelayer.Rows.Count > 0 Then
                                             'delete 
-                                            AppGeneral.goDT_DB.ExecuteNonQuery(AppGeneral.goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.AreaFeature, lAreaIDNID, lFeature_Type_NId))
+                                            AppGeneral.goDT_DB.ExecuteNonQuery(AppGeneral.goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.AREA_MAP, lAreaIDNID, lFeature_Type_NId))
                                         End If
                                     Else
                                         'doesn't exist add now
@@ -726,7 +726,7 @@ Public Class frmDT_AreaMaps
                                 sFeature_Type = oDTFeaturelayer.Rows(0)("Feature_Type")
                                 oDTFeaturelayer.Dispose()
 
-                                oDTFeaturelayer = AppGeneral.goDT_DB.ExecuteDataset(AppGeneral.goDA_Queries.Get_AreaFeat_IDs("'" & Replace(sFeature_Type, "'", "''") & "'", DI5_DAQuery.Queries.IDType.SearchedFeature)).Tables(0)
+                                oDTFeaturelayer = AppGeneral.goDT_DB.ExecuteDataset(AppGeneral.goDA_Queries.Get_AreaFeat_IDs("'" & Replace(sFeature_Type, "'", "''") & "'", DI5_DAQuery.Queries.IDType.Feature_Type)).Tables(0)
                                 'This code will have to put in to consideration while importing layer in Language case
                                 If oDTFeaturelayer.Rows.Count > 0 Then
                                     '' It means there is duplication 
@@ -736,7 +736,7 @@ Public Class frmDT_AreaMaps
 
                                     If oDTFeaturelayer.Rows.Count > 0 Then
                                         'delete 
-                                        AppGeneral.goDT_DB.ExecuteNonQuery(AppGeneral.goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.AreaFeature, lAreaIDNID, lFeature_Type_NId))
+                                        AppGeneral.goDT_DB.ExecuteNonQuery(AppGeneral.goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.AREA_MAP, lAreaIDNID, lFeature_Type_NId))
                                     End If
                                 Else
                                     'doesn't exist add now

@@ -268,7 +268,7 @@ Public Class frmDT_AreaNames
                 Me.Cursor = Cursors.WaitCursor
                 If odlgDI5_Export.GetExportOption = ExportData.DI5ExportType.XML _
                 Or odlgDI5_Export.GetExportOption = ExportData.DI5ExportType.SDMX Then
-                    ExportData.ExportDataValues(CType(lstVWAreas, Object), odlgDI5_Export.GetExportOption, "", , goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(trvAreas.SelectedNode.Tag, DI5_DAQuery.Queries.IDType.AreaAncestors)).Tables(0))
+                    ExportData.ExportDataValues(CType(lstVWAreas, Object), odlgDI5_Export.GetExportOption, "", , goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(trvAreas.SelectedNode.Tag, DI5_DAQuery.Queries.IDType.Parent_NId)).Tables(0))
                 Else
                     ExportData.ExportDataValues(CType(lstVWAreas, Object), odlgDI5_Export.GetExportOption, "")
                 End If
@@ -786,7 +786,7 @@ Public Class frmDT_AreaNames
         '
         ' Fill child nodes
         '
-        dv = goDT_DB.ExtractDataView(goDA_Queries.Get_AreaInfo_IDs(CInt(p_ParentNode.Tag), DI5_DAQuery.Queries.IDType.AreaAncestors, False))
+        dv = goDT_DB.ExtractDataView(goDA_Queries.Get_AreaInfo_IDs(CInt(p_ParentNode.Tag), DI5_DAQuery.Queries.IDType.Parent_NId, False))
         For Each drowv In dv
             AddNode(drowv("Area_Name").ToString, CInt(drowv("Area_NID").ToString), CBool(drowv("Area_GLOBAL")), p_ParentNode)
         Next drowv
@@ -816,7 +816,7 @@ Public Class frmDT_AreaNames
         If sSearch.Length > 0 Then
             odtrAreaInfo = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(sSearch, DI5_DAQuery.Queries.IDType.Search, False), CommandBehavior.Default)
         Else
-            odtrAreaInfo = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.AreaAncestors, False), CommandBehavior.Default)
+            odtrAreaInfo = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.Parent_NId, False), CommandBehavior.Default)
 
 
         End If
@@ -1057,7 +1057,7 @@ Public Class frmDT_AreaNames
 
             ' Get the comma separated list of Nids from the current database table.
             '
-            odTableArea = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(sBlockNIDs, DI5_DAQuery.Queries.IDType.AreaGId, False)).Tables(0)
+            odTableArea = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(sBlockNIDs, DI5_DAQuery.Queries.IDType.GId, False)).Tables(0)
 
             With odTableArea.Rows
                 sArearNids = ""
@@ -1241,7 +1241,7 @@ Public Class frmDT_AreaNames
         Try
             If goDT_DB.ExecuteNonQuery(goDA_Queries.FetchAndUpdateIcons(3, "Icons", "", 0, 0, "A", iAreaNId.ToString)) = 1 Then
                 ' Delete the icons of the child areas too.
-                odTable = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.AreaAncestors, False)).Tables(0)
+                odTable = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.Parent_NId, False)).Tables(0)
                 With odTable.Rows
                     For one As Integer = 0 To .Count - 1
                         DeleteImage(CInt(.Item(one).Item("Area_NID")))

@@ -409,7 +409,7 @@ Public Class frmDT_IUS
         Dim bCheck As Boolean
         Dim oListItem As System.Windows.Forms.ListViewItem
         'Fill List
-        Dim oDR As Object = goDT_DB.ExecuteReader(goDA_Queries.Get_UnitInfo_IDs("", DI5_DAQuery.Queries.IDType.FILTER), CommandBehavior.Default)
+        Dim oDR As Object = goDT_DB.ExecuteReader(goDA_Queries.Get_UnitInfo_IDs("", DI5_DAQuery.Queries.IDType.NId), CommandBehavior.Default)
         Try
             While oDR.Read
                 oListItem = New ListViewItem
@@ -446,7 +446,7 @@ Public Class frmDT_IUS
         Dim oListItem As System.Windows.Forms.ListViewItem
 
         'Fill List
-        Dim oDR As Object = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupValInfo_Ids("", DI5_DAQuery.Queries.IDType.FILTER), CommandBehavior.Default)
+        Dim oDR As Object = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupValInfo_Ids("", DI5_DAQuery.Queries.IDType.NId), CommandBehavior.Default)
         Try
             While oDR.Read
                 oListItem = New ListViewItem
@@ -858,9 +858,9 @@ Public Class frmDT_IUS
                     Dim sGetElementTranslation As String
                     Dim sPrefix As String
                     If iSelectionCount = -1 Then
-                        dtEle = oDt_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_IndicatorInfo_Ids("", DI5_DAQuery.Queries.IDType.FILTER, "", True)).Tables(0)
+                        dtEle = oDt_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_IndicatorInfo_Ids("", DI5_DAQuery.Queries.IDType.NId, "", True)).Tables(0)
                     Else
-                        dtEle = oDt_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_IndicatorInfo_Ids(sSelectionNIDs, DI5_DAQuery.Queries.IDType.FILTER, "", True)).Tables(0)
+                        dtEle = oDt_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_IndicatorInfo_Ids(sSelectionNIDs, DI5_DAQuery.Queries.IDType.NId, "", True)).Tables(0)
                     End If
                     oRowsInfo = dtEle.Rows
                     SetProgressbar(0, oRowsInfo.Count)
@@ -973,7 +973,7 @@ Public Class frmDT_IUS
         Dim bSGVExists As Boolean
         Try
             '---- Code to find out existing and get Nid(if exist) - Start ---
-            Dim oDR_MainClass As OleDb.OleDbDataReader = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupValInfo_Ids("'" & sSGVName & "'", DI5_DAQuery.Queries.IDType.SEARCH), CommandBehavior.Default)
+            Dim oDR_MainClass As OleDb.OleDbDataReader = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupValInfo_Ids("'" & sSGVName & "'", DI5_DAQuery.Queries.IDType.Name), CommandBehavior.Default)
             bSGVExists = False
             If oDR_MainClass.Read Then
                 bGlobalState = oDR_MainClass.Item("Subgroup_Val_Global") 'If local substate exist in db then take its global state
@@ -988,7 +988,7 @@ Public Class frmDT_IUS
 
         '---- Code to find out existing and get Nid(if exist)) - End ---
 
-        Reader = oDt_SrcDb.ExecuteReader(moDA_SrcQueries.Get_SubgroupInfo_Ids(iSubgroup_Val_Age & "," & iSubgroup_Val_Sex & "," & iSubgroup_Val_Location & "," & iSubgroup_Val_Others, DI5_DAQuery.Queries.IDType.FILTER, "", True), CommandBehavior.Default)
+        Reader = oDt_SrcDb.ExecuteReader(moDA_SrcQueries.Get_SubgroupInfo_Ids(iSubgroup_Val_Age & "," & iSubgroup_Val_Sex & "," & iSubgroup_Val_Location & "," & iSubgroup_Val_Others, DI5_DAQuery.Queries.IDType.NId, "", True), CommandBehavior.Default)
         With Reader
             While .Read
                 Dim iSGNID As Integer

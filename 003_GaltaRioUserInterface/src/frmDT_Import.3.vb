@@ -440,7 +440,7 @@ Partial Public Class frmDT_Import
         If sSearch.Length > 0 Then
             dtSubgroup = mo_SelectedDB.ExecuteDataset(moDA_Queries.Get_SubgroupInfo_Ids(CStr(iSG_Type), DI5_DAQuery.Queries.IDType.Search, AppGeneral2.RemoveQuotes(sSearch), True)).Tables(0).Copy
         Else
-            dtSubgroup = mo_SelectedDB.ExecuteDataset(moDA_Queries.Get_SubgroupInfo_Ids(CStr(iSG_Type), DI5_DAQuery.Queries.IDType.Type, "", True)).Tables(0).Copy
+            dtSubgroup = mo_SelectedDB.ExecuteDataset(moDA_Queries.Get_SubgroupInfo_Ids(CStr(iSG_Type), DI5_DAQuery.Queries.IDType.All, "", True)).Tables(0).Copy
         End If
 
         Dim lstItem As ListViewItem

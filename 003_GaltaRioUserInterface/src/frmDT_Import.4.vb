@@ -130,7 +130,7 @@ Partial Public Class frmDT_Import
         If sSearch.Length = 0 Then
             oDRead = mo_SelectedDB.ExecuteReader(moDA_Queries.Get_AreaInfo_IDs("", DI5_DAQuery.Queries.IDType.NId, False), System.Data.CommandBehavior.Default)
         Else
-            oDRead = mo_SelectedDB.ExecuteReader(moDA_Queries.Get_AreaInfo_IDs(AppGeneral2.RemoveQuotes(sSearch), DI5_DAQuery.Queries.IDType.Area_Name, False), System.Data.CommandBehavior.Default)
+            oDRead = mo_SelectedDB.ExecuteReader(moDA_Queries.Get_AreaInfo_IDs(AppGeneral2.RemoveQuotes(sSearch), DI5_DAQuery.Queries.IDType.Search, False), System.Data.CommandBehavior.Default)
         End If
 
 

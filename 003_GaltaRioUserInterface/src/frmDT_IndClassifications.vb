@@ -932,7 +932,7 @@ Public Class frmDT_IndClassifications
 
                     ' IUS rows are matched across databases by indicator, unit and subgroup names,
                     ' not by NId. A combination missing from this database is skipped through L1.
-                    Dim oRs As OleDb.OleDbDataReader = goDT_DB.ExecuteReader(goDA_Queries.Get_OnlyIUS_Names(sICName, sUnitName, sSubgroupName, DI5_DAQuery.Queries.IDType.IUSNID), CommandBehavior.Default)
+                    Dim oRs As OleDb.OleDbDataReader = goDT_DB.ExecuteReader(goDA_Queries.Get_OnlyIUS_Names(sICName, sUnitName, sSubgroupName, DI5_DAQuery.Queries.IDType.Name), CommandBehavior.Default)
                     If oRs.HasRows Then
                         oRs.Read()
 

@@ -840,7 +840,7 @@ Public Class frmDT_Indicator
         Try
 
             Dim drdr_Existing_SGV As System.Data.OleDb.OleDbDataReader
-            drdr_Existing_SGV = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupValInfo_Ids("'" & sSGVName & "'", IDType.StringNId), CommandBehavior.Default)
+            drdr_Existing_SGV = goDT_DB.ExecuteReader(goDA_Queries.Get_SubgroupValInfo_Ids("'" & sSGVName & "'", IDType.Name), CommandBehavior.Default)
             bFlag = False
             If drdr_Existing_SGV.Read Then
                 bVarGlobal = drdr_Existing_SGV.Item("Subgroup_Val_Global")

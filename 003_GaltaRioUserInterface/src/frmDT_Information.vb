@@ -433,7 +433,7 @@ Public Class frmDT_Information
 
                         dt = _DBConnection.ExecuteDataset(_DBQuery.DT_GetAreaMapLayerInfo(ElementNId, _
                                                  DI5_DAQuery.Queries.IDType.Area, _
-                                                DI5_DAQuery.Queries.IDType.Indicator, _
+                                                DI5_DAQuery.Queries.IDType.MapLayer, _
                                                 DI5_DAQuery.Queries.LightHeavy.Heavy)).Tables(0)
 
                         If dt.Rows.Count > 0 Then

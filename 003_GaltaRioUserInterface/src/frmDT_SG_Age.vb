@@ -389,9 +389,9 @@ Public Class frmDT_SG_Age
             ' An empty search text loads every entry. Any other text filters by name.
             If sSearchText.Length > 0 Then
 
-                moDA_Age = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(3, DI5_DAQuery.Queries.IDType.ID_NAME, sSearchText, True), goDT_DB.GetConnection)
+                moDA_Age = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(3, DI5_DAQuery.Queries.IDType.Search, sSearchText, True), goDT_DB.GetConnection)
             Else
-                moDA_Age = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(3, DI5_DAQuery.Queries.IDType.ID_GET_ALL, "", True), goDT_DB.GetConnection)
+                moDA_Age = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(3, DI5_DAQuery.Queries.IDType.All, "", True), goDT_DB.GetConnection)
             End If
             moDA_Age.Fill(moDS_Age, DATA_SET_TBL_NAME)
 
@@ -546,7 +546,7 @@ Public Class frmDT_SG_Age
         Try
             ' Single quotes are doubled and the name wrapped in quotes so it can sit inside the IN
             ' list of the query.
-            drAge = goDT_DB.ExtractDataView(goDA_Queries.Get_SubgroupInfo_Ids("'" & subgroup.Replace("'", "''") & "'", DI5_DAQuery.Queries.IDType.ID_IN_NAME, "", True))
+            drAge = goDT_DB.ExtractDataView(goDA_Queries.Get_SubgroupInfo_Ids("'" & subgroup.Replace("'", "''") & "'", DI5_DAQuery.Queries.IDType.Name, "", True))
             If drAge.Count = 0 Then
                 isSubgroupExists = False
                 Exit Function
@@ -668,10 +668,10 @@ Public Class frmDT_SG_Age
             Case "SG_AGE"
                 Try
                     If iSelectionCount = -1 Then    'All Indicators were selected, so, import ALL...
-                        oDT = oSrcDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(3, DI5_DAQuery.Queries.IDType.ID_GET_ALL, "", True)).Tables(0)
+                        oDT = oSrcDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(3, DI5_DAQuery.Queries.IDType.All, "", True)).Tables(0)
 
                     Else            'Individual importing...
-                        oDT = oSrcDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(sSelectionNIDs, DI5_DAQuery.Queries.IDType.ID_IN_NID, "", True)).Tables(0)
+                        oDT = oSrcDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(sSelectionNIDs, DI5_DAQuery.Queries.IDType.NId, "", True)).Tables(0)
 
                     End If
 

@@ -134,9 +134,9 @@ Public Class frmDT_SG_Location
     Private Sub resetLocation(Optional ByVal sSearchText As String = "")
         Try
             If sSearchText.Length > 0 Then
-                moDA_Loc = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_SubgroupInfo_Ids(CStr(2), DI5_DAQuery.Queries.IDType.idtypeSeachResult, sSearchText, False), AppGeneral.goDT_DB.GetConnection)
+                moDA_Loc = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_SubgroupInfo_Ids(CStr(2), DI5_DAQuery.Queries.IDType.Search, sSearchText, False), AppGeneral.goDT_DB.GetConnection)
             Else
-                moDA_Loc = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_SubgroupInfo_Ids(CStr(2), DI5_DAQuery.Queries.IDType.idtypeNameAsc, "", False), AppGeneral.goDT_DB.GetConnection)
+                moDA_Loc = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_SubgroupInfo_Ids(CStr(2), DI5_DAQuery.Queries.IDType.All, "", False), AppGeneral.goDT_DB.GetConnection)
             End If
 
             ' The existing table is cleared before refilling, otherwise Fill would add the rows
@@ -355,9 +355,9 @@ Public Class frmDT_SG_Location
         Try
             moDS_Loc = New DataSet
             If sSearchText.Length > 0 Then
-                moDA_Loc = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_SubgroupInfo_Ids(CStr(2), DI5_DAQuery.Queries.IDType.idtypeSeachResult, sSearchText, True), AppGeneral.goDT_DB.GetConnection)
+                moDA_Loc = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_SubgroupInfo_Ids(CStr(2), DI5_DAQuery.Queries.IDType.Search, sSearchText, True), AppGeneral.goDT_DB.GetConnection)
             Else
-                moDA_Loc = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_SubgroupInfo_Ids(CStr(2), DI5_DAQuery.Queries.IDType.idtypeNameAsc, "", True), AppGeneral.goDT_DB.GetConnection)
+                moDA_Loc = New OleDbDataAdapter(AppGeneral.goDA_Queries.Get_SubgroupInfo_Ids(CStr(2), DI5_DAQuery.Queries.IDType.All, "", True), AppGeneral.goDT_DB.GetConnection)
             End If
 
             AppGeneral.SetUltraGrid(UltraGridLoc, False)
@@ -452,9 +452,9 @@ Public Class frmDT_SG_Location
                 Dim dt As DataTable
                 Try
                     If iSelectionCount = -1 Then
-                        dt = moSrcDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(CStr(2), DI5_DAQuery.Queries.IDType.idtypeNameAsc, "", True)).Tables(0)
+                        dt = moSrcDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(CStr(2), DI5_DAQuery.Queries.IDType.All, "", True)).Tables(0)
                     Else
-                        dt = moSrcDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(sSelectionNIDs, DI5_DAQuery.Queries.IDType.idtypeIN, "", True)).Tables(0)
+                        dt = moSrcDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(sSelectionNIDs, DI5_DAQuery.Queries.IDType.NId, "", True)).Tables(0)
                     End If
                     With dt.Rows
                         ' The bar runs from 0 to Count and its last value is Count - 1. An empty

@@ -118,7 +118,7 @@ Partial Public Class frmDT_SG_Others
     Private Sub resetSubgroupGrid(Optional ByVal sSearchText As String = "")
         Try
             If sSearchText.Length > 0 Then
-                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.SUB_VALUE, sSearchText, False), goDT_DB.GetConnection)
+                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.Search, sSearchText, False), goDT_DB.GetConnection)
             Else
                 moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.All, "", False), goDT_DB.GetConnection)
             End If
@@ -423,7 +423,7 @@ Partial Public Class frmDT_SG_Others
             ' Each call replaces both the DataSet and the adapter. The update and delete commands
             ' are then rebuilt for the new adapter.
             If sSearchText.Length > 0 Then
-                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.SUB_VALUE, sSearchText, True), goDT_DB.GetConnection)
+                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.Search, sSearchText, True), goDT_DB.GetConnection)
             Else
                 moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.All, "", True), goDT_DB.GetConnection)
             End If
@@ -521,7 +521,7 @@ Partial Public Class frmDT_SG_Others
                     If iSelectionCount = -1 Then
                         oDataTable = oLocalDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(SG_Others, IDType.All, "", True)).Tables(0)
                     Else
-                        oDataTable = oLocalDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(sSelectionNIDs, IDType.SIDs, "", True)).Tables(0)
+                        oDataTable = oLocalDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(sSelectionNIDs, IDType.NId, "", True)).Tables(0)
                     End If
 
                     With oDataTable.Rows

@@ -190,7 +190,7 @@ Partial Public Class frmDT_SG_Sex
             If sSearchText.Length > 0 Then
                 ' Unlike GetSex, this keeps the existing dataset and grid layout and only refills
                 ' and rebinds the table.
-                moDA_Sex = New OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(1, DI5_DAQuery.Queries.IDType.Subgroup_NameFiltered, sSearchText, False), goDT_DB.GetConnection)
+                moDA_Sex = New OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(1, DI5_DAQuery.Queries.IDType.Search, sSearchText, False), goDT_DB.GetConnection)
             Else
                 moDA_Sex = New OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(1, , , False), goDT_DB.GetConnection)
             End If
@@ -480,7 +480,7 @@ Partial Public Class frmDT_SG_Sex
             moDS_Sex = New DataSet
             ' A search always requests sorting. doSorting only applies to the unfiltered load.
             If sSearchText.Length > 0 Then
-                moDA_Sex = New OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(1, DI5_DAQuery.Queries.IDType.Subgroup_NameFiltered, sSearchText, True), goDT_DB.GetConnection)
+                moDA_Sex = New OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(1, DI5_DAQuery.Queries.IDType.Search, sSearchText, True), goDT_DB.GetConnection)
             Else
                 moDA_Sex = New OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(1, , , doSorting), goDT_DB.GetConnection)
             End If
@@ -578,7 +578,7 @@ Partial Public Class frmDT_SG_Sex
                     If iSelectionCount = -1 Then
                         moDT_SrcSelection = (lo_Src_DB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(1, , , True))).Tables(0)
                     Else
-                        moDT_SrcSelection = (lo_Src_DB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(sSelectionNIDs, DI5_DAQuery.Queries.IDType.NIDFilter, , True))).Tables(0)
+                        moDT_SrcSelection = (lo_Src_DB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(sSelectionNIDs, DI5_DAQuery.Queries.IDType.NId, , True))).Tables(0)
                     End If
 
                     With moDT_SrcSelection.Rows

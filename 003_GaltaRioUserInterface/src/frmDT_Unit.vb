@@ -508,11 +508,11 @@ Public Class frmDT_Unit
             If sSearchText.Length > 0 Then
                 ' A non-empty search matches on GID, NID or name; an empty one loads every unit by
                 ' NID.
-                moDA_Unit = New System.Data.OleDb.OleDbDataAdapter(goDA_Queries.Get_UnitInfo_IDs(sSearchText, DI5_DAQuery.Queries.IDType.GidNidName), _
+                moDA_Unit = New System.Data.OleDb.OleDbDataAdapter(goDA_Queries.Get_UnitInfo_IDs(sSearchText, DI5_DAQuery.Queries.IDType.Search), _
                                                 goDT_DB.GetConnection)
 
             Else
-                moDA_Unit = New System.Data.OleDb.OleDbDataAdapter(goDA_Queries.Get_UnitInfo_IDs("", DI5_DAQuery.Queries.IDType.Nid), _
+                moDA_Unit = New System.Data.OleDb.OleDbDataAdapter(goDA_Queries.Get_UnitInfo_IDs("", DI5_DAQuery.Queries.IDType.NId), _
                                                 goDT_DB.GetConnection)
             End If
 
@@ -659,10 +659,10 @@ Public Class frmDT_Unit
                 Try
                     If iSelectionCount = -1 Then
                         'Get ALL Units
-                        odt = oSrcDB.ExecuteDataset(moDA_SrcQueries.Get_UnitInfo_IDs("", DI5_DAQuery.Queries.IDType.Nid)).Tables(0)
+                        odt = oSrcDB.ExecuteDataset(moDA_SrcQueries.Get_UnitInfo_IDs("", DI5_DAQuery.Queries.IDType.NId)).Tables(0)
                     Else
                         'Get selected Units
-                        odt = oSrcDB.ExecuteDataset(moDA_SrcQueries.Get_UnitInfo_IDs(sSelectionNIDs, DI5_DAQuery.Queries.IDType.Nid)).Tables(0)
+                        odt = oSrcDB.ExecuteDataset(moDA_SrcQueries.Get_UnitInfo_IDs(sSelectionNIDs, DI5_DAQuery.Queries.IDType.NId)).Tables(0)
                     End If
 
                     With odt.Rows
@@ -801,7 +801,7 @@ Public Class frmDT_Unit
 
         Try
             ds = New DataSet
-            imgDa = New System.Data.OleDb.OleDbDataAdapter(goDA_Queries.Get_UnitInfo_IDs("", DI5_DAQuery.Queries.IDType.Nid), goDT_DB.GetConnection)
+            imgDa = New System.Data.OleDb.OleDbDataAdapter(goDA_Queries.Get_UnitInfo_IDs("", DI5_DAQuery.Queries.IDType.NId), goDT_DB.GetConnection)
             imgDa.Fill(ds, DATA_SET_TBL_NAME)
 
             ' A failure for one database row is shown and the loop moves on to the next unit.

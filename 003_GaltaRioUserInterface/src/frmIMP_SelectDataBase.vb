@@ -770,7 +770,7 @@ Public Class frmIMP_SelectDataBase
                     ' Time periods are cached by their cell text. A text not yet in the target is
                     ' inserted once per import, and later rows reuse its NId.
                     If mTimeTable(sCellValue) Is Nothing Then
-                      dtCheck = AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.GetTimePeriod(sCellValue, DI5_DAQuery.Queries.IDType.QUERY_ID)).Tables(0)
+                      dtCheck = AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.GetTimePeriod(sCellValue, DI5_DAQuery.Queries.IDType.Name)).Tables(0)
                       If dtCheck.Rows.Count > 0 Then
                         iTimeNid = CInt(dtCheck.Rows(0)(0))
                       Else
@@ -956,7 +956,7 @@ Public Class frmIMP_SelectDataBase
                     sCellValue = AppGeneral2.RemoveQuotes(CStr(aDataValues(iSG, 7)).Trim())
                     If sCellValue.Length <> 0 Then
                       If mFootnoteTable(sCellValue) Is Nothing Then
-                        dtCheck = AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.Get_Footnotes(sCellValue, DI5_DAQuery.Queries.IDType.QUERY_ID)).Tables(0)
+                        dtCheck = AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.Get_Footnotes(sCellValue, DI5_DAQuery.Queries.IDType.Name)).Tables(0)
                         If dtCheck.Rows.Count > 0 Then
                           iFootnoteNId = CInt(dtCheck.Rows(0)(1))
                         Else
@@ -1109,7 +1109,7 @@ Public Class frmIMP_SelectDataBase
           ' the import of this file and all remaining ones. The same holds for SRC_PUBLISHER and
           ' AREA.
           sTimePeriod = CStr(dtSourceTable.Select("Key = 'TIMEPERIOD'")(0).Item("DATA_VALUE"))
-          dtCheck = AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.GetTimePeriod(sTimePeriod, DI5_DAQuery.Queries.IDType.QUERY_ID)).Tables(0)
+          dtCheck = AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.GetTimePeriod(sTimePeriod, DI5_DAQuery.Queries.IDType.Name)).Tables(0)
           If dtCheck.Rows.Count > 0 Then
             iTimeNid = CInt(dtCheck.Rows(0)(0))
           Else

@@ -430,7 +430,7 @@ Public Class frmMDO_Metadata
         Select Case meMetadataType
             Case AppGeneral.MetadataType.Indicator
                 lvMetadata.Columns.Add(GetLngStringValue(oLngDoc, "INDICATOR"), lvMetadata.Width - 10, HorizontalAlignment.Left)
-                dt = goMD_DB.ExecuteDataset(moMD_Queries.Get_IndicatorInfo_Ids("", DI5_DAQuery.Queries.IDType.Indicator_NId, "", True)).Tables(0)
+                dt = goMD_DB.ExecuteDataset(moMD_Queries.Get_IndicatorInfo_Ids("", DI5_DAQuery.Queries.IDType.NId, "", True)).Tables(0)
                 If Not IsNothing(dt) Then
                     Dim i As Integer
                     For i = 0 To dt.Rows.Count - 1
@@ -957,9 +957,9 @@ Public Class frmMDO_Metadata
                     Dim dtSelection As DataTable
                     Dim drwSelection As DataRowCollection
                     If (iSelectionCount = -1) Then
-                        dtSelection = clsSrcDB.ExecuteDataset(clsSrcQrs.Get_IndicatorInfo_Ids("", DI5_DAQuery.Queries.IDType.Indicator_NId, "", True)).Tables(0)
+                        dtSelection = clsSrcDB.ExecuteDataset(clsSrcQrs.Get_IndicatorInfo_Ids("", DI5_DAQuery.Queries.IDType.NId, "", True)).Tables(0)
                     Else
-                        dtSelection = clsSrcDB.ExecuteDataset(clsSrcQrs.Get_IndicatorInfo_Ids(sSelectionNIDs, DI5_DAQuery.Queries.IDType.Indicator_NId, "", True)).Tables(0)
+                        dtSelection = clsSrcDB.ExecuteDataset(clsSrcQrs.Get_IndicatorInfo_Ids(sSelectionNIDs, DI5_DAQuery.Queries.IDType.NId, "", True)).Tables(0)
                     End If
                     drwSelection = dtSelection.Rows
                     ' The bar starts at 0 and is given the row index. With 5 rows it shows 0 to 4
@@ -969,7 +969,7 @@ Public Class frmMDO_Metadata
                         If Not IsDBNull(drwSelection.Item(iIndex)("Indicator_Info")) AndAlso Not drwSelection.Item(iIndex)("Indicator_Info").ToString.Length = 0 Then
                             dicValueMapper = New Dictionary(Of String, String)
                             If gbPiSP2 Then
-                                dt = goMD_DB.ExecuteDataset(moMD_Queries.Get_IndicatorInfo_Ids("'" & drwSelection.Item(iIndex)("Indicator_GId").ToString & "'", DI5_DAQuery.Queries.IDType.Indicator_GID, "", False)).Tables(0)
+                                dt = goMD_DB.ExecuteDataset(moMD_Queries.Get_IndicatorInfo_Ids("'" & drwSelection.Item(iIndex)("Indicator_GId").ToString & "'", DI5_DAQuery.Queries.IDType.GId, "", False)).Tables(0)
                                 If dt.Rows.Count > 0 Then
                                     ' ImportElement returns pairs of old and new strings, which
                                     ' are replaced in the metadata text below.
@@ -1103,9 +1103,9 @@ Public Class frmMDO_Metadata
     ''' </summary>
     Public Function UpdateIndInfo(ByVal sInfo As String, Optional ByVal sIndGID As String = "", Optional ByVal iIndNId As Integer = -1) As Integer
         If sIndGID.Length > 0 Then
-            goMD_DB.ExecuteNonQuery(moMD_Queries.DB_Update_Indicator_Info(RemoveQuotes(sInfo), sIndGID, DI5_DAQuery.Queries.IDType.Indicator_GID))
+            goMD_DB.ExecuteNonQuery(moMD_Queries.DB_Update_Indicator_Info(RemoveQuotes(sInfo), sIndGID, DI5_DAQuery.Queries.IDType.GId))
         Else
-            goMD_DB.ExecuteNonQuery(moMD_Queries.DB_Update_Indicator_Info(RemoveQuotes(sInfo), iIndNId, DI5_DAQuery.Queries.IDType.Indicator_NId))
+            goMD_DB.ExecuteNonQuery(moMD_Queries.DB_Update_Indicator_Info(RemoveQuotes(sInfo), iIndNId, DI5_DAQuery.Queries.IDType.NId))
         End If
     End Function
 
@@ -1114,9 +1114,9 @@ Public Class frmMDO_Metadata
     ''' </summary>
     Public Function UpdateSourceInfo(ByVal sInfo As String, Optional ByVal sSrcName As String = "", Optional ByVal iSrcNId As Integer = -1) As Integer
         If sSrcName.Length > 0 Then
-            goMD_DB.ExecuteNonQuery(moMD_Queries.DB_Update_IC_Info(RemoveQuotes(sInfo), sSrcName, DI5_DAQuery.Queries.IDType.IC_Name))
+            goMD_DB.ExecuteNonQuery(moMD_Queries.DB_Update_IC_Info(RemoveQuotes(sInfo), sSrcName, DI5_DAQuery.Queries.IDType.Name))
         Else
-            goMD_DB.ExecuteNonQuery(moMD_Queries.DB_Update_IC_Info(RemoveQuotes(sInfo), iSrcNId, DI5_DAQuery.Queries.IDType.Indicator_NId))
+            goMD_DB.ExecuteNonQuery(moMD_Queries.DB_Update_IC_Info(RemoveQuotes(sInfo), iSrcNId, DI5_DAQuery.Queries.IDType.NId))
         End If
     End Function
 

@@ -563,7 +563,7 @@ Partial Public Class frmMap_Area
 
 
         Dim dvParentNodes As DataView = _
-                    goMap_DB.ExtractDataView(moQueries.Get_AreaInfo_IDs(CInt(p_ParentNode.Tag), DI5_DAQuery.Queries.IDType.Area_ParentNId, False))
+                    goMap_DB.ExtractDataView(moQueries.Get_AreaInfo_IDs(CInt(p_ParentNode.Tag), DI5_DAQuery.Queries.IDType.Parent_NId, False))
         ' When the user sorts by area ID, the rows keep the order the query returns.
         If Not goUserSelection.SortByAreaID Then
             dvParentNodes.Sort = "Area_Name"
@@ -583,7 +583,7 @@ Partial Public Class frmMap_Area
             '   Iterate through Child Nodes
             If sAreaBlock <> "" Then
                 Dim dvChildNodes As DataView = _
-                            goMap_DB.ExtractDataView(moQueries.Get_AreaInfo_IDs(sAreaBlock, DI5_DAQuery.Queries.IDType.Area_Selection, False))
+                            goMap_DB.ExtractDataView(moQueries.Get_AreaInfo_IDs(sAreaBlock, DI5_DAQuery.Queries.IDType.NId, False))
                 If Not goUserSelection.SortByAreaID Then
                     dvChildNodes.Sort = "Area_Name"
                 End If

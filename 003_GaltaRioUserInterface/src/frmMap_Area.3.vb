@@ -60,11 +60,11 @@ Partial Public Class frmMap_Area
 
         Select Case geMapLink
             Case AppGeneral.MapLink.Area
-                oAreaView = goMap_DB.ExtractDataView(moQueries.GetAreaInfo(CStr(iParentNId), Queries.IDType.ANId))
+                oAreaView = goMap_DB.ExtractDataView(moQueries.GetAreaInfo(CStr(iParentNId), Queries.IDType.NId))
             Case AppGeneral.MapLink.Features
-                oAreaView = goMap_DB.ExtractDataView(moQueries.GetAreaInfo(CStr(iParentNId), Queries.IDType.RNId))
+                oAreaView = goMap_DB.ExtractDataView(moQueries.GetAreaInfo(CStr(iParentNId), Queries.IDType.Parent_NId))
             Case AppGeneral.MapLink.Blocks
-                oAreaView = goMap_DB.ExtractDataView(moQueries.GetAreaInfo(CStr(iParentNId), Queries.IDType.ANId))
+                oAreaView = goMap_DB.ExtractDataView(moQueries.GetAreaInfo(CStr(iParentNId), Queries.IDType.NId))
         End Select
 
         ' Without this sort, rows keep the order returned by the area query.
@@ -486,8 +486,8 @@ Partial Public Class frmMap_Area
                                 'No Shared LayerNIDs - Thus delete them from Maps
                                 If oDataView.Count = 0 Then
                                     ' Layer text rows are removed before the layer row.
-                                    goMap_DB.ExecuteNonQuery(CStr(moQueries.DB_Delete_Area_Map_Layer(Queries.TableType.LayerText, CStr(iLayerNId), -1)))
-                                    goMap_DB.ExecuteNonQuery(CStr(moQueries.DB_Delete_Area_Map_Layer(Queries.TableType.Layer, CStr(iLayerNId), -1)))
+                                    goMap_DB.ExecuteNonQuery(CStr(moQueries.DB_Delete_Area_Map_Layer(Queries.TableType.MapMetaData, CStr(iLayerNId), -1)))
+                                    goMap_DB.ExecuteNonQuery(CStr(moQueries.DB_Delete_Area_Map_Layer(Queries.TableType.TABLE_LAYERS, CStr(iLayerNId), -1)))
                                 End If
                                 oDataView = Nothing
                             End If

@@ -115,7 +115,7 @@ Partial Public Class frmMap_Area
 
 
         'Get Area Level for current level
-        oDv = goMap_DB.ExtractDataView(moQueries.Get_AreaInfo_IDs("'" & AppGeneral2.RemoveQuotes(sAreaID) & "'", Queries.IDType.NotApplicable, False))
+        oDv = goMap_DB.ExtractDataView(moQueries.Get_AreaInfo_IDs("'" & AppGeneral2.RemoveQuotes(sAreaID) & "'", Queries.IDType.Area_ID, False))
         If oDv.Count = 0 Then
             If sAreaID.Trim <> vbNullString Then
                 Try
@@ -170,7 +170,7 @@ Partial Public Class frmMap_Area
                            ByVal bFeatureLayer As Boolean, _
                            ByVal iFeatureTypeNId As Integer)
         Dim bFound As Boolean
-        Dim oDv As DataView = goMap_DB.ExtractDataView(moQueries.Get_AreaMapInfo_IDs(CStr(iAreaNId), Queries.IDType.AreaNId, ""))
+        Dim oDv As DataView = goMap_DB.ExtractDataView(moQueries.Get_AreaMapInfo_IDs(CStr(iAreaNId), Queries.IDType.Area, ""))
 
         If Not IsNothing(oDv) Then
             If oDv.Count <> 0 Then

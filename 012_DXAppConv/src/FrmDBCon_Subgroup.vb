@@ -910,7 +910,7 @@ Public Class FrmDBCon_Subgroup
             lstImportIUS.Items.Clear()
             ' Check for the availability of the subgroup val table
             If CheckTableAval() = True Then
-                Dim dtbData As DataTable = moSelectedDB.ExecuteDataset(moDAQueries.Get_SubgroupValInfo_Ids("", DI5_DAQuery.Queries.IDType.Nid)).Tables(0).Copy()
+                Dim dtbData As DataTable = moSelectedDB.ExecuteDataset(moDAQueries.Get_SubgroupValInfo_Ids("", DI5_DAQuery.Queries.IDType.NId)).Tables(0).Copy()
                 Dim nRow As Integer
                 Dim lvwItem As ListViewItem
                 For nRow = 0 To dtbData.Rows.Count - 1

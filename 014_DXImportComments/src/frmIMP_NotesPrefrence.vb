@@ -705,16 +705,16 @@ Public Class frmIMP_NotesPrefrence
 
         Select Case eQueryType
             Case meQueryType.Indicator
-                sScript = goIMP_QueriesTarget.Get_IndicatorInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.Gid, "", False)
+                sScript = goIMP_QueriesTarget.Get_IndicatorInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GId, "", False)
                 sCol = "Indicator_NID"
 
             Case meQueryType.Unit
-                sScript = goIMP_QueriesTarget.Get_UnitInfo_IDs(sGID, DI5_DAQuery.Queries.IDType.Gid)
+                sScript = goIMP_QueriesTarget.Get_UnitInfo_IDs(sGID, DI5_DAQuery.Queries.IDType.GId)
 
                 sCol = "Unit_NID"
 
             Case meQueryType.Subgroup_val
-                sScript = goIMP_QueriesTarget.Get_SubgroupValInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.Gid)
+                sScript = goIMP_QueriesTarget.Get_SubgroupValInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GId)
 
                 sCol = "Subgroup_Val_NID"
 

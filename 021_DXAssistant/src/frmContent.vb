@@ -1065,7 +1065,7 @@ Public Class frmContent
         sGID = "'" & sGID & "'"
         Select Case eQueryType
             Case meQueryType.Indicator
-                sQuery = oDA_queries.Get_IndicatorInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GlobalID, "", False)
+                sQuery = oDA_queries.Get_IndicatorInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GId, "", False)
                 If Not bForNID Then
                     sSelect = "Indicator_Name"
                 Else
@@ -1073,7 +1073,7 @@ Public Class frmContent
                 End If
 
             Case meQueryType.Unit
-                sQuery = oDA_queries.Get_UnitInfo_IDs(sGID, DI5_DAQuery.Queries.IDType.GlobalID)
+                sQuery = oDA_queries.Get_UnitInfo_IDs(sGID, DI5_DAQuery.Queries.IDType.GId)
                 If Not bForNID Then
                     sSelect = "Unit_Name"
                 Else
@@ -1082,7 +1082,7 @@ Public Class frmContent
 
 
             Case meQueryType.Subgroup_val
-                sQuery = oDA_queries.Get_SubgroupValInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GlobalID)
+                sQuery = oDA_queries.Get_SubgroupValInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GId)
                 If Not bForNID Then
                     sSelect = "Subgroup_Val"
                 Else

@@ -440,25 +440,25 @@ Public Class frmImport
         If bForNID = False Then
             Select Case eQueryType
                 Case meQueryType.Indicator
-                    sSql = moDA_Queries.Get_IndicatorInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GID, "", False)
+                    sSql = moDA_Queries.Get_IndicatorInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GId, "", False)
                     sColName = "Indicator_Name"
                 Case meQueryType.Unit
-                    sSql = moDA_Queries.Get_UnitInfo_IDs(sGID, DI5_DAQuery.Queries.IDType.GID)
+                    sSql = moDA_Queries.Get_UnitInfo_IDs(sGID, DI5_DAQuery.Queries.IDType.GId)
                     sColName = "Unit_Name"
                 Case meQueryType.Subgroup_val
-                    sSql = moDA_Queries.Get_SubgroupValInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GID)
+                    sSql = moDA_Queries.Get_SubgroupValInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GId)
                     sColName = "Subgroup_Val"
             End Select
         Else
             Select Case eQueryType
                 Case meQueryType.Indicator
-                    sSql = goDE_Queries.Get_IndicatorInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GID, "", False)
+                    sSql = goDE_Queries.Get_IndicatorInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GId, "", False)
                     sColName = "Indicator_NID"
                 Case meQueryType.Unit
-                    sSql = goDE_Queries.Get_UnitInfo_IDs(sGID, DI5_DAQuery.Queries.IDType.GID)
+                    sSql = goDE_Queries.Get_UnitInfo_IDs(sGID, DI5_DAQuery.Queries.IDType.GId)
                     sColName = "Unit_NID"
                 Case meQueryType.Subgroup_val
-                    sSql = goDE_Queries.Get_SubgroupValInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GID)
+                    sSql = goDE_Queries.Get_SubgroupValInfo_Ids(sGID, DI5_DAQuery.Queries.IDType.GId)
                     sColName = "Subgroup_Val_NID"
             End Select
         End If

@@ -459,7 +459,7 @@ Public Class DI5_RegistryUpdate
 
         Try
             ' If this lookup throws, bExist stays False and the value is inserted.
-            oDV = moLocalDB.ExtractDataView(moDA_Queries.Get_SubgroupValInfo_Ids("'" & Replace(sSGVName, "'", "''") & "'", DI5_DAQuery.Queries.IDType.MULTIPLE))
+            oDV = moLocalDB.ExtractDataView(moDA_Queries.Get_SubgroupValInfo_Ids("'" & Replace(sSGVName, "'", "''") & "'", DI5_DAQuery.Queries.IDType.Name))
             bExist = False
             If oDV.Count > 0 Then
                 bExist = True
@@ -473,7 +473,7 @@ Public Class DI5_RegistryUpdate
         Dim oRowView As DataRowView
         ' The four online IDs are joined with commas, e.g. "3,1,-1,-1" when location and others
         ' are NULL.
-        oDV = moOnlineDB.ExtractDataView(moDA_Queries.Get_SubgroupInfo_Ids(iSubgroup_Val_Age & "," & iSubgroup_Val_Sex & "," & iSubgroup_Val_Location & "," & iSubgroup_Val_Others, DI5_DAQuery.Queries.IDType.SINGLE, "", True))
+        oDV = moOnlineDB.ExtractDataView(moDA_Queries.Get_SubgroupInfo_Ids(iSubgroup_Val_Age & "," & iSubgroup_Val_Sex & "," & iSubgroup_Val_Location & "," & iSubgroup_Val_Others, DI5_DAQuery.Queries.IDType.NId, "", True))
         With oDV
             For Each oRowView In oDV
                 ' Each referenced subgroup is created or updated locally first, so its local NId
@@ -525,7 +525,7 @@ Public Class DI5_RegistryUpdate
 
         Try
             Dim oDV As DataView
-            oDV = moLocalDB.ExtractDataView(moDA_Queries.Get_SubgroupInfo_Ids("'" & Replace(sSubName, "'", "''") & "'", DI5_DAQuery.Queries.IDType.MULTIPLE, "", True))
+            oDV = moLocalDB.ExtractDataView(moDA_Queries.Get_SubgroupInfo_Ids("'" & Replace(sSubName, "'", "''") & "'", DI5_DAQuery.Queries.IDType.Name, "", True))
             bExist = False
             If oDV.Count > 0 Then
                 bExist = True
