@@ -6,7 +6,7 @@ Imports Infragistics.Win
 Imports Infragistics.Shared
 Imports GaltaRio.Lib.DI_LibRTL
 Imports GaltaRio.Lib.DI5_DAQuery
-Imports GaltaRio.Lib.DI5_DB
+Imports DI5_DB
 
 
 Partial Public Class frmMapping

@@ -46,8 +46,20 @@ Public Class DataBaseTests
     End Sub
 
     <Fact>
-    Public Sub AccessOpensTheFileThroughJetOleDb()
-        Dim sConnection As String = DI5_DB.DataBase.GetConnectionString(DI5_DB.DBServerType.MsAccess, "/tmp/t.mdb", "pw")
-        Assert.Equal("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=/tmp/t.mdb;Jet OLEDB:Database Password=pw;", sConnection)
+    Public Sub ConnectionStringServesMySqlDataAndTheSchemaCopyOfIt()
+        ' The remote upload opens its MySQL side with this string, then reopens the copy that
+        ' points at information_schema with the password appended again.
+        Dim sConnection As String = DI5_DB.DataBase.GetConnectionString(DI5_DB.DBServerType.MySql, moFixture.Name, MariaDbFixture.Password,
+                                                                         MariaDbFixture.Server & ":3306", MariaDbFixture.User)
+        Using oConnection As New MySql.Data.MySqlClient.MySqlConnection(sConnection)
+            oConnection.Open()
+            Dim sSchema As String = oConnection.ConnectionString.Replace(oConnection.Database, "Information_schema") & ";pwd=" & MariaDbFixture.Password
+            Using oSchema As New MySql.Data.MySqlClient.MySqlConnection(sSchema)
+                oSchema.Open()
+                Assert.Equal("information_schema", oSchema.Database.ToLower())
+            End Using
+        End Using
+        Assert.Equal("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=/tmp/t.mdb;Jet OLEDB:Database Password=pw;",
+                     DI5_DB.DataBase.GetConnectionString(DI5_DB.DBServerType.MsAccess, "/tmp/t.mdb", "pw"))
     End Sub
 End Class
