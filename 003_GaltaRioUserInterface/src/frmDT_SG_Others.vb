@@ -5,7 +5,7 @@ Imports System.Xml
 Partial Public Class frmDT_SG_Others
     Inherits RTLForm
 
-    Private moDA_SrcQueries As Queries
+    Private moDA_SrcQueries As DI5_DAQuery.Queries
     Private moDS_other As DataSet
     Private moDA_other As OleDb.OleDbDataAdapter
     Private cmd_other As OleDb.OleDbCommandBuilder
@@ -118,7 +118,7 @@ Partial Public Class frmDT_SG_Others
     Private Sub resetSubgroupGrid(Optional ByVal sSearchText As String = "")
         Try
             If sSearchText.Length > 0 Then
-                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.SUB_VALUE, sSearchText, False), goDT_DB.GetConnection)
+                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.Search, sSearchText, False), goDT_DB.GetConnection)
             Else
                 moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.All, "", False), goDT_DB.GetConnection)
             End If
@@ -423,7 +423,7 @@ Partial Public Class frmDT_SG_Others
             ' Each call replaces both the DataSet and the adapter. The update and delete commands
             ' are then rebuilt for the new adapter.
             If sSearchText.Length > 0 Then
-                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.SUB_VALUE, sSearchText, True), goDT_DB.GetConnection)
+                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.Search, sSearchText, True), goDT_DB.GetConnection)
             Else
                 moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.All, "", True), goDT_DB.GetConnection)
             End If
@@ -506,7 +506,7 @@ Partial Public Class frmDT_SG_Others
 
         Dim oLocalDB As New DataBase(DBServerType.MsAccess, sSrc_DBName, "<DB_PASSWORD>", "", "")
 
-        moDA_SrcQueries = New Queries
+        moDA_SrcQueries = New DI5_DAQuery.Queries
         ' Source queries use the imported database's prefix and the current application language,
         ' not the template's.
         moDA_SrcQueries.TablePrefix = sDGPrefix
@@ -521,7 +521,7 @@ Partial Public Class frmDT_SG_Others
                     If iSelectionCount = -1 Then
                         oDataTable = oLocalDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(SG_Others, IDType.All, "", True)).Tables(0)
                     Else
-                        oDataTable = oLocalDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(sSelectionNIDs, IDType.SIDs, "", True)).Tables(0)
+                        oDataTable = oLocalDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(sSelectionNIDs, IDType.NId, "", True)).Tables(0)
                     End If
 
                     With oDataTable.Rows
