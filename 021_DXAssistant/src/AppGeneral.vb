@@ -146,6 +146,7 @@ Module AppGeneral
         MRU_SPS = 6
         MRU_SPO = 7
         MRU_DX_LANGUAGE = 8
+        DADEDBPATH = 9
     End Enum
 
     Public Const INDICATOR_TYPE As String = "I"
@@ -588,17 +589,17 @@ Module AppGeneral
 
             .diprop_Font = New Font(gsAppFontName, giAppFontSize, CType(giAppFontStyle, FontStyle))
             'set the captions of the selection list in the user's language
-            .dimet_SetCaptions(DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "AVAILABLE"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "SELECTED"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "FILES"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "AVAILABLE"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "SELECTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "FILES"))
 
-            .dimet_SetCaptions(DI5_SelListCaptionFor.RemoveAllButton, _
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, _
                                 GetLngStringValue(oXML, "REMOVEALL"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.RemoveHighlighted, _
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, _
                                 GetLngStringValue(oXML, "REMOVEHIGHLIGHTED"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.SelectAllButton, _
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, _
                                 GetLngStringValue(oXML, "SELECTALL"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.SelectHighlighted, _
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, _
                                 GetLngStringValue(oXML, "SELECTHIGHLIGHTED"))
             .SetListsLayout()
         End With
@@ -1571,6 +1572,8 @@ Module AppGeneral
                 sSection = "mru_spss_spo"
             Case MRU_KEY.MRU_DX_LANGUAGE
                 sSection = "mru_dx_language"
+            Case MRU_KEY.DADEDBPATH
+                sSection = "mru_dadedbpath"
         End Select
         Return sSection
     End Function

@@ -1006,7 +1006,7 @@ Public Class frmContent
 
                 oleCmdUserData = New OleDb.OleDbCommand
                 oleCmdUserData.Connection = goDE_DB.GetConnection
-                oleDaGroupDb = New OleDb.OleDbDataAdapter("Select * from  " & gsTblPrefix & "Assistant_eBook" & sLngCode, goDE_DB.GetConnection)
+                oleDaGroupDb = New OleDb.OleDbDataAdapter("Select * from  " & gsTblPrefix & "Assistant_eBook" & sLngCode, CType(goDE_DB.GetConnection, OleDb.OleDbConnection))
                 oleCmdBUser = New OleDb.OleDbCommandBuilder(oleDaGroupDb)
                 ds = New DataSet(gsTblPrefix & "Assistant_eBook" & sLngCode)
                 ' AddWithKey loads the key, so the command builder can generate the insert command
