@@ -234,7 +234,7 @@ Module AppGeneral
     Public goDlgsave As New SaveFileDialog
     Public goDlgfld As New FolderBrowserDialog
     Public gsAppPath As String = Application.StartupPath
-    Public gsTempFldrPath As String = gsAppPath & "\bin\temp\"
+    Public gsTempFldrPath As String = gsAppPath & "/bin/temp/"
     Public gsDBFilepath As String = ""
     Public gsTempDBFilepath As String = gsTempFldrPath & gsDBFilepath
     Public gsLastSelectedFile As String = ""
@@ -368,7 +368,7 @@ Module AppGeneral
                 gsDAAppPath = "C:\devinfo\DevInfo 5.0 Data Admin"
             End If
 
-            gsFldrLanguages = gsDAAppPath & "\Language\"
+            gsFldrLanguages = gsDAAppPath & "/Language/"
             ' If the folder is missing, gsDAAppPath is cleared instead of loading preferences from
             ' it.
             If Directory.Exists(gsDAAppPath) Then
@@ -384,8 +384,8 @@ Module AppGeneral
 
         ' The bin folder also holds DX_Pref.xml, and the temp folder holds the working copy of the
         ' database.
-        If Not Directory.Exists(gsAppPath & "\bin") Then
-            Directory.CreateDirectory(gsAppPath & "\bin")
+        If Not Directory.Exists(gsAppPath & "/bin") Then
+            Directory.CreateDirectory(gsAppPath & "/bin")
             Directory.CreateDirectory(gsTempFldrPath)
         End If
 
@@ -1117,7 +1117,7 @@ Module AppGeneral
 
     Friend Sub SavePrefrences(ByVal sPath As String)
 
-        Dim oXMLPrefFileReader As New DI5_INIFile.DI5_IniFileReader(sPath & "\" & DA_APP_PREF_FILE)
+        Dim oXMLPrefFileReader As New DI5_INIFile.DI5_IniFileReader(sPath & "/" & DA_APP_PREF_FILE)
         Dim sSection As String = "database"
 
         ' An offline database is always an Access file, whatever server type was chosen before.
@@ -1152,7 +1152,7 @@ Module AppGeneral
         oXMLPrefFileReader.SetIniValue(sSection, "username", gsUserName)
         oXMLPrefFileReader.SetIniValue(sSection, "pwd", gsPassword)
         oXMLPrefFileReader.SetIniValue(sSection, "dataprefix", goDE_Queries.TablePrefix)
-        oXMLPrefFileReader.OutputFilename = sPath & "\" & DA_APP_PREF_FILE
+        oXMLPrefFileReader.OutputFilename = sPath & "/" & DA_APP_PREF_FILE
         oXMLPrefFileReader.Save()
 
         oXMLPrefFileReader = Nothing
@@ -1409,7 +1409,9 @@ Module AppGeneral
         ' bringing it to front switches the wizard page.
         For iCount = 0 To UBound(goFormsArray, 1)
             goFormsArray(iCount).MdiParent = goFrmMain
-            goFormsArray(iCount).Dock = DockStyle.Fill
+            ' A step that is maximised already fills frmMain; docking it as well makes Mono lay the
+            ' MDI child out over and over, so only the steps that are not maximised are docked.
+            If goFormsArray(iCount).WindowState <> FormWindowState.Maximized Then goFormsArray(iCount).Dock = DockStyle.Fill
             goFormsArray(iCount).FormBorderStyle = FormBorderStyle.None
         Next
 
@@ -1476,12 +1478,12 @@ Module AppGeneral
 
         ' Without da.xml the Data Admin path is cleared, and later lookups under that folder are
         ' skipped.
-        If Not File.Exists(gsDAAppPath & "\" & DA_APP_SYS_FILE) Then
+        If Not File.Exists(gsDAAppPath & "/" & DA_APP_SYS_FILE) Then
             gsDAAppPath = ""
             Exit Sub
         End If
 
-        Dim oXMLSysFileReader As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "\" & DA_APP_SYS_FILE)
+        Dim oXMLSysFileReader As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_SYS_FILE)
 
         Try
             With oXMLSysFileReader

@@ -30,10 +30,10 @@ Public Class frmContent
     ''' The first page is a fixed file in the application folder and is never written here. The
     ''' contents page is rebuilt in the temp folder on each run.
     ''' </summary>
-    Private FIRSTPG_PDF As String = gsAppPath & "\bin\TMP_eBook1.pdf"
-    Private SECONDPG_PDF As String = gsTempFldrPath & "\TMP_eBook2.pdf"
+    Private FIRSTPG_PDF As String = gsAppPath & "/bin/TMP_eBook1.pdf"
+    Private SECONDPG_PDF As String = gsTempFldrPath & "/TMP_eBook2.pdf"
     Private TEMP_PDF As String = "TMP_eBook"
-    Private DEFAULT_NOTE As String = gsAppPath & "\bin\DXA_Template.rtf"
+    Private DEFAULT_NOTE As String = gsAppPath & "/bin/DXA_Template.rtf"
 
     Private mbDI5UILoaded As Boolean = False
 
@@ -224,13 +224,13 @@ Public Class frmContent
     End Sub
     Private Sub SaveDI5UIProperties()
         'shifted all User Interface related preferences from Registry to pref.xml
-        Dim myiniFileReader As New DI5_INIFile.DI5_IniFileReader(gsDI5Path.Replace("/a", "") & "\" & "pref.xml")
+        Dim myiniFileReader As New DI5_INIFile.DI5_IniFileReader(gsDI5Path.Replace("/a", "") & "/" & "pref.xml")
         Dim sSection As String = "language"
         ' Writing the application language here makes the viewer started below open in the same
         ' language.
         myiniFileReader.SetIniValue(sSection, "languagename", gsAppLng)
         myiniFileReader.SetIniValue(sSection, "dblanguagename", gsAppLng)
-        myiniFileReader.OutputFilename = gsDI5Path.Replace("/a", "") & "\" & "pref.xml"
+        myiniFileReader.OutputFilename = gsDI5Path.Replace("/a", "") & "/" & "pref.xml"
         myiniFileReader.Save()
         myiniFileReader = Nothing
     End Sub
@@ -637,7 +637,7 @@ Public Class frmContent
                 ' Each section file is numbered one above its array index, so the first topic page
                 ' is TMP_eBook3.pdf at index 2, after TMP_eBook1 and TMP_eBook2 at indexes 0 and
                 ' 1.
-                arFiles(iCount) = gsTempFldrPath & "\" & TEMP_PDF & (iCount + 1) & ".pdf" 'for storing topic,indicator and previous,current and Next Navigation buttons
+                arFiles(iCount) = gsTempFldrPath & "/" & TEMP_PDF & (iCount + 1) & ".pdf" 'for storing topic,indicator and previous,current and Next Navigation buttons
 
                 'For setting Topicname and Indicator
                 ReDim Preserve arFiles(arFiles.Length)
@@ -655,7 +655,7 @@ Public Class frmContent
                 If dr("Topic_Intro").ToString.Length > 0 Then
                     ReDim Preserve arFiles(arFiles.Length)
                     iCount = iCount + 1
-                    arFiles(iCount) = gsTempFldrPath & "\" & TEMP_PDF & (iCount + 1) & ".pdf" 'for storing topic,indicator and previous,current and Next Navigation buttons
+                    arFiles(iCount) = gsTempFldrPath & "/" & TEMP_PDF & (iCount + 1) & ".pdf" 'for storing topic,indicator and previous,current and Next Navigation buttons
 
                     CreatePageHeader(sTopicName, sIndicator, "Topic Introduction") 'create header
                     TextControl1.Selection.Load(dr("Topic_Intro").ToString, TXTextControl.StringStreamType.RichTextFormat)
@@ -672,7 +672,7 @@ Public Class frmContent
                         If drv("Assistant").ToString.Length > 0 Then
                             ReDim Preserve arFiles(arFiles.Length)
                             iCount = iCount + 1
-                            arFiles(iCount) = gsTempFldrPath & "\" & TEMP_PDF & (iCount + 1) & ".pdf" 'for storing topic,indicator and previous,current and Next Navigation buttons
+                            arFiles(iCount) = gsTempFldrPath & "/" & TEMP_PDF & (iCount + 1) & ".pdf" 'for storing topic,indicator and previous,current and Next Navigation buttons
                             CreatePageHeader(sTopicName, sIndicator, GetViewName(drv("Assistant_Type").ToString)) 'create header
                             TextControl1.Selection.Load(drv("Assistant").ToString, TXTextControl.StringStreamType.RichTextFormat)
                             CreatePDFFile(arFiles(iCount))
@@ -695,7 +695,7 @@ Public Class frmContent
             'Create Topics and indicator for PDFfile with pagenumber
             CreateTopicForPDFWithPageNumber(dtbEBOOK)
 
-            Dim sPDFfilePath As String = gsTempFldrPath & "\eBook.pdf"
+            Dim sPDFfilePath As String = gsTempFldrPath & "/eBook.pdf"
 
             ' Merging must come after the contents page has been written, because that page
             ' overwrites SECONDPG_PDF with this run's page numbers.

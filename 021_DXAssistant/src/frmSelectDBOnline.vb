@@ -78,11 +78,11 @@ Partial Public Class frmSelectDBOnline
 
         Dim bFound As Boolean
 
-        Dim ff As New DI5_IniFileReader(gsDAAppPath & "\pref.xml")
+        Dim ff As New DI5_IniFileReader(gsDAAppPath & "/pref.xml")
 
         If IsNothing(ff.AllKeysInSection("onlinedb")) Then
             ff.SetIniValue("onlinedb", "", "")
-            ff.OutputFilename = gsDAAppPath & "\pref.xml"
+            ff.OutputFilename = gsDAAppPath & "/pref.xml"
             ff.Save()
             ff.AllKeysInSection("onlinedb").Remove("")
         Else
@@ -144,7 +144,7 @@ Partial Public Class frmSelectDBOnline
         Dim itemElement As XmlElement
 
         xmlDoc = New XmlDocument()
-        xmlDoc.Load(gsDAAppPath & "\pref.xml")
+        xmlDoc.Load(gsDAAppPath & "/pref.xml")
 
         For Each itemElement In xmlDoc.GetElementsByTagName("section")
             If itemElement.Attributes("name").Value = sSectionName Then
@@ -157,7 +157,7 @@ Partial Public Class frmSelectDBOnline
         itemElement.SetAttribute("key", "db" & (Math.Floor(sectionElement.ChildNodes.Count / 7) + 1).ToString() & sKey)
         itemElement.SetAttribute("value", sValue)
         sectionElement.AppendChild(itemElement)
-        xmlDoc.Save(gsDAAppPath & "\pref.xml")
+        xmlDoc.Save(gsDAAppPath & "/pref.xml")
 
 
         xmlDoc = Nothing
@@ -219,7 +219,7 @@ Partial Public Class frmSelectDBOnline
         ApplyLanguageSettings()
         cmbServerType.Items.Clear()
 
-        Dim ff As New DI5_IniFileReader(gsDAAppPath & "\da.xml")
+        Dim ff As New DI5_IniFileReader(gsDAAppPath & "/da.xml")
 
         Dim sDBTypeString As String = ff.GetIniValue("application", "db_server_types")
         iMSSQL = -1

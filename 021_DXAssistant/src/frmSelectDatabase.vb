@@ -66,7 +66,7 @@ Public Class frmSelectDatabase
             ' Reconnect only when nothing is selected or the selection differs from the file
             ' already connected. With an empty selection, ResetOfflineDBObjects shows
             ' SELECT_DATABASE and returns False.
-            If DI5_SelectionList.diprop_GetSelectedItems.Length = 0 Or Not mFilePath = (cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) Then
+            If DI5_SelectionList.diprop_GetSelectedItems.Length = 0 Or Not mFilePath = (cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems) Then
                 ' The offline connection is opened on the temp copy at gsTempDBFilepath, so
                 ' objects are closed before that copy is deleted.
                 CloseObjects()
@@ -77,7 +77,7 @@ Public Class frmSelectDatabase
                 Proceed = Me.ResetOfflineDBObjects
                 ' This is recorded whether or not the reset succeeded, so a later Next with the
                 ' same file skips this block.
-                mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
+                mFilePath = cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems
                 gsLastSelectedFile = mFilePath
             End If
         Else
@@ -109,14 +109,14 @@ Public Class frmSelectDatabase
             Me.Cursor = Cursors.WaitCursor
             If geDBLocation = DBLocation.offline Then
                 ' Same rule as the Next handler: reconnect only for an empty or changed selection.
-                If DI5_SelectionList.diprop_GetSelectedItems.Length = 0 Or Not mFilePath = (cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) Then
+                If DI5_SelectionList.diprop_GetSelectedItems.Length = 0 Or Not mFilePath = (cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems) Then
                     CloseObjects()
                     If System.IO.File.Exists(gsTempDBFilepath) Then
                         System.IO.File.Delete(gsTempDBFilepath)
                     End If
                     CloseDI5UI()
                     Proceed = Me.ResetOfflineDBObjects
-                    mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
+                    mFilePath = cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems
                     gsLastSelectedFile = mFilePath
                 End If
             Else
@@ -147,7 +147,7 @@ Public Class frmSelectDatabase
         Try
             DI5_SelectionList.diprop_Address = cmbFilePath.Text
             SetMRU(MRU_KEY.DADEDBPATH, cmbFilePath.Text, cmbFilePath, False, False)
-            mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
+            mFilePath = cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems
         Catch ex As Exception
             ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
@@ -167,7 +167,7 @@ Public Class frmSelectDatabase
         geDBLocation = DBLocation.offline
         ' gsLastSelectedFile holds the full path, so only a double-click on a different file runs
         ' this block.
-        If Not cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems = gsLastSelectedFile Then
+        If Not cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems = gsLastSelectedFile Then
             If gbSaveDatabase Then
                 ' Only Yes saves through the content form at goFormsArray(3). No and Cancel both
                 ' go on with the switch.
@@ -189,7 +189,7 @@ Public Class frmSelectDatabase
             End If
             ' The file must pass IsDevInfo5Database. Otherwise the selection is cleared and the
             ' user must pick again.
-            If IsDevInfo5Database(cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) = False Then
+            If IsDevInfo5Database(cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems) = False Then
                 ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 DI5_SelectionList.diprop_ClearSelectedItems = True
                 gbMainDBChanged = True
@@ -347,7 +347,7 @@ Public Class frmSelectDatabase
             gsPassword = "YOUR_DB_PASSWORD"
         Else
             geDBLocation = DBLocation.online
-            Dim oPreference As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "\pref.xml")
+            Dim oPreference As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/pref.xml")
             ' Settings are read from the "onlinedb" section of pref.xml, keyed by the server
             ' value. For example, SelectedOnlineConn = "2" reads "db2.name", "db2.uid" and so on.
             gsConnectionName = oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".name")
@@ -428,10 +428,10 @@ Public Class frmSelectDatabase
         Dim bcontinue As Boolean = True
         ' With no file selected, nothing is copied and no connection is made.
         If DI5_SelectionList.diprop_GetSelectedItems = "" Then Return False
-        sourcefile = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
+        sourcefile = cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems
         Me.Cursor = Cursors.WaitCursor
         ' The temp name is fixed, so each connect replaces the previous copy.
-        gsTempDBFilepath = gsTempFldrPath & "\DE_Temp.mdb"
+        gsTempDBFilepath = gsTempFldrPath & "/DE_Temp.mdb"
         Try
             If System.IO.File.Exists(gsTempDBFilepath) Then
                 ' File.Delete fails on a read-only file, so the attributes are reset first.
