@@ -52,7 +52,7 @@ Partial Public Class Queries
 
     ''' <summary>A topic by name, or by NId when sTopicNId is given.</summary>
     Public Function GetTopicIntro(ByVal sTable As String, ByVal sTopicName As String, ByVal sTopicNId As String) As String
-        Return "SELECT Topic_NId, Topic_Name, Topic_Intro, Indicator_GId FROM " & sTable & _
+        Return "SELECT Topic_Intro, Topic_NId, Topic_Name, Indicator_GId FROM " & sTable & _
                If(sTopicNId = "", " WHERE Topic_Name = " & Q(sTopicName), " WHERE Topic_NId = " & N(sTopicNId))
     End Function
 
