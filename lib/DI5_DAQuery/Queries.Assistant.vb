@@ -93,8 +93,9 @@ Partial Public Class Queries
         Return "UPDATE " & sTable & " SET Assistant = " & Q(sText) & If(sType = "", "", ", Assistant_Type = " & Q(sType)) & " WHERE Assistant_NId = " & N(iAssistantNId)
     End Function
 
-    Public Function UpdateViewSequence(ByVal sTable As String, ByVal iOrder As Integer, ByVal sTopicNId As String, ByVal sAssistantNId As String) As String
-        Return "UPDATE " & sTable & " SET Assistant_Order = " & N(iOrder) & " WHERE Topic_NId = " & N(sTopicNId) & " AND Assistant_NId = " & N(sAssistantNId)
+    ''' <summary>Sets the viewing order of the topic's text of type sAssistantType.</summary>
+    Public Function UpdateViewSequence(ByVal sTable As String, ByVal iOrder As Integer, ByVal sTopicNId As String, ByVal sAssistantType As String) As String
+        Return "UPDATE " & sTable & " SET Assistant_Order = " & N(iOrder) & " WHERE Topic_NId = " & N(sTopicNId) & " AND Assistant_Type = " & Q(sAssistantType)
     End Function
 
     ''' <summary>Deletes assistant rows by a comma list of NIds (a leading comma is allowed).</summary>

@@ -70,7 +70,7 @@ Public Class OnlineQueriesTests
             Dim oTexts As DataView = oDB.ExtractDataView(oQueries.GetAssistantWTopicInfo("UT_", "en", " where T.Topic_Name = 'Health' order by A.Assistant_Order"))
             Assert.Equal("text two", oTexts(0)("Assistant"))
             Assert.Equal("LIT", oTexts(0)("Indicator_GId"))
-            oDB.ExecuteNonQuery(oQueries.UpdateViewSequence("UT_Assistant_en", 5, "1", "2"))
+            oDB.ExecuteNonQuery(oQueries.UpdateViewSequence("UT_Assistant_en", 5, "1", "MAP"))
             Assert.Equal(1, CInt(oDB.ExtractDataView(oQueries.GetALLTopics("UT_Assistant_en", " where Topic_Nid=1 Order by Assistant_Order asc"))(0)("Assistant_NId")))
             oDB.ExecuteNonQuery(oQueries.DeleteTopicFrmAssistant("UT_Assistant_en", ",1,2"))
             Assert.Equal(0, oDB.ExtractDataView(oQueries.GetAssistantNid("UT_Assistant_en", 1, "")).Count)
