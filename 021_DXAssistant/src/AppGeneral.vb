@@ -1361,9 +1361,8 @@ Module AppGeneral
     Public Sub TruncateTransactionLog()
 
         If geDBLocation = DBLocation.online Then
-            ' This is SQL Server syntax, and GetConnection must return an OleDbConnection. The
-            ' cast sits outside the Try, so a failed cast is not caught here.
-            Dim sQuery As String = " backup log [" & CType(goDE_DB.GetConnection, System.Data.OleDb.OleDbConnection).Database & "] with Truncate_Only"
+            ' This is SQL Server syntax; another server reports it as an error.
+            Dim sQuery As String = " backup log [" & CType(goDE_DB.GetConnection, System.Data.Common.DbConnection).Database & "] with Truncate_Only"
             Try
                 goDE_DB.ExecuteNonQuery(sQuery)
             Catch ex As Exception

@@ -219,7 +219,7 @@ Public Class frmSelectDatabase
 
     Private Function UserCheck(ByVal sUserName As String, ByVal sPassward As String) As Boolean
         ' Underscores are stripped from the tag before it is used, e.g. "ab_" becomes "ab".
-        Dim loReader As OleDbDataReader = goDE_DB.ExecuteReader(goDE_Queries.User_Authenticate(sUserName, sPassward, SelectedOnlineDbTag.Replace("_", "")), CommandBehavior.Default)
+        Dim loReader As System.Data.Common.DbDataReader = goDE_DB.ExecuteReader(goDE_Queries.User_Authenticate(sUserName, sPassward, SelectedOnlineDbTag.Replace("_", "")), CommandBehavior.Default)
         Using (loReader)
             With loReader
                 If .HasRows Then
