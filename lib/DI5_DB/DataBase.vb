@@ -23,6 +23,10 @@ Public Class DataBase
                 moConnection = New OdbcConnection(sConnection)
         End Select
         moConnection.Open()
+        ' The DevInfo SQL quotes text in standard SQL literals (only ' doubled), as MS Access and
+        ' SQL Server read them; MySQL would otherwise take the backslashes of rich text and paths
+        ' as escapes.
+        If eServerType = DBServerType.MySql Then ExecuteNonQuery("SET SESSION sql_mode = CONCAT(@@SESSION.sql_mode, ',NO_BACKSLASH_ESCAPES')")
     End Sub
 
     ''' <summary>
