@@ -172,9 +172,14 @@ namespace TXTextControl
             set { moText.SelectionColor = value; }
         }
 
+        /// <summary>The selection's font; Mono's RichTextBox has none for a caret at the end of the text, which then takes the control's font.</summary>
         private Font CurrentFont
         {
-            get { return moText.SelectionFont ?? moText.Font; }
+            get
+            {
+                try { return moText.SelectionFont ?? moText.Font; }
+                catch (NullReferenceException) { return moText.Font; }
+            }
         }
 
         public bool Bold
