@@ -50,6 +50,9 @@ Public Class PdfMerge
                         If Not sourceFiles(i) Is Nothing Then
                             reader = New PdfReader(sourceFiles(i))
                             pCount = reader.NumberOfPages
+                        Else
+                            ' An empty slot adds no pages (the last file's pages were added again).
+                            pCount = 0
                         End If
                     End If
 

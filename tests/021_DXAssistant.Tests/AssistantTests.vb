@@ -1,0 +1,214 @@
+Imports DI5_INIFile
+
+''' <summary>One test per job of DX Assistant, through the steps as the program joins them.</summary>
+<Collection("DX Assistant")>
+Public Class AssistantTests
+
+    <Fact>
+    Public Sub J021_1_Offline_Next_copies_the_picked_file_and_opens_the_copy_with_Jet()
+        Dim sRoot As String = ResetProgram()
+        Directory.CreateDirectory(sRoot & "/data")
+        File.WriteAllText(sRoot & "/data/sample.mdb", "not a Jet file")
+        Dim frm As frmSelectDatabase = CType(goFormsArray(0), frmSelectDatabase)
+        ' The step opens on the offline tab.
+        CallPrivate(frm, "frmDT_Indicator_Load", Nothing, EventArgs.Empty)
+        ' The folder picked with the browse button goes to the top of the recent folders.
+        SetMRU(MRU_KEY.DADEDBPATH, sRoot & "/data", frm.cmbFilePath, True, False)
+        frm.DI5_SelectionList.diprop_Address = sRoot & "/data"
+        frm.DI5_SelectionList.diprop_SetSelectedItems = "sample.mdb"
+        Using oDriver As New UiDriver("OK")
+            ' The offline database is a copy in bin/temp; Jet (OleDb) is what opens it, and no Jet is here.
+            Assert.ThrowsAny(Of NotImplementedException)(Sub() CallPrivate(frm, "uc_DI5_NavigationBar1_DINav_Next_Clicked"))
+            Assert.Empty(oDriver.Messages)
+        End Using
+        Assert.Equal("not a Jet file", File.ReadAllText(gsTempFldrPath & "/DE_Temp.mdb"))
+    End Sub
+
+    <Fact>
+    Public Sub J021_2_Online_Next_logs_the_user_in_and_saves_the_database_in_the_preferences()
+        MakeAssistantDatabase()
+        ResetProgram()
+        Dim oMessages As List(Of String) = OpenOnline()
+        Assert.Equal("UT_", gsTblPrefix)
+        Assert.Equal("_en", gsDBLngCode)
+        Assert.Equal(AccessTo.All, geUserAccess)
+        Assert.Equal(1, giUser_Nid)
+        Assert.Equal(1, CInt(Scalar("SELECT isLoggedIn FROM User WHERE User_Name = 'ann'")))
+        Assert.IsType(Of DateTime)(Scalar("SELECT Last_Login FROM User_Access WHERE User_NId = 1"))
+        Assert.IsType(Of DBNull)(Scalar("SELECT Last_Logout FROM User_Access WHERE User_NId = 1"))
+        Dim oPref As New DI5_IniFileReader(gsDAAppPath & "/pref.xml")
+        Assert.Equal("3", oPref.GetIniValue("database", "servertype"))
+        Assert.Equal(ASSISTANT_DB, oPref.GetIniValue("database", "dbname"))
+        Assert.Equal("UT_", oPref.GetIniValue("database", "dataprefix"))
+        ' The log truncation is SQL Server's; MariaDB refuses it, and that is the one message.
+        Assert.Single(oMessages)
+        ' Next went on to step 2, the topics.
+        Assert.Equal(1, giCurrentFormIndex)
+    End Sub
+
+    <Fact>
+    Public Sub J021_3_A_new_online_connection_is_tested_and_saved_as_db2()
+        MakeAssistantDatabase()
+        ResetProgram()
+        Using frm As New frmSelectDBOnline
+            CallPrivate(frm, "frmSelectDBOnline_Load", Nothing, EventArgs.Empty)
+            frm.cmbServerType.SelectedIndex = frm.cmbServerType.Items.Cast(Of ValueDescriptionPair)().ToList().FindIndex(Function(p) CStr(p.ItemData) = "3")
+            frm.txtConnectionName.Text = "Second"
+            frm.txtServerName.Text = DB_SERVER
+            frm.txtDBName.Text = ASSISTANT_DB
+            frm.txtUserName.Text = DB_USER
+            frm.txtPassword.Text = DB_PWD
+            frm.txtPort.Text = "3306"
+            Using oDriver As New UiDriver("OK")
+                CallPrivate(frm, "btnSave_Click", Nothing, EventArgs.Empty)
+                Assert.Empty(oDriver.Messages)
+            End Using
+        End Using
+        Dim oPref As New DI5_IniFileReader(gsDAAppPath & "/pref.xml")
+        Assert.Equal("Second", oPref.GetIniValue("onlinedb", "db2.connection_name"))
+        Assert.Equal("3", oPref.GetIniValue("onlinedb", "db2.data_type"))
+        Assert.Equal(ASSISTANT_DB, oPref.GetIniValue("onlinedb", "db2.name"))
+    End Sub
+
+    <Fact>
+    Public Sub J021_4_Topics_are_added_in_every_language_renamed_and_deleted()
+        MakeAssistantDatabase()
+        ResetProgram()
+        OpenOnline()
+        Dim frm As frmTopics = AddTopic("Health")
+        Assert.Equal("Health", Scalar("SELECT Topic_Name FROM UT_Assistant_Topic_en"))
+        Assert.Equal("# Health", Scalar("SELECT Topic_Name FROM UT_Assistant_Topic_fr"))
+
+        CallPrivate(frm, "ucDI5SelectionList_ClickAVL", "Health")
+        Using New UiDriver("OK", GetType(frmCreateTopics), Sub(f) TypeTopic(f, "Nutrition"))
+            CallPrivate(frm, "ucDI5ToolBar_DI_ToolBar_Button_Clicked", 2)
+        End Using
+        Assert.Equal("Nutrition", Scalar("SELECT Topic_Name FROM UT_Assistant_Topic_en"))
+
+        CallPrivate(frm, "ucDI5SelectionList_ClickAVL", "Nutrition")
+        Using New UiDriver("Yes")
+            CallPrivate(frm, "ucDI5ToolBar_DI_ToolBar_Button_Clicked", 4)
+        End Using
+        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM UT_Assistant_Topic_en")))
+        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM UT_Assistant_Topic_fr")))
+    End Sub
+
+    <Fact>
+    Public Sub J021_5_Import_checks_the_source_file_and_reads_it_with_Jet()
+        Dim sRoot As String = ResetProgram()
+        File.WriteAllText(sRoot & "/other.mdb", "not a Jet file")
+        Assert.False(IsDevInfo5Database(sRoot & "/other.mdb"))
+        Using frm As New frmImport
+            ' The other database's topics are read through Jet (OleDb), which is not here.
+            Assert.ThrowsAny(Of NotImplementedException)(Sub() CallPrivate(frm, "GetData", sRoot & "/other.mdb"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J021_6_The_topic_introduction_is_saved_in_every_language()
+        MakeAssistantDatabase()
+        ResetProgram()
+        OpenOnline()
+        AddTopic("Health")
+        Dim frm As frmTopicIntro = CType(goFormsArray(2), frmTopicIntro)
+        frm.ucDI5Assistant.prp_SetValue = ""
+        frm.ucDI5Assistant.txtCtrl.Text = "Why health indicators matter"
+        CallPrivate(frm, "ucDI5ToolBar_DI_ToolBar_Button_Clicked", 3)
+        Assert.Contains("Why health indicators matter", CStr(Scalar("SELECT Topic_Intro FROM UT_Assistant_Topic_en")))
+        Assert.Contains("Why health indicators matter", CStr(Scalar("SELECT Topic_Intro FROM UT_Assistant_Topic_fr WHERE Topic_Name = '# Health'")))
+        CallPrivate(frm, "GetTopicIntro")
+        Assert.Equal("Why health indicators matter", frm.ucDI5Assistant.txtCtrl.Text.Trim())
+    End Sub
+
+    <Fact>
+    Public Sub J021_7_A_section_written_from_the_template_is_saved_in_every_language()
+        MakeAssistantDatabase()
+        Dim sRoot As String = ResetProgram()
+        OpenOnline()
+        AddTopic("Health")
+        Dim frm As frmContent = WriteSection(INDICATOR_TYPE, "Pick an indicator from the list.")
+        Assert.Equal(INDICATOR_TYPE, gsCURFRM)
+        Dim sEnglish As String = CStr(Scalar("SELECT Assistant FROM UT_Assistant_en WHERE Assistant_Type = 'I'"))
+        Assert.StartsWith("{\rtf", sEnglish)
+        Assert.Contains("Pick an indicator from the list.", sEnglish)
+        Assert.Equal(sEnglish, CStr(Scalar("SELECT Assistant FROM UT_Assistant_fr WHERE Assistant_Type = 'I'")))
+        ' Coming to the step starts the DevInfo viewer beside it, with the language written into its
+        ' pref.xml; the viewer (C:\devinfo\DI5UI.exe) is not here.
+        Assert.ThrowsAny(Of ComponentModel.Win32Exception)(Sub() CallPrivate(frm, "frmContent_Activated", Nothing, EventArgs.Empty))
+        Assert.Equal("DI_English [en]", New DI5_IniFileReader(sRoot & "/da/pref.xml").GetIniValue("language", "dblanguagename"))
+    End Sub
+
+    <Fact>
+    Public Sub J021_8_The_eBook_PDF_holds_the_cover_contents_topic_and_sections()
+        MakeAssistantDatabase()
+        ResetProgram()
+        OpenOnline()
+        AddTopic("Health")
+        Dim frm As frmContent = WriteSection(INDICATOR_TYPE, "Pick an indicator from the list.")
+        WriteSection(AREA_TYPE, "Pick the areas to show.")
+        Using oDriver As New UiDriver("OK")
+            frm.saveChanges(False)
+            ' The old book is removed; the new one is written through an MS Access (OleDb) adapter,
+            ' which a MySQL connection is not.
+            Assert.Single(oDriver.Messages)
+        End Using
+        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM UT_Assistant_eBook_en")))
+        Dim oReader As New iTextSharp.text.pdf.PdfReader(gsTempFldrPath & "/eBook.pdf")
+        Assert.Equal(5, oReader.NumberOfPages)
+        ' The merged pages are the pieces' pages as form objects: their streams hold the text.
+        Dim sText As String = String.Join(vbLf, Enumerable.Range(1, oReader.XrefSize - 1).Select(Function(i) oReader.GetPdfObject(i)).OfType(Of iTextSharp.text.pdf.PrStream)() _
+                                                .Select(Function(o) Text.Encoding.GetEncoding(1252).GetString(iTextSharp.text.pdf.PdfReader.GetStreamBytes(o))))
+        For Each sPart As String In {"DevInfo Assistant", "Contents", "Health", "Pick an indicator from the list.", "Pick the areas to show."}
+            Assert.Contains(sPart, sText)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub J021_9_Moving_a_section_up_saves_the_viewing_order()
+        MakeAssistantDatabase()
+        ResetProgram()
+        OpenOnline()
+        AddTopic("Health")
+        WriteSection(INDICATOR_TYPE, "Indicators first.")
+        WriteSection(AREA_TYPE, "Areas second.")
+        Dim frm As frmViewSeq = CType(goFormsArray(4), frmViewSeq)
+        CallPrivate(frm, "FillList")
+        Assert.Equal({INDICATOR_TYPE, AREA_TYPE}, frm.lstSel.Items.Cast(Of ListViewItem)().Select(Function(o) CStr(o.Tag)).ToArray())
+        frm.lstSel.Items(1).Selected = True
+        CallPrivate(frm, "btnDVUp_Click", Nothing, EventArgs.Empty)
+        frm.SaveSequences()
+        Assert.Equal(AREA_TYPE, Scalar("SELECT Assistant_Type FROM UT_Assistant_en ORDER BY Assistant_Order LIMIT 1"))
+        Assert.Equal(AREA_TYPE, Scalar("SELECT Assistant_Type FROM UT_Assistant_fr ORDER BY Assistant_Order LIMIT 1"))
+    End Sub
+
+    <Fact>
+    Public Sub J021_10_An_indicator_picked_for_the_topic_is_saved_in_every_language()
+        MakeAssistantDatabase()
+        ResetProgram()
+        OpenOnline()
+        AddTopic("Health")
+        Using frm As New frmIndicator
+            CallPrivate(frm, "FillList")
+            Assert.Equal({"Infant mortality rate", "Literacy rate"}, frm.lstAvl.Items.Cast(Of ListViewItem)().Select(Function(o) o.Text).ToArray())
+            frm.lstAvl.Items(1).Selected = True
+            frm.Add_Highlighted(Nothing, EventArgs.Empty)
+            CallPrivate(frm, "ucDI5ToolBar_DI_ToolBar_Button_Clicked", 3)
+        End Using
+        Assert.Equal("Literacy rate", gsIndicatorOrIUS)
+        ' The topic is found by its name, which only the current language's table holds as it stands.
+        Assert.Equal("LIT", Scalar("SELECT Indicator_GId FROM UT_Assistant_Topic_en WHERE Topic_Name = 'Health'"))
+    End Sub
+
+    <Fact>
+    Public Sub J021_11_Help_About_shows_the_tool_s_About_box()
+        ResetProgram()
+        Dim sTitle As String = ""
+        Using New UiDriver("OK", GetType(frmAbout), Sub(f)
+                                                        sTitle = f.Text
+                                                        f.Close()
+                                                    End Sub)
+            goFrmMain.mnuAbout.PerformClick()
+        End Using
+        Assert.Contains(APP_NAME, sTitle)
+    End Sub
+End Class

@@ -1,0 +1,172 @@
+Imports System.Reflection
+Imports MySql.Data.MySqlClient
+
+''' <summary>
+''' What the tests share: the program's folders laid out in a temporary directory (the Data Admin
+''' folder with its settings and language file, the tool's bin folder), the small assistant
+''' database in MariaDB, and a driver that answers the program's dialogs.
+''' </summary>
+Friend Module TestSupport
+
+    Public Const DB_SERVER As String = "127.0.0.1"
+    Public Const DB_USER As String = "devinfo"
+    Public Const DB_PWD As String = "devinfo"
+    Public Const ASSISTANT_DB As String = "dx021_assistant"
+
+    ''' <summary>Lays the folders out anew, points the program's paths at them and loads its steps, as main does.</summary>
+    Public Function ResetProgram() As String
+        Dim sRoot As String = Path.Combine(Path.GetTempPath(), "dx021_" & Guid.NewGuid.ToString("N"))
+        Dim sOut As String = AppDomain.CurrentDomain.BaseDirectory
+        My.Computer.FileSystem.CopyDirectory(Path.Combine(sOut, "da"), sRoot & "/da")
+        My.Computer.FileSystem.CopyDirectory(Path.Combine(sOut, "bin"), sRoot & "/app/bin")
+        Directory.CreateDirectory(sRoot & "/app/bin/temp")
+        Init_DE_Objects(False)
+        gdtbTempTopic = Nothing
+        goDI5UIProc = Nothing
+        gsAppPath = sRoot & "/app"
+        gsTempFldrPath = gsAppPath & "/bin/temp/"
+        gsTempDBFilepath = gsTempFldrPath
+        gsDAAppPath = sRoot & "/da"
+        gsDI5Path = gsDAAppPath
+        gsAppLng = "DI_English [en]"
+        gsAppLngCode = "en"
+        gsFldrLanguages = gsDAAppPath & "/Language/"
+        LoadSystemFile()
+        LoadPrefrences()
+        SaveConnection()
+        goFrmMain = New frmMain
+        GetType(frmMain).Assembly.GetType("DX_Assistant.AppGeneral").GetMethod("LoadForms", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, Nothing)
+        Return sRoot
+    End Function
+
+    ''' <summary>The assistant database of assistant.sql: dataset UT in English and French, user ann.</summary>
+    Public Sub MakeAssistantDatabase()
+        Using oConnection As New MySqlConnection("server=" & DB_SERVER & ";uid=" & DB_USER & ";pwd=" & DB_PWD)
+            oConnection.Open()
+            For Each sSql As String In {"DROP DATABASE IF EXISTS " & ASSISTANT_DB, "CREATE DATABASE " & ASSISTANT_DB, "USE " & ASSISTANT_DB, _
+                                        File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "assistant.sql"))}
+                Using oCommand As New MySqlCommand(sSql, oConnection)
+                    oCommand.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>The value of the first column of the first row of a query on the assistant database.</summary>
+    Public Function Scalar(ByVal sSql As String) As Object
+        Using oConnection As New MySqlConnection("server=" & DB_SERVER & ";uid=" & DB_USER & ";pwd=" & DB_PWD & ";database=" & ASSISTANT_DB)
+            oConnection.Open()
+            Using oCommand As New MySqlCommand(sSql, oConnection)
+                Return oCommand.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>The assistant database as online connection db1 of the Data Admin's pref.xml.</summary>
+    Private Sub SaveConnection()
+        Dim oPref As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/pref.xml")
+        For Each kv As String() In {New String() {"connection_name", "Assistant"}, New String() {"data_type", "3"}, New String() {"data_source", DB_SERVER}, _
+                                    New String() {"name", ASSISTANT_DB}, New String() {"uid", DB_USER}, New String() {"pwd", DB_PWD}, New String() {"port", "3306"}}
+            oPref.SetIniValue("onlinedb", "db1." & kv(0), kv(1))
+        Next
+        oPref.OutputFilename = gsDAAppPath & "/pref.xml"
+        oPref.Save()
+    End Sub
+
+    ''' <summary>
+    ''' Step 1 online, as the user does it: picks dataset UT of connection db1, logs in as ann and
+    ''' presses Next. Returns the texts of the messages shown.
+    ''' </summary>
+    Public Function OpenOnline(Optional ByVal sPassword As String = "secret") As List(Of String)
+        Dim frm As frmSelectDatabase = CType(goFormsArray(0), frmSelectDatabase)
+        CallPrivate(frm, "DI5_DBConnectOnline1_ListOnlineDB_selection", "Assistant sample", "1", "UT_")
+        CallPrivate(frm, "DI5_DBConnectOnline1_UserNamePwdInfo", "ann", sPassword)
+        Using oDriver As New UiDriver("OK")
+            CallPrivate(frm, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+            Return oDriver.Messages
+        End Using
+    End Function
+
+    ''' <summary>Step 2 as it opens (tables checked, topics listed), then topic sName added through its dialog.</summary>
+    Public Function AddTopic(ByVal sName As String) As frmTopics
+        Dim frm As frmTopics = CType(goFormsArray(1), frmTopics)
+        CallPrivate(frm, "Frm_Activated", Nothing, EventArgs.Empty)
+        Using New UiDriver("OK", GetType(frmCreateTopics), Sub(f) TypeTopic(f, sName))
+            CallPrivate(frm, "ucDI5ToolBar_DI_ToolBar_Button_Clicked", 1)
+        End Using
+        gsTopicName = sName
+        giTopicNid = GetTopicNid(sName)
+        Return frm
+    End Function
+
+    Public Sub TypeTopic(ByVal oForm As Form, ByVal sName As String)
+        Dim frm As frmCreateTopics = CType(oForm, frmCreateTopics)
+        frm.txtTopic.Text = sName
+        frm.btnOK.PerformClick()
+    End Sub
+
+    ''' <summary>Step 4 loaded (its sections listed), with sText typed over section sType and saved with toolbar button 3.</summary>
+    Public Function WriteSection(ByVal sType As String, ByVal sText As String) As frmContent
+        Dim frm As frmContent = CType(goFormsArray(3), frmContent)
+        If frm.cmbSection.DataSource Is Nothing Then CallPrivate(frm, "Form1_Load", Nothing, EventArgs.Empty)
+        frm.cmbSection.SelectedValue = sType
+        frm.ucDI5Assistant.txtCtrl.Selection.Text = sText
+        Using New UiDriver("OK")
+            CallPrivate(frm, "ucDI5ToolBar_Clicked", 3)
+        End Using
+        Return frm
+    End Function
+
+    ''' <summary>Calls a handler or helper of a form that the program itself calls through events.</summary>
+    Public Function CallPrivate(ByVal oTarget As Object, ByVal sMethod As String, ByVal ParamArray args() As Object) As Object
+        Dim oMethod As MethodInfo = oTarget.GetType().GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+        Try
+            Return oMethod.Invoke(oTarget, args)
+        Catch ex As TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Function
+End Module
+
+''' <summary>
+''' While it lives, answers every message box with the named button (keeping the texts shown) and
+''' runs the given action once on each dialog of the given type when it is shown.
+''' </summary>
+Friend Class UiDriver
+    Implements IDisposable
+
+    Public ReadOnly Messages As New List(Of String)
+    Private WithEvents moTimer As New Timer
+    Private msButton As String
+    Private moDialogType As Type
+    Private moAction As Action(Of Form)
+    Private moDone As New HashSet(Of Form)
+
+    Public Sub New(ByVal sButton As String, Optional ByVal oDialogType As Type = Nothing, Optional ByVal oAction As Action(Of Form) = Nothing)
+        msButton = sButton
+        moDialogType = oDialogType
+        moAction = oAction
+        moTimer.Interval = 100
+        moTimer.Start()
+    End Sub
+
+    Private Sub moTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles moTimer.Tick
+        For Each oForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not oForm.Visible OrElse moDone.Contains(oForm) Then Continue For
+            If TypeOf oForm Is DI5_MessageBox.frmMessage Then
+                moDone.Add(oForm)
+                Messages.Add(oForm.Controls.OfType(Of TextBox)().First().Text)
+                Dim oButtons As Control() = oForm.Controls.Find("btn" & msButton, True)
+                CType(If(oButtons.Length > 0, oButtons(0), oForm.AcceptButton), Button).PerformClick()
+            ElseIf moDialogType IsNot Nothing AndAlso oForm.GetType() Is moDialogType Then
+                moDone.Add(oForm)
+                moAction(oForm)
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        moTimer.Stop()
+        moTimer.Dispose()
+    End Sub
+End Class
