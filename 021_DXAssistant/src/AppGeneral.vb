@@ -1408,9 +1408,9 @@ Module AppGeneral
         ' bringing it to front switches the wizard page.
         For iCount = 0 To UBound(goFormsArray, 1)
             goFormsArray(iCount).MdiParent = goFrmMain
-            ' A step that is maximised already fills frmMain; docking it as well makes Mono lay the
-            ' MDI child out over and over, so only the steps that are not maximised are docked.
-            If goFormsArray(iCount).WindowState <> FormWindowState.Maximized Then goFormsArray(iCount).Dock = DockStyle.Fill
+            ' Mono lays a docked MDI child out over and over without end, so there the steps keep
+            ' their own size (maximised or as designed) instead.
+            If Type.GetType("Mono.Runtime") Is Nothing Then goFormsArray(iCount).Dock = DockStyle.Fill
             goFormsArray(iCount).FormBorderStyle = FormBorderStyle.None
         Next
 
