@@ -81,6 +81,27 @@ namespace Infragistics.Tests
         }
 
         [Fact]
+        public void MovingToAnotherRowCommitsTheEditedRow()
+        {
+            using (var form = new Form())
+            {
+                var table = Table();
+                var grid = Grid(table, form);
+                form.Show();
+                var updated = new List<int>();
+                grid.AfterRowUpdate += (s, e) => updated.Add(e.Row.Index);
+                grid.Rows[0].Cells[1].Activated = true;
+                grid.ActiveCell.Value = "Rate";
+
+                grid.Rows[1].Activated = true;
+
+                Assert.Equal(new[] { 0 }, updated);
+                Assert.Equal(1, grid.ActiveRow.Index);
+                Assert.Equal(DataRowState.Modified, table.Rows[0].RowState);
+            }
+        }
+
+        [Fact]
         public void ACancelledBeforeRowUpdateLeavesTheTableUnchanged()
         {
             using (var form = new Form())
@@ -165,6 +186,27 @@ namespace Infragistics.Tests
                 Assert.True(grid.DisplayLayout.Bands[1].Columns.Exists("notes"));
                 grid.DisplayLayout.Bands[0].Columns["Unit_Name"].SortIndicator = SortIndicator.Ascending;
                 Assert.Equal("Number", grid.Rows[0].Cells["Unit_Name"].Text);
+            }
+        }
+
+        [Fact]
+        public void UnboundCellsKeepTheirValuesAndStylesWhenTheRowsAreSorted()
+        {
+            // The unit, indicator and subgroup lists of 003 keep an icon column ("IMAGE") beside the table's columns.
+            using (var form = new Form())
+            {
+                var grid = Grid(Table(), form);
+                grid.DisplayLayout.Bands[0].Columns.Add("IMAGE");
+                grid.Rows[0].Cells["IMAGE"].Value = "...";
+                grid.Rows[0].Cells["IMAGE"].Activation = Activation.NoEdit;
+                form.Show();
+                grid.DisplayLayout.Bands[0].Columns["Unit_Name"].SortIndicator = SortIndicator.Ascending;
+                Application.DoEvents();
+
+                Assert.Equal("Percent", grid.Rows[1].Cells[1].Text);
+                Assert.Equal("...", grid.Rows[1].Cells["IMAGE"].Text);
+                Assert.Equal("", grid.Rows[0].Cells["IMAGE"].Text);
+                Assert.Equal(2, grid.Rows[1].Cells["IMAGE"].Column.Index);
             }
         }
 

@@ -20,6 +20,8 @@ namespace Infragistics.Win.UltraWinGrid
         private IBindingList boundList;
         private int lastRowIndex = -1;
         private bool binding, deleting, syncing, columnsDirty;
+        private UltraGridRow leavingRow, committingRow;
+        private readonly System.Collections.Generic.List<string> unboundOrder = new System.Collections.Generic.List<string>();
         private readonly System.Collections.Generic.Dictionary<string, UltraGridColumn> retired =
             new System.Collections.Generic.Dictionary<string, UltraGridColumn>(StringComparer.OrdinalIgnoreCase);
 
@@ -30,7 +32,7 @@ namespace Infragistics.Win.UltraWinGrid
                 Dock = DockStyle.Fill,
                 AllowUserToAddRows = false,
                 AllowUserToDeleteRows = false,
-                AutoGenerateColumns = true,
+                AutoGenerateColumns = false,
                 BackgroundColor = SystemColors.Window,
                 RowHeadersWidth = 24,
                 SelectionMode = DataGridViewSelectionMode.RowHeaderSelect,
@@ -51,11 +53,8 @@ namespace Infragistics.Win.UltraWinGrid
         public Selected Selected { get; }
         public GridKeyActionMappings KeyActionMappings { get; }
         public bool FlatMode { get; set; }
-        public bool UseFlatMode { get; set; }
-        public bool SupportThemes { get; set; }
-        public UpdateMode UpdateMode { get; set; }
+        public UpdateMode UpdateMode { get; set; } = UpdateMode.OnRowChangeOrLostFocus;
         public object DataSource { get => dataSource; set => SetDataBinding(value, dataMember); }
-        public string DataMember { get => dataMember; set => SetDataBinding(dataSource, value); }
 
         public UltraGridRow ActiveRow
         {
@@ -79,7 +78,7 @@ namespace Infragistics.Win.UltraWinGrid
             set => TrySetCurrent(value?.GridCell);
         }
 
-        public UltraGridState CurrentState
+        internal UltraGridState CurrentState
         {
             get
             {
@@ -113,7 +112,6 @@ namespace Infragistics.Win.UltraWinGrid
         public event CancelableCellEventHandler BeforeCellActivate;
         public event EventHandler AfterCellActivate;
         public event BeforeCellUpdateEventHandler BeforeCellUpdate;
-        public event CellEventHandler AfterCellUpdate;
         public event CellEventHandler CellChange;
         public event CellEventHandler ClickCellButton;
         public event DoubleClickCellEventHandler DoubleClickCell;
@@ -139,6 +137,7 @@ namespace Infragistics.Win.UltraWinGrid
             try
             {
                 Grid.DataSource = null;
+                MakeBoundColumns(list);
                 Grid.DataSource = list;
             }
             finally { binding = false; }
@@ -151,7 +150,32 @@ namespace Infragistics.Win.UltraWinGrid
             ApplyOverride();
             lastRowIndex = -1;
             if (list != null) InitializeLayout?.Invoke(this, new InitializeLayoutEventArgs(DisplayLayout));
-            foreach (UltraGridRow row in Rows) RaiseInitializeRow(row, false);
+            foreach (UltraGridRow row in Rows) RaiseInitializeRow(row);
+        }
+
+        // The grid makes the bound columns itself, in the data's order and ahead of unbound ones, so that
+        // the DataGridView never makes them again on its own (Mono does so when the grid is first shown).
+        private void MakeBoundColumns(object list)
+        {
+            var props = list == null ? new PropertyDescriptor[0] : ListBindingHelper.GetListItemProperties(list).Cast<PropertyDescriptor>().ToArray();
+            foreach (var gc in Grid.Columns.Cast<DataGridViewColumn>().ToList())
+                if (!string.IsNullOrEmpty(gc.DataPropertyName) && !props.Any(p => p.Name == gc.DataPropertyName)) Grid.Columns.Remove(gc);
+            for (int i = 0; i < props.Length; i++)
+            {
+                var p = props[i];
+                if (Grid.Columns.Cast<DataGridViewColumn>().Any(c => c.DataPropertyName == p.Name)) continue;
+                var type = Nullable.GetUnderlyingType(p.PropertyType) ?? p.PropertyType;
+                DataGridViewColumn gc = type == typeof(bool) ? new DataGridViewCheckBoxColumn()
+                    : type == typeof(byte[]) || typeof(Image).IsAssignableFrom(type) ? (DataGridViewColumn)new DataGridViewImageColumn()
+                    : new DataGridViewTextBoxColumn();
+                gc.Name = p.Name;
+                gc.DataPropertyName = p.Name;
+                gc.HeaderText = p.DisplayName;
+                gc.ValueType = type;
+                gc.ReadOnly = p.IsReadOnly;
+                gc.SortMode = DataGridViewColumnSortMode.Automatic;
+                Grid.Columns.Insert(Math.Min(i, Grid.Columns.Count), gc);
+            }
         }
 
         private static object ResolveList(object source, string member, out DataTable childTable)
@@ -200,9 +224,21 @@ namespace Infragistics.Win.UltraWinGrid
                     col.GridColumn = gc;
                     band.Columns.List.Add(col);
                     if (col.Style != ColumnStyle.Default || col.ValueList != null) ReplaceColumnKind(col);
-                    col.Apply();
                 }
                 foreach (var c in old) retired[c.Key] = c;
+                // Bound columns keep the data's order and unbound ones follow in the order they were added,
+                // however the DataGridView happens to hold them.
+                var props = Grid.DataSource == null ? new System.Collections.Generic.List<string>()
+                    : ListBindingHelper.GetListItemProperties(Grid.DataSource).Cast<PropertyDescriptor>().Select(p => p.Name).ToList();
+                int Rank(UltraGridColumn c)
+                {
+                    int i = c.IsBound ? props.FindIndex(n => string.Equals(n, c.GridColumn.DataPropertyName, StringComparison.OrdinalIgnoreCase)) : -1;
+                    return i >= 0 ? i : props.Count + Math.Max(0, unboundOrder.FindIndex(k => string.Equals(k, c.Key, StringComparison.OrdinalIgnoreCase)));
+                }
+                var ordered = band.Columns.List.Select((c, i) => (c, i)).OrderBy(t => Rank(t.c)).ThenBy(t => t.i).Select(t => t.c).ToList();
+                band.Columns.List.Clear();
+                band.Columns.List.AddRange(ordered);
+                foreach (var c in ordered) c.Apply();
             }
             finally { syncing = false; }
             ApplySortModes();
@@ -225,6 +261,9 @@ namespace Infragistics.Win.UltraWinGrid
             var gc = new DataGridViewTextBoxColumn { Name = column.Key, HeaderText = column.Header.Caption, SortMode = DataGridViewColumnSortMode.NotSortable };
             syncing = true;
             try { Grid.Columns.Add(gc); } finally { syncing = false; }
+            unboundOrder.Remove(column.Key);
+            unboundOrder.Add(column.Key);
+            ApplyColumnFit();
             column.GridColumn = gc;
             column.Apply();
         }
@@ -235,7 +274,7 @@ namespace Infragistics.Win.UltraWinGrid
             var old = column.GridColumn;
             if (old == null) return;
             DataGridViewColumn fresh;
-            if (column.Style == ColumnStyle.Button || column.Style == ColumnStyle.EditButton)
+            if (column.Style == ColumnStyle.Button)
                 fresh = old is DataGridViewButtonColumn ? null : new DataGridViewButtonColumn();
             else if (column.ValueList != null)
             {
@@ -278,32 +317,43 @@ namespace Infragistics.Win.UltraWinGrid
         {
             var old = cell.GridCell;
             if (old == null) return;
+            if (old.RowIndex >= 0) Grid.InvalidateCell(old);
             DataGridViewCell fresh = null;
-            if ((cell.Style == ColumnStyle.Button || cell.Style == ColumnStyle.EditButton) && !(old is DataGridViewButtonCell)) fresh = new DataGridViewButtonCell();
-            else if (cell.Style == ColumnStyle.Default && old.GetType() != old.OwningColumn.CellTemplate.GetType()) fresh = (DataGridViewCell)old.OwningColumn.CellTemplate.Clone();
+            if (cell.Style == ColumnStyle.Button && !(old is DataGridViewButtonCell)) fresh = new DataGridViewButtonCell();
+            else if (cell.Style != ColumnStyle.Button && old.GetType() != old.OwningColumn.CellTemplate.GetType())
+                fresh = (DataGridViewCell)old.OwningColumn.CellTemplate.Clone();
             if (fresh == null) return;
             object value = string.IsNullOrEmpty(old.OwningColumn.DataPropertyName) ? old.Value : null;
             cell.Row.GridRow.Cells[old.ColumnIndex] = fresh;
             if (value != null) fresh.Value = value;
         }
 
+        // A band's own override setting wins over the layout's.
+        private UltraGridOverride BandOverride => DisplayLayout.Bands[0].Override;
+        private AllowAddNew EffectiveAllowAddNew => BandOverride.AllowAddNew != AllowAddNew.Default ? BandOverride.AllowAddNew : DisplayLayout.Override.AllowAddNew;
+        private CellClickAction EffectiveCellClickAction => BandOverride.CellClickAction != CellClickAction.Default ? BandOverride.CellClickAction : DisplayLayout.Override.CellClickAction;
+        private HeaderClickAction EffectiveHeaderClickAction => BandOverride.HeaderClickAction != HeaderClickAction.Default ? BandOverride.HeaderClickAction : DisplayLayout.Override.HeaderClickAction;
+        private static DefaultableBoolean Pick(DefaultableBoolean band, DefaultableBoolean layout) => band != DefaultableBoolean.Default ? band : layout;
+
         internal void ApplyOverride()
         {
             var o = DisplayLayout.Override;
-            var a = o.AllowAddNew;
-            Grid.AllowUserToAddRows = (a == AllowAddNew.Yes || a == AllowAddNew.TemplateOnBottom || a == AllowAddNew.TemplateOnTop || a == AllowAddNew.FixedAddRowOnTop || a == AllowAddNew.FixedAddRowOnBottom || a == AllowAddNew.TemplateOnTopWithTabRepeat)
-                                      && boundList != null && boundList.AllowNew;
-            Grid.ReadOnly = o.AllowUpdate == DefaultableBoolean.False;
-            Grid.RowHeadersVisible = o.RowSelectors != DefaultableBoolean.False;
-            Grid.DefaultCellStyle.WrapMode = o.CellMultiLine == DefaultableBoolean.True ? DataGridViewTriState.True : DataGridViewTriState.False;
-            Grid.SelectionMode = o.CellClickAction == CellClickAction.RowSelect ? DataGridViewSelectionMode.FullRowSelect
-                : o.CellClickAction == CellClickAction.CellSelect ? DataGridViewSelectionMode.CellSelect : DataGridViewSelectionMode.RowHeaderSelect;
+            var b = BandOverride;
+            var a = EffectiveAllowAddNew;
+            Grid.AllowUserToAddRows = a != AllowAddNew.Default && a != AllowAddNew.No && boundList != null && boundList.AllowNew;
+            Grid.ReadOnly = Pick(b.AllowUpdate, o.AllowUpdate) == DefaultableBoolean.False;
+            Grid.RowHeadersVisible = Pick(b.RowSelectors, o.RowSelectors) != DefaultableBoolean.False;
+            Grid.DefaultCellStyle.WrapMode = Pick(b.CellMultiLine, o.CellMultiLine) == DefaultableBoolean.True ? DataGridViewTriState.True : DataGridViewTriState.False;
+            var click = EffectiveCellClickAction;
+            Grid.SelectionMode = click == CellClickAction.RowSelect ? DataGridViewSelectionMode.FullRowSelect
+                : click == CellClickAction.CellSelect ? DataGridViewSelectionMode.CellSelect : DataGridViewSelectionMode.RowHeaderSelect;
+            ApplySortModes();
             Grid.Invalidate();
         }
 
         internal void ApplySortModes()
         {
-            var action = DisplayLayout.Override.HeaderClickAction;
+            var action = EffectiveHeaderClickAction;
             foreach (UltraGridColumn c in DisplayLayout.Bands[0].Columns)
                 if (c.GridColumn != null)
                     c.GridColumn.SortMode = c.SortIndicator == SortIndicator.Disabled || action == HeaderClickAction.Select ? DataGridViewColumnSortMode.NotSortable
@@ -365,8 +415,12 @@ namespace Infragistics.Win.UltraWinGrid
             return c?.Index ?? -1;
         }
 
+        // Activating a cell of another row commits the row left first; a cancelled commit keeps it active.
         private void TrySetCurrent(DataGridViewCell cell)
         {
+            var current = Grid.CurrentCell;
+            if (current != null && (cell == null || cell.RowIndex != current.RowIndex) && !current.OwningRow.IsNewRow && !binding && !deleting)
+                if (!CommitRow(RowFor(current.OwningRow))) return;
             try { Grid.CurrentCell = cell; }
             catch (InvalidOperationException) { }
         }
@@ -389,6 +443,7 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 gc.Value = v;
                 if (cell.Column.IsBound) cell.Row.DataChanged = true;
+                else cell.KeepUnbound(v);
             }
         }
 
@@ -403,8 +458,11 @@ namespace Infragistics.Win.UltraWinGrid
             var drv = row.ListObject as DataRowView;
             bool pending = row.DataChanged || (drv != null && (drv.IsEdit || drv.IsNew));
             if (!pending) return true;
+            if (committingRow == row) return true;
             var args = new CancelableRowEventArgs(row);
-            BeforeRowUpdate?.Invoke(this, args);
+            committingRow = row;
+            try { BeforeRowUpdate?.Invoke(this, args); }
+            finally { committingRow = null; }
             if (args.Cancel) return false;
             row.DataChanged = false;
             try { drv?.EndEdit(); }
@@ -435,7 +493,7 @@ namespace Infragistics.Win.UltraWinGrid
         // Deletes rows after BeforeRowsDeleted (which may cancel or turn off the prompt); raises AfterRowsDeleted.
         internal bool DeleteRows(UltraGridRow[] rows, bool displayPrompt)
         {
-            rows = rows.Where(r => r != null && r.Index >= 0 && !r.IsAddRow).ToArray();
+            rows = rows.Where(r => r != null && r.Index >= 0 && !r.GridRow.IsNewRow).ToArray();
             if (rows.Length == 0 || deleting) return false;
             var args = new BeforeRowsDeletedEventArgs(rows, displayPrompt);
             BeforeRowsDeleted?.Invoke(this, args);
@@ -592,7 +650,7 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 OnKeyDown(e);
                 if (!e.Handled && e.KeyCode == Keys.Delete && !Grid.IsCurrentCellInEditMode && Selected.Rows.Count > 0
-                    && DisplayLayout.Override.AllowDelete != DefaultableBoolean.False && !Grid.ReadOnly)
+                    && Pick(BandOverride.AllowDelete, DisplayLayout.Override.AllowDelete) != DefaultableBoolean.False && !Grid.ReadOnly)
                 {
                     PerformAction(UltraGridAction.DeleteRows);
                     e.Handled = true;
@@ -641,16 +699,31 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 if (binding || e.RowIndex < 0 || e.ColumnIndex < 0 || Grid.Rows[e.RowIndex].IsNewRow) return;
                 var row = RowFor(Grid.Rows[e.RowIndex]);
-                row.DataChanged = true;
                 var cell = CellFor(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex]);
-                if (cell != null) AfterCellUpdate?.Invoke(this, new CellEventArgs(cell));
+                if (cell != null && !cell.Column.IsBound) { cell.KeepUnbound(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value); return; }
+                row.DataChanged = true;
                 if (UpdateMode == UpdateMode.OnCellChange || UpdateMode == UpdateMode.OnCellChangeOrLostFocus) BeginInvokeIfCreated(() => CommitRow(row));
             };
             Grid.RowValidating += (s, e) =>
             {
+                leavingRow = null;
                 if (binding || deleting || e.RowIndex < 0 || e.RowIndex >= Grid.Rows.Count || Grid.Rows[e.RowIndex].IsNewRow) return;
                 var row = RowFor(Grid.Rows[e.RowIndex]);
                 if (!CommitRow(row)) e.Cancel = true;
+            };
+            // Mono's DataGridView raises RowLeave but no RowValidating: the row left is then committed
+            // afterwards, and a cancelled commit brings the user back to it.
+            Grid.RowLeave += (s, e) =>
+            {
+                if (binding || deleting || e.RowIndex < 0 || e.RowIndex >= Grid.Rows.Count || Grid.Rows[e.RowIndex].IsNewRow) return;
+                var row = RowFor(Grid.Rows[e.RowIndex]);
+                leavingRow = row;
+                BeginInvokeIfCreated(() =>
+                {
+                    if (leavingRow != row) return;
+                    leavingRow = null;
+                    if (!CommitRow(row) && row.Index >= 0) row.Activated = true;
+                });
             };
             Grid.UserAddedRow += (s, e) =>
             {
@@ -715,10 +788,15 @@ namespace Infragistics.Win.UltraWinGrid
             };
             Grid.ColumnAdded += columnsChanged;
             Grid.ColumnRemoved += columnsChanged;
-            Grid.DataBindingComplete += (s, e) => EnsureColumns();
+            Grid.DataBindingComplete += (s, e) =>
+            {
+                EnsureColumns();
+                // Rows made again take back what the grid's rows hold.
+                if (!binding) for (int i = 0; i < Grid.Rows.Count; i++) if (!Grid.Rows.SharedRow(i).IsNewRow) RowFor(Grid.Rows[i]);
+            };
             Grid.CellClick += (s, e) =>
             {
-                var action = DisplayLayout.Override.CellClickAction;
+                var action = EffectiveCellClickAction;
                 if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && (action == CellClickAction.Edit || action == CellClickAction.EditAndSelectText)
                     && !Grid.IsCurrentCellInEditMode && !Grid.CurrentCell.ReadOnly)
                     Grid.BeginEdit(action == CellClickAction.EditAndSelectText);
@@ -731,6 +809,22 @@ namespace Infragistics.Win.UltraWinGrid
             };
             Grid.CellFormatting += OnCellFormatting;
             Grid.CellPainting += OnCellPainting;
+            Grid.CellMouseClick += (s, e) =>
+            {
+                // The button of an edit-button cell sits at the cell's right edge.
+                if (e.RowIndex < 0 || e.ColumnIndex < 0 || Grid.Rows[e.RowIndex].IsNewRow) return;
+                var cell = CellFor(Grid.Rows[e.RowIndex].Cells[e.ColumnIndex]);
+                if (cell == null || !HasEditButton(cell)) return;
+                var bounds = Grid.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, false);
+                if (e.X >= bounds.Width - EditButtonWidth(bounds)) ClickCellButton?.Invoke(this, new CellEventArgs(cell));
+            };
+        }
+
+        internal void WithoutEvents(Action action)
+        {
+            bool was = binding;
+            binding = true;
+            try { action(); } finally { binding = was; }
         }
 
         private void BeginInvokeIfCreated(Action action)
@@ -741,11 +835,11 @@ namespace Infragistics.Win.UltraWinGrid
         // A handler that changes a cell of the row it initializes does not start InitializeRow again.
         private bool initializingRow;
         private string lastSort;
-        private void RaiseInitializeRow(UltraGridRow row, bool reInitialize)
+        private void RaiseInitializeRow(UltraGridRow row)
         {
             if (initializingRow || InitializeRow == null) return;
             initializingRow = true;
-            try { InitializeRow(this, new InitializeRowEventArgs(row, reInitialize)); }
+            try { InitializeRow(this, new InitializeRowEventArgs(row)); }
             finally { initializingRow = false; }
         }
 
@@ -757,12 +851,12 @@ namespace Infragistics.Win.UltraWinGrid
                 // A new sort order shows the same rows, which are not initialized again.
                 string sort = (boundList as DataView)?.Sort;
                 if (sort != lastSort) { lastSort = sort; return; }
-                BeginInvokeIfCreated(() => { foreach (UltraGridRow row in Rows) RaiseInitializeRow(row, true); });
+                BeginInvokeIfCreated(() => { foreach (UltraGridRow row in Rows) RaiseInitializeRow(row); });
                 return;
             }
             if ((e.ListChangedType == ListChangedType.ItemAdded || e.ListChangedType == ListChangedType.ItemChanged)
                 && e.NewIndex >= 0 && e.NewIndex < Grid.Rows.Count && !Grid.Rows[e.NewIndex].IsNewRow)
-                RaiseInitializeRow(RowFor(Grid.Rows[e.NewIndex]), e.ListChangedType == ListChangedType.ItemChanged);
+                RaiseInitializeRow(RowFor(Grid.Rows[e.NewIndex]));
         }
 
         // Appearances (grid override, column, row, cell) apply when a cell is drawn.
@@ -806,17 +900,37 @@ namespace Infragistics.Win.UltraWinGrid
             if (font != null) style.Font = font;
         }
 
-        // A cell whose appearance carries an image shows it at the cell's left.
+        private static bool HasEditButton(UltraGridCell cell) =>
+            cell.Style == ColumnStyle.EditButton || (cell.Style == ColumnStyle.Default && cell.Column.Style == ColumnStyle.EditButton);
+        private static int EditButtonWidth(Rectangle bounds) => Math.Min(18, bounds.Height);
+
+        // A cell whose appearance carries an image shows it at the cell's left; an edit-button cell
+        // shows its button (with the override's button image) at the right.
         private void OnCellPainting(object sender, DataGridViewCellPaintingEventArgs e)
         {
             if (e.RowIndex < 0 || e.ColumnIndex < 0 || Grid.Rows[e.RowIndex].IsNewRow) return;
             var column = DisplayLayout.Bands[0].Columns.List.Find(c => c.GridColumn == Grid.Columns[e.ColumnIndex]);
             if (column == null) return;
-            var image = RowFor(Grid.Rows[e.RowIndex]).CellFor(column).Appearance.Image as Image ?? column.CellAppearance.Image as Image;
-            if (image == null) return;
+            var cell = RowFor(Grid.Rows[e.RowIndex]).CellFor(column);
+            var image = cell.Appearance.Image as Image ?? column.CellAppearance.Image as Image;
+            bool button = HasEditButton(cell);
+            if (image == null && !button) return;
             e.Paint(e.CellBounds, DataGridViewPaintParts.All);
-            int size = Math.Min(image.Height, e.CellBounds.Height - 2);
-            e.Graphics.DrawImage(image, e.CellBounds.Left + 2, e.CellBounds.Top + (e.CellBounds.Height - size) / 2, size * image.Width / Math.Max(1, image.Height), size);
+            if (image != null)
+            {
+                int size = Math.Min(image.Height, e.CellBounds.Height - 2);
+                e.Graphics.DrawImage(image, e.CellBounds.Left + 2, e.CellBounds.Top + (e.CellBounds.Height - size) / 2, size * image.Width / Math.Max(1, image.Height), size);
+            }
+            if (button)
+            {
+                int w = EditButtonWidth(e.CellBounds);
+                var r = new Rectangle(e.CellBounds.Right - w - 1, e.CellBounds.Top + 1, w, e.CellBounds.Height - 3);
+                ControlPaint.DrawButton(e.Graphics, r, ButtonState.Normal);
+                if (DisplayLayout.Override.CellButtonAppearance.Image is Image icon)
+                    e.Graphics.DrawImage(icon, r.Left + (r.Width - Math.Min(icon.Width, r.Width)) / 2, r.Top + (r.Height - Math.Min(icon.Height, r.Height)) / 2, Math.Min(icon.Width, r.Width), Math.Min(icon.Height, r.Height));
+                else
+                    TextRenderer.DrawText(e.Graphics, "...", Grid.Font, r, SystemColors.ControlText);
+            }
             e.Handled = true;
         }
 
