@@ -27,7 +27,7 @@ Module AppGeneral
 
     Friend gsTemplateFile As String
     Public Const DX_APP_PREF_File As String = "DX_Pref.xml" 'Preferences file for the Data Admin application
-    Friend gsAppTemplate As String = Application.StartupPath + "\bin\template"
+    Friend gsAppTemplate As String = Application.StartupPath + "/bin/template"
     Friend gsAppName As String = "DX CRIS"
     Friend gsTempPath As String 'c:\temp
     Friend gArrForms(6) As frmBase
@@ -109,12 +109,12 @@ Module AppGeneral
         ' The current time is run through MakeValidFileName, which removes slashes, colons and
         ' dots, so the folder name can be used on disk. Spaces stay, and the exact text follows
         ' the current culture's date format.
-        gsTempPath = gsDAAppPath & "\temp\" + MakeValidFileName(DateTime.Now.ToString)
+        gsTempPath = gsDAAppPath & "/temp/" + MakeValidFileName(DateTime.Now.ToString)
         If (Directory.Exists(gsTempPath)) Then
             Directory.Delete(gsTempPath)
         End If
 
-        gsTemplateFile = gsDAAppPath & "\bin\templates\DataEntry.xls"
+        gsTemplateFile = gsDAAppPath & "/bin/templates/DataEntry.xls"
         ''create object of all the form classes
         gArrForms(0) = New frmStep1
         gArrForms(1) = New frmStep2
@@ -362,13 +362,13 @@ Module AppGeneral
     Public Sub LoadSystemFile()
         ' Only the existence of da.xml is checked here. A missing file empties gsDAAppPath, which
         ' Main treats as no installation.
-        If Not System.IO.File.Exists(gsDAAppPath & "\" & DA_APP_SYS_FILE) Then
+        If Not System.IO.File.Exists(gsDAAppPath & "/" & DA_APP_SYS_FILE) Then
             gsDAAppPath = ""
             Exit Sub
         End If
 
         Dim oINI As DI5_IniFileReader
-        oINI = New DI5_IniFileReader(gsDAAppPath & "\" & DA_APP_SYS_FILE)
+        oINI = New DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_SYS_FILE)
         With oINI
 
         End With

@@ -64,7 +64,7 @@ Friend Class Cris2Devinfo
                     'Copy temp files to output directory
                     Dim sFiles() As String = Directory.GetFiles(AppGeneral.gsTempPath, "*.xls")
                     For Each sFileName In sFiles
-                        File.Copy(sFileName, .SelectedPath & "\" & Path.GetFileName(sFileName))
+                        File.Copy(sFileName, .SelectedPath & "/" & Path.GetFileName(sFileName))
                     Next
                     'Delete the temp directory
                     Directory.Delete(AppGeneral.gsTempPath, True)
@@ -117,7 +117,7 @@ Friend Class Cris2Devinfo
 
             oXMLNode = Nothing
 
-            Dim oConn As DataBase = New DataBase(DBServerType.MsAccess, AppGeneral.gsAppTemplate & "\mapped.mdb", "", "", "")
+            Dim oConn As DataBase = New DataBase(DBServerType.MsAccess, AppGeneral.gsAppTemplate & "/mapped.mdb", "", "", "")
 
             Dim oDS As DataSet = oConn.ExecuteDataset("SELECT * FROM CRIS_DI_AREAS WHERE CRIS_AreaGId IN(" & String.Join(",", sMappedArea) & ")  ORDER BY DI_AreaID")
 
@@ -154,7 +154,7 @@ Friend Class Cris2Devinfo
     ''' <param name="iStepNumber">Step number in the conversion process</param>
     ''' <returns>Frmbase object</returns>
     ''' <remarks></remarks>
-    Protected Friend Overrides Function GetFormByIndex(ByVal iStepNumber As Integer) As DI5_CaptionBar.frmBase
+    Protected Friend Overrides Function GetFormByIndex(ByVal iStepNumber As Integer) As frmBase
         If iStepNumber > 2 Then
             If msCrisXml.Length <= 0 Then
                 AppGeneral.ShowMsg(MessageStrings.Select_Indicator, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
@@ -324,7 +324,7 @@ Friend Class Cris2Devinfo
     End Function
 
     Friend Function GetMappedAreas() As DataTable
-        Dim oConn As New DataBase(DBServerType.MsAccess, AppGeneral.gsAppTemplate & "\mapped.mdb", "", "", "")
+        Dim oConn As New DataBase(DBServerType.MsAccess, AppGeneral.gsAppTemplate & "/mapped.mdb", "", "", "")
         Dim oRes As Object
         Dim oNode As XmlNode = moCRISFile.GetElementsByTagName("geoCodes").Item(0)
         Dim iCount1 As Integer
@@ -413,7 +413,7 @@ Friend Class Cris2Devinfo
 
     Friend Function UpdateMapping(ByVal iAreaNId As Integer, ByVal sAreaID As String, ByVal sAreaGID As String, ByVal sAreaName As String) As DataTable
 
-        Dim oCnMapped As New DataBase(DBServerType.MsAccess, AppGeneral.gsAppTemplate & "\mapped.mdb", "", "", "")
+        Dim oCnMapped As New DataBase(DBServerType.MsAccess, AppGeneral.gsAppTemplate & "/mapped.mdb", "", "", "")
         Dim iAreaLevel As Integer
         Try
             iAreaLevel = sAreaID.Length / 3

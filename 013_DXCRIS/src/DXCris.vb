@@ -15,11 +15,11 @@ Friend MustInherit Class DXCris
 #Region " Member Variable Declaration "
 
     ''' <summary>
-    ''' This is appended straight to AppGeneral.gsAppTemplate, hence the leading backslash. Though
+    ''' This is appended straight to AppGeneral.gsAppTemplate, hence the leading slash. Though
     ''' named .xml, the file is read and written as an INI file, with a [Sources] Total key and one
     ''' [Source_n] section per source.
     ''' </summary>
-    Private Const msSourceFile As String = "\source.xml"
+    Private Const msSourceFile As String = "/source.xml"
     Protected Const msNAMESPACE As String = "di"
     Protected Const msNAMESPACEEXT As String = ""
     Protected Const msNAMESPACEURI As String = "http://www.devinfo.org/dataexchange/xmlns"

@@ -6,7 +6,7 @@ Imports System.Xml
 Class DevInfo2Cris
     Inherits DXCris
 
-    Private msTempFile As String = Application.StartupPath & "\bin\temp\Cris.txt" 'buffer xml file for writing / openning etc
+    Private msTempFile As String = Application.StartupPath & "/bin/temp/Cris.txt" 'buffer xml file for writing / openning etc
 
     Sub New()
         mbDevInfo2Cris = True
@@ -121,8 +121,8 @@ Class DevInfo2Cris
             GetGeoCode()
         End If
 
-        If Directory.Exists(Application.StartupPath & "\bin\temp") = False Then
-            Directory.CreateDirectory(Application.StartupPath & "\bin\temp")
+        If Directory.Exists(Application.StartupPath & "/bin/temp") = False Then
+            Directory.CreateDirectory(Application.StartupPath & "/bin/temp")
         End If
 
         ' WriteToFile only appends, so the file must start empty. Create is closed at once so that
@@ -543,7 +543,7 @@ Class DevInfo2Cris
 
             colC = Nothing
 
-            db = New DataBase(DBServerType.MsAccess, gsAppTemplate & "\mapped.mdb", "", "", "")
+            db = New DataBase(DBServerType.MsAccess, gsAppTemplate & "/mapped.mdb", "", "", "")
             dsXLS = db.ExecuteDataset("SELECT * FROM CRIS_DI_AREAS ORDER BY DI_AreaID")
             dt = dsXLS.Tables(0).Copy
             dsXLS.Dispose()
@@ -613,7 +613,7 @@ Class DevInfo2Cris
 
         goFrmMain.EnableProgressBar(True, goProcess.GeoCodes.Rows.Count)
 
-        db = New DataBase(DBServerType.MsAccess, gsAppTemplate & "\mapped.mdb", "", "", "")
+        db = New DataBase(DBServerType.MsAccess, gsAppTemplate & "/mapped.mdb", "", "", "")
         With db
 
             For iC = 0 To moGeoCodeDT.Rows.Count - 1

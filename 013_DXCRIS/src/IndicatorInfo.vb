@@ -142,7 +142,7 @@ Friend Class IndicatorInfo
 
         ' There is one workbook per indicator name and unit GID, so a later call for the same pair
         ' appends to the same file.
-        Dim sFile As String = gsTempPath & "\" & AppGeneral.MakeValidFileName("Data_" & m_IndicatorName & "_" & m_UnitGID) & ".xls"
+        Dim sFile As String = gsTempPath & "/" & AppGeneral.MakeValidFileName("Data_" & m_IndicatorName & "_" & m_UnitGID) & ".xls"
 
         Dim bFileExists As Boolean
         Dim iRowcount As Integer

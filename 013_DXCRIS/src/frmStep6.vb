@@ -9,7 +9,7 @@ Public Class frmStep6
 
         'Add any initialization after the InitializeComponent() call
 
-        lblPath.Text = AppGeneral.gsAppTemplate & "\mapped.mdb"
+        lblPath.Text = AppGeneral.gsAppTemplate & "/mapped.mdb"
     End Sub
     Private Sub grdGeoCodes_InitializeLayout(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs)
         e.Layout.Bands(0).ColHeaderLines = 2
