@@ -221,9 +221,12 @@ Friend Class IndicatorInfo
                 oBooks.Close(False)
                
                 oExcel.Quit()
-                Runtime.InteropServices.Marshal.ReleaseComObject(oSheets)
-                Runtime.InteropServices.Marshal.ReleaseComObject(oBooks)
-                Runtime.InteropServices.Marshal.ReleaseComObject(oExcel)
+                ' Only Excel over COM holds references to release; other workbook objects are plain .NET ones.
+                If Runtime.InteropServices.Marshal.IsComObject(oExcel) Then
+                    Runtime.InteropServices.Marshal.ReleaseComObject(oSheets)
+                    Runtime.InteropServices.Marshal.ReleaseComObject(oBooks)
+                    Runtime.InteropServices.Marshal.ReleaseComObject(oExcel)
+                End If
 
                 GC.SuppressFinalize(oSheets)
                 GC.SuppressFinalize(oBooks)

@@ -85,10 +85,11 @@ Public Class frmStep5
 
     Public Overrides Function CancelConversion() As Boolean
         If Not IsNothing(m_Thread) Then
-            ' The worker is paused while the confirmation dialog is open.
+            ' The worker is paused while the confirmation dialog is open. No lets it go on and keeps
+            ' the wizard open (True); Yes stops it, and frmMain closes.
             If m_Thread.ThreadState = Threading.ThreadState.Background AndAlso m_Thread.IsAlive = True Then
                 m_Thread.Suspend()
-                If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Yes Then
+                If ShowMsg(MessageStrings.Confirm_to_exit, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.No Then
                     m_Thread.Resume()
                     Return True
                 Else
