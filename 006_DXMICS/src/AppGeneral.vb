@@ -31,6 +31,13 @@ Module AppGeneral
         OTHERS = 4
     End Enum
 
+    ''' <summary>
+    ''' Indices into oFormsArray of the screens frmMain opens; the first screen is step 1.
+    ''' </summary>
+    Enum enumScreen
+        scrInformation = 0
+    End Enum
+
     Enum mElementType
         NONE = -1
         AREA = 0
@@ -175,7 +182,7 @@ Module AppGeneral
     Public goStatusBar As New ProgressStatus
 	' Application database and ini file paths
 	Public gsAppPath As String = System.Windows.Forms.Application.StartupPath
-	Public gsTempFldrPath As String = gsAppPath & "\bin\temp\"
+	Public gsTempFldrPath As String = gsAppPath & "/bin/temp/"
 	Public gsTempSPSFile As String = gsTempFldrPath
 
     Public gsMainDatabaseFile As String = ""
@@ -258,7 +265,7 @@ Module AppGeneral
                     ' " the split has a single part, the index fails, and the path stays empty.
                     sCommandLine = sCommandLine.Replace("/a ", cSeparator)
                     gsDAAppPath = sCommandLine.Split(CChar(cSeparator))(1)
-                    If Right(gsDAAppPath, 1) = "\" Or Right(gsDAAppPath, 1) = "/" Then
+                    If Microsoft.VisualBasic.Right(gsDAAppPath, 1) = "\" Or Microsoft.VisualBasic.Right(gsDAAppPath, 1) = "/" Then
                         gsDAAppPath = Mid(gsDAAppPath, 1, gsDAAppPath.Length - 1)
                     End If
                 Catch ex As Exception
@@ -295,8 +302,8 @@ Module AppGeneral
 			SetRtl()
 
 			' The temp folder holds the cleaned HTML written by SetDataTable.
-			If Not Directory.Exists(gsAppPath & "\Bin") Then
-				Directory.CreateDirectory(gsAppPath & "\Bin")
+			If Not Directory.Exists(gsAppPath & "/bin") Then
+				Directory.CreateDirectory(gsAppPath & "/bin")
 				Directory.CreateDirectory(gsTempFldrPath)
             End If
             If Not Directory.Exists(gsTempFldrPath) Then
@@ -625,22 +632,22 @@ Module AppGeneral
     ''' and spreadsheet folders are used as stored.
     ''' </summary>
     Public Sub LoadSystemFile()
-        If File.Exists(gsDAAppPath & "\" & DA_APP_SYS_FILE) = False Then
+        If File.Exists(gsDAAppPath & "/" & DA_APP_SYS_FILE) = False Then
             gsDAAppPath = ""
             Exit Sub
         Else
-            Dim oINI As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "\" & DA_APP_SYS_FILE)
+            Dim oINI As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_SYS_FILE)
             With oINI
 
-                gsISOFldrpath = gsDAAppPath & "\" & .GetIniValue("locations", "templates")
-                gsCountryISoCode_Filename = gsISOFldrpath & "\" & .GetIniValue("locations", "iso_code_filename")
+                gsISOFldrpath = gsDAAppPath & "/" & .GetIniValue("locations", "templates")
+                gsCountryISoCode_Filename = gsISOFldrpath & "/" & .GetIniValue("locations", "iso_code_filename")
 
-                gsRegPath = gsDAAppPath & "\" & .GetIniValue("locations", "registry") & "\" & .GetIniValue("locations", "registry_filename")
+                gsRegPath = gsDAAppPath & "/" & .GetIniValue("locations", "registry") & "/" & .GetIniValue("locations", "registry_filename")
                 gsDataFldrpath = .GetIniValue("locations", "def_data_folder")
                 gsSpreadsheetFldrpath = .GetIniValue("locations", "def_spreadsheet_folder")
 
 
-                LanguageFolder = gsDAAppPath & "\" & .GetIniValue("locations", "language") & "\"
+                LanguageFolder = gsDAAppPath & "/" & .GetIniValue("locations", "language") & "/"
 
                 ButtonFont = .GetIniValue("command_buttons", "font")
                 ButtonFontSize = .GetIniValue("command_buttons", "size")
@@ -656,13 +663,13 @@ Module AppGeneral
 
     Public Sub SetSelectionList(ByRef oXML As XmlDocument, ByVal oUC_DI5SelectionList As DI5_SelectionList.DI5_SelectionList)
         With oUC_DI5SelectionList
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "AVAILABLE"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "SELECTED"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "FILES"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oXML, "REMOVEALL"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oXML, "REMOVEHIGHLIGHTED"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oXML, "SELECTALL"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oXML, "SELECTHIGHLIGHTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "AVAILABLE"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "SELECTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "FILES"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oXML, "REMOVEALL"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oXML, "REMOVEHIGHLIGHTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oXML, "SELECTALL"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oXML, "SELECTHIGHLIGHTED"))
 
             .SetListsLayout()
         End With

@@ -49,7 +49,7 @@ Public Class frmInformation
             Try
                 ' The page is opened at mPath, a backslash, then mFileName, with 0 as the
                 ' navigation flags and empty strings for frame, post data and headers.
-                axWbMetadata.Navigate(mPath & "\" & mFileName, nullObject, nullObjStr, nullObjStr, nullObjStr)
+                axWbMetadata.Navigate(mPath & "/" & mFileName, nullObject, nullObjStr, nullObjStr, nullObjStr)
                 axWbMetadata.Tag = -1
             Catch ex As Exception
             End Try

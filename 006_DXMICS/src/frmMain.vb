@@ -92,7 +92,7 @@ Public Class frmMain
         dianiq.ApplicationPath = DX_MICS.AppGeneral.gsAppPath
         dianiq.ApplicationVersion = "5.0"
         ' The about form reads da.xml from the gsDAAppPath folder, not from gsAppPath.
-        dianiq.DAXmlFilePath = DX_MICS.AppGeneral.gsDAAppPath & "\da.xml"
+        dianiq.DAXmlFilePath = DX_MICS.AppGeneral.gsDAAppPath & "/da.xml"
         dianiq.XmlLanguageFile = DX_MICS.AppGeneral.GetLanguageFile
         dianiq.ShowDialog()
     End Sub

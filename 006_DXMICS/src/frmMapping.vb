@@ -94,7 +94,7 @@ Partial Public Class frmMapping
         moExcel = New clsExcel(True)
         ' Mirroring is set before InitializeComponent, so it is already in place when the designer
         ' code builds the controls.
-        Me.Mirrored = GaltaRio.Lib.DI_LibRTL.AppGeneral.RTL
+        Me.Mirrored = AppGeneral.RTL
 
         InitializeComponent()
 

@@ -22,7 +22,7 @@ Public Class frmSelectHTML
         End With
 
         ' The list opens on the folder the combo shows after loading recent folders, if any.
-        Call GetMRU(MRU_KEY.gsMRUhtmFiles, Me.cmbFile, True)
+        Call GetMRU(MRU_KEY.MRU_HTML, Me.cmbFile, True)
         If Me.cmbFile.Text <> "" Then
             With Me.ucDI5SelectionList
                 .diprop_Address = Me.cmbFile.Text
@@ -86,7 +86,7 @@ Public Class frmSelectHTML
 
         End With
         ' The global path is taken from the combo only after SetMRU has run.
-        Call SetMRU(MRU_KEY.gsMRUhtmFiles, Me.cmbFile.Text, Me.cmbFile, False, True)
+        Call SetMRU(MRU_KEY.MRU_HTML, Me.cmbFile.Text, Me.cmbFile, False, True)
         gsHTML_Filepath = Me.cmbFile.Text
         If Me.cmbFile.Text <> "" Then
             With Me.ucDI5SelectionList
@@ -112,7 +112,7 @@ Public Class frmSelectHTML
                     .diprop_Extension = ".htm"
 
                 End With
-                Call SetMRU(MRU_KEY.gsMRUhtmFiles, .SelectedPath, Me.cmbFile, True, True)
+                Call SetMRU(MRU_KEY.MRU_HTML, .SelectedPath, Me.cmbFile, True, True)
                 ' The path is read back from the combo after SetMRU, replacing the value set from
                 ' the dialog, so the global matches the combo.
                 gsHTML_Filepath = Me.cmbFile.Text
@@ -183,8 +183,8 @@ Public Class frmSelectHTML
     ''' </summary>
     Private Function getHtmlFile() As Boolean
 
-        If gsHTML_Filename <> gsHTML_Filepath & "\" & ucDI5SelectionList.diprop_GetSelectedItems Then
-            gsHTML_Filename = gsHTML_Filepath & "\" & ucDI5SelectionList.diprop_GetSelectedItems
+        If gsHTML_Filename <> gsHTML_Filepath & "/" & ucDI5SelectionList.diprop_GetSelectedItems Then
+            gsHTML_Filename = gsHTML_Filepath & "/" & ucDI5SelectionList.diprop_GetSelectedItems
             ' On a missing file the stored name and the main window title are cleared so later
             ' steps never see the rejected name.
             If System.IO.File.Exists(gsHTML_Filename) = False Then

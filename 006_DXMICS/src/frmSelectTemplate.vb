@@ -224,7 +224,7 @@ Public Class frmSelectTemplate
         End If
 
         'check if main database has changed.
-        If gsMainDatabaseFile <> cmbFile.Text & "\" & ucDI5SelectionList.diprop_GetSelectedItems Then
+        If gsMainDatabaseFile <> cmbFile.Text & "/" & ucDI5SelectionList.diprop_GetSelectedItems Then
             'the user has selected another database
             'set a global variable to indicate change
             gbMainDBChanged = True
@@ -239,7 +239,7 @@ Public Class frmSelectTemplate
                 Else
                     ' The path is the folder plus the selected item, e.g. "C:\Data" and "a.mdb"
                     ' give "C:\Data\a.mdb".
-                    gsMainDatabaseFile = cmbFile.Text & "\" & ucDI5SelectionList.diprop_GetSelectedItems
+                    gsMainDatabaseFile = cmbFile.Text & "/" & ucDI5SelectionList.diprop_GetSelectedItems
                     Return True
                 End If
 
