@@ -89,11 +89,11 @@ Public Class frmMain
         Dim dianiq As New GaltaRio.UC.DI_UCAboutForm.AboutForm
         dianiq.ProductVersion = Application.ProductVersion
         dianiq.ApplicaitonName = "DX App CSPRO"
-        dianiq.ApplicationPath = DX_MICS.AppGeneral.gsAppPath
+        dianiq.ApplicationPath = AppGeneral.gsAppPath
         dianiq.ApplicationVersion = "5.0"
         ' The about form reads da.xml from the gsDAAppPath folder, not from gsAppPath.
-        dianiq.DAXmlFilePath = DX_MICS.AppGeneral.gsDAAppPath & "/da.xml"
-        dianiq.XmlLanguageFile = DX_MICS.AppGeneral.GetLanguageFile
+        dianiq.DAXmlFilePath = AppGeneral.gsDAAppPath & "/da.xml"
+        dianiq.XmlLanguageFile = AppGeneral.GetLanguageFile
         dianiq.ShowDialog()
     End Sub
 

@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 Imports System.Data.SqlClient
 Partial Public Class frmMapping
-    Inherits System.Windows.Forms.Form
+    Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
 #Region "to be moved to ImportMapping frm"
     ''' <summary>
     ''' Per-table arrays, all indexed by the same table index. msTableIndex is a string and is
@@ -19,7 +19,7 @@ Partial Public Class frmMapping
     Dim moBindRowsDT As DataTable
     Dim msInvokedBY As String 'cols,rows or spo
     Dim msTableIndex As String
-    Dim delimiter As String
+    Dim delimiter As String = " || "
     ''' <summary>
     ''' The preview table name gets the table index appended.
     ''' </summary>
@@ -230,7 +230,7 @@ Partial Public Class frmMapping
         End With
 
     End Sub
-    Private Sub moUGrid_Col1_DoubleClickCell(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.DoubleClickCellEventArgs)
+    Private Sub moUGrid_Col1_DoubleClickCell(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.DoubleClickCellEventArgs) Handles ucUGridCol1.DoubleClickCell
         ' One dialog instance is reused. Values are cleared before the last choice for this cell
         ' is pre-filled.
         If Not IsNothing(ucUGridCol1.ActiveCell) AndAlso Not IsNothing(ucUGridCol1.ActiveCell.Value) Then
@@ -247,7 +247,7 @@ Partial Public Class frmMapping
         End If
 
     End Sub
-    Private Sub moUGrid_Row1_DoubleClickCell(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.DoubleClickCellEventArgs)
+    Private Sub moUGrid_Row1_DoubleClickCell(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.DoubleClickCellEventArgs) Handles ucUGridRow1.DoubleClickCell
         If Not IsNothing(ucUGridRow1.ActiveCell) AndAlso Not IsNothing(ucUGridRow1.ActiveCell.Value) Then
             msInvokedBY = "ROWS"
             If (IsNothing(moFrmImportMapping)) Then
@@ -359,7 +359,7 @@ Partial Public Class frmMapping
         End Select
 
     End Sub
-    Private Sub moUGrid_Col2_InitializeRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs)
+    Private Sub moUGrid_Col2_InitializeRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs) Handles ucUGridCol2.InitializeRow
         Dim iCnt As Integer
         ' Only the bound copy is shortened for display; the full mapped table shown via the
         ' checkbox keeps its text. Each cell becomes the first delimiter part of each line, joined
@@ -381,7 +381,7 @@ Partial Public Class frmMapping
         ' are synced by index.
         Me.ucUGridCol1.Rows(e.Row.Index).Height = e.Row.Height
     End Sub
-    Private Sub moUGrid_Row2_InitializeRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs)
+    Private Sub moUGrid_Row2_InitializeRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs) Handles ucUGridRow2.InitializeRow
         Dim iCnt As Integer
         If CType(Me.ucUGridRow2.DataSource, DataTable).TableName = BindRowTblName Then
             For iCnt = 0 To e.Row.Cells.Count - 1
@@ -398,7 +398,7 @@ Partial Public Class frmMapping
         End If
         Me.ucUGridRow1.Rows(e.Row.Index).Height = e.Row.Height
     End Sub
-    Private Sub moUGrid_SPO_InitializeRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs)
+    Private Sub moUGrid_SPO_InitializeRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs) Handles ucUGridSPO.InitializeRow
         'If table SPO mark the value cells to RightAlign
         Dim iRindex As Integer = e.Row.Index
         Dim iMaxCols As Integer
@@ -414,7 +414,7 @@ Partial Public Class frmMapping
             Next
         End If
     End Sub
-    Private Sub moFrmImportMapping_ApplyMapping1(ByVal sText As String, ByVal sElementType As String)
+    Private Sub moFrmImportMapping_ApplyMapping1(ByVal sText As String, ByVal sElementType As String) Handles moFrmImportMapping.ApplyMapping
         ' Empty text leaves every table and grid unchanged.
         If sText.Length() = 0 Then Exit Sub
         Dim iRowNum As Integer, iColNum As Integer
@@ -455,7 +455,7 @@ Partial Public Class frmMapping
         oTempMapTypeTable.Rows(iRowNum)(iColNum) = sElementType
         oTempMapTypeTable.AcceptChanges()
     End Sub
-    Private Sub chk_ColGid_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chk_ColGid_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkColGid.CheckedChanged
         'set a datasource for the Gid Col depending on the status of the or chk radio button
         If chkColGid.Checked Then
             Me.ucUGridCol2.DataSource = moMappedDT_Cols(msTableIndex)
@@ -463,7 +463,7 @@ Partial Public Class frmMapping
             Me.ucUGridCol2.DataSource = moBindColsDT
         End If
     End Sub
-    Private Sub chk_rowGid_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chk_rowGid_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chk1.CheckedChanged
         If chk1.Checked Then
             Me.ucUGridRow2.DataSource = moMappedDT_Rows(msTableIndex)
         Else

@@ -4,7 +4,7 @@ Imports Infragistics.Win
 
 
 Partial Public Class frmMapping
-    Inherits System.Windows.Forms.Form
+    Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
 
     Dim moDT_Indicator, moDT_Unit, moDT_Subgroup As DataTable
     ''' <summary>
@@ -473,7 +473,7 @@ Partial Public Class frmMapping
 
     Friend WithEvents nudDecimal As NumericUpDown
 
-    Private Sub mDecimal_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mDecimal_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudDecimal.ValueChanged
       ' A row with Element 'Decimals' must exist in the selected table's defaults, or oRows(0)
       ' fails. AcceptChanges leaves the table with no pending changes.
       Dim oRows() As DataRow = moDefaultDT(CInt(msTableIndex)).Select("Element='Decimals'")
@@ -487,7 +487,7 @@ Partial Public Class frmMapping
     ''' <summary>
     ''' On DrawItem Event
     ''' </summary>
-    Private Sub cmbIndicator_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub cmbIndicator_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbIndicator.DrawItem
 
       e.DrawBackground()
       Try
@@ -519,7 +519,7 @@ Partial Public Class frmMapping
     ''' <summary>
     ''' On DrawItem Event
     ''' </summary>
-    Private Sub cmbUnit_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub cmbUnit_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbUnit.DrawItem
 
 
       e.DrawBackground()
@@ -552,7 +552,7 @@ Partial Public Class frmMapping
     ''' <summary>
     ''' On DrawItem Event
     ''' </summary>
-    Private Sub cmbSubgroup_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub cmbSubgroup_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbSubgroup.DrawItem
 
       e.DrawBackground()
 

@@ -1,11 +1,11 @@
 Imports System.Data.DataRow
 Imports System.Windows.Forms.ComboBox
 Partial Public Class frmMapping
-    Inherits System.Windows.Forms.Form
+    Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
 
     Dim moDT_Source As DataTable
 
-    Private Sub cmbSource_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub cmbSource_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbSource.DrawItem
         '    ' This event is fired when the control's DrawMode property is set to owner draw.
 
         e.DrawBackground()
@@ -50,7 +50,7 @@ Partial Public Class frmMapping
 
     End Sub
 
-    Private Sub ucUGridCol1_InitializeRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs)
+    Private Sub ucUGridCol1_InitializeRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs) Handles ucUGridCol1.InitializeRow, ucUGridCol2.InitializeRow, ucUGridRow1.InitializeRow, ucUGridRow2.InitializeRow
 
         ' This one handler serves all four grids, and sender decides which grid is changed. It
         ' runs for every initialised row.

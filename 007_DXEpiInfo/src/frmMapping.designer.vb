@@ -1,5 +1,86 @@
 Partial Class frmMapping
-    Inherits System.Windows.Forms.Form
+    Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
+
+
+    Private WithEvents frmsource As frmAddSource
+    Private WithEvents frmArea As frmArea
+    Private WithEvents frmTime As frmAddTime
+    Private msDBFilename As String = ""
+    Private msHTMLFilename As String = ""
+    Private xlApp As Excel.Application = New Excel.ApplicationClass
+    Private msTablePrefix As String
+    Private msLngCode As String
+    Private miDecimalFound As Integer
+    Private Const OrgColTblName As String = "OriginalCol_Table"
+    Private Const OrgRowTblName As String = "OriginalRow_Table"
+    Private moXlApp As Object = New Object
+    Private moExcel As clsExcel
+
+    Public Sub New()
+        MyBase.New()
+        moExcel = New clsExcel(True)
+        Me.Mirrored = AppGeneral.RTL
+
+        InitializeComponent()
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents pnlBottom As System.Windows.Forms.Panel
+    Friend WithEvents ucDI5NavigationBar As DI5_NavigationBar.DI5_NavigationBar
+    Friend WithEvents lblTables As System.Windows.Forms.Label
+    Friend WithEvents cmbTables As System.Windows.Forms.ComboBox
+    Friend WithEvents pnlTopMain As System.Windows.Forms.Panel
+    Friend WithEvents lblTblCaption As System.Windows.Forms.Label
+    Friend WithEvents pnlInnerTop As System.Windows.Forms.Panel
+    Friend WithEvents pnlTop As System.Windows.Forms.Panel
+    Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
+    Friend WithEvents ucDI5CaptionBar As DI5_CaptionBar.DI5_CaptionBar
+    Friend WithEvents pnlTopBarBottom As System.Windows.Forms.Panel
+    Friend WithEvents lblSubgroup As System.Windows.Forms.Label
+    Friend WithEvents lblUnit As System.Windows.Forms.Label
+    Friend WithEvents lblIndicator As System.Windows.Forms.Label
+    Friend WithEvents pnlRowMain As System.Windows.Forms.Panel
+    Friend WithEvents pnlRow2 As System.Windows.Forms.Panel
+    Friend WithEvents pnlTopRow2 As System.Windows.Forms.Panel
+    Friend WithEvents lbl6 As System.Windows.Forms.Label
+    Friend WithEvents splt3 As System.Windows.Forms.Splitter
+    Friend WithEvents pnlRow1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlTopRow1 As System.Windows.Forms.Panel
+    Friend WithEvents lbl5 As System.Windows.Forms.Label
+    Friend WithEvents pnlColMain As System.Windows.Forms.Panel
+    Friend WithEvents pnlCol2 As System.Windows.Forms.Panel
+    Friend WithEvents pnlColHeader2 As System.Windows.Forms.Panel
+    Friend WithEvents lbl9 As System.Windows.Forms.Label
+    Friend WithEvents splt1 As System.Windows.Forms.Splitter
+    Friend WithEvents pnlCol1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlCol1Header As System.Windows.Forms.Panel
+    Friend WithEvents lbl8 As System.Windows.Forms.Label
+    Friend WithEvents pnlTabControls As System.Windows.Forms.Panel
+    Friend WithEvents tabMapping As System.Windows.Forms.TabControl
+    Friend WithEvents tpSPO As System.Windows.Forms.TabPage
+    Friend WithEvents pnlSPO As System.Windows.Forms.Panel
+    Friend WithEvents tpTable As System.Windows.Forms.TabPage
+    Friend WithEvents pnlTable As System.Windows.Forms.Panel
+    Friend WithEvents lblDecimal As System.Windows.Forms.Label
+    Friend WithEvents btnTime As System.Windows.Forms.Button
+    Friend WithEvents btnSource As System.Windows.Forms.Button
+    Friend WithEvents btnArea As System.Windows.Forms.Button
+    Friend WithEvents lblSource As System.Windows.Forms.Label
+    Friend WithEvents lblTime As System.Windows.Forms.Label
+    Friend WithEvents lblArea As System.Windows.Forms.Label
+    Friend WithEvents lblAreaId As System.Windows.Forms.Label
+    Friend WithEvents tpColumns As System.Windows.Forms.TabPage
+    Friend WithEvents tpRows As System.Windows.Forms.TabPage
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  

@@ -10,11 +10,11 @@ Imports Excel = Microsoft.Office.Interop.Excel
 Imports DI5_SelectionList
 
 Partial Public Class frmMapping
-    Inherits System.Windows.Forms.Form
+    Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
 
 #Region "Form Events"
 
-    Private Sub frmMapping_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmMapping_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
         ' Activated fires every time the form regains focus. The tables are rebuilt only when the
         ' HTML file or the database file differs from the one last loaded.
@@ -50,23 +50,23 @@ Partial Public Class frmMapping
         cmbSubgroup.Text = Split(AppGeneral.gsDefault_Subgroup, delimiter)(0)
         cmbUnit.Text = Split(AppGeneral.gsDefault_Unit, delimiter)(0)
     End Sub
-    Private Sub frmMapping_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmMapping_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Cancel is disabled on this step.
         ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = False
     End Sub
-    Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked()
+    Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles ucDI5NavigationBar.DINav_Cancel_Clicked
         AppGeneral.ClearObjects(True)
     End Sub
 
-    Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked()
+    Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles ucDI5NavigationBar.DINav_Previous_Clicked
         AppGeneral.FindAndDisplayThisAppForm(AppGeneral.GetNavigationForm(AppGeneral.sSPSFormsArray, Me.Name, "PREV"), Me)
     End Sub
 
-    Private Sub uc_DI5_NavigationBar1_DINav_Finish_Clicked()
+    Private Sub uc_DI5_NavigationBar1_DINav_Finish_Clicked() Handles ucDI5NavigationBar.DINav_Finish_Clicked
         Finish_Mapping()
     End Sub
 
-    Private Sub uc_DI5_NavigationBar1_DINav_FormSelection_Changed(ByVal sFormName As String)
+    Private Sub uc_DI5_NavigationBar1_DINav_FormSelection_Changed(ByVal sFormName As String) Handles ucDI5NavigationBar.DINav_FormSelection_Changed
         ' Picking the current form does nothing.
         If sFormName.ToUpper <> Me.Name.ToUpper Then
             AppGeneral.FindAndDisplayThisAppForm(sFormName, Me)
@@ -142,7 +142,7 @@ Partial Public Class frmMapping
 
 #Region "Pnl TabControl"
 
-    Private Sub Pnl_TabControls_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Pnl_TabControls_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlTabControls.Resize
 
         ' The second panel takes the remainder, so the two widths always add up to the full width.
         ' For example, 301 / 2 rounds to 150, leaving 151.
@@ -160,7 +160,7 @@ Partial Public Class frmMapping
     End Sub
 
 #End Region
-    Private Sub cmb_Tables_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmb_Tables_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbTables.SelectedValueChanged
         If Not IsNothing(cmbTables.SelectedValue) Then
             ' This call sets msTableIndex from the combo text, so the defaults must be read after
             ' it.
@@ -169,7 +169,7 @@ Partial Public Class frmMapping
         End If
     End Sub
 
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabMapping.SelectedIndexChanged
         With tabMapping
             ' The toolbar buttons differ when the tpSPO tab is selected.
             If .SelectedTab Is tpSPO Then
@@ -180,26 +180,26 @@ Partial Public Class frmMapping
 
         End With
     End Sub
-    Private Sub TxtTime_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtTime_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtArea.KeyPress, txtAreaId.KeyPress, txtTime.KeyPress
         ' Typing is blocked, so the time is set only through the frmAddTime dialog.
         e.Handled = True
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSource.Click
         'Add Source
         frmsource = New frmAddSource
 
         frmsource.ShowDialog()
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTime.Click
         'Add Time
         frmTime = New frmAddTime
         frmTime.ShowDialog()
 
     End Sub
 
-    Private Sub Bopen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Bopen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnArea.Click
         'Select Area
         Me.frmArea = New frmArea()
         Me.frmArea.TablePrefix = msTablePrefix
@@ -207,7 +207,7 @@ Partial Public Class frmMapping
         Me.frmArea.ShowDialog()
     End Sub
 
-    Private Sub cmbIndicator_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbIndicator_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbIndicator.SelectedValueChanged
         Dim oDR() As DataRow
 
         ' Records the choice in the current table's default row. AcceptChanges keeps the row
@@ -224,7 +224,7 @@ Partial Public Class frmMapping
         moDefaultDT(msTableIndex).AcceptChanges()
     End Sub
 
-    Private Sub cmbUnit_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbUnit_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbUnit.SelectedValueChanged
 
         Dim oDR() As DataRow
         oDR = moDefaultDT(msTableIndex).Select("Element='Unit'")
@@ -239,7 +239,7 @@ Partial Public Class frmMapping
 
     End Sub
 
-    Private Sub cmbSubgroup_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbSubgroup_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbSubgroup.SelectedValueChanged
 
         Dim oDR() As DataRow
         oDR = moDefaultDT(msTableIndex).Select("Element='Subgroup'")
@@ -258,7 +258,7 @@ Partial Public Class frmMapping
     ''' The selected source is added to the list, becomes the global default, and is stored without
     ''' a GID.
     ''' </summary>
-    Private Sub frmsource_Sourceselected(ByVal sValue As String)
+    Private Sub frmsource_Sourceselected(ByVal sValue As String) Handles frmsource.Sourceselected
         cmbSource.Items.Add(sValue)
         cmbSource.Text = sValue
         gsDefault_Source = cmbSource.Text
@@ -273,7 +273,7 @@ Partial Public Class frmMapping
 
         moDefaultDT(msTableIndex).AcceptChanges()
     End Sub
-    Private Sub CmbSource_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbSource_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbSource.SelectedIndexChanged
         gsDefault_Source = cmbSource.Text
 
         Dim oDR() As DataRow
@@ -287,7 +287,7 @@ Partial Public Class frmMapping
         moDefaultDT(msTableIndex).AcceptChanges()
     End Sub
 
-    Private Sub frmArea_SetArea(ByVal sAreaName As String, ByVal sAreaId As String)
+    Private Sub frmArea_SetArea(ByVal sAreaName As String, ByVal sAreaId As String) Handles frmArea.SetArea
         txtArea.Text = sAreaName
         txtAreaId.Text = sAreaId
 
@@ -301,7 +301,7 @@ Partial Public Class frmMapping
         moDefaultDT(msTableIndex).AcceptChanges()
     End Sub
 
-    Private Sub frmTime_AddTime(ByVal sTime As String)
+    Private Sub frmTime_AddTime(ByVal sTime As String) Handles frmTime.AddTime
         txtTime.Text = sTime
         gsDefault_Time = txtTime.Text
         Dim oDR() As DataRow
@@ -486,6 +486,8 @@ Partial Public Class frmMapping
             ReDim moDT_Rows(iCount - 1)
             ReDim moMappedDT_Cols(iCount - 1)
             ReDim moMappedDT_Rows(iCount - 1)
+            ReDim moMapTypeDT_Cols(iCount - 1)
+            ReDim moMapTypeDT_Rows(iCount - 1)
             ReDim moValueDT(iCount - 1)
             ReDim moSPOTable(iCount - 1)
             ReDim moDefaultDT(iCount - 1)

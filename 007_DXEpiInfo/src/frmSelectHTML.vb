@@ -10,7 +10,7 @@ Public Class frmSelectHTML
 
         ucDI5SelectionList.diprop_Extension = ".htm"
 
-        AppGeneral.GetMRU(AppGeneral.MRU_KEY.HTML_FILEPATH, cmbFile, True)
+        AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_HTML, cmbFile, True)
         ' The list is pointed at a folder only when the remembered-folder list supplied one.
         If cmbFile.Text <> "" Then
             ucDI5SelectionList.diprop_Address = cmbFile.Text
@@ -70,7 +70,7 @@ Public Class frmSelectHTML
 
         ucDI5SelectionList.diprop_Extension = ".htm"
 
-        AppGeneral.SetMRU(AppGeneral.MRU_KEY.HTML_FILEPATH, cmbFile.Text, cmbFile, False, True)
+        AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_HTML, cmbFile.Text, cmbFile, False, True)
         AppGeneral.gsHTML_Filepath = cmbFile.Text
 
         If cmbFile.Text <> "" Then
@@ -92,7 +92,7 @@ Public Class frmSelectHTML
 
                 ucDI5SelectionList.diprop_Extension = ".htm"
 
-                AppGeneral.SetMRU(AppGeneral.MRU_KEY.HTML_FILEPATH, .SelectedPath, cmbFile, True, True)
+                AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_HTML, .SelectedPath, cmbFile, True, True)
                 AppGeneral.gsHTML_Filepath = cmbFile.Text
 
             End If
@@ -151,10 +151,10 @@ Public Class frmSelectHTML
         ' The existence check runs only when the folder plus selected item differs from the stored
         ' filename, so an unchanged choice returns True without touching the disk. An empty
         ' selection yields a path ending in "\", which File.Exists rejects.
-        If AppGeneral.gsHTML_Filename <> AppGeneral.gsHTML_Filepath & "\" & ucDI5SelectionList.diprop_GetSelectedItems Then
+        If AppGeneral.gsHTML_Filename <> AppGeneral.gsHTML_Filepath & "/" & ucDI5SelectionList.diprop_GetSelectedItems Then
 
 
-            AppGeneral.gsHTML_Filename = AppGeneral.gsHTML_Filepath & "\" & ucDI5SelectionList.diprop_GetSelectedItems
+            AppGeneral.gsHTML_Filename = AppGeneral.gsHTML_Filepath & "/" & ucDI5SelectionList.diprop_GetSelectedItems
 
             If System.IO.File.Exists(AppGeneral.gsHTML_Filename) = False Then
                 AppGeneral.ShowMsg(AppGeneral.MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
