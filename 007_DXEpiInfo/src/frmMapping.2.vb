@@ -7,14 +7,14 @@ Partial Public Class frmMapping
     ''' Per-table arrays, all indexed by the same table index. msTableIndex is a string and is
     ''' converted when used as an index.
     ''' </summary>
-    Dim moDT_Cols() As DataTable
-    Dim moDT_Rows() As DataTable
-    Dim moMappedDT_Cols() As DataTable
-    Dim moMappedDT_Rows() As DataTable
-    Dim moMapTypeDT_Cols() As DataTable
-    Dim moMapTypeDT_Rows() As DataTable
-    Dim moValueDT() As DataTable
-    Dim moSPOTable() As DataTable
+    Dim moDT_Cols(1) As DataTable
+    Dim moDT_Rows(1) As DataTable
+    Dim moMappedDT_Cols(1) As DataTable
+    Dim moMappedDT_Rows(1) As DataTable
+    Dim moMapTypeDT_Cols(1) As DataTable
+    Dim moMapTypeDT_Rows(1) As DataTable
+    Dim moValueDT(1) As DataTable
+    Dim moSPOTable(1) As DataTable
     Dim moBindColsDT As DataTable
     Dim moBindRowsDT As DataTable
     Dim msInvokedBY As String 'cols,rows or spo

@@ -486,8 +486,6 @@ Partial Public Class frmMapping
             ReDim moDT_Rows(iCount - 1)
             ReDim moMappedDT_Cols(iCount - 1)
             ReDim moMappedDT_Rows(iCount - 1)
-            ReDim moMapTypeDT_Cols(iCount - 1)
-            ReDim moMapTypeDT_Rows(iCount - 1)
             ReDim moValueDT(iCount - 1)
             ReDim moSPOTable(iCount - 1)
             ReDim moDefaultDT(iCount - 1)
