@@ -97,10 +97,10 @@ Public Class frmDefault
         Me.pnlSelectList.Mirrored = AppGeneral.RTL
         Me.pnlTopBarBottom.Mirrored = AppGeneral.RTL
         Me.pnlTop.Mirrored = AppGeneral.RTL
-        xmlDoc = Nothing
         'Controls
         Me.lblIndicator.Text = GetLngStringValue(xmlDoc, "ROWS")
         Me.lblUnit.Text = GetLngStringValue(xmlDoc, "COLUMNS")
+        xmlDoc = Nothing
 
     End Sub
 End Class

@@ -26,6 +26,10 @@ namespace AxSHDocVw
         [Browsable(false)]
         public ContainerControl ContainingControl { get; set; }
 
+        /// <summary>An ActiveX host takes Enabled; the WinForms browser refuses it, so it is kept here.</summary>
+        [Browsable(false)]
+        public new bool Enabled { get; set; } = true;
+
         /// <summary>Opens the address; flags, target frame, post data and headers are not used.</summary>
         public void Navigate(string URL, ref object Flags, ref object TargetFrameName, ref object PostData, ref object Headers)
         {
