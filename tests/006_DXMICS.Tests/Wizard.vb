@@ -21,18 +21,23 @@ Friend Module Wizard
 
     Friend Sub Start()
         If AppGeneral.gFrmMain IsNot Nothing AndAlso Not AppGeneral.gFrmMain.IsDisposed Then Exit Sub
+        Settings()
+        AppGeneral.gFrmMain = New frmMain
+        CallOn(GetType(frmMain).Assembly.GetType(GetType(frmMain).Namespace & ".AppGeneral"), Nothing, "loadForms")
+        AppGeneral.SetRtl()
+        AppGeneral.gFrmMain.Show()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The tool's folders and settings, as Main reads them, without its windows.</summary>
+    Friend Sub Settings()
         ' The tool's folder is the test output, where bin/DX_Pref.xml is laid out as installed.
         AppGeneral.gsAppPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
         AppGeneral.gsTempFldrPath = AppGeneral.gsAppPath & "/bin/temp/"
         AppGeneral.gsDAAppPath = DataAdmin
         AppGeneral.LoadSystemFile()
         AppGeneral.LoadPrefrences()
-        AppGeneral.gFrmMain = New frmMain
-        CallOn(GetType(frmMain).Assembly.GetType(GetType(frmMain).Namespace & ".AppGeneral"), Nothing, "loadForms")
-        AppGeneral.SetRtl()
         Directory.CreateDirectory(AppGeneral.gsTempFldrPath)
-        AppGeneral.gFrmMain.Show()
-        Application.DoEvents()
     End Sub
 
     Friend Function CallOn(ByVal oType As Type, ByVal oTarget As Object, ByVal sName As String, ByVal ParamArray args() As Object) As Object
