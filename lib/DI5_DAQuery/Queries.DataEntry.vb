@@ -106,4 +106,17 @@ Partial Public Class Queries
                If(bShowIUS, "IUS.IUSNId", "IUS.Indicator_NId") & " IN (" & sIndicators & ") AND D.Area_NId IN (" & sAreas & ") AND D.TimePeriod_NId IN (" & _
                sTimePeriods & ") AND D.Source_NId IN (" & sSources & ")"
     End Function
+
+    ''' <summary>The source links of the IUS for choosing recommended sources: IC_IUSNId, the
+    ''' IUS names and Global flags, the source (IC_Name) and RecommendedSource.</summary>
+    Public Function REC_SRC_GetData() As String
+        Return "SELECT L.IC_IUSNId, I.Indicator_Name, I.Indicator_Global, U.Unit_Name, U.Unit_Global, S.Subgroup_Val, S.Subgroup_Val_Global, C.IC_Name," & _
+               " L.RecommendedSource FROM ((" & IUSJoin() & ") INNER JOIN " & Tbl("Indicator_Classifications_IUS", False) & " L ON IUS.IUSNId = L.IUSNId) INNER JOIN " & _
+               Tbl("Indicator_Classifications") & " C ON L.IC_NId = C.IC_NId WHERE C.IC_Type = 'SR' ORDER BY I.Indicator_Name, U.Unit_Name, S.Subgroup_Val, C.IC_Name"
+    End Function
+
+    ''' <summary>Marks a source link recommended when the check state is Checked (1).</summary>
+    Public Function REC_SRC_UpdateRecommendation(ByVal sICIUSNId As String, ByVal iCheckState As Integer) As String
+        Return "UPDATE " & Tbl("Indicator_Classifications_IUS", False) & " SET RecommendedSource = " & B(iCheckState = 1) & " WHERE IC_IUSNId = " & N(sICIUSNId)
+    End Function
 End Class

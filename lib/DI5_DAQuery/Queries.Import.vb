@@ -354,18 +354,19 @@ Partial Public Class Queries
         Return "UPDATE _Data D INNER JOIN _DIUS M ON D.SrcIUSNId = M.SrcIUSNId SET D.IUSNId = M.IUSNId"
     End Function
 
-    ''' <summary>Makes TEMP_IC_IUS: the target classifications (by GId) of the imported IUS, from
-    ''' the linked lnk_IC_IUS and the classifications of the source file.</summary>
+    ''' <summary>Makes TEMP_IC_IUS: the classification links of the imported IUS, with the target
+    ''' classification (same GId, or same name and type) and the target IUSNId, from the linked
+    ''' lnk_IC_IUS and the classifications of the source file.</summary>
     Public Function CreateTempICIusTable(ByVal sFile As String) As String
-        Return "SELECT DISTINCT T.IC_NId, D.IUSNId INTO TEMP_IC_IUS FROM ((lnk_IC_IUS L INNER JOIN _DIUS D ON L.IUSNId = D.SrcIUSNId)" & _
+        Return "SELECT DISTINCT T.IC_NId, D.IUSNId, L.RecommendedSource INTO TEMP_IC_IUS FROM ((lnk_IC_IUS L INNER JOIN _DIUS D ON L.IUSNId = D.SrcIUSNId)" & _
                " INNER JOIN " & InFile(sFile, Tbl("Indicator_Classifications")) & " S ON L.IC_NId = S.IC_NId) INNER JOIN " & Tbl("Indicator_Classifications") & _
-               " T ON S.IC_GId = T.IC_GId"
+               " T ON (S.IC_GId = T.IC_GId OR (S.IC_Name = T.IC_Name AND S.IC_Type = T.IC_Type))"
     End Function
 
-    ''' <summary>Links the imported IUS to the classifications in TEMP_IC_IUS that they are not yet linked to.</summary>
+    ''' <summary>Carries the recommended-source flags of TEMP_IC_IUS over to the target's links.</summary>
     Public Function IMP_UpdateRecommendedSource() As String
-        Return "INSERT INTO " & Tbl("Indicator_Classifications_IUS", False) & " (IC_NId, IUSNId) SELECT T.IC_NId, T.IUSNId FROM TEMP_IC_IUS T WHERE NOT EXISTS" & _
-               " (SELECT * FROM " & Tbl("Indicator_Classifications_IUS", False) & " X WHERE X.IC_NId = T.IC_NId AND X.IUSNId = T.IUSNId)"
+        Return "UPDATE " & Tbl("Indicator_Classifications_IUS", False) & " X INNER JOIN TEMP_IC_IUS T ON (X.IC_NId = T.IC_NId AND X.IUSNId = T.IUSNId)" & _
+               " SET X.RecommendedSource = T.RecommendedSource"
     End Function
 
     Private Function DataKey(ByVal sTarget As String, ByVal sData As String) As String

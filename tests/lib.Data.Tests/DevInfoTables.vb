@@ -15,7 +15,7 @@ Public Module DevInfoTables
             "Subgroup_Val_Age INT, Subgroup_Val_Sex INT, Subgroup_Val_Location INT, Subgroup_Val_Others INT)",
         "UT_Indicator_Unit_Subgroup (IUSNId INT AUTO_INCREMENT PRIMARY KEY, Indicator_NId INT, Unit_NId INT, Subgroup_Val_NId INT, Min_Value DOUBLE, Max_Value DOUBLE)",
         "UT_Indicator_Classifications_en (IC_NId INT AUTO_INCREMENT PRIMARY KEY, IC_Parent_NId INT, IC_GId VARCHAR(60), IC_Name VARCHAR(255), IC_Global TINYINT(1), IC_Info TEXT, IC_Type VARCHAR(2))",
-        "UT_Indicator_Classifications_IUS (ICIUSNId INT AUTO_INCREMENT PRIMARY KEY, IC_NId INT, IUSNId INT)",
+        "UT_Indicator_Classifications_IUS (IC_IUSNId INT AUTO_INCREMENT PRIMARY KEY, IC_NId INT, IUSNId INT, RecommendedSource TINYINT(1) DEFAULT 0)",
         "UT_Area_en (Area_NId INT AUTO_INCREMENT PRIMARY KEY, Area_Parent_NId INT, Area_ID VARCHAR(255), Area_Name VARCHAR(255), Area_GId VARCHAR(60), Area_Level INT, " &
             "Area_Map VARCHAR(255), Area_Block TEXT, Area_Global TINYINT(1))",
         "UT_TimePeriod (TimePeriod_NId INT AUTO_INCREMENT PRIMARY KEY, TimePeriod VARCHAR(255))",

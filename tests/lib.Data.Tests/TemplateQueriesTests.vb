@@ -99,4 +99,27 @@ Public Class TemplateQueriesTests
             Assert.Equal("South", oDB.ExecuteScalar("SELECT Area_Name FROM UT_Area_en"))
         End Using
     End Sub
+    <Fact>
+    Public Sub RecommendedSourceIsChosenPerSourceLink()
+        Dim oQueries As Queries = NewQueries()
+        Using oDB As DI5_DB.DataBase = moFixture.Open()
+            DevInfoTables.Create(oDB)
+            oDB.ExecuteNonQuery(oQueries.DB_InsertUpdate_Indicator(Queries.QueryType.Insert, "Literacy", "LIT", "", True, "", ""))
+            oDB.ExecuteNonQuery(oQueries.DB_InsertUpdate_Unit(Queries.QueryType.Insert, "Percent", "PCT", False, "", ""))
+            oDB.ExecuteNonQuery(oQueries.DB_InsertUpdate_SubGroupVal(Queries.QueryType.Insert, "Total", "T", False, -1, -1, -1, -1, "", ""))
+            oDB.ExecuteNonQuery(oQueries.Insert_IUSInfo_Ids(1, 1, 1))
+            oDB.ExecuteNonQuery(oQueries.DB_AddSource(Queries.QueryType.Insert, "WHO", "", "", "P", 0, -1, ""))
+            oDB.ExecuteNonQuery(oQueries.DB_AddSource(Queries.QueryType.Insert, "WHO", "WHO_2005", "", "S", 1, -1, ""))
+            oDB.ExecuteNonQuery(oQueries.InsertSourceIUS_IUS(1, 2))
+            oDB.ExecuteNonQuery(oQueries.DB_InsertUpdate_IC(Queries.QueryType.Insert, "Health", "", "S1", -99, -1, False, Queries.ClassificationType.Sector))
+            oDB.ExecuteNonQuery(oQueries.InsertSourceIUS_IUS(1, 3))
+
+            Dim oLinks As DataView = oDB.ExtractDataView(oQueries.REC_SRC_GetData())
+            Assert.Equal(1, oLinks.Count)
+            Assert.Equal("WHO_2005", oLinks(0)("IC_Name"))
+            Assert.False(CBool(oLinks(0)("RecommendedSource")))
+            oDB.ExecuteNonQuery(oQueries.REC_SRC_UpdateRecommendation(oLinks(0)("IC_IUSNId").ToString(), System.Windows.Forms.CheckState.Checked))
+            Assert.True(CBool(oDB.ExtractDataView(oQueries.REC_SRC_GetData())(0)("RecommendedSource")))
+        End Using
+    End Sub
 End Class
