@@ -148,10 +148,10 @@ Partial Public Class Queries
     End Function
 
     ''' <summary>The languages of a dataset (Language_NId, Language_Code, Language_Name, Language_Default).
-    ''' sPrefix is the table prefix with its underscore ("UT_"), or empty for TablePrefix;
+    ''' sPrefix is the table prefix ("UT_" or "UT"), or empty for TablePrefix;
     ''' bDefaultFirst puts the default language first.</summary>
     Public Function GetDefaultLanguages(ByVal sPrefix As String, ByVal bDefaultFirst As Boolean) As String
-        If sPrefix = "" Then sPrefix = msTablePrefix & "_"
+        sPrefix = Pre(If(sPrefix = "", msTablePrefix, sPrefix))
         Return "SELECT Language_NId, Language_Code, Language_Name, Language_Default FROM " & sPrefix & "Language" & If(bDefaultFirst, " ORDER BY ABS(Language_Default) DESC, Language_Name", " ORDER BY Language_Name")
     End Function
 End Class
