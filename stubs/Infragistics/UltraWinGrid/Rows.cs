@@ -57,10 +57,28 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 if (grid.Holds(gridRow) && grid.KeyOf(gridRow) == key) return gridRow;
                 var found = grid.FindGridRow(key);
-                if (found != null) gridRow = found;
+                if (found != null) GridRow = found;
                 return gridRow;
             }
-            set => gridRow = value;
+            set
+            {
+                if (value == gridRow) return;
+                gridRow = value;
+                Restore();
+            }
+        }
+
+        private bool? hidden;
+        private int height;
+
+        // A DataGridView row made again (after a sort or a refill) gets the settings and unbound values
+        // that the grid's row and cells hold.
+        private void Restore()
+        {
+            if (activation != Activation.AllowEdit) gridRow.ReadOnly = true;
+            if (hidden.HasValue) Hidden = hidden.Value;
+            if (height > 0) Height = height;
+            foreach (var cell in cells.Values) cell.Restore();
         }
 
         internal UltraGrid Grid => grid;
@@ -72,20 +90,17 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         public int Index { get { var r = GridRow; return grid.Holds(r) ? r.Index : -1; } }
-        public int ListIndex => Index;
         public UltraGridBand Band => grid.DisplayLayout.Bands[0];
         public CellsCollection Cells { get; }
         public Appearance Appearance { get; set; } = new Appearance();
-        public object ListObject => GridRow.DataBoundItem;
-        public bool IsAddRow => GridRow.IsNewRow;
+        internal object ListObject => GridRow.DataBoundItem;
         public object Tag { get; set; }
-        public string Description { get; set; }
         public bool Hidden
         {
             get => !GridRow.Visible;
-            set { try { GridRow.Visible = !value; } catch (InvalidOperationException) { } }
+            set { hidden = value; try { GridRow.Visible = !value; } catch (InvalidOperationException) { } }
         }
-        public int Height { get => GridRow.Height; set => GridRow.Height = Math.Max(value, GridRow.MinimumHeight); }
+        public int Height { get => GridRow.Height; set { height = value; GridRow.Height = Math.Max(value, GridRow.MinimumHeight); } }
         public Activation Activation
         {
             get => activation;
@@ -107,7 +122,6 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         public bool HasNextSibling() => Index >= 0 && Index < grid.Rows.Count - 1;
-        public bool HasPrevSibling() => Index > 0;
         public UltraGridRow GetSibling(SiblingRow sibling)
         {
             int count = grid.Rows.Count, target;
@@ -164,10 +178,24 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraGridColumn Column { get; }
         public UltraGridBand Band => Column.Band;
         public Appearance Appearance { get; set; } = new Appearance();
-        public Appearance ButtonAppearance { get; set; } = new Appearance();
         public ValueList ValueList { get; set; }
         public bool IgnoreRowColActivation { get; set; }
-        public object Tag { get => GridCell?.Tag; set { if (GridCell != null) GridCell.Tag = value; } }
+        public object Tag { get; set; }
+
+        // An unbound cell's value, kept here because the DataGridView drops it when it makes its rows again.
+        private object unboundValue;
+        private bool hasUnboundValue;
+        internal void KeepUnbound(object value) { unboundValue = value; hasUnboundValue = true; }
+
+        internal void Restore()
+        {
+            var cell = GridCell;
+            if (cell == null) return;
+            if (style != ColumnStyle.Default) Grid.ReplaceCellKind(this);
+            cell = GridCell;
+            if (activation != Activation.AllowEdit) cell.ReadOnly = true;
+            if (hasUnboundValue && !Column.IsBound) Grid.WithoutEvents(() => cell.Value = unboundValue);
+        }
 
         public object Value
         {
@@ -233,7 +261,6 @@ namespace Infragistics.Win.UltraWinGrid
         public bool IsInEditMode => GridCell?.IsInEditMode ?? false;
         private TextBoxBase Editor => IsInEditMode ? Grid.Grid.EditingControl as TextBoxBase : null;
         public int SelStart { get => Editor?.SelectionStart ?? 0; set { if (Editor != null) Editor.SelectionStart = value; } }
-        public int SelLength { get => Editor?.SelectionLength ?? 0; set { if (Editor != null) Editor.SelectionLength = value; } }
         public string SelText { get => Editor?.SelectedText ?? ""; set { if (Editor != null) Editor.SelectedText = value; } }
         public void Refresh() => Grid.Grid.InvalidateRow(Row.Index);
         public override string ToString() => Text;
