@@ -76,9 +76,9 @@ namespace DX_STATA
                     Utility.gsDAAppPath = "";
                 }
                 // Creating bin here also creates the temp folder in the same step.
-                if (!System.IO.Directory.Exists(Utility.gsAppPath + @"\bin"))
+                if (!System.IO.Directory.Exists(Utility.gsAppPath + "/bin"))
                 {
-                    System.IO.Directory.CreateDirectory(Utility.gsAppPath + @"\bin");
+                    System.IO.Directory.CreateDirectory(Utility.gsAppPath + "/bin");
                     System.IO.Directory.CreateDirectory(Utility.gsTempFldrPath);
                 }
                 

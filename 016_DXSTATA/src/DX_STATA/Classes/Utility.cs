@@ -27,8 +27,8 @@ namespace DX_STATA.Classes
         public static string gsSourceFileName = string.Empty;   // selected by user
         public static string gsAppPath = Application.StartupPath;
         public static ProgressStatus goStatusBar = new ProgressStatus();
-        public static string gsTempFldrPath = gsAppPath + "\\bin\\temp\\";
-        public static string gsDefaultDbFileName = gsAppPath + "\\bin\\template\\New Template.tpl";
+        public static string gsTempFldrPath = gsAppPath + "/bin/temp/";
+        public static string gsDefaultDbFileName = gsAppPath + "/bin/template/New Template.tpl";
         //temp
         public static string gsMainDatabaseFile = string.Empty;
         public static string gsLastSelectedFile = string.Empty;
@@ -221,22 +221,22 @@ namespace DX_STATA.Classes
         {
             // gsDAAppPath must be set before this runs; if the system file is missing it is
             // cleared, and every later path built from it becomes relative.
-            if (!System.IO.File.Exists(gsDAAppPath + "\\" + DA_APP_SYS_FILE))
+            if (!System.IO.File.Exists(gsDAAppPath + "/" + DA_APP_SYS_FILE))
             {
                 //not exists
                 gsDAAppPath = "";
             }
             else
             {
-                DI5_INIFile.DI5_IniFileReader oIniObj = new DI5_INIFile.DI5_IniFileReader(Utility.gsDAAppPath + "\\" + Utility.DA_APP_SYS_FILE);
+                DI5_INIFile.DI5_IniFileReader oIniObj = new DI5_INIFile.DI5_IniFileReader(Utility.gsDAAppPath + "/" + Utility.DA_APP_SYS_FILE);
                 try
                 {
                     // Only the templates and language folders are joined to gsDAAppPath;
                     // def_data_folder is stored exactly as the file gives it.
-                    gsISOFldrpath = gsDAAppPath + "\\" + oIniObj.GetIniValue("locations", "templates");
-                    gsCountryISoCode_Filename = gsISOFldrpath + "\\" + oIniObj.GetIniValue("locations", "iso_code_filename");
+                    gsISOFldrpath = gsDAAppPath + "/" + oIniObj.GetIniValue("locations", "templates");
+                    gsCountryISoCode_Filename = gsISOFldrpath + "/" + oIniObj.GetIniValue("locations", "iso_code_filename");
                     gsDataFldrpath = oIniObj.GetIniValue("locations", "def_data_folder");
-                    LanguageFolderPath = gsDAAppPath + "\\" + oIniObj.GetIniValue("locations", "language");
+                    LanguageFolderPath = gsDAAppPath + "/" + oIniObj.GetIniValue("locations", "language");
                 }
                 catch (Exception ex)
                 {
@@ -268,13 +268,13 @@ namespace DX_STATA.Classes
         {
             // A missing pref file leaves gsAppLng empty, so GetLngFileWithPath then looks for a
             // file named just ".xml".
-            if (!System.IO.File.Exists(gsDAAppPath + "\\" + DA_APP_PREF_FILE))
+            if (!System.IO.File.Exists(gsDAAppPath + "/" + DA_APP_PREF_FILE))
             {
                 //not exists
             }
             else
             {
-                DI5_IniFileReader oIniObj = new DI5_IniFileReader(gsDAAppPath + "\\" + DA_APP_PREF_FILE);
+                DI5_IniFileReader oIniObj = new DI5_IniFileReader(gsDAAppPath + "/" + DA_APP_PREF_FILE);
                 gsAppLng = oIniObj.GetIniValue("language", "app_lng");
                 // The language code is whatever follows the first "[" in the pref value, with
                 // brackets and ".xml" stripped; a value like "English [en].xml" gives "en". With
@@ -548,11 +548,11 @@ namespace DX_STATA.Classes
         {
             if (bUseExchangePrefFile == false)
             {
-                sPrefFilenameWpath = string.Format("{0}\\{1}", gsDAAppPath, DA_APP_PREF_FILE);
+                sPrefFilenameWpath = string.Format("{0}/{1}", gsDAAppPath, DA_APP_PREF_FILE);
             }
             else
             {
-                sPrefFilenameWpath = string.Format("{0}\\bin\\{1}", gsAppPath, DX_APP_PREF_File);
+                sPrefFilenameWpath = string.Format("{0}/bin/{1}", gsAppPath, DX_APP_PREF_File);
             }
 
             return sPrefFilenameWpath;

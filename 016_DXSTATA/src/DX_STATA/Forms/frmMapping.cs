@@ -635,7 +635,6 @@ namespace DX_STATA.Forms
             mapDetailsGrid.DisplayLayout.Bands[0].Columns[constants.Sex].Header.Caption = Utility.GetLngStringValue(xmlLanguage,"SEX"); // "Sex";
             mapDetailsGrid.DisplayLayout.Bands[0].Columns[constants.Location].Header.Caption = Utility.GetLngStringValue(xmlLanguage,"LOCATION");// "Location";
             mapDetailsGrid.DisplayLayout.Bands[0].Columns[constants.Others].Header.Caption = Utility.GetLngStringValue(xmlLanguage,"OTHERS");// "Others";
-            mapDetailsGrid.DisplayLayout.Bands[0].Columns[constants.SasLabelCaption].Header.Caption = "SAS " + Utility.GetLngStringValue(xmlLanguage, "LABEL");
             if (Utility.APP_NAME == "DX STATA")
             {
                 mapDetailsGrid.DisplayLayout.Bands[0].Columns[constants.StataLabelCaption].Header.Caption = "STATA " + Utility.GetLngStringValue(xmlLanguage, "LABEL");

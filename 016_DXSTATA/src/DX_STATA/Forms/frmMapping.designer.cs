@@ -555,7 +555,7 @@ namespace DX_STATA.Forms {
             this.ucDI5ToolBar.BackColor = System.Drawing.Color.White;
             this.ucDI5ToolBar.diprop_BackColor = System.Drawing.Color.WhiteSmoke;
             this.ucDI5ToolBar.diprop_BigToolBar = false;
-            this.ucDI5ToolBar.diprop_HorizontalSpacing = ((object)(1));
+            this.ucDI5ToolBar.diprop_HorizontalSpacing = 1;
             this.ucDI5ToolBar.diprop_RTL = false;
             this.ucDI5ToolBar.diprop_SearchValue = "";
             this.ucDI5ToolBar.diprop_ShowToolTips = true;
@@ -580,8 +580,8 @@ namespace DX_STATA.Forms {
             // ucDI5CaptionBar
             // 
             this.ucDI5CaptionBar.BackColor = System.Drawing.Color.White;
-            this.ucDI5CaptionBar.diprop_CaptionLeft = ((object)(""));
-            this.ucDI5CaptionBar.diprop_CaptionRight = ((object)(""));
+            this.ucDI5CaptionBar.diprop_CaptionLeft = "";
+            this.ucDI5CaptionBar.diprop_CaptionRight = "";
             this.ucDI5CaptionBar.diprop_RTL = false;
             this.ucDI5CaptionBar.Dock = System.Windows.Forms.DockStyle.Top;
             this.ucDI5CaptionBar.Location = new System.Drawing.Point(0, 0);

@@ -292,7 +292,7 @@ namespace DX_STATA.Forms
                 // The selection list's selected-items value is appended after a backslash to the
                 // folder shown in the combo; an empty combo text yields a path starting with a
                 // backslash.
-                sFilenameWithPath = cmbFile.Text + "\\" + ucDI5SelectionList.diprop_GetSelectedItems;
+                sFilenameWithPath = cmbFile.Text + "/" + ucDI5SelectionList.diprop_GetSelectedItems;
 
                 // Global state is rewritten and the file flagged as changed only when the file
                 // type or full path differs from what was stored; revisiting with the same choice
