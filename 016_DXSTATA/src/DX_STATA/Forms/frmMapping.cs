@@ -172,7 +172,7 @@ namespace DX_STATA.Forms
                 string columnHeader;
                 bool processingrow;
 
-                foreach (DataRow MappedDataTableRow in MappedDataTable.Rows)
+                foreach (DataRow MappedDataTableRow in MappedDataTable.Select())
                 {
                     // The Delete column is typed Boolean and is the only editable column, so it
                     // holds the user's ticks.
