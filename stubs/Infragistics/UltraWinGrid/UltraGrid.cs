@@ -340,7 +340,8 @@ namespace Infragistics.Win.UltraWinGrid
             var o = DisplayLayout.Override;
             var b = BandOverride;
             var a = EffectiveAllowAddNew;
-            Grid.AllowUserToAddRows = a != AllowAddNew.Default && a != AllowAddNew.No && boundList != null && boundList.AllowNew;
+            // Yes lets code and the add-new box add rows; only the template and fixed add-row modes show an add row.
+            Grid.AllowUserToAddRows = a >= AllowAddNew.TemplateOnBottom && boundList != null && boundList.AllowNew;
             Grid.ReadOnly = Pick(b.AllowUpdate, o.AllowUpdate) == DefaultableBoolean.False;
             Grid.RowHeadersVisible = Pick(b.RowSelectors, o.RowSelectors) != DefaultableBoolean.False;
             Grid.DefaultCellStyle.WrapMode = Pick(b.CellMultiLine, o.CellMultiLine) == DefaultableBoolean.True ? DataGridViewTriState.True : DataGridViewTriState.False;
