@@ -29,6 +29,15 @@ namespace DX_STATA.Tests
             Assert.Equal(SourceFolder, Step1.cmbFile.Text);
             Assert.True(Step1.rbnSTATA.Checked);
 
+            // A recent folder picked in the combo goes to the top of the list in DX_Pref.xml.
+            string sOther = Path.Combine(Root, "other");
+            Directory.CreateDirectory(sOther);
+            Utility.SetMRU(MRUKey.MRU_STATA, sOther, ref Step1.cmbFile, true, true);
+            Step1.cmbFile.SelectedIndex = 1;
+            DI5_INIFile.DI5_IniFileReader oPref = new DI5_INIFile.DI5_IniFileReader(Path.Combine(Root, "bin/DX_Pref.xml"));
+            Assert.Equal(SourceFolder, oPref.GetIniValue("mru_stata", "mru1"));
+            Assert.Equal(sOther, oPref.GetIniValue("mru_stata", "mru2"));
+
             GoToMapping("literacy.xml");
 
             Assert.Equal(SourceFolder + "/literacy.xml", Utility.gsSourceFileName);
@@ -172,6 +181,40 @@ namespace DX_STATA.Tests
             {
                 Assert.True(Utility.ClearObjects(true));
             }
+        }
+
+        [Fact]
+        public void TheTimeDialogRejectsAMonthAfterDecember()
+        {
+            GoToMapping("literacy.xml");
+            Step2.tab.SelectedTab = Step2.tbtable;
+
+            using (DialogAnswer oAnswer = new DialogAnswer("OK").On("frmAddTime", oForm =>
+            {
+                Ctl<ComboBox>(oForm, "cmbFormat").SelectedItem = "yyyy.mm";
+                Ctl<AxMSMask.AxMaskEdBox>(oForm, "axMaskEdBox").Text = "200513";
+                // Clicked after this handler returns, so that the message box it opens gets answered.
+                oForm.BeginInvoke((Action)(() =>
+                {
+                    Ctl<Button>(oForm, "btnOk").PerformClick();
+                    oForm.Close();
+                }));
+            }))
+            {
+                Step2.btnTime.PerformClick();
+                Assert.Equal(new[] { "Invalid value." }, oAnswer.Messages);
+            }
+            Assert.Equal("", Step2.txtTime.Text);
+        }
+
+        [Fact]
+        public void TheNamedStatementsGetTheirValuesWithQuotesDoubled()
+        {
+            string sSql = DataObjects.DataProcessor.FillPlaceholders(
+                DX_STATA.Classes.DataObjects.CommandKeyValues.Default.SubgroupValInsert,
+                new object[] { "Children's", "G1", "false", 1, 2, 3, 4 });
+
+            Assert.Equal("INSERT INTO [UT_Subgroup_Vals_en]  (Subgroup_Val,Subgroup_Val_GId,Subgroup_Val_Global,Subgroup_Val_Age,Subgroup_Val_Sex,Subgroup_Val_Location,Subgroup_Val_Others) \r\nVALUES  ('Children''s' , 'G1' , false , 1 , 2 ,3,4);\r\n", sSql);
         }
 
         /// <summary>Types the name into Mono's save dialog (Utility.goDlgsave) and presses Save.</summary>

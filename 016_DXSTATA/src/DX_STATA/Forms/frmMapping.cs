@@ -335,7 +335,7 @@ namespace DX_STATA.Forms
             ucDI5NavigationBar.diprop_RTL = Utility.RTL;
             ucDI5CaptionBar.diprop_CaptionLeft = Utility.gsFormsNameArray[1, 1];
             Utility.MakeNavigationCombo(ref	ucDI5NavigationBar);
-            ucDI5NavigationBar.diprop_SelectedItem = Utility.gsFormsNameArray[1, 1];
+            ucDI5NavigationBar.diprop_SelectedItem = Utility.gsFormsNameArray[1, 0];
             
             ApplyLanguageSettings(xmlLanguage);
         }

@@ -164,7 +164,7 @@ namespace DX_STATA.Forms
             // Navigation Bar
             Utility.MakeNavigationCombo(ref ucDI5NavigationBar);
             Utility.SetNavigationBarText(oLangXML, ucDI5NavigationBar);
-            ucDI5NavigationBar.diprop_SelectedItem = Utility.gsFormsNameArray[0, 1];
+            ucDI5NavigationBar.diprop_SelectedItem = Utility.gsFormsNameArray[0, 0];
 
             // Labels are placed from button positions and widths after the localized texts may
             // have changed their sizes: e.g. a button at 14 with width 16 puts its label at 33.
