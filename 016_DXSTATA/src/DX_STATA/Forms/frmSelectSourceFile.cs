@@ -289,9 +289,9 @@ namespace DX_STATA.Forms
                     sourceFileTypeTemp = SourceType.XMLFile;
                 }
 
-                // The selection list's selected-items value is appended after a backslash to the
+                // The selection list's selected-items value is appended after a slash to the
                 // folder shown in the combo; an empty combo text yields a path starting with a
-                // backslash.
+                // slash.
                 sFilenameWithPath = cmbFile.Text + "/" + ucDI5SelectionList.diprop_GetSelectedItems;
 
                 // Global state is rewritten and the file flagged as changed only when the file
