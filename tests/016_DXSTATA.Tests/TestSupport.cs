@@ -64,6 +64,13 @@ namespace DX_STATA.Tests
             {
                 oForm.Hide();
             }
+            try
+            {
+                Directory.Delete(Root, true);
+            }
+            catch (IOException)
+            {
+            }
         }
 
         public static frmSelectSourceFile Step1
