@@ -47,7 +47,7 @@ namespace DX_STATA.Tests
             Utility.gsLastSelectedFile = string.Empty;
             Utility.gbFileChanged = false;
             Utility.giCurrentFormIndex = 0;
-            Utility.goStatusBar = new ProgressStatus();
+            Utility.goStatusBar = new DX_Import_Free_Format_XLS.Common.ProgressStatus();
 
             Utility.LoadSystemFile();
             Utility.LoadPrefrences();

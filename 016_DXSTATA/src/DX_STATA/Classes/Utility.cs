@@ -26,7 +26,7 @@ namespace DX_STATA.Classes
 
         public static string gsSourceFileName = string.Empty;   // selected by user
         public static string gsAppPath = Application.StartupPath;
-        public static ProgressStatus goStatusBar = new ProgressStatus();
+        public static DX_Import_Free_Format_XLS.Common.ProgressStatus goStatusBar = new DX_Import_Free_Format_XLS.Common.ProgressStatus();
         public static string gsTempFldrPath = gsAppPath + "/bin/temp/";
         public static string gsDefaultDbFileName = gsAppPath + "/bin/template/New Template.tpl";
         //temp
