@@ -88,12 +88,19 @@ Public Class JobTests
     <Fact>
     Public Sub J006_6_TableDefaults_AreKeptPerTable()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "mics.htm"))
-        Call_(frm, "frmTime_AddTime", "2005")
+        WithModals(Sub() Call_(frm, "Button2_Click", frm.btnTime, EventArgs.Empty),
+                   Sub(f)
+                       Dim oTime As frmAddTime = CType(f, frmAddTime)
+                       oTime.cmbFormat.SelectedIndex = oTime.cmbFormat.FindStringExact("yyyy.mm")
+                       oTime.mskEdBox.Text = "2005.06"
+                       oTime.btnOk.PerformClick()
+                   End Sub)
         Call_(frm, "frmArea_SetArea", "North", "N01")
         frm.nudDecimal.Value = 1
 
         Dim oDefault As DataTable = CType(Field(frm, "moDefaultDT"), DataTable())(0)
-        Assert.Equal("2005", oDefault.Select("Element='Timeperiod'")(0)("Value"))
+        Assert.Equal("2005.06", oDefault.Select("Element='Timeperiod'")(0)("Value"))
+        Assert.Equal("2005.06", frm.txtTime.Text)
         Assert.Equal("N01", oDefault.Select("Element='Area'")(0)("GID"))
         Assert.Equal("1", oDefault.Select("Element='Decimals'")(0)("Value").ToString)
         Assert.Equal("North || N01", AppGeneral.gsDefault_Area)
