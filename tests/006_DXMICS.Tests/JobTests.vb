@@ -95,10 +95,20 @@ Public Class JobTests
                        oTime.mskEdBox.Text = "2005.06"
                        oTime.btnOk.PerformClick()
                    End Sub)
+        WithModals(Sub() Call_(frm, "Button1_Click", frm.btnSource, EventArgs.Empty),
+                   Sub(f)
+                       Dim oSource As frmAddSource = CType(f, frmAddSource)
+                       oSource.cmbISOCode.Text = "unicef"
+                       oSource.TxtTitle.Text = "Mics"
+                       oSource.TxtYear.Text = "2005"
+                       oSource.btnOK.PerformClick()
+                   End Sub)
         Call_(frm, "frmArea_SetArea", "North", "N01")
         frm.nudDecimal.Value = 1
 
         Dim oDefault As DataTable = CType(Field(frm, "moDefaultDT"), DataTable())(0)
+        Assert.Equal("UNICEF_MICS_2005", oDefault.Select("Element='Source'")(0)("Value"))
+        Assert.Contains("key=""UNICEF""", File.ReadAllText(AppGeneral.gsCountryISoCode_Filename))
         Assert.Equal("2005.06", oDefault.Select("Element='Timeperiod'")(0)("Value"))
         Assert.Equal("2005.06", frm.txtTime.Text)
         Assert.Equal("N01", oDefault.Select("Element='Area'")(0)("GID"))
