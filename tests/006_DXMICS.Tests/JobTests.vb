@@ -216,5 +216,8 @@ Public Class JobTests
                                                  End Sub)
         Assert.Equal("frmMessage", oAsked(0).GetType().Name)
         Assert.False(AppGeneral.gFrmMain.IsDisposed)
+
+        Dim oAbout As List(Of Form) = WithModals(Sub() Call_(AppGeneral.gFrmMain, "mnuAbout_Click", Nothing, EventArgs.Empty))
+        Assert.Equal("AboutForm", oAbout(0).GetType().Name)
     End Sub
 End Class
