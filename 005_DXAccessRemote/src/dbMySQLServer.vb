@@ -13,7 +13,7 @@ Imports System.Text
 ''' </summary>
 Public Class dbMySQLServer
     Inherits dbConnect
-    Private mySqlScriptPath As String = Application.StartupPath & "\bin\MySqlScripts"
+    Private mySqlScriptPath As String = Application.StartupPath & "/bin/MySqlScripts"
     Private WithEvents moSqlBulkInsert As SqlClient.SqlBulkCopy
     Private moConnection As MySqlConnection
     Private moSchemaConnection As MySqlConnection
@@ -185,7 +185,7 @@ Public Class dbMySQLServer
         Else
             sScriptLoad = sTableName
         End If
-        Dim oReader As StreamReader = File.OpenText(Replace(mySqlScriptPath & "\" & sScriptLoad & ".sql", "\\", "\"))
+        Dim oReader As StreamReader = File.OpenText(Replace(mySqlScriptPath & "/" & sScriptLoad & ".sql", "//", "/"))
         sScriptLoad = oReader.ReadToEnd
         oReader.Close()
         oReader = Nothing
@@ -327,15 +327,15 @@ Public Class dbMySQLServer
                 'Here is a table which starts with the current application prefix
                 'Check if the table has table name identical to the prefix 
                 If tableName.ToUpper.StartsWith(msPrefix) Then
-                    ' The remaining name is upper case without the prefix; for example
-                    ' "ab_Indicator_en" with prefix "AB" becomes "INDICATOR_EN".
-                    tableName = tableName.ToUpper.Replace(msPrefix & "_", "")
+                    ' The remaining name keeps its case without the prefix; for example
+                    ' "AB_Indicator_en" with prefix "AB" becomes "Indicator_en".
+                    tableName = tableName.Substring(msPrefix.Length + 1)
                     hasPrefix = True
                 Else
                     hasPrefix = False
                 End If
                 ' A "_" third from the end marks a two-letter language code, which becomes the
-                ' Language column; for example "INDICATOR_EN" gives "EN". A name shorter than
+                ' Language column; for example "Indicator_en" gives "en". A name shorter than
                 ' three characters would throw here.
                 If tableName(tableName.Length - 3) = "_" Then
                     cutPrefix = True
@@ -423,7 +423,7 @@ Public Class dbMySQLServer
         Dim sPrefArray() As String
         Dim sPrefix As String
 
-        PrefCommand = New MySqlCommand("SELECT AvlDb_Prefix FROM DB_Available_databases", moConnection)
+        PrefCommand = New MySqlCommand("SELECT AvlDb_Prefix FROM DB_Available_Databases", moConnection)
         PrefReader = PrefCommand.ExecuteReader()
         While PrefReader.Read()
             If IsNothing(sPrefArray) Then
@@ -497,7 +497,7 @@ Public Class dbMySQLServer
 
         ' This script is run without String.Format, so the shared table is created without a
         ' prefix.
-        Dim sr As StreamReader = File.OpenText(mySqlScriptPath & "\" & "DB_Available_Databases.sql")
+        Dim sr As StreamReader = File.OpenText(mySqlScriptPath & "/" & "DB_Available_Databases.sql")
         sInsertSql = sr.ReadToEnd
         sr.Close()
         sr = Nothing
@@ -539,7 +539,7 @@ Public Class dbMySQLServer
             Parent.setNotifyTables(4)
         End If
         oInsertCommand.Parameters.Clear()
-        oInsertCommand.CommandText = "Select User_Nid from user where user_name ='Admin'"
+        oInsertCommand.CommandText = "Select User_Nid from User where user_name ='Admin'"
         ' ExecuteScalar returns Nothing when no Admin row exists, and assigning Nothing to an
         ' Integer gives 0, so 0 here means the user is absent.
         iCount = oInsertCommand.ExecuteScalar()
@@ -550,7 +550,7 @@ Public Class dbMySQLServer
 
             oInsertCommand.ExecuteNonQuery()
 
-            oInsertCommand.CommandText = "select User_Nid from user where user_name ='Admin'"
+            oInsertCommand.CommandText = "select User_Nid from User where user_name ='Admin'"
             iCount = oInsertCommand.ExecuteScalar()
 
             ' The User_Access row is written only when Admin is created, so Admin gets access
@@ -802,7 +802,7 @@ Public Class dbMySQLServer
 
     Overrides Function GetPrefix(ByVal sDBName As String) As String
         Dim sPrefix As String
-        Dim oCmd As New MySqlCommand("SELECT AvlDB_Prefix FROM Db_Available_Databases WHERE AvlDB_Name=@DBName", moConnection)
+        Dim oCmd As New MySqlCommand("SELECT AvlDB_Prefix FROM DB_Available_Databases WHERE AvlDB_Name=@DBName", moConnection)
         oCmd.Parameters.AddWithValue("@DBName", If(sDBName, String.Empty))
         Try
             ' Returns Nothing when no dataset has that name or the query fails.

@@ -26,6 +26,36 @@ Partial Public Class Queries
         SEARCH_NOTIN = 5
         ''' <summary>Every row but the NIds of the list.</summary>
         FILTER_NOTIN = 6
+        ''' <summary>The children of the areas in the list.</summary>
+        Parent_NId = 7
+        ''' <summary>The areas on the level of the areas in the list.</summary>
+        SameLevelAreas = 8
+        ''' <summary>A comma list of quoted Area_IDs.</summary>
+        Area_ID = 9
+        ''' <summary>Map rows and layers of the areas in the list.</summary>
+        Area = 10
+        ''' <summary>Map rows and areas of the layers in the list.</summary>
+        Layer = 11
+        ''' <summary>Map rows of a feature type NId, for one area.</summary>
+        MapFeature_NId = 12
+        ''' <summary>Feature types by their quoted names.</summary>
+        Feature_Type = 13
+        ''' <summary>Layer information (and not the areas' own).</summary>
+        MapLayer = 14
+    End Enum
+
+    ''' <summary>The map tables that DB_Delete_Area_Map_Layer deletes from: an area's map rows
+    ''' (Area_Map), a layer (Area_Map_Layer) or a layer's metadata (Area_Map_Metadata).</summary>
+    Public Enum TableType
+        AREA_MAP = 0
+        TABLE_LAYERS = 1
+        MapMetaData = 2
+    End Enum
+
+    ''' <summary>Feature layers or the grid (area) layers of the map rows.</summary>
+    Public Enum LayerType
+        GridLayer = 0
+        FeatureLayer = 1
     End Enum
 
     ''' <summary>Light: IUS NIds with the indicator, unit and subgroup names; Heavy: also their
@@ -55,7 +85,7 @@ Partial Public Class Queries
     ''' with or without it.</summary>
     Public Property TablePrefix() As String
         Get
-            Return IIf(msTablePrefix = "", "", msTablePrefix & "_")
+            Return If(msTablePrefix = "", "", msTablePrefix & "_")
         End Get
         Set(ByVal value As String)
             msTablePrefix = Convert.ToString(value).TrimEnd("_"c)
@@ -75,7 +105,7 @@ Partial Public Class Queries
 
     ''' <summary>The name of a dataset table, with the language suffix when bLanguage.</summary>
     Private Function Tbl(ByVal sName As String, Optional ByVal bLanguage As Boolean = True) As String
-        Return msTablePrefix & "_" & sName & IIf(bLanguage, "_" & msLanguage, "")
+        Return msTablePrefix & "_" & sName & If(bLanguage, "_" & msLanguage, "")
     End Function
 
     ''' <summary>A quoted SQL string literal.</summary>
@@ -85,7 +115,7 @@ Partial Public Class Queries
 
     ''' <summary>A SQL boolean literal.</summary>
     Private Shared Function B(ByVal oValue As Object) As String
-        Return IIf(CBool(oValue), "True", "False")
+        Return If(CBool(oValue), "True", "False")
     End Function
 
     ''' <summary>A SQL number literal.</summary>
@@ -117,11 +147,11 @@ Partial Public Class Queries
         Return "SELECT * FROM DB_Available_Databases ORDER BY ABS(AvlDB_Default) DESC, AvlDB_Name"
     End Function
 
-    ''' <summary>The languages of a dataset (Language_Code, Language_Name, Language_Default).
-    ''' sPrefix is the table prefix with its underscore ("UT_"), or empty for TablePrefix;
+    ''' <summary>The languages of a dataset (Language_NId, Language_Code, Language_Name, Language_Default).
+    ''' sPrefix is the table prefix ("UT_" or "UT"), or empty for TablePrefix;
     ''' bDefaultFirst puts the default language first.</summary>
     Public Function GetDefaultLanguages(ByVal sPrefix As String, ByVal bDefaultFirst As Boolean) As String
-        If sPrefix = "" Then sPrefix = msTablePrefix & "_"
-        Return "SELECT * FROM " & sPrefix & "Language" & IIf(bDefaultFirst, " ORDER BY ABS(Language_Default) DESC, Language_Name", " ORDER BY Language_Name")
+        sPrefix = Pre(If(sPrefix = "", msTablePrefix, sPrefix))
+        Return "SELECT Language_NId, Language_Code, Language_Name, Language_Default FROM " & sPrefix & "Language" & If(bDefaultFirst, " ORDER BY ABS(Language_Default) DESC, Language_Name", " ORDER BY Language_Name")
     End Function
 End Class

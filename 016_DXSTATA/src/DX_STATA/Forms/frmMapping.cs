@@ -172,7 +172,7 @@ namespace DX_STATA.Forms
                 string columnHeader;
                 bool processingrow;
 
-                foreach (DataRow MappedDataTableRow in MappedDataTable.Rows)
+                foreach (DataRow MappedDataTableRow in MappedDataTable.Select())
                 {
                     // The Delete column is typed Boolean and is the only editable column, so it
                     // holds the user's ticks.
@@ -335,7 +335,7 @@ namespace DX_STATA.Forms
             ucDI5NavigationBar.diprop_RTL = Utility.RTL;
             ucDI5CaptionBar.diprop_CaptionLeft = Utility.gsFormsNameArray[1, 1];
             Utility.MakeNavigationCombo(ref	ucDI5NavigationBar);
-            ucDI5NavigationBar.diprop_SelectedItem = Utility.gsFormsNameArray[1, 1];
+            ucDI5NavigationBar.diprop_SelectedItem = Utility.gsFormsNameArray[1, 0];
             
             ApplyLanguageSettings(xmlLanguage);
         }
@@ -635,7 +635,6 @@ namespace DX_STATA.Forms
             mapDetailsGrid.DisplayLayout.Bands[0].Columns[constants.Sex].Header.Caption = Utility.GetLngStringValue(xmlLanguage,"SEX"); // "Sex";
             mapDetailsGrid.DisplayLayout.Bands[0].Columns[constants.Location].Header.Caption = Utility.GetLngStringValue(xmlLanguage,"LOCATION");// "Location";
             mapDetailsGrid.DisplayLayout.Bands[0].Columns[constants.Others].Header.Caption = Utility.GetLngStringValue(xmlLanguage,"OTHERS");// "Others";
-            mapDetailsGrid.DisplayLayout.Bands[0].Columns[constants.SasLabelCaption].Header.Caption = "SAS " + Utility.GetLngStringValue(xmlLanguage, "LABEL");
             if (Utility.APP_NAME == "DX STATA")
             {
                 mapDetailsGrid.DisplayLayout.Bands[0].Columns[constants.StataLabelCaption].Header.Caption = "STATA " + Utility.GetLngStringValue(xmlLanguage, "LABEL");
