@@ -132,9 +132,9 @@ Module AppGeneral
     Public goStatusBar As New ProgressStatus()
     Public gsFldrDefData As String = "" 'Gets DevInfo 4.0 db folder path
     Public gsFldrDefSpreadsheets As String = ""
-    Public gsFldrTemp As String = gsAppPath & "\bin\temp\"
-    Public gsFldrTemplates As String = gsAppPath & "\bin\Templates\" 'set templates folder path
-    Public gsFldrLog As String = gsAppPath & "\bin\Log\"
+    Public gsFldrTemp As String = gsAppPath & "/bin/temp/"
+    Public gsFldrTemplates As String = gsAppPath & "/bin/Templates/" 'set templates folder path
+    Public gsFldrLog As String = gsAppPath & "/bin/Log/"
 
     Public gofrmMain As FrmMain
     Public goDBCSrcDB As DataBase
@@ -237,7 +237,7 @@ Module AppGeneral
 
         ' This replaces the app-path default set at declaration, so templates follow the DA
         ' folder.
-        gsFldrTemplates = gsDAAppPath & "\bin\Templates\" 'set templates folder path
+        gsFldrTemplates = gsDAAppPath & "/bin/Templates/" 'set templates folder path
 
 
         gofrmMain = New FrmMain()
@@ -253,8 +253,8 @@ Module AppGeneral
         SetRtl() 'set page direction
 
         ' The temp folder is the default target of CompactDataBase.
-        If Not IO.Directory.Exists(gsAppPath & "\bin") Then
-            IO.Directory.CreateDirectory(gsAppPath & "\bin")
+        If Not IO.Directory.Exists(gsAppPath & "/bin") Then
+            IO.Directory.CreateDirectory(gsAppPath & "/bin")
             IO.Directory.CreateDirectory(gsFldrTemp)
         End If
         If Not IO.Directory.Exists(gsFldrTemp) Then
@@ -492,17 +492,17 @@ Module AppGeneral
     Public Sub LoadSystemFile()
 
         ' A missing da.xml clears gsDAAppPath so later lookups see no DA folder.
-        If Not System.IO.File.Exists(gsDAAppPath & "\" & DA_APP_SYS_FILE) Then
+        If Not System.IO.File.Exists(gsDAAppPath & "/" & DA_APP_SYS_FILE) Then
             gsDAAppPath = ""
             Exit Sub
         End If
 
 
-        Dim INI4DA As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "\" & DA_APP_SYS_FILE)
+        Dim INI4DA As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_SYS_FILE)
 
         With INI4DA
-            ' The folder ends with "\" and is joined to LanguageFileName with Path.Combine.
-            LanguageFolder = gsDAAppPath & "\" & .GetIniValue("locations", "language") & "\"
+            ' The folder ends with "/" and is joined to LanguageFileName with Path.Combine.
+            LanguageFolder = gsDAAppPath & "/" & .GetIniValue("locations", "language") & "/"
         End With
 
         INI4DA = Nothing
@@ -579,7 +579,7 @@ Module AppGeneral
             Else
                 ' Without sDestFile the result goes to the temp folder under the source name plus
                 ' GetDateTimeStamp. Runs in different seconds therefore get different names.
-                sTargetFile = gsFldrTemp & "\" & System.IO.Path.GetFileNameWithoutExtension(sSourceDB) & GetDateTimeStamp() & "." & System.IO.Path.GetExtension(sSourceDB)
+                sTargetFile = gsFldrTemp & "/" & System.IO.Path.GetFileNameWithoutExtension(sSourceDB) & GetDateTimeStamp() & "." & System.IO.Path.GetExtension(sSourceDB)
             End If
 
             ' JRO's CompactDatabase fails when the destination file already exists, so it is
@@ -591,11 +591,11 @@ Module AppGeneral
                 ' Compaction reads a copy named ConvertedDB.mdb beside the source. An older copy
                 ' is deleted first because File.Copy throws when the target exists. If copying
                 ' fails, the error is shown and compaction continues from the original path.
-                If System.IO.File.Exists(System.IO.Path.GetDirectoryName(sSourceDB) + "\ConvertedDB.mdb") Then
-                    System.IO.File.Delete(System.IO.Path.GetDirectoryName(sSourceDB) + "\ConvertedDB.mdb")
+                If System.IO.File.Exists(System.IO.Path.GetDirectoryName(sSourceDB) + "/ConvertedDB.mdb") Then
+                    System.IO.File.Delete(System.IO.Path.GetDirectoryName(sSourceDB) + "/ConvertedDB.mdb")
                 End If
-                System.IO.File.Copy(sSourceDB, System.IO.Path.GetDirectoryName(sSourceDB) + "\ConvertedDB.mdb")
-                sSourceDB = System.IO.Path.GetDirectoryName(sSourceDB) + "\ConvertedDB.mdb"
+                System.IO.File.Copy(sSourceDB, System.IO.Path.GetDirectoryName(sSourceDB) + "/ConvertedDB.mdb")
+                sSourceDB = System.IO.Path.GetDirectoryName(sSourceDB) + "/ConvertedDB.mdb"
 
             Catch ex As Exception
                 MsgBox("File ")
@@ -759,7 +759,7 @@ Module AppGeneral
         oxnodeLanguageType = oxmlLngFile.GetElementById(p_Key.ToUpper)
 
         If (oxnodeLanguageType IsNot Nothing) Then
-            sPattern = oxnodeLanguageType.Attributes.Item("value").Value
+            sPattern = oxnodeLanguageType.Attributes("value").Value
         End If
 
         GetLngStringValue = sPattern

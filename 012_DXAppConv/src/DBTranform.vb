@@ -26,7 +26,7 @@ Partial Friend Class DBTranform
         If System.IO.Directory.Exists(AppGeneral.gsFldrLog) = False Then
             System.IO.Directory.CreateDirectory(AppGeneral.gsFldrLog)
         End If
-        m_LogFileName = System.IO.Path.GetFullPath(AppGeneral.gsFldrLog & "\Data_Conversion_" & AppGeneral.MakeValidFileName(g_SourceDb.FileNameWOExtension) & ".log")
+        m_LogFileName = System.IO.Path.GetFullPath(AppGeneral.gsFldrLog & "/Data_Conversion_" & AppGeneral.MakeValidFileName(g_SourceDb.FileNameWOExtension) & ".log")
         System.IO.File.Create(m_LogFileName).Close()
         Dim primaryKey(0) As DataColumn
         Dim secondaryKey(0) As DataColumn

@@ -957,11 +957,11 @@ Public Class FrmDBCon_Subgroup
         Try
             Dim regpath As String
             Dim regfile As String
-            Dim INI As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "\da.xml")
+            Dim INI As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/da.xml")
             regpath = INI.GetIniValue("locations", "registry")
             regfile = INI.GetIniValue("locations", "registry_filename")
             INI = Nothing
-            msRegPath = gsDAAppPath & "\" & regpath & "\" & regfile
+            msRegPath = gsDAAppPath & "/" & regpath & "/" & regfile
         Catch ex As Exception
             ShowErrorMessage(ex)
         End Try

@@ -23,7 +23,7 @@ Public Class FrmMain
         mAbout.ApplicaitonName = AppGeneral.gsAppName
         mAbout.ApplicationPath = AppGeneral.gsAppPath
         mAbout.ApplicationVersion = "5.0"
-        mAbout.DAXmlFilePath = AppGeneral.gsDAAppPath & "\da.xml"
+        mAbout.DAXmlFilePath = AppGeneral.gsDAAppPath & "/da.xml"
         mAbout.XmlLanguageFile = AppGeneral.GetLanguageFile()
 
         mAbout.ShowDialog()

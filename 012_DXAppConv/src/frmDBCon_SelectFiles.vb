@@ -138,7 +138,7 @@ Public Class FrmDBCon_SelectFiles
     Private Function checkValues() As Boolean
         Dim bblnReturn As Boolean
         Dim sNewConvertedNewDBPath As String
-        sNewConvertedNewDBPath = gsFldrTemp & "\" & "NEW_CONVERTED_DB.mdb"
+        sNewConvertedNewDBPath = gsFldrTemp & "/" & "NEW_CONVERTED_DB.mdb"
 
         ' Any earlier converted file is removed only when the folder was re-browsed or no
         ' destination is set yet.
@@ -169,7 +169,7 @@ Public Class FrmDBCon_SelectFiles
         ' retry needs a new browse.
         If gbDBCSrcFileChanged Then
             Me.Cursor = Cursors.WaitCursor
-            Dim sFQN As String = gsFldrTemplates & "\" & "New Template.tpl"
+            Dim sFQN As String = gsFldrTemplates & "/" & "New Template.tpl"
             moDBTranform = New DBTranform(sFQN)
             Try
                 ' Starts with a maximum of 12. InitProgresbar may reset it.

@@ -1,5 +1,6 @@
 Option Strict Off
 Option Explicit On
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmDBCon_SelectSrcDB
     Inherits System.Windows.Forms.Form
 
