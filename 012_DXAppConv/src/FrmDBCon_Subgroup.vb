@@ -51,6 +51,7 @@ Public Class FrmDBCon_Subgroup
         If msLastSelectSrcFile = g_SourceDb.FileNameWPath = False Or msLastSelectMapFldr = g_MapFolder = False Then
             ClearValues()
             If CheckValues() = True Then
+                ucDI5NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
                 GetAndSet_Prefix()
                 Load_Language()
                 fill_lngCombo()

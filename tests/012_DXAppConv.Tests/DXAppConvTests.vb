@@ -3,6 +3,12 @@ Imports GaltaRio.UC.DI_UCAboutForm
 ''' <summary>One test per job of DX Convert DIv40 to DIv50, through the wizard as the program joins it.</summary>
 <Collection("DX App Conv")>
 Public Class DXAppConvTests
+    Implements IDisposable
+
+    ''' <summary>The temporary layout is removed after each test.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Directory.Exists(LayoutRoot) Then Directory.Delete(LayoutRoot, True)
+    End Sub
 
     ''' <summary>The step-3 lists as DisplaySubPop leaves them after reading the converted database.</summary>
     Private Shared Function ShowAvailableSubgroups(ByVal frm As FrmDBCon_Subgroup) As FrmDBCon_Subgroup
@@ -164,12 +170,23 @@ Public Class DXAppConvTests
     <Fact>
     Public Sub J012_7_Finish_saves_the_converted_database_under_the_chosen_name_up_to_the_JRO_compaction()
         Dim sRoot As String = StartProgram()
-        LeaveClosedConnection()
         g_SourceDb.FileNameWPath = sRoot & "/census.mdb"
         g_DestinationDb.FileNameWPath = gsFldrTemp & "NEW_CONVERTED_DB.mdb"
         File.WriteAllBytes(g_DestinationDb.FileNameWPath, New Byte() {1, 2, 3})
+        Dim frm As FrmDBCon_Subgroup = CType(goFormsArray(2), FrmDBCon_Subgroup)
+        ' With the converted database there, the step offers Finish and then reads it through Jet.
+        Using oDriver As New UiDriver("OK")
+            FindAndDisplayThisAppForm("FrmDBCon_Subgroup", Nothing)
+            For i As Integer = 1 To 30
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Next
+            Assert.Contains("OleDb", Assert.Single(oDriver.Messages))
+        End Using
+        Assert.True(frm.ucDI5NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON))
+        LeaveClosedConnection()
         Using oDriver As New UiDriver("OK", ChooseFile(sRoot & "/census_di5.mdb"))
-            Assert.True(CBool(CallPrivate(goFormsArray(2), "SaveFile")))
+            Assert.True(CBool(CallPrivate(frm, "SaveFile")))
             Assert.Equal(2, oDriver.Messages.Count)
             Assert.Contains("Compacting an Access database", oDriver.Messages(1))
         End Using

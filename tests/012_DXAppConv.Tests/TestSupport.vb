@@ -6,12 +6,16 @@ Imports System.Reflection
 ''' </summary>
 Friend Module TestSupport
 
+    ''' <summary>The temporary layout of the last start.</summary>
+    Public LayoutRoot As String = ""
+
     ''' <summary>
     ''' Main's start on a fresh temporary layout: the Data Admin folder, the exe's bin/temp and
     ''' bin/Log folders, the main window and the three wizard steps. Returns the layout's root.
     ''' </summary>
     Public Function StartProgram() As String
         Dim sRoot As String = Path.Combine(Path.GetTempPath(), "dx012_" & Guid.NewGuid.ToString("N"))
+        LayoutRoot = sRoot
         Dim sShipped As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "dataadmin")
         For Each sFile As String In Directory.GetFiles(sShipped, "*", SearchOption.AllDirectories)
             Dim sCopy As String = sRoot & "/dataadmin/" & sFile.Substring(sShipped.Length + 1)
