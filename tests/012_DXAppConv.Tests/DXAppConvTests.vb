@@ -205,5 +205,6 @@ Public Class DXAppConvTests
         End Using
         Assert.Equal("DX Convert DIv40 to DIv50", oAbout.ApplicaitonName)
         Assert.Equal(gsDAAppPath & "/da.xml", oAbout.DAXmlFilePath)
+        Assert.Equal("Version", oAbout.XmlLanguageFile.GetElementById("VERSION").GetAttribute("value"))
     End Sub
 End Class
