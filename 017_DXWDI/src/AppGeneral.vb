@@ -172,13 +172,13 @@ Friend Module AppGeneral
     ''' Set once at module initialization; every bin path below is derived from it.
     ''' </summary>
     Public gsAppPath As String = Application.StartupPath
-    Public gsTempFldrPath As String = gsAppPath & "\bin\temp\"
+    Public gsTempFldrPath As String = gsAppPath & "/bin/temp/"
 
 #Region " DX_WDI Variables"
 
 
 #Region " Path Variables"
-    Public gsWDI_XMLFldrpath As String = gsAppPath & "\bin\WDI"
+    Public gsWDI_XMLFldrpath As String = gsAppPath & "/bin/WDI"
     Public gsWDI_XMLFilepath As String = ""
 #End Region
 
@@ -330,7 +330,7 @@ Friend Module AppGeneral
 
                 ' The trailing backslash is required because GetLanguageFile appends the language
                 ' name and ".xml" directly, e.g. ...\Language\DI_English [en].xml.
-                gsFldrLanguages = gsDAAppPath & "\" & "Language\"
+                gsFldrLanguages = gsDAAppPath & "/" & "Language/"
                 '...In case the DevInfo path is not found then the language directory doesnt exist -
                 'in this case exit the application.
                 If Directory.Exists(gsDAAppPath) = True Then
@@ -351,8 +351,8 @@ Friend Module AppGeneral
         'Start AppGeneral code
 
         'if bin dir is not found, create it
-        If Directory.Exists(gsAppPath & "\bin") = False Then
-            Directory.CreateDirectory(gsAppPath & "\bin")
+        If Directory.Exists(gsAppPath & "/bin") = False Then
+            Directory.CreateDirectory(gsAppPath & "/bin")
             Directory.CreateDirectory(gsTempFldrPath)
         Else
             If Directory.Exists(gsTempFldrPath) = False Then
@@ -700,7 +700,7 @@ Friend Module AppGeneral
 
             End If
             goDE_Queries = New DI5_DAQuery.Queries
-            gsTempDatabaseFile = gsTempFldrPath & "\" & "WDI.mdb"
+            gsTempDatabaseFile = gsTempFldrPath & "/" & "WDI.mdb"
             Try
                 If File.Exists(gsTempDatabaseFile) Then
                     File.Delete(gsTempDatabaseFile)
@@ -973,11 +973,11 @@ Friend Module AppGeneral
     ''' A missing da.xml blanks gsDAAppPath; otherwise def_data_folder becomes gsDataFldrpath.
     ''' </summary>
     Public Sub LoadSystemFile()
-        If IO.File.Exists(gsDAAppPath & "\" & DA_APP_SYS_FILE) = False Then
+        If IO.File.Exists(gsDAAppPath & "/" & DA_APP_SYS_FILE) = False Then
             gsDAAppPath = ""
             Exit Sub
         End If
-        Dim oDI5IniFileReader As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "\" & DA_APP_SYS_FILE)
+        Dim oDI5IniFileReader As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_SYS_FILE)
 
         Try
             With oDI5IniFileReader

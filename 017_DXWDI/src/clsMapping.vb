@@ -291,7 +291,7 @@ Partial Public Class clsMapping
                 ' to gsWDIFldrPath.
                 arrFolder = Split(gsWDIFiles, "{[~]}")
                 For iCount = 0 To arrFolder.Length - 1
-                    sFileName = AppGeneral.gsWDIFldrPath & "\" & arrFolder(iCount)
+                    sFileName = AppGeneral.gsWDIFldrPath & "/" & arrFolder(iCount)
                     objWorkbooks = objExcel.Workbooks.Open(sFileName)
                     objExcelSheet = objWorkbooks.Worksheets(1)
                     objWorkbooks.Worksheets(1).activate()
@@ -376,7 +376,7 @@ Partial Public Class clsMapping
                 objWorkbooks = objExcel.workbooks
                 arrFolder = Split(gsWDIFiles, "{[~]}")
                 For iCount = 0 To arrFolder.Length - 1
-                    sFileName = AppGeneral.gsWDIFldrPath & "\" & arrFolder(iCount)
+                    sFileName = AppGeneral.gsWDIFldrPath & "/" & arrFolder(iCount)
                     objWorkbooks = objExcel.Workbooks.Open(sFileName)
                     ' The footnote table is rebuilt per workbook, so it holds only data rows
                     ' inserted from the current file.
@@ -573,7 +573,7 @@ Partial Public Class clsMapping
                 If sPreviousFootnote <> sFootnote Then
                     sFootnote_Nid = ""
                     sPreviousFootnote = sFootnote
-                    dt = AppGeneral.goDE_DB.ExecuteDataset(AppGeneral.goDE_Queries.Get_Footnotes(sFootnote, DI5_DAQuery.Queries.IDType.LongDesc)).Tables(0)
+                    dt = AppGeneral.goDE_DB.ExecuteDataset(AppGeneral.goDE_Queries.Get_Footnotes(sFootnote, DI5_DAQuery.Queries.IDType.Name)).Tables(0)
                     If dt.Rows.Count > 0 Then
                         sFootnote_Nid = dt.Rows(0).Item(1)
                     Else
@@ -1104,12 +1104,12 @@ Partial Public Class clsMapping
                         dr.Item(COL_PERIOD) = sTimeperiod
                         ' A period missing from the database is inserted and its new nid read with
                         ' @@IDENTITY; an existing period keeps its stored nid.
-                        If AppGeneral.goDE_DB.ExtractDataView(AppGeneral.goDE_Queries.GetTimePeriod(sTimeperiod, DI5_DAQuery.Queries.IDType.LongDesc)).Count = 0 Then
+                        If AppGeneral.goDE_DB.ExtractDataView(AppGeneral.goDE_Queries.GetTimePeriod(sTimeperiod, DI5_DAQuery.Queries.IDType.Name)).Count = 0 Then
                             AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_InsertUpdate_Time(DI5_DAQuery.Queries.QueryType.Insert, sTimeperiod, ""))
                             dr.Item(COL_TIMEPERIOD_NID) = AppGeneral.goDE_DB.ExecuteScalar("SELECT @@IDENTITY")
                         Else
                             dr.Item(COL_TIMEPERIOD_NID) = _
-                                AppGeneral.goDE_DB.ExtractDataView(AppGeneral.goDE_Queries.GetTimePeriod(sTimeperiod, DI5_DAQuery.Queries.IDType.LongDesc)).Item(0).Item("Timeperiod_Nid").ToString
+                                AppGeneral.goDE_DB.ExtractDataView(AppGeneral.goDE_Queries.GetTimePeriod(sTimeperiod, DI5_DAQuery.Queries.IDType.Name)).Item(0).Item("Timeperiod_Nid").ToString
                         End If
                         If mdtbTimeperiod.Select(COL_PERIOD & " ='" & sTimeperiod & "'").Length = 0 Then
                             mdtbTimeperiod.Rows.Add(dr)

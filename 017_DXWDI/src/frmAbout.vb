@@ -40,8 +40,8 @@ Public Class frmAbout
         ' Without da.xml in gsDAAppPath the click does nothing. The target is the version_site
         ' value of the locations section, handed to Process.Start, so a web address opens in the
         ' default browser.
-        If File.Exists(gsDAAppPath & "\da.xml") Then
-			Dim objINI As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "\da.xml")
+        If File.Exists(gsDAAppPath & "/da.xml") Then
+			Dim objINI As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/da.xml")
 			Link = objINI.GetIniValue("locations", "version_site")
             objINI = Nothing
             LinkDestination = Link

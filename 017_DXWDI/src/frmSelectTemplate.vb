@@ -25,10 +25,10 @@ Public Class frmSelectTemplate
             If gsDAAppPath.Length > 0 Then
                 If rbnTemplate.Checked Then
                     ucDI5SelectionList.diprop_Extension = ".tpl"
-                    GetMRU(MRU_KEY.MRU_TEMPLATEPATH, cmbFile, False)
+                    GetMRU(MRU_KEY.MRU_TEMPLATES, cmbFile, False)
                 ElseIf rbnDatabase.Checked Then
                     ucDI5SelectionList.diprop_Extension = ".mdb"
-                    GetMRU(MRU_KEY.MRU_DATABASEPATH, cmbFile, False)
+                    GetMRU(MRU_KEY.MRU_DATABASES, cmbFile, False)
                 Else
                     Exit Sub
                 End If
@@ -80,10 +80,10 @@ Public Class frmSelectTemplate
         If IO.Directory.Exists(cmbFile.Text) Then
             If rbnTemplate.Checked = True Then
                 ucDI5SelectionList.diprop_Extension = ".tpl"
-                SetMRU(MRU_KEY.MRU_TEMPLATEPATH, cmbFile.Text, cmbFile, False, False)
+                SetMRU(MRU_KEY.MRU_TEMPLATES, cmbFile.Text, cmbFile, False, False)
             ElseIf rbnDatabase.Checked = True Then
                 ucDI5SelectionList.diprop_Extension = ".mdb"
-                SetMRU(MRU_KEY.MRU_DATABASEPATH, cmbFile.Text, cmbFile, False, False)
+                SetMRU(MRU_KEY.MRU_DATABASES, cmbFile.Text, cmbFile, False, False)
             End If
             If cmbFile.Text <> "" Then
                 ucDI5SelectionList.diprop_Address = cmbFile.Text
@@ -99,10 +99,10 @@ Public Class frmSelectTemplate
                 If gsDAAppPath.Length > 0 Then
                     If rbnTemplate.Checked = True Then
                         ucDI5SelectionList.diprop_Extension = ".tpl"
-                        SetMRU(MRU_KEY.MRU_TEMPLATEPATH, .SelectedPath, cmbFile, True, False)
+                        SetMRU(MRU_KEY.MRU_TEMPLATES, .SelectedPath, cmbFile, True, False)
                     ElseIf rbnDatabase.Checked = True Then
                         ucDI5SelectionList.diprop_Extension = ".mdb"
-                        SetMRU(MRU_KEY.MRU_DATABASEPATH, .SelectedPath, cmbFile, True, False)
+                        SetMRU(MRU_KEY.MRU_DATABASES, .SelectedPath, cmbFile, True, False)
                     End If
                     If cmbFile.Text <> "" Then
                         ucDI5SelectionList.diprop_Address = cmbFile.Text
@@ -122,10 +122,10 @@ Public Class frmSelectTemplate
         If IO.Directory.Exists(cmbFile.Text) Then
             If rbnTemplate.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".tpl"
-                GetMRU(MRU_KEY.MRU_TEMPLATEPATH, cmbFile, False)
+                GetMRU(MRU_KEY.MRU_TEMPLATES, cmbFile, False)
             ElseIf rbnDatabase.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".mdb"
-                GetMRU(MRU_KEY.MRU_DATABASEPATH, cmbFile, False)
+                GetMRU(MRU_KEY.MRU_DATABASES, cmbFile, False)
             End If
             If cmbFile.Text <> "" Then
                 ucDI5SelectionList.diprop_Address = cmbFile.Text
@@ -184,9 +184,9 @@ Public Class frmSelectTemplate
                 ' The stored path is folder plus "\" plus the selected item, e.g. "C:\Data" and
                 ' "a.mdb" give "C:\Data\a.mdb". gbMainDBChanged is raised only when this path
                 ' differs, so picking the same file again does not mark a change.
-                If gsMainDatabaseFile <> cmbFile.Text & "\" & .ucDI5SelectionList.diprop_GetSelectedItems Then
+                If gsMainDatabaseFile <> cmbFile.Text & "/" & .ucDI5SelectionList.diprop_GetSelectedItems Then
                     gbMainDBChanged = True
-                    gsMainDatabaseFile = cmbFile.Text & "\" & .ucDI5SelectionList.diprop_GetSelectedItems
+                    gsMainDatabaseFile = cmbFile.Text & "/" & .ucDI5SelectionList.diprop_GetSelectedItems
                     Return True
                 Else
                     Return True

@@ -21,7 +21,7 @@ Public Class frmSelectWDI
 
         ucDI5SelectionList.diprop_MultiSelect = True
         ucDI5SelectionList.diprop_Extension = ".xls"
-        GetMRU(MRU_KEY.UserWDI, cmbFile, True)
+        GetMRU(MRU_KEY.MRU_WDI, cmbFile, True)
         ' The address is only set when the recent-folder list gave a non-empty folder.
         If cmbFile.Text <> "" Then
             ucDI5SelectionList.diprop_Address = cmbFile.Text
@@ -81,7 +81,7 @@ Public Class frmSelectWDI
     Private Sub butBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         With goDlgfld
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                SetMRU(MRU_KEY.UserWDI, .SelectedPath, cmbFile, True, True)
+                SetMRU(MRU_KEY.MRU_WDI, .SelectedPath, cmbFile, True, True)
             End If
         End With
     End Sub

@@ -65,7 +65,7 @@ Partial Class frmSeriesMapping
     Private Sub DI5_frmMapping_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
-        txtPath.Text = gsWDI_XMLFldrpath & "\WDI_Mapping.xml"
+        txtPath.Text = gsWDI_XMLFldrpath & "/WDI_Mapping.xml"
 
 
     End Sub
@@ -105,7 +105,7 @@ Partial Class frmSeriesMapping
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         Dim Dialog1 As System.Windows.Forms.FolderBrowserDialog = goDlgfld
         If Dialog1.ShowDialog = DialogResult.OK Then
-            txtPath.Text = Dialog1.SelectedPath & "\WDI_Mapping.xml"
+            txtPath.Text = Dialog1.SelectedPath & "/WDI_Mapping.xml"
             gsWDI_XMLFldrpath = Dialog1.SelectedPath
             ' The handler is called directly so the new folder takes effect right away, without
             ' waiting for the next activation.
