@@ -104,4 +104,85 @@ Public Class DXWDITests
         Assert.Equal(4, giCurrentFormIndex)
         Assert.Empty(Answers.Messages)
     End Sub
+
+    <Fact>
+    Public Sub J017_5_TheSourceIsConfirmedAndTheImportRunsUpToMsAccess()
+        GoToAreaMapping(moFixture)
+        ClickButton(Step4.ucDI5NavigationBar, "Next")
+
+        ' Step 5 shows the workbook's "Source:" line; a blank entry puts it back.
+        Assert.Equal(" World Development Indicators", Step5.txtSource.Text)
+        Step5.txtSource.Text = " "
+        Assert.Equal(" World Development Indicators", Step5.txtSource.Text)
+        Step5.txtSource.Text = "WDI_2024"
+        Assert.Equal("WDI_2024", clsMapping.WDI_Source)
+
+        Dim sTarget As String = Path.Combine(DataFolder, "wdi_import.mdb")
+        Answers.On("DialogForm", Sub(oForm) SaveAs(oForm, sTarget))
+        ClickButton(Step5.ucDI5NavigationBar, "Finish")
+
+        ' The import first reads the languages that new sources and notes are written in, with the
+        ' MS Access reader (an OleDbDataReader): on the dataset held here the import stops there.
+        Assert.Contains("Specified cast is not valid.", Answers.Messages.First())
+        Assert.Contains("clsMapping.LanguageTblInformationForImport", Answers.Messages.First())
+        ' The working copy of the database is saved under the name given, and the tool ends.
+        Assert.Equal("Access database", File.ReadAllText(sTarget))
+        Assert.Null(goDE_DB)
+    End Sub
+
+    <Fact>
+    Public Sub J017_6_TheAboutBoxNamesTheToolAndItsVersion()
+        Dim sName As String = ""
+        Dim sVersion As String = ""
+        Answers.On("frmAbout", Sub(oForm)
+                                   sName = oForm.Controls.Find("lblAppName", True)(0).Text
+                                   sVersion = oForm.Controls.Find("lblAppVersion", True)(0).Text
+                                   CType(oForm.Controls.Find("btnOk", True)(0), Button).PerformClick()
+                               End Sub)
+        Assert.Equal("About", goFrmMain.mnuAbout.Text)
+        goFrmMain.mnuAbout.PerformClick()
+        Assert.Equal("DX Convert WDI to DI50", sName)
+        Assert.StartsWith("Version - 5.0 (", sVersion)
+    End Sub
+
+    <Fact>
+    Public Sub J017_7_CancelAsksAndOnYesReleasesTheDatabase()
+        OpenDataset(moFixture)
+        clsMapping.GetIUSAndAreaFrmDatabase()
+
+        Answers.Button = "No"
+        ClickButton(Step1.ucDI5NavigationBar, "Cancel")
+        Assert.Equal({"Do you want to exit?"}, Answers.Messages.ToArray())
+        Assert.NotNull(goDE_DB)
+
+        Answers.Button = "Yes"
+        ClickButton(Step1.ucDI5NavigationBar, "Cancel")
+        Assert.Null(goDE_DB)
+        Assert.Null(clsMapping.mdvAvailIUS)
+        Assert.Null(clsMapping.mdvAvailArea)
+    End Sub
+
+    <Fact>
+    Public Sub ANoteGoesToTheImportedValuesOfItsSeriesAreaAndYear()
+        GoToAreaMapping(moFixture)
+        Dim oMapping As Type = GetType(clsMapping)
+        CallShared(oMapping, "UpdateAreaNidInMappedAreaTbl")
+        clsMapping.CreateTimeperiod()
+        Dim oPeriods As DataTable = CType(SharedField(oMapping, "mdtbTimeperiod"), DataTable)
+        oPeriods.Rows.Add("2000", "7")
+        oPeriods.Rows.Add("2001", "8")
+        ' The values this workbook's data sheet added: Data_NID, Area_NID, sheet area, IUSNID, series, year, period nid.
+        clsMapping.CreateFootnote()
+        CallShared(oMapping, "InsertRecordInTempFootnote", "11", "1", "AFG", "1", "SP.POP.TOTL", "2000", "7")
+        CallShared(oMapping, "InsertRecordInTempFootnote", "12", "1", "AFG", "1", "SP.POP.TOTL", "2001", "8")
+        CallShared(oMapping, "InsertRecordInTempFootnote", "13", "2", "ALB", "1", "SP.POP.TOTL", "2000", "7")
+
+        Dim oExcel As New Microsoft.Office.Interop.Excel.Application
+        Dim oBook As Object = oExcel.Workbooks.Open(Path.Combine(WdiFolder, "wdi.xls"))
+        CallShared(oMapping, "ReadNotesSheet", oExcel, Nothing, oBook)
+        oExcel.Quit()
+
+        Dim oNotes As DataTable = CType(SharedField(oMapping, "mdtbExcelFootnote"), DataTable)
+        Assert.Equal({"11=Census estimate", "12=", "13="}, oNotes.Rows.Cast(Of DataRow)().Select(Function(r) r("Data_NID").ToString & "=" & r("Footnote").ToString).ToArray())
+    End Sub
 End Class

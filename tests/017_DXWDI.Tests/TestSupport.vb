@@ -208,6 +208,21 @@ Friend Module TestSupport
         Return oSet
     End Function
 
+    ''' <summary>Types the name into Mono's file dialog (the dialog form's owner) and presses Save.</summary>
+    Public Sub SaveAs(ByVal oDialogForm As Form, ByVal sFileName As String)
+        Dim oDialog As FileDialog = Nothing
+        Dim oType As Type = oDialogForm.GetType()
+        Do While oDialog Is Nothing AndAlso oType IsNot Nothing
+            For Each oField As FieldInfo In oType.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+                If TypeOf oField.GetValue(oDialogForm) Is FileDialog Then oDialog = CType(oField.GetValue(oDialogForm), FileDialog)
+            Next
+            oType = oType.BaseType
+        Loop
+        Dim oFlags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        CType(GetType(FileDialog).GetField("fileNameComboBox", oFlags).GetValue(oDialog), Control).Text = sFileName
+        CType(GetType(FileDialog).GetField("openSaveButton", oFlags).GetValue(oDialog), Button).PerformClick()
+    End Sub
+
     Public Function CallPrivate(ByVal oTarget As Object, ByVal sMethod As String, ByVal ParamArray args() As Object) As Object
         Try
             Return oTarget.GetType().GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(oTarget, args)
