@@ -1,3 +1,14 @@
+''' <summary>The texts that dimet_SetCaptions sets.</summary>
+Public Enum DI5_SelListCaptionFor
+    AvailableList
+    SelectedList
+    FileList
+    SelectHighlighted
+    SelectAllButton
+    RemoveHighlighted
+    RemoveAllButton
+End Enum
+
 ''' <summary>
 ''' Two lists side by side: the available items (the files of one extension in diprop_Address, or
 ''' the keys of a hash table) and the selected ones, with buttons that move highlighted or all items
@@ -6,17 +17,6 @@
 ''' </summary>
 Public Class DI5_SelectionList
     Inherits UserControl
-
-    ''' <summary>The texts that dimet_SetCaptions sets.</summary>
-    Public Enum DI5_SelListCaptionFor
-        AvailableList
-        SelectedList
-        FileList
-        SelectHighlighted
-        SelectAllButton
-        RemoveHighlighted
-        RemoveAllButton
-    End Enum
 
     Public Const ITEM_SEPARATOR As String = "{[~]}"
 
