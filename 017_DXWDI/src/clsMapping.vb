@@ -291,7 +291,7 @@ Partial Public Class clsMapping
                 ' to gsWDIFldrPath.
                 arrFolder = Split(gsWDIFiles, "{[~]}")
                 For iCount = 0 To arrFolder.Length - 1
-                    sFileName = AppGeneral.gsWDIFldrPath & "\" & arrFolder(iCount)
+                    sFileName = AppGeneral.gsWDIFldrPath & "/" & arrFolder(iCount)
                     objWorkbooks = objExcel.Workbooks.Open(sFileName)
                     objExcelSheet = objWorkbooks.Worksheets(1)
                     objWorkbooks.Worksheets(1).activate()
@@ -376,7 +376,7 @@ Partial Public Class clsMapping
                 objWorkbooks = objExcel.workbooks
                 arrFolder = Split(gsWDIFiles, "{[~]}")
                 For iCount = 0 To arrFolder.Length - 1
-                    sFileName = AppGeneral.gsWDIFldrPath & "\" & arrFolder(iCount)
+                    sFileName = AppGeneral.gsWDIFldrPath & "/" & arrFolder(iCount)
                     objWorkbooks = objExcel.Workbooks.Open(sFileName)
                     ' The footnote table is rebuilt per workbook, so it holds only data rows
                     ' inserted from the current file.
