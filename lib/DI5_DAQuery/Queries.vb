@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Builds the SQL text of a DevInfo database. The tables of a dataset are named
 ''' TablePrefix_Name (e.g. UT_Data) and, for tables kept per language, TablePrefix_Name_Language
-''' (e.g. UT_Indicator_en); TablePrefix and Language are set without the joining underscores.
+''' (e.g. UT_Indicator_en).
 ''' Values are written into the text as literals, with their single quotes doubled.
 ''' </summary>
 Partial Public Class Queries
@@ -9,8 +9,6 @@ Partial Public Class Queries
     Public Enum QueryType
         Insert = 0
         Update = 1
-        ''' <summary>Reads the rows that an insert would add to, instead of changing them.</summary>
-        Selection = 2
     End Enum
 
     ''' <summary>
@@ -28,6 +26,36 @@ Partial Public Class Queries
         SEARCH_NOTIN = 5
         ''' <summary>Every row but the NIds of the list.</summary>
         FILTER_NOTIN = 6
+        ''' <summary>The children of the areas in the list.</summary>
+        Parent_NId = 7
+        ''' <summary>The areas on the level of the areas in the list.</summary>
+        SameLevelAreas = 8
+        ''' <summary>A comma list of quoted Area_IDs.</summary>
+        Area_ID = 9
+        ''' <summary>Map rows and layers of the areas in the list.</summary>
+        Area = 10
+        ''' <summary>Map rows and areas of the layers in the list.</summary>
+        Layer = 11
+        ''' <summary>Map rows of a feature type NId, for one area.</summary>
+        MapFeature_NId = 12
+        ''' <summary>Feature types by their quoted names.</summary>
+        Feature_Type = 13
+        ''' <summary>Layer information (and not the areas' own).</summary>
+        MapLayer = 14
+    End Enum
+
+    ''' <summary>The map tables that DB_Delete_Area_Map_Layer deletes from: an area's map rows
+    ''' (Area_Map), a layer (Area_Map_Layer) or a layer's metadata (Area_Map_Metadata).</summary>
+    Public Enum TableType
+        AREA_MAP = 0
+        TABLE_LAYERS = 1
+        MapMetaData = 2
+    End Enum
+
+    ''' <summary>Feature layers or the grid (area) layers of the map rows.</summary>
+    Public Enum LayerType
+        GridLayer = 0
+        FeatureLayer = 1
     End Enum
 
     ''' <summary>Light: IUS NIds with the indicator, unit and subgroup names; Heavy: also their
@@ -53,27 +81,31 @@ Partial Public Class Queries
     Private msTablePrefix As String = ""
     Private msLanguage As String = "en"
 
+    ''' <summary>The dataset's table prefix, read with its joining underscore ("UT_") and set
+    ''' with or without it.</summary>
     Public Property TablePrefix() As String
         Get
-            Return msTablePrefix
+            Return If(msTablePrefix = "", "", msTablePrefix & "_")
         End Get
         Set(ByVal value As String)
-            msTablePrefix = value
+            msTablePrefix = Convert.ToString(value).TrimEnd("_"c)
         End Set
     End Property
 
+    ''' <summary>The language code of the per-language tables, read with its joining underscore
+    ''' ("_en") and set with or without it.</summary>
     Public Property Language() As String
         Get
-            Return msLanguage
+            Return "_" & msLanguage
         End Get
         Set(ByVal value As String)
-            msLanguage = value
+            msLanguage = Convert.ToString(value).TrimStart("_"c)
         End Set
     End Property
 
     ''' <summary>The name of a dataset table, with the language suffix when bLanguage.</summary>
     Private Function Tbl(ByVal sName As String, Optional ByVal bLanguage As Boolean = True) As String
-        Return msTablePrefix & "_" & sName & IIf(bLanguage, "_" & msLanguage, "")
+        Return msTablePrefix & "_" & sName & If(bLanguage, "_" & msLanguage, "")
     End Function
 
     ''' <summary>A quoted SQL string literal.</summary>
@@ -83,7 +115,7 @@ Partial Public Class Queries
 
     ''' <summary>A SQL boolean literal.</summary>
     Private Shared Function B(ByVal oValue As Object) As String
-        Return IIf(CBool(oValue), "True", "False")
+        Return If(CBool(oValue), "True", "False")
     End Function
 
     ''' <summary>A SQL number literal.</summary>
@@ -120,6 +152,6 @@ Partial Public Class Queries
     ''' bDefaultFirst puts the default language first.</summary>
     Public Function GetDefaultLanguages(ByVal sPrefix As String, ByVal bDefaultFirst As Boolean) As String
         If sPrefix = "" Then sPrefix = msTablePrefix & "_"
-        Return "SELECT * FROM " & sPrefix & "Language" & IIf(bDefaultFirst, " ORDER BY ABS(Language_Default) DESC, Language_Name", " ORDER BY Language_Name")
+        Return "SELECT * FROM " & sPrefix & "Language" & If(bDefaultFirst, " ORDER BY ABS(Language_Default) DESC, Language_Name", " ORDER BY Language_Name")
     End Function
 End Class
