@@ -10,8 +10,6 @@ using System.Xml;
 
 namespace DX_Import_Free_Format_XLS
 {
-    public delegate void MappingDelegate(Mapping map, DICellMapping dimap);
-    public delegate void FormCloseDelegate();
 
     /// <summary>
     /// Dialog that edits one cell's links (time period, area name and ID, indicator, unit,

@@ -1,6 +1,5 @@
 using GaltaRio.UC.DI_UCExcel;
-using DX_Import_Free_Format_XLS.DXExceptions;
-using GaltaRio.UC.DI_UCSource;
+using DX_Import_Free_Format_XLS.ExceptionHandler;
 
 
 namespace DX_Import_Free_Format_XLS.BussinessLogic

@@ -5,7 +5,7 @@ namespace DX_Import_Free_Format_XLS.BussinessLogic
     /// <summary>
     /// Value holds the entered text itself; Reference points to another cell to read it from.
     /// </summary>
-    public enum MappingType { Value, Reference };
+    public enum MappingType { Value, Reference, Multiple };
 
     public delegate void DataSourceEventHandler(int value);
    

@@ -6,7 +6,7 @@ using DI5_DAQuery;
 
 using DX_Import_Free_Format_XLS.Common;
 using DX_Import_Free_Format_XLS.BussinessLogic;
-using DX_Import_Free_Format_XLS.DataObjects;
+using DataObjects;
 
 namespace DX_Import_Free_Format_XLS.BussinessLogic
 {
@@ -169,7 +169,7 @@ namespace DX_Import_Free_Format_XLS.BussinessLogic
         private void AddTimeperiod(DICellMapping cellMapping)
         {
             // Only RefTime mappings with a non-empty period are collected.
-            if (cellMapping.CellMap.TimeperiodType == TimeType.RefTime &&
+            if (cellMapping.CellMap.TimeperiodType == MappingType.Reference &&
                 !string.IsNullOrEmpty(cellMapping.CellMap.Timeperiod)
                )
             {
@@ -183,7 +183,7 @@ namespace DX_Import_Free_Format_XLS.BussinessLogic
         private void AddSource(DICellMapping cellMapping)
         {
             // Only RefSource mappings with a non-empty source are collected.
-            if (cellMapping.CellMap.SourceType == SourceType.RefSource &&
+            if (cellMapping.CellMap.SourceType == MappingType.Reference &&
                 !string.IsNullOrEmpty(cellMapping.CellMap.Source)
                )
             {
@@ -236,7 +236,7 @@ namespace DX_Import_Free_Format_XLS.BussinessLogic
                 newExcelRow[DILinkColumns.SubgroupValGID] = cellMapping.CellMap.SubgroupValGID;
 
                 // AreaType is written as RefArea for every row, whatever the mapping holds.
-                newExcelRow[DILinkColumns.AreaType] = (int)AreaType.RefArea;
+                newExcelRow[DILinkColumns.AreaType] = (int)MappingType.Reference;
                 newExcelRow[DILinkColumns.AreaName] = cellMapping.CellMap.Area;
                 newExcelRow[DILinkColumns.AreaID] = cellMapping.CellMap.AreaID;
 

@@ -3,12 +3,11 @@ using System.Data;
 using System.Data.OleDb;
 using System.Windows.Forms;
 using DataObjects;
-using DI5_COMHelper;
 using DI5_DAQuery;
 
 
 using GaltaRio.UC.DI_UCExcel;
-using DX_Import_Free_Format_XLS.DXExceptions;
+using DX_Import_Free_Format_XLS.ExceptionHandler;
 namespace DX_Import_Free_Format_XLS.BussinessLogic
 {
     internal class Database
@@ -16,7 +15,7 @@ namespace DX_Import_Free_Format_XLS.BussinessLogic
         Queries SqlQueries = new Queries();
         private string ConnectionString = string.Empty;
         private string DataBaseFileName = string.Empty;
-        private GaltaRio.UC.DI_UCSource.DataSource AddressFormator = new GaltaRio.UC.DI_UCSource.DataSource();
+        private DataSource AddressFormator = new DataSource();
 
 
         private Database()
@@ -682,7 +681,7 @@ namespace DX_Import_Free_Format_XLS.BussinessLogic
             // After replacement the type is set to 0, so a second call leaves the row unchanged.
             if (Convert.ToInt32(linkTable.Rows[RowIndex]["SourceType"]) == 1)
             {
-                string sourceaddress = GaltaRio.UC.DI_UCSource.DataSource.GetDynamicCellAddress(linkTable.Rows[RowIndex]["Source"].ToString());
+                string sourceaddress = DataSource.GetDynamicCellAddress(linkTable.Rows[RowIndex]["Source"].ToString());
                 string sourcevalue = currentExcelWorkBook.GetCellValue(0,sourceaddress);
                 linkTable.Rows[RowIndex]["Source"] = sourcevalue;
                 linkTable.Rows[RowIndex]["SourceType"] = 0;
@@ -695,7 +694,7 @@ namespace DX_Import_Free_Format_XLS.BussinessLogic
             // once read, so repeated calls are harmless.
             if (Convert.ToInt32(linkTable.Rows[RowIndex]["TimeType"]) == 1)
             {
-                string sourceaddress = GaltaRio.UC.DI_UCSource.DataSource.GetDynamicCellAddress(linkTable.Rows[RowIndex]["Time"].ToString());
+                string sourceaddress = DataSource.GetDynamicCellAddress(linkTable.Rows[RowIndex]["Time"].ToString());
                 string sourcevalue = currentExcelWorkBook.GetCellValue(0,sourceaddress);
                 linkTable.Rows[RowIndex]["Time"] = sourcevalue;
                 linkTable.Rows[RowIndex]["TimeType"] = 0;

@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 
-using DX_Import_Free_Format_XLS.DataObjects;
+using DataObjects;
 
 using System.Data;
 

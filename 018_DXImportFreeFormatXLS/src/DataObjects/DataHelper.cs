@@ -71,7 +71,7 @@ namespace DataObjects
         {
             if (String.IsNullOrEmpty(query))
             {
-                throw new ArgumentException(ExceptionHandler.ExceptionKeys.Default.InvalidSqlString, "query");
+                throw new ArgumentException(ExceptionKeys.Default.InvalidSqlString, "query");
             }
             return CreateCommandByCommandType(CommandType.Text, query);
         }

@@ -5,6 +5,7 @@ using System.Data;
 using System.Drawing;
 using System.Windows.Forms;
 using DX_Import_Free_Format_XLS.BussinessLogic;
+using MappingType = DX_Import_Free_Format_XLS.BussinessLogic.MappingType;
 using GaltaRio.UC.DI_UCExcel;
 using DX_Import_Free_Format_XLS.Common;
 namespace DX_Import_Free_Format_XLS.Forms

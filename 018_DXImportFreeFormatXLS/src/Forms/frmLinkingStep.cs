@@ -6,6 +6,7 @@ using GaltaRio.Lib.DI_LibWizForm;
 using GaltaRio.UC.DI_UCExcel;
 using GaltaRio.Lib.DI_LibRTL;
 using DX_Import_Free_Format_XLS.BussinessLogic;
+using MappingType = DX_Import_Free_Format_XLS.BussinessLogic.MappingType;
 using DX_Import_Free_Format_XLS.Common;
 
 namespace DX_Import_Free_Format_XLS.Forms

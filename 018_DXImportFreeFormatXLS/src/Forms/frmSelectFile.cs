@@ -4,7 +4,6 @@ using System.ComponentModel;
 using System.Windows.Forms;
 using GaltaRio.Lib.DI_LibWizForm;
 using System.IO;
-using Utility;
 using System.Xml;
 using DX_Import_Free_Format_XLS.Common;
 namespace DX_Import_Free_Format_XLS.Forms
