@@ -97,11 +97,11 @@ namespace DX_Import_Free_Format_XLS
                 DX_Import_Free_Format_XLS.Common.Utility.DAApplicationPath = "";
             }
 
-            // If the install path was cleared above, this resolves to a relative "\bin" path; the
+            // If the install path was cleared above, this resolves to a relative "/bin" path; the
             // temp folder is created here as well because it is expected to live under bin.
-            if (!Directory.Exists(DX_Import_Free_Format_XLS.Common.Utility.DAApplicationPath + "\\bin"))
+            if (!Directory.Exists(DX_Import_Free_Format_XLS.Common.Utility.DAApplicationPath + "/bin"))
             {
-                Directory.CreateDirectory(DX_Import_Free_Format_XLS.Common.Utility.DAApplicationPath + "\\bin");
+                Directory.CreateDirectory(DX_Import_Free_Format_XLS.Common.Utility.DAApplicationPath + "/bin");
                 Directory.CreateDirectory(DX_Import_Free_Format_XLS.Common.Utility.ExchangeDefaultTempFolder);
             }
 

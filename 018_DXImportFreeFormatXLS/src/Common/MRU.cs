@@ -63,9 +63,9 @@ namespace DX_Import_Free_Format_XLS.Common
         private static string ParseFileName(bool bUseExchangePrefFile, string sPrefFilenameWpath)
         {
             if (bUseExchangePrefFile == true)
-                sPrefFilenameWpath = string.Format("{0}\\{1}", Utility.Applicationpath + "\\bin", "DX_Pref.xml");
+                sPrefFilenameWpath = string.Format("{0}/{1}", Utility.Applicationpath + "/bin", "DX_Pref.xml");
             else
-                sPrefFilenameWpath = string.Format("{0}\\bin\\{1}", Utility.DAApplicationPath, "pref.xml");
+                sPrefFilenameWpath = string.Format("{0}/bin/{1}", Utility.DAApplicationPath, "pref.xml");
 
 
             return sPrefFilenameWpath;

@@ -111,7 +111,7 @@ namespace DX_Import_Free_Format_XLS.Common
                 return;
             }
 
-            // The temp folder path ends with a backslash, so the file name can be appended
+            // The temp folder path ends with a slash, so the file name can be appended
             // directly. File.Copy throws if a file of that name is already there, e.g. two sources
             // with the same name from different folders.
             foreach (string sFile in Utility.SourceFiles)
@@ -158,19 +158,19 @@ namespace DX_Import_Free_Format_XLS.Common
             DI5_IniFileReader oReader;
 
             // A missing da.xml clears the application path, which later path building depends on.
-            if (!File.Exists(Utility.DAApplicationPath + "\\" + "da.xml"))
+            if (!File.Exists(Utility.DAApplicationPath + "/" + "da.xml"))
             {
                 Utility.DAApplicationPath = "";
                 return;
             }
 
-            oReader = new DI5_IniFileReader(Utility.DAApplicationPath + "\\" + "da.xml");
+            oReader = new DI5_IniFileReader(Utility.DAApplicationPath + "/" + "da.xml");
             try
             {
                 // Paths from da.xml are relative to the application folder, except the default
                 // data folder, which is stored as given.
-                Utility.gsISOFldrpath = Utility.DAApplicationPath + "\\" + oReader.GetIniValue("locations", "templates");
-                Utility.gsCountryISoCode_Filename = Utility.gsISOFldrpath + "\\" + oReader.GetIniValue("locations", "iso_code_filename");
+                Utility.gsISOFldrpath = Utility.DAApplicationPath + "/" + oReader.GetIniValue("locations", "templates");
+                Utility.gsCountryISoCode_Filename = Utility.gsISOFldrpath + "/" + oReader.GetIniValue("locations", "iso_code_filename");
                 Utility.DataDefaultFolder = oReader.GetIniValue("locations", "def_data_folder");
             }
             catch (Exception)
@@ -191,12 +191,12 @@ namespace DX_Import_Free_Format_XLS.Common
             string sDALngCode;
             string strDALngCode;
 
-            if (!File.Exists(Utility.DAApplicationPath + "\\" + "pref.xml"))
+            if (!File.Exists(Utility.DAApplicationPath + "/" + "pref.xml"))
             {
                 return;
             }
 
-            oReader = new DI5_IniFileReader(Utility.DAApplicationPath + "\\" + "pref.xml");
+            oReader = new DI5_IniFileReader(Utility.DAApplicationPath + "/" + "pref.xml");
             Utility.DAApplicationLangauge = oReader.GetIniValue("language", "app_lng");
                 sDALngCode = Utility.DAApplicationLangauge;
                 // Keeps the text after the first "[" and strips brackets and ".xml", e.g. "English
@@ -284,7 +284,7 @@ namespace DX_Import_Free_Format_XLS.Common
             {
               
                 // No separator is added between the parts, so DAApplicationPath and
-                // DefaultLanguageFolder must carry their own backslashes.
+                // DefaultLanguageFolder must carry their own slashes.
                 DXLangaugeFileNameWithPath = DAApplicationPath + DefaultLanguageFolder + DAApplicationLangauge + ".xml";
                
                 objXMLDoc.Load(DXLangaugeFileNameWithPath);
@@ -350,7 +350,7 @@ namespace DX_Import_Free_Format_XLS.Common
             }
         }
         public static string Applicationpath = Application.StartupPath;
-        public static string DILinkSchemaFile = Applicationpath + "\\bin" + "\\DIlink.xsd";
+        public static string DILinkSchemaFile = Applicationpath + "/bin" + "/DIlink.xsd";
        
         public static string ExcelFilePath = string.Empty;
         public static string DAApplicationPath = string.Empty;
@@ -359,15 +359,15 @@ namespace DX_Import_Free_Format_XLS.Common
         public static string DXLangaugeFileNameWithPath = string.Empty; 
         public static string DataDefaultFolder = string.Empty;
         /// <summary>
-        /// Ends with a backslash, which CopySourceFiles relies on when joining file names.
+        /// Ends with a slash, which CopySourceFiles relies on when joining file names.
         /// </summary>
-        public static string ExchangeDefaultTempFolder = Utility.Applicationpath + @"\bin\temp\";
+        public static string ExchangeDefaultTempFolder = Utility.Applicationpath + @"/bin/temp/";
         public static string SpreadSheetsDefaultFolder = string.Empty;
         /// <summary>
         /// Static initialisers run in order while DAApplicationPath is still empty, so this holds
         /// only "\Language\" and does not follow later changes to the application path.
         /// </summary>
-        public static string DefaultLanguageFolder = DAApplicationPath + "\\Language\\";
+        public static string DefaultLanguageFolder = DAApplicationPath + "/Language/";
         public static System.Collections.ArrayList SourceFiles = new System.Collections.ArrayList();
         public static string gsISOFldrpath = string.Empty;
 

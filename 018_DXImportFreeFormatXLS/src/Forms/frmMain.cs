@@ -67,7 +67,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             oAboutForm.ApplicaitonName = "DX XLS Data Capture";
             oAboutForm.ApplicationPath = Utility.Applicationpath;
             oAboutForm.ApplicationVersion = "5.0";
-            oAboutForm.DAXmlFilePath = Utility.DAApplicationPath + "\\da.xml";
+            oAboutForm.DAXmlFilePath = Utility.DAApplicationPath + "/da.xml";
             oAboutForm.XmlLanguageFile = Utility.GetLanguageFile();
             oAboutForm.ShowDialog();
         }

@@ -218,8 +218,8 @@ namespace DX_Import_Free_Format_XLS.Forms
             // double-clicked.
             DX_Import_Free_Format_XLS.Common.Utility.IsProcessCompleted = false;
             // This is set before the empty check, so an empty selection still leaves a name that
-            // ends in a backslash.
-            DX_Import_Free_Format_XLS.Common.Utility.SourceDataBaseName = cmbFile.Text + @"\" + this.DI5_SelectionList1.diprop_GetSelectedItems;
+            // ends in a slash.
+            DX_Import_Free_Format_XLS.Common.Utility.SourceDataBaseName = cmbFile.Text + @"/" + this.DI5_SelectionList1.diprop_GetSelectedItems;
             // An empty selection resets the list and SourcePath and skips the copy.
             if (this.DI5_SelectionList1.diprop_GetSelectedItems.Length == 0)
             {
@@ -259,7 +259,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             try
             {
                 this.DI5_SelectionList1.diprop_Address = cmbFile.Text;
-                // Uses "/" where the copy step uses "\\"; Windows accepts both.
+                // Uses "/" as the copy step does.
                 FilePath = cmbFile.Text + "/" + this.DI5_SelectionList1.diprop_GetSelectedItems;
             }
             catch (Exception ex)
@@ -369,7 +369,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             if (this.DI5_SelectionList1.diprop_GetSelectedItems.Length > 0 && !DX_Import_Free_Format_XLS.Common.Utility.IsProcessCompleted)
             {
 
-                DX_Import_Free_Format_XLS.Common.Utility.SourceDataBaseName = cmbFile.Text + @"\" + this.DI5_SelectionList1.diprop_GetSelectedItems;
+                DX_Import_Free_Format_XLS.Common.Utility.SourceDataBaseName = cmbFile.Text + @"/" + this.DI5_SelectionList1.diprop_GetSelectedItems;
                 // ExchangeDefaultTempFolder is joined by plain concatenation, so it has to end
                 // with a separator. Example: "C:\\Tmp\\" + "a.mdb" gives "C:\\Tmp\\a.mdb".
                 DX_Import_Free_Format_XLS.Common.Utility.TargetDataBasePath = DX_Import_Free_Format_XLS.Common.Utility.ExchangeDefaultTempFolder + Path.GetFileName(DX_Import_Free_Format_XLS.Common.Utility.SourceDataBaseName);

@@ -305,7 +305,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             {
                 // All files are taken from the folder shown in cmbFile, not from the folder each
                 // one was picked in.
-                DX_Import_Free_Format_XLS.Common.Utility.SourceFiles.Add(cmbFile.Text + @"\" + arrSelectedExcelFiles[i]);
+                DX_Import_Free_Format_XLS.Common.Utility.SourceFiles.Add(cmbFile.Text + @"/" + arrSelectedExcelFiles[i]);
             }
 
            
