@@ -66,6 +66,11 @@ namespace SpreadsheetGear.Windows.Forms
             _grid.BackgroundColor = SystemColors.Window;
             _grid.CellValueNeeded += (s, e) => e.Value = Cell(e.RowIndex, e.ColumnIndex).Text;
             _grid.CellValuePushed += (s, e) => Pushed(e.RowIndex, e.ColumnIndex, e.Value);
+            _grid.CellFormatting += (s, e) =>
+            {
+                Color fill = ((Range)Cell(e.RowIndex, e.ColumnIndex)).FillColor;
+                if (!fill.IsEmpty) e.CellStyle.BackColor = fill;
+            };
             _grid.CellBeginEdit += (s, e) =>
             {
                 CellBeginEditEventArgs args = new CellBeginEditEventArgs();
@@ -133,7 +138,12 @@ namespace SpreadsheetGear.Windows.Forms
         /// <summary>Holds the workbook set against other threads until ReleaseLock.</summary>
         public void GetLock() { Monitor.Enter(_lock); }
 
-        public void ReleaseLock() { Monitor.Exit(_lock); }
+        /// <summary>Ends the hold; the grid then shows what was written meanwhile.</summary>
+        public void ReleaseLock()
+        {
+            Monitor.Exit(_lock);
+            _grid.Invalidate();
+        }
 
         private IRange Cell(int row, int column) { return ActiveWorksheet.Cells[row, column]; }
 
