@@ -172,7 +172,28 @@ namespace DX_Import_Free_Format_XLS.Tests
             Select(excel, 1, 2, 2, 2);
             Call(excel, "Workbook_KeyDown", null, new KeyEventArgs(Keys.Control | Keys.V));
 
+            // Paste Special: only the ticked fields go over.
+            Timer timer = new Timer();
+            timer.Interval = 100;
+            timer.Tick += delegate
+            {
+                frmPasteSpecial special = Open<frmPasteSpecial>();
+                if (special == null) return;
+                timer.Stop();
+                ListView fields = (ListView)Member(special, "lvwPasteSpecial");
+                for (int i = 1; i < fields.Items.Count; i++) fields.Items[i].Checked = false;
+                Click((Button)Member(special, "btnOK"));
+            };
+            timer.Start();
+            Select(excel, 1, 1);
+            Menu(excel, "mnuCopy");
+            Select(excel, 1, 3);
+            Menu(excel, "mnuPasteSpecial");
+            timer.Dispose();
+
             DataTable links = SavedLinks();
+            Assert.Equal("D1", SavedLink(links, "$D$2")["Time"]);
+            Assert.Equal("", SavedLink(links, "$D$2")["Indicator Name"].ToString());
             Assert.Equal("C1", SavedLink(links, "$C$2")["Time"]);
             Assert.Equal("C3", SavedLink(links, "$C$3")["Time"]);
             Assert.Equal("WHO_Survey_2005", SavedLink(links, "$C$3")["Source"]);

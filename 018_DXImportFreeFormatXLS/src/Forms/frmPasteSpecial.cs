@@ -140,9 +140,10 @@ namespace DX_Import_Free_Format_XLS.Forms
             items[1] = value;
 
             ListViewItem lvwItem = new ListViewItem(items);
+            // Every attribute starts out selected; ticked before it joins the list, so that no
+            // ItemChecked runs while the rows are still being added.
+            lvwItem.Checked = true;
             ListViewItem li = this.lvwPasteSpecial.Items.Add(lvwItem);
-            // Every attribute starts out selected.
-            li.Checked = true;
         }
         #endregion
 
