@@ -4,7 +4,6 @@ using System.ComponentModel;
 using System.Windows.Forms;
 using GaltaRio.Lib.DI_LibWizForm;
 using System.IO;
-using Utility;
 using System.Xml;
 using DX_Import_Free_Format_XLS.Common;
 namespace DX_Import_Free_Format_XLS.Forms
@@ -306,7 +305,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             {
                 // All files are taken from the folder shown in cmbFile, not from the folder each
                 // one was picked in.
-                DX_Import_Free_Format_XLS.Common.Utility.SourceFiles.Add(cmbFile.Text + @"\" + arrSelectedExcelFiles[i]);
+                DX_Import_Free_Format_XLS.Common.Utility.SourceFiles.Add(cmbFile.Text + @"/" + arrSelectedExcelFiles[i]);
             }
 
            
