@@ -75,7 +75,7 @@ Public Class frmAddSource
 			If cmbISOCode.SelectedItem Is Nothing Then
 				bIsoSectionFound = True
 			Else
-				If CStr(CType(cmbISOCode.SelectedItem, ValueDescriptionPair).mItemData).ToLower = cmbISOCode.Text.ToLower Then
+				If CStr(CType(cmbISOCode.SelectedItem, ValueDescriptionPair).ItemData).ToLower = cmbISOCode.Text.ToLower Then
 					Return
 				Else
 					bIsoSectionFound = True
@@ -84,7 +84,7 @@ Public Class frmAddSource
 			If Not bIsoSectionFound Then
 				'Check whether the entry is existing
 				For i As Integer = 0 To cmbISOCode.Items.Count - 1
-					If CStr(CType(cmbISOCode.Items(i), ValueDescriptionPair).mItemData).ToLower = cmbISOCode.Text.ToLower Then
+					If CStr(CType(cmbISOCode.Items(i), ValueDescriptionPair).ItemData).ToLower = cmbISOCode.Text.ToLower Then
 						'The same publisher name has been added by anyother method like FASTSTAT.
 						Return
 					End If

@@ -239,27 +239,27 @@ Public Class frmImportMappingInfo
                 msLngType = "SUBGROUP"
                 msValue = "Subgroup_Val_GId"
                 msDisplay = "Subgroup_Val"
-            Case AppGeneral.geElementType.TIME_PERIOD
+            Case AppGeneral.geElementType.TIMEPERIOD
                 msLngType = "TIMEPERIOD"
                 msValue = "Timeperiod_NID"
                 msDisplay = "Timeperiod"
-            Case AppGeneral.geElementType.UNITS
+            Case AppGeneral.geElementType.UNIT
                 msLngType = "UNIT"
                 msValue = "Unit_GID"
                 msDisplay = "Unit_Name"
-            Case AppGeneral.geElementType.SUBGROUP_SEX
+            Case AppGeneral.geElementType.SEX
                 msLngType = "SEX"
                 msValue = "Subgroup_GID"
                 msDisplay = "Subgroup_Name"
-            Case AppGeneral.geElementType.SUBGROUP_LOCATION
+            Case AppGeneral.geElementType.LOCATION
                 msLngType = "LOCATION"
                 msValue = "Subgroup_GID"
                 msDisplay = "Subgroup_Name"
-            Case AppGeneral.geElementType.SUBGROUP_AGE
+            Case AppGeneral.geElementType.AGE
                 msLngType = "AGE"
                 msValue = "Subgroup_GID"
                 msDisplay = "Subgroup_Name"
-            Case AppGeneral.geElementType.SUBGROUP_OTHERS
+            Case AppGeneral.geElementType.OTHERS
                 msLngType = "OTHERS"
                 msValue = "Subgroup_GID"
                 msDisplay = "Subgroup_Name"
@@ -297,12 +297,12 @@ Public Class frmImportMappingInfo
                 smGlblField = "IC_Global"
             Case geElementType.SUBGROUP
                 smGlblField = "Subgroup_Val_Global"
-            Case geElementType.TIME_PERIOD
+            Case geElementType.TIMEPERIOD
                 smGlblField = ""
-            Case geElementType.UNITS
+            Case geElementType.UNIT
 
                 smGlblField = "Unit_Global"
-            Case geElementType.SUBGROUP_AGE, geElementType.SUBGROUP_LOCATION, geElementType.SUBGROUP_OTHERS, geElementType.SUBGROUP_SEX
+            Case geElementType.AGE, geElementType.LOCATION, geElementType.OTHERS, geElementType.SEX
                 smGlblField = "Subgroup_Global"
             Case geElementType.SYSTEM
                 smGlblField = ""
@@ -535,16 +535,16 @@ Public Class frmImportMappingInfo
             msConString = "Driver=Microsoft Access Driver (*.mdb);Dbq=" & txtDBSelection.Text & ";Uid=Admin;Pwd=DB_PASSWORD_PLACEHOLDER;"
             GetAndSetPrefixLngCode()
             FillListView(AppGeneral.geElementType.INDICATOR, lvwIndicator, "%")
-            FillListView(AppGeneral.geElementType.UNITS, lvwUnit, "%")
+            FillListView(AppGeneral.geElementType.UNIT, lvwUnit, "%")
             FillListView(AppGeneral.geElementType.SUBGROUP, lvwSubgroup, "%")
-            FillListView(AppGeneral.geElementType.SUBGROUP_AGE, lvwAge, "%")
-            FillListView(AppGeneral.geElementType.SUBGROUP_SEX, lvwSex, "%")
-            FillListView(AppGeneral.geElementType.SUBGROUP_LOCATION, lvwLocation, "%")
-            FillListView(AppGeneral.geElementType.SUBGROUP_OTHERS, lvwOthers, "%")
+            FillListView(AppGeneral.geElementType.AGE, lvwAge, "%")
+            FillListView(AppGeneral.geElementType.SEX, lvwSex, "%")
+            FillListView(AppGeneral.geElementType.LOCATION, lvwLocation, "%")
+            FillListView(AppGeneral.geElementType.OTHERS, lvwOthers, "%")
             mdtbArea = GetRecords(txtDBSelection.Text, msTablePrefix, msLngCode, AppGeneral.geElementType.AREA, False, "", "%")
             LoadAreaTree()
             FillListView(AppGeneral.geElementType.SOURCE, lvwSource, "%")
-            FillListView(AppGeneral.geElementType.TIME_PERIOD, lvwTimeperiod, "%")
+            FillListView(AppGeneral.geElementType.TIMEPERIOD, lvwTimeperiod, "%")
         End If
     End Sub
 #End Region
@@ -718,7 +718,7 @@ Public Class frmImportMappingInfo
                 msSearchUnit = sSearchString
                 lvwUnit.Items.Clear()
                 lvwUnit.Columns.Clear()
-                FillListView(AppGeneral.geElementType.UNITS, lvwUnit, msSearchUnit)
+                FillListView(AppGeneral.geElementType.UNIT, lvwUnit, msSearchUnit)
             Case tbType3.Name
                 msSearchSubgroup = sSearchString
                 lvwSubgroup.Items.Clear()
@@ -728,22 +728,22 @@ Public Class frmImportMappingInfo
                 msSearchAge = sSearchString
                 lvwAge.Items.Clear()
                 lvwAge.Columns.Clear()
-                FillListView(AppGeneral.geElementType.SUBGROUP_AGE, lvwAge, msSearchAge)
+                FillListView(AppGeneral.geElementType.AGE, lvwAge, msSearchAge)
             Case tbType5.Name
                 msSearchSex = sSearchString
                 lvwSex.Items.Clear()
                 lvwSex.Columns.Clear()
-                FillListView(AppGeneral.geElementType.SUBGROUP_SEX, lvwSex, msSearchSex)
+                FillListView(AppGeneral.geElementType.SEX, lvwSex, msSearchSex)
             Case tbType6.Name
                 msSearchLocation = sSearchString
                 lvwLocation.Items.Clear()
                 lvwLocation.Columns.Clear()
-                FillListView(AppGeneral.geElementType.SUBGROUP_LOCATION, lvwLocation, msSearchLocation)
+                FillListView(AppGeneral.geElementType.LOCATION, lvwLocation, msSearchLocation)
             Case tbType7.Name
                 msSearchOthers = sSearchString
                 lvwOthers.Items.Clear()
                 lvwOthers.Columns.Clear()
-                FillListView(AppGeneral.geElementType.SUBGROUP_OTHERS, lvwOthers, msSearchOthers)
+                FillListView(AppGeneral.geElementType.OTHERS, lvwOthers, msSearchOthers)
             Case tbType9.Name
                 msSearchSource = sSearchString
                 lvwSource.Items.Clear()
@@ -753,7 +753,7 @@ Public Class frmImportMappingInfo
                 msSearchTimeperiod = sSearchString
                 lvwTimeperiod.Items.Clear()
                 lvwTimeperiod.Columns.Clear()
-                FillListView(AppGeneral.geElementType.TIME_PERIOD, lvwTimeperiod, msSearchTimeperiod)
+                FillListView(AppGeneral.geElementType.TIMEPERIOD, lvwTimeperiod, msSearchTimeperiod)
         End Select
 
     End Sub

@@ -82,8 +82,8 @@ Public Class frmMain
             .Panels.Add(pnlDate)
             .Panels.Add(pnlTime)
             .ShowPanels = True
-            .prp_SetProgressBar = 0
-            .mProgressBar.Visible = False
+            .setProgressBar = 0
+            .progressBar.Visible = False
         End With
         Me.Controls.Add(AppGeneral.goStatusBar)
     End Sub

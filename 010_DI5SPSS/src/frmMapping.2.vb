@@ -222,7 +222,7 @@ Partial Public Class frmMapping
             cmbTables.DataSource = mdtbDT
             ' The progress bar is hidden only in this branch, after the progress bar was started
             ' for at least one table.
-            goStatusBar.mProgressBar.Visible = False
+            goStatusBar.progressBar.Visible = False
         End If
     End Sub
 
@@ -453,7 +453,7 @@ Partial Public Class frmMapping
             ReadSPOFile(CInt(oRow.Item("ItemNo")), False, i)
             CreateDefaultTable(mdtbDefaultDT(i), DEFAULT_TBLNAME & CStr(i))
             i = i + 1
-            goStatusBar.mProgressBar.Value = i
+            goStatusBar.progressBar.Value = i
 
         Next
 

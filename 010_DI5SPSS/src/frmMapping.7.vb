@@ -206,7 +206,7 @@ Partial Public Class frmMapping
     ''' <summary>
     ''' Stores the choices that ImportTable reads to decide whether to import columns and rows.
     ''' </summary>
-    Private Sub moFrmImportOptions_selected_ImportOptions(ByVal bDefault As Boolean, ByVal bRows As Boolean, ByVal bCols As Boolean)
+    Private Sub moFrmImportOptions_selected_ImportOptions(ByVal bDefault As Boolean, ByVal bRows As Boolean, ByVal bCols As Boolean) Handles moFrmImportOptions.selected_ImportOptions
         mbDefault = bDefault
         mbCols = bCols
         mbRows = bRows

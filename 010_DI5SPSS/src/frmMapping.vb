@@ -23,6 +23,50 @@ Partial Public Class frmMapping
 
 #Region " Designer Code "
 
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents pnlBottom As System.Windows.Forms.Panel
+    Friend WithEvents pnlTopMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlInnerTop1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlTop As System.Windows.Forms.Panel
+    Friend WithEvents pnlTopBarBottom As System.Windows.Forms.Panel
+    Friend WithEvents lvwFiles As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents pnlRowMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlRow2 As System.Windows.Forms.Panel
+    Friend WithEvents pnlToprow2 As System.Windows.Forms.Panel
+    Friend WithEvents lblMap As System.Windows.Forms.Label
+    Friend WithEvents splitter3 As System.Windows.Forms.Splitter
+    Friend WithEvents pnlRow1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlTopRow1 As System.Windows.Forms.Panel
+    Friend WithEvents lblAvl As System.Windows.Forms.Label
+    Friend WithEvents pnlColMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlCol2 As System.Windows.Forms.Panel
+    Friend WithEvents pnlColHeader2 As System.Windows.Forms.Panel
+    Friend WithEvents lblMapped As System.Windows.Forms.Label
+    Friend WithEvents splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents pnlCol1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlColHeader1 As System.Windows.Forms.Panel
+    Friend WithEvents lblAvailable As System.Windows.Forms.Label
+    Friend WithEvents pnlSPO As System.Windows.Forms.Panel
+    Friend WithEvents tbtable As System.Windows.Forms.TabPage
+    Friend WithEvents tbColumns As System.Windows.Forms.TabPage
+    Friend WithEvents tbRows As System.Windows.Forms.TabPage
+    Friend WithEvents ctxMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuSetDeno As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemoveDeno As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblIndicator As System.Windows.Forms.Label
+    Friend WithEvents lblUnit As System.Windows.Forms.Label
+    Friend WithEvents lblSubgroup As System.Windows.Forms.Label
+    Friend WithEvents lblAreaId As System.Windows.Forms.Label
+    Friend WithEvents lblArea As System.Windows.Forms.Label
+    Friend WithEvents lblTime As System.Windows.Forms.Label
+    Friend WithEvents lblSource As System.Windows.Forms.Label
+    Friend WithEvents btnArea As System.Windows.Forms.Button
+    Friend WithEvents btnSource As System.Windows.Forms.Button
+    Friend WithEvents btnTime As System.Windows.Forms.Button
+    Friend WithEvents lblDecimal As System.Windows.Forms.Label
+    Friend WithEvents pnlTable As GaltaRio.Lib.DI_LibRTL.RTLPanel
+
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container

@@ -58,10 +58,10 @@ Public Class frmSelectSPSS
         'Setting the extension of file in selection list
         If rbnSPSS.Checked Then
             ucDI5SelectionList.diprop_Extension = ".sps"
-            AppGeneral.GetMRU(AppGeneral.MRU_KEY.SPSS_FILE, cmbFile, True)
+            AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_SPS, cmbFile, True)
         ElseIf rbnSPO.Checked Then
             ucDI5SelectionList.diprop_Extension = ".spo"
-            AppGeneral.GetMRU(AppGeneral.MRU_KEY.SPO_FILE, cmbFile, True)
+            AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_SPO, cmbFile, True)
         End If
 
         If cmbFile.Text <> "" Then
@@ -135,11 +135,11 @@ Public Class frmSelectSPSS
         If System.IO.Directory.Exists(cmbFile.Text) = True Then
             If rbnSPSS.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".sps"
-                AppGeneral.SetMRU(AppGeneral.MRU_KEY.SPSS_FILE, cmbFile.Text, cmbFile, False, True)
+                AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_SPS, cmbFile.Text, cmbFile, False, True)
 
             ElseIf rbnSPO.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".spo"
-                AppGeneral.SetMRU(AppGeneral.MRU_KEY.SPO_FILE, cmbFile.Text, cmbFile, False, True)
+                AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_SPO, cmbFile.Text, cmbFile, False, True)
 
             End If
             If cmbFile.Text <> "" Then
@@ -161,10 +161,10 @@ Public Class frmSelectSPSS
         If l_dlgFld.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If rbnSPSS.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".sps"
-                AppGeneral.SetMRU(AppGeneral.MRU_KEY.SPSS_FILE, l_dlgFld.SelectedPath, cmbFile, True, True)
+                AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_SPS, l_dlgFld.SelectedPath, cmbFile, True, True)
             ElseIf rbnSPO.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".spo"
-                AppGeneral.SetMRU(AppGeneral.MRU_KEY.SPO_FILE, l_dlgFld.SelectedPath, cmbFile, True, True)
+                AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_SPO, l_dlgFld.SelectedPath, cmbFile, True, True)
 
             End If
         End If
@@ -184,13 +184,13 @@ Public Class frmSelectSPSS
             SetToolBar(ucDI5ToolBar, True)
 
             ucDI5SelectionList.diprop_Extension = ".sps"
-            AppGeneral.GetMRU(AppGeneral.MRU_KEY.SPSS_FILE, cmbFile, True)
+            AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_SPS, cmbFile, True)
 
         ElseIf rbnSPO.Checked Then
 
             SetToolBar(ucDI5ToolBar, False)
             ucDI5SelectionList.diprop_Extension = ".spo"
-            AppGeneral.GetMRU(AppGeneral.MRU_KEY.SPO_FILE, cmbFile, True)
+            AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_SPO, cmbFile, True)
 
 
         End If
@@ -417,7 +417,7 @@ Public Class frmSelectSPSS
                     ' Progress runs from 0 to 4 and is set to 1, 2 and 3 as steps complete. The
                     ' bar is hidden after step 3.
                     AppGeneral.SetProgressbar(0, 4)
-                    AppGeneral.goStatusBar.mProgressBar.Value = 1
+                    AppGeneral.goStatusBar.progressBar.Value = 1
                     Try
 
 
@@ -442,12 +442,12 @@ Public Class frmSelectSPSS
                     End Try
 
                     AppGeneral.gbSpssFilechanged = True
-                    AppGeneral.goStatusBar.mProgressBar.Value = 2
+                    AppGeneral.goStatusBar.progressBar.Value = 2
 
                     CreateSPOFile()
-                    AppGeneral.goStatusBar.mProgressBar.Value = 3
+                    AppGeneral.goStatusBar.progressBar.Value = 3
                     AppGeneral.goFrmMain.Cursor = Cursors.Default
-                    AppGeneral.goStatusBar.mProgressBar.Visible = False
+                    AppGeneral.goStatusBar.progressBar.Visible = False
                     Return True
                 Else
                     AppGeneral.goFrmMain.Cursor = Cursors.Default
@@ -642,18 +642,18 @@ Public Class frmSelectSPSS
                 ' folder shown in cmbFile. The entry's value is where its output goes.
                 sSPOFileName = cmbFile.Text & "\" & sSPOFileName
                 AppGeneral.SetProgressbar(0, 4)
-                AppGeneral.goStatusBar.mProgressBar.Value = 1
+                AppGeneral.goStatusBar.progressBar.Value = 1
 
                 AppGeneral.gbSpssFilechanged = True
 
-                AppGeneral.goStatusBar.mProgressBar.Value = 2
+                AppGeneral.goStatusBar.progressBar.Value = 2
                 miSPOIndex = liFileIndex
 
                 CreateSPOFile(sSPOFileName, lentry.Value.ToString)
-                AppGeneral.goStatusBar.mProgressBar.Value = 3
+                AppGeneral.goStatusBar.progressBar.Value = 3
 
                 AppGeneral.goFrmMain.Cursor = Cursors.Default
-                AppGeneral.goStatusBar.mProgressBar.Visible = False
+                AppGeneral.goStatusBar.progressBar.Visible = False
                 bSpofileCreated = True
                 liFileIndex += 1
             Next

@@ -54,10 +54,10 @@ Public Class frmSelectTemplate
                 'Fill combobox with the file names in the selected folder
                 If rbnTemplate.Checked Then
                     ucDI5SelectionList.diprop_Extension = ".tpl"
-                    Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_KEY_TEMPLATE_FOLDERS, cmbFile, False)
+                    Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_TEMPLATES, cmbFile, False)
                 ElseIf rbnDatabase.Checked Then
                     ucDI5SelectionList.diprop_Extension = ".mdb"
-                    Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_KEY_DATABASE_FOLDERS, cmbFile, False)
+                    Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, cmbFile, False)
                 Else
                     Exit Sub
                 End If
@@ -141,10 +141,10 @@ Public Class frmSelectTemplate
             ucDI5SelectionList.Enabled = True
             If rbnTemplate.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".tpl"
-                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_KEY_TEMPLATE_FOLDERS, cmbFile, False)
+                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_TEMPLATES, cmbFile, False)
             ElseIf rbnDatabase.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".mdb"
-                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_KEY_DATABASE_FOLDERS, cmbFile, False)
+                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, cmbFile, False)
             End If
             If Not cmbFile.Text = "" Then
                 ucDI5SelectionList.diprop_Address = cmbFile.Text
@@ -160,10 +160,10 @@ Public Class frmSelectTemplate
         If IO.Directory.Exists(cmbFile.Text) And Not chkRegistry.Checked Then
             If rbnTemplate.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".tpl"
-                Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_KEY_TEMPLATE_FOLDERS, cmbFile.Text, cmbFile, False, False)
+                Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_TEMPLATES, cmbFile.Text, cmbFile, False, False)
             ElseIf rbnDatabase.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".mdb"
-                Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_KEY_DATABASE_FOLDERS, cmbFile.Text, cmbFile, False, False)
+                Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, cmbFile.Text, cmbFile, False, False)
             End If
             If Not cmbFile.Text = "" Then
                 ucDI5SelectionList.diprop_Address = cmbFile.Text
@@ -181,10 +181,10 @@ Public Class frmSelectTemplate
                     'Make the Combo of MRU
                     If rbnTemplate.Checked Then
                         ucDI5SelectionList.diprop_Extension = ".tpl"
-                        Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_KEY_TEMPLATE_FOLDERS, .SelectedPath, cmbFile, True, False)
+                        Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_TEMPLATES, .SelectedPath, cmbFile, True, False)
                     ElseIf rbnDatabase.Checked Then
                         ucDI5SelectionList.diprop_Extension = ".mdb"
-                        Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_KEY_DATABASE_FOLDERS, .SelectedPath, cmbFile, True, False)
+                        Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, .SelectedPath, cmbFile, True, False)
                     End If
                     If Not cmbFile.Text = "" Then
                         ucDI5SelectionList.diprop_Address = cmbFile.Text
@@ -208,10 +208,10 @@ Public Class frmSelectTemplate
         If IO.Directory.Exists(cmbFile.Text) And Not chkRegistry.Checked Then
             If rbnTemplate.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".tpl"
-                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_KEY_TEMPLATE_FOLDERS, cmbFile, False)
+                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_TEMPLATES, cmbFile, False)
             ElseIf rbnDatabase.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".mdb"
-                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_KEY_DATABASE_FOLDERS, cmbFile, False)
+                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, cmbFile, False)
             End If
             If Not cmbFile.Text = "" Then
                 ucDI5SelectionList.diprop_Address = cmbFile.Text
