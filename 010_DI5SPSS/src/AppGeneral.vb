@@ -151,10 +151,10 @@ Module AppGeneral
     ''' gsTempSpreadsheetFldr is C:\App\bin\temp\SPSS\.
     ''' </summary>
     Public gsAppPath As String = System.Windows.Forms.Application.StartupPath
-    Public gsTempFldrPath As String = gsAppPath & "\bin\temp\"
-    Public gsDXSFldr As String = gsAppPath & "\bin\SPSS\"
+    Public gsTempFldrPath As String = gsAppPath & "/bin/temp/"
+    Public gsDXSFldr As String = gsAppPath & "/bin/SPSS/"
     Public gbMultipleFiles As Boolean = False
-    Public gsTempSpreadsheetFldr As String = gsTempFldrPath & "SPSS\"
+    Public gsTempSpreadsheetFldr As String = gsTempFldrPath & "SPSS/"
 
     Public Const FILE_DELIMITER As String = "{[~]}"
 
@@ -360,8 +360,8 @@ Module AppGeneral
             ' CreateDirectory also creates missing parents. The second check covers a bin folder
             ' that exists without temp. The SPSS subfolder in gsTempSpreadsheetFldr is not created
             ' here.
-            If Not Directory.Exists(gsAppPath & "\bin") Then
-                Directory.CreateDirectory(gsAppPath & "\bin")
+            If Not Directory.Exists(gsAppPath & "/bin") Then
+                Directory.CreateDirectory(gsAppPath & "/bin")
                 Directory.CreateDirectory(gsTempFldrPath)
             End If
 
@@ -782,23 +782,23 @@ Module AppGeneral
         Dim oFileDalReader As DI5_INIFile.DI5_IniFileReader
 
         ' Without da.xml, gsDAAppPath is blanked and no location is set.
-        If Not (File.Exists(gsDAAppPath & "\" & DA_APP_SYS_FILE)) Then
+        If Not (File.Exists(gsDAAppPath & "/" & DA_APP_SYS_FILE)) Then
             gsDAAppPath = ""
             Exit Sub
 
         End If
-        oFileDalReader = New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "\" & DA_APP_SYS_FILE)
+        oFileDalReader = New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_SYS_FILE)
         With oFileDalReader
             Try
                 ' Template, registry and language folders are relative to gsDAAppPath; the default
                 ' data and spreadsheet folders are used as stored.
-                gsISOFldrpath = gsDAAppPath & "\" & .GetIniValue("locations", "templates")
-                gsCountryISoCode_Filename = gsISOFldrpath & "\" & .GetIniValue("locations", "iso_code_filename")
-                gsRegPath = gsDAAppPath & "\" & .GetIniValue("locations", "registry") & "\" & .GetIniValue("locations", "registry_filename")
+                gsISOFldrpath = gsDAAppPath & "/" & .GetIniValue("locations", "templates")
+                gsCountryISoCode_Filename = gsISOFldrpath & "/" & .GetIniValue("locations", "iso_code_filename")
+                gsRegPath = gsDAAppPath & "/" & .GetIniValue("locations", "registry") & "/" & .GetIniValue("locations", "registry_filename")
                 gsDataFldrpath = .GetIniValue("locations", "def_data_folder")
                 gsSpreadsheetFldrpath = .GetIniValue("locations", "def_spreadsheet_folder")
                 ' Set LanguageFolder
-                LanguageFolder = gsDAAppPath + "\" + .GetIniValue("locations", "language") + "\"
+                LanguageFolder = gsDAAppPath + "/" + .GetIniValue("locations", "language") + "/"
             Catch ex As Exception
                 ShowErrorMessage(ex)
             End Try

@@ -68,7 +68,7 @@ Public Class frmInformation
             End If
             ' The editor works on this copy, but Save writes back to the original path, not to
             ' Temp.rtf.
-            File.Copy(msPath & "\" & msFileName, AppGeneral.gsTempFldrPath & TEMP_FILENAME)
+            File.Copy(msPath & "/" & msFileName, AppGeneral.gsTempFldrPath & TEMP_FILENAME)
             ' Plain text is used here and in Save, so the file round-trips as text despite the
             ' .rtf temp name.
             rtbInfo.LoadFile(AppGeneral.gsTempFldrPath & TEMP_FILENAME, RichTextBoxStreamType.PlainText)
@@ -96,7 +96,7 @@ Public Class frmInformation
     ''' <param name="e">Argument automatically passed by the system</param>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
-            rtbInfo.SaveFile(msPath & "\" & msFileName, RichTextBoxStreamType.PlainText)
+            rtbInfo.SaveFile(msPath & "/" & msFileName, RichTextBoxStreamType.PlainText)
             rtbInfo.Dispose()
             Me.Close()
         Catch ex As Exception

@@ -43,7 +43,7 @@ Public Class frmMain
         aboutFrm.ApplicaitonName = "DX App SPSS"
         aboutFrm.ApplicationPath = AppGeneral.gsAppPath
         aboutFrm.ApplicationVersion = "5.0"
-        aboutFrm.DAXmlFilePath = AppGeneral.gsDAAppPath & "\da.xml"
+        aboutFrm.DAXmlFilePath = AppGeneral.gsDAAppPath & "/da.xml"
         aboutFrm.XmlLanguageFile = AppGeneral.GetLanguageFile
         aboutFrm.ShowDialog()
     End Sub

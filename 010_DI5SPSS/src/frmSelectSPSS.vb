@@ -302,7 +302,7 @@ Public Class frmSelectSPSS
 
         AppGeneral.goFrmMain.Cursor = Cursors.WaitCursor
         lsFileName = ""
-        lsFileName = cmbFile.Text & "\" & msSelectedAVL
+        lsFileName = cmbFile.Text & "/" & msSelectedAVL
 
         'Code added for multiple attachment
         If meSelectedFileType = meFILETYPE.MULTIPLE_SPSS_FILE Then
@@ -310,7 +310,7 @@ Public Class frmSelectSPSS
             lsFileName = ucDI5SelectionList.diprop_GetSelectedItems
         End If
 
-        AppGeneral.gsDXSFldr = cmbFile.Text & "\"
+        AppGeneral.gsDXSFldr = cmbFile.Text & "/"
 
         'For multiple files
         If Split(ucDI5SelectionList.diprop_GetSelectedItems, "{[~]}", -1, CompareMethod.Binary).Length > 1 Then
@@ -328,7 +328,7 @@ Public Class frmSelectSPSS
             Else
                 meSelectedFileType = meFILETYPE.SPO_File
             End If
-            lsFileName = cmbFile.Text & "\" & ucDI5SelectionList.diprop_GetSelectedItems
+            lsFileName = cmbFile.Text & "/" & ucDI5SelectionList.diprop_GetSelectedItems
             AppGeneral.gbMultipleFiles = False
         End If
 
@@ -506,7 +506,7 @@ Public Class frmSelectSPSS
                 End If
 
                 lsMissingFile &= lsFileName
-                WriteMissingValues(cmbFile.Text & "\" & lsFileName)
+                WriteMissingValues(cmbFile.Text & "/" & lsFileName)
 
             End If
 
@@ -549,7 +549,7 @@ Public Class frmSelectSPSS
 
                 msMissingSavFile = ""
                 ''''Looking if SAV file is present in SAV file path or not
-                If ChangeSavPath(cmbFile.Text & "\" & lsFileName) = True Then
+                If ChangeSavPath(cmbFile.Text & "/" & lsFileName) = True Then
                     If lsMissingFile.ToString.Length > 0 Then
                         lsMissingFile &= " , "
                     End If
@@ -558,9 +558,9 @@ Public Class frmSelectSPSS
                     removeFrmHashtable(lsFileName)
 
                     If msMissingSavFile.ToString.Length > 0 Then
-                        WriteMissingValues(cmbFile.Text & "\" & lsFileName & vbTab & " - " & msMissingSavFile)
+                        WriteMissingValues(cmbFile.Text & "/" & lsFileName & vbTab & " - " & msMissingSavFile)
                     Else
-                        WriteMissingValues(cmbFile.Text & "\" & lsFileName)
+                        WriteMissingValues(cmbFile.Text & "/" & lsFileName)
                     End If
 
                 End If
@@ -640,7 +640,7 @@ Public Class frmSelectSPSS
                 AppGeneral.CloseSPSS()
                 ' The source is the .dxs key's base name with the selected extension, in the
                 ' folder shown in cmbFile. The entry's value is where its output goes.
-                sSPOFileName = cmbFile.Text & "\" & sSPOFileName
+                sSPOFileName = cmbFile.Text & "/" & sSPOFileName
                 AppGeneral.SetProgressbar(0, 4)
                 AppGeneral.goStatusBar.progressBar.Value = 1
 
@@ -1059,8 +1059,8 @@ Public Class frmSelectSPSS
             If (System.IO.File.Exists(sline)) Then
                 sOriginalLine = "get file ='" & System.IO.Path.GetFullPath(sline).ToString & "'."
                 bfileExist = True
-            ElseIf System.IO.File.Exists(AppGeneral.gsSPS_Filepath & "\" & sline) Then
-                oSw.WriteLine("get file ='" & AppGeneral.gsSPS_Filepath & "\" & sline & "'.")
+            ElseIf System.IO.File.Exists(AppGeneral.gsSPS_Filepath & "/" & sline) Then
+                oSw.WriteLine("get file ='" & AppGeneral.gsSPS_Filepath & "/" & sline & "'.")
                 bfileExist = False
             Else
                 ChangeGETFileStatement(oSw, bInvalidFile, sline)
@@ -1104,7 +1104,7 @@ Public Class frmSelectSPSS
             bGetStatement = False
 
 
-            sTempSPSSFile = AppGeneral.gsTempFldrPath & "\" & System.IO.Path.GetFileName(sOriginalFile)
+            sTempSPSSFile = AppGeneral.gsTempFldrPath & "/" & System.IO.Path.GetFileName(sOriginalFile)
             Try
                 If System.IO.File.Exists(sTempSPSSFile) Then
                     System.IO.File.Delete(sTempSPSSFile)
@@ -1169,9 +1169,9 @@ Public Class frmSelectSPSS
                                 lsLine = lsLine.Replace("include file=", "")
                             End If
 
-                            If System.IO.File.Exists(cmbFile.Text & "\" & System.IO.Path.GetFileName(lsLine).TrimStart) Then
-                                sOriginalLine = cmbFile.Text & "\" & System.IO.Path.GetFileName(lsLine).TrimStart
-                                loSw.WriteLine("include file ='" & cmbFile.Text & "\" & System.IO.Path.GetFileName(lsLine).TrimStart & "'.")
+                            If System.IO.File.Exists(cmbFile.Text & "/" & System.IO.Path.GetFileName(lsLine).TrimStart) Then
+                                sOriginalLine = cmbFile.Text & "/" & System.IO.Path.GetFileName(lsLine).TrimStart
+                                loSw.WriteLine("include file ='" & cmbFile.Text & "/" & System.IO.Path.GetFileName(lsLine).TrimStart & "'.")
                             Else
                                 loSw.WriteLine(sOriginalLine)
                             End If

@@ -274,7 +274,7 @@ Public Class frmSelectTemplate
             AppGeneral.gbMainDBChanged = True
             AppGeneral.gsMainDatabaseFile = ""
             Return False
-        ElseIf Not AppGeneral.gsMainDatabaseFile = cmbFile.Text & "\" & ucDI5SelectionList.diprop_GetSelectedItems Then
+        ElseIf Not AppGeneral.gsMainDatabaseFile = cmbFile.Text & "/" & ucDI5SelectionList.diprop_GetSelectedItems Then
             AppGeneral.gbMainDBChanged = True
 
             If mbUseReg Then
@@ -283,7 +283,7 @@ Public Class frmSelectTemplate
                 'If no database (data or template) file is 
                 'selected, user should be able to Goto to next form
                 If Not mbUseReg Or "" <> ucDI5SelectionList.diprop_GetSelectedItems Then
-                    AppGeneral.gsMainDatabaseFile = cmbFile.Text & "\" & ucDI5SelectionList.diprop_GetSelectedItems
+                    AppGeneral.gsMainDatabaseFile = cmbFile.Text & "/" & ucDI5SelectionList.diprop_GetSelectedItems
                     Return True
                 Else
                     If bShowMsg Then AppGeneral.ShowMsg(AppGeneral.geMessageStrings.ENTER_FILENAME, CType(1, DI5_MessageBox.frmMessage.Msg_IconType), CType(1, DI5_MessageBox.frmMessage.Msg_ButtonType), True, Nothing)
