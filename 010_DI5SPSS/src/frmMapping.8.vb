@@ -66,7 +66,30 @@ Partial Public Class frmMapping
     End Sub
 
     Private Sub ucDI5NavigationBar_DINav_Finish_Clicked() Handles ucDI5NavigationBar.DINav_Finish_Clicked
-        GenerateDES()
+        If gbMultipleFiles Then
+            GenerateMultipleDES()
+        Else
+            GenerateDES()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Several input files: each one's output (the temp .spo made in step 1) is read, its .dxs
+    ''' applied with the shared defaults, and its workbook written as Data_&lt;name&gt;.xls; one
+    ''' log lists what stayed unmapped, and is opened at the end.
+    ''' </summary>
+    Private Sub GenerateMultipleDES()
+        WriteLogFileHeader()
+        For Each oEntry As DictionaryEntry In ghtDXSFileNames
+            goSpssOutputDoc = goSpssApp.OpenOutputDoc(oEntry.Value.ToString)
+            ReloadControlsAndFillValues()
+            WriteDXSFileNameInLog(oEntry.Key.ToString)
+            ImportDXS(oEntry.Key.ToString, True)
+            GenerateDES("Data_" & Path.GetFileNameWithoutExtension(oEntry.Key.ToString) & ".xls", True, False)
+        Next
+        WriteClosingTags()
+        showLogFile()
+        ClearObjects(False)
     End Sub
 
     Private Sub ucDI5NavigationBar_DINav_FormSelection_Changed(ByVal sFormName As String) Handles ucDI5NavigationBar.DINav_FormSelection_Changed
@@ -264,6 +287,7 @@ Partial Public Class frmMapping
                 oXmlReader.XmlResolver = Nothing
                 dts.ReadXml(oXmlReader, XmlReadMode.ReadSchema)
             End Using
+            If bForMultipleFiles Then UpdateDXMS_DefVals(dts, sFilename)
             For i As Integer = 0 To mdtbDT.Rows.Count - 1
                 If dts.Tables.Contains(ORGCOL_TBL_NAME & i) Then
                     If bForMultipleFiles Then WriteTableInfo(mdtbTableCaption(i).Rows(0)(0).ToString)
