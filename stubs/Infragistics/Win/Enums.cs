@@ -10,7 +10,7 @@ namespace Infragistics.Win
     public enum VAlign { Default, Top, Middle, Bottom }
     public enum TextTrimming { Default, None, Character, Word, EllipsisCharacter, EllipsisWord, EllipsisPath }
     public enum ValueListDisplayStyle { Default, DisplayText, DataValue, Picture, DisplayTextAndPicture, DataValueAndPicture }
-    public enum UIElementButtonStyle { Default, Button, Button3D, VB6CommandButton, FlatBorderless, Flat, OfficeXPToolbarButton, WindowsXPCommandButton, WindowsVistaButton, Borderless }
+    public enum UIElementButtonStyle { Default, Button, Button3D, FlatBorderless, Flat, OfficeXPToolbarButton, WindowsXPCommandButton, WindowsVistaButton, Borderless, VB6CommandButton }
     [System.Flags]
     public enum SpecialKeys { None = 0, Shift = 1, Ctrl = 2, Alt = 4, ShiftCtrl = 3, ShiftAlt = 5, AltCtrl = 6, All = 7 }
 }
