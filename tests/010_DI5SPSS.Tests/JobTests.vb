@@ -3,7 +3,8 @@ Imports NPOI.HSSF.UserModel
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 <Assembly: TestCaseOrderer("DI5_SPSS.Tests.FinishLast", "010_DI5SPSS.Tests")>
 
-''' <summary>One test per job of the tool, each through its own forms and handlers.</summary>
+''' <summary>One test per job of the tool, each through its own forms and handlers (one collection with RuleTests, so that Finish runs last of all).</summary>
+<Collection("DI5SPSS")>
 Public Class JobTests
 
     Private Shared Function SelectIn(ByVal oCombo As ComboBox, ByVal sDir As String) As String
