@@ -48,9 +48,11 @@ Partial Public Class frmMapping
 #Region "Navigation"
 
     Private Sub frmMapping_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        ' The output is read again only when the syntax/output file or the database changed.
-        If IsNothing(mdtbDT) OrElse msSPSSFilename <> gsSPS_Filename OrElse msDBFilename <> gsMainDatabaseFile Then
+        ' The output is read again only after step 1 ran SPSS again or the database changed, so
+        ' the mappings survive the activations that follow each dialog.
+        If IsNothing(mdtbDT) OrElse gbSpssFilechanged OrElse msDBFilename <> gsMainDatabaseFile Then
             ReloadControlsAndFillValues()
+            gbSpssFilechanged = False
         End If
         ApplyUserPreferences()
         LoadToolBarButtons(tab.SelectedTab Is tbSPO)
