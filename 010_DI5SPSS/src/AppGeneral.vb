@@ -88,6 +88,7 @@ Module AppGeneral
         LOCATION = 7
         AGE = 8
         OTHERS = 9
+        SYSTEM = 10
     End Enum
     ''' <summary>
     ''' Types of messages which can be used in message box withen the application. 
@@ -150,10 +151,10 @@ Module AppGeneral
     ''' gsTempSpreadsheetFldr is C:\App\bin\temp\SPSS\.
     ''' </summary>
     Public gsAppPath As String = System.Windows.Forms.Application.StartupPath
-    Public gsTempFldrPath As String = gsAppPath & "\bin\temp\"
-    Public gsDXSFldr As String = gsAppPath & "\bin\SPSS\"
+    Public gsTempFldrPath As String = gsAppPath & "/bin/temp/"
+    Public gsDXSFldr As String = gsAppPath & "/bin/SPSS/"
     Public gbMultipleFiles As Boolean = False
-    Public gsTempSpreadsheetFldr As String = gsTempFldrPath & "SPSS\"
+    Public gsTempSpreadsheetFldr As String = gsTempFldrPath & "SPSS/"
 
     Public Const FILE_DELIMITER As String = "{[~]}"
 
@@ -359,8 +360,8 @@ Module AppGeneral
             ' CreateDirectory also creates missing parents. The second check covers a bin folder
             ' that exists without temp. The SPSS subfolder in gsTempSpreadsheetFldr is not created
             ' here.
-            If Not Directory.Exists(gsAppPath & "\bin") Then
-                Directory.CreateDirectory(gsAppPath & "\bin")
+            If Not Directory.Exists(gsAppPath & "/bin") Then
+                Directory.CreateDirectory(gsAppPath & "/bin")
                 Directory.CreateDirectory(gsTempFldrPath)
             End If
 
@@ -781,23 +782,23 @@ Module AppGeneral
         Dim oFileDalReader As DI5_INIFile.DI5_IniFileReader
 
         ' Without da.xml, gsDAAppPath is blanked and no location is set.
-        If Not (File.Exists(gsDAAppPath & "\" & DA_APP_SYS_FILE)) Then
+        If Not (File.Exists(gsDAAppPath & "/" & DA_APP_SYS_FILE)) Then
             gsDAAppPath = ""
             Exit Sub
 
         End If
-        oFileDalReader = New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "\" & DA_APP_SYS_FILE)
+        oFileDalReader = New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_SYS_FILE)
         With oFileDalReader
             Try
                 ' Template, registry and language folders are relative to gsDAAppPath; the default
                 ' data and spreadsheet folders are used as stored.
-                gsISOFldrpath = gsDAAppPath & "\" & .GetIniValue("locations", "templates")
-                gsCountryISoCode_Filename = gsISOFldrpath & "\" & .GetIniValue("locations", "iso_code_filename")
-                gsRegPath = gsDAAppPath & "\" & .GetIniValue("locations", "registry") & "\" & .GetIniValue("locations", "registry_filename")
+                gsISOFldrpath = gsDAAppPath & "/" & .GetIniValue("locations", "templates")
+                gsCountryISoCode_Filename = gsISOFldrpath & "/" & .GetIniValue("locations", "iso_code_filename")
+                gsRegPath = gsDAAppPath & "/" & .GetIniValue("locations", "registry") & "/" & .GetIniValue("locations", "registry_filename")
                 gsDataFldrpath = .GetIniValue("locations", "def_data_folder")
                 gsSpreadsheetFldrpath = .GetIniValue("locations", "def_spreadsheet_folder")
                 ' Set LanguageFolder
-                LanguageFolder = gsDAAppPath + "\" + .GetIniValue("locations", "language") + "\"
+                LanguageFolder = gsDAAppPath + "/" + .GetIniValue("locations", "language") + "/"
             Catch ex As Exception
                 ShowErrorMessage(ex)
             End Try
@@ -933,20 +934,20 @@ Module AppGeneral
 
     Public Sub SetSelectionList(ByRef oXML As XmlDocument, ByVal oUC_DI5SelectionList As DI5_SelectionList.DI5_SelectionList)
         With oUC_DI5SelectionList
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "Available"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "Selected"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "Files"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oXML, "Remove all"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oXML, "Remove highlighted"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oXML, "Select all"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oXML, "Select highlighted"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "Available"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "Selected"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "Files"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oXML, "Remove all"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oXML, "Remove highlighted"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oXML, "Select all"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oXML, "Select highlighted"))
 
             .SetListsLayout()
         End With
     End Sub
 
     Public Sub SetProgressbar(ByVal iMinVal As Integer, ByVal iMaxVal As Integer)
-        With goStatusBar.mProgressBar
+        With goStatusBar.progressBar
             .Visible = True
             .Minimum = iMinVal
             .Maximum = iMaxVal

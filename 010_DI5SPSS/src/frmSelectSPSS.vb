@@ -58,10 +58,10 @@ Public Class frmSelectSPSS
         'Setting the extension of file in selection list
         If rbnSPSS.Checked Then
             ucDI5SelectionList.diprop_Extension = ".sps"
-            AppGeneral.GetMRU(AppGeneral.MRU_KEY.SPSS_FILE, cmbFile, True)
+            AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_SPS, cmbFile, True)
         ElseIf rbnSPO.Checked Then
             ucDI5SelectionList.diprop_Extension = ".spo"
-            AppGeneral.GetMRU(AppGeneral.MRU_KEY.SPO_FILE, cmbFile, True)
+            AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_SPO, cmbFile, True)
         End If
 
         If cmbFile.Text <> "" Then
@@ -135,11 +135,11 @@ Public Class frmSelectSPSS
         If System.IO.Directory.Exists(cmbFile.Text) = True Then
             If rbnSPSS.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".sps"
-                AppGeneral.SetMRU(AppGeneral.MRU_KEY.SPSS_FILE, cmbFile.Text, cmbFile, False, True)
+                AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_SPS, cmbFile.Text, cmbFile, False, True)
 
             ElseIf rbnSPO.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".spo"
-                AppGeneral.SetMRU(AppGeneral.MRU_KEY.SPO_FILE, cmbFile.Text, cmbFile, False, True)
+                AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_SPO, cmbFile.Text, cmbFile, False, True)
 
             End If
             If cmbFile.Text <> "" Then
@@ -161,10 +161,10 @@ Public Class frmSelectSPSS
         If l_dlgFld.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If rbnSPSS.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".sps"
-                AppGeneral.SetMRU(AppGeneral.MRU_KEY.SPSS_FILE, l_dlgFld.SelectedPath, cmbFile, True, True)
+                AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_SPS, l_dlgFld.SelectedPath, cmbFile, True, True)
             ElseIf rbnSPO.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".spo"
-                AppGeneral.SetMRU(AppGeneral.MRU_KEY.SPO_FILE, l_dlgFld.SelectedPath, cmbFile, True, True)
+                AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_SPO, l_dlgFld.SelectedPath, cmbFile, True, True)
 
             End If
         End If
@@ -184,13 +184,13 @@ Public Class frmSelectSPSS
             SetToolBar(ucDI5ToolBar, True)
 
             ucDI5SelectionList.diprop_Extension = ".sps"
-            AppGeneral.GetMRU(AppGeneral.MRU_KEY.SPSS_FILE, cmbFile, True)
+            AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_SPS, cmbFile, True)
 
         ElseIf rbnSPO.Checked Then
 
             SetToolBar(ucDI5ToolBar, False)
             ucDI5SelectionList.diprop_Extension = ".spo"
-            AppGeneral.GetMRU(AppGeneral.MRU_KEY.SPO_FILE, cmbFile, True)
+            AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_SPO, cmbFile, True)
 
 
         End If
@@ -302,7 +302,7 @@ Public Class frmSelectSPSS
 
         AppGeneral.goFrmMain.Cursor = Cursors.WaitCursor
         lsFileName = ""
-        lsFileName = cmbFile.Text & "\" & msSelectedAVL
+        lsFileName = cmbFile.Text & "/" & msSelectedAVL
 
         'Code added for multiple attachment
         If meSelectedFileType = meFILETYPE.MULTIPLE_SPSS_FILE Then
@@ -310,7 +310,7 @@ Public Class frmSelectSPSS
             lsFileName = ucDI5SelectionList.diprop_GetSelectedItems
         End If
 
-        AppGeneral.gsDXSFldr = cmbFile.Text & "\"
+        AppGeneral.gsDXSFldr = cmbFile.Text & "/"
 
         'For multiple files
         If Split(ucDI5SelectionList.diprop_GetSelectedItems, "{[~]}", -1, CompareMethod.Binary).Length > 1 Then
@@ -328,7 +328,7 @@ Public Class frmSelectSPSS
             Else
                 meSelectedFileType = meFILETYPE.SPO_File
             End If
-            lsFileName = cmbFile.Text & "\" & ucDI5SelectionList.diprop_GetSelectedItems
+            lsFileName = cmbFile.Text & "/" & ucDI5SelectionList.diprop_GetSelectedItems
             AppGeneral.gbMultipleFiles = False
         End If
 
@@ -417,7 +417,7 @@ Public Class frmSelectSPSS
                     ' Progress runs from 0 to 4 and is set to 1, 2 and 3 as steps complete. The
                     ' bar is hidden after step 3.
                     AppGeneral.SetProgressbar(0, 4)
-                    AppGeneral.goStatusBar.mProgressBar.Value = 1
+                    AppGeneral.goStatusBar.progressBar.Value = 1
                     Try
 
 
@@ -442,12 +442,12 @@ Public Class frmSelectSPSS
                     End Try
 
                     AppGeneral.gbSpssFilechanged = True
-                    AppGeneral.goStatusBar.mProgressBar.Value = 2
+                    AppGeneral.goStatusBar.progressBar.Value = 2
 
                     CreateSPOFile()
-                    AppGeneral.goStatusBar.mProgressBar.Value = 3
+                    AppGeneral.goStatusBar.progressBar.Value = 3
                     AppGeneral.goFrmMain.Cursor = Cursors.Default
-                    AppGeneral.goStatusBar.mProgressBar.Visible = False
+                    AppGeneral.goStatusBar.progressBar.Visible = False
                     Return True
                 Else
                     AppGeneral.goFrmMain.Cursor = Cursors.Default
@@ -506,7 +506,7 @@ Public Class frmSelectSPSS
                 End If
 
                 lsMissingFile &= lsFileName
-                WriteMissingValues(cmbFile.Text & "\" & lsFileName)
+                WriteMissingValues(cmbFile.Text & "/" & lsFileName)
 
             End If
 
@@ -549,7 +549,7 @@ Public Class frmSelectSPSS
 
                 msMissingSavFile = ""
                 ''''Looking if SAV file is present in SAV file path or not
-                If ChangeSavPath(cmbFile.Text & "\" & lsFileName) = True Then
+                If ChangeSavPath(cmbFile.Text & "/" & lsFileName) = True Then
                     If lsMissingFile.ToString.Length > 0 Then
                         lsMissingFile &= " , "
                     End If
@@ -558,9 +558,9 @@ Public Class frmSelectSPSS
                     removeFrmHashtable(lsFileName)
 
                     If msMissingSavFile.ToString.Length > 0 Then
-                        WriteMissingValues(cmbFile.Text & "\" & lsFileName & vbTab & " - " & msMissingSavFile)
+                        WriteMissingValues(cmbFile.Text & "/" & lsFileName & vbTab & " - " & msMissingSavFile)
                     Else
-                        WriteMissingValues(cmbFile.Text & "\" & lsFileName)
+                        WriteMissingValues(cmbFile.Text & "/" & lsFileName)
                     End If
 
                 End If
@@ -640,20 +640,20 @@ Public Class frmSelectSPSS
                 AppGeneral.CloseSPSS()
                 ' The source is the .dxs key's base name with the selected extension, in the
                 ' folder shown in cmbFile. The entry's value is where its output goes.
-                sSPOFileName = cmbFile.Text & "\" & sSPOFileName
+                sSPOFileName = cmbFile.Text & "/" & sSPOFileName
                 AppGeneral.SetProgressbar(0, 4)
-                AppGeneral.goStatusBar.mProgressBar.Value = 1
+                AppGeneral.goStatusBar.progressBar.Value = 1
 
                 AppGeneral.gbSpssFilechanged = True
 
-                AppGeneral.goStatusBar.mProgressBar.Value = 2
+                AppGeneral.goStatusBar.progressBar.Value = 2
                 miSPOIndex = liFileIndex
 
                 CreateSPOFile(sSPOFileName, lentry.Value.ToString)
-                AppGeneral.goStatusBar.mProgressBar.Value = 3
+                AppGeneral.goStatusBar.progressBar.Value = 3
 
                 AppGeneral.goFrmMain.Cursor = Cursors.Default
-                AppGeneral.goStatusBar.mProgressBar.Visible = False
+                AppGeneral.goStatusBar.progressBar.Visible = False
                 bSpofileCreated = True
                 liFileIndex += 1
             Next
@@ -1059,8 +1059,8 @@ Public Class frmSelectSPSS
             If (System.IO.File.Exists(sline)) Then
                 sOriginalLine = "get file ='" & System.IO.Path.GetFullPath(sline).ToString & "'."
                 bfileExist = True
-            ElseIf System.IO.File.Exists(AppGeneral.gsSPS_Filepath & "\" & sline) Then
-                oSw.WriteLine("get file ='" & AppGeneral.gsSPS_Filepath & "\" & sline & "'.")
+            ElseIf System.IO.File.Exists(AppGeneral.gsSPS_Filepath & "/" & sline) Then
+                oSw.WriteLine("get file ='" & AppGeneral.gsSPS_Filepath & "/" & sline & "'.")
                 bfileExist = False
             Else
                 ChangeGETFileStatement(oSw, bInvalidFile, sline)
@@ -1104,7 +1104,7 @@ Public Class frmSelectSPSS
             bGetStatement = False
 
 
-            sTempSPSSFile = AppGeneral.gsTempFldrPath & "\" & System.IO.Path.GetFileName(sOriginalFile)
+            sTempSPSSFile = AppGeneral.gsTempFldrPath & "/" & System.IO.Path.GetFileName(sOriginalFile)
             Try
                 If System.IO.File.Exists(sTempSPSSFile) Then
                     System.IO.File.Delete(sTempSPSSFile)
@@ -1169,9 +1169,9 @@ Public Class frmSelectSPSS
                                 lsLine = lsLine.Replace("include file=", "")
                             End If
 
-                            If System.IO.File.Exists(cmbFile.Text & "\" & System.IO.Path.GetFileName(lsLine).TrimStart) Then
-                                sOriginalLine = cmbFile.Text & "\" & System.IO.Path.GetFileName(lsLine).TrimStart
-                                loSw.WriteLine("include file ='" & cmbFile.Text & "\" & System.IO.Path.GetFileName(lsLine).TrimStart & "'.")
+                            If System.IO.File.Exists(cmbFile.Text & "/" & System.IO.Path.GetFileName(lsLine).TrimStart) Then
+                                sOriginalLine = cmbFile.Text & "/" & System.IO.Path.GetFileName(lsLine).TrimStart
+                                loSw.WriteLine("include file ='" & cmbFile.Text & "/" & System.IO.Path.GetFileName(lsLine).TrimStart & "'.")
                             Else
                                 loSw.WriteLine(sOriginalLine)
                             End If
