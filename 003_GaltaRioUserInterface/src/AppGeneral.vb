@@ -1863,7 +1863,7 @@ Module AppGeneral
     Public gfrmMain As frmMain
     Public gfrmDTImport As frmDT_Import
     Public gfrmDELookin As frmDE_LookIn
-    Public gfrmDEFootnote As frmDE_Footnotes
+    Public gfrmDEFootnote As Object
     Public gfrmSort As frmSort
 
     Public gsFldrTemp As String
@@ -2328,15 +2328,31 @@ Module AppGeneral
         gsCurrentApp = sAppName
         oForm = IsFormLoaded(sFrmName)
         If oForm Is Nothing Then
-            Dim oType As Type = GetType(AppGeneral).Assembly.GetType("GaltaRio.UserInterface." & sFrmName, False, True)
-            If oType Is Nothing Then Exit Sub
-            oForm = CType(Activator.CreateInstance(oType), Form)
+            oForm = NewAppForm(sFrmName)
+            If oForm Is Nothing Then Exit Sub
             AddThisChildForm(oForm, False)
         End If
         HideAppForms(sAppName, oForm)
         SetCurrentFormForThisApp(sAppName, oForm.Name)
         oForm.Show()
         oForm.BringToFront()
+    End Sub
+
+    ''' <summary>
+    ''' A new form of the program by its class name (any case), as the module steps name them;
+    ''' Nothing when no such form is in the build.
+    ''' </summary>
+    Public Function NewAppForm(ByVal sFrmName As String) As Form
+        Dim oType As Type = GetType(AppGeneral).Assembly.GetType("GaltaRio.UserInterface." & sFrmName, False, True)
+        If oType Is Nothing Then Return Nothing
+        Return CType(Activator.CreateInstance(oType), Form)
+    End Function
+
+    ''' <summary>Gives a command button of a form the colours of the toolbar buttons.</summary>
+    Public Sub SetThisToolBarButton(ByVal oButton As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton)
+        oButton.BackColor1 = DE_Module.goGradColor_TLB_1
+        oButton.BackColor2 = DE_Module.goGradColor_TLB_2
+        oButton.BorderHover = True
     End Sub
 
     ''' <summary>Shows a loaded form by name (switching tabs), hiding the other modules' forms.</summary>

@@ -42,9 +42,9 @@ Partial Public Class frmMain
         AddNewTabFor(sAppName)
         Select Case sAppName
             Case "DE"
-                oChildFrm = New frmDE_Select()
+                oChildFrm = AppGeneral.NewAppForm("frmDE_Select")
             Case "DT"
-                oChildFrm = New frmDT_Indicator()
+                oChildFrm = AppGeneral.NewAppForm("frmDT_Indicator")
             Case "DL"
                 oChildFrm = New frmDL_TranslateOption()
             Case "DSR"
@@ -54,7 +54,7 @@ Partial Public Class frmMain
             Case "DU"
                 oChildFrm = New frmDE_UM_Select
             Case "DC"
-                oChildFrm = New frmDC_ProductInfo
+                oChildFrm = AppGeneral.NewAppForm("frmDC_ProductInfo")
             Case "MAP"
                 oChildFrm = New frmMap_Select
             Case "MDO"
@@ -64,7 +64,7 @@ Partial Public Class frmMain
             Case "REG"
                 ' The registry module opens a different form depending on gbSDMX.
                 If gbSDMX Then
-                    oChildFrm = New frmSDMXRegistryMaster
+                    oChildFrm = AppGeneral.NewAppForm("frmSDMXRegistryMaster")
                 Else
                     oChildFrm = New frmDT_UpdateRegistry
                 End If
@@ -527,21 +527,21 @@ Partial Public Class frmMain
             ' enabled there but missing here would silently do nothing.
             Select Case gfrmMain.ActiveMdiChild.Name.ToUpper
                 Case "FRMDT_INDICATOR"
-                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_Indicator).UltraGridInd)
+                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).UltraGridInd)
                 Case "FRMDT_UNIT"
-                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_Unit).UltraGridUnit)
+                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).UltraGridUnit)
                 Case "FRMDT_SG_SEX"
-                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_SG_Sex).UltraGridSex)
+                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).UltraGridSex)
                 Case "FRMDT_SG_OTHERS"
-                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_SG_Others).UltraGridOthers)
+                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).UltraGridOthers)
                 Case "FRMDT_AREANAMES"
-                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_AreaNames).trvAreas)
+                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).trvAreas)
                 Case "FRMDT_INDCLASSIFICATIONS"
-                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_IndClassifications).trvClassification)
+                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).trvClassification)
                 Case "FRMDT_SG_LOCATION"
-                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_SG_Location).UltraGridLoc)
+                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).UltraGridLoc)
                 Case "FRMDL_TRANSLATELANGUAGE"
-                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDL_TranslateLanguage).moDL_UltraGrid)
+                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).moDL_UltraGrid)
                 Case Else
                     ' This exit also skips the options step below, so an unlisted form never opens
                     ' the language dialog.

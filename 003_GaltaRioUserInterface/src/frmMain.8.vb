@@ -56,7 +56,7 @@ Partial Public Class frmMain
 		Select Case oFormName
 			
 			Case "FRMDT_INDICATOR"
-				Dim lfrmIndicator As frmDT_Indicator
+				Dim lfrmIndicator As Object
 				lfrmIndicator = gfrmMain.ActiveMdiChild
 				oObject = lfrmIndicator.UltraGridInd
 				showFindAndReplace(oObject)
@@ -65,43 +65,43 @@ Partial Public Class frmMain
 				lfrmIndicator.UltraGridInd = oObject
 				
 			Case "FRMDT_UNIT"
-				Dim lfrmUnit As frmDT_Unit
+				Dim lfrmUnit As Object
 				lfrmUnit = gfrmMain.ActiveMdiChild
 				oObject = lfrmUnit.UltraGridUnit
 				showFindAndReplace(oObject)
 				lfrmUnit.UltraGridUnit = oObject
 				
 			Case "FRMDT_SG_SEX"
-				Dim lfrmSex As frmDT_SG_Sex
+				Dim lfrmSex As Object
 				lfrmSex = gfrmMain.ActiveMdiChild
 				oObject = lfrmSex.UltraGridSex
 				showFindAndReplace(oObject)
 				lfrmSex.UltraGridSex = oObject
 
 			Case "FRMDT_SG_OTHERS"
-				Dim lfrmOthers As frmDT_SG_Others
+				Dim lfrmOthers As Object
 				lfrmOthers = gfrmMain.ActiveMdiChild
 				oObject = lfrmOthers.UltraGridOthers
 				showFindAndReplace(oObject)
 				lfrmOthers.UltraGridOthers = oObject
 				
 			Case "FRMDT_SG_LOCATION"
-				Dim lfrmLocation As frmDT_SG_Location
+				Dim lfrmLocation As Object
 				lfrmLocation = gfrmMain.ActiveMdiChild
 				oObject = lfrmLocation.UltraGridLoc
 				showFindAndReplace(oObject)
 				lfrmLocation.UltraGridLoc = oObject
 				
 			Case "FRMDL_TRANSLATELANGUAGE"
-				Dim lfrmTrans As frmDL_TranslateLanguage
+				Dim lfrmTrans As Object
 				lfrmTrans = gfrmMain.ActiveMdiChild
 				oObject = lfrmTrans.moDL_UltraGrid
 				showFindAndReplace(oObject)
 				lfrmTrans.moDL_UltraGrid = oObject
 				
 			Case "FRMMAP_AREA"
-				Dim lfrmMapArea As frmMap_Area
-				lfrmMapArea = CType(gfrmMain.ActiveMdiChild, frmMap_Area)
+				Dim lfrmMapArea As Object
+				lfrmMapArea = CObj(gfrmMain.ActiveMdiChild)
 				If lfrmMapArea.ActiveControl Is Nothing Then
 					lfrmMapArea.MenuItem1.PerformClick()
 				End If

@@ -29,6 +29,8 @@ namespace Microsoft.Office.Interop.Excel
             WindowState = XlWindowState.xlNormal;
         }
 
+        /// <summary>Saves every open workbook that has a file name.</summary>
+        public void Save() { foreach (Workbook oBook in _workbooks) oBook.Save(); }
         public Workbooks Workbooks { get { return _workbooks; } }
         public Workbook ActiveWorkbook { get { return _activeWorkbook; } }
         public object ActiveSheet { get { return _activeWorkbook == null ? null : _activeWorkbook.ActiveSheet; } }

@@ -2,7 +2,7 @@
 namespace Infragistics.Win.UltraWinGrid
 {
     public enum Activation { AllowEdit, ActivateOnly, NoEdit, Disabled }
-    public enum AllowAddNew { Default, No, Yes, TemplateOnBottom, TemplateOnTop, TemplateOnTopWithTabRepeat, FixedAddRowOnTop, FixedAddRowOnBottom }
+    public enum AllowAddNew { Default, No, Yes, TemplateOnBottom, TemplateOnTop, TemplateOnTopWithTabRepeat, FixedAddRowOnTop, FixedAddRowOnBottom, FixedAddRowWithButtons }
     public enum AllowColMoving { Default, NotAllowed, WithinBand, WithinGroup }
     public enum AllowColSizing { Default, None, Free, Synchronized }
     public enum AllowColSwapping { Default, NotAllowed, WithinBand, WithinGroup }

@@ -102,6 +102,7 @@ namespace Infragistics.Win.UltraWinGrid
         // ---- events ----
         public event InitializeLayoutEventHandler InitializeLayout;
         public event InitializeRowEventHandler InitializeRow;
+        public event System.ComponentModel.CancelEventHandler SelectionDrag;
         public event CancelableRowEventHandler BeforeRowUpdate;
         public event RowEventHandler AfterRowUpdate;
         public event RowEventHandler AfterRowInsert;
