@@ -277,7 +277,7 @@ Partial Public Class frmMain
 
         Dim sFileName As String
 
-        sFileName = GetFileName(gsFldrContent + "Help\", "help_file_name", "help_file_ext")
+        sFileName = GetFileName(gsFldrContent + "Help/", "help_file_name", "help_file_ext")
 
         If sFileName.Length > 0 Then
 

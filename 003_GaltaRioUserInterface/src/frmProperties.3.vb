@@ -150,7 +150,7 @@ Partial Public Class frmProperties
             font = New System.Drawing.Font(cmbFontName.Text, CSng(cmbFontSize1.Value), CType(cmbFontStyle.SelectedValue, System.Drawing.FontStyle))
         Catch ex As Exception
             cmbFontName.Text = AppGeneral.gsAppFontName
-            cmbFontStyle.SelectedValue = AppGeneral.giAppFontStyle
+            cmbFontStyle.SelectedValue = CInt(AppGeneral.giAppFontStyle).ToString
             cmbFontSize1.Value = AppGeneral.giAppFontSize
             AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
@@ -489,7 +489,7 @@ Partial Public Class frmProperties
         cmbLanguages.Text = AppGeneral.gsAppLng
         cmbFontName.Text = AppGeneral.gsAppFontName
         cmbFontSize1.Text = CStr(AppGeneral.giAppFontSize)
-        cmbFontStyle.SelectedValue = AppGeneral.giAppFontStyle
+        cmbFontStyle.SelectedValue = CInt(AppGeneral.giAppFontStyle).ToString
 
         Dim arrTrees() As String
 

@@ -1,0 +1,111 @@
+''' <summary>
+''' The Data Admin as subMain.Main starts it, in a folder of its own: the shipped pref.xml, da.xml
+''' and language file, then LoadSystemFile, LoadPrefrences, the queries object, the step arrays,
+''' the global forms and the main window. The part's modules are Friend, so they are reached by
+''' name.
+''' </summary>
+Public Class DataAdmin
+    Implements IDisposable
+
+    Public Shared ReadOnly Asm As Assembly = GetType(GaltaRio.UserInterface.frmMain).Assembly
+    Private Const ALL As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
+
+    Public ReadOnly AppDir As String
+    Public ReadOnly Main As GaltaRio.UserInterface.frmMain
+
+    Public Sub New()
+        AppDir = Path.Combine(Path.GetTempPath(), "da003_" & Guid.NewGuid().ToString("N"))
+        Dim sData As String = FindData()
+        Directory.CreateDirectory(AppDir & "/Language")
+        File.Copy(sData & "/pref.xml", AppDir & "/pref.xml")
+        File.Copy(sData & "/da.xml", AppDir & "/da.xml")
+        File.Copy(sData & "/Language/DI_English [en].xml", AppDir & "/Language/DI_English [en].xml")
+        Directory.CreateDirectory(AppDir & "/Images")
+        For Each sImage As String In Directory.GetFiles(sData & "/Images")
+            File.Copy(sImage, AppDir & "/Images/" & Path.GetFileName(sImage))
+        Next
+        Directory.CreateDirectory(AppDir & "/DataExchange")
+        File.WriteAllText(AppDir & "/DataExchange/Tool.exe", "")
+
+        SetG("gsAppPath", AppDir)
+        SetG("gsFldrLanguages", AppDir & "/Language/")
+        Run("AppGeneral", "LoadSystemFile")
+        Run("AppGeneral", "LoadPrefrences")
+        SetG("goDA_Queries", New DI5_DAQuery.Queries)
+        Run("AppGeneral", "SetFormsCollection")
+        SetG("gfrmDELookin", Activator.CreateInstance(T("frmDE_LookIn")))
+        SetG("gfrmDTImport", Activator.CreateInstance(T("frmDT_Import")))
+        SetG("gfrmSort", Activator.CreateInstance(T("frmSort")))
+        Main = New GaltaRio.UserInterface.frmMain
+        SetG("gfrmMain", Main)
+        Main.Show()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function FindData() As String
+        Dim oDir As DirectoryInfo = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While oDir IsNot Nothing
+            Dim sData As String = Path.Combine(oDir.FullName, "003_GaltaRioUserInterface", "data")
+            If Directory.Exists(sData) Then Return sData
+            oDir = oDir.Parent
+        End While
+        Throw New DirectoryNotFoundException("003_GaltaRioUserInterface/data")
+    End Function
+
+    Public Shared Function T(ByVal sName As String) As Type
+        Return Asm.GetType("GaltaRio.UserInterface." & sName, True)
+    End Function
+
+    Public Shared Function G(ByVal sName As String) As Object
+        Return T("AppGeneral").GetField(sName, ALL).GetValue(Nothing)
+    End Function
+
+    Public Shared Sub SetG(ByVal sName As String, ByVal oValue As Object)
+        T("AppGeneral").GetField(sName, ALL).SetValue(Nothing, oValue)
+    End Sub
+
+    Public Shared Function Run(ByVal sModule As String, ByVal sName As String, ByVal ParamArray oArgs() As Object) As Object
+        Return T(sModule).GetMethod(sName, ALL).Invoke(Nothing, oArgs)
+    End Function
+
+    ''' <summary>A field or property of a form, public or not.</summary>
+    Public Shared Function Member(ByVal oObj As Object, ByVal sName As String) As Object
+        Dim oType As Type = oObj.GetType()
+        While oType IsNot Nothing
+            Dim oField As FieldInfo = oType.GetField(sName, ALL Or BindingFlags.DeclaredOnly)
+            If oField IsNot Nothing Then Return oField.GetValue(oObj)
+            Dim oProp As PropertyInfo = oType.GetProperty(sName, ALL Or BindingFlags.DeclaredOnly)
+            If oProp IsNot Nothing Then Return oProp.GetValue(oObj, Nothing)
+            oType = oType.BaseType
+        End While
+        Throw New MissingMemberException(sName)
+    End Function
+
+    Public Shared Function Invoke(ByVal oObj As Object, ByVal sName As String, ByVal ParamArray oArgs() As Object) As Object
+        Return oObj.GetType().GetMethod(sName, ALL).Invoke(oObj, oArgs)
+    End Function
+
+    Public Function Pref(ByVal sSection As String, ByVal sKey As String) As String
+        Return New DI5_INIFile.DI5_IniFileReader(AppDir & "/pref.xml").GetIniValue(sSection, sKey)
+    End Function
+
+    Public Sub SetPref(ByVal sSection As String, ByVal sKey As String, ByVal sValue As String)
+        Dim oIni As New DI5_INIFile.DI5_IniFileReader(AppDir & "/pref.xml")
+        oIni.SetIniValue(sSection, sKey, sValue)
+        oIni.OutputFilename = AppDir & "/pref.xml"
+        oIni.Save()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Main.Dispose()
+        Try
+            Directory.Delete(AppDir, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+End Class
+
+<CollectionDefinition("DataAdmin")>
+Public Class DataAdminCollection
+    Implements ICollectionFixture(Of DataAdmin)
+End Class

@@ -1,0 +1,166 @@
+Imports GaltaRio.UserInterface
+Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
+
+''' <summary>One test per job of the Data Admin shell, through its own code as the main window joins it.</summary>
+<Collection("DataAdmin")>
+Public Class ShellJobTests
+    Private ReadOnly mo As DataAdmin2
+
+    Public Sub New(ByVal oApp As DataAdmin2)
+        mo = oApp
+    End Sub
+
+    Private Function TaskBoxes() As List(Of Control)
+        Dim oList As New List(Of Control)
+        For Each oCtrl As Control In CType(DataAdmin2.Member(mo.Main, "panelLeftMain"), Control).Controls
+            If TypeOf oCtrl Is SteepValley.Windows.Forms.ThemedControls.XPTaskBox Then oList.Add(oCtrl)
+        Next
+        Return oList
+    End Function
+
+    Private Function TabFor(ByVal sCode As String) As TabPage
+        For Each oPage As TabPage In CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages
+            If CStr(oPage.Tag) = sCode Then Return oPage
+        Next
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub J003_1_StartShowsTheMainWindowWithItsTaskBoxesAndTheHomePage()
+        Assert.Equal("GaltaRio 5.0 Data Admin", mo.Main.Text)
+        Assert.Equal("File", CType(DataAdmin2.Member(mo.Main, "mnuFile"), MenuItem).Text)
+        Assert.Equal(11, TaskBoxes().Count)
+        Assert.All(TaskBoxes(), Sub(oBox) Assert.True(oBox.Visible))
+        Assert.Equal("Data Exchange", CType(DataAdmin2.Member(mo.Main, "xpTB_DEX"), SteepValley.Windows.Forms.ThemedControls.XPTaskBox).HeaderText)
+        Assert.Contains(mo.Main.MdiChildren, Function(oForm) oForm.Name = "frmHome")
+        Assert.Equal("frmDT_Indicator", CType(DataAdmin2.G("garrDTForms"), String(,))(0, 0))
+        Assert.Equal("Step 1 - Indicators", CType(DataAdmin2.G("garrDTForms"), String(,))(0, 1))
+    End Sub
+
+    <Fact>
+    Public Sub J003_1_ModuleSwitchesOfPrefHideTheirTaskBoxes()
+        mo.SetPref("module", "mod_avl", "10111111110")
+        Try
+            DataAdmin2.Run("AppGeneral", "LoadPrefrences")
+            mo.Main.ApplyUserPreferences()
+            Assert.False(CType(DataAdmin2.Member(mo.Main, "xpTB_DE"), Control).Visible)
+            Assert.False(CType(DataAdmin2.Member(mo.Main, "xpTB_DEX"), Control).Visible)
+            Assert.True(CType(DataAdmin2.Member(mo.Main, "xpTB_DT"), Control).Visible)
+        Finally
+            mo.SetPref("module", "mod_avl", "11111111111")
+            DataAdmin2.Run("AppGeneral", "LoadPrefrences")
+            mo.Main.ApplyUserPreferences()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_2_DailyUpdateCheckRecordsTodayWhenAutoUpdateIsOn()
+        mo.SetPref("pi", "piau", "True")
+        mo.SetPref("pi", "pilaudt", "")
+        Try
+            DataAdmin2.Run("AppGeneral2", "CheckUpdateCall")
+            Assert.Equal(Date.Today, CDate(mo.Pref("pi", "pilaudt")).Date)
+        Finally
+            mo.SetPref("pi", "piau", "False")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_3_AModuleRunsInOneTabAndItsFormComesBackWhenTheTabIsSelected()
+        DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DSR")
+        DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DSR")
+        Dim oTab As TabPage = TabFor("DSR")
+        Assert.NotNull(oTab)
+        Assert.Equal(1, CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages.Cast(Of TabPage)().Count(Function(p) CStr(p.Tag) = "DSR"))
+        Assert.Equal("frmDSR_DataSummaryReport", DataAdmin2.G("gsDSR_LastActiveForm"))
+
+        DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DRC")
+        Dim oDSR As Form = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDSR_DataSummaryReport")
+        Dim oDRC As Form = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDRC_RangeCheckReport")
+        Assert.True(oDRC.Visible)
+        CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).SelectedTab = oTab
+        Application.DoEvents()
+        Assert.True(oDSR.Visible)
+        Assert.False(oDRC.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub J003_7_TheDataExchangeBoxListsTheExchangeToolsAndStartsOneWithTheAdminFolder()
+        Dim oBox As Control = CType(DataAdmin2.Member(mo.Main, "xpTB_DEX"), Control)
+        Assert.Contains(oBox.Controls.Cast(Of Control)(), Function(c) TypeOf c Is LinkLabel AndAlso c.Name = "Tool.exe")
+
+        Dim sOut As String = mo.AppDir & "/args.txt"
+        Dim oParams As New System.CodeDom.Compiler.CompilerParameters()
+        oParams.GenerateExecutable = True
+        oParams.OutputAssembly = mo.AppDir & "/DataExchange/Echo.exe"
+        Dim oResult = New Microsoft.CSharp.CSharpCodeProvider().CompileAssemblyFromSource(oParams, _
+            "class P { static void Main(string[] a) { System.IO.File.WriteAllText(@""" & sOut & """, string.Join(""|"", a)); } }")
+        Assert.Empty(oResult.Errors)
+        Dim oLink As New LinkLabel With {.Name = "Echo.exe"}
+        DataAdmin2.Invoke(mo.Main, "InvokeExecutable", oLink, EventArgs.Empty)
+        Dim dtEnd As Date = Date.Now.AddSeconds(20)
+        While Not File.Exists(sOut) AndAlso Date.Now < dtEnd
+            Threading.Thread.Sleep(200)
+        End While
+        Assert.Equal("/a|" & mo.AppDir, File.ReadAllText(sOut))
+    End Sub
+
+    <Fact>
+    Public Sub J003_8_ClosingATabClosesItsModuleForms()
+        DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DRC")
+        Dim oTab As TabPage = TabFor("DRC")
+        DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oTab)
+        Application.DoEvents()
+        Assert.Null(TabFor("DRC"))
+        Assert.DoesNotContain(mo.Main.MdiChildren, Function(f) f.Name = "frmDRC_RangeCheckReport")
+        Assert.Equal("", DataAdmin2.G("gsDRC_LastActiveForm"))
+    End Sub
+
+    <Fact>
+    Public Sub J003_9_PropertiesAreWrittenToPrefAndReadBack()
+        Dim oProps As New frmProperties
+        oProps.Show()
+        Application.DoEvents()
+        Dim oBig As CheckBox = CType(DataAdmin2.Member(oProps, "chkBigToolBar"), CheckBox)
+        Dim bWanted As Boolean = Not CBool(DataAdmin2.G("gbBigToolBar"))
+        oBig.Checked = bWanted
+        CType(DataAdmin2.Member(oProps, "txtPagesize"), TextBox).Text = "45"
+        DataAdmin2.Invoke(oProps, "SaveProperties")
+        oProps.Close()
+
+        Assert.Equal(bWanted.ToString, mo.Pref("general", "big_toolbar"))
+        Assert.Equal("45", mo.Pref("general", "page_size"))
+        DataAdmin2.Run("AppGeneral", "LoadPrefrences")
+        Assert.Equal(bWanted, CBool(DataAdmin2.G("gbBigToolBar")))
+        Dim oSel As Object = DataAdmin2.T("DE_Module").GetField("goUserSelection").GetValue(Nothing)
+        Assert.Equal(45, CInt(oSel.PageSize))
+    End Sub
+
+    <Fact>
+    Public Sub J003_10_AboutShowsTheProductNameAndVersion()
+        Dim oAbout As New frmAbout
+        oAbout.Show()
+        Application.DoEvents()
+        Assert.Equal("GaltaRio 5.0 Data Admin", CType(DataAdmin2.Member(oAbout, "lblAppName"), Label).Text)
+        Assert.StartsWith("Version - 5.0 (", CType(DataAdmin2.Member(oAbout, "lblAppVersion"), Label).Text)
+        Assert.Equal("This program is provided as is, without warranty of any kind.", CType(DataAdmin2.Member(oAbout, "txtDisclaimer"), Control).Text)
+        oAbout.Close()
+    End Sub
+
+    <Fact>
+    Public Sub J003_11_HelpFileOfTheLanguageOrElseTheEnglishOne()
+        Dim sHelp As String = DataAdmin2.G("gsFldrContent").ToString & "Help/"
+        Directory.CreateDirectory(sHelp)
+        File.WriteAllText(sHelp & "GaltaRio Data Admin en.chm", "")
+        Dim sLng As String = DataAdmin2.G("gsAppLngCode").ToString
+        Try
+            Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
+            DataAdmin2.SetG("gsAppLngCode", "fr")
+            Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
+            File.Delete(sHelp & "GaltaRio Data Admin en.chm")
+            Assert.Equal("", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
+        Finally
+            DataAdmin2.SetG("gsAppLngCode", sLng)
+        End Try
+    End Sub
+End Class
