@@ -163,4 +163,17 @@ Public Class ShellJobTests
             DataAdmin2.SetG("gsAppLngCode", sLng)
         End Try
     End Sub
+    <Fact>
+    Public Sub J003_15_ContextCommandsSelectAndUnselectTheListItems()
+        Dim oMenu As ContextMenu = CType(DataAdmin2.Member(mo.Main, "mnuCTX"), ContextMenu)
+        Dim oList As New ListView With {.CheckBoxes = True}
+        oList.Items.AddRange(New ListViewItem() {New ListViewItem("a"), New ListViewItem("b"), New ListViewItem("c")})
+        Dim oSource As FieldInfo = GetType(ContextMenu).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).First(Function(f) f.FieldType Is GetType(Control) AndAlso f.Name.ToLower.Contains("src") OrElse f.Name = "sourceControl")
+        oSource.SetValue(oMenu, oList)
+
+        DataAdmin2.Invoke(mo.Main, "mnuCTX_Count_Click", oMenu.MenuItems(1), EventArgs.Empty)
+        Assert.All(oList.Items.Cast(Of ListViewItem)(), Sub(i) Assert.True(i.Checked))
+        DataAdmin2.Invoke(mo.Main, "mnuCTX_Count_Click", oMenu.MenuItems(2), EventArgs.Empty)
+        Assert.All(oList.Items.Cast(Of ListViewItem)(), Sub(i) Assert.False(i.Checked))
+    End Sub
 End Class
