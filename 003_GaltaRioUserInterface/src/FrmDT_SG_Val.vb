@@ -260,8 +260,8 @@ Public Class frmDT_SG_Val
                 Dim ofrmExportOpt As New frmExportOptions
 
                 With ofrmExportOpt
-                    ofrmExportOpt(ExportData.DI5ExportType.SDMX) = True
-                    ofrmExportOpt(ExportData.DI5ExportType.XLS) = True
+                    ofrmExportOpt.EnableDisableOption(ExportData.DI5ExportType.SDMX) = True
+                    ofrmExportOpt.EnableDisableOption(ExportData.DI5ExportType.XLS) = True
                     .ShowDialog()
                     Me.Refresh()
                     If Not .IsCanceled Then

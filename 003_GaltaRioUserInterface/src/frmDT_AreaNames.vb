@@ -257,8 +257,8 @@ Public Class frmDT_AreaNames
                 End If
 
                 Dim odlgDI5_Export As New frmExportOptions
-                odlgDI5_Export.Item(ExportData.DI5ExportType.SDMX) = True
-                odlgDI5_Export.Item(ExportData.DI5ExportType.XLS) = True
+                odlgDI5_Export.EnableDisableOption(ExportData.DI5ExportType.SDMX) = True
+                odlgDI5_Export.EnableDisableOption(ExportData.DI5ExportType.XLS) = True
                 odlgDI5_Export.ShowDialog()
                 Me.Refresh()
                 If odlgDI5_Export.IsCanceled Then

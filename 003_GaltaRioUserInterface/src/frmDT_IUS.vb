@@ -200,8 +200,8 @@ Public Class frmDT_IUS
 
 
                 Dim oExportOptions As New frmExportOptions
-                oExportOptions(ExportData.DI5ExportType.SDMX) = True
-                oExportOptions(ExportData.DI5ExportType.XLS) = True
+                oExportOptions.EnableDisableOption(ExportData.DI5ExportType.SDMX) = True
+                oExportOptions.EnableDisableOption(ExportData.DI5ExportType.XLS) = True
                 oExportOptions.ShowDialog()
                 Me.Refresh()
                 If oExportOptions.IsCanceled = False Then

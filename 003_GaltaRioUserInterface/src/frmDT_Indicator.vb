@@ -330,8 +330,8 @@ Public Class frmDT_Indicator
                 If UltraGridInd.Rows.Count = 0 Then Exit Sub
 
                 Dim oObj As New frmExportOptions
-                oObj.SetOption(ExportData.DI5ExportType.SDMX) = True
-                oObj.SetOption(ExportData.DI5ExportType.XLS) = True
+                oObj.EnableDisableOption(ExportData.DI5ExportType.SDMX) = True
+                oObj.EnableDisableOption(ExportData.DI5ExportType.XLS) = True
 
                 oObj.ShowDialog()
                 Me.Refresh()

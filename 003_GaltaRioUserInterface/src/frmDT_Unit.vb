@@ -251,8 +251,8 @@ Public Class frmDT_Unit
                     End If
 
                     Dim exportFrmOption As New frmExportOptions
-                    exportFrmOption(ExportData.DI5ExportType.SDMX) = True
-                    exportFrmOption(ExportData.DI5ExportType.XLS) = True
+                    exportFrmOption.EnableDisableOption(ExportData.DI5ExportType.SDMX) = True
+                    exportFrmOption.EnableDisableOption(ExportData.DI5ExportType.XLS) = True
 
                     exportFrmOption.ShowDialog()
                     Me.Refresh()

@@ -30,7 +30,7 @@ Partial Class frmExportOptions
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmExportOptions))
 
-        Me.panelMain = New [Lib].DI_LibBAL.UI.RTLPanel
+        Me.panelMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.radSDMX = New System.Windows.Forms.RadioButton
         Me.radMDB = New System.Windows.Forms.RadioButton
         Me.radXML = New System.Windows.Forms.RadioButton

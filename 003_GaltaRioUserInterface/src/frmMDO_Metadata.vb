@@ -261,15 +261,15 @@ Public Class frmMDO_Metadata
                 Dim frm As New frmExportOptions
                 ' XML is enabled only for the first three tabs, and HTML is enabled for the
                 ' classifications.
-                frm.IsExportTypeEnable(ExportData.DI5ExportType.CSV) = False
-                frm.IsExportTypeEnable(ExportData.DI5ExportType.PDF) = False
-                frm.IsExportTypeEnable(ExportData.DI5ExportType.XLS) = False
+                frm.EnableDisableOption(ExportData.DI5ExportType.CSV) = False
+                frm.EnableDisableOption(ExportData.DI5ExportType.PDF) = False
+                frm.EnableDisableOption(ExportData.DI5ExportType.XLS) = False
                 Select Case meMetadataType
                     Case AppGeneral.MetadataType.Indicator, AppGeneral.MetadataType.Map, AppGeneral.MetadataType.Source
-                        frm.IsExportTypeEnable(ExportData.DI5ExportType.XML) = True
+                        frm.EnableDisableOption(ExportData.DI5ExportType.XML) = True
                     Case Else
-                        frm.IsExportTypeEnable(ExportData.DI5ExportType.XML) = False
-                        frm.IsExportTypeEnable(ExportData.DI5ExportType.HTML) = True
+                        frm.EnableDisableOption(ExportData.DI5ExportType.XML) = False
+                        frm.EnableDisableOption(ExportData.DI5ExportType.HTML) = True
 
                 End Select
                 frm.ShowDialog()
