@@ -106,11 +106,11 @@ Partial Public Class frmMap_Area
             'Get AreaMap Info for each area
             Select Case geMapLink
                 Case AppGeneral.MapLink.Area
-                    oLayerView = goMap_DB.ExtractDataView(moQueries.GetAreaMapInfo(CStr(iAreaNId), Queries.LayerType.GridLayer))
+                    oLayerView = goMap_DB.ExtractDataView(moQueries.GetAreaMapInfo(CStr(iAreaNId), DI5_DAQuery.Queries.LayerType.GridLayer))
                 Case AppGeneral.MapLink.Features
-                    oLayerView = goMap_DB.ExtractDataView(moQueries.GetAreaMapInfo(CStr(iAreaNId), Queries.LayerType.FeatureLayer))
+                    oLayerView = goMap_DB.ExtractDataView(moQueries.GetAreaMapInfo(CStr(iAreaNId), DI5_DAQuery.Queries.LayerType.FeatureLayer))
                 Case AppGeneral.MapLink.Blocks
-                    oLayerView = goMap_DB.ExtractDataView(moQueries.GetAreaMapInfo(CStr(iAreaNId), Queries.LayerType.GridLayer))
+                    oLayerView = goMap_DB.ExtractDataView(moQueries.GetAreaMapInfo(CStr(iAreaNId), DI5_DAQuery.Queries.LayerType.GridLayer))
             End Select
 
             bLayerFound = False
