@@ -2558,6 +2558,62 @@ Module AppGeneral
 #End Region
 
 
+#Region "Images and file lists of the customization steps"
+    ''' <summary>Shows an image file in a picture box, without keeping the file open; no file, no image.</summary>
+    Public Sub loadImage(ByVal oPictureBox As PictureBox, ByVal sFile As String)
+        If Not File.Exists(sFile) Then
+            oPictureBox.Image = Nothing
+            Exit Sub
+        End If
+        Dim oBytes() As Byte = File.ReadAllBytes(sFile)
+        oPictureBox.Image = Image.FromStream(New MemoryStream(oBytes))
+    End Sub
+
+    ''' <summary>Copies a picked image to its place in the working folder and shows it.</summary>
+    Public Sub loadImageAndCopyToTemp(ByVal oPictureBox As PictureBox, ByVal sSrcFile As String, ByVal sDestFile As String)
+        Directory.CreateDirectory(Path.GetDirectoryName(sDestFile))
+        File.Copy(sSrcFile, sDestFile, True)
+        loadImage(oPictureBox, sDestFile)
+    End Sub
+
+    ''' <summary>Removes an image file of the working folder and its picture from the box.</summary>
+    Public Sub deleteFileAndClearImage(ByVal oPictureBox As PictureBox, ByVal sFile As String)
+        If oPictureBox IsNot Nothing Then oPictureBox.Image = Nothing
+        If File.Exists(sFile) Then File.Delete(sFile)
+    End Sub
+
+    ''' <summary>
+    ''' Asks for an image file of the given kind, sTempName suggested as its name; "" when the
+    ''' user cancels.
+    ''' </summary>
+    Public Function selectImageFile(ByVal eFileType As ImageFileType, ByVal sTempName As String) As String
+        Dim oDialog As New OpenFileDialog
+        Select Case eFileType
+            Case ImageFileType.Icon : oDialog.Filter = "Icon (*.ico)|*.ico"
+            Case ImageFileType.GIF : oDialog.Filter = "GIF (*.gif)|*.gif"
+            Case ImageFileType.JPG : oDialog.Filter = "JPEG (*.jpg)|*.jpg"
+            Case ImageFileType.PNG : oDialog.Filter = "PNG (*.png)|*.png"
+        End Select
+        oDialog.FileName = sTempName
+        If oDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then Return oDialog.FileName
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Lists the files of a folder (only those with sExtension when it is given), each item
+    ''' holding the file name; bClear empties the list first.
+    ''' </summary>
+    Public Sub displayLangFiles(ByVal oListView As ListView, ByVal sFolder As String, ByVal bClear As Boolean, ByVal sExtension As String)
+        If bClear Then oListView.Items.Clear()
+        If Not Directory.Exists(sFolder) Then Exit Sub
+        For Each sFile As String In Directory.GetFiles(sFolder)
+            If sExtension.Length = 0 OrElse String.Compare(Path.GetExtension(sFile), sExtension, True) = 0 Then
+                oListView.Items.Add(Path.GetFileName(sFile)).Tag = sFile
+            End If
+        Next
+    End Sub
+#End Region
+
 #End Region
 #End If
 
