@@ -498,8 +498,8 @@ Partial Public Class frmMain
           lsMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
 
           If lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
-            Dim dlTransAppForm As frmDL_TranslateLanguage
-            dlTransAppForm = New frmDL_TranslateLanguage
+            Dim dlTransAppForm As Object
+            dlTransAppForm = AppGeneral.NewAppForm("frmDL_TranslateLanguage")
             ' Yes saves through a new frmDL_TranslateLanguage instance. A False result keeps the
             ' tab open.
             If dlTransAppForm.DL_Save_Data() = False Then
@@ -551,9 +551,9 @@ Partial Public Class frmMain
         ' A new template has no file location yet. The location returned by the save becomes
         ' gsDTOpenFileLoc, so later saves go to that file.
         If AppGeneral.gsCurrentDT_Operation = "NEW" Then
-          AppGeneral.gsDTOpenFileLoc = AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File)
+          AppGeneral.gsDTOpenFileLoc = AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File, "", ".tpl")
         Else
-          AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File, AppGeneral.gsDTOpenFileLoc)
+          AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File, AppGeneral.gsDTOpenFileLoc, ".tpl")
         End If
 
       ElseIf sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Or _
