@@ -39,9 +39,9 @@ Module AppGeneral
     ' Contains Application Path
     Public gsAppPath As String = Application.StartupPath
     ' contains Temp Folder Path
-    Public gsTempFldrPath As String = gsAppPath & "\temp"
+    Public gsTempFldrPath As String = gsAppPath & "/temp"
     'Contains Temp Access Database Path
-    Public gsTempDatabasePath As String = gsTempFldrPath & "\TempTable.mdb"
+    Public gsTempDatabasePath As String = gsTempFldrPath & "/TempTable.mdb"
     ' Contains Database Path that is Selected by the User.
     Public gsSelectedDatabasePath As String = ""
     'Contains path of XML File that is selected by the User.
@@ -320,13 +320,13 @@ Module AppGeneral
     Public Sub setSelectionList(ByRef oXML As XmlDocument, ByVal oUC_DI5SelectionList As DI5_SelectionList.DI5_SelectionList)
         With oUC_DI5SelectionList
             '**** Set UC Captions 
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, "Available")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, "Selected")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FileList, "Files")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, "Remove All")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, "Remove Highlighted")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, "Select All")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, "Select Highlighted")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, "Available")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, "Selected")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, "Files")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, "Remove All")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, "Remove Highlighted")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, "Select All")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, "Select Highlighted")
 
             .SetListsLayout()
         End With
@@ -575,8 +575,8 @@ Module AppGeneral
             ' The box takes its font name and size from the main form, so gFrmMain must already
             ' exist.
             showMsg = .dimet_ShowMessageBox(sMessageToShow, eIconType, eButtonType, gFrmMain.Font.Name, _
-                                            CInt(gFrmMain.Font.Size), FontStyle.Regular, bLngBased, , , , , , , , _
-                                            sMailButtoncaption, , bError)
+                                            CInt(gFrmMain.Font.Size), FontStyle.Regular, bLngBased, "", "", "", "", "", "", "", _
+                                            sMailButtoncaption, "", bError)
             .Dispose()
         End With
     End Function

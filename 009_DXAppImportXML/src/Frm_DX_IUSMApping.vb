@@ -115,7 +115,7 @@ Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
 #Region "applyUserPrefrences"
     Public Sub applyUserPrefrences()
         'set the caption of this form
-        uc_DI5_CaptionBar.diprop_CaptionLeft = sFormNameArray(eFormData.NAME, eFormData.TEXT)
+        uc_DI5_CaptionBar.diprop_CaptionLeft = sFormNameArray(2, 1)
         'disable all tool bar's buttons
         disableAllToolBarButtons(DI5_ToolBar1)
         'make the navigation bar combo for this form

@@ -13,9 +13,9 @@ Public Class Frm_DX_SelectTemplate
 
     Private Sub Frm_DX_SelectXML_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If rbnDatabase.Checked Then
-            getAndFillMRU(MRU_KEY.MRU_Recent_Import_mdb, cmbFile, False)
+            getAndFillMRU(MRU_KEY.MRU_DATABASES, cmbFile, False)
         Else
-            getAndFillMRU(MRU_KEY.MRU_Recent_Import_xml, cmbFile, False)
+            getAndFillMRU(MRU_KEY.MRU_TEMPLATES, cmbFile, False)
         End If
 
         applyUserPrefrences()
@@ -29,9 +29,9 @@ Public Class Frm_DX_SelectTemplate
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                     If gsDAAppPath.Length > 0 Then
                         If rbnDatabase.Checked Then
-                            SetMRU(MRU_KEY.MRU_Recent_Import_mdb, .SelectedPath, cmbFile, True, False)
+                            SetMRU(MRU_KEY.MRU_DATABASES, .SelectedPath, cmbFile, True, False)
                         Else
-                            SetMRU(MRU_KEY.MRU_Recent_Import_xml, .SelectedPath, cmbFile, True, False)
+                            SetMRU(MRU_KEY.MRU_TEMPLATES, .SelectedPath, cmbFile, True, False)
                         End If
                     Else
                         cmbFile.Items.Add(.SelectedPath)
@@ -48,11 +48,11 @@ Public Class Frm_DX_SelectTemplate
         If rbnDatabase.Checked Then
             DI5_SelectionList.diprop_Extension = ".mdb"
             gbMdbToImport = True
-            getAndFillMRU(MRU_KEY.MRU_Recent_Import_mdb, cmbFile, False)
+            getAndFillMRU(MRU_KEY.MRU_DATABASES, cmbFile, False)
         ElseIf rbnTemplate.Checked Then
             DI5_SelectionList.diprop_Extension = ".tpl"
             gbMdbToImport = False
-            getAndFillMRU(MRU_KEY.MRU_Recent_Import_xml, cmbFile, False)
+            getAndFillMRU(MRU_KEY.MRU_TEMPLATES, cmbFile, False)
         End If
 
         CmbFile_SelectedIndexChanged(Nothing, Nothing)
@@ -62,7 +62,7 @@ Public Class Frm_DX_SelectTemplate
         Try
             Me.Cursor = Cursors.WaitCursor
             disposeConnection()
-            gsSelectedDatabasePath = cmbFile.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
+            gsSelectedDatabasePath = cmbFile.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems
             If Not File.Exists(gsSelectedDatabasePath) Then
                 Exit Sub
             Else
@@ -134,7 +134,7 @@ Public Class Frm_DX_SelectTemplate
 
         DI5_SelectionList.diprop_MultiSelect = False
         DI5_SelectionList.diprop_ClearListOnAddressChange = True
-        setSelectionList(, DI5_SelectionList)
+        setSelectionList(Nothing, DI5_SelectionList)
 
         uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub

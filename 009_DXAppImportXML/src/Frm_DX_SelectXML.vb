@@ -43,7 +43,7 @@ Public Class Frm_DX_SelectXML
         gbXMLFileCollectionChanged = True
         applyUserPrefrences()
         DI5_SelectionList1.diprop_Extension = ".xml"
-        getAndFillMRU(MRU_KEY.DX_XMLFiles, cmbFile, True)
+        getAndFillMRU(MRU_KEY.MRU_XML, cmbFile, True)
         DI5_SelectionList1.diprop_Address = cmbFile.Text
     End Sub
 
@@ -69,7 +69,7 @@ Public Class Frm_DX_SelectXML
             If .ShowDialog = DialogResult.OK Then
                 DI5_SelectionList1.diprop_Extension = ".xml"
                 DI5_SelectionList1.diprop_ClearSelectedItems = True
-                SetMRU(MRU_KEY.DX_XMLFiles, .SelectedPath, cmbFile, True, True)
+                SetMRU(MRU_KEY.MRU_XML, .SelectedPath, cmbFile, True, True)
             End If
         End With
     End Sub
@@ -77,7 +77,7 @@ Public Class Frm_DX_SelectXML
 
     Private Sub cmbFile_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbFile.SelectedIndexChanged
         DI5_SelectionList1.diprop_Extension = ".xml"
-        SetMRU(MRU_KEY.DX_XMLFiles, cmbFile.Text, cmbFile, False, True)
+        SetMRU(MRU_KEY.MRU_XML, cmbFile.Text, cmbFile, False, True)
         If cmbFile.Text <> "" Then
             DI5_SelectionList1.diprop_Address = cmbFile.Text
         Else
@@ -193,7 +193,7 @@ Public Class Frm_DX_SelectXML
     End Function
     Private Sub copyToTempAndCalculate()
         Dim sTempFileNames As String = ""
-        Dim _tmp_XmlFile As String = gsTempFldrPath & "\TEMP_PDA_XML"
+        Dim _tmp_XmlFile As String = gsTempFldrPath & "/TEMP_PDA_XML"
         Dim sExt As String = ".xml"
         Dim sSplitString As String = "{[~]}"
         ' Copying and calculating happen only when the selection string differs from the last one
