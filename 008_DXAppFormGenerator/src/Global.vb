@@ -984,13 +984,13 @@ Module [Global]
     Public Sub setSelectionList(ByRef oXML As XmlDocument, ByVal oUC_DI5SelectionList As DI5_SelectionList.DI5_SelectionList)
         If IsNothing(oXML) Then oXML = GetLanguageFile()
         With oUC_DI5SelectionList
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngString(oXML, "AVAILABLE"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngString(oXML, "SELECTED"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngString(oXML, "FILES"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngString(oXML, "REMOVEALL"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngString(oXML, "REMOVEHIGHLIGHTED"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngString(oXML, "SELECTALL"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngString(oXML, "SELECTHIGHLIGHTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngString(oXML, "AVAILABLE"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngString(oXML, "SELECTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngString(oXML, "FILES"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngString(oXML, "REMOVEALL"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngString(oXML, "REMOVEHIGHLIGHTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngString(oXML, "SELECTALL"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngString(oXML, "SELECTHIGHLIGHTED"))
             .SetListsLayout()
         End With
     End Sub

@@ -26,7 +26,7 @@ Public Class frmOpen
         If RdOpen.Checked = True Then
             DI5_SelectionList1.diprop_Extension = ".xml"
             ' IF MRU FILES EXIST, FILL COMBO BOX...
-            getAndFillMRU(MRU_KEY.MRU_OPEN__DOC_PATH, cmbFile, True)
+            getAndFillMRU(MRU_KEY.MRU_XML, cmbFile, True)
 
         End If
         
@@ -46,7 +46,7 @@ Public Class frmOpen
             If .ShowDialog() = DialogResult.OK Then
 
                 DI5_SelectionList1.diprop_Extension = ".xml"
-                SetMRU(MRU_KEY.MRU_OPEN__DOC_PATH, .SelectedPath, cmbFile, True, True)
+                SetMRU(MRU_KEY.MRU_XML, .SelectedPath, cmbFile, True, True)
 
             End If
         End With
@@ -57,7 +57,7 @@ Public Class frmOpen
         If IO.Directory.Exists(cmbFile.Text) Then
             DI5_SelectionList1.diprop_Extension = ".xml"
 
-            SetMRU(MRU_KEY.MRU_OPEN__DOC_PATH, cmbFile.Text, cmbFile, False, True)
+            SetMRU(MRU_KEY.MRU_XML, cmbFile.Text, cmbFile, False, True)
 
             If cmbFile.Text <> "" Then
                 DI5_SelectionList1.diprop_Address = cmbFile.Text
@@ -89,7 +89,7 @@ Public Class frmOpen
 
             ' IF MRU FILES EXIST, FILL COMBO BOX...
 
-            getAndFillMRU(MRU_KEY.MRU_OPEN__DOC_PATH, cmbFile, True)
+            getAndFillMRU(MRU_KEY.MRU_XML, cmbFile, True)
 
             DI5_SelectionList1.diprop_Address = cmbFile.Text
 
@@ -157,7 +157,7 @@ Public Class frmOpen
         uc_DI5_CaptionBar.diprop_CaptionLeft = gsForms(0, 1)
         ' Single selection, because only one file path is kept.
         DI5_SelectionList1.diprop_MultiSelect = False
-        Me.Text = AppTitle
+        Me.Text = PROJ_NAME
         disableAllToolBarButtons(DI5_ToolBar1)
         DI5_SelectionList1.diprop_Extension = ".xml"
         DI5_SelectionList1.diprop_SetTextFormat = "xml"

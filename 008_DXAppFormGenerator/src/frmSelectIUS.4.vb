@@ -9,7 +9,7 @@ Imports GaltaRio.Lib.DI5_SelectionList
 Imports GaltaRio.Lib.DI5_CaptionBar
 Imports GaltaRio.Lib.DI5_ToolBar
 Imports GaltaRio.Lib.DI5_NavigationBar
-Imports GaltaRio.Lib.DI5_MessageBox
+Imports DI5_MessageBox
 Imports Infragistics.Win.UltraWinGrid
 Imports DX_App_Form_Generator.Form1
 

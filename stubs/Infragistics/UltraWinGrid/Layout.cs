@@ -335,7 +335,17 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraGridBand Band { get; internal set; }
         public int Index => Band == null ? -1 : Band.Columns.List.IndexOf(this);
         public ColumnHeader Header { get; }
-        public Appearance CellAppearance { get; } = new Appearance();
+        private Appearance cellAppearance = new Appearance();
+        public Appearance CellAppearance
+        {
+            get => cellAppearance;
+            set
+            {
+                cellAppearance = value ?? new Appearance();
+                cellAppearance.Changed += (s, e) => GridColumn?.DataGridView?.InvalidateColumn(GridColumn.Index);
+                GridColumn?.DataGridView?.InvalidateColumn(GridColumn.Index);
+            }
+        }
         public Type DataType => GridColumn?.ValueType ?? typeof(string);
         public bool Hidden { get => hidden; set { hidden = value; Apply(); Grid?.ApplyColumnFit(); } }
         public int Width { get => GridColumn?.Width ?? width; set { width = value; Apply(); } }

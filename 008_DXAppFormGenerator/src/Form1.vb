@@ -1,0 +1,7 @@
+''' <summary>
+''' The form that frmSelectIUS.4.vb imports (Imports DX_App_Form_Generator.Form1); none of its
+''' members is called.
+''' </summary>
+Public Class Form1
+    Inherits Form
+End Class
