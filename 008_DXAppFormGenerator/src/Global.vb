@@ -79,10 +79,10 @@ Module [Global]
     Public giAppFontStyle As FontStyle
     Public gsDefualtFolder As String = ""
     ''' <summary>
-    ''' Holds five wizard steps, each as a form name and a caption, in wizard order.
+    ''' Holds six wizard steps, each as a form name and a caption, in wizard order.
     ''' </summary>
-    Public gsForms(4, 1) As String
-    Public oFormsArray(4) As Form
+    Public gsForms(5, 1) As String
+    Public oFormsArray(5) As Form
     Public iCurrentFormIndex As Integer
     Public gFrmMain As frmMain
     Public gbMdbToImport As Boolean ' used t o indicate Whether it is for Mdb to Pda Temp File conversion
@@ -341,10 +341,26 @@ Module [Global]
         End Try
         Return questionKeys
     End Function
+    ''' <summary>
+    ''' The pages step (frmMultipleQuestions) keeps its pages in the Pages table ("Q1,Q2" per page);
+    ''' the paging check and savePageInfo read them from each question's PageNo.
+    ''' </summary>
+    Private Sub setPageNoFromPages()
+        Dim questionRows() As DataRow
+        For Each questionRow As DataRow In gdtsDSetQuestions.Tables(QUESTION_TABLE_NAME).Rows
+            questionRow("PageNo") = DBNull.Value
+        Next
+        For Each pageRow As DataRow In gdtsDSetQuestions.Tables(PAGES_TABLE_NAME).Rows
+            For Each questionKey As String In Split(pageRow(QUESTIONS_COLUMN_NAME).ToString, JUMPNEXT_STRING_SEPARATOR)
+                questionRows = gdtsDSetQuestions.Tables(QUESTION_TABLE_NAME).Select("Key = '" & questionKey & "'")
+                If questionRows.Length > 0 Then questionRows(0)("PageNo") = pageRow(PAGE_NO_COLUMN_NAME)
+            Next
+        Next
+    End Sub
     Public Sub createDataSet()
         Try
             gbSaved = False
-            gdtsDSetQuestions.ReadXmlSchema(gsAppPath & "/Bin/Template/PDA.xsd")
+            gdtsDSetQuestions.ReadXmlSchema(gsAppPath & "/bin/Template/PDA.xsd")
         Catch Ex As Exception
             showErrorMessage(Ex)
         End Try
@@ -358,6 +374,7 @@ Module [Global]
         Dim lastPageNo As Integer = 0
 
         ' Before saving, validate the paging infomation
+        setPageNoFromPages()
         If IsValidPagingInfo(lastPageNo) Then
             ''Check If it is NewFile to keep whether Dlgsave is asking or not.
             If gbNewFile Then
@@ -504,7 +521,7 @@ Module [Global]
                 smaxvalue = items(12).ToString
                 sdefaultValue = items(13).ToString
                 sQuestionNumber = cellID.ToString
-                addNewQuestionInfo("", sQuestionText, sIndicatorGid, sUnitGid, sSubgroupGid, sAnsType, gridID, sdefaultValue, sQuestionNumber, 0, False, smaxvalue, sminvalue, sdatavalue)
+                addNewQuestionInfo(sQuestionText, sIndicatorGid, sUnitGid, sSubgroupGid, sAnsType, "", gridID, sdefaultValue, sQuestionNumber, 0, False, smaxvalue, sminvalue, sdatavalue)
             End If
         Catch Ex As Exception
             showErrorMessage(Ex)
@@ -730,12 +747,15 @@ Module [Global]
         gsForms(3, 1) = GetLngString(xmlLngFile, "DX_FG_STEP4")
         gsForms(4, 0) = "FrmQuestions"
         gsForms(4, 1) = GetLngString(xmlLngFile, "DX_FG_STEP5")
+        gsForms(5, 0) = "frmMultipleQuestions"
+        gsForms(5, 1) = GetLngString(xmlLngFile, "DX_FG_STEP6")
 
         oFormsArray(0) = New frmOpen
         oFormsArray(1) = New frmSelect
         oFormsArray(2) = New frmSelectFont
         oFormsArray(3) = New frmRequiredQuestions
         oFormsArray(4) = New FrmQuestions
+        oFormsArray(5) = New frmMultipleQuestions
         For ii As Integer = 0 To UBound(oFormsArray)
             oFormsArray(ii).MdiParent = gFrmMain
             oFormsArray(ii).Dock = DockStyle.Fill
@@ -801,7 +821,7 @@ Module [Global]
                     End If
                 End If
         End Select
-        If sFrmName.ToUpper = "FRMSELECTFONT" Or sFrmName.ToUpper = "FRMREQUIREDQUESTIONS" Or sFrmName.ToUpper = "FRMQUESTIONS" Then
+        If sFrmName.ToUpper = "FRMSELECTFONT" Or sFrmName.ToUpper = "FRMREQUIREDQUESTIONS" Or sFrmName.ToUpper = "FRMQUESTIONS" Or sFrmName.ToUpper = "FRMMULTIPLEQUESTIONS" Then
             If Not gbNewFile Then
                 If Not validateFilePath(True) Then
                     iCurrentFormIndex = 0
@@ -856,6 +876,8 @@ Module [Global]
                 Else
                     iCurrentFormIndex = 3
                 End If
+            Case "FRMMULTIPLEQUESTIONS"
+                iCurrentFormIndex = 5
         End Select
 
         oFormsArray(iCurrentFormIndex).Show()
@@ -1511,9 +1533,9 @@ Module [Global]
     Private Sub GetLngFolderPath()
         ' The language value is relative to gsAppCmdPath, and a trailing "\" is added. Path
         ' C:\Data with value "lng" gives C:\Data\lng\.
-        Dim pie_File As New DI5_INIFile.DI5_IniFileReader(gsAppCmdPath & "\" & DA_APP_SYS_FILE)
+        Dim pie_File As New DI5_INIFile.DI5_IniFileReader(gsAppCmdPath & "/" & DA_APP_SYS_FILE)
         With pie_File
-            LanguageFolder = gsAppCmdPath & "\" & .GetIniValue("locations", "language") & "\"
+            LanguageFolder = gsAppCmdPath & "/" & .GetIniValue("locations", "language") & "/"
         End With
     End Sub
 

@@ -39,7 +39,7 @@ Public Class frmMain
         oAbout.ApplicaitonName = "Dx App Form Generator"
         oAbout.ApplicationPath = gsAppPath
         oAbout.ApplicationVersion = "5.0"
-        oAbout.DAXmlFilePath = gsAppCmdPath & "\da.xml"
+        oAbout.DAXmlFilePath = gsAppCmdPath & "/da.xml"
         oAbout.XmlLanguageFile = GetLanguageFile()
         oAbout.ShowDialog()
 

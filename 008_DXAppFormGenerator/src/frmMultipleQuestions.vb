@@ -125,6 +125,8 @@ Public Class frmMultipleQuestions
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub uc_DI5_NavigationBar1_DINav_Finish_Clicked() Handles uc_DI5_NavigationBar1.DINav_Finish_Clicked
+        ' The ticks of the page on show are kept, as leaving it in the tree keeps them.
+        If msLastPageNo <> "-1" Then savePageInfo(msLastPageNo)
         saveFile(True)
     End Sub
 
