@@ -1,14 +1,15 @@
 ''' <summary>
-''' Builds the SQL text that the import runs on the working copy of the target DevInfo database
-''' (Access, through ODBC). The dataset's tables are named TablePrefix & Name (e.g. UT_Data), with
-''' the language suffix _en for the tables kept per language (e.g. UT_Area_en). The import keeps
-''' its own work tables beside them: TempIUS and TempIUSUM (imported indicator, unit and subgroup
-''' names, the target IUSNId found or mapped in MMapIUSNId), TempArea and TempAreaUM (imported
-''' areas that matched a target area or not, with the target area mapped in MMapNId and MMapTO)
-''' and TempData (the values to import, with their target NIds).
+''' The import's part of Query (its other part, with the constructor and the prefix and language
+''' fields, is part 008's Query.vb): the SQL text that the import runs on the working copy of the
+''' target DevInfo database (Access, through ODBC). The dataset's tables are named prefix & Name
+''' (e.g. UT_Data), with the language suffix for the tables kept per language (e.g. UT_Area_en).
+''' The import keeps its own work tables beside them: TempIUS and TempIUSUM (imported indicator,
+''' unit and subgroup names, the target IUSNId mapped in MMapIUSNId), TempArea and TempAreaUM
+''' (imported areas that matched a target area or not, with the target area mapped in MMapNId and
+''' MMapTO) and TempData (the values to import, with their target NIds).
 ''' Values are written into the text as given: the callers double their single quotes.
 ''' </summary>
-Public Class Query
+Partial Public Class Query
 
     Public Enum eQueryType
         Insert = 0
@@ -25,21 +26,23 @@ Public Class Query
         Heavy = 1
     End Enum
 
-    Private Const LANGUAGE_SUFFIX As String = "_en"
-    Private msTablePrefix As String = "UT_"
+    ''' <summary>The import sets the prefix once it has read it from the database; the language is English.</summary>
+    Public Sub New()
+        Me.New("UT_", "_en")
+    End Sub
 
     ''' <summary>The prefix of the default dataset, as DB_Available_Databases.AvlDB_Prefix holds it ("UT_").</summary>
     Public Property TablePrefix() As String
         Get
-            Return msTablePrefix
+            Return msPrefix
         End Get
         Set(ByVal value As String)
-            msTablePrefix = Convert.ToString(value)
+            msPrefix = Convert.ToString(value)
         End Set
     End Property
 
     Private Function Tbl(ByVal sName As String, Optional ByVal bLanguage As Boolean = True) As String
-        Return msTablePrefix & sName & IIf(bLanguage, LANGUAGE_SUFFIX, "")
+        Return msPrefix & sName & IIf(bLanguage, msLanguage, "")
     End Function
 
     ''' <summary>A number, or NULL for an empty value.</summary>
