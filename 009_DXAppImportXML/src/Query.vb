@@ -61,13 +61,13 @@ Partial Public Class Query
     End Function
 
 #Region "Time periods and sources"
-    Public Function GetTimePeriod(ByVal sTimePeriod As String, ByVal eIDType As eIDType) As String
+    Public Function GetTimePeriod(ByVal sTimePeriod As String, ByVal eType As eIDType) As String
         Return "SELECT TimePeriod_NId, TimePeriod FROM " & Tbl("TimePeriod", False) & _
-               IIf(eIDType = eIDType.NAMEs, " WHERE TimePeriod = '" & sTimePeriod & "'", " WHERE TimePeriod_NId IN (" & sTimePeriod & ")")
+               IIf(eType = eIDType.NAMEs, " WHERE TimePeriod = '" & sTimePeriod & "'", " WHERE TimePeriod_NId IN (" & sTimePeriod & ")")
     End Function
 
-    Public Function DB_InsertUpdate_Time(ByVal eQueryType As eQueryType, ByVal sTimePeriod As String, ByVal sTimePeriodNId As String) As String
-        If eQueryType = eQueryType.Update Then
+    Public Function DB_InsertUpdate_Time(ByVal eType As eQueryType, ByVal sTimePeriod As String, ByVal sTimePeriodNId As String) As String
+        If eType = eQueryType.Update Then
             Return "UPDATE " & Tbl("TimePeriod", False) & " SET TimePeriod = '" & sTimePeriod & "' WHERE TimePeriod_NId = " & Num(sTimePeriodNId)
         End If
         Return "INSERT INTO " & Tbl("TimePeriod", False) & " (TimePeriod) VALUES ('" & sTimePeriod & "')"
@@ -81,9 +81,9 @@ Partial Public Class Query
 
     ''' <summary>Adds a publisher (iParentNId 0: named sPublisher) or a source named sSourceName
     ''' below publisher iParentNId; on update renames source iParentNId.</summary>
-    Public Function DB_AddSource(ByVal eQueryType As eQueryType, ByVal sPublisher As String, ByVal sSourceName As String, ByVal sInfo As String, _
+    Public Function DB_AddSource(ByVal eType As eQueryType, ByVal sPublisher As String, ByVal sSourceName As String, ByVal sInfo As String, _
                                  ByVal sGId As String, ByVal iParentNId As Integer, ByVal iGlobal As Integer) As String
-        If eQueryType = eQueryType.Update Then
+        If eType = eQueryType.Update Then
             Return "UPDATE " & Tbl("Indicator_Classifications") & " SET IC_Name = '" & sSourceName & "' WHERE IC_NId = " & iParentNId
         End If
         Return "INSERT INTO " & Tbl("Indicator_Classifications") & " (IC_Parent_NId, IC_Name, IC_GId, IC_Info, IC_Global, IC_Type) VALUES (" & _
@@ -193,12 +193,12 @@ Partial Public Class Query
 
     ''' <summary>Target IUS: IUSNId and the three names (Heavy adds their GIds), of the IUSNIds in
     ''' sIUSNIds or of the indicators in sIndicatorNIds (all when empty), ordered by sOrderBy.</summary>
-    Public Function getIUSInfoIds(ByVal sIUSNIds As String, ByVal eLightHeavy As eLightHeavy, ByVal sIndicatorNIds As String, ByVal sOrderBy As String) As String
+    Public Function getIUSInfoIds(ByVal sIUSNIds As String, ByVal eDetail As eLightHeavy, ByVal sIndicatorNIds As String, ByVal sOrderBy As String) As String
         Dim sWhere As String = ""
         If sIUSNIds.Length > 0 Then sWhere = " WHERE IUS.IUSNId IN (" & sIUSNIds & ")"
         If sIndicatorNIds.Length > 0 Then sWhere &= IIf(sWhere.Length > 0, " AND", " WHERE") & " IUS.Indicator_NId IN (" & sIndicatorNIds & ")"
         Return "SELECT IUS.IUSNId, I.Indicator_Name, U.Unit_Name, S.Subgroup_Val" & _
-               IIf(eLightHeavy = eLightHeavy.Heavy, ", I.Indicator_GId, U.Unit_GId, S.Subgroup_Val_GId", "") & " FROM " & IUSJoin() & sWhere & _
+               IIf(eDetail = eLightHeavy.Heavy, ", I.Indicator_GId, U.Unit_GId, S.Subgroup_Val_GId", "") & " FROM " & IUSJoin() & sWhere & _
                IIf(sOrderBy.Length > 0, " ORDER BY " & sOrderBy, "")
     End Function
 
@@ -226,12 +226,12 @@ Partial Public Class Query
 #Region "Values"
     ''' <summary>Insert: stores an imported value in TempData. Update: sets the IUSNId of the values
     ''' of these three names.</summary>
-    Public Function Import_Save_Data(ByVal eQueryType As eQueryType, ByVal sIndicator As String, ByVal sUnit As String, ByVal sSubgroup As String, _
+    Public Function Import_Save_Data(ByVal eType As eQueryType, ByVal sIndicator As String, ByVal sUnit As String, ByVal sSubgroup As String, _
                                      ByVal iIndicatorNId As Integer, ByVal iUnitNId As Integer, ByVal iSubgroupNId As Integer, ByVal sTimePeriodNId As String, _
                                      ByVal sTimePeriod As String, ByVal sAreaNId As String, ByVal sAreaID As String, ByVal sSourceNId As String, _
                                      ByVal sSource As String, ByVal sDataValue As String, ByVal sDenominator As String, ByVal sFootnoteNId As String, _
                                      ByVal sIUSNId As String) As String
-        If eQueryType = eQueryType.Update Then
+        If eType = eQueryType.Update Then
             Return "UPDATE TempData SET IUSNId = " & Num(sIUSNId) & IUSNames(sIndicator, sUnit, sSubgroup)
         End If
         Return "INSERT INTO TempData (Indicator_Name, Unit_Name, Subgroup_Val, Indicator_NId, Unit_NId, Subgroup_Val_NId, TimePeriod_NId, TimePeriod, Area_NId, " & _

@@ -92,7 +92,7 @@ Friend Module Program
     ''' rows AREA, SRC_PUBLISHER, TIMEPERIOD and the answers), StringTbl (option ID, text, subgroup
     ''' GId), HEADERTBL and MultipleOptionValsTable, with its schema.
     ''' </summary>
-    Friend Function WriteFilledForm(ByVal sDir As String, ByVal sName As String, Optional ByVal sArea As String = "AFG_GID{([~])}AFG{([~])}Afghanistan") As String
+    Friend Function WriteFilledForm(ByVal sDir As String, ByVal sName As String, Optional ByVal sArea As String = "AFG_GID{([~])}AFG{([~])}Afghanistan", Optional ByVal sFormula As String = "'Q1'*'Q2'+'S2'@@@Q1,Q2,S2") As String
         Dim ds As New DataSet("DevInfo5")
         Dim q As DataTable = ds.Tables.Add("Question")
         For Each sCol As String In New String() {"Key", "Question", "IUS", "I_Gid", "U_Gid", "S_Gid", "AnsType", "Str_ID", "DATA_VALUE", "Numeric_Value", "TIMEPERIOD", "SOURCE", "Page_No", "SNo", "Required", "Length"}
@@ -103,7 +103,7 @@ Friend Module Program
         q.Rows.Add("TIMEPERIOD", "Time", "", "null", "", "", "TB", "", "2006")
         q.Rows.Add("Q1", "Children", "Children", "IND1", "UNIT1", "SG1", "TBN", "", "3", "3")
         q.Rows.Add("Q2", "Households", "Households", "IND2", "UNIT1", "SG1", "TBN", "", "4", "4")
-        q.Rows.Add("Q3", "Children per household", "Ratio", "IND3", "UNIT1", "SG1", "CALCULATE", "", "'Q1'*'Q2'+'S2'@@@Q1,Q2,S2")
+        q.Rows.Add("Q3", "Children per household", "Ratio", "IND3", "UNIT1", "SG1", "CALCULATE", "", sFormula)
         q.Rows.Add("Q4", "Water source", "Water", "IND4", "UNIT1", "", "CH", "1,2", "1,0")
         Dim s As DataTable = ds.Tables.Add("StringTbl")
         s.Columns.Add("ID") : s.Columns.Add("text") : s.Columns.Add("SG_Gid")
