@@ -177,7 +177,7 @@ Module AppGeneral2
         ' is the Return below.
         Do
             oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sTargetDatabase, "YOUR_DB_PASSWORD", "", "")
-            dtTable = oDB.GetConnection.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables_Info, Nothing)
+            dtTable = CType(oDB.GetConnection, OleDb.OleDbConnection).GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables_Info, Nothing)
 
             For i As Integer = 0 To dtTable.Rows.Count - 1
                 sSchemaTableName = dtTable.Rows(i).Item("TABLE_NAME").ToString()

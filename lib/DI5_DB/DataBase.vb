@@ -58,7 +58,7 @@ Public Class DataBase
     ''' The open connection: an OleDbConnection for MS Access, a MySqlConnection for MySQL, else an
     ''' OdbcConnection.
     ''' </summary>
-    Public ReadOnly Property GetConnection() As Object
+    Public ReadOnly Property GetConnection() As DbConnection
         Get
             Return moConnection
         End Get
