@@ -20,6 +20,8 @@ Imports DI5_RegistryUpdate
 
 Module AppGeneral
     Public Const APP_NAME As String = "DX Comments"
+    ' The About box reads the program's name here.
+    Public gsAppName As String = APP_NAME
 
     Public Const GID_DELIMITER As String = " || "
     Public Const MS_ACCESS_MDB As String = "Microsoft Access(*.mdb)|*.mdb"
@@ -60,6 +62,13 @@ Module AppGeneral
     ''' FindAndDisplayThisAppForm.
     ''' </summary>
     Public garrDEForms(0, 1) As String
+    ''' <summary>The places of the wizard steps in oFrmArray.</summary>
+    Public Enum FORM_INDEX
+        FORM_DX_SELECTDATABASE = 0
+        FORM_DX_PROFILES = 1
+        FORM_DX_CLASSIFICATIONS = 2
+        FORM_DX_NOTES = 3
+    End Enum
     Public dsLanguage As DataSet
 
     Public Const DA_APP_PREF_FILE As String = "pref.xml"
@@ -79,9 +88,9 @@ Module AppGeneral
 
     Public Const DE_TOTAL_STEPS As Integer = 4
 
-    Public gsAppPath As String = System.Windows.Forms.Application.StartupPath & "\bin"
-    Public gsTempFldrPath As String = gsAppPath & "\temp\"
-    Public gsTemplateFldrPath As String = gsAppPath & "\template\"
+    Public gsAppPath As String = System.Windows.Forms.Application.StartupPath & "/bin"
+    Public gsTempFldrPath As String = gsAppPath & "/temp/"
+    Public gsTemplateFldrPath As String = gsAppPath & "/template/"
     ''' <summary>
     ''' Evaluated once when the module is initialized, while gsDBFilepath is still Nothing, so it
     ''' starts equal to gsTempFldrPath. Assigning gsDBFilepath later does not change it.
@@ -246,7 +255,7 @@ Module AppGeneral
         '--------------------------------------------------------------------
         Dim sKey As String = findMRUString(MRU_KEY.MRU_DX_LANGUAGE)
         Dim oRegIni As DI5_IniFileReader
-        Dim sFilePath As String = gsAppPath & "\DX_Pref.xml"
+        Dim sFilePath As String = gsAppPath & "/DX_Pref.xml"
 
         Dim bValue As Boolean = True
 
@@ -348,7 +357,7 @@ Module AppGeneral
                     Application.Exit()
                 End If
 
-                gsFldrLanguages = gsDAAppPath & "\Language\"
+                gsFldrLanguages = gsDAAppPath & "/Language/"
             Catch ex As Exception
                 gsDAAppPath = ""
             End Try
@@ -858,7 +867,7 @@ Module AppGeneral
         Dim oRegIni As DI5_IniFileReader
         Dim sSectionName As String
 
-        oRegIni = New DI5_IniFileReader(gsDAAppPath & "\" & DA_APP_PREF_FILE)
+        oRegIni = New DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_PREF_FILE)
 
         sSectionName = "database"
         oRegIni.SetIniValue(sSectionName, "servertype", CInt(gsServerType).ToString)
@@ -868,7 +877,7 @@ Module AppGeneral
         oRegIni.SetIniValue(sSectionName, "username", gsUserName)
         oRegIni.SetIniValue(sSectionName, "dataprefix", gsOnlineDataPrefix)
 
-        oRegIni.OutputFilename = gsDAAppPath & "\" & DA_APP_PREF_FILE
+        oRegIni.OutputFilename = gsDAAppPath & "/" & DA_APP_PREF_FILE
         oRegIni.Save()
 
         oRegIni = Nothing
@@ -1307,12 +1316,12 @@ Module AppGeneral
         Try
 
 
-            If Not File.Exists(gsDAAppPath & "\da.xml") Then
+            If Not File.Exists(gsDAAppPath & "/da.xml") Then
                 gsDAAppPath = ""
                 Exit Sub
             End If
 
-            sIniPath = gsDAAppPath & "\da.xml"
+            sIniPath = gsDAAppPath & "/da.xml"
 
             oSysIni = New DI5_IniFileReader(sIniPath)
 
@@ -1672,12 +1681,12 @@ Module AppGeneral
 
 
         sFldr = gsDI5Path.Replace("/a", "")
-        Dim oRegIni As New DI5_IniFileReader(sFldr & "\pref.xml")
+        Dim oRegIni As New DI5_IniFileReader(sFldr & "/pref.xml")
         Dim sSectionName As String = "database"
 
         oRegIni.SetIniValue(sSectionName, "dbname", gsSelectedDatabasePath)
 
-        oRegIni.OutputFilename = sFldr & "\pref.xml"
+        oRegIni.OutputFilename = sFldr & "/pref.xml"
         oRegIni.Save()
         oRegIni = Nothing
     End Sub
@@ -1696,7 +1705,7 @@ Module AppGeneral
         'Also writes separate DB name for online and offline data
         '--------------------------------------------------------------------
 
-        Dim oRegIni As New DI5_IniFileReader(sPath & "\pref.xml")
+        Dim oRegIni As New DI5_IniFileReader(sPath & "/pref.xml")
         Dim sSectionName As String
          
         'If the same database is connected then not clearing the matrix, only when the selected database has been changed
@@ -1757,7 +1766,7 @@ Module AppGeneral
             oRegIni.SetIniValue(sSectionName, "dataprefix", gsOnlineDataPrefix)
         End If
 
-        oRegIni.OutputFilename = sPath & "\pref.xml"
+        oRegIni.OutputFilename = sPath & "/pref.xml"
         oRegIni.Save()
         oRegIni = Nothing
     End Sub
@@ -1768,7 +1777,7 @@ Module AppGeneral
         '--------------------------------------------------------------------
 
         Dim sFldr As String = gsDI5Path.Replace("/a", "")
-        Dim oRegIni As New DI5_IniFileReader(sFldr & "\pref.xml")
+        Dim oRegIni As New DI5_IniFileReader(sFldr & "/pref.xml")
         Dim sSectionName As String = "language"
 
         oRegIni.SetIniValue(sSectionName, "languagename", gsAppLng)
@@ -1777,7 +1786,7 @@ Module AppGeneral
 
 
 
-        oRegIni.OutputFilename = sFldr & "\pref.xml"
+        oRegIni.OutputFilename = sFldr & "/pref.xml"
         oRegIni.Save()
         oRegIni = Nothing
     End Sub
@@ -1830,12 +1839,12 @@ Module AppGeneral
         Try
             If geDBLocation = DBLocation.offline Then
                 Dim strDI5UiPath As String = gsDI5Path.Replace("/a", "")
-                Dim oRegIni As New DI5_IniFileReader(strDI5UiPath & "\pref.xml")
+                Dim oRegIni As New DI5_IniFileReader(strDI5UiPath & "/pref.xml")
 
                 Dim sSectionName As String = "database"
                 oRegIni.SetIniValue(sSectionName, "dbname", gsSelectedDatabasePath)
                 oRegIni.SetIniValue(sSectionName, "selecteddbname", System.IO.Path.GetFileName(gsSelectedDatabasePath))
-                oRegIni.OutputFilename = strDI5UiPath & "\pref.xml"
+                oRegIni.OutputFilename = strDI5UiPath & "/pref.xml"
                 oRegIni.Save()
                 oRegIni = Nothing
             End If
@@ -1848,14 +1857,14 @@ Module AppGeneral
             Dim strDataAdminPath As String = UtilityComp.DevInfo.GetDevInfoDataAdminPath()
             Dim strexchngFolderPath As String = ""
 
-            Dim oRdaIni As New DI5_IniFileReader(strDataAdminPath & "\" & DA_APP_SYS_FILE)
+            Dim oRdaIni As New DI5_IniFileReader(strDataAdminPath & "/" & DA_APP_SYS_FILE)
             strexchngFolderPath = oRdaIni.GetIniValue("locations", "exchange_folder")
 
             ' This local constant has the same value as the module-level DX_APP_PREF_File and
             ' hides it inside this method.
             Const DX_APP_PREF_File As String = "DX_Pref.xml"
 
-            Dim strDXPrefPath As String = strDataAdminPath & strexchngFolderPath & "bin\" & DX_APP_PREF_File
+            Dim strDXPrefPath As String = strDataAdminPath & strexchngFolderPath & "bin/" & DX_APP_PREF_File
             Dim sNotesNid As String = findMRUString(MRU_KEY.MRU_NOTES_DATA)
 
             If File.Exists(strDXPrefPath) = False Then

@@ -74,7 +74,7 @@ Module AppGeneral2
     ''' This is computed once, when the module is first initialized, so a later change to
     ''' gsTempFldrPath does not change this path.
     ''' </summary>
-    Public gsTempDatabasePath As String = gsTempFldrPath & "\TempTable.mdb"
+    Public gsTempDatabasePath As String = gsTempFldrPath & "/TempTable.mdb"
 
 #End Region
 

@@ -45,7 +45,7 @@ Partial Class Frm_DX_Classifications
         Me.uc_DI5_CaptionBar = New DI5_CaptionBar.DI5_CaptionBar()
         Me.pnlbottombar = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.pnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
-        Me.UltraGridInd = New Utility.RTLGrid()
+        Me.UltraGridInd = New RTLGrid()
         Me.pnlTop.SuspendLayout()
         Me.pnlMain.SuspendLayout()
         CType(Me.UltraGridInd, System.ComponentModel.ISupportInitialize).BeginInit()

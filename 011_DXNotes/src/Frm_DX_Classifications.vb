@@ -356,7 +356,7 @@ Public Class Frm_DX_Classifications
                         ' while goDI5UIProc is running. A different form at that index raises an
                         ' exception, which the inner Catch reports.
                         If Not IsNothing(goDI5UIProc) AndAlso goDI5UIProc.HasExited = False Then
-                            CType(oFrmArray.Item(3), Frm_DX_Notes).uctNotes1_DeleteNote()
+                            CType(oFrmArray(3), Frm_DX_Notes).uctNotes1_DeleteNote()
                         End If
                         GetClassifications()
                         Return True

@@ -312,13 +312,13 @@ Partial Public Class Frm_DX_Notes
         Dim sDaXmlLoc As String = ""
         Dim oDAReader As DI5_INIFile.DI5_IniFileReader
 
-        oDAReader = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "\da.xml")
+        oDAReader = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "/da.xml")
         sDaXmlLoc = oDAReader.GetIniValue("locations", "exchange_folder")
 
         ' No separator is added between the two parts, so exchange_folder must start and end with
         ' a backslash. For example, "C:\DA" & "\Exchange\" & "bin\DX_Pref.xml" gives
         ' "C:\DA\Exchange\bin\DX_Pref.xml".
-        Dim sPrefFilePath As String = sDevInfoDataAdminPath & sDaXmlLoc & "bin\DX_Pref.xml"
+        Dim sPrefFilePath As String = sDevInfoDataAdminPath & sDaXmlLoc & "bin/DX_Pref.xml"
         Dim oPrefReader As DI5_INIFile.DI5_IniFileReader
         oPrefReader = New DI5_INIFile.DI5_IniFileReader(sPrefFilePath, True)
 
@@ -367,10 +367,10 @@ Partial Public Class Frm_DX_Notes
         Dim sDaXmlLoc As String = ""
         Dim oDAReader As DI5_INIFile.DI5_IniFileReader
 
-        oDAReader = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "\da.xml")
+        oDAReader = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "/da.xml")
         sDaXmlLoc = oDAReader.GetIniValue("locations", "exchange_folder")
 
-        Dim sPrefFilePath As String = sDevInfoDataAdminPath & sDaXmlLoc & "bin\DX_Pref.xml"
+        Dim sPrefFilePath As String = sDevInfoDataAdminPath & sDaXmlLoc & "bin/DX_Pref.xml"
         Dim oPrefReader As DI5_INIFile.DI5_IniFileReader
         oPrefReader = New DI5_INIFile.DI5_IniFileReader(sPrefFilePath, True)
 
@@ -430,11 +430,11 @@ Partial Public Class Frm_DX_Notes
         Dim sDaXmlLoc As String = ""
         Dim oDAReader As DI5_INIFile.DI5_IniFileReader
 
-        oDAReader = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "\da.xml")
+        oDAReader = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "/da.xml")
         sDaXmlLoc = oDAReader.GetIniValue("locations", "exchange_folder")
 
-        Dim sPrefFilePath As String = sDevInfoDataAdminPath & sDaXmlLoc & "bin\DX_Pref.xml"
-        Dim sTempFilePath As String = sDevInfoDataAdminPath & sDaXmlLoc & "bin\temp_Notes.xml"
+        Dim sPrefFilePath As String = sDevInfoDataAdminPath & sDaXmlLoc & "bin/DX_Pref.xml"
+        Dim sTempFilePath As String = sDevInfoDataAdminPath & sDaXmlLoc & "bin/temp_Notes.xml"
 
 
         Dim sSelectedMRUKey As String = AppGeneral.findMRUString(AppGeneral.MRU_KEY.MRU_NOTES_DATA)
@@ -459,10 +459,10 @@ Partial Public Class Frm_DX_Notes
         Dim sDaXmlLoc As String = ""
         Dim oDAReader As DI5_INIFile.DI5_IniFileReader
 
-        oDAReader = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "\da.xml")
+        oDAReader = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "/da.xml")
         sDaXmlLoc = oDAReader.GetIniValue("locations", "exchange_folder")
 
-        Dim sPrefFilePath As String = sDevInfoDataAdminPath & sDaXmlLoc & "bin\DX_Pref.xml"
+        Dim sPrefFilePath As String = sDevInfoDataAdminPath & sDaXmlLoc & "bin/DX_Pref.xml"
 
         Dim oPrefReader As DI5_INIFile.DI5_IniFileReader
         oPrefReader = New DI5_INIFile.DI5_IniFileReader(sPrefFilePath, True)
@@ -488,10 +488,10 @@ Partial Public Class Frm_DX_Notes
         Dim sDaXmlLoc As String = ""
         Dim oDAReader As DI5_INIFile.DI5_IniFileReader
 
-        oDAReader = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "\da.xml")
+        oDAReader = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "/da.xml")
         sDaXmlLoc = oDAReader.GetIniValue("locations", "exchange_folder")
 
-        Dim sPrefFilePath As String = sDevInfoDataAdminPath & sDaXmlLoc & "bin\DX_Pref.xml"
+        Dim sPrefFilePath As String = sDevInfoDataAdminPath & sDaXmlLoc & "bin/DX_Pref.xml"
 
         Dim oPrefReader As DI5_INIFile.DI5_IniFileReader
         oPrefReader = New DI5_INIFile.DI5_IniFileReader(sPrefFilePath, True)

@@ -397,14 +397,14 @@ Public Class Frm_DX_Profiles
                 sDevInfoExchangeFolder = ""
 
                 Dim oIni As DI5_INIFile.DI5_IniFileReader
-                oIni = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "\da.xml")
+                oIni = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "/da.xml")
                 sDevInfoExchangeFolder = oIni.GetIniValue("locations", "exchange_folder")
                 Dim sFileName As String = ""
                 Dim sPrefFile As String
                 ' Built by plain concatenation, so exchange_folder must bring its own leading and
                 ' trailing backslash, e.g. "C:\DA" & "\X\" & "bin\DX_Pref.xml" gives
                 ' "C:\DA\X\bin\DX_Pref.xml".
-                sFileName = sDevInfoDataAdminPath & sDevInfoExchangeFolder & "bin\DX_Pref.xml"
+                sFileName = sDevInfoDataAdminPath & sDevInfoExchangeFolder & "bin/DX_Pref.xml"
                 sPrefFile = sFileName
                 Dim oIniReader As DI5_IniFileReader
 
@@ -533,11 +533,11 @@ Public Class Frm_DX_Profiles
                 sDevInfoExchangeFolder = ""
 
                 Dim oIni As DI5_INIFile.DI5_IniFileReader
-                oIni = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "\da.xml")
+                oIni = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "/da.xml")
                 sDevInfoExchangeFolder = oIni.GetIniValue("locations", "exchange_folder")
                 Dim sFileName As String = ""
                 Dim sPrefFile As String
-                sFileName = sDevInfoDataAdminPath & sDevInfoExchangeFolder & "bin\DX_Pref.xml"
+                sFileName = sDevInfoDataAdminPath & sDevInfoExchangeFolder & "bin/DX_Pref.xml"
                 sPrefFile = sFileName
                 Dim oIniReader As DI5_IniFileReader
 

@@ -42,7 +42,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
         AppGeneral.ApplyFont(Me) 'DE859 
         AppGeneral.DisableAllToolBarButtons(ucDI5ToolBar)
         DI5_SelectionList.diprop_Extension = ".mdb"
-        AppGeneral.GetMRU(AppGeneral.MRU_KEY.DBPath, cmbFilePath, False)
+        AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, cmbFilePath, False)
 
         'D0819
         ApplyLanguageSettings()
@@ -127,7 +127,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
             End If
             AppGeneral.SavePrefrences()
             AppGeneral.TruncateTransactionLog()
-            If AppGeneral.geDBLocation = AppGeneral.DBLocation.online AndAlso AppGeneral.IsGaltaRio5Database("", True) = False Then
+            If AppGeneral.geDBLocation = AppGeneral.DBLocation.online AndAlso AppGeneral.IsDevInfo5Database("", True) = False Then
                 AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 AppGeneral.gbMainDBChanged = True
                 Exit Sub
@@ -239,7 +239,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
                 AppGeneral.SavePrefrences()
                 AppGeneral.TruncateTransactionLog()
 
-                If AppGeneral.geDBLocation = AppGeneral.DBLocation.online AndAlso AppGeneral.IsGaltaRio5Database("", True) = False Then
+                If AppGeneral.geDBLocation = AppGeneral.DBLocation.online AndAlso AppGeneral.IsDevInfo5Database("", True) = False Then
                     AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     AppGeneral.gbMainDBChanged = True
                     Exit Sub
@@ -290,8 +290,8 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
         mFilePath = ""
         Try
             DI5_SelectionList.diprop_Address = cmbFilePath.Text
-            AppGeneral.SetMRU(AppGeneral.MRU_KEY.DBPath, cmbFilePath.Text, cmbFilePath, False, False)
-            mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
+            AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, cmbFilePath.Text, cmbFilePath, False, False)
+            mFilePath = cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems
 
         Catch ex As Exception
             AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
@@ -305,7 +305,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
             .SelectedPath = AppGeneral.GetDefaultFolders(goDlgopen.InitialDirectory)
             If (.ShowDialog() = Windows.Forms.DialogResult.OK) Then
                 DI5_SelectionList.diprop_Extension = ".mdb"
-                AppGeneral.SetMRU(AppGeneral.MRU_KEY.DBPath, .SelectedPath, cmbFilePath, True, False)
+                AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, .SelectedPath, cmbFilePath, True, False)
                 DI5_SelectionList.diprop_Address = cmbFilePath.Text
             End If
         End With
@@ -323,7 +323,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
                 File.Copy(gsTempDBFilepath, gsSelectedDatabasePath, True)
             End If
         End If
-        If AppGeneral.IsGaltaRio5Database(mFilePath & DI5_SelectionList.diprop_GetSelectedItems, False) = False Then
+        If AppGeneral.IsDevInfo5Database(mFilePath & DI5_SelectionList.diprop_GetSelectedItems, False) = False Then
             AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             DI5_SelectionList.diprop_ClearSelectedItems = True
             AppGeneral.gbMainDBChanged = True
@@ -364,7 +364,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
 #Region "User Defined Functions"
 #Region "UserCheck function"
     Private Function UserCheck(ByVal sUserName As String, ByVal sPassward As String) As Boolean
-        Dim odr As OleDb.OleDbDataReader = DirectCast(AppGeneral.goDE_DB.ExecuteReader(AppGeneral.goDE_Queries.User_Authenticate(sUserName, sPassward, SelectedOnlineDbTag.Replace("_", "")), CommandBehavior.Default), OleDb.OleDbDataReader)
+        Dim odr As Common.DbDataReader = DirectCast(AppGeneral.goDE_DB.ExecuteReader(AppGeneral.goDE_Queries.User_Authenticate(sUserName, sPassward, SelectedOnlineDbTag.Replace("_", "")), CommandBehavior.Default), Common.DbDataReader)
         Using (odr)
             With odr
                 If .HasRows Then 'check if sUserName and sPassword matched
@@ -413,7 +413,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
 #Region "FillOnlineCombo function"
     Private Sub FillOnlineCombo()
         tblDatasets.Clear()
-        Dim ini As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath + "\pref.xml")
+        Dim ini As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath + "/pref.xml")
         If Not IsNothing(ini.AllKeysInSection("onlinedb")) Then
             For i As Integer = 1 To CInt(ini.AllKeysInSection("onlinedb").Count / 7)
                 If Not tblDatasets.Contains(ini.GetIniValue("onlinedb", "db" & i & ".connection_name")) Then
@@ -457,7 +457,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
             OldDBFilepath = gsTempDBFilepath
         Else
             AppGeneral.geDBLocation = AppGeneral.DBLocation.online 'D0029
-            Dim ini As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath + "\pref.xml")
+            Dim ini As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath + "/pref.xml")
             gsConnectionName = ini.GetIniValue("onlinedb", "db" + SelectedOnlineConn + ".name")
 
             gsDBSource = ini.GetIniValue("onlinedb", "db" + SelectedOnlineConn + ".data_source")
@@ -562,7 +562,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
 
         Me.Cursor = Cursors.WaitCursor
 
-        gsTempDBFilepath = gsTempFldrPath + "\" & IO.Path.GetFileName(gsSelectedDatabasePath)
+        gsTempDBFilepath = gsTempFldrPath + "/" & IO.Path.GetFileName(gsSelectedDatabasePath)
         Try
             If IO.File.Exists(gsTempDBFilepath) Then
                 File.SetAttributes(gsTempDBFilepath, FileAttributes.Normal)

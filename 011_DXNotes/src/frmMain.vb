@@ -245,12 +245,12 @@ Partial Public Class frmMain
                 Dim sGroupNotesDataName As String
                 Dim sIniGroupNotesDataName As String
                 Dim sFileName As String
-                Dim xIniData As New DI5_INIFile.DI5_IniFileReader(sPath & "\da.xml")
+                Dim xIniData As New DI5_INIFile.DI5_IniFileReader(sPath & "/da.xml")
                 sExchangePath = xIniData.GetIniValue("locations", "exchange_folder")
                 ' No separators are added here, so exchange_folder must supply the leading and
                 ' trailing backslash. For example, "\ex\" gives sPath & "\ex\bin\DX_Pref.xml".
-                sPrefXMLPath = sPath & sExchangePath & "bin\DX_Pref.xml"
-                sFileName = sPath & sExchangePath & "bin\temp_Notes.xml"
+                sPrefXMLPath = sPath & sExchangePath & "bin/DX_Pref.xml"
+                sFileName = sPath & sExchangePath & "bin/temp_Notes.xml"
                 sIniGroupNotesDataName = AppGeneral.findMRUString(AppGeneral.MRU_KEY.MRU_NOTES_DATA)
 
                 Dim prefData As New DI5_INIFile.DI5_IniFileReader(sPrefXMLPath, True)
