@@ -80,6 +80,7 @@ Public Class uctNotes1
     Friend WithEvents btnShowRelatedDetails As New Button
     Friend WithEvents cmbNewType As New ComboBox
     Friend WithEvents txtNewNote As New TextBox
+    Friend WithEvents btnOK As New Button
 
     Public Sub New()
         Dim pnlFilter As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 32, .WrapContents = False}
@@ -93,6 +94,10 @@ Public Class uctNotes1
             oCombo.Width = 140
         Next
         pnlFilter.Controls.AddRange(New Control() {optDataview, optDatabase, chkWithComments, cmbFilter, cmbType, cmbAuthor, btnApply, btnReset})
+        grdNotes.Name = "grdNotes"
+        cmbNewType.Name = "cmbNewType"
+        txtNewNote.Name = "txtNewNote"
+        btnOK.Name = "btnOK"
         grdNotes.Dock = DockStyle.Fill
         grdNotes.AllowUserToAddRows = False
         grdNotes.AllowUserToDeleteRows = False
@@ -103,7 +108,9 @@ Public Class uctNotes1
         txtNewNote.Multiline = True
         txtNewNote.SetBounds(170, 4, 400, 56)
         txtNewNote.Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right Or AnchorStyles.Bottom
-        pnlNew.Controls.AddRange(New Control() {cmbNewType, btnShowRelatedDetails, txtNewNote})
+        btnOK.SetBounds(576, 6, 75, 23)
+        btnOK.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+        pnlNew.Controls.AddRange(New Control() {cmbNewType, btnShowRelatedDetails, txtNewNote, btnOK})
         Controls.Add(grdNotes)
         Controls.Add(pnlFilter)
         Controls.Add(pnlNew)
@@ -461,6 +468,7 @@ Public Class uctNotes1
         btnApply.Text = moCaptions.Apply
         btnReset.Text = moCaptions.Reset
         btnShowRelatedDetails.Text = moCaptions.ShowRelatedDetails
+        btnOK.Text = moCaptions.OK
         Dim iFilter As Integer = miFilterCondition
         cmbFilter.Items.Clear()
         cmbFilter.Items.AddRange(New Object() {moCaptions.All, moCaptions.Approved})
@@ -495,6 +503,11 @@ Public Class uctNotes1
         cmbFilter.SelectedIndex = 0
         RefreshNotes()
         RaiseEvent uctNotes1_btnReset_Click()
+    End Sub
+
+    ''' <summary>OK saves the new comment and the edits, as the host's Save does.</summary>
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
+        SaveNotes()
     End Sub
 
     ''' <summary>Shows in the viewer the values of the selected comment.</summary>
