@@ -436,7 +436,7 @@ Public Class Frm_DX_Profiles
                                         txtOrgType.Enabled = False
                                     Else
                                         ' Default selection is the first row of the loaded table.
-                                        ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId").ToString()
+                                        ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
                                         txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
                                         txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
                                         txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
@@ -449,7 +449,7 @@ Public Class Frm_DX_Profiles
                                         txtOrgType.Enabled = False
                                     End If
                                 Catch ex As Exception
-                                    ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId").ToString()
+                                    ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
                                     txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
                                     txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
                                     txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
@@ -465,7 +465,7 @@ Public Class Frm_DX_Profiles
 
                             Else
 
-                                ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId").ToString()
+                                ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
                                 txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
                                 txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
                                 txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
@@ -486,7 +486,7 @@ Public Class Frm_DX_Profiles
                     oIni = Nothing
                 Else
 
-                    ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId").ToString()
+                    ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
                     txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
                     txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
                     txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()

@@ -127,6 +127,7 @@ Public Class DXNotesTests
         oStep.FillRecord()
         Using oAnswer As New DialogAnswer("Yes")
             CallPrivate(oStep, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 4)
+            Assert.Equal({"Do you want to delete the selected entries?"}, oAnswer.Messages.ToArray)
         End Using
         Assert.Equal(0, Count("UT_Notes_Profile"))
         Assert.Equal(0, Count("UT_Notes_en"))
@@ -158,33 +159,36 @@ Public Class DXNotesTests
     <Fact>
     Public Sub J011_3_CommentTypes_AddRefuseDuplicateDelete()
         ReachStep4()
-        Execute("DELETE FROM UT_Notes_Classification_en")
         Dim oStep As Frm_DX_Classifications = CType(oFrmArray(2), Frm_DX_Classifications)
         oStep.Show()
         oStep.GetClassifications()
-        ' Add: a new row in the grid, named and committed.
-        CallPrivate(oStep, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 1)
-        Dim oRow As Infragistics.Win.UltraWinGrid.UltraGridRow = oStep.UltraGridInd.ActiveRow
-        oRow.Cells(1).Value = "Survey"
+        ' Typing a name in the grid's add row appends a row, which is committed on leaving it.
+        Assert.True(oStep.UltraGridInd.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.AppendRow))
+        oStep.UltraGridInd.Rows(1).Cells(1).Value = "Household survey"
         oStep.UltraGridInd.UpdateData()
-        Assert.Equal(1, Count("UT_Notes_Classification_en", "Classification_Name = 'Survey'"))
-        Assert.Equal(1, oStep.UltraGridInd.Rows.Count)
+        Assert.Equal(1, Count("UT_Notes_Classification_en", "Classification_Name = 'Household survey'"))
+        Assert.Equal(2, oStep.UltraGridInd.Rows.Count)
 
         ' The same name again (in another case) is refused.
         Using oAnswer As New DialogAnswer("OK")
-            CallPrivate(oStep, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 1)
-            oStep.UltraGridInd.ActiveRow.Cells(1).Value = "survey"
+            oStep.UltraGridInd.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.AppendRow)
+            oStep.UltraGridInd.Rows(2).Cells(1).Value = "SURVEY"
             oStep.UltraGridInd.UpdateData()
             Assert.Equal({"This entry already exists."}, oAnswer.Messages.ToArray)
         End Using
-        Assert.Equal(1, Count("UT_Notes_Classification_en"))
+        Assert.Equal(2, Count("UT_Notes_Classification_en"))
 
+        ' Delete takes the comments of that type with it.
+        Execute("INSERT INTO UT_Notes_en (Profile_NId, Classification_NId, Notes) VALUES (" & gsProfileNId & ", 1, 'Estimate')", _
+                "INSERT INTO UT_Notes_Data (Notes_NId, Data_NId) VALUES (1, 11)")
         oStep.GetClassifications()
-        oStep.UltraGridInd.Rows(0).Selected = True
+        oStep.UltraGridInd.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).First(Function(r) r.Cells(1).Text = "Survey").Selected = True
         Using oAnswer As New DialogAnswer("Yes")
             CallPrivate(oStep, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 4)
         End Using
-        Assert.Equal(0, Count("UT_Notes_Classification_en"))
+        Assert.Equal(0, Count("UT_Notes_Classification_en", "Classification_Name = 'Survey'"))
+        Assert.Equal(0, Count("UT_Notes_en"))
+        Assert.Equal(0, Count("UT_Notes_Data"))
     End Sub
 
     <Fact>

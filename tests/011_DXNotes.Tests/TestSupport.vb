@@ -47,6 +47,8 @@ Friend Module TestSupport
         Init_DE_Objects(False)
         gsProfileNId = ""
         gsTblPrefix = ""
+        gsSelectedDatabasePath = ""
+        gsTempDBFilepath = ""
         goDI5UIProc = Nothing
         gFrmMain = New frmMain
         SetFormsCollection()

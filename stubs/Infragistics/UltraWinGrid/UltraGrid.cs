@@ -457,7 +457,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (!Grid.EndEdit()) return false;
             }
             var drv = row.ListObject as DataRowView;
-            bool pending = row.DataChanged || (drv != null && (drv.IsEdit || drv.IsNew));
+            bool pending = row.DataChanged || (drv != null && drv.IsNew);
             if (!pending) return true;
             if (committingRow == row) return true;
             var args = new CancelableRowEventArgs(row);
