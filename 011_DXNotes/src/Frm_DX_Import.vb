@@ -5,8 +5,8 @@ Imports System.IO
 ''' The import of steps 2 to 4 (toolbar button 9): di_prp_Paranet names what is imported,
 ''' contributor profiles ("P"), comment types ("T") or comments ("N"), into the selected database.
 ''' The source is another DevInfo database (.mdb, its notes tables read through DI5_DB) or an XML
-''' file of the same tables (a DataSet written with the tables Notes_Profile, Notes_Classification,
-''' Notes and Notes_Data). Profiles are matched by e-mail and comment types by name; what the
+''' file of the same tables (a DataSet written with its schema, with the tables Notes_Profile,
+''' Notes_Classification, Notes and Notes_Data). Profiles are matched by e-mail and comment types by name; what the
 ''' database already holds is not added twice.
 ''' </summary>
 Public Class Frm_DX_Import

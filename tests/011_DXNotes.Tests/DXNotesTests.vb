@@ -146,7 +146,7 @@ Public Class DXNotesTests
         dtProfile.Rows.Add("1", "Asha Rao", "asha@example.org", "India", "NSO", "")
         dtProfile.Rows.Add("2", "Li Wei", "li@example.org", "China", "NBS", "Government")
         Dim sFile As String = Path.Combine(OutputPath, "profiles.xml")
-        dsFile.WriteXml(sFile)
+        dsFile.WriteXml(sFile, XmlWriteMode.WriteSchema)
 
         Dim oImport As New Frm_DX_Import
         oImport.di_prp_Paranet = "P"
@@ -229,6 +229,61 @@ Public Class DXNotesTests
         End Using
         Assert.Equal(0, Count("UT_Notes_en"))
         Assert.Equal(0, Count("UT_Notes_Data"))
+    End Sub
+
+    <Fact>
+    Public Sub J011_4_ManageComments_FiltersByDataViewDatabaseAndAuthor()
+        ReachStep4()
+        Execute("INSERT INTO UT_Notes_Profile (Profile_Name, Profile_EMail) VALUES ('Li Wei', 'li@example.org')", _
+                "INSERT INTO UT_Notes_en (Profile_NId, Classification_NId, Notes, Notes_Approved) VALUES (1, 1, 'On value 11', 1), (2, 1, 'On value 30', 0)", _
+                "INSERT INTO UT_Notes_Data (Notes_NId, Data_NId) VALUES (1, 11), (2, 30)")
+        Dim oStep As Frm_DX_Notes = CType(oFrmArray(3), Frm_DX_Notes)
+        oStep.SetUCTProperties("11,12", "")
+        Dim grdNotes As DataGridView = Ctl(Of DataGridView)(oStep.uctNotes1, "grdNotes")
+        Assert.Equal({"On value 11"}, grdNotes.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("Notes").Value.ToString).ToArray)
+
+        ' The whole database, then only the second author's comments.
+        oStep.uctNotes1.di_prp_IsDataview = False
+        oStep.uctNotes1.di_prp_Action = DI5_Notes.uctNotes1.geActionType.dictRefresh
+        Assert.Equal(2, grdNotes.Rows.Count)
+        oStep.uctNotes1.di_prp_ProfileNId = "2"
+        oStep.uctNotes1.di_prp_Action = DI5_Notes.uctNotes1.geActionType.dictRefresh
+        Assert.Equal({"On value 30"}, grdNotes.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("Notes").Value.ToString).ToArray)
+        ' Only approved comments: none of that author's.
+        oStep.uctNotes1.di_prp_FilterCondition = 1
+        oStep.uctNotes1.di_prp_Action = DI5_Notes.uctNotes1.geActionType.dictRefresh
+        Assert.Equal(0, grdNotes.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub J011_4_ManageComments_ImportFromXml_MatchesAuthorAndType()
+        ReachStep4()
+        Dim dsFile As New DataSet
+        Dim sTables()() As String = {New String() {"Notes_Profile", "Profile_NId", "Profile_Name", "Profile_EMail", "Profile_Country", "Profile_Org", "Profile_Org_Type"}, _
+            New String() {"Notes_Classification", "Classification_NId", "Classification_Name"}, _
+            New String() {"Notes", "Notes_NId", "Profile_NId", "Classification_NId", "Notes", "Notes_DateTime", "Notes_Approved"}, _
+            New String() {"Notes_Data", "Notes_NId", "Data_NId"}}
+        For Each sTable() As String In sTables
+            Dim dtTable As DataTable = dsFile.Tables.Add(sTable(0))
+            For i As Integer = 1 To sTable.Length - 1
+                dtTable.Columns.Add(sTable(i))
+            Next
+        Next
+        dsFile.Tables("Notes_Profile").Rows.Add("5", "Asha Rao", "asha@example.org", "", "", "")
+        dsFile.Tables("Notes_Classification").Rows.Add("8", "Field check")
+        dsFile.Tables("Notes").Rows.Add("3", "5", "8", "Seen in the field", "2024-05-01 10:00:00", "True")
+        dsFile.Tables("Notes_Data").Rows.Add("3", "42")
+        Dim sFile As String = Path.Combine(OutputPath, "comments.xml")
+        dsFile.WriteXml(sFile, XmlWriteMode.WriteSchema)
+
+        Dim oImport As New Frm_DX_Import
+        oImport.di_prp_Paranet = "N"
+        Assert.Equal(1, oImport.ImportFile(sFile))
+        Assert.Equal(1, Count("UT_Notes_Profile"))
+        Dim sTypeNId As String = Scalar("SELECT Classification_NId FROM UT_Notes_Classification_en WHERE Classification_Name = 'Field check'").ToString
+        Assert.Equal(1, Count("UT_Notes_en", "Notes = 'Seen in the field' AND Profile_NId = " & gsProfileNId & " AND Classification_NId = " & sTypeNId))
+        Assert.Equal(1, Count("UT_Notes_Data", "Data_NId = 42"))
+        oImport.Dispose()
     End Sub
 
     <Fact>
