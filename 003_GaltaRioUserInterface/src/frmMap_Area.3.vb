@@ -60,11 +60,11 @@ Partial Public Class frmMap_Area
 
         Select Case geMapLink
             Case AppGeneral.MapLink.Area
-                oAreaView = goMap_DB.ExtractDataView(moQueries.GetAreaInfo(CStr(iParentNId), Queries.IDType.NId))
+                oAreaView = goMap_DB.ExtractDataView(moQueries.GetAreaInfo(CStr(iParentNId), DI5_DAQuery.Queries.IDType.NId))
             Case AppGeneral.MapLink.Features
-                oAreaView = goMap_DB.ExtractDataView(moQueries.GetAreaInfo(CStr(iParentNId), Queries.IDType.Parent_NId))
+                oAreaView = goMap_DB.ExtractDataView(moQueries.GetAreaInfo(CStr(iParentNId), DI5_DAQuery.Queries.IDType.Parent_NId))
             Case AppGeneral.MapLink.Blocks
-                oAreaView = goMap_DB.ExtractDataView(moQueries.GetAreaInfo(CStr(iParentNId), Queries.IDType.NId))
+                oAreaView = goMap_DB.ExtractDataView(moQueries.GetAreaInfo(CStr(iParentNId), DI5_DAQuery.Queries.IDType.NId))
         End Select
 
         ' Without this sort, rows keep the order returned by the area query.
@@ -106,11 +106,11 @@ Partial Public Class frmMap_Area
             'Get AreaMap Info for each area
             Select Case geMapLink
                 Case AppGeneral.MapLink.Area
-                    oLayerView = goMap_DB.ExtractDataView(moQueries.GetAreaMapInfo(CStr(iAreaNId), Queries.LayerType.GridLayer))
+                    oLayerView = goMap_DB.ExtractDataView(moQueries.GetAreaMapInfo(CStr(iAreaNId), DI5_DAQuery.Queries.LayerType.GridLayer))
                 Case AppGeneral.MapLink.Features
-                    oLayerView = goMap_DB.ExtractDataView(moQueries.GetAreaMapInfo(CStr(iAreaNId), Queries.LayerType.FeatureLayer))
+                    oLayerView = goMap_DB.ExtractDataView(moQueries.GetAreaMapInfo(CStr(iAreaNId), DI5_DAQuery.Queries.LayerType.FeatureLayer))
                 Case AppGeneral.MapLink.Blocks
-                    oLayerView = goMap_DB.ExtractDataView(moQueries.GetAreaMapInfo(CStr(iAreaNId), Queries.LayerType.GridLayer))
+                    oLayerView = goMap_DB.ExtractDataView(moQueries.GetAreaMapInfo(CStr(iAreaNId), DI5_DAQuery.Queries.LayerType.GridLayer))
             End Select
 
             bLayerFound = False
@@ -486,8 +486,8 @@ Partial Public Class frmMap_Area
                                 'No Shared LayerNIDs - Thus delete them from Maps
                                 If oDataView.Count = 0 Then
                                     ' Layer text rows are removed before the layer row.
-                                    goMap_DB.ExecuteNonQuery(CStr(moQueries.DB_Delete_Area_Map_Layer(Queries.TableType.MapMetaData, CStr(iLayerNId), -1)))
-                                    goMap_DB.ExecuteNonQuery(CStr(moQueries.DB_Delete_Area_Map_Layer(Queries.TableType.TABLE_LAYERS, CStr(iLayerNId), -1)))
+                                    goMap_DB.ExecuteNonQuery(CStr(moQueries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.MapMetaData, CStr(iLayerNId), -1)))
+                                    goMap_DB.ExecuteNonQuery(CStr(moQueries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.TABLE_LAYERS, CStr(iLayerNId), -1)))
                                 End If
                                 oDataView = Nothing
                             End If

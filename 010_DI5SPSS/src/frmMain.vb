@@ -43,7 +43,7 @@ Public Class frmMain
         aboutFrm.ApplicaitonName = "DX App SPSS"
         aboutFrm.ApplicationPath = AppGeneral.gsAppPath
         aboutFrm.ApplicationVersion = "5.0"
-        aboutFrm.DAXmlFilePath = AppGeneral.gsDAAppPath & "\da.xml"
+        aboutFrm.DAXmlFilePath = AppGeneral.gsDAAppPath & "/da.xml"
         aboutFrm.XmlLanguageFile = AppGeneral.GetLanguageFile
         aboutFrm.ShowDialog()
     End Sub
@@ -82,8 +82,8 @@ Public Class frmMain
             .Panels.Add(pnlDate)
             .Panels.Add(pnlTime)
             .ShowPanels = True
-            .prp_SetProgressBar = 0
-            .mProgressBar.Visible = False
+            .setProgressBar = 0
+            .progressBar.Visible = False
         End With
         Me.Controls.Add(AppGeneral.goStatusBar)
     End Sub

@@ -54,10 +54,10 @@ Public Class frmSelectTemplate
                 'Fill combobox with the file names in the selected folder
                 If rbnTemplate.Checked Then
                     ucDI5SelectionList.diprop_Extension = ".tpl"
-                    Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_KEY_TEMPLATE_FOLDERS, cmbFile, False)
+                    Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_TEMPLATES, cmbFile, False)
                 ElseIf rbnDatabase.Checked Then
                     ucDI5SelectionList.diprop_Extension = ".mdb"
-                    Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_KEY_DATABASE_FOLDERS, cmbFile, False)
+                    Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, cmbFile, False)
                 Else
                     Exit Sub
                 End If
@@ -141,10 +141,10 @@ Public Class frmSelectTemplate
             ucDI5SelectionList.Enabled = True
             If rbnTemplate.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".tpl"
-                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_KEY_TEMPLATE_FOLDERS, cmbFile, False)
+                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_TEMPLATES, cmbFile, False)
             ElseIf rbnDatabase.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".mdb"
-                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_KEY_DATABASE_FOLDERS, cmbFile, False)
+                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, cmbFile, False)
             End If
             If Not cmbFile.Text = "" Then
                 ucDI5SelectionList.diprop_Address = cmbFile.Text
@@ -160,10 +160,10 @@ Public Class frmSelectTemplate
         If IO.Directory.Exists(cmbFile.Text) And Not chkRegistry.Checked Then
             If rbnTemplate.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".tpl"
-                Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_KEY_TEMPLATE_FOLDERS, cmbFile.Text, cmbFile, False, False)
+                Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_TEMPLATES, cmbFile.Text, cmbFile, False, False)
             ElseIf rbnDatabase.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".mdb"
-                Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_KEY_DATABASE_FOLDERS, cmbFile.Text, cmbFile, False, False)
+                Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, cmbFile.Text, cmbFile, False, False)
             End If
             If Not cmbFile.Text = "" Then
                 ucDI5SelectionList.diprop_Address = cmbFile.Text
@@ -181,10 +181,10 @@ Public Class frmSelectTemplate
                     'Make the Combo of MRU
                     If rbnTemplate.Checked Then
                         ucDI5SelectionList.diprop_Extension = ".tpl"
-                        Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_KEY_TEMPLATE_FOLDERS, .SelectedPath, cmbFile, True, False)
+                        Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_TEMPLATES, .SelectedPath, cmbFile, True, False)
                     ElseIf rbnDatabase.Checked Then
                         ucDI5SelectionList.diprop_Extension = ".mdb"
-                        Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_KEY_DATABASE_FOLDERS, .SelectedPath, cmbFile, True, False)
+                        Call AppGeneral.SetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, .SelectedPath, cmbFile, True, False)
                     End If
                     If Not cmbFile.Text = "" Then
                         ucDI5SelectionList.diprop_Address = cmbFile.Text
@@ -208,10 +208,10 @@ Public Class frmSelectTemplate
         If IO.Directory.Exists(cmbFile.Text) And Not chkRegistry.Checked Then
             If rbnTemplate.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".tpl"
-                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_KEY_TEMPLATE_FOLDERS, cmbFile, False)
+                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_TEMPLATES, cmbFile, False)
             ElseIf rbnDatabase.Checked Then
                 ucDI5SelectionList.diprop_Extension = ".mdb"
-                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_KEY_DATABASE_FOLDERS, cmbFile, False)
+                Call AppGeneral.GetMRU(AppGeneral.MRU_KEY.MRU_DATABASES, cmbFile, False)
             End If
             If Not cmbFile.Text = "" Then
                 ucDI5SelectionList.diprop_Address = cmbFile.Text
@@ -274,7 +274,7 @@ Public Class frmSelectTemplate
             AppGeneral.gbMainDBChanged = True
             AppGeneral.gsMainDatabaseFile = ""
             Return False
-        ElseIf Not AppGeneral.gsMainDatabaseFile = cmbFile.Text & "\" & ucDI5SelectionList.diprop_GetSelectedItems Then
+        ElseIf Not AppGeneral.gsMainDatabaseFile = cmbFile.Text & "/" & ucDI5SelectionList.diprop_GetSelectedItems Then
             AppGeneral.gbMainDBChanged = True
 
             If mbUseReg Then
@@ -283,7 +283,7 @@ Public Class frmSelectTemplate
                 'If no database (data or template) file is 
                 'selected, user should be able to Goto to next form
                 If Not mbUseReg Or "" <> ucDI5SelectionList.diprop_GetSelectedItems Then
-                    AppGeneral.gsMainDatabaseFile = cmbFile.Text & "\" & ucDI5SelectionList.diprop_GetSelectedItems
+                    AppGeneral.gsMainDatabaseFile = cmbFile.Text & "/" & ucDI5SelectionList.diprop_GetSelectedItems
                     Return True
                 Else
                     If bShowMsg Then AppGeneral.ShowMsg(AppGeneral.geMessageStrings.ENTER_FILENAME, CType(1, DI5_MessageBox.frmMessage.Msg_IconType), CType(1, DI5_MessageBox.frmMessage.Msg_ButtonType), True, Nothing)

@@ -142,7 +142,7 @@ Friend Class IndicatorInfo
 
         ' There is one workbook per indicator name and unit GID, so a later call for the same pair
         ' appends to the same file.
-        Dim sFile As String = gsTempPath & "\" & AppGeneral.MakeValidFileName("Data_" & m_IndicatorName & "_" & m_UnitGID) & ".xls"
+        Dim sFile As String = gsTempPath & "/" & AppGeneral.MakeValidFileName("Data_" & m_IndicatorName & "_" & m_UnitGID) & ".xls"
 
         Dim bFileExists As Boolean
         Dim iRowcount As Integer
@@ -221,9 +221,12 @@ Friend Class IndicatorInfo
                 oBooks.Close(False)
                
                 oExcel.Quit()
-                Runtime.InteropServices.Marshal.ReleaseComObject(oSheets)
-                Runtime.InteropServices.Marshal.ReleaseComObject(oBooks)
-                Runtime.InteropServices.Marshal.ReleaseComObject(oExcel)
+                ' Only Excel over COM holds references to release; other workbook objects are plain .NET ones.
+                If Runtime.InteropServices.Marshal.IsComObject(oExcel) Then
+                    Runtime.InteropServices.Marshal.ReleaseComObject(oSheets)
+                    Runtime.InteropServices.Marshal.ReleaseComObject(oBooks)
+                    Runtime.InteropServices.Marshal.ReleaseComObject(oExcel)
+                End If
 
                 GC.SuppressFinalize(oSheets)
                 GC.SuppressFinalize(oBooks)
