@@ -122,9 +122,7 @@ Friend Module TestSupport
         oStep.tabDE.SelectedIndex = 1
         Application.DoEvents()
         Dim oOnline As Control = oStep.DI5_DBConnectOnline1
-        Dim cmbOnline As ComboBox = oOnline.Controls.Find("cmbOnline", True).OfType(Of ComboBox).FirstOrDefault
-        If cmbOnline Is Nothing Then cmbOnline = AllControls(oOnline).OfType(Of ComboBox).First
-        cmbOnline.SelectedIndex = 1
+        AllControls(oOnline).OfType(Of ComboBox).First.SelectedIndex = 1
         Dim lstOnline As ListView = AllControls(oOnline).OfType(Of ListView).First
         lstOnline.Items(0).Selected = True
         Dim txtBoxes As List(Of TextBox) = AllControls(oOnline).OfType(Of TextBox).ToList
