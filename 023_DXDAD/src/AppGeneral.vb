@@ -53,6 +53,26 @@ Module AppGeneral
 
     End Enum
 
+    ' The source database file (step 2); the area dialog reads it as AppGeneral.gsMainDatabaseFile.
+    Public gsMainDatabaseFile As String = ""
+
+    Public Enum mElementType
+        ''' <summary>
+        ''' Members after AREA count up by one, so OTHERS is 9.
+        ''' </summary>
+        NONE = -1
+        AREA = 0
+        INDICATOR
+        SOURCE
+        UNIT
+        SUBGROUP
+        TIMEPERIOD
+        SEX
+        LOCATION
+        AGE
+        OTHERS
+    End Enum
+
     <DllImport("User32.dll")> _
     Public Function ShowWindowAsync(ByVal hWnd As IntPtr, ByVal swCommand As Integer) As Integer
     End Function
@@ -124,8 +144,8 @@ Module AppGeneral
             gsDAAppPath = ""
         End Try
 
-        If Not Directory.Exists(gsAppPath + "\Bin") Then
-            Directory.CreateDirectory(Application.StartupPath + "\Bin")
+        If Not Directory.Exists(gsAppPath + "/bin") Then
+            Directory.CreateDirectory(Application.StartupPath + "/bin")
         End If
         Try
             If Not (Directory.Exists(gsTempFldrPath)) Then
@@ -257,16 +277,16 @@ Module AppGeneral
 
     Sub LoadSystemFile()
         'load the system file and register empty the global variables if the files are not available 
-        If Not File.Exists(gsDAAppPath + "\da.xml") Then
+        If Not File.Exists(gsDAAppPath + "/da.xml") Then
             gsDAAppPath = ""
             Exit Sub
         End If
         ' The ISO folder, ISO file and registry paths are joined to gsDAAppPath, but the data and
         ' template folders are kept exactly as read.
-        With (New DI5_IniFileReader(gsDAAppPath + "\da.xml"))
-            gsISOFldrpath = gsDAAppPath + "\" + .GetIniValue("locations", "templates")
-            gsCountryISOCode_Filename = gsISOFldrpath + "\" + .GetIniValue("locations", "iso_code_filename")
-            gsRegPath = gsDAAppPath + "\" + .GetIniValue("locations", "registry") + "\" + .GetIniValue("locations", "registry_filename")
+        With (New DI5_IniFileReader(gsDAAppPath + "/da.xml"))
+            gsISOFldrpath = gsDAAppPath + "/" + .GetIniValue("locations", "templates")
+            gsCountryISOCode_Filename = gsISOFldrpath + "/" + .GetIniValue("locations", "iso_code_filename")
+            gsRegPath = gsDAAppPath + "/" + .GetIniValue("locations", "registry") + "/" + .GetIniValue("locations", "registry_filename")
             gsDataFldrpath = .GetIniValue("locations", "def_data_folder")
             gsTemplateFldrpath = .GetIniValue("locations", "templates")
         End With
@@ -453,13 +473,13 @@ Module AppGeneral
 
     Sub SetSelectionList(ByRef oXML As XmlDocument, ByVal oUC_DI5SelectionList As DI5_SelectionList.DI5_SelectionList)
         With oUC_DI5SelectionList
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, "Available")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, "Selected")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FileList, "Files")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, "Remove all")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, "Remove highlighted")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, "Select all")
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, "Select highlighted")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, "Available")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, "Selected")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, "Files")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, "Remove all")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, "Remove highlighted")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, "Select all")
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, "Select highlighted")
             .SetListsLayout()
         End With
     End Sub
@@ -482,6 +502,45 @@ Module AppGeneral
     Sub ShowErrorMessage(ByVal ex As System.Exception)
         ShowMsg(MessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
+
+#End Region
+
+#Region "Language: public"
+
+    ' RTL
+    Public RTL As Boolean = False
+
+    ''' <summary>
+    ''' The Data Admin language file: the folder named by da.xml [locations] language and the file
+    ''' named by pref.xml [language] app_lng. When it cannot be loaded the document is empty and
+    ''' every lookup gives an empty string.
+    ''' </summary>
+    Friend Function GetLanguageFile() As XmlDocument
+        Dim oXml As New XmlDocument
+        Try
+            oXml.Load(gsDAAppPath & "/" & New DI5_IniFileReader(gsDAAppPath & "/da.xml").GetIniValue("locations", "language") & "/" & New DI5_IniFileReader(gsDAAppPath & "/pref.xml").GetIniValue("language", "app_lng") & ".xml")
+        Catch ex As Exception
+        End Try
+        Return oXml
+    End Function
+
+    ''' <summary>
+    ''' Keys are upper-cased and found with GetElementById, so the language file's DTD declares the
+    ''' id attribute.
+    ''' </summary>
+    Friend Function GetLngStringValue(ByVal oXml As XmlDocument, ByVal sKey As String) As String
+        If oXml.GetElementById(sKey.ToUpper) Is Nothing Then Return String.Empty
+        Return oXml.GetElementById(sKey.ToUpper).Attributes("value").Value
+    End Function
+
+    Public Sub SetRtl()
+        RTL = (GetLngStringValue(GetLanguageFile(), "PAGEDIRECTION").ToLower = "rtl")
+    End Sub
+
+    Public Function RemoveQuotes(ByVal sItem As String) As String
+        Dim foo As String = sItem.Replace("'", "''")
+        Return foo
+    End Function
 
 #End Region
 

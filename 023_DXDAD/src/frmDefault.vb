@@ -7,7 +7,7 @@ Imports System.IO
 Public Class frmDefault
     Inherits System.Windows.Forms.Form
     Dim WithEvents frmsource As frmAddSource
-    Dim WithEvents frmArea As frmAddArea
+    Dim WithEvents frmArea As frmArea
     Dim WithEvents frmTime As frmAddTime
 
     Public Sub New()
@@ -62,7 +62,7 @@ Public Class frmDefault
 
     Private Sub Bopen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnArea.Click
 
-        frmArea = New frmAddArea()
+        frmArea = New frmArea()
         frmArea.TablePrefix = msTablePrefix
         frmArea.LanguageCode = msLngCode
         frmArea.ShowDialog()
@@ -258,7 +258,7 @@ Public Class frmDefault
             If File.Exists(msTempDBPath) Then
                 File.Delete(msTempDBPath)
             End If
-            File.Copy(gsDAAppPath & "\" & gsTemplateFldrpath & "\New Template.tpl", msTempDBPath)
+            File.Copy(gsDAAppPath & "/" & gsTemplateFldrpath & "/New Template.tpl", msTempDBPath)
 
             oCnn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source =" & msTempDBPath & ";Jet OLEDB:Database Password=YOUR_DB_PASSWORD;")
             oCmd = New OleDbCommand
@@ -695,10 +695,6 @@ Public Class frmDefault
             ShowErrorMessage(exp)
         End Try
     End Sub
-    Public Function RemoveQuotes(ByVal sItem As String) As String
-        Dim foo As String = sItem.Replace("'", "''")
-        Return foo
-    End Function
     'RemoveThousandSeperator()- removes thousand seperator from given data value iff it is numeric
     ' uses only Numeric Thousand Seperator format as ","
     Public Function RemoveThousandSeperator(ByVal sDataValue As String) As String

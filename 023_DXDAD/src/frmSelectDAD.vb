@@ -26,7 +26,7 @@ Public Class frmSelectDAD
         ' Finish stays off because its handler does nothing here.
         ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         ucDI5_SelectionList.diprop_Extension = ".htm"
-        GetMRU(MRU_KEY.HTML_MRU, cmbFile, True)
+        GetMRU(MRU_KEY.MRU_HTML, cmbFile, True)
         If cmbFile.Text <> "" Then
             ucDI5_SelectionList.diprop_Address = cmbFile.Text
         End If
@@ -87,9 +87,9 @@ Public Class frmSelectDAD
     Private Function ValidateDADSelection() As Boolean
         ' Re-checks only when the folder plus selected name differs from the stored file. An
         ' unchanged name passes without a new File.Exists test. With nothing selected, the path
-        ' ends in "\", which File.Exists reports as missing.
-        If gsDADFileName <> (gsDADFilePath & "\" & ucDI5_SelectionList.diprop_GetSelectedItems) Then
-            gsDADFileName = gsDADFilePath & "\" & ucDI5_SelectionList.diprop_GetSelectedItems
+        ' ends in "/", which File.Exists reports as missing.
+        If gsDADFileName <> (gsDADFilePath & "/" & ucDI5_SelectionList.diprop_GetSelectedItems) Then
+            gsDADFileName = gsDADFilePath & "/" & ucDI5_SelectionList.diprop_GetSelectedItems
             If Not File.Exists(gsDADFileName) Then
                 ShowMsg(MessageStrings.Enter_FileName, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
                 ' On failure the stored file is cleared, so the next call re-checks, and the title
@@ -106,7 +106,7 @@ Public Class frmSelectDAD
     End Function
     Private Sub cmbFile_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbFile.SelectedIndexChanged
         ucDI5_SelectionList.diprop_Extension = ".htm"
-        SetMRU(MRU_KEY.HTML_MRU, cmbFile.Text, cmbFile, False, True)
+        SetMRU(MRU_KEY.MRU_HTML, cmbFile.Text, cmbFile, False, True)
         ' This folder is the one ValidateDADSelection joins with the selected file name.
         gsDADFilePath = cmbFile.Text
         If cmbFile.Text <> "" Then
@@ -123,7 +123,7 @@ Public Class frmSelectDAD
             If .ShowDialog() = DialogResult.OK Then
                 gsDADFilePath = .SelectedPath
                 ucDI5_SelectionList.diprop_Extension = ".htm"
-                SetMRU(MRU_KEY.HTML_MRU, .SelectedPath, cmbFile, True, True)
+                SetMRU(MRU_KEY.MRU_HTML, .SelectedPath, cmbFile, True, True)
             End If
         End With
     End Sub
@@ -131,7 +131,7 @@ Public Class frmSelectDAD
         Dim sFileNme As String
         Select Case iButtonLocation
             Case DI5_ToolBar.clsButton.ButtonTypes.Information_button
-                sFileNme = gsDADFilePath & "\" & mSelectedAVL
+                sFileNme = gsDADFilePath & "/" & mSelectedAVL
                 ' Under Option Strict Off a nonzero Length counts as True, so an empty selection
                 ' shows no info.
                 If File.Exists(sFileNme) AndAlso mSelectedAVL.Length Then

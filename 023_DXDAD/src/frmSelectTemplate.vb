@@ -227,7 +227,7 @@ Public Class frmSelectTemplate
         End If
 
             'Otherwise, use a new MDB or tpl.
-        If gsMainDatabaseFile <> cmbFile.Text & "\" & ucDI5_SelectionList2.diprop_GetSelectedItems Then
+        If gsMainDatabaseFile <> cmbFile.Text & "/" & ucDI5_SelectionList2.diprop_GetSelectedItems Then
 
             'If dataBase or template filename changed, Set the new DAdatabase filename.
             gbMainDBChanged = True
@@ -237,7 +237,7 @@ Public Class frmSelectTemplate
                 Else
                     If (Not bUseReg) Or (Me.ucDI5_SelectionList2.diprop_GetSelectedItems <> "") Then
                         ' Folder "C:\Data" with item "survey.mdb" gives "C:\Data\survey.mdb".
-                        gsMainDatabaseFile = cmbFile.Text & "\" & ucDI5_SelectionList2.diprop_GetSelectedItems
+                        gsMainDatabaseFile = cmbFile.Text & "/" & ucDI5_SelectionList2.diprop_GetSelectedItems
                         Return True
                     Else
                         If bShowMsg Then

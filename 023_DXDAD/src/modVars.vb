@@ -59,22 +59,6 @@ Module modVars
         Subgroup
     End Enum
 
-    Public Enum mElementType
-        ''' <summary>
-        ''' Members after AREA count up by one, so OTHERS is 9.
-        ''' </summary>
-        NONE = -1
-        AREA = 0
-        INDICATOR
-        SOURCE
-        UNIT
-        SUBGROUP
-        TIMEPERIOD
-        SEX
-        LOCATION
-        AGE
-        OTHERS
-    End Enum
 
     'APplication end
 
@@ -113,10 +97,9 @@ Module modVars
     Public gsAppPath As String = Application.StartupPath
     ''' <summary>
     ''' Module fields initialize in declaration order, so gsAppPath must stay declared above this
-    ''' line. The trailing backslash lets file names be appended directly.
+    ''' line. The trailing slash lets file names be appended directly.
     ''' </summary>
-    Public gsTempFldrPath As String = gsAppPath & "\Bin\Temp\"
-    Public gsMainDatabaseFile As String = ""
+    Public gsTempFldrPath As String = gsAppPath & "/bin/Temp/"
 
     'DX DA APP PATH..
     Public gsDAAppPath As String = "C:\Devinfo\DevInfo 5.0 Data Admin"
