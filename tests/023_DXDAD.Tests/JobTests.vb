@@ -2,7 +2,7 @@
 <Assembly: TestCaseOrderer("DX_DAD.Tests.FinishLast", "023_DXDAD.Tests")>
 
 ''' <summary>One test per job of the tool, each through its own forms and handlers.</summary>
-Public Class JobTests
+Partial Public Class JobTests
 
     Private Const DAD_TREE As String =
         "Health" & vbLf &
