@@ -102,6 +102,7 @@ namespace Infragistics.Win.UltraWinGrid
         // ---- events ----
         public event InitializeLayoutEventHandler InitializeLayout;
         public event InitializeRowEventHandler InitializeRow;
+        public event System.ComponentModel.CancelEventHandler SelectionDrag;
         public event CancelableRowEventHandler BeforeRowUpdate;
         public event RowEventHandler AfterRowUpdate;
         public event RowEventHandler AfterRowInsert;
@@ -457,7 +458,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (!Grid.EndEdit()) return false;
             }
             var drv = row.ListObject as DataRowView;
-            bool pending = row.DataChanged || (drv != null && (drv.IsEdit || drv.IsNew));
+            bool pending = row.DataChanged || (drv != null && drv.IsNew);
             if (!pending) return true;
             if (committingRow == row) return true;
             var args = new CancelableRowEventArgs(row);
