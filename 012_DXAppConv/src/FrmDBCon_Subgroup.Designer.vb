@@ -10,10 +10,10 @@ Partial Class FrmDBCon_Subgroup
 
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents PnlMain As DX_App_Conv.RTLPanel
+    Friend WithEvents PnlMain As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents PnlTop As System.Windows.Forms.Panel
     Friend WithEvents ucDI5CaptionBar As DI5_CaptionBar.DI5_CaptionBar
-    Friend WithEvents PnlToolBarBottom As DX_App_Conv.RTLPanel
+    Friend WithEvents PnlToolBarBottom As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents lblLngName As System.Windows.Forms.Label
     Friend WithEvents cmbLocation As System.Windows.Forms.ComboBox
     Friend WithEvents cmbAge As System.Windows.Forms.ComboBox
@@ -30,45 +30,45 @@ Partial Class FrmDBCon_Subgroup
     Friend WithEvents cmbTotal As System.Windows.Forms.ComboBox
     Friend WithEvents cmbLngName As System.Windows.Forms.ComboBox
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents lstSubgroupUsed As DX_App_Conv.RTLListView
-    Friend WithEvents TabControl1 As DX_App_Conv.RTLTabControl
+    Friend WithEvents lstSubgroupUsed As GaltaRio.Lib.DI_LibRTL.RTLListView
+    Friend WithEvents TabControl1 As GaltaRio.Lib.DI_LibRTL.RTLTabControl
     Friend WithEvents tbImport As System.Windows.Forms.TabPage
-    Friend WithEvents pnlImport As DX_App_Conv.RTLPanel
-    Friend WithEvents pnlSplit As DX_App_Conv.RTLPanel
-    Friend WithEvents pnlMiddle As DX_App_Conv.RTLPanel
-    Friend WithEvents pnl1 As DX_App_Conv.RTLPanel
+    Friend WithEvents pnlImport As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlSplit As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnlMiddle As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents pnl1 As GaltaRio.Lib.DI_LibRTL.RTLPanel
     Friend WithEvents cmbAvlSubgroup As System.Windows.Forms.ComboBox
     Friend WithEvents txtDBSelection As System.Windows.Forms.TextBox
     Friend WithEvents btnImport As System.Windows.Forms.Button
-    Friend WithEvents lstImportIUS As DX_App_Conv.RTLListView
+    Friend WithEvents lstImportIUS As GaltaRio.Lib.DI_LibRTL.RTLListView
     Friend WithEvents lblUseRegistry As System.Windows.Forms.Label
     Friend WithEvents chkRegistry As System.Windows.Forms.CheckBox
     Friend WithEvents btnRemove As System.Windows.Forms.Button
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents lblAvalSubgroup As System.Windows.Forms.Label
-    Friend WithEvents Pnl3 As DX_App_Conv.RTLPanel
-    Friend WithEvents tbsplit As DX_App_Conv.RTLTabPage
+    Friend WithEvents Pnl3 As GaltaRio.Lib.DI_LibRTL.RTLPanel
+    Friend WithEvents tbsplit As GaltaRio.Lib.DI_LibRTL.RTLTabPage
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Me.PnlMain = New DX_App_Conv.RTLPanel()
-        Me.Pnl3 = New DX_App_Conv.RTLPanel()
-        Me.lstSubgroupUsed = New DX_App_Conv.RTLListView()
+        Me.PnlMain = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.Pnl3 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.lstSubgroupUsed = New GaltaRio.Lib.DI_LibRTL.RTLListView()
         Me.ColumnHeader1 = New System.Windows.Forms.ColumnHeader()
         Me.btnRemove = New System.Windows.Forms.Button()
-        Me.pnlMiddle = New DX_App_Conv.RTLPanel()
-        Me.TabControl1 = New DX_App_Conv.RTLTabControl()
+        Me.pnlMiddle = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
+        Me.TabControl1 = New GaltaRio.Lib.DI_LibRTL.RTLTabControl()
         Me.tbImport = New System.Windows.Forms.TabPage()
-        Me.pnlImport = New DX_App_Conv.RTLPanel()
+        Me.pnlImport = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.chkRegistry = New System.Windows.Forms.CheckBox()
         Me.lblUseRegistry = New System.Windows.Forms.Label()
-        Me.lstImportIUS = New DX_App_Conv.RTLListView()
+        Me.lstImportIUS = New GaltaRio.Lib.DI_LibRTL.RTLListView()
         Me.txtDBSelection = New System.Windows.Forms.TextBox()
         Me.btnImport = New System.Windows.Forms.Button()
-        Me.tbsplit = New DX_App_Conv.RTLTabPage()
-        Me.pnlSplit = New DX_App_Conv.RTLPanel()
+        Me.tbsplit = New GaltaRio.Lib.DI_LibRTL.RTLTabPage()
+        Me.pnlSplit = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.cmbTotal = New System.Windows.Forms.ComboBox()
         Me.lblTotal = New System.Windows.Forms.Label()
         Me.cmbLocation = New System.Windows.Forms.ComboBox()
@@ -80,7 +80,7 @@ Partial Class FrmDBCon_Subgroup
         Me.lblOthers = New System.Windows.Forms.Label()
         Me.cmbOthers = New System.Windows.Forms.ComboBox()
         Me.btnOk = New System.Windows.Forms.Button()
-        Me.pnl1 = New DX_App_Conv.RTLPanel()
+        Me.pnl1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.lblAvalSubgroup = New System.Windows.Forms.Label()
         Me.cmbAvlSubgroup = New System.Windows.Forms.ComboBox()
         Me.cmbLngName = New System.Windows.Forms.ComboBox()
@@ -88,7 +88,7 @@ Partial Class FrmDBCon_Subgroup
         Me.PnlTop = New System.Windows.Forms.Panel()
         Me.ucDI5ToolBar1 = New DI5_ToolBar.DI5_ToolBar()
         Me.ucDI5CaptionBar = New DI5_CaptionBar.DI5_CaptionBar()
-        Me.PnlToolBarBottom = New DX_App_Conv.RTLPanel()
+        Me.PnlToolBarBottom = New GaltaRio.Lib.DI_LibRTL.RTLPanel()
         Me.ucDI5NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.PnlMain.SuspendLayout()

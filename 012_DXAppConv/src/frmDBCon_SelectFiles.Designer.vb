@@ -32,9 +32,9 @@ Partial Class FrmDBCon_SelectFiles
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.pnlMain = New System.Windows.Forms.Panel
-        Me.lstVew = New DX_App_Conv.RTLListView
+        Me.lstVew = New GaltaRio.Lib.DI_LibRTL.RTLListView
         Me.col1 = New System.Windows.Forms.ColumnHeader
-        Me.pnl1 = New DX_App_Conv.RTLPanel
+        Me.pnl1 = New GaltaRio.Lib.DI_LibRTL.RTLPanel
         Me.txtMapFile = New System.Windows.Forms.TextBox
         Me.lblMapFolder = New System.Windows.Forms.Label
         Me.btnMap = New System.Windows.Forms.Button

@@ -158,6 +158,46 @@ Public Class RTLTabControl
     End Property
 End Class
 ''' <summary>
+''' Toolbar that mirrors itself; unlike the tab control, the style is also set in design mode.
+''' </summary>
+Public Class RTLToolBar
+    Inherits ToolBar
+
+    ' control styles used 
+    Const WS_EX_LAYOUTRTL As Int32 = &H400000 '  adds RIGHTTOLEFTLAYOUT to any control when placed into the constructor
+    Private _RTL As Boolean = False         '  the right-to-left mirroring flag
+    <Category("Appearance")> _
+    <Description("Change to the right-to-left layout.")> _
+    <DefaultValue(False)> _
+    <Localizable(True)> _
+    Public Property Mirrored() As Boolean
+        Get
+            Return _RTL   '  returns the value of the RTL flag
+        End Get
+        Set(ByVal [On] As Boolean)
+            If Not _RTL.Equals([On]) Then       '  the flag has a be changed
+                _RTL = [On]                       '  value is the RTL flag
+                OnRightToLeftChanged(EventArgs.Empty)  '  resets the orientation of the control
+            End If
+        End Set
+    End Property
+    ''' <summary>
+    ''' Only LAYOUTRTL is added, without NOINHERITLAYOUT, so windows created inside it can inherit
+    ''' the mirrored layout.
+    ''' </summary>
+    Protected Overrides ReadOnly Property CreateParams() As CreateParams
+        Get
+            Dim cp As New CreateParams()   '  used for adjusting form or control style
+            cp = MyBase.CreateParams   '  default style is LTR for window creation
+            If Mirrored Then                    '  controls are added to the RTL instance but reside elsewhere
+                cp.ExStyle = cp.ExStyle Or WS_EX_LAYOUTRTL   '  changing the style flags register by adding RIGHTTOLEFTLAYOUT
+            End If
+            Return cp   '  returns the parametrised window
+        End Get
+    End Property
+
+End Class
+''' <summary>
 ''' Panel that mirrors itself outside design mode without passing the layout to its children.
 ''' </summary>
 Public Class RTLPanel
@@ -478,3 +518,58 @@ Public Class RTLListView
         End Get
     End Property
 End Class
+#Region "ProgressStatus"
+
+''' <summary>
+''' Status bar that hosts one ProgressBar as a child and lays it over a chosen panel.
+''' </summary>
+Public Class ProgressStatus
+    Inherits StatusBar
+
+    Public progressBar As New ProgressBar()
+    ''' <summary>
+    ''' -1 means no panel has been chosen yet.
+    ''' </summary>
+    Private _progressBar As Integer = -1
+
+    Public Sub New()
+        MyBase.New()
+        ' The bar starts hidden and the constructor never shows it.
+        progressBar.Hide()
+        Me.Controls.Add(progressBar)
+    End Sub
+
+    ''' <summary>
+    ''' Index of the panel that holds the progress bar.
+    ''' </summary>
+    Public Property setProgressBar() As Integer
+        Get
+            Return _progressBar
+        End Get
+        Set(ByVal Value As Integer)
+            _progressBar = Value
+            ' The index must be a valid panel index, or the Panels indexer throws after the field
+            ' has already been changed.
+            Me.Panels(_progressBar).Style = StatusBarPanelStyle.OwnerDraw
+
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Owner drawing makes DrawItem fire for the chosen panel, and each draw moves and sizes the
+    ''' bar to that panel's bounds.
+    ''' </summary>
+    Private Sub Reposition(ByVal sender As Object, ByVal sbdevent As StatusBarDrawItemEventArgs) Handles MyBase.DrawItem
+
+        ' draw a progressbar in the specified area of the statusbar
+        ' the panel is specified by the index number set by the user
+
+        progressBar.Location = New Point(sbdevent.Bounds.X, sbdevent.Bounds.Y)
+        ' Only the bar's position and size are set here; it stays hidden until something shows it.
+        progressBar.Size = New Size(sbdevent.Bounds.Width, sbdevent.Bounds.Height)
+
+    End Sub
+
+
+End Class
+#End Region

@@ -24,7 +24,7 @@ Friend Module TestSupport
         Next
         ' The status bar is one object for the program's one main window.
         If gofrmMain IsNot Nothing Then gofrmMain.Dispose()
-        goStatusBar = New ProgressStatus()
+        goStatusBar = New GaltaRio.Lib.DI_LibRTL.ProgressStatus()
         g_SourceDb = New DBSettings
         g_DestinationDb = New DBSettings
         g_MapFolder = Nothing
