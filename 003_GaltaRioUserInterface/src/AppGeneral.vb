@@ -1863,7 +1863,7 @@ Module AppGeneral
     Public gfrmMain As frmMain
     Public gfrmDTImport As frmDT_Import
     Public gfrmDELookin As frmDE_LookIn
-    Public gfrmDEFootnote As frmDE_Footnotes
+    Public gfrmDEFootnote As Object
     Public gfrmSort As frmSort
 
     Public gsFldrTemp As String
@@ -2328,15 +2328,31 @@ Module AppGeneral
         gsCurrentApp = sAppName
         oForm = IsFormLoaded(sFrmName)
         If oForm Is Nothing Then
-            Dim oType As Type = GetType(AppGeneral).Assembly.GetType("GaltaRio.UserInterface." & sFrmName, False, True)
-            If oType Is Nothing Then Exit Sub
-            oForm = CType(Activator.CreateInstance(oType), Form)
+            oForm = NewAppForm(sFrmName)
+            If oForm Is Nothing Then Exit Sub
             AddThisChildForm(oForm, False)
         End If
         HideAppForms(sAppName, oForm)
         SetCurrentFormForThisApp(sAppName, oForm.Name)
         oForm.Show()
         oForm.BringToFront()
+    End Sub
+
+    ''' <summary>
+    ''' A new form of the program by its class name (any case), as the module steps name them;
+    ''' Nothing when no such form is in the build.
+    ''' </summary>
+    Public Function NewAppForm(ByVal sFrmName As String) As Form
+        Dim oType As Type = GetType(AppGeneral).Assembly.GetType("GaltaRio.UserInterface." & sFrmName, False, True)
+        If oType Is Nothing Then Return Nothing
+        Return CType(Activator.CreateInstance(oType), Form)
+    End Function
+
+    ''' <summary>Gives a command button of a form the colours of the toolbar buttons.</summary>
+    Public Sub SetThisToolBarButton(ByVal oButton As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton)
+        oButton.BackColor1 = DE_Module.goGradColor_TLB_1
+        oButton.BackColor2 = DE_Module.goGradColor_TLB_2
+        oButton.BorderHover = True
     End Sub
 
     ''' <summary>Shows a loaded form by name (switching tabs), hiding the other modules' forms.</summary>
@@ -2541,6 +2557,62 @@ Module AppGeneral
     End Sub
 #End Region
 
+
+#Region "Images and file lists of the customization steps"
+    ''' <summary>Shows an image file in a picture box, without keeping the file open; no file, no image.</summary>
+    Public Sub loadImage(ByVal oPictureBox As PictureBox, ByVal sFile As String)
+        If Not File.Exists(sFile) Then
+            oPictureBox.Image = Nothing
+            Exit Sub
+        End If
+        Dim oBytes() As Byte = File.ReadAllBytes(sFile)
+        oPictureBox.Image = Image.FromStream(New MemoryStream(oBytes))
+    End Sub
+
+    ''' <summary>Copies a picked image to its place in the working folder and shows it.</summary>
+    Public Sub loadImageAndCopyToTemp(ByVal oPictureBox As PictureBox, ByVal sSrcFile As String, ByVal sDestFile As String)
+        Directory.CreateDirectory(Path.GetDirectoryName(sDestFile))
+        File.Copy(sSrcFile, sDestFile, True)
+        loadImage(oPictureBox, sDestFile)
+    End Sub
+
+    ''' <summary>Removes an image file of the working folder and its picture from the box.</summary>
+    Public Sub deleteFileAndClearImage(ByVal oPictureBox As PictureBox, ByVal sFile As String)
+        If oPictureBox IsNot Nothing Then oPictureBox.Image = Nothing
+        If File.Exists(sFile) Then File.Delete(sFile)
+    End Sub
+
+    ''' <summary>
+    ''' Asks for an image file of the given kind, sTempName suggested as its name; "" when the
+    ''' user cancels.
+    ''' </summary>
+    Public Function selectImageFile(ByVal eFileType As ImageFileType, ByVal sTempName As String) As String
+        Dim oDialog As New OpenFileDialog
+        Select Case eFileType
+            Case ImageFileType.Icon : oDialog.Filter = "Icon (*.ico)|*.ico"
+            Case ImageFileType.GIF : oDialog.Filter = "GIF (*.gif)|*.gif"
+            Case ImageFileType.JPG : oDialog.Filter = "JPEG (*.jpg)|*.jpg"
+            Case ImageFileType.PNG : oDialog.Filter = "PNG (*.png)|*.png"
+        End Select
+        oDialog.FileName = sTempName
+        If oDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then Return oDialog.FileName
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Lists the files of a folder (only those with sExtension when it is given), each item
+    ''' holding the file name; bClear empties the list first.
+    ''' </summary>
+    Public Sub displayLangFiles(ByVal oListView As ListView, ByVal sFolder As String, ByVal bClear As Boolean, ByVal sExtension As String)
+        If bClear Then oListView.Items.Clear()
+        If Not Directory.Exists(sFolder) Then Exit Sub
+        For Each sFile As String In Directory.GetFiles(sFolder)
+            If sExtension.Length = 0 OrElse String.Compare(Path.GetExtension(sFile), sExtension, True) = 0 Then
+                oListView.Items.Add(Path.GetFileName(sFile)).Tag = sFile
+            End If
+        Next
+    End Sub
+#End Region
 
 #End Region
 #End If

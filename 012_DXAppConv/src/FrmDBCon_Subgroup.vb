@@ -51,6 +51,7 @@ Public Class FrmDBCon_Subgroup
         If msLastSelectSrcFile = g_SourceDb.FileNameWPath = False Or msLastSelectMapFldr = g_MapFolder = False Then
             ClearValues()
             If CheckValues() = True Then
+                ucDI5NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
                 GetAndSet_Prefix()
                 Load_Language()
                 fill_lngCombo()
@@ -957,11 +958,11 @@ Public Class FrmDBCon_Subgroup
         Try
             Dim regpath As String
             Dim regfile As String
-            Dim INI As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "\da.xml")
+            Dim INI As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/da.xml")
             regpath = INI.GetIniValue("locations", "registry")
             regfile = INI.GetIniValue("locations", "registry_filename")
             INI = Nothing
-            msRegPath = gsDAAppPath & "\" & regpath & "\" & regfile
+            msRegPath = gsDAAppPath & "/" & regpath & "/" & regfile
         Catch ex As Exception
             ShowErrorMessage(ex)
         End Try

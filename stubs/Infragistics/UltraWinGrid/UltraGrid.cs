@@ -102,6 +102,7 @@ namespace Infragistics.Win.UltraWinGrid
         // ---- events ----
         public event InitializeLayoutEventHandler InitializeLayout;
         public event InitializeRowEventHandler InitializeRow;
+        public event System.ComponentModel.CancelEventHandler SelectionDrag;
         public event CancelableRowEventHandler BeforeRowUpdate;
         public event RowEventHandler AfterRowUpdate;
         public event RowEventHandler AfterRowInsert;
@@ -340,7 +341,8 @@ namespace Infragistics.Win.UltraWinGrid
             var o = DisplayLayout.Override;
             var b = BandOverride;
             var a = EffectiveAllowAddNew;
-            Grid.AllowUserToAddRows = a != AllowAddNew.Default && a != AllowAddNew.No && boundList != null && boundList.AllowNew;
+            // Yes lets code and the add-new box add rows; only the template and fixed add-row modes show an add row.
+            Grid.AllowUserToAddRows = a >= AllowAddNew.TemplateOnBottom && boundList != null && boundList.AllowNew;
             Grid.ReadOnly = Pick(b.AllowUpdate, o.AllowUpdate) == DefaultableBoolean.False;
             Grid.RowHeadersVisible = Pick(b.RowSelectors, o.RowSelectors) != DefaultableBoolean.False;
             Grid.DefaultCellStyle.WrapMode = Pick(b.CellMultiLine, o.CellMultiLine) == DefaultableBoolean.True ? DataGridViewTriState.True : DataGridViewTriState.False;
@@ -456,7 +458,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (!Grid.EndEdit()) return false;
             }
             var drv = row.ListObject as DataRowView;
-            bool pending = row.DataChanged || (drv != null && (drv.IsEdit || drv.IsNew));
+            bool pending = row.DataChanged || (drv != null && drv.IsNew);
             if (!pending) return true;
             if (committingRow == row) return true;
             var args = new CancelableRowEventArgs(row);

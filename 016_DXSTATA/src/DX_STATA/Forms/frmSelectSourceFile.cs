@@ -164,7 +164,7 @@ namespace DX_STATA.Forms
             // Navigation Bar
             Utility.MakeNavigationCombo(ref ucDI5NavigationBar);
             Utility.SetNavigationBarText(oLangXML, ucDI5NavigationBar);
-            ucDI5NavigationBar.diprop_SelectedItem = Utility.gsFormsNameArray[0, 1];
+            ucDI5NavigationBar.diprop_SelectedItem = Utility.gsFormsNameArray[0, 0];
 
             // Labels are placed from button positions and widths after the localized texts may
             // have changed their sizes: e.g. a button at 14 with width 16 puts its label at 33.
@@ -289,10 +289,10 @@ namespace DX_STATA.Forms
                     sourceFileTypeTemp = SourceType.XMLFile;
                 }
 
-                // The selection list's selected-items value is appended after a backslash to the
+                // The selection list's selected-items value is appended after a slash to the
                 // folder shown in the combo; an empty combo text yields a path starting with a
-                // backslash.
-                sFilenameWithPath = cmbFile.Text + "\\" + ucDI5SelectionList.diprop_GetSelectedItems;
+                // slash.
+                sFilenameWithPath = cmbFile.Text + "/" + ucDI5SelectionList.diprop_GetSelectedItems;
 
                 // Global state is rewritten and the file flagged as changed only when the file
                 // type or full path differs from what was stored; revisiting with the same choice
