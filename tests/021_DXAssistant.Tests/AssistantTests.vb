@@ -47,6 +47,15 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
+    Public Sub J021_2_A_wrong_password_is_refused_and_the_step_stays()
+        MakeAssistantDatabase()
+        ResetProgram()
+        Assert.Equal({"The value is not valid."}, OpenOnline("wrong").ToArray())
+        Assert.Equal(0, giCurrentFormIndex)
+        Assert.Equal(0, CInt(Scalar("SELECT isLoggedIn FROM User WHERE User_Name = 'ann'")))
+    End Sub
+
+    <Fact>
     Public Sub J021_3_A_new_online_connection_is_tested_and_saved_as_db2()
         MakeAssistantDatabase()
         ResetProgram()

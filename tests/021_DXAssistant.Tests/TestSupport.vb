@@ -23,6 +23,7 @@ Friend Module TestSupport
         Init_DE_Objects(False)
         gdtbTempTopic = Nothing
         goDI5UIProc = Nothing
+        giCurrentFormIndex = 0
         gsAppPath = sRoot & "/app"
         gsTempFldrPath = gsAppPath & "/bin/temp/"
         gsTempDBFilepath = gsTempFldrPath
