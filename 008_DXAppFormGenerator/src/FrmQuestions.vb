@@ -134,6 +134,7 @@ Public Class FrmQuestions
             If dRow.RowState = DataRowState.Detached Then dtQuestions.Rows.Add(dRow)
             dtQuestions.AcceptChanges()
             gbSaved = False
+            fillQuestions()
         Catch ex As Exception
             showErrorMessage(ex)
         End Try
