@@ -460,8 +460,10 @@ Module [Global]
         Dim cellCount As Integer = 0
         Dim cellID As Integer = 0
         Try
-            ' Grid IDs 1 to Tables.Count - 7 are tried. With 10 tables, that is IDs 1 to 3.
-            count = gdtsDSetQuestions.Tables.Count - 7
+            ' Grid IDs 1 to Tables.Count - 6 are tried (Question, StringTbl, HeaderTbl,
+            ' MultipleOptionValsTable, Pages and GridTypeTable, then one table per grid). With 9
+            ' tables, that is IDs 1 to 3.
+            count = gdtsDSetQuestions.Tables.Count - 6
             If count > 0 Then
                 For i As Integer = 1 To count
                     ' Only grid IDs that appear in the Grid_ID column of Tables(0) are expanded

@@ -154,14 +154,21 @@ Public Class JobTests
         NewDefinition()
         Dim dlg As New FrmSelectIUS
         dlg.numColumns.Value = 2
+        dlg.numRows.Value = 1
+        Call_(dlg, "renderGridForGridTypeQuestions")
         WithModals(Sub() Call_(dlg, "btnColumns_Click", Nothing, EventArgs.Empty),
                    Sub(f)
-                       Dim hdr As frmHeadersInfo = CType(f, frmHeadersInfo)
-                       hdr.dgHeaders.Rows(0).Cells(0).Value = "Boys"
-                       hdr.dgHeaders.Rows(1).Cells(0).Value = "Girls"
-                       hdr.btnOK.PerformClick()
+                       Try
+                           Dim hdr As frmHeadersInfo = CType(f, frmHeadersInfo)
+                           hdr.dgHeaders.Rows(0).Cells(0).Value = "Boys"
+                           hdr.dgHeaders.Rows(1).Cells(0).Value = "Girls"
+                           Call_(hdr, "btnOK_Click", Nothing, EventArgs.Empty)
+                       Finally
+                           If Not f.IsDisposed Then f.Close()
+                       End Try
                    End Sub)
         Assert.Equal(New String() {"Boys", "Girls"}, CType(Field(dlg, "msarrColumnHeader"), String()))
+        Assert.Equal("Girls", CType(Field(dlg, "mdtbGridTypeQuestionsTable"), DataTable).Rows(0)(2))
 
         ' A 1 x 1 grid (plus its header row and column) whose cell holds a question definition.
         AddQuestion("Births by sex", "Grid Type")
@@ -234,8 +241,16 @@ Public Class JobTests
         Start()
         [Global].gbSaved = True
         [Global].gDBConnection = Nothing
-        Dim shown As List(Of Form) = WithModals(Sub() Call_([Global].gFrmMain, "MenuItem2_Click", Nothing, EventArgs.Empty))
+        ' Closing the main window asks to confirm (Yes); Mono raises the closing again from the
+        ' nested Application.Exit, and that second question is answered No.
+        Dim iAsked As Integer = 0
+        WithModals(Sub() Call_([Global].gFrmMain, "MenuItem2_Click", Nothing, EventArgs.Empty),
+                   Sub(f)
+                       iAsked += 1
+                       ClickButton(f, If(iAsked = 1, "Yes", "No"))
+                   End Sub)
         Application.DoEvents()
+        Assert.True(iAsked >= 1)
         Assert.False([Global].gFrmMain.Visible)
     End Sub
 End Class

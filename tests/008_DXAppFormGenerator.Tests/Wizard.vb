@@ -96,6 +96,17 @@ Friend Module Wizard
         Return seen
     End Function
 
+    ''' <summary>Clicks the button with this text on a dialog (the message box's Yes or No).</summary>
+    Friend Sub ClickButton(ByVal oParent As Control, ByVal sText As String)
+        For Each c As Control In oParent.Controls
+            If TypeOf c Is Button AndAlso c.Text = sText Then
+                CType(c, Button).PerformClick()
+                Exit Sub
+            End If
+            ClickButton(c, sText)
+        Next
+    End Sub
+
     Friend Function NewFolder() As String
         Dim s As String = Path.Combine(Path.GetTempPath(), "dxformgen_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(s)
