@@ -109,8 +109,8 @@ Public Class frmDCR_ReferenceDB
         Try
             DI5_SelectionList.diprop_Address = cmbFilePath.Text
             Call SetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath.Text, cmbFilePath, False)
-            ' With no item selected this ends in a backslash, e.g. "C:\Data" gives "C:\Data\".
-            mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
+            ' With no item selected this ends in a slash, e.g. "/data" gives "/data/".
+            mFilePath = cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems
 
         Catch ex As Exception
             Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
@@ -134,7 +134,7 @@ Public Class frmDCR_ReferenceDB
     End Sub
 
     Private Sub DI5_SelectionList_DoubleClickAVL() Handles DI5_SelectionList.DoubleClickAVL
-        If IsGaltaRio5Database(cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) Then
+        If IsGaltaRio5Database(cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems) Then
             Me.Cursor = Cursors.WaitCursor
             geDBLocation_DCR = DBLocation.offline
             ConnectDatabase()
@@ -246,8 +246,8 @@ Public Class frmDCR_ReferenceDB
         If DI5_SelectionList.diprop_GetSelectedItems = "" Then
             Exit Function
         End If
-        ' Joins with no separator, so mFilePath must already end in a backslash: "C:\Data\" and
-        ' "ref.mdb" give "C:\Data\ref.mdb".
+        ' Joins with no separator, so mFilePath must already end in a slash: "/data/" and
+        ' "ref.mdb" give "/data/ref.mdb".
         strDBpath = mFilePath & DI5_SelectionList.diprop_GetSelectedItems
         gsOrgDatabase = strDBpath
         Call ChangeDatabase(DBLocation.offline, Trim(strDBpath))

@@ -29,7 +29,7 @@ Partial Public Class frmDCR_TargetDB
 
     'added extra as  in Original release of dCR for V 4.8, the CopyLang would be from temp copy of orignal mdb
     gsOrgDatabase = strMdb
-    gDCR_TempDatabasePath = gsFldrTemp & "\dcr_Temp.tpl"
+    gDCR_TempDatabasePath = gsFldrTemp & "/dcr_Temp.tpl"
 
     Try
 

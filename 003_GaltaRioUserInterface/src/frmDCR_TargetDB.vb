@@ -317,7 +317,7 @@ Partial Public Class frmDCR_TargetDB
             SetMRU(MRU_KEY.MRU_DATABASES, Me.cmbFilePath.Text, Me.cmbFilePath, False)
             ' Folder and selected item are joined with a backslash, e.g. "C:\Data" and "a.mdb"
             ' give "C:\Data\a.mdb".
-            mFilePath = cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
+            mFilePath = cmbFilePath.Text & "/" & Me.DI5_SelectionList.diprop_GetSelectedItems
         Catch ex
             ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 
@@ -349,7 +349,7 @@ Partial Public Class frmDCR_TargetDB
     Private Sub DI5_SelectionList_DoubleClickAVL() Handles DI5_SelectionList.DoubleClickAVL
         ' Double-click checks the folder plus the selected item as a DevInfo 5 database. An
         ' invalid pick is cleared, so the selection check in Finish then refuses it.
-        If IsGaltaRio5Database(cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems) = False Then
+        If IsGaltaRio5Database(cmbFilePath.Text & "/" & Me.DI5_SelectionList.diprop_GetSelectedItems) = False Then
             DI5_SelectionList.diprop_ClearSelectedItems = True
             ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub

@@ -147,7 +147,7 @@ Public Class frmDRC_RangeCheckReport
         Try
             Me.DI5_SelectionList.diprop_Address = cmbFile.Text
             AppGeneral2.SetMRU(0, cmbFile.Text, Me.cmbFile)
-            mFilePath = cmbFile.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
+            mFilePath = cmbFile.Text & "/" & Me.DI5_SelectionList.diprop_GetSelectedItems
         Catch ex As Exception
             AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection)
         End Try

@@ -104,9 +104,9 @@ Public Class frmDSR_DataSummaryReport
     ''' </summary>
     Private Sub DI5_SelectionList_DoubleClickAVL() Handles DI5_SelectionList.DoubleClickAVL
         If DI5_SelectionList.diprop_GetSelectedItems <> "" Then
-            ' Folder and item are joined with "\" the same way here, in createDataSummaryReport
+            ' Folder and item are joined with "/" the same way here, in createDataSummaryReport
             ' and in getAndSet_Prefix.
-            If Not IsGaltaRio5Database(cmbFile.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) Then
+            If Not IsGaltaRio5Database(cmbFile.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems) Then
                 ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 DI5_SelectionList.diprop_ClearSelectedItems = True
             End If
@@ -186,7 +186,7 @@ Public Class frmDSR_DataSummaryReport
                 With oDI5_Report
                     Dim sfilename As Object
 
-                    sfilename = cmbFile.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
+                    sfilename = cmbFile.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems
 
                     .diprop_Database_Name = sfilename
                     .diprop_Database_User = "Admin"
@@ -318,7 +318,7 @@ Public Class frmDSR_DataSummaryReport
 
         Try
             sSearch = oQuery.Import_Prefix()
-            Dim sfile As String = cmbFile.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
+            Dim sfile As String = cmbFile.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems
             oDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sfile, "<db-password>", "", "")
             ' Takes the first column of the first row. A result with no rows throws into the
             ' Catch, so "" is returned.

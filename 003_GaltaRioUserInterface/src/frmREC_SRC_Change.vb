@@ -99,10 +99,10 @@ Public Class frmREC_SRC_Change
         ' The blank 30-pixel column holds the checkbox. The rest take 95% of the list width; at
         ' 664 pixels that is about 166, 133, 166 and 166.
         lstContent.Columns.Add(" ", 30, HorizontalAlignment.Left)
-        lstContent.Columns.Add(AppGeneral2.GetLngStringValue(xmlDoc, "INDICATOR"), lstContent.Width * 0.25, HorizontalAlignment.Left)
-        lstContent.Columns.Add(AppGeneral2.GetLngStringValue(xmlDoc, "UNIT"), lstContent.Width * 0.2, HorizontalAlignment.Left)
-        lstContent.Columns.Add(AppGeneral2.GetLngStringValue(xmlDoc, "SUBGROUP"), lstContent.Width * 0.25, HorizontalAlignment.Left)
-        lstContent.Columns.Add(AppGeneral2.GetLngStringValue(xmlDoc, "SOURCECOMMON"), lstContent.Width * 0.25, HorizontalAlignment.Left)
+        lstContent.Columns.Add(AppGeneral2.GetLngStringValue(xmlDoc, "INDICATOR"), CInt(lstContent.Width * 0.25), HorizontalAlignment.Left)
+        lstContent.Columns.Add(AppGeneral2.GetLngStringValue(xmlDoc, "UNIT"), CInt(lstContent.Width * 0.2), HorizontalAlignment.Left)
+        lstContent.Columns.Add(AppGeneral2.GetLngStringValue(xmlDoc, "SUBGROUP"), CInt(lstContent.Width * 0.25), HorizontalAlignment.Left)
+        lstContent.Columns.Add(AppGeneral2.GetLngStringValue(xmlDoc, "SOURCECOMMON"), CInt(lstContent.Width * 0.25), HorizontalAlignment.Left)
 
         xmlDoc = Nothing
     End Sub

@@ -113,7 +113,7 @@ Public Class frmREC_SRC_SelectDB
         Try
             DI5_SelectionList.diprop_Address = cmbFilePath.Text
             SetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath.Text, cmbFilePath, False)
-            mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
+            mFilePath = cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems
         Catch exp As Exception
             ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
         End Try
@@ -137,7 +137,7 @@ Public Class frmREC_SRC_SelectDB
     Private Sub DI5_SelectionList_DoubleClickAVL() Handles DI5_SelectionList.DoubleClickAVL
         ' Only a file that IsGaltaRio5Database accepts stays selected. Anything else is cleared, so
         ' Next cannot proceed with it.
-        If IsGaltaRio5Database(cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems) Then
+        If IsGaltaRio5Database(cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems) Then
             Exit Sub
         End If
         DI5_SelectionList.diprop_ClearSelectedItems = True
@@ -261,7 +261,7 @@ Public Class frmREC_SRC_SelectDB
 CheckSrcFileName:
         ' For example, index 2 gives REC_SRC_Temp2.tpl in the temp folder. The index is global, so
         ' later runs start from the last name that worked.
-        gREC_SRC_TempDatabasePath = gsFldrTemp + "\REC_SRC_Temp" & gREC_SRC_TempFileIndex & ".tpl"
+        gREC_SRC_TempDatabasePath = gsFldrTemp + "/REC_SRC_Temp" & gREC_SRC_TempFileIndex & ".tpl"
 
         ' Any failure while preparing or copying bumps the index and retries with the next temp
         ' file name, so a locked leftover file is stepped over. Retries go on until a copy

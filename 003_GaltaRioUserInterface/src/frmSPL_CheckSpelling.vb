@@ -6,7 +6,7 @@ Public Class frmSPL_CheckSpelling
     ''' <summary>
     ''' All checking and saving works on this temp copy of the template.
     ''' </summary>
-    Dim msFilename As String = AppGeneral.gsFldrTemp + "\SPL_Template.mdb"
+    Dim msFilename As String = AppGeneral.gsFldrTemp + "/SPL_Template.mdb"
     Dim moDA_Queries As DI5_DAQuery.Queries
     Dim msTablePrefix As String
     Dim moWord As Word.ApplicationClass
@@ -270,7 +270,7 @@ Public Class frmSPL_CheckSpelling
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' Only the base name passes through MakeValidFileName. The folder and extension
                 ' are kept as picked.
-                sNewFileName = System.IO.Path.GetDirectoryName(SFD.FileName) & "\" & MakeValidFileName(System.IO.Path.GetFileNameWithoutExtension(SFD.FileName)) & System.IO.Path.GetExtension(SFD.FileName)
+                sNewFileName = System.IO.Path.GetDirectoryName(SFD.FileName) & "/" & MakeValidFileName(System.IO.Path.GetFileNameWithoutExtension(SFD.FileName)) & System.IO.Path.GetExtension(SFD.FileName)
 
                 ' Closes the connection to the working file before it is copied.
                 Call DisconnectFrmDatabase()

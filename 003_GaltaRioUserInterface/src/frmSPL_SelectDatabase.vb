@@ -8,7 +8,7 @@ Public Class frmSPL_SelectDatabase
     ''' <summary>
     ''' Every chosen file, .mdb or .tpl, is copied to this one fixed name in the temp folder.
     ''' </summary>
-    Private msFilename As String = AppGeneral.gsFldrTemp & "\SPL_Template.mdb"
+    Private msFilename As String = AppGeneral.gsFldrTemp & "/SPL_Template.mdb"
 
     Public Sub New()
 
@@ -169,7 +169,7 @@ Public Class frmSPL_SelectDatabase
         End If
         Try
             DI5_SelectionList1.diprop_Address = cmbFile.Text
-            AppGeneral.gsVLD_TemplateFile = cmbFile.Text & "\" & DI5_SelectionList1.diprop_GetSelectedItems
+            AppGeneral.gsVLD_TemplateFile = cmbFile.Text & "/" & DI5_SelectionList1.diprop_GetSelectedItems
 
         Catch ex As Exception
             AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
@@ -220,7 +220,7 @@ Public Class frmSPL_SelectDatabase
 
     Private Sub DI5_SelectionList1_DoubleClickAVL() Handles DI5_SelectionList1.DoubleClickAVL
         If DI5_SelectionList1.diprop_GetSelectedItems <> "" Then
-            If Not AppGeneral2.IsGaltaRio5Database(cmbFile.Text & "\" & DI5_SelectionList1.diprop_GetSelectedItems) Then
+            If Not AppGeneral2.IsGaltaRio5Database(cmbFile.Text & "/" & DI5_SelectionList1.diprop_GetSelectedItems) Then
                 ' A cleared selection makes Next and form changes stop with the Enter_FileName
                 ' message.
                 DI5_SelectionList1.diprop_ClearSelectedItems = True
@@ -232,11 +232,11 @@ Public Class frmSPL_SelectDatabase
     Private Sub copyToTemp()
         ' Compared case-insensitively; choosing the same file again skips the copy and leaves the
         ' spell-check flags as they are.
-        If AppGeneral.gsSPL_TemplateFile.ToLower = (cmbFile.Text & "\" & DI5_SelectionList1.diprop_GetSelectedItems).ToLower Then
+        If AppGeneral.gsSPL_TemplateFile.ToLower = (cmbFile.Text & "/" & DI5_SelectionList1.diprop_GetSelectedItems).ToLower Then
         Else
             ' Recorded before the copy, so if the copy throws, a later call with the same path
             ' skips the copy.
-            AppGeneral.gsSPL_TemplateFile = cmbFile.Text & "\" & DI5_SelectionList1.diprop_GetSelectedItems
+            AppGeneral.gsSPL_TemplateFile = cmbFile.Text & "/" & DI5_SelectionList1.diprop_GetSelectedItems
 
             If System.IO.File.Exists(AppGeneral.gsSPL_TemplateFile) Then
                 Try

@@ -403,7 +403,7 @@ Public Class DI5_SelectionList
         MoveItems(HighlightedItems(lstAvl), lstAvl, lstSel)
     End Sub
 
-    Private Sub btnSelAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelAll.Click
+    Public Sub btnTrSelAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelAll.Click
         MoveItems(AllItems(lstAvl), lstAvl, lstSel)
     End Sub
 
