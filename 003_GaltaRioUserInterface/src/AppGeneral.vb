@@ -2144,8 +2144,8 @@ Module AppGeneral
         garrREGForms = Steps(oXml, "frmDT_UpdateRegistry", "REG_STEP_1")
         garrSdmxREGForm = Steps(oXml, "frmSDMXRegistryMaster", "REG_STEP_1", "frmSDMXRegistryUpdate", "REG_STEP_2")
         garrREC_SRCForms = Steps(oXml, "frmREC_SRC_SelectDB", "DE_STEP_1b", "frmREC_SRC_Change", "REC_SRC_STEP_2")
-        garrSPLForms = Steps(oXml, "frmSPL_SelectDatabase", "DSR_STEP_1", "frmSPL_SelectTables", "SPL_STEP_2", _
-            "frmSPL_CheckSpelling", "SPL_STEP_3")
+        garrSPLForms = Steps(oXml, "frmSPL_SelectDatabase", "DSR_STEP_1", "frmSPL_SelectTables", "SPL_STEP2", _
+            "frmSPL_CheckSpelling", "SPL_STEP3")
         garrSPTForms = Steps(oXml, "frmSPT_SelectDB", "SPT_STEP_1", "frmSPT_Elements", "EXP_STEP_2", "frmSPT_Options", "SPT_STEP_3", _
             "frmSPT_Process", "SPT_STEP_4")
         garrVALIDForms = Steps(oXml, "frmDT_selectDB_Validate", "VALID_STEP_1", "frmDT_ValidateIndicator", "VALID_STEP_2", _
