@@ -146,7 +146,7 @@ Public Class frmDRC_RangeCheckReport
         mFilePath = ""
         Try
             Me.DI5_SelectionList.diprop_Address = cmbFile.Text
-            AppGeneral2.SetMRU(0, cmbFile.Text, Me.cmbFile)
+            AppGeneral2.SetMRU(0, cmbFile.Text, Me.cmbFile, False)
             mFilePath = cmbFile.Text & "/" & Me.DI5_SelectionList.diprop_GetSelectedItems
         Catch ex As Exception
             AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection)
