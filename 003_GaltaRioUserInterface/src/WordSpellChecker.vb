@@ -803,8 +803,9 @@ Partial Public Class WordSpellChecker
                 ReplaceOrgStringInDatabase()
         End Select
 
-        ' The form is disposed and released here, so the check after ShowDialog finds Nothing.
-        ofrmSpellChecker.Dispose()
+        ' The form is closed and released here, so the check after ShowDialog finds Nothing. (Disposing it
+        ' inside its own modal loop leaves Mono unable to close forms afterwards.)
+        ofrmSpellChecker.Close()
         ofrmSpellChecker = Nothing
     End Sub
 

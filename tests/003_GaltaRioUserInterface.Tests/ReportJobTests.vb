@@ -1,0 +1,231 @@
+Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
+
+''' <summary>
+''' One test per job of the Reports, Recommended Sources and Spell Checker modules, each opened from
+''' its task-box link. MS Access is not here: the Access steps run up to the Jet call; the range
+''' check and the spell check of table text run on a MariaDB dataset made here.
+''' </summary>
+<Collection("DataAdmin")>
+Public Class ReportJobTests
+    Implements IDisposable
+    Private ReadOnly mo As DataAdmin2
+    Private Const DB As String = "galtario_rep28"
+
+    Private ReadOnly msPref As String
+
+    Public Sub New(ByVal oApp As DataAdmin2)
+        mo = oApp
+        msPref = File.ReadAllText(mo.AppDir & "/pref.xml")
+    End Sub
+
+    ''' <summary>Closes the tabs the job opened and puts back the folder lists of pref.xml, so the shared main window is as it was.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim oTimer As Threading.Timer = AnswerDialogs(New List(Of String))
+        For Each oPage As TabPage In CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages.Cast(Of TabPage)().ToList()
+            DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oPage)
+        Next
+        For Each oForm As Form In mo.Main.MdiChildren.Where(Function(f) f.Name <> "frmHome").ToList()
+            oForm.Dispose()
+        Next
+        File.WriteAllText(mo.AppDir & "/pref.xml", msPref)
+        StopAnswering(oTimer)
+    End Sub
+
+    Private Function Step1(ByVal sLink As String, ByVal sForm As String) As Form
+        DataAdmin2.Invoke(mo.Main, sLink, Nothing, Nothing)
+        Dim oForm As Form = mo.Main.MdiChildren.First(Function(f) f.Name = sForm)
+        ' The step fills its folder list when activated; that is done before the test picks a folder.
+        oForm.Activate()
+        For i As Integer = 1 To 5 : Application.DoEvents() : Next
+        Return oForm
+    End Function
+
+    ''' <summary>The folder of the made databases, with a file named like a database (it is no Access file).</summary>
+    Private Function MadeFolder(ByVal sFile As String) As String
+        Dim sDir As String = Path.Combine(mo.AppDir, "databases")
+        Directory.CreateDirectory(sDir)
+        File.WriteAllText(Path.Combine(sDir, sFile), "target bytes")
+        Return sDir
+    End Function
+
+    Private Shared Sub Choose(ByVal oForm As Form, ByVal sCombo As String, ByVal sList As String, ByVal sFolder As String, ByVal sItem As String)
+        Dim oCombo As ComboBox = CType(DataAdmin2.Member(oForm, sCombo), ComboBox)
+        oCombo.Items.Insert(0, sFolder)
+        oCombo.SelectedIndex = 0
+        ' The folder may have been listed already, before the file was made: it is listed again.
+        CType(DataAdmin2.Member(oForm, sList), DI5_SelectionList.DI5_SelectionList).diprop_Address = sFolder
+        CType(DataAdmin2.Member(oForm, sList), DI5_SelectionList.DI5_SelectionList).diprop_SetSelectedItems = sItem
+    End Sub
+
+    ''' <summary>
+    ''' Answers every dialog the job opens until stopped: message boxes (texts kept in the list),
+    ''' the save dialog (given sSaveAs) and the spelling dialog (Health, else the first suggestion;
+    ''' Change). It looks from a thread of its own, since the test's thread waits in the dialog,
+    ''' and acts on the dialog's thread.
+    ''' </summary>
+    Private Function AnswerDialogs(ByVal oTexts As List(Of String), Optional ByVal sSaveAs As String = "") As Threading.Timer
+        Dim oDone As New HashSet(Of Form)
+        Dim oSave As SaveFileDialog = CType(DataAdmin2.Member(mo.Main, "savetplFile"), SaveFileDialog)
+        Return New Threading.Timer(
+            Sub(state)
+                SyncLock oDone
+                    Dim oForms As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
+                    Dim oDlg As Form = CType(DataAdmin2.Member(oSave, "form"), Form)
+                    If sSaveAs <> "" AndAlso oDlg IsNot Nothing Then oForms.Add(oDlg)
+                    For Each oForm As Form In oForms
+                        If oForm.IsDisposed OrElse Not oForm.Visible OrElse oDone.Contains(oForm) Then Continue For
+                        Dim oAct As Action = Nothing
+                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then
+                            oAct = Sub()
+                                       oTexts.Add(String.Join(" ", AllControls(oForm).Select(Function(c) c.Text)))
+                                       CType(AllControls(oForm).First(Function(c) c.Name = "btnOK" OrElse c.Name = "btnYes"), Button).PerformClick()
+                                   End Sub
+                        ElseIf oForm.GetType().Name = "frmWordSpellChecker" Then
+                            oAct = Sub()
+                                       Dim oList As ListBox = CType(DataAdmin2.Member(oForm, "lstBxSuggestion"), ListBox)
+                                       oList.SelectedIndex = Math.Max(oList.Items.IndexOf("Health"), Math.Min(0, oList.Items.Count - 1))
+                                       CType(DataAdmin2.Member(oForm, "cmdChange"), Button).PerformClick()
+                                   End Sub
+                        ElseIf oForm.GetType().Name = "MessageBoxForm" Then
+                            oAct = Sub()
+                                       oTexts.Add(oForm.Text)
+                                       oForm.Close()
+                                   End Sub
+                        ElseIf oForm Is oDlg Then
+                            oAct = Sub()
+                                       CType(DataAdmin2.Member(oSave, "fileNameComboBox"), ComboBox).Text = sSaveAs
+                                       CType(DataAdmin2.Member(oSave, "openSaveButton"), Button).PerformClick()
+                                   End Sub
+                        End If
+                        If oAct IsNot Nothing Then
+                            oDone.Add(oForm)
+                            oForm.BeginInvoke(oAct)
+                        End If
+                    Next
+                End SyncLock
+            End Sub, Nothing, 300, 150)
+    End Function
+
+    Private Shared Sub StopAnswering(ByVal oTimer As Threading.Timer)
+        oTimer.Dispose()
+    End Sub
+
+    Private Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
+        Return oParent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>A MariaDB dataset UT_ in English: two IUS with a range, data in and out of range, and an indicator name misspelt.</summary>
+    Private Shared Function MadeDataset() As DI5_DB.DataBase
+        Using oServer As New DI5_DB.DataBase(DI5_DB.DBServerType.MySql, "", "devinfo", "127.0.0.1", "devinfo")
+            oServer.ExecuteNonQuery("DROP DATABASE IF EXISTS " & DB)
+            oServer.ExecuteNonQuery("CREATE DATABASE " & DB)
+        End Using
+        Dim oDB As New DI5_DB.DataBase(DI5_DB.DBServerType.MySql, DB, "devinfo", "127.0.0.1", "devinfo")
+        For Each sSql As String In {
+            "CREATE TABLE UT_Indicator_en (Indicator_NId INT, Indicator_Name VARCHAR(255))",
+            "INSERT INTO UT_Indicator_en VALUES (1, 'Helth workers'), (2, 'Population')",
+            "CREATE TABLE UT_Unit_en (Unit_NId INT, Unit_Name VARCHAR(255))",
+            "INSERT INTO UT_Unit_en VALUES (1, 'Percent')",
+            "CREATE TABLE UT_Subgroup_Vals_en (Subgroup_Val_NId INT, Subgroup_Val VARCHAR(255))",
+            "INSERT INTO UT_Subgroup_Vals_en VALUES (1, 'Total')",
+            "CREATE TABLE UT_Indicator_Unit_Subgroup (IUSNId INT, Indicator_NId INT, Unit_NId INT, Subgroup_Val_NId INT, Min_Value DOUBLE, Max_Value DOUBLE)",
+            "INSERT INTO UT_Indicator_Unit_Subgroup VALUES (1, 1, 1, 1, 0, 100), (2, 2, 1, 1, 0, 0)",
+            "CREATE TABLE UT_TimePeriod (TimePeriod_NId INT, TimePeriod VARCHAR(20))",
+            "INSERT INTO UT_TimePeriod VALUES (1, '2005'), (2, '2006')",
+            "CREATE TABLE UT_Area_en (Area_NId INT, Area_ID VARCHAR(20), Area_Name VARCHAR(255))",
+            "INSERT INTO UT_Area_en VALUES (1, 'AFR', 'Africa'), (2, 'ASI', 'Asia')",
+            "CREATE TABLE UT_Indicator_Classifications_en (IC_NId INT, IC_Name VARCHAR(255))",
+            "INSERT INTO UT_Indicator_Classifications_en VALUES (1, 'Survey_2005')",
+            "CREATE TABLE UT_Data (Data_NId INT, IUSNId INT, TimePeriod_NId INT, Area_NId INT, Source_NId INT, Data_Value VARCHAR(50))",
+            "INSERT INTO UT_Data VALUES (1, 1, 1, 1, 1, '45'), (2, 1, 1, 2, 1, '120.5'), (3, 1, 2, 1, 1, '-3'), (4, 2, 1, 1, 1, '5000')"}
+            oDB.ExecuteNonQuery(sSql)
+        Next
+        Return oDB
+    End Function
+
+    <Fact>
+    Public Sub J003_R1_SummaryReportRunsUpToTheJetCall()
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Threading.Timer = AnswerDialogs(oTexts)
+        Dim oForm As Form = Step1("lnkDBSummaryReport_LinkClicked", "frmDSR_DataSummaryReport")
+        Choose(oForm, "cmbFile", "DI5_SelectionList", MadeFolder("Health.mdb"), "Health.mdb")
+        Dim bDone As Boolean = CBool(DataAdmin2.Invoke(oForm, "createDataSummaryReport"))
+        StopAnswering(oTimer)
+        Assert.False(bDone)
+        Assert.Contains(oTexts, Function(s) s.Contains("OleDb") OrElse s.Contains("NotImplemented") OrElse s.Contains("Jet"))
+    End Sub
+
+    <Fact>
+    Public Sub J003_R2_RangeCheckReportListsTheValuesOutsideTheirRangeInAnExcelFile()
+        MadeDataset().Dispose()
+        Dim sXls As String = Path.Combine(mo.AppDir, "RangeCheck.xls")
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Threading.Timer = AnswerDialogs(oTexts, sXls)
+        Dim oForm As Form = Step1("LinkLabel11_LinkClicked", "frmDRC_RangeCheckReport")
+        With CType(DataAdmin2.G("goUserSelection_DRC"), GaltaRio.UserInterface.Queries.UserSelections)
+            .ServerType = DI5_DB.DBServerType.MySql : .DbName = DB : .DBSource = "127.0.0.1"
+            .UserName = "devinfo" : .Password = "devinfo" : .DataPrefix = "UT_" : .DefaultLanguage = "_en"
+        End With
+        CType(DataAdmin2.Member(oForm, "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList).diprop_SetSelectedItems = DB
+        Dim bDone As Boolean = CBool(DataAdmin2.Invoke(oForm, "createExcel_RC_Report"))
+        StopAnswering(oTimer)
+        Assert.True(bDone, String.Join("|", oTexts))
+
+        Using oStream As New FileStream(sXls, FileMode.Open, FileAccess.Read)
+            Dim oSheet As NPOI.SS.UserModel.ISheet = New NPOI.HSSF.UserModel.HSSFWorkbook(oStream).GetSheet("Range Check")
+            Dim Cell As Func(Of Integer, Integer, String) = Function(r, c) If(oSheet.GetRow(r - 1)?.GetCell(c - 1)?.ToString, "")
+            Assert.Equal("Data Range Check Report", Cell(1, 1))
+            Assert.Equal("Helth workers", Cell(6, 2))
+            Assert.Equal("100", Cell(10, 2))
+            Assert.Equal("Data Value", Cell(11, 4))
+            Assert.Equal({"120.5", "-3"}, {Cell(12, 4), Cell(13, 4)})
+            Assert.Equal("", Cell(14, 4))
+            Assert.Equal("", Cell(15, 1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J003_R3_ComparisonCopiesTheTargetAndRunsUpToTheJetCall()
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Threading.Timer = AnswerDialogs(oTexts)
+        Dim oRef As Form = Step1("lnkDCR_LinkClicked", "frmDCR_ReferenceDB")
+        Dim sFolder As String = MadeFolder("Target.mdb")
+        Choose(oRef, "cmbFilePath", "DI5_SelectionList", sFolder, "Target.mdb")
+        DataAdmin2.Invoke(oRef, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Dim oTarget As Form = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDCR_TargetDB")
+        Choose(oTarget, "cmbFilePath", "DI5_SelectionList", sFolder, "Target.mdb")
+        DataAdmin2.Invoke(oTarget, "GenerateReport")
+        StopAnswering(oTimer)
+        Assert.Equal("target bytes", File.ReadAllText(CStr(DataAdmin2.G("gDCR_TempDatabasePath"))))
+        Assert.Contains(oTexts, Function(s) s.Contains("OleDb") OrElse s.Contains("NotImplemented") OrElse s.Contains("Jet"))
+    End Sub
+
+    <Fact>
+    Public Sub J003_S1_RecommendedSourcesCopyTheDatabaseAndRunUpToTheJetCall()
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Threading.Timer = AnswerDialogs(oTexts)
+        Dim oForm As Form = Step1("lnkREC_SRC_LinkClicked", "frmREC_SRC_SelectDB")
+        Choose(oForm, "cmbFilePath", "DI5_SelectionList", MadeFolder("Sources.mdb"), "Sources.mdb")
+        Dim oError As Exception = Record.Exception(Sub() DataAdmin2.Invoke(oForm, "ConnectDatabase"))
+        StopAnswering(oTimer)
+        Assert.Equal("target bytes", File.ReadAllText(CStr(DataAdmin2.G("gREC_SRC_TempDatabasePath"))))
+        Assert.Contains("OleDb", oError.ToString())
+    End Sub
+
+    <Fact>
+    Public Sub J003_S2_SpellCheckOfTheTablesWritesTheChosenWordBack()
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Threading.Timer = AnswerDialogs(oTexts)
+        Step1("LnkSPL_LinkClicked", "frmSPL_SelectDatabase")
+        Dim oDB As DI5_DB.DataBase = MadeDataset()
+        Dim oQueries As New DI5_DAQuery.Queries With {.TablePrefix = "UT", .Language = "en"}
+        DataAdmin2.SetG("goSPL_SrcDB", oDB)
+        Dim oChecker As Object = Activator.CreateInstance(DataAdmin2.T("WordSpellChecker"), oDB, New Microsoft.Office.Interop.Word.ApplicationClass, oQueries)
+        oDB.ExecuteNonQuery("DELETE FROM UT_Indicator_en WHERE Indicator_NId = 2")
+        oChecker.StartSpellChecker("Indicator")
+        StopAnswering(oTimer)
+        Assert.Equal("Health workers", oDB.ExecuteScalar("SELECT Indicator_Name FROM UT_Indicator_en WHERE Indicator_NId = 1"))
+        Assert.Contains("Spell Checker", oTexts)
+        oDB.Dispose()
+    End Sub
+End Class
