@@ -397,14 +397,14 @@ Public Class Frm_DX_Profiles
                 sDevInfoExchangeFolder = ""
 
                 Dim oIni As DI5_INIFile.DI5_IniFileReader
-                oIni = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "\da.xml")
+                oIni = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "/da.xml")
                 sDevInfoExchangeFolder = oIni.GetIniValue("locations", "exchange_folder")
                 Dim sFileName As String = ""
                 Dim sPrefFile As String
                 ' Built by plain concatenation, so exchange_folder must bring its own leading and
                 ' trailing backslash, e.g. "C:\DA" & "\X\" & "bin\DX_Pref.xml" gives
                 ' "C:\DA\X\bin\DX_Pref.xml".
-                sFileName = sDevInfoDataAdminPath & sDevInfoExchangeFolder & "bin\DX_Pref.xml"
+                sFileName = sDevInfoDataAdminPath & sDevInfoExchangeFolder & "bin/DX_Pref.xml"
                 sPrefFile = sFileName
                 Dim oIniReader As DI5_IniFileReader
 
@@ -436,7 +436,7 @@ Public Class Frm_DX_Profiles
                                         txtOrgType.Enabled = False
                                     Else
                                         ' Default selection is the first row of the loaded table.
-                                        ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId").ToString()
+                                        ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
                                         txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
                                         txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
                                         txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
@@ -449,7 +449,7 @@ Public Class Frm_DX_Profiles
                                         txtOrgType.Enabled = False
                                     End If
                                 Catch ex As Exception
-                                    ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId").ToString()
+                                    ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
                                     txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
                                     txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
                                     txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
@@ -465,7 +465,7 @@ Public Class Frm_DX_Profiles
 
                             Else
 
-                                ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId").ToString()
+                                ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
                                 txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
                                 txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
                                 txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
@@ -486,7 +486,7 @@ Public Class Frm_DX_Profiles
                     oIni = Nothing
                 Else
 
-                    ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId").ToString()
+                    ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
                     txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
                     txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
                     txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
@@ -533,11 +533,11 @@ Public Class Frm_DX_Profiles
                 sDevInfoExchangeFolder = ""
 
                 Dim oIni As DI5_INIFile.DI5_IniFileReader
-                oIni = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "\da.xml")
+                oIni = New DI5_INIFile.DI5_IniFileReader(sDevInfoDataAdminPath & "/da.xml")
                 sDevInfoExchangeFolder = oIni.GetIniValue("locations", "exchange_folder")
                 Dim sFileName As String = ""
                 Dim sPrefFile As String
-                sFileName = sDevInfoDataAdminPath & sDevInfoExchangeFolder & "bin\DX_Pref.xml"
+                sFileName = sDevInfoDataAdminPath & sDevInfoExchangeFolder & "bin/DX_Pref.xml"
                 sPrefFile = sFileName
                 Dim oIniReader As DI5_IniFileReader
 
