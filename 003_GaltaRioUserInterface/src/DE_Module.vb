@@ -98,6 +98,7 @@ Module DE_Module
     End Enum
 
     Public Enum DBLocation
+        NONE = 0
         online = 1
         offline = 2
     End Enum

@@ -133,7 +133,7 @@ Partial Public Class frmEXP_Process
 		oExlWB.Save()
 
 		' With one workbook, sSheetFileName stays empty and no file is recorded.
-		If Not GaltaRio.Lib.DI_LibBAL.AppGeneral.gbExp_OneWorkbook Then
+		If Not AppGeneral.gbExp_OneWorkbook Then
 
 			sSheetFileName = "Data_" & MakeValidFileName(sCurIndName) & "_" & MakeValidFileName(sCurUnitName) & ".xls"
 

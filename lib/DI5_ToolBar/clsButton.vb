@@ -388,6 +388,19 @@ Public Class clsButton
         Zoomin_Range = 18
         SelectFeatures_Button = 21
         AddText = 23
+        ' The bar of the split options step (frmSPT_Options), by location
+        File_New = 1
+        File_Open_Template_Wizard = 2
+        File_Open_Template = 3
+        File_Preview = 4
+        File_Save = 5
+        File_Exit = 6
+        Edit_Copy = 7
+        Edit_Tag_Map = 8
+        View_Legend = 9
+        Help_Help = 10
+        Indicators_LButton = 11
+        Period_LButton = 12
     End Enum
 
     Public Location As Integer
