@@ -18,7 +18,7 @@ Partial Module ExportData
         Dim arrColWidth(0) As Single
         ' The name carries a timestamp. A file from an export in the same timestamp is deleted
         ' first.
-        Dim sFileName As String = sFileFolder & "\Export_PDF_" & GetDateTimeStamp() & ".pdf"
+        Dim sFileName As String = sFileFolder & "/Export_PDF_" & GetDateTimeStamp() & ".pdf"
 
         Try
             If System.IO.File.Exists(sFileName) Then

@@ -22,7 +22,7 @@ Partial Module ExportData
         Dim lssFileName As String = ""
 
         'Get File Name
-        lssFileName = sFileFolder & "\" & "Export_XML" & "_" & GetDateTimeStamp() & ".xml"
+        lssFileName = sFileFolder & "/" & "Export_XML" & "_" & GetDateTimeStamp() & ".xml"
 
         ' Names change only once per second, so a second export in the same second reuses the
         ' name; the older file is removed first.
@@ -103,7 +103,7 @@ Partial Module ExportData
 
     Public Function Export_CSV(ByRef oDataObject As Object) As String
 
-        Dim lssFileName As String = sFileFolder & "\" & "Export_CSV" & "_" & GetDateTimeStamp() & ".CSV"
+        Dim lssFileName As String = sFileFolder & "/" & "Export_CSV" & "_" & GetDateTimeStamp() & ".CSV"
 
         ' Names change only once per second, so a second export in the same second reuses the
         ' name; the older file is removed first.

@@ -73,7 +73,7 @@ Partial Friend Module ExportData
 
         ' The file name is time-stamped, so repeated exports do not collide. For any translation
         ' type other than -1, the fixed template name sdl_FileName replaces it.
-        sFile = sFileFolder & "\Export_XLS_" & GetDateTimeStamp() & ".xls"
+        sFile = sFileFolder & "/Export_XLS_" & GetDateTimeStamp() & ".xls"
         If mTranslationType <> -1 Then
             sFile = sdl_FileName
         End If

@@ -32,7 +32,7 @@ Partial Module ExportData
     Public Function Export_HTML(ByRef oDataObject As Object, Optional ByVal sMapGlobal As String = "") As String
         ' sFileFolder is expected without a trailing backslash, since one is added here. The
         ' timestamp keeps repeated exports from sharing a name.
-        Dim sHTMLFile As String = sFileFolder & "\" & "Export_HTML_" & GetDateTimeStamp() & ".html"
+        Dim sHTMLFile As String = sFileFolder & "/" & "Export_HTML_" & GetDateTimeStamp() & ".html"
 
         Try
             ' If the delete throws, the function returns Nothing and writes no file.

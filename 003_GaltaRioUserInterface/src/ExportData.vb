@@ -129,7 +129,7 @@ Partial Friend Module ExportData
     Private Function Export_SDMX_KeyFamily(ByRef oDataObject As Object)
         ' The time stamp keeps names apart; a clash within the same stamp is handled by
         ' deleting the older file.
-        Dim sSDMXFile As String = sFileFolder & "\Export_SDMX_" & GetDateTimeStamp() & ".xml"
+        Dim sSDMXFile As String = sFileFolder & "/Export_SDMX_" & GetDateTimeStamp() & ".xml"
         Dim objDataTable As DataTable = Nothing
         Dim objDataRow As DataRow
         Dim objKeyFamilies As New SdmxApi.KeyFamilies
@@ -162,12 +162,12 @@ Partial Friend Module ExportData
                     objKeyFamily = New SdmxApi.KeyFamily
                     objKeyFamily.Codes = New List(Of SdmxApi.Code)
 
-                    ' The first argument gives the position in the key family: 0 indicator, 1
-                    ' unit, 2 subgroup. A DBNull in any of these columns makes CStr or CBool
+                    ' The first argument is the code's type in the key family: Indicator, Unit,
+                    ' SubGroup. A DBNull in any of these columns makes CStr or CBool
                     ' throw, and nothing here catches it.
-                    objKeyFamily.Codes.Add(New SdmxApi.Code(0, CStr(objDataRow("Indicator_NId")), CStr(objDataRow("Indicator_Name")), "", "", CBool(objDataRow("Indicator_Global"))))
-                    objKeyFamily.Codes.Add(New SdmxApi.Code(1, CStr(objDataRow("Unit_NId")), CStr(objDataRow("Unit_Name")), "", "", CBool(objDataRow("Unit_Global"))))
-                    objKeyFamily.Codes.Add(New SdmxApi.Code(2, CStr(objDataRow("Subgroup_Val_NId")), CStr(objDataRow("Subgroup_Val")), "", "", CBool(objDataRow("Subgroup_Val_Global"))))
+                    objKeyFamily.Codes.Add(New SdmxApi.Code("Indicator", CStr(objDataRow("Indicator_NId")), CStr(objDataRow("Indicator_Name")), "", "", CBool(objDataRow("Indicator_Global"))))
+                    objKeyFamily.Codes.Add(New SdmxApi.Code("Unit", CStr(objDataRow("Unit_NId")), CStr(objDataRow("Unit_Name")), "", "", CBool(objDataRow("Unit_Global"))))
+                    objKeyFamily.Codes.Add(New SdmxApi.Code("SubGroup", CStr(objDataRow("Subgroup_Val_NId")), CStr(objDataRow("Subgroup_Val")), "", "", CBool(objDataRow("Subgroup_Val_Global"))))
 
                     objKeyFamilies.KeyFamilyList.Add(objKeyFamily)
                 Next
@@ -186,7 +186,7 @@ Partial Friend Module ExportData
     ''' file that was never written.
     ''' </summary>
     Private Function Export_SDMX(ByRef oDataObject As Object, ByVal eCodeListType As SdmxApi.CodeListType, Optional ByVal oDT As DataTable = Nothing)
-        Dim sSDMXFile As String = sFileFolder & "\Export_SDMX_" & GetDateTimeStamp() & ".xml"
+        Dim sSDMXFile As String = sFileFolder & "/Export_SDMX_" & GetDateTimeStamp() & ".xml"
         Dim objDataTable As DataTable = Nothing
         Dim objDataRow As DataRow
         Dim objCodeList As SdmxApi.CodeList

@@ -1039,7 +1039,7 @@ Public Class frmEXP_Elements
 
         ' The XML is written to this temp file and read back through a FileStream. An earlier copy
         ' is deleted first.
-        sTxtBox = gsFldrTemp & "\CF.xml"
+        sTxtBox = gsFldrTemp & "/CF.xml"
         If File.Exists(sTxtBox) Then
             File.Delete(sTxtBox)
         End If

@@ -69,7 +69,7 @@ Partial Public Class frmEXP_Process
                         AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         Return Nothing
                     End Try
-                    File.Copy(AppGeneral.gsFldrTemplates & "\DataEntry.xls", sFileName)
+                    File.Copy(AppGeneral.gsFldrTemplates & "/DataEntry.xls", sFileName)
                     oExlWB = oExlApp.Workbooks.Open(sFileName)
                     oExlSheet = oExlWB.Worksheets(1)
                     lvwSS.Columns(0).Text = msLocation & " - " & sFileName
@@ -91,7 +91,7 @@ Partial Public Class frmEXP_Process
                     AppGeneral.ShowMsg(AppGeneral.MessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     Return Nothing
                 End Try
-                File.Copy(AppGeneral.gsFldrTemplates & "\DataEntry.xls", sFileName)
+                File.Copy(AppGeneral.gsFldrTemplates & "/DataEntry.xls", sFileName)
                 oExlWB = oExlApp.Workbooks.Open(sFileName)
                 oExlSheet = oExlWB.Worksheets(1)
             End If

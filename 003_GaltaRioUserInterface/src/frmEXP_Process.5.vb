@@ -111,7 +111,7 @@ Partial Public Class frmEXP_Process
             ' is appended only when the path lacks one.
             If Mid(sPath, sPath.Length) = "\" Or Mid(sPath, sPath.Length) = "/" Then
             Else
-                sPath = sPath & "\"
+                sPath = sPath & "/"
             End If
             sPath = sPath & sExportType & ".xls"
             ' An existing export is replaced. If it cannot be deleted, usually because it is
@@ -136,7 +136,7 @@ Partial Public Class frmEXP_Process
                     sTemplateXLS = "Indicator.xls"
             End Select
 
-            File.Copy(gsFldrTemplates & "\" & sTemplateXLS, sPath)
+            File.Copy(gsFldrTemplates & "/" & sTemplateXLS, sPath)
             ' Clears attributes such as read-only taken over from the template, so the
             ' workbook can later be saved.
             File.SetAttributes(sPath, FileAttributes.Normal)
@@ -217,7 +217,7 @@ Partial Public Class frmEXP_Process
 
             If Mid(sPath, sPath.Length) = "\" Or Mid(sPath, sPath.Length) = "/" Then
             Else
-                sPath = sPath & "\"
+                sPath = sPath & "/"
             End If
 
             ' The progress bar runs over fixed steps from 0 to 10 for one classification,
@@ -249,7 +249,7 @@ Partial Public Class frmEXP_Process
                 End Try
             End If
 
-            File.Copy(gsFldrTemplates & "\" & sExcelTemplate, sPath)
+            File.Copy(gsFldrTemplates & "/" & sExcelTemplate, sPath)
             File.SetAttributes(sPath, FileAttributes.Normal)
 
             goStatusBar.progressBar.Value = 2

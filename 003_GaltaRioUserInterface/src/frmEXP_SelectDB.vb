@@ -142,7 +142,7 @@ Public Class frmEXP_SelectDB
             ' Setting the address can throw. Any failure is shown as an invalid selection, and the
             ' MRU list is not updated.
             DI5_SelectionList.diprop_Address = cmbFilePath.Text
-            mFilePath = cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
+            mFilePath = cmbFilePath.Text & "/" & Me.DI5_SelectionList.diprop_GetSelectedItems
             If RdDatabase.Checked = True Then
                 SetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath.Text, cmbFilePath, False)
             ElseIf Rdtemplate.Checked = True Then

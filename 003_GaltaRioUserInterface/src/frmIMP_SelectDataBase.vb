@@ -62,7 +62,7 @@ Public Class frmIMP_SelectDataBase
       ' Caches are reset, and the mapping file left in the temp folder is deleted. After this,
       ' only a mapping copied with the toolbar browse button during this run is present.
       initHashTable()
-      AppGeneral.gsIMPMappingFile = AppGeneral.gsFldrTemp & "\ImpMapping.xml"
+      AppGeneral.gsIMPMappingFile = AppGeneral.gsFldrTemp & "/ImpMapping.xml"
       Try
         If File.Exists(AppGeneral.gsIMPMappingFile) Then
           File.Delete(AppGeneral.gsIMPMappingFile)
@@ -110,7 +110,7 @@ Public Class frmIMP_SelectDataBase
 
       Try
         DI5_SelectionList1.diprop_Address = cmbFile.Text
-        mFilePath = cmbFile.Text & "\" & DI5_SelectionList1.diprop_GetSelectedItems
+        mFilePath = cmbFile.Text & "/" & DI5_SelectionList1.diprop_GetSelectedItems
       Catch ex As Exception
         AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
       End Try

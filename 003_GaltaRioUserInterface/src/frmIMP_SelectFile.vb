@@ -46,7 +46,7 @@ Public Class frmIMP_SelectFile
         Call disableAllToolBarButtons(DI5_ToolBar1)
         ' The temporary target sits in gsFldrTemp. For example, "C:\Temp" gives
         ' "C:\Temp\Imp_To.mdb".
-        gsTemp_Path = gsFldrTemp & "\Imp_To.mdb"
+        gsTemp_Path = gsFldrTemp & "/Imp_To.mdb"
         If RdSpreadsheet.Checked = True Then
             DI5_SelectionList1.diprop_SetTextFormat = "Data_"
             DI5_SelectionList1.diprop_Extension = ".xls"

@@ -187,7 +187,7 @@ Public Class frmImport_DES : Inherits RTLForm
 
         ' The time stamp gives each import its own file. An existing file with the same name is
         ' deleted so the copy below cannot fail on it.
-        lsTempDBPath = AppGeneral.gsFldrTemp & "\Import_XLS" & ExportData.GetDateTimeStamp & ".tpl"
+        lsTempDBPath = AppGeneral.gsFldrTemp & "/Import_XLS" & ExportData.GetDateTimeStamp & ".tpl"
 
         lsTempSubgroupVal = ""
         lsTempSourceVal = ""

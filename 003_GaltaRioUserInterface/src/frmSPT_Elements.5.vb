@@ -534,7 +534,7 @@ Partial Public Class frmSPT_Elements
 		Dim dr As DataRowView
 		Dim lrs As DataView
 		Dim sXml As String = ""
-		Dim sPath As String = gsFldrTemp & "\CF.xml"
+		Dim sPath As String = gsFldrTemp & "/CF.xml"
 
 		' Any flowchart file from an earlier load is removed so it cannot be read again.
 		If File.Exists(sPath) Then

@@ -258,7 +258,7 @@ Public Class frmSPT_Process
                         sNewDBfileName = Mid(sNewDBfileName, 0, 244)
                     End If
 
-                    sNewDBfileName = msSaveFldr & "\" & sNewDBfileName
+                    sNewDBfileName = msSaveFldr & "/" & sNewDBfileName
                     If msExcelFiles.Length > 0 Then
                         msExcelFiles = msExcelFiles & msDelimiter & sNewDBfileName
                     Else
@@ -299,7 +299,7 @@ Public Class frmSPT_Process
                             msExcelFiles = sNewDBfileName
                         End If
 
-                        sNewDBfileName = msSaveFldr & "\" & sNewDBfileName
+                        sNewDBfileName = msSaveFldr & "/" & sNewDBfileName
                         copy_file(sNewDBfileName)
                         goStatusBar.progressBar.Value = 1
                         ' Moves from the name entry to its paired id list. The For step then
@@ -345,9 +345,9 @@ Public Class frmSPT_Process
             ' to the same file.
             srcFilename = System.IO.Path.GetFileNameWithoutExtension(srcFilename)
             Dim temp_File As String = GaltaRio.UserInterface.DE_Module.MakeValidFileName(srcFilename) & "_temp.mdb"
-            temp_File = msSaveFldr & "\" & temp_File
+            temp_File = msSaveFldr & "/" & temp_File
             srcFilename = GaltaRio.UserInterface.DE_Module.MakeValidFileName(srcFilename) & ".mdb"
-            srcFilename = msSaveFldr & "\" & srcFilename
+            srcFilename = msSaveFldr & "/" & srcFilename
 
             ' File.Move throws when the destination exists, so a leftover temp file from an
             ' earlier run is removed first.

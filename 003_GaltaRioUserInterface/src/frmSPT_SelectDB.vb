@@ -132,7 +132,7 @@ Public Class frmSPT_SelectDB
 
             SetMRU(MRU_KEY.MRU_DATABASES, Me.cmbFilePath.Text, Me.cmbFilePath, False)
 
-            mFilePath = Me.cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
+            mFilePath = Me.cmbFilePath.Text & "/" & Me.DI5_SelectionList.diprop_GetSelectedItems
         Catch ex As Exception
             ShowMsg(MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
