@@ -2558,6 +2558,199 @@ Module AppGeneral
 #End Region
 
 
+#Region "Template module: subgroup types, area maps and deletes"
+    ''' <summary>The Subgroup_Type values of the subgroup table.</summary>
+    Public Enum SubGroup_Types
+        Sex = 1
+        Location = 2
+        Age = 3
+        Others = 4
+    End Enum
+
+    ''' <summary>
+    ''' Copies the three shapefile parts into a new Area_Map_Layer row, together with their sizes,
+    ''' shape type and extent. Returns the new Layer_NId. Returns -1 when the path is Nothing or
+    ''' blank, or when reading or saving fails.
+    ''' </summary>
+    Public Function CreateLayer(ByVal sFile As String) As Integer
+        Dim iLayerNId As Integer = -1
+
+        If (sFile Is Nothing) Then
+        ElseIf (sFile.Trim().Length = 0) Then
+        Else
+            Dim cmd As New OleDbCommand
+            Dim oShapeInfo As Mapping.ShapeInfo
+            Dim oDa As OleDbDataAdapter
+            Dim oDaCmdBuild As OleDbCommandBuilder
+
+            cmd.Connection = goDT_DB.GetConnection
+            oDa = New OleDbDataAdapter(goDA_Queries.Get_Area_Map_Layer(""), goDT_DB.GetConnection)
+            oDaCmdBuild = New OleDbCommandBuilder(oDa)
+
+            Dim ds As New DataSet(goDA_Queries.TablePrefix + "Area_Map_Layer")
+            Dim dr As DataRow
+
+            ' AddWithKey brings the key columns into the schema. OleDbCommandBuilder needs them to
+            ' build the insert that oDa.Update runs.
+            oDa.MissingSchemaAction = System.Data.MissingSchemaAction.AddWithKey
+            oDa.Fill(ds, goDA_Queries.TablePrefix + "Area_Map_Layer")
+
+            dr = ds.Tables(0).NewRow
+
+            Dim oShpReader As New Mapping.ShapeFileReader
+            Dim sDir As String = Path.GetDirectoryName(sFile)
+            Dim sFilNam As String = Path.GetFileNameWithoutExtension(sFile)
+
+            Try
+                oShapeInfo = Mapping.ShapeFileReader.GetShapeInfo(sDir, sFilNam)
+
+                oShapeInfo.SourceType = Mapping.SourceType.File
+
+                Try
+                    If Not IsNothing(oShapeInfo) Then
+
+                        Dim fsShp As New System.IO.FileStream(Path.Combine(sDir, sFilNam) & ".shp", System.IO.FileMode.Open)
+                        ' A VB array is declared by its upper bound, so Length - 1 gives exactly
+                        ' Length elements. A 1200-byte file becomes bMap(1199), which holds 1200
+                        ' bytes.
+                        Dim bMap(CInt(fsShp.Length - 1)) As Byte
+                        fsShp.Read(bMap, 0, CInt(fsShp.Length))
+                        fsShp.Close()
+                        dr("Layer_Shp") = bMap
+
+                        Dim fsShx As New System.IO.FileStream(Path.Combine(sDir, sFilNam) & ".shx", System.IO.FileMode.Open)
+                        Dim bMapx(CInt(fsShx.Length - 1)) As Byte
+                        fsShx.Read(bMapx, 0, CInt(fsShx.Length))
+                        fsShx.Close()
+                        dr("Layer_Shx") = bMapx
+
+                        Dim fsDbf As New System.IO.FileStream(Path.Combine(sDir, sFilNam) & ".dbf", System.IO.FileMode.Open)
+                        Dim bMapD(CInt(fsDbf.Length - 1)) As Byte
+                        fsDbf.Read(bMapD, 0, CInt(fsDbf.Length))
+                        ' Layer_Size is stored as "shp,shx,dbf" byte counts in that order, for
+                        ' example "1200,108,540". ShowMap splits this string on commas to size
+                        ' each buffer before it reads the blobs back.
+                        fsDbf.Close()
+                        dr("Layer_Dbf") = bMapD
+
+                        dr("Layer_Size") = bMap.Length & "," & bMapx.Length & "," & bMapD.Length
+                        dr("Layer_Type") = oShapeInfo.ShapeType
+
+                        dr("MinX") = oShapeInfo.Extent.X
+                        dr("MinY") = oShapeInfo.Extent.Y
+                        dr("MaxX") = oShapeInfo.Extent.Right
+                        dr("MaxY") = oShapeInfo.Extent.Bottom
+
+                        'retrieve TimeStamp
+                        dr("Update_TimeStamp") = Date.Now
+
+                        ds.Tables(0).Rows.Add(dr)
+                        oDa.Update(ds, goDA_Queries.TablePrefix + "Area_Map_Layer")
+
+                        ' @@IDENTITY returns the autonumber from the last insert on this
+                        ' connection. It must run right after oDa.Update, before any other insert.
+                        iLayerNId = CInt(goDT_DB.ExecuteScalar("SELECT @@IDENTITY"))
+                    Else
+                        iLayerNId = -1
+                    End If
+                Catch oE As Exception
+                    ShowErrorMessage(oE)
+                    iLayerNId = -1
+                End Try
+            Catch e As Exception
+                ShowErrorMessage(e)
+                iLayerNId = -1
+            End Try
+        End If
+
+        Return iLayerNId
+    End Function
+
+    Public Sub AddAreaMap(ByVal iAreaNId As Integer, ByVal bFeatureLayer As Boolean,
+                                ByVal iFeatureTypeNId As Integer, ByVal iLayerNId As Integer)
+        goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Insert_Area_Map(iAreaNId, bFeatureLayer, iFeatureTypeNId, iLayerNId))
+    End Sub
+
+    Public Sub AddAreaMapMetadata(ByVal iLayerNId As Integer, ByVal sLayerName As String, Optional ByVal sMetadata As String = "")
+        goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Insert_Area_Map_Metadata(sMetadata, iLayerNId, sLayerName))
+    End Sub
+
+    ''' <summary>
+    ''' Removes an area's map rows (not its feature rows). A layer that no other area uses is
+    ''' deleted with its metadata, unless bKeepLayer is set.
+    ''' </summary>
+    Public Sub RemoveAreaMapAssociations(ByVal iAreaNId As Integer, ByVal bKeepLayer As Boolean)
+        Dim oDt As DataTable = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaMapInfo_IDs(CStr(iAreaNId), DI5_DAQuery.Queries.IDType.NId, "")).Tables(0)
+        Dim oRow As DataRow
+        For Each oRow In oDt.Rows
+            If Not CBool(oRow("Feature_Layer")) Then
+                goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map(iAreaNId, CInt(oRow("Layer_NId"))))
+                If Not bKeepLayer AndAlso goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaMapInfo_IDs(CStr(oRow("Layer_NId")), DI5_DAQuery.Queries.IDType.Layer, "")).Tables(0).Rows.Count = 0 Then
+                    goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.TABLE_LAYERS, CStr(oRow("Layer_NId")), -1))
+                    goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.MapMetaData, CStr(oRow("Layer_NId")), -1))
+                End If
+            End If
+        Next
+        oDt.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Writes a layer's shp, shx and dbf into gsFldrTemp and returns the .Shp path, or "" when
+    ''' there is none. With iLayerNId -1 the layer is the area's own (not a feature) map.
+    ''' </summary>
+    Public Function ExtractShapeFile(ByVal iAreaNId As Integer, ByVal iLayerNId As Integer) As String
+        Dim sFileName As String
+        If iLayerNId = -1 Then
+            Dim oDt As DataTable = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaMapInfo_IDs(CStr(iAreaNId), DI5_DAQuery.Queries.IDType.NId, "")).Tables(0)
+            Dim oRow As DataRow
+            For Each oRow In oDt.Rows
+                If Not CBool(oRow("Feature_Layer")) Then iLayerNId = CInt(oRow("Layer_NId")) : Exit For
+            Next
+            oDt.Dispose()
+            If iLayerNId = -1 Then Return ""
+        End If
+        sFileName = "DT_Layer" & iLayerNId
+        ExtractMapFile(goDT_DB, goDA_Queries.TablePrefix, iLayerNId, gsFldrTemp, sFileName)
+        If File.Exists(Path.Combine(gsFldrTemp, sFileName & ".Shp")) Then Return Path.Combine(gsFldrTemp, sFileName & ".Shp")
+        Return ""
+    End Function
+
+    ''' <summary>Deletes an area with the areas under it and their map rows.</summary>
+    Public Sub DeleteAreas(ByVal iAreaNId As Integer)
+        Dim oDt As DataTable = goDT_DB.ExecuteDataset(goDA_Queries.Get_AreaInfo_IDs(CStr(iAreaNId), DI5_DAQuery.Queries.IDType.Parent_NId)).Tables(0)
+        Dim oRow As DataRow
+        For Each oRow In oDt.Rows
+            DeleteAreas(CInt(oRow("Area_NId")))
+        Next
+        oDt.Dispose()
+        RemoveAreaMapAssociations(iAreaNId, False)
+        goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.AREA_MAP, CStr(iAreaNId), -1))
+        goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Delete_Area(iAreaNId, ""))
+    End Sub
+
+    ''' <summary>Deletes the subgroup values (of every language table of the prefix) built on an age subgroup.</summary>
+    Public Sub DeleteSubgroupValsForAge(ByVal sAgeNId As String, ByVal oDB As DI5_DB.DataBase, ByVal sPrefix As String)
+        Dim oTables As DataTable = oDB.GetConnection.GetSchema("Tables")
+        Dim oRow As DataRow
+        For Each oRow In oTables.Rows
+            If CStr(oRow("TABLE_NAME")).StartsWith(sPrefix & "_Subgroup_Vals_", StringComparison.OrdinalIgnoreCase) Then
+                Dim oCmd As System.Data.Common.DbCommand = oDB.GetConnection.CreateCommand
+                oCmd.CommandText = "DELETE FROM " & CStr(oRow("TABLE_NAME")) & " WHERE Subgroup_Val_Age = ?"
+                Dim oPrm As System.Data.Common.DbParameter = oCmd.CreateParameter
+                oPrm.Value = CInt(sAgeNId)
+                oCmd.Parameters.Add(oPrm)
+                oCmd.ExecuteNonQuery()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Shows a tool button as chosen (its selected border) or not.</summary>
+    Public Sub ToggleButton(ByVal oButton As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton, ByVal bSelected As Boolean)
+        oButton.BorderNormalColor = If(bSelected, oButton.BorderSelectedColor, Color.Transparent)
+    End Sub
+#End Region
+
+
 #Region "Images and file lists of the customization steps"
     ''' <summary>Shows an image file in a picture box, without keeping the file open; no file, no image.</summary>
     Public Sub loadImage(ByVal oPictureBox As PictureBox, ByVal sFile As String)

@@ -414,7 +414,7 @@ Public Class frmDT_AreaBlocks
 			If sShapeFileName.Length > 0 Then
 				'Create a common layer for the block
 				Me.Cursor = Cursors.WaitCursor
-				Dim iLayerNId As Integer = CreateLayer(sShapeFileName, "", "")
+				Dim iLayerNId As Integer = CreateLayer(sShapeFileName)
 				If iLayerNId <> -1 Then
 					' The old links must go before the new layer is attached, otherwise an
 					' updated block would keep every earlier layer as well.

@@ -366,7 +366,7 @@ Public Class frmDT_AreaMapLayers
         Dim sShapeDir As String = ""
         ' The result is a file path, not a directory: for "...\a\b.shp" the directory is "...\a"
         ' and the layer name is "b".
-        sShapeDir = ExtractShapeFile(iLayerNId, -1)
+        sShapeDir = ExtractShapeFile(-1, iLayerNId)
         ' An empty path leaves mbShowMap False, so picMap stays blank.
         If sShapeDir.Length = 0 Then Exit Sub
         mbShowMap = True

@@ -220,7 +220,7 @@ Public Class frmDT_AreaNames
 
                 If lstVWAreas.SelectedItems.Count > 0 Then
                     odlgInformation = New frmDT_Information
-                    odlgInformation.SetParams(Queries.InformationSheets.DT_Area, -1, lstVWAreas.SelectedItems(0).Tag, -1, -1, True)
+                    odlgInformation.SetParams(Queries.InformationSheets.Area, -1, lstVWAreas.SelectedItems(0).Tag, -1, -1, True)
                     If odlgInformation Is Nothing Then
                         Return
                     End If

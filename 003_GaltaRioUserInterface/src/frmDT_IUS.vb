@@ -143,9 +143,9 @@ Public Class frmDT_IUS
         Dim sSearchExpr As String = ""
         Select Case iButtonLocation
 
-            Case ButtonLocationConstants.DTButtonSortFilter
+            Case DI5_ToolBar.clsButton.ButtonTypes.Sort_button
 
-            Case ButtonLocationConstants.DTButtonAdd
+            Case DI5_ToolBar.clsButton.ButtonTypes.New_button
 
                 If UltraGridIUS.Selected.Rows.Count > 0 OrElse UltraGridIUS.Selected.Cells.Count > 0 Then
                     mbeditflag = True
@@ -154,11 +154,11 @@ Public Class frmDT_IUS
                 End If
 
 
-            Case ButtonLocationConstants.DTButtonSave
+            Case DI5_ToolBar.clsButton.ButtonTypes.Save_button
                 UpdateFormRecords()
                 gfrmMain.SaveDTApp(False)
 
-            Case ButtonLocationConstants.DTButtonDelete
+            Case DI5_ToolBar.clsButton.ButtonTypes.Delete_button
                 If UltraGridIUS.Selected.Rows.Count > 0 OrElse UltraGridIUS.Selected.Cells.Count > 0 Then
                     mbShowConfMsg = False
                     DeleteRowOption()
@@ -166,13 +166,13 @@ Public Class frmDT_IUS
                 mbShowConfMsg = True
 
 
-            Case ButtonLocationConstants.DTButtonImport
+            Case DI5_ToolBar.clsButton.ButtonTypes.Import_button
                 AppGeneral.gfrmDTImport.SetCallingForm = Me.Name
                 AppGeneral.gfrmDTImport.ShowDialog()
                 Me.Refresh()
                 Me.Cursor = Cursors.Default
 
-            Case ButtonLocationConstants.DTButtonInformation
+            Case DI5_ToolBar.clsButton.ButtonTypes.Information_button
                 If miGridSelctedNID <> -1 And miGridSelctedNID <> 0 And UltraGridIUS.Rows.Count > 0 Then
                     Dim oInfromationSheet As New frmDT_Information
                     oInfromationSheet.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.IUS, miGridSelctedNID, -1, -1, -1, False)
@@ -187,15 +187,15 @@ Public Class frmDT_IUS
                 End If
 
 
-            Case ButtonLocationConstants.DTButtonData
+            Case DI5_ToolBar.clsButton.ButtonTypes.Table
 
-            Case ButtonLocationConstants.DTButtonExportToPDF
+            Case DI5_ToolBar.clsButton.ButtonTypes.Print_button
                 If UltraGridIUS.Rows.Count > 0 Then
                     Me.Cursor = Cursors.WaitCursor
                     ExportData.ExportDataValues(UltraGridIUS, ExportData.DI5ExportType.PDF, "Indicator_Name-Indicator_Global-Unit_Name-Unit_Global-Subgroup_Val-Subgroup_Val_Global", True, Nothing, "", ExportData.TranslationType.None, "")
                     Me.Cursor = Cursors.Default
                 End If
-            Case ButtonLocationConstants.DTButtonExport 'Export to SDMX
+            Case DI5_ToolBar.clsButton.ButtonTypes.Export_button 'Export to SDMX
                 If UltraGridIUS.Rows.Count = 0 Then Exit Sub
 
 
@@ -213,7 +213,7 @@ Public Class frmDT_IUS
 
 
 
-            Case ButtonLocationConstants.DTButtonSearch
+            Case DI5_ToolBar.clsButton.ButtonTypes.Search_button
                 UpdateFormRecords()
                 Getgridsubval(RemoveQuotes(DI5_ToolBar1.diprop_SearchValue.Replace("[", "")), "")
         End Select

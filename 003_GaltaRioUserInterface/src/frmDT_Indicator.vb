@@ -865,18 +865,18 @@ Public Class frmDT_Indicator
                 iNewNid = CreateSubgroup(.Item("Subgroup_Name"), .Item("Subgroup_GId").ToString, .Item("Subgroup_Global"), .Item("Subgroup_Type"), Nothing, Nothing)
                 ' Each source subgroup's NId is replaced by its destination NId according to its
                 ' type; a type the source does not return keeps its value, e.g. -1.
-                If .Item("Subgroup_Type") = Database.SubGroup_Types.Sex Then
+                If .Item("Subgroup_Type") = SubGroup_Types.Sex Then
                     iSubgroup_Val_Sex = iNewNid
                 End If
-                If .Item("Subgroup_Type") = Database.SubGroup_Types.Location Then
+                If .Item("Subgroup_Type") = SubGroup_Types.Location Then
                     iSubgroup_Val_Location = iNewNid
                 End If
 
-                If .Item("Subgroup_Type") = Database.SubGroup_Types.Age Then
+                If .Item("Subgroup_Type") = SubGroup_Types.Age Then
                     iSubgroup_Val_Age = iNewNid
                 End If
 
-                If .Item("Subgroup_Type") = Database.SubGroup_Types.Others Then
+                If .Item("Subgroup_Type") = SubGroup_Types.Others Then
                     iSubgroup_Val_Others = iNewNid
                 End If
 

@@ -118,9 +118,9 @@ Partial Public Class frmDT_SG_Others
     Private Sub resetSubgroupGrid(Optional ByVal sSearchText As String = "")
         Try
             If sSearchText.Length > 0 Then
-                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.Search, sSearchText, False), goDT_DB.GetConnection)
+                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SubGroup_Types.Others, IDType.Search, sSearchText, False), goDT_DB.GetConnection)
             Else
-                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.All, "", False), goDT_DB.GetConnection)
+                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SubGroup_Types.Others, IDType.All, "", False), goDT_DB.GetConnection)
             End If
             ' Fill adds to rows already in the table, so the table is cleared first to avoid
             ' duplicates. This needs moDS_other from an earlier Getother; if it is Nothing, the
@@ -423,9 +423,9 @@ Partial Public Class frmDT_SG_Others
             ' Each call replaces both the DataSet and the adapter. The update and delete commands
             ' are then rebuilt for the new adapter.
             If sSearchText.Length > 0 Then
-                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.Search, sSearchText, True), goDT_DB.GetConnection)
+                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SubGroup_Types.Others, IDType.Search, sSearchText, True), goDT_DB.GetConnection)
             Else
-                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SG_Others, IDType.All, "", True), goDT_DB.GetConnection)
+                moDA_other = New OleDb.OleDbDataAdapter(goDA_Queries.Get_SubgroupInfo_Ids(SubGroup_Types.Others, IDType.All, "", True), goDT_DB.GetConnection)
             End If
             moDA_other.Fill(moDS_other, DATA_SET_TBL_NAME)
 
@@ -519,7 +519,7 @@ Partial Public Class frmDT_SG_Others
             Case "SG_OTHERS"
                 Try
                     If iSelectionCount = -1 Then
-                        oDataTable = oLocalDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(SG_Others, IDType.All, "", True)).Tables(0)
+                        oDataTable = oLocalDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(SubGroup_Types.Others, IDType.All, "", True)).Tables(0)
                     Else
                         oDataTable = oLocalDB.ExecuteDataset(moDA_SrcQueries.Get_SubgroupInfo_Ids(sSelectionNIDs, IDType.NId, "", True)).Tables(0)
                     End If

@@ -305,7 +305,20 @@ namespace Infragistics.Win.UltraWinGrid
         public int Count => Items.Count;
         public UltraGridCell this[int index] => Items[index];
         public void Clear() { foreach (DataGridViewCell c in grid.Grid.SelectedCells) c.Selected = false; }
-        public IEnumerator GetEnumerator() => Items.GetEnumerator();
+        public CellEnumerator GetEnumerator() => new CellEnumerator(Items);
+        IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
+    }
+
+    /// <summary>Walks a snapshot of cells (the selection as it was when the walk began).</summary>
+    public class CellEnumerator : IEnumerator
+    {
+        private readonly List<UltraGridCell> cells;
+        private int index = -1;
+        internal CellEnumerator(List<UltraGridCell> cells) { this.cells = cells; }
+        public UltraGridCell Current => cells[index];
+        object IEnumerator.Current => Current;
+        public bool MoveNext() => ++index < cells.Count;
+        public void Reset() => index = -1;
     }
 
     public class SelectedColsCollection : IEnumerable
