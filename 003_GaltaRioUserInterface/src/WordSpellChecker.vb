@@ -144,7 +144,7 @@ Partial Public Class WordSpellChecker
 
                     moDV = goDT_DB.ExtractDataView( _
                                                    goDA_Queries.Get_IC_Info_Type( _
-                                                   CObj(moObject.findform).miSelClsf, _
+                                                   CType(moObject.findform, frmDT_IndClassifications).miSelClsf, _
                                                    "", ""))
 
                     moDB = goDT_DB
@@ -391,7 +391,7 @@ Partial Public Class WordSpellChecker
                     moDV.Dispose()
                     moDV = goDT_DB.ExtractDataView( _
                                                    goDA_Queries.Get_IC_Info_Type( _
-                                                   CObj(moObject.findform).miSelClsf, _
+                                                   CType(moObject.findform, frmDT_IndClassifications).miSelClsf, _
                                                    "", ""))
             End Select
 
@@ -418,7 +418,7 @@ Partial Public Class WordSpellChecker
                                 resetAreaTreeForm()
                             End If
                         Case "TRVCLASSIFICATION"
-                            If Not isIndicationClassificationExits(msSuggestedString, miCurrentNID, miParentNId, CObj(moObject.findform).miSelClsf) Then
+                            If Not isIndicationClassificationExits(msSuggestedString, miCurrentNID, miParentNId, CType(moObject.findform, frmDT_IndClassifications).miSelClsf) Then
                                 moDB.ExecuteNonQuery(goDA_Queries.DB_Update_ICName(msSuggestedString, miCurrentNID))
                                 resetIndicatorClassificationTreeForm()
                             End If
@@ -433,15 +433,15 @@ Partial Public Class WordSpellChecker
     Private Sub resetAreaTreeForm()
         Dim oRTLTreeView = CType(moObject, RTLTreeView)
         oRTLTreeView.Nodes.Clear()
-        CObj(oRTLTreeView.FindForm).FillTree(Nothing)
-        CObj(oRTLTreeView.FindForm).lstVWAreas.Items.Clear()
+        CType(oRTLTreeView.FindForm, frmDT_AreaNames).FillTree(Nothing)
+        CType(oRTLTreeView.FindForm, frmDT_AreaNames).lstVWAreas.Items.Clear()
         oRTLTreeView = Nothing
     End Sub
     '-------------------------------------------------------------------------------
     Private Sub resetIndicatorClassificationTreeForm()
         Dim oRTLTreeView = CType(moObject, RTLTreeView)
         oRTLTreeView.Nodes.Clear()
-        CObj(oRTLTreeView.FindForm).FillTree(Nothing)
+        CType(oRTLTreeView.FindForm, frmDT_IndClassifications).FillTree(Nothing)
         oRTLTreeView = Nothing
     End Sub
     '-------------------------------------------------------------------------------
@@ -474,7 +474,7 @@ Partial Public Class WordSpellChecker
                             mbDatabaseChanged = True
                         End If
                     ElseIf moDV.Table.TableName = "TRVCLASSIFICATION" Then
-                        If Not isIndicationClassificationExits(sTempText, iCurrNid, iParentNid, CObj(moObject.findform).miSelClsf) Then
+                        If Not isIndicationClassificationExits(sTempText, iCurrNid, iParentNid, CType(moObject.findform, frmDT_IndClassifications).miSelClsf) Then
                             moDB.ExecuteNonQuery(goDA_Queries.DB_Update_ICName(sTempText, iCurrNid))
                             mbDatabaseChanged = True
                         End If

@@ -44,7 +44,7 @@ Partial Public Class frmMain
             Case "DE"
                 oChildFrm = AppGeneral.NewAppForm("frmDE_Select")
             Case "DT"
-                oChildFrm = AppGeneral.NewAppForm("frmDT_Indicator")
+                oChildFrm = New frmDT_Indicator()
             Case "DL"
                 oChildFrm = New frmDL_TranslateOption()
             Case "DSR"
@@ -527,19 +527,19 @@ Partial Public Class frmMain
             ' enabled there but missing here would silently do nothing.
             Select Case gfrmMain.ActiveMdiChild.Name.ToUpper
                 Case "FRMDT_INDICATOR"
-                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).UltraGridInd)
+                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_Indicator).UltraGridInd)
                 Case "FRMDT_UNIT"
-                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).UltraGridUnit)
+                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_Unit).UltraGridUnit)
                 Case "FRMDT_SG_SEX"
-                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).UltraGridSex)
+                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_SG_Sex).UltraGridSex)
                 Case "FRMDT_SG_OTHERS"
-                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).UltraGridOthers)
+                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_SG_Others).UltraGridOthers)
                 Case "FRMDT_AREANAMES"
-                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).trvAreas)
+                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_AreaNames).trvAreas)
                 Case "FRMDT_INDCLASSIFICATIONS"
-                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).trvClassification)
+                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_IndClassifications).trvClassification)
                 Case "FRMDT_SG_LOCATION"
-                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).UltraGridLoc)
+                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDT_SG_Location).UltraGridLoc)
                 Case "FRMDL_TRANSLATELANGUAGE"
                     showSpellChecker(CObj(gfrmMain.ActiveMdiChild).moDL_UltraGrid)
                 Case Else

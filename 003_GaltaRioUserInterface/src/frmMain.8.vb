@@ -56,7 +56,7 @@ Partial Public Class frmMain
 		Select Case oFormName
 			
 			Case "FRMDT_INDICATOR"
-				Dim lfrmIndicator As Object
+				Dim lfrmIndicator As frmDT_Indicator
 				lfrmIndicator = gfrmMain.ActiveMdiChild
 				oObject = lfrmIndicator.UltraGridInd
 				showFindAndReplace(oObject)
@@ -65,28 +65,28 @@ Partial Public Class frmMain
 				lfrmIndicator.UltraGridInd = oObject
 				
 			Case "FRMDT_UNIT"
-				Dim lfrmUnit As Object
+				Dim lfrmUnit As frmDT_Unit
 				lfrmUnit = gfrmMain.ActiveMdiChild
 				oObject = lfrmUnit.UltraGridUnit
 				showFindAndReplace(oObject)
 				lfrmUnit.UltraGridUnit = oObject
 				
 			Case "FRMDT_SG_SEX"
-				Dim lfrmSex As Object
+				Dim lfrmSex As frmDT_SG_Sex
 				lfrmSex = gfrmMain.ActiveMdiChild
 				oObject = lfrmSex.UltraGridSex
 				showFindAndReplace(oObject)
 				lfrmSex.UltraGridSex = oObject
 
 			Case "FRMDT_SG_OTHERS"
-				Dim lfrmOthers As Object
+				Dim lfrmOthers As frmDT_SG_Others
 				lfrmOthers = gfrmMain.ActiveMdiChild
 				oObject = lfrmOthers.UltraGridOthers
 				showFindAndReplace(oObject)
 				lfrmOthers.UltraGridOthers = oObject
 				
 			Case "FRMDT_SG_LOCATION"
-				Dim lfrmLocation As Object
+				Dim lfrmLocation As frmDT_SG_Location
 				lfrmLocation = gfrmMain.ActiveMdiChild
 				oObject = lfrmLocation.UltraGridLoc
 				showFindAndReplace(oObject)
