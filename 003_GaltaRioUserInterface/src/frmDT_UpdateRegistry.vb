@@ -45,8 +45,8 @@ Public Class frmDT_UpdateRegistry
     ''' <remarks></remarks>
     Private Sub ReadFTPSettings()
 
-        Dim objpref As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\" & "pref.xml")
-        Dim objda As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\" & "da.xml")
+        Dim objpref As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/" & "pref.xml")
+        Dim objda As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/" & "da.xml")
 
         txtServerName.Text = objpref.GetIniValue("ftp_details", "server_name")
         txtUserName.Text = objpref.GetIniValue("ftp_details", "user_name")
@@ -97,7 +97,6 @@ Public Class frmDT_UpdateRegistry
             uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
         End If
 
-        objFTP = Nothing
     End Sub
 
 #End Region
@@ -115,7 +114,7 @@ Public Class frmDT_UpdateRegistry
         Try
 
             If objFTP.isLoggedin Then
-                objFTP.Download(txtFileName.Text, gsAppPath & "\" & msRegistryLocation & "\" & txtFileName.Text, True)
+                objFTP.Download(txtFileName.Text, gsAppPath & "/" & msRegistryLocation & "/" & txtFileName.Text, True)
             End If
         Catch ex As System.IO.IOException
             ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
@@ -143,6 +142,7 @@ Public Class frmDT_UpdateRegistry
     Private Sub FTPDownloadComplete()
         ShowMsg(MessageStrings.Registry_Updated, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         DownloadThread = Nothing
+        objFTP = Nothing
         gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
 
     End Sub
@@ -155,7 +155,7 @@ Public Class frmDT_UpdateRegistry
     ''' <remarks></remarks>
     Private Sub UpdatePrefFile()
 
-        Dim objpref As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\" & "pref.xml")
+        Dim objpref As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/" & "pref.xml")
 
         objpref.SetIniValue("ftp_details", "server_name", txtServerName.Text)
         objpref.SetIniValue("ftp_details", "user_name", txtUserName.Text)
@@ -163,7 +163,7 @@ Public Class frmDT_UpdateRegistry
         objpref.SetIniValue("ftp_details", "ftp_directory", txtDirectoryName.Text)
         objpref.SetIniValue("ftp_details", "ftp_filename", txtFileName.Text)
 
-        objpref.OutputFilename = gsAppPath & "\" & "pref.xml"
+        objpref.OutputFilename = gsAppPath & "/" & "pref.xml"
         objpref.Save()
 
         objpref = Nothing
