@@ -83,7 +83,7 @@ Public Class frmDT_Area
 #Region "Form Level Methods Added/Updated manually"
     Private Sub frmDT_IndClassifications_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
         Dim oINIFile As DI5_INIFile.DI5_IniFileReader
-        oINIFile = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\da.xml")
+        oINIFile = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/da.xml")
         With oINIFile
             moMapCanvasClr = System.Drawing.ColorTranslator.FromHtml(.GetIniValue("graphics", "area_map_canvas_clr"))
             moMapFillClr = System.Drawing.ColorTranslator.FromHtml(.GetIniValue("graphics", "area_map_fill_clr"))
@@ -191,7 +191,7 @@ Public Class frmDT_Area
                 If DI5_ToolBar2.diprop_Checked(clsButton.ButtonTypes.dibtn_ZoomInbyRect) = True Then
                     eMapFunction = MapFunction.ZoomInRect
                     UncheckAllBut(clsButton.ButtonTypes.dibtn_ZoomInbyRect)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Zoom_rubber.CUR")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/Zoom_rubber.CUR")
                 Else
                     SetMapDefaut()
                 End If
@@ -199,7 +199,7 @@ Public Class frmDT_Area
                 If DI5_ToolBar2.diprop_Checked(clsButton.ButtonTypes.dibtn_ZoomIn) = True Then
                     eMapFunction = MapFunction.ZoomIn
                     UncheckAllBut(clsButton.ButtonTypes.dibtn_ZoomIn)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Zoom_in.CUR")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/Zoom_in.CUR")
                 Else
                     SetMapDefaut()
                 End If
@@ -207,7 +207,7 @@ Public Class frmDT_Area
                 If DI5_ToolBar2.diprop_Checked(clsButton.ButtonTypes.dibtn_ZoomOut) = True Then
                     eMapFunction = MapFunction.ZoomOut
                     UncheckAllBut(clsButton.ButtonTypes.dibtn_ZoomOut)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Zoom_out.CUR")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/Zoom_out.CUR")
                 Else
                     SetMapDefaut()
                 End If
@@ -215,7 +215,7 @@ Public Class frmDT_Area
                 If DI5_ToolBar2.diprop_Checked(clsButton.ButtonTypes.dibtn_Pan) = True Then
                     eMapFunction = MapFunction.Pan
                     UncheckAllBut(clsButton.ButtonTypes.dibtn_Pan)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\pan_up.cur")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/pan_up.cur")
                 Else
                     SetMapDefaut()
                 End If
@@ -223,7 +223,7 @@ Public Class frmDT_Area
                 If DI5_ToolBar2.diprop_Checked(clsButton.ButtonTypes.dibtn_SelectToHighlight) Then
                     eMapFunction = MapFunction.MapSelect
                     UncheckAllBut(clsButton.ButtonTypes.dibtn_SelectToHighlight)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Select_to_highlight.CUR")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/Select_to_highlight.CUR")
                 Else
                     SetMapDefaut()
                 End If
@@ -276,7 +276,7 @@ Public Class frmDT_Area
             PanelRB.Visible = True
             PanelRB.BringToFront()
         ElseIf eMapFunction = MapFunction.Pan Then
-            picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\pan_down.cur")
+            picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/pan_down.cur")
         End If
     End Sub
     Private Sub picMap_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles picMap.Resize
@@ -323,7 +323,7 @@ Public Class frmDT_Area
             picMap.Refresh()
         ElseIf eMapFunction = MapFunction.Pan Then
             moMap.Pan(mi_MouseX, mi_MouseY, eventArgs.X, eventArgs.Y)
-            picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\pan_up.cur")
+            picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/pan_up.cur")
             picMap.Refresh()
         ElseIf eMapFunction = MapFunction.MapSelect Then
             Map_Select_UnSelect(eventArgs)

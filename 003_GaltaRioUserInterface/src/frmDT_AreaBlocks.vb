@@ -100,7 +100,7 @@ Public Class frmDT_AreaBlocks
 	Private Sub frmDT_IndClassifications_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 		'Initialise the Ini File Reader
 		Dim oReadINI As DI5_INIFile.DI5_IniFileReader
-		oReadINI = New DI5_INIFile.DI5_IniFileReader(AppGeneral.gsAppPath & "\da.xml")
+		oReadINI = New DI5_INIFile.DI5_IniFileReader(AppGeneral.gsAppPath & "/da.xml")
 		With oReadINI
 			moMapCanvasClr = System.Drawing.ColorTranslator.FromHtml(.GetIniValue("graphics", "area_map_canvas_clr"))
 			moMapFillClr = System.Drawing.ColorTranslator.FromHtml(.GetIniValue("graphics", "area_map_fill_clr"))
@@ -474,7 +474,7 @@ Public Class frmDT_AreaBlocks
 			End If
 			' The returned path and the name given to CreateShapeFile are both built from the
 			' block name text box, so the two must stay in step.
-			sShapeFileName = gsFldrTemp & "\" & MakeValidFileName(Me.txtAreaName.Text) & ".shp"
+			sShapeFileName = gsFldrTemp & "/" & MakeValidFileName(Me.txtAreaName.Text) & ".shp"
 			CreateShapeFile(hsShapeFiles, gsFldrTemp, MakeValidFileName(Me.txtAreaName.Text), ShapeType.Polygon)
 			Return sShapeFileName
 		Catch ex As Exception

@@ -102,7 +102,7 @@ Public Class frmDT_AreaFeatures
     Private Sub frmDT_IndClassifications_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Dim oIniFile As DI5_INIFile.DI5_IniFileReader
 
-        oIniFile = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\da.xml")
+        oIniFile = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/da.xml")
 
         With oIniFile
             ' Colour values are HTML colour strings, as read by ColorTranslator.FromHtml.
@@ -384,7 +384,7 @@ Public Class frmDT_AreaFeatures
                 If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect) Then
                     eMapFunction = MapFunction.ZoomInRect
                     UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Zoom_rubber.CUR")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/Zoom_rubber.CUR")
                 Else
                     SetMapDefaut()
                 End If
@@ -392,7 +392,7 @@ Public Class frmDT_AreaFeatures
                 If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn) Then
                     eMapFunction = MapFunction.ZoomIn
                     UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Zoom_in.CUR")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/Zoom_in.CUR")
                 Else
                     SetMapDefaut()
                 End If
@@ -400,7 +400,7 @@ Public Class frmDT_AreaFeatures
                 If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut) Then
                     eMapFunction = MapFunction.ZoomOut
                     UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Zoom_out.CUR")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/Zoom_out.CUR")
                 Else
                     SetMapDefaut()
                 End If
@@ -408,7 +408,7 @@ Public Class frmDT_AreaFeatures
                 If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan) Then
                     eMapFunction = MapFunction.Pan
                     UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\pan_up.cur")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/pan_up.cur")
                 Else
                     SetMapDefaut()
                 End If
@@ -462,7 +462,7 @@ Public Class frmDT_AreaFeatures
 
             PanelRB.BringToFront()
         ElseIf eMapFunction = MapFunction.Pan Then
-            picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\pan_down.cur")
+            picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/pan_down.cur")
         End If
 
     End Sub
@@ -528,7 +528,7 @@ Public Class frmDT_AreaFeatures
             ' returns to the open-hand shape set on mouse down.
             moMap.Pan(mi_MouseX, mi_MouseY, e.X, e.Y)
 
-            picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\pan_up.cur")
+            picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/pan_up.cur")
 
             picMap.Refresh()
         End If

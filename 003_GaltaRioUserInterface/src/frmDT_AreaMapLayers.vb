@@ -55,7 +55,7 @@ Public Class frmDT_AreaMapLayers
     ''' refilled each time the step is shown.
     ''' </summary>
     Private Sub frmDT_AreaMapLayers_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
-        Dim oINI As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\da.xml")
+        Dim oINI As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/da.xml")
         With oINI
             moMapCanvasClr = ColorTranslator.FromHtml(.GetIniValue("graphics", "area_map_canvas_clr"))
             moMapFillClr = ColorTranslator.FromHtml(.GetIniValue("graphics", "area_map_fill_clr"))

@@ -293,7 +293,7 @@ Partial Public Class frmDT_Import
         Dim sIndicatorKey, sIndicatorName, sSource, sICGUID, sICName, sIDGUID, sIDName, Range As String
 
         ' A timestamp in the name keeps each import in its own template copy.
-        Dim sExportFile As String = AppGeneral.gsFldrTemp & "\Import_XLS" & ExportData.GetDateTimeStamp & ".tpl"
+        Dim sExportFile As String = AppGeneral.gsFldrTemp & "/Import_XLS" & ExportData.GetDateTimeStamp & ".tpl"
         Dim bFound As Boolean
 
         sICGUID = ""

@@ -12,7 +12,7 @@ Partial Public Class frmDT_Import
 
 #Region "Excel Import Functions"
   Private Function GetData_IC_FromXLS(ByVal bDI4XLS As Boolean, ByVal sFileName As String) As String
-    Dim strTempImport As String = AppGeneral.gsFldrTemp & "\Import_XLS" & ExportData.GetDateTimeStamp & ".tpl"
+    Dim strTempImport As String = AppGeneral.gsFldrTemp & "/Import_XLS" & ExportData.GetDateTimeStamp & ".tpl"
     'Source Excel file
     Dim xlsImport As Object
     Dim xlsWriteBook As Object

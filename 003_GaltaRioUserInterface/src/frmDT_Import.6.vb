@@ -25,7 +25,7 @@ Partial Public Class frmDT_Import
     Private Function CreateTempDB_40(ByVal sDI4DB As String) As String
         ' The timestamp keeps each import's file name separate from earlier ones. The delete
         ' below covers a name that still collides.
-        Dim sTempDBFlName As String = AppGeneral.gsFldrTemp & "\Import_DI4DB" & ExportData.GetDateTimeStamp() & ".tpl"
+        Dim sTempDBFlName As String = AppGeneral.gsFldrTemp & "/Import_DI4DB" & ExportData.GetDateTimeStamp() & ".tpl"
         ' Every language-dependent table name, on both sides, ends with this suffix. The
         ' source database must therefore hold tables for the language the application is
         ' running in.

@@ -517,8 +517,8 @@ Partial Public Class frmDT_Import
         ' Stripping the "ddi:" prefix lets the unprefixed XPath paths below match. The document is
         ' saved to the temp folder and re-read as an XPathDocument.
         doc.InnerXml = doc.InnerXml.Replace("ddi:", "")
-        doc.Save(AppGeneral.gsFldrTemp & "\country.xml")
-        doc1 = New System.Xml.XPath.XPathDocument(AppGeneral.gsFldrTemp & "\country.xml")
+        doc.Save(AppGeneral.gsFldrTemp & "/country.xml")
+        doc1 = New System.Xml.XPath.XPathDocument(AppGeneral.gsFldrTemp & "/country.xml")
         nav = doc1.CreateNavigator
         iterator = nav.Select("/surveys/codeBook")
         lstImportIUS.Items.Clear()

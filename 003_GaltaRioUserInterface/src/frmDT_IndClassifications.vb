@@ -1244,7 +1244,7 @@ Public Class frmDT_IndClassifications
 
             panelCF.Visible = True
             panelCF.Dock = DockStyle.Fill
-            Dim sXmlFile As String = gsFldrTemp & "\CF.xml"
+            Dim sXmlFile As String = gsFldrTemp & "/CF.xml"
 
             If File.Exists(sXmlFile) Then File.Delete(sXmlFile)
 
@@ -1743,7 +1743,7 @@ Public Class frmDT_IndClassifications
     ''' </summary>
     Private Sub SaveNodes()
         Try
-            Dim sXmlFile As String = gsFldrTemp & "\CF.xml"
+            Dim sXmlFile As String = gsFldrTemp & "/CF.xml"
 
             If File.Exists(sXmlFile) Then File.Delete(sXmlFile)
 

@@ -271,7 +271,7 @@ Public Class frmDT_Information
         Try
             ' Reset first, so an area without a layer does not keep the previous area's layer id.
             miLayerNid = -1
-            dvLayerInfo = _DBConnection.ExecuteDataset(_DBQuery.Area_GetMap(iAreaNId, (gsFldrTemp & "\" & "SpatialMaps"))).Tables(0).DefaultView
+            dvLayerInfo = _DBConnection.ExecuteDataset(_DBQuery.Area_GetMap(iAreaNId, (gsFldrTemp & "/" & "SpatialMaps"))).Tables(0).DefaultView
 
             If dvLayerInfo.Count > 0 Then
                 ' SetMetadataInfo reads this id to fetch the area's XSLT. That is why the form's
@@ -280,13 +280,13 @@ Public Class frmDT_Information
             End If
 
             'Get Map Layer shape file
-            If IO.Directory.Exists(gsFldrTemp & "\" & "SpatialMaps") = False Then
-                IO.Directory.CreateDirectory(gsFldrTemp & "\" & "SpatialMaps")
+            If IO.Directory.Exists(gsFldrTemp & "/" & "SpatialMaps") = False Then
+                IO.Directory.CreateDirectory(gsFldrTemp & "/" & "SpatialMaps")
             End If
 
             ' With no layer rows the returned reference is Nothing. ToString then throws, and the
             ' empty Catch below ends the method without drawing a new map.
-            sLayerPath = Map_GetLayerObject((gsFldrTemp & "\" & "SpatialMaps"), dvLayerInfo).ToString()
+            sLayerPath = Map_GetLayerObject((gsFldrTemp & "/" & "SpatialMaps"), dvLayerInfo).ToString()
             dtMap = New DataTable
             dtMap.Columns.Add("AreaMapLocation", GetType(String))
 
@@ -468,7 +468,7 @@ Public Class frmDT_Information
                 sXmlString = dtMetadata.Rows(0)(0).ToString
                 ' md.xml, md.xsl and md.html must stay in the same gsFldrTemp folder, because
                 ' md.html loads the other two by relative name. Each call overwrites all three.
-                sw = New System.IO.StreamWriter(gsFldrTemp & "\md.xml")
+                sw = New System.IO.StreamWriter(gsFldrTemp & "/md.xml")
                 sw.Write(sXmlString)
                 sw.Close()
                 sw = Nothing
@@ -486,7 +486,7 @@ Public Class frmDT_Information
 
             If IsNothing(dtXSLT) Then
                 Try
-                    WBInfo.Navigate(gsFldrTemp & "\md.xml", MyNull, MyEmpty, MyEmpty, MyEmpty)
+                    WBInfo.Navigate(gsFldrTemp & "/md.xml", MyNull, MyEmpty, MyEmpty, MyEmpty)
                     ' A Tag of -1 means the raw XML is shown with no stylesheet. Otherwise the Tag
                     ' holds the XSLT_NId.
                     WBInfo.Tag = -1
@@ -494,7 +494,7 @@ Public Class frmDT_Information
                 End Try
             ElseIf dtXSLT.Rows.Count = 0 Then
                 Try
-                    WBInfo.Navigate(gsFldrTemp & "\md.xml", MyNull, MyEmpty, MyEmpty, MyEmpty)
+                    WBInfo.Navigate(gsFldrTemp & "/md.xml", MyNull, MyEmpty, MyEmpty, MyEmpty)
                     WBInfo.Tag = -1
                 Catch ex As Exception
                     Console.Write(ex.Message)
@@ -502,12 +502,12 @@ Public Class frmDT_Information
             Else
                 Dim sXSLString As String
                 sXSLString = dtXSLT.Rows(0)("XSLT_Text")
-                sw = New System.IO.StreamWriter(gsFldrTemp & "\md.xsl")
+                sw = New System.IO.StreamWriter(gsFldrTemp & "/md.xsl")
                 sw.Write(sXSLString)
                 sw.Close()
                 sw = Nothing
 
-                sw = New System.IO.StreamWriter(gsFldrTemp & "\md.html")
+                sw = New System.IO.StreamWriter(gsFldrTemp & "/md.html")
                 sw.WriteLine("<html>")
                 sw.WriteLine("<body>" & "<script type=""text/javascript"">")
                 ' The transform runs inside the page through the MSXML ActiveX object. async =
@@ -524,11 +524,11 @@ Public Class frmDT_Information
                 sw = Nothing
 
                 Try
-                    WBInfo.Navigate(gsFldrTemp & "\md.html", MyNull, MyEmpty, MyEmpty, MyEmpty)
+                    WBInfo.Navigate(gsFldrTemp & "/md.html", MyNull, MyEmpty, MyEmpty, MyEmpty)
                     WBInfo.Tag = dtXSLT.Rows(0)("XSLT_NId")
                 Catch ex As Exception
                     Try
-                        WBInfo.Navigate(gsFldrTemp & "\md.xml", MyNull, MyEmpty, MyEmpty, MyEmpty)
+                        WBInfo.Navigate(gsFldrTemp & "/md.xml", MyNull, MyEmpty, MyEmpty, MyEmpty)
                         WBInfo.Tag = -1
                     Catch ex2 As Exception
                         ShowErrorMessage(ex2)
@@ -568,7 +568,7 @@ Public Class frmDT_Information
                 Dim sRtfString As String
 
                 sRtfString = dtMetadata.Rows(0)(0)
-                Dim sw As New System.IO.StreamWriter(gsFldrTemp & "\md.rtf")
+                Dim sw As New System.IO.StreamWriter(gsFldrTemp & "/md.rtf")
                 sw.Write(sRtfString)
                 sw.Close()
                 sw = Nothing
@@ -576,7 +576,7 @@ Public Class frmDT_Information
                 Try
                     ' LoadFile expects RTF content. If the stored text is not valid RTF, LoadFile
                     ' throws, and the pane keeps whatever it held before.
-                    rtbinfo.LoadFile(gsFldrTemp & "\md.rtf")
+                    rtbinfo.LoadFile(gsFldrTemp & "/md.rtf")
                 Catch ex As Exception
                     Console.Write(ex.Message)
                 End Try

@@ -12,8 +12,8 @@ Imports System.Diagnostics
 Imports System.Globalization
 
 Public Class frmDT_selectDB_Validate : Inherits RTLForm
-    Private msFilename As String = AppGeneral.gsFldrTemp & "\Validate_Template.mdb"
-    Private msXlsFile As String = AppGeneral.gsFldrTemp & "\ExportValidate.xls"
+    Private msFilename As String = AppGeneral.gsFldrTemp & "/Validate_Template.mdb"
+    Private msXlsFile As String = AppGeneral.gsFldrTemp & "/ExportValidate.xls"
     Private moToolTip As ToolTip
 
     'Database Connection variables
@@ -165,7 +165,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
         Try
             DI5_SelectionList1.diprop_Address = cmbFile.Text
             ' diprop_GetSelectedItems is a string here; with no selection the path ends in "\".
-            gsVLD_TemplateFile = cmbFile.Text + "\" + DI5_SelectionList1.diprop_GetSelectedItems
+            gsVLD_TemplateFile = cmbFile.Text + "/" + DI5_SelectionList1.diprop_GetSelectedItems
         Catch ex As Exception
             ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Information, Msg_ButtonType.OK, True, Nothing)
         End Try
@@ -219,7 +219,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
     ''' </summary>
     Private Sub DI5_SelectionList1_DoubleClickAVL() Handles DI5_SelectionList1.DoubleClickAVL
         If DI5_SelectionList1.diprop_GetSelectedItems <> "" Then
-            gsVLD_TemplateFile = cmbFile.Text + "\" + DI5_SelectionList1.diprop_GetSelectedItems
+            gsVLD_TemplateFile = cmbFile.Text + "/" + DI5_SelectionList1.diprop_GetSelectedItems
             If IsGaltaRio5Database(gsVLD_TemplateFile) = False Then
                 DI5_SelectionList1.diprop_ClearSelectedItems = True
                 gsVLD_TemplateFile = ""
@@ -247,7 +247,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
     End Sub
 
     Private Sub getLocation()
-        Dim oIni As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\da.xml")
+        Dim oIni As New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/da.xml")
         msRegistryFileName = oIni.GetIniValue("locations", "registry_filename")
         msRegistryLocation = oIni.GetIniValue("locations", "registry")
         oIni = Nothing
@@ -359,7 +359,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
 
             ' The registry is read from DevInfoRegistry.mdb under the "registry" folder named in
             ' da.xml, relative to the application path.
-            sLinkFile = gsAppPath + "\" + msRegistryLocation + "\" + sDI71regtable
+            sLinkFile = gsAppPath + "/" + msRegistryLocation + "/" + sDI71regtable
 
             Try
                 ' The registry's own prefix can differ from the database's, so it is read
@@ -1139,7 +1139,7 @@ SkipCode:
         Dim oDb As DI5_DB.DataBase
         Dim oDa As DI5_DAQuery.Queries
         Try
-            Dim sFileName As String = cmbFile.Text + "\" + DI5_SelectionList1.diprop_GetSelectedItems
+            Dim sFileName As String = cmbFile.Text + "/" + DI5_SelectionList1.diprop_GetSelectedItems
             oDb = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sFileName, "DB_PASSWORD_PLACEHOLDER", "", "")
             oDa = New DI5_DAQuery.Queries
             oDa.TablePrefix = GaltaRio.UserInterface.TALMENEX.Database.SetTablePrefix(oDb)

@@ -717,7 +717,7 @@ Partial Public Class frmMain
 
               Dim sTempFileLoc As String
 
-              sTempFileLoc = sNewDBLocation & "\" & System.IO.Path.GetFileName(sCurrentDT_DB_File)
+              sTempFileLoc = sNewDBLocation & "/" & System.IO.Path.GetFileName(sCurrentDT_DB_File)
 
               'if file exists delete it and the copy again
               If File.Exists(sTempFileLoc) Then
@@ -734,7 +734,7 @@ Partial Public Class frmMain
 
               Dim sTempTplFileLoc As String = String.Empty
 
-              sTempTplFileLoc = Path.GetDirectoryName(sCurrentDT_DB_File) & "\" & Path.GetFileNameWithoutExtension(sCurrentDT_DB_File) & ".tpl"
+              sTempTplFileLoc = Path.GetDirectoryName(sCurrentDT_DB_File) & "/" & Path.GetFileNameWithoutExtension(sCurrentDT_DB_File) & ".tpl"
 
               If File.Exists(sTempTplFileLoc) Then    '--- if file exists, delete it
                 File.Delete(sTempTplFileLoc)
@@ -743,7 +743,7 @@ Partial Public Class frmMain
               File.Copy(sCurrentDT_DB_File, sTempTplFileLoc)
 
               sCurrentDT_DB_File = sTempTplFileLoc
-              sCurrentDT_DB_File = sNewDBLocation & "\" & Path.GetFileNameWithoutExtension(sCurrentDT_DB_File) & ".tpl"
+              sCurrentDT_DB_File = sNewDBLocation & "/" & Path.GetFileNameWithoutExtension(sCurrentDT_DB_File) & ".tpl"
             End If
           End If
         ElseIf iResult = DialogResult.Cancel Then
