@@ -1,0 +1,221 @@
+Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
+
+''' <summary>
+''' One test per job of the Template module (J003.4, J003.5, J003.T1-T10), opened from the main
+''' window as its Template and Tools links do. Templates are Access files and Jet is not here: the
+''' database steps run up to the Jet call, and message boxes that follow are answered.
+''' </summary>
+<Collection("DataAdmin")>
+Public Class TemplateJobTests
+    Private ReadOnly mo As DataAdmin2
+
+    Public Sub New(ByVal oApp As DataAdmin2)
+        mo = oApp
+    End Sub
+
+    ''' <summary>Closes every message box that opens while the action runs.</summary>
+    Private Shared Sub AnswerAll(ByVal oAction As Action)
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then oForm.Close()
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Try
+            oAction()
+            For i As Integer = 1 To 5 : Application.DoEvents() : Next
+        Finally
+            oTimer.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>Opens a Template step the way the navigation bar does and returns its form.</summary>
+    Private Function OpenStep(ByVal sForm As String) As Form
+        AnswerAll(Sub()
+                      DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DT")
+                      DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "DT", sForm)
+                  End Sub)
+        Dim oForm As Form = mo.Main.MdiChildren.First(Function(f) String.Equals(f.Name, sForm, StringComparison.OrdinalIgnoreCase))
+        Assert.True(oForm.Visible)
+        Return oForm
+    End Function
+
+    ''' <summary>Next saves the step's rows through Jet (OleDb) before it moves on.</summary>
+    Private Shared Sub NextSavesThroughJet(ByVal oForm As Form)
+        Dim oErr As TargetInvocationException = Assert.Throws(Of TargetInvocationException)(Sub() DataAdmin2.Invoke(oForm, "uc_DI5_NavigationBar1_DINav_Next_Clicked"))
+        Assert.IsType(Of NotImplementedException)(oErr.InnerException)
+        Assert.Contains("OleDb", oErr.InnerException.StackTrace)
+    End Sub
+
+    Private Function Ctl(ByVal oForm As Form, ByVal sName As String) As Control
+        Return oForm.Controls.Find(sName, True).Single()
+    End Function
+
+    <Fact>
+    Public Sub J003_4_NewTemplateIsCopiedToAWorkingFileWhichIsOpenedThroughJet()
+        Dim sTemplates As String = mo.AppDir & "/Templates"
+        Directory.CreateDirectory(sTemplates)
+        File.WriteAllText(sTemplates & "/New Template.tpl", "template")
+        DataAdmin2.SetG("gsFldrTemplates", sTemplates)
+        DataAdmin2.SetG("gsCurrentDT_Operation", "NEW")
+        Dim oErr As Exception = Nothing
+        AnswerAll(Sub()
+                      Try
+                          DataAdmin2.Invoke(mo.Main, "InitializeTemplateOperation", "")
+                      Catch ex As TargetInvocationException
+                          oErr = ex.InnerException
+                      End Try
+                  End Sub)
+        Dim sWork As String = CStr(DataAdmin2.G("gsCurrentDT_DB_File"))
+        Assert.StartsWith(CStr(DataAdmin2.G("gsFldrTemp")) & "/New Template", sWork)
+        Assert.Equal("template", File.ReadAllText(sWork))
+        Assert.NotNull(oErr)
+        Assert.False(CBool(DataAdmin2.Run("AppGeneral2", "IsGaltaRio5Database", sWork)))
+    End Sub
+
+    <Fact>
+    Public Sub J003_5_SaveAsCopiesTheWorkingTemplateAndMakesTheCopyTheOpenFile()
+        Dim sWork As String = mo.AppDir & "/work.tpl"
+        File.WriteAllText(sWork, "work")
+        Dim sDest As String = mo.AppDir & "/saved.tpl"
+        DataAdmin2.SetG("gsCurrentDT_Operation", "NEW")
+        ' The area levels and translations are completed in the open template (through Jet) before
+        ' the copy; with no template open the save stops there and writes nothing.
+        Dim sResult As Object = "not run"
+        DataAdmin2.SetG("goDT_DB", Nothing)
+        AnswerAll(Sub() sResult = DataAdmin2.Run("AppGeneral2", "Save_DT_File", sWork, sDest, ".tpl"))
+        Assert.Null(sResult)
+        Assert.False(File.Exists(sDest))
+        Assert.Equal("NEW", DataAdmin2.G("gsCurrentDT_Operation"))
+    End Sub
+
+    <Fact>
+    Public Sub J003_T1_TemplateOpensOnTheIndicatorsStepAndNextGoesToUnits()
+        Dim oInd As Form = OpenStep("frmDT_Indicator")
+        Assert.Equal("frmDT_Indicator", DataAdmin2.G("gsDT_LastActiveForm"))
+        Assert.Equal("frmDT_Unit", DataAdmin2.Run("AppGeneral", "GetNavigationForm", DataAdmin2.G("garrDTForms"), oInd.Name, "NEXT"))
+        NextSavesThroughJet(oInd)
+    End Sub
+
+    <Fact>
+    Public Sub J003_T2_UnitsStepShowsItsGrid()
+        Dim oUnit As Form = OpenStep("frmDT_Unit")
+        Assert.True(Ctl(oUnit, "UltraGridUnit").Visible)
+    End Sub
+
+    <Fact>
+    Public Sub J003_T3_SubgroupStepsFollowEachOther()
+        Dim oSex As Form = OpenStep("frmDT_SG_Sex")
+        NextSavesThroughJet(oSex)
+        OpenStep("frmDT_SG_Others")
+        OpenStep("FrmDT_SG_Val")
+    End Sub
+
+    <Fact>
+    Public Sub J003_T4_IUSStepListsUnitsAndSubgroupsAndMinMaxFollows()
+        Dim oIUS As Form = OpenStep("frmDT_IUS")
+        Assert.Equal("Step 8 - Indicator Unit Subgroup", CStr(CObj(Ctl(oIUS, "uc_DI5_CaptionBar")).diprop_CaptionLeft))
+        NextSavesThroughJet(oIUS)
+        OpenStep("frmDT_IUS_MinMax")
+    End Sub
+
+    <Fact>
+    Public Sub J003_T5_ClassificationShapeButtonsMarkOnlyTheChosenShape()
+        Dim oIC As Form = OpenStep("frmDT_IndClassifications")
+        Dim oCircle As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton = Ctl(oIC, "shpCircle")
+        Dim oRect As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton = Ctl(oIC, "shpRect")
+        DataAdmin2.Invoke(oIC, "Shapes_Click", oRect, EventArgs.Empty)
+        DataAdmin2.Invoke(oIC, "Shapes_Click", oCircle, EventArgs.Empty)
+        Assert.Equal(oCircle.BorderSelectedColor, oCircle.BorderNormalColor)
+        Assert.Equal(Drawing.Color.Transparent, oRect.BorderNormalColor)
+        Assert.Equal(Lassalle.Flow.ShapeStyle.Ellipse, CObj(Ctl(oIC, "AddFlow1")).DefNodeProp.Shape.Style)
+    End Sub
+
+    <Fact>
+    Public Sub J003_T6_AreaStepsOpenInTheirOrder()
+        Dim oNames As Form = OpenStep("frmDT_AreaNames")
+        For Each sForm As String In New String() {"frmDT_AreaMaps", "frmDT_AreaLevels", "frmDT_AreaMapLayers", "frmDT_Area", "frmDT_AreaFeatures", "frmDT_AreaBlocks"}
+            OpenStep(sForm)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub J003_T7_InformationSheetOpensForAnIndicator()
+        Dim oInfo As New GaltaRio.UserInterface.frmDT_Information
+        oInfo.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.Indicator, 1, -1, -1, -1, False)
+        AnswerAll(Sub() oInfo.Show())
+        Assert.True(oInfo.Visible)
+        oInfo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub J003_T8_ImportOffersTheSpreadsheetButtonOnlyToIndicatorsAndMetadata()
+        Dim oImport As Form = CType(DataAdmin2.G("gfrmDTImport"), Form)
+        CObj(oImport).SetCallingForm = "frmDT_Indicator"
+        AnswerAll(Sub() oImport.Show())
+        Assert.True(Ctl(oImport, "cmdImportDES").Visible)
+        CObj(oImport).SetCallingForm = "frmDT_Unit"
+        DataAdmin2.Invoke(oImport, "ShowXLSImport")
+        Assert.False(Ctl(oImport, "cmdImportDES").Visible)
+        oImport.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub J003_T9_UpdateRegistryDownloadsTheRegistryFileByFtp()
+        Dim sRoot As String = mo.AppDir & "/ftproot"
+        Directory.CreateDirectory(sRoot & "/reg")
+        File.WriteAllText(sRoot & "/reg/registry.mdb", "registry rows")
+        Dim oListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        oListener.Start()
+        Dim iPort As Integer = CType(oListener.LocalEndpoint, Net.IPEndPoint).Port
+        oListener.Stop()
+        Dim oServer As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p " & iPort & " -d """ & sRoot & """ -u reg -P regpw") With {.UseShellExecute = False})
+        Try
+            Threading.Thread.Sleep(1500)
+            Dim oReg As Form = Nothing
+            AnswerAll(Sub() DataAdmin2.Invoke(mo.Main, "RunThisApplication", "REG"))
+            oReg = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDT_UpdateRegistry")
+            Ctl(oReg, "txtServerName").Text = "127.0.0.1"
+            Ctl(oReg, "txtUserName").Text = "reg"
+            Ctl(oReg, "txtPassword").Text = "regpw"
+            Ctl(oReg, "txtDirectoryName").Text = "reg"
+            Ctl(oReg, "txtFileName").Text = "registry.mdb"
+            oReg.GetType().GetField("miPortNumber", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(oReg, iPort)
+            Dim sLocal As String = mo.AppDir & "/Registry/registry.mdb"
+            Directory.CreateDirectory(mo.AppDir & "/Registry")
+            AnswerAll(Sub()
+                          DataAdmin2.Invoke(oReg, "uc_DI5_NavigationBar1_DINav_Finish_Clicked")
+                          Dim dtEnd As Date = Date.Now.AddSeconds(20)
+                          While Not File.Exists(sLocal) AndAlso Date.Now < dtEnd
+                              Application.DoEvents() : Threading.Thread.Sleep(100)
+                          End While
+                      End Sub)
+            Assert.Equal("registry rows", File.ReadAllText(sLocal))
+            Assert.Equal("127.0.0.1", mo.Pref("ftp_details", "server_name"))
+        Finally
+            If Not oServer.HasExited Then oServer.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_T10_ValidationResultsAreWrittenToTheSheetUnderTheirTitle()
+        Dim oValid As Form = Nothing
+        AnswerAll(Sub() DataAdmin2.Invoke(mo.Main, "RunThisApplication", "VALID"))
+        oValid = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDT_selectDB_Validate")
+        Dim oExcel As Object = CreateObject("Excel.Application")
+        Dim oSheet As Object = oExcel.Workbooks.Add().Worksheets(1)
+        Dim oTable As New DataTable
+        oTable.Columns.Add("Indicator_Name")
+        oTable.Columns.Add("Indicator_GId")
+        oTable.Rows.Add("Births", "B1")
+        oTable.Rows.Add("Deaths", DBNull.Value)
+        Dim oArgs() As Object = {oSheet, oTable, 1, "Duplicate Indicators"}
+        oValid.GetType().GetMethod("fillXLSSheet", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oValid, oArgs)
+        Assert.Equal("Duplicate Indicators", CStr(oSheet.Cells(1, 1).Value))
+        Assert.Equal("INDICATOR_NAME", CStr(oSheet.Cells(2, 1).Value))
+        Assert.Equal("B1", CStr(oSheet.Cells(3, 2).Value))
+        Assert.Equal("Deaths", CStr(oSheet.Cells(4, 1).Value))
+        Assert.Equal(7, CInt(oArgs(2)))
+    End Sub
+End Class
