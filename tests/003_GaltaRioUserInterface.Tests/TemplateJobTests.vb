@@ -15,18 +15,17 @@ Public Class TemplateJobTests
 
     ''' <summary>Closes every message box that opens while the action runs.</summary>
     Private Shared Sub AnswerAll(ByVal oAction As Action)
-        Dim oTimer As New Timer With {.Interval = 200}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then oForm.Close()
-                                    Next
-                                End Sub
-        oTimer.Start()
+        ' A thread timer: the boxes may open in a modal loop of any thread, and are closed on theirs.
+        Dim oTimer As New Threading.Timer(Sub(o)
+                                              For Each oForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                                  If TypeOf oForm Is DI5_MessageBox.frmMessage AndAlso oForm.IsHandleCreated Then oForm.BeginInvoke(New MethodInvoker(AddressOf oForm.Close))
+                                              Next
+                                          End Sub, Nothing, 300, 300)
         Try
             oAction()
-            For i As Integer = 1 To 5 : Application.DoEvents() : Next
+            For i As Integer = 1 To 5 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
         Finally
-            oTimer.Stop()
+            oTimer.Dispose()
         End Try
     End Sub
 
@@ -36,7 +35,8 @@ Public Class TemplateJobTests
                       DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DT")
                       DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "DT", sForm)
                   End Sub)
-        Dim oForm As Form = mo.Main.MdiChildren.First(Function(f) String.Equals(f.Name, sForm, StringComparison.OrdinalIgnoreCase))
+        Dim oForm As Form = mo.Main.MdiChildren.FirstOrDefault(Function(f) String.Equals(f.Name, sForm, StringComparison.OrdinalIgnoreCase))
+        Assert.True(oForm IsNot Nothing, String.Join(",", mo.Main.MdiChildren.Select(Function(f) f.Name & ":" & f.Visible.ToString)) & " / " & CStr(DataAdmin2.G("gsDT_LastActiveForm")))
         Assert.True(oForm.Visible)
         Return oForm
     End Function
@@ -187,7 +187,8 @@ Public Class TemplateJobTests
             AnswerAll(Sub()
                           DataAdmin2.Invoke(oReg, "uc_DI5_NavigationBar1_DINav_Finish_Clicked")
                           Dim dtEnd As Date = Date.Now.AddSeconds(20)
-                          While Not File.Exists(sLocal) AndAlso Date.Now < dtEnd
+                          ' The download thread ends after its "updated" box, closing the Update Registry tab.
+                          While (Not File.Exists(sLocal) OrElse DataAdmin2.Member(oReg, "DownloadThread") IsNot Nothing) AndAlso Date.Now < dtEnd
                               Application.DoEvents() : Threading.Thread.Sleep(100)
                           End While
                       End Sub)
