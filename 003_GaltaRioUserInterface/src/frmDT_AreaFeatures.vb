@@ -102,7 +102,7 @@ Public Class frmDT_AreaFeatures
     Private Sub frmDT_IndClassifications_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Dim oIniFile As DI5_INIFile.DI5_IniFileReader
 
-        oIniFile = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\da.xml")
+        oIniFile = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/da.xml")
 
         With oIniFile
             ' Colour values are HTML colour strings, as read by ColorTranslator.FromHtml.
@@ -384,7 +384,7 @@ Public Class frmDT_AreaFeatures
                 If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect) Then
                     eMapFunction = MapFunction.ZoomInRect
                     UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Zoom_rubber.CUR")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/Zoom_rubber.CUR")
                 Else
                     SetMapDefaut()
                 End If
@@ -392,7 +392,7 @@ Public Class frmDT_AreaFeatures
                 If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn) Then
                     eMapFunction = MapFunction.ZoomIn
                     UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Zoom_in.CUR")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/Zoom_in.CUR")
                 Else
                     SetMapDefaut()
                 End If
@@ -400,7 +400,7 @@ Public Class frmDT_AreaFeatures
                 If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut) Then
                     eMapFunction = MapFunction.ZoomOut
                     UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\Zoom_out.CUR")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/Zoom_out.CUR")
                 Else
                     SetMapDefaut()
                 End If
@@ -408,7 +408,7 @@ Public Class frmDT_AreaFeatures
                 If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan) Then
                     eMapFunction = MapFunction.Pan
                     UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan)
-                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\pan_up.cur")
+                    picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/pan_up.cur")
                 Else
                     SetMapDefaut()
                 End If
@@ -462,7 +462,7 @@ Public Class frmDT_AreaFeatures
 
             PanelRB.BringToFront()
         ElseIf eMapFunction = MapFunction.Pan Then
-            picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\pan_down.cur")
+            picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/pan_down.cur")
         End If
 
     End Sub
@@ -528,7 +528,7 @@ Public Class frmDT_AreaFeatures
             ' returns to the open-hand shape set on mouse down.
             moMap.Pan(mi_MouseX, mi_MouseY, e.X, e.Y)
 
-            picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "\pan_up.cur")
+            picMap.Cursor = New System.Windows.Forms.Cursor(gsFldrImages & "/pan_up.cur")
 
             picMap.Refresh()
         End If
@@ -889,113 +889,6 @@ Public Class frmDT_AreaFeatures
 #End Region 'Database Querries
 
 #Region "Database Changes"
-    ''' <summary>
-    ''' Copies the three shapefile parts into a new Area_Map_Layer row, together with their sizes,
-    ''' shape type and extent. Returns the new Layer_NId. Returns -1 when the path is Nothing or
-    ''' blank, or when reading or saving fails.
-    ''' </summary>
-    Private Function CreateLayer(ByVal sFile As String) As Integer
-        Dim iLayerNId As Integer = -1
-
-        If (sFile Is Nothing) Then
-        ElseIf (sFile.Trim().Length = 0) Then
-        Else
-            Dim cmd As New OleDbCommand
-            Dim oShapeInfo As Mapping.ShapeInfo
-            Dim oDa As OleDbDataAdapter
-            Dim oDaCmdBuild As OleDbCommandBuilder
-
-            cmd.Connection = goDT_DB.GetConnection
-            oDa = New OleDbDataAdapter(goDA_Queries.Get_Area_Map_Layer(""), goDT_DB.GetConnection)
-            oDaCmdBuild = New OleDbCommandBuilder(oDa)
-
-            Dim ds As New DataSet(goDA_Queries.TablePrefix + "Area_Map_Layer")
-            Dim dr As DataRow
-
-            ' AddWithKey brings the key columns into the schema. OleDbCommandBuilder needs them to
-            ' build the insert that oDa.Update runs.
-            oDa.MissingSchemaAction = System.Data.MissingSchemaAction.AddWithKey
-            oDa.Fill(ds, goDA_Queries.TablePrefix + "Area_Map_Layer")
-
-            dr = ds.Tables(0).NewRow
-
-            Dim oShpReader As New Mapping.ShapeFileReader
-            Dim sDir As String = Path.GetDirectoryName(sFile)
-            Dim sFilNam As String = Path.GetFileNameWithoutExtension(sFile)
-
-            Try
-                oShapeInfo = Mapping.ShapeFileReader.GetShapeInfo(sDir, sFilNam)
-
-                oShapeInfo.SourceType = Mapping.SourceType.File
-
-                Try
-                    If Not IsNothing(oShapeInfo) Then
-
-                        Dim fsShp As New System.IO.FileStream(Path.GetFileNameWithoutExtension(sFile) & ".shp", System.IO.FileMode.Open)
-                        ' A VB array is declared by its upper bound, so Length - 1 gives exactly
-                        ' Length elements. A 1200-byte file becomes bMap(1199), which holds 1200
-                        ' bytes.
-                        Dim bMap(CInt(fsShp.Length - 1)) As Byte
-                        fsShp.Read(bMap, 0, CInt(fsShp.Length))
-                        fsShp.Close()
-                        dr("Layer_Shp") = bMap
-
-                        Dim fsShx As New System.IO.FileStream(Path.GetFileNameWithoutExtension(sFile) & ".shx", System.IO.FileMode.Open)
-                        Dim bMapx(CInt(fsShx.Length - 1)) As Byte
-                        fsShx.Read(bMapx, 0, CInt(fsShx.Length))
-                        fsShx.Close()
-                        dr("Layer_Shx") = bMapx
-
-                        Dim fsDbf As New System.IO.FileStream(Path.GetFileNameWithoutExtension(sFile) & ".dbf", System.IO.FileMode.Open)
-                        Dim bMapD(CInt(fsDbf.Length - 1)) As Byte
-                        fsDbf.Read(bMapD, 0, CInt(fsDbf.Length))
-                        ' Layer_Size is stored as "shp,shx,dbf" byte counts in that order, for
-                        ' example "1200,108,540". ShowMap splits this string on commas to size
-                        ' each buffer before it reads the blobs back.
-                        fsDbf.Close()
-                        dr("Layer_Dbf") = bMapD
-
-                        dr("Layer_Size") = bMap.Length & "," & bMapx.Length & "," & bMapD.Length
-                        dr("Layer_Type") = oShapeInfo.ShapeType
-
-                        dr("MinX") = oShapeInfo.Extent.X
-                        dr("MinY") = oShapeInfo.Extent.Y
-                        dr("MaxX") = oShapeInfo.Extent.Right
-                        dr("MaxY") = oShapeInfo.Extent.Bottom
-
-                        'retrieve TimeStamp
-                        dr("Update_TimeStamp") = Date.Now
-
-                        ds.Tables(0).Rows.Add(dr)
-                        oDa.Update(ds, goDA_Queries.TablePrefix + "Area_Map_Layer")
-
-                        ' @@IDENTITY returns the autonumber from the last insert on this
-                        ' connection. It must run right after oDa.Update, before any other insert.
-                        iLayerNId = CInt(goDT_DB.ExecuteScalar("SELECT @@IDENTITY"))
-                    Else
-                        iLayerNId = -1
-                    End If
-                Catch oE As Exception
-                    ShowErrorMessage(oE)
-                    iLayerNId = -1
-                End Try
-            Catch e As Exception
-                ShowErrorMessage(e)
-                iLayerNId = -1
-            End Try
-        End If
-
-        Return iLayerNId
-    End Function
-
-    Private Sub AddAreaMap(ByVal iAreaNId As Integer, ByVal bFeatureLayer As Boolean,
-                                ByVal iFeatureTypeNId As Integer, ByVal iLayerNId As Integer)
-        goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Insert_Area_Map(iAreaNId, bFeatureLayer, iFeatureTypeNId, iLayerNId))
-    End Sub
-
-    Private Sub AddAreaMapMetadata(ByVal iLayerNId As Integer, ByVal sLayerName As String, Optional ByVal sMetadata As String = "")
-        goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Insert_Area_Map_Metadata(sMetadata, iLayerNId, sLayerName))
-    End Sub
 
     ''' <summary>
     ''' Removes the Area_Map rows that link this area to this feature. The layer data and metadata
