@@ -64,7 +64,7 @@ Partial Public Class frmMain
             Case "REG"
                 ' The registry module opens a different form depending on gbSDMX.
                 If gbSDMX Then
-                    oChildFrm = AppGeneral.NewAppForm("frmSDMXRegistryMaster")
+                    oChildFrm = New frmSDMXRegistryMaster
                 Else
                     oChildFrm = New frmDT_UpdateRegistry
                 End If

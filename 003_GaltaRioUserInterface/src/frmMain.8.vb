@@ -100,8 +100,8 @@ Partial Public Class frmMain
 				lfrmTrans.moDL_UltraGrid = oObject
 				
 			Case "FRMMAP_AREA"
-				Dim lfrmMapArea As Object
-				lfrmMapArea = CObj(gfrmMain.ActiveMdiChild)
+				Dim lfrmMapArea As frmMap_Area
+				lfrmMapArea = CType(gfrmMain.ActiveMdiChild, frmMap_Area)
 				If lfrmMapArea.ActiveControl Is Nothing Then
 					lfrmMapArea.MenuItem1.PerformClick()
 				End If

@@ -167,8 +167,8 @@ Partial Public Class frmMap_Area
             lvSel.Columns.Clear()
             ' Each column gets half the list width, and the second is 10 pixels narrower. For
             ' example, a width of 300 gives columns of 150 and 140.
-            lvSel.Columns.Add(msAreaId, lvSel.Width / 2, HorizontalAlignment.Left)
-            lvSel.Columns.Add(msAreaName, lvSel.Width / 2 - 10, HorizontalAlignment.Left)
+            lvSel.Columns.Add(msAreaId, lvSel.Width \ 2, HorizontalAlignment.Left)
+            lvSel.Columns.Add(msAreaName, lvSel.Width \ 2 - 10, HorizontalAlignment.Left)
 
             SetSplitters(Me)
 

@@ -58,7 +58,7 @@ Public Class frmSDMXRegistryMaster
     Private Sub FillSdmxRegistry()
         Me.cmbOnlineDB.Items.Clear()
         Me.htKeyIDPrefix.Clear()
-        Dim diniCurrUser As New DI5_INIFile.DI5_IniFileReader(AppGeneral.gsAppPath & "\pref.xml")
+        Dim diniCurrUser As New DI5_INIFile.DI5_IniFileReader(AppGeneral.gsAppPath & "/pref.xml")
         If Not IsNothing(diniCurrUser.AllKeysInSection(REGISTRY_SECTION)) Then
             ' Each registry is stored as two keys, "srN.registry_name" and "srN.registry_url", so
             ' the key count is halved. For example, 6 keys give registries sr1 to sr3. The numbers
@@ -128,7 +128,7 @@ Public Class frmSDMXRegistryMaster
         Dim ID As Integer = CInt(Me.htKeyIDPrefix.Item(Me.cmbOnlineDB.Text))
         Dim xmlCurrentNode As XmlNode
         Dim xmlSdmxDoc As New XmlDocument
-        xmlSdmxDoc.Load(AppGeneral.gsAppPath & "\pref.xml")
+        xmlSdmxDoc.Load(AppGeneral.gsAppPath & "/pref.xml")
         Dim xmlSectionNode As XmlNode
         For Each xmlCurrentNode In xmlSdmxDoc.GetElementsByTagName("section")
             ' The section name is matched without regard to case.
@@ -179,7 +179,7 @@ Public Class frmSDMXRegistryMaster
             End If
         Next
 
-        xmlSdmxDoc.Save(AppGeneral.gsAppPath & "\Pref.xml")
+        xmlSdmxDoc.Save(AppGeneral.gsAppPath & "/pref.xml")
         xmlSdmxDoc = Nothing
         xmlCurrentNode = Nothing
         xmlSectionNode = Nothing
