@@ -86,9 +86,9 @@ Public Class frmMDO_Edit
             rtbInfo.Clear()
 
             ' A missing or unreadable md.rtf leaves the box empty.
-            If IO.File.Exists(gsFldrTemp & "\md.rtf") Then
+            If IO.File.Exists(gsFldrTemp & "/md.rtf") Then
                 Try
-                    rtbInfo.LoadFile(gsFldrTemp & "\md.rtf")
+                    rtbInfo.LoadFile(gsFldrTemp & "/md.rtf")
                 Catch ex As Exception
 
                 End Try
@@ -102,23 +102,23 @@ Public Class frmMDO_Edit
 
                 Select Case msElementType
                     Case "I"
-                        If IO.File.Exists(gsFldrTemplates & "\Metadata\XML\Ind.xml") Then
-                            System.IO.File.Copy(gsFldrTemplates & "\Metadata\XML\Ind.xml", gsFldrTemp & "\md.xml", True)
+                        If IO.File.Exists(gsFldrTemplates & "/Metadata/XML/Ind.xml") Then
+                            System.IO.File.Copy(gsFldrTemplates & "/Metadata/XML/Ind.xml", gsFldrTemp & "/md.xml", True)
                         End If
                     Case "A"
-                        If IO.File.Exists(gsFldrTemplates & "\Metadata\XML\Map.xml") Then
-                            System.IO.File.Copy(gsFldrTemplates & "\Metadata\XML\Map.xml", gsFldrTemp & "\md.xml", True)
+                        If IO.File.Exists(gsFldrTemplates & "/Metadata/XML/Map.xml") Then
+                            System.IO.File.Copy(gsFldrTemplates & "/Metadata/XML/Map.xml", gsFldrTemp & "/md.xml", True)
                         End If
                     Case "S"
-                        If IO.File.Exists(gsFldrTemplates & "\Metadata\XML\Src.xml") Then
-                            System.IO.File.Copy(gsFldrTemplates & "\Metadata\XML\Src.xml", gsFldrTemp & "\md.xml", True)
+                        If IO.File.Exists(gsFldrTemplates & "/Metadata/XML/Src.xml") Then
+                            System.IO.File.Copy(gsFldrTemplates & "/Metadata/XML/Src.xml", gsFldrTemp & "/md.xml", True)
                         End If
                 End Select
 
             End If
             DI5_MetaDataEditor.di_prp_Language = gsAppLngCode
-            DI5_MetaDataEditor.di_prp_XMLFile = gsFldrTemp & "\md.xml"
-            DI5_MetaDataEditor.di_prp_XSLTFile = gsFldrTemp & "\md.xsl"
+            DI5_MetaDataEditor.di_prp_XMLFile = gsFldrTemp & "/md.xml"
+            DI5_MetaDataEditor.di_prp_XSLTFile = gsFldrTemp & "/md.xsl"
             DI5_MetaDataEditor.di_prp_ElementNId = CStr(miElementNId)
             DI5_MetaDataEditor.di_prp_TablePrefix = moMD_Queries.TablePrefix
             DI5_MetaDataEditor.di_prp_Connection = goMD_DB
@@ -126,15 +126,15 @@ Public Class frmMDO_Edit
             ' Sets the mask and the MI, MA or MS code; DeleteImage matches images by this code.
             Select Case msElementType
                 Case "I"
-                    DI5_MetaDataEditor.di_prp_Mask = gsFldrTemplates & "\Metadata\Mask\IndMask.xml"
+                    DI5_MetaDataEditor.di_prp_Mask = gsFldrTemplates & "/Metadata/Mask/IndMask.xml"
                     DI5_MetaDataEditor.di_prp_ElementType = "MI"
                     msMDElementType = "MI"
                 Case "A"
-                    DI5_MetaDataEditor.di_prp_Mask = gsFldrTemplates & "\Metadata\Mask\MapMask.xml"
+                    DI5_MetaDataEditor.di_prp_Mask = gsFldrTemplates & "/Metadata/Mask/MapMask.xml"
                     DI5_MetaDataEditor.di_prp_ElementType = "MA"
                     msMDElementType = "MA"
                 Case "S"
-                    DI5_MetaDataEditor.di_prp_Mask = gsFldrTemplates & "\Metadata\Mask\SrcMask.xml"
+                    DI5_MetaDataEditor.di_prp_Mask = gsFldrTemplates & "/Metadata/Mask/SrcMask.xml"
                     DI5_MetaDataEditor.di_prp_ElementType = "MS"
                     msMDElementType = "MS"
             End Select
@@ -180,8 +180,8 @@ Public Class frmMDO_Edit
         If msElementType = "IC" Then
             ' The rich text goes through md.rtf so the stored value is the full RTF, not the plain
             ' text.
-            rtbInfo.SaveFile(gsFldrTemp & "\md.rtf")
-            Dim loReader As New System.IO.StreamReader(gsFldrTemp & "\md.rtf")
+            rtbInfo.SaveFile(gsFldrTemp & "/md.rtf")
+            Dim loReader As New System.IO.StreamReader(gsFldrTemp & "/md.rtf")
             Dim sRtfInfo As String = loReader.ReadToEnd
             loReader.Close()
             loReader = Nothing

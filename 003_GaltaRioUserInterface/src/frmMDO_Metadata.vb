@@ -297,9 +297,9 @@ Public Class frmMDO_Metadata
                 Case AppGeneral.MetadataType.Indicator, AppGeneral.MetadataType.Map, AppGeneral.MetadataType.Source
                     Select Case eExportType
                         Case ExportData.DI5ExportType.XML
-                            sMdFile = gsFldrTemp & "\md.xml"
+                            sMdFile = gsFldrTemp & "/md.xml"
                         Case ExportData.DI5ExportType.HTML
-                            sMdFile = gsFldrTemp & "\md.html"
+                            sMdFile = gsFldrTemp & "/md.html"
                     End Select
                     Dim MyProcessStartInfo As New System.Diagnostics.ProcessStartInfo(sMdFile)
                     MyProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
@@ -307,9 +307,9 @@ Public Class frmMDO_Metadata
                 Case Else
                     Dim oWord As Object
                     Dim oDoc As Object
-                    sMdFile = gsFldrTemp & "\md.htm"
+                    sMdFile = gsFldrTemp & "/md.htm"
                     oWord = CreateObject("Word.Application")
-                    oDoc = oWord.Documents.Open(gsFldrTemp & "\md.rtf")
+                    oDoc = oWord.Documents.Open(gsFldrTemp & "/md.rtf")
                     oDoc.SaveAs(sMdFile, 7)
                     oDoc.Close()
                     oDoc = Nothing
@@ -573,7 +573,7 @@ Public Class frmMDO_Metadata
                 sMDInfo = oDt.Rows(0).Item(0)
                 ' md.xml is overwritten on every selection that has XML, so it holds the last such
                 ' element shown.
-                Dim sw As New StreamWriter(gsFldrTemp & "\md.xml")
+                Dim sw As New StreamWriter(gsFldrTemp & "/md.xml")
                 sw.Write(sMDInfo)
                 sw.Close()
                 sw = Nothing
@@ -584,7 +584,7 @@ Public Class frmMDO_Metadata
         ' False means there is no XSLT at all, so the raw XML is shown and the Tag is -1.
         If Not SetXSLT(sElement) Then
             Try
-                Me.wbMetadata.Navigate(gsFldrTemp & "\md.xml", sFlags, sTarget, sTarget, sTarget)
+                Me.wbMetadata.Navigate(gsFldrTemp & "/md.xml", sFlags, sTarget, sTarget, sTarget)
                 Me.wbMetadata.Tag = -1
             Catch ex As Exception
 
@@ -596,11 +596,11 @@ Public Class frmMDO_Metadata
             ' gsFldrTemp.
             Call GenerateHtml()
             Try
-                Me.wbMetadata.Navigate(gsFldrTemp & "\md.html", sFlags, sTarget, sTarget, sTarget)
+                Me.wbMetadata.Navigate(gsFldrTemp & "/md.html", sFlags, sTarget, sTarget, sTarget)
             Catch ex As Exception
                 ' If the HTML page cannot be opened, the raw XML is shown instead.
                 Try
-                    Me.wbMetadata.Navigate(gsFldrTemp & "\md.xml", sFlags, sTarget, sTarget, sTarget)
+                    Me.wbMetadata.Navigate(gsFldrTemp & "/md.xml", sFlags, sTarget, sTarget, sTarget)
                     Me.wbMetadata.Tag = -1
                 Catch ex1 As Exception
 
@@ -645,8 +645,8 @@ Public Class frmMDO_Metadata
 
         If IsNothing(oDt) OrElse oDt.Rows.Count = 0 Then
             Me.wbMetadata.Tag = -1
-            If System.IO.File.Exists(gsFldrTemplates & "\Metadata\XSLT\" & DefaultXsl & ".xsl") Then
-                System.IO.File.Copy(gsFldrTemplates & "\Metadata\XSLT\" & DefaultXsl & ".xsl", gsFldrTemp & "\md.xsl", True)
+            If System.IO.File.Exists(gsFldrTemplates & "/Metadata/XSLT/" & DefaultXsl & ".xsl") Then
+                System.IO.File.Copy(gsFldrTemplates & "/Metadata/XSLT/" & DefaultXsl & ".xsl", gsFldrTemp & "/md.xsl", True)
                 Return True
             Else
                 Return False
@@ -654,7 +654,7 @@ Public Class frmMDO_Metadata
         Else
             Me.wbMetadata.Tag = oDt.Rows(0).Item("XSLT_NId")
             sXslt = oDt.Rows(0).Item("XSLT_Text")
-            Dim sw As New StreamWriter(gsFldrTemp & "\md.xsl")
+            Dim sw As New StreamWriter(gsFldrTemp & "/md.xsl")
             sw.Write(sXslt)
             sw.Close()
             sw = Nothing
@@ -669,7 +669,7 @@ Public Class frmMDO_Metadata
     ''' documents are in memory.
     ''' </summary>
     Private Sub GenerateHtml()
-        Dim sw As New StreamWriter(gsFldrTemp & "\md.html")
+        Dim sw As New StreamWriter(gsFldrTemp & "/md.html")
         sw.WriteLine("<html>")
         sw.WriteLine("<body><script type=""text/javascript"">")
         sw.WriteLine("var xml = new ActiveXObject(""Microsoft.XMLDOM"")")
@@ -728,13 +728,13 @@ Public Class frmMDO_Metadata
             Else
                 Dim sMDInfo As String
                 sMDInfo = oDt.Rows(0).Item(0)
-                Dim sw As New StreamWriter(gsFldrTemp & "\md.rtf")
+                Dim sw As New StreamWriter(gsFldrTemp & "/md.rtf")
                 sw.Write(sMDInfo)
                 sw.Close()
                 sw = Nothing
 
                 Try
-                    Me.rtbInfo.LoadFile(gsFldrTemp & "\md.rtf")
+                    Me.rtbInfo.LoadFile(gsFldrTemp & "/md.rtf")
                 Catch ex As Exception
 
                 End Try
@@ -788,7 +788,7 @@ Public Class frmMDO_Metadata
     Private Sub ClearRtfInfo()
         Me.rtbInfo.Clear()
         Try
-            File.Delete(gsFldrTemp & "\md.rtf")
+            File.Delete(gsFldrTemp & "/md.rtf")
         Catch ex As Exception
 
         End Try
@@ -906,8 +906,8 @@ Public Class frmMDO_Metadata
             dtXslt = goMD_DB.ExecuteDataset(moMD_Queries.GetXSLT(sElement)).Tables(0)
             If IsNothing(dtXslt) OrElse dtXslt.Rows.Count = 0 Then
                 Dim xdoc As New Xml.XmlDocument
-                If System.IO.File.Exists(gsFldrTemplates & "\Metadata\XSLT\" & sElement & ".xsl") Then
-                    xdoc.Load(gsFldrTemplates & "\Metadata\XSLT\" & sElement & ".xsl")
+                If System.IO.File.Exists(gsFldrTemplates & "/Metadata/XSLT/" & sElement & ".xsl") Then
+                    xdoc.Load(gsFldrTemplates & "/Metadata/XSLT/" & sElement & ".xsl")
                     Dim sXSLT As String = ""
                     sXSLT = xdoc.OuterXml
                     sXSLT = sXSLT.Replace("'", "''")

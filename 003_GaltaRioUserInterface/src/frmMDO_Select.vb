@@ -162,7 +162,7 @@ Public Class frmMDO_Select
             If cmbFilePath.Text = "" Then Exit Sub
             DI5_SelectionList.diprop_Address = cmbFilePath.Text
             ' For example, folder "C:\Data" and selection "a.tpl" give "C:\Data\a.tpl".
-            mFilePath = cmbFilePath.Text + "\" + DI5_SelectionList.diprop_GetSelectedItems
+            mFilePath = cmbFilePath.Text + "/" + DI5_SelectionList.diprop_GetSelectedItems
         Catch ex As Exception
         End Try
 
@@ -295,7 +295,7 @@ Public Class frmMDO_Select
 
         ' The working copy always has the same fixed name in the temp folder, so each new source
         ' file replaces the previous copy.
-        gMD_TempDatabasePath = gsFldrTemp + "\MD_Temp.tpl"
+        gMD_TempDatabasePath = gsFldrTemp + "/MD_Temp.tpl"
 
         If Not AppGeneral2.IsGaltaRio5Database(gMD_SrcDatabasePath) Then
             ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)

@@ -556,30 +556,30 @@ Partial Public Class frmMap_Area
 
             Case MapAction.ZoomToRectangle
                 DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomInbyRect) = True
-                picMap.Cursor = New Cursor(gsFldrImages & "\Zoom_rubber.CUR")
+                picMap.Cursor = New Cursor(gsFldrImages & "/Zoom_rubber.CUR")
 
             Case MapAction.ZoomIn
                 DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomIn) = True
-                picMap.Cursor = New Cursor(gsFldrImages & "\Zoom_in.CUR")
+                picMap.Cursor = New Cursor(gsFldrImages & "/Zoom_in.CUR")
 
             Case MapAction.ZoomOut
                 DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_ZoomOut) = True
-                picMap.Cursor = New Cursor(gsFldrImages & "\Zoom_out.CUR")
+                picMap.Cursor = New Cursor(gsFldrImages & "/Zoom_out.CUR")
 
             Case MapAction.Pan
                 DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Pan) = True
-                picMap.Cursor = New Cursor(gsFldrImages & "\pan_up.cur")
+                picMap.Cursor = New Cursor(gsFldrImages & "/pan_up.cur")
 
             Case MapAction.Info
                 DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_Identify) = True
-                picMap.Cursor = New Cursor(gsFldrImages & "\Information.CUR")
+                picMap.Cursor = New Cursor(gsFldrImages & "/Information.CUR")
                 ' This replaces the Information cursor just loaded, so Info mode shows the
                 ' default cursor.
                 picMap.Cursor = Cursors.Default
 
             Case MapAction.SelectShape
                 DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.dibtn_SelectToHighlight) = True
-                picMap.Cursor = New Cursor(gsFldrImages & "\Select_to_highlight.CUR")
+                picMap.Cursor = New Cursor(gsFldrImages & "/Select_to_highlight.CUR")
 
         End Select
 

@@ -192,7 +192,7 @@ Partial Public Class frmMap_Area
             lblDrag.Visible = True
 
         ElseIf meMapAction = MapAction.Pan Then
-            picMap.Cursor = New System.Windows.Forms.Cursor(AppGeneral.gsFldrImages & "\pan_down.cur")
+            picMap.Cursor = New System.Windows.Forms.Cursor(AppGeneral.gsFldrImages & "/pan_down.cur")
             mb_Paint = False
             SetMapImage()
 
@@ -268,7 +268,7 @@ Partial Public Class frmMap_Area
                 moMap.Pan(mi_MouseX, mi_MouseY, e.X, e.Y)
 
                 ' The cursor changes to the released hand once the pan has been applied.
-                picMap.Cursor = New System.Windows.Forms.Cursor(AppGeneral.gsFldrImages & "\pan_up.cur")
+                picMap.Cursor = New System.Windows.Forms.Cursor(AppGeneral.gsFldrImages & "/pan_up.cur")
                 picMap.Refresh()
 
             Case MapAction.SelectShape
@@ -518,7 +518,7 @@ Partial Public Class frmMap_Area
             sFileName = Path.GetFileNameWithoutExtension(sShapeFile)
 
             'Write the grid table to the shape file's dbf
-            ShapeFileReader.SetDbfTable(CType(ugMapArea.DataSource, DataTable), sFldrPath & "\" & sFileName & ".dbf")
+            ShapeFileReader.SetDbfTable(CType(ugMapArea.DataSource, DataTable), sFldrPath & "/" & sFileName & ".dbf")
 
             If e.Row.Cells(0).Activated Then
                 ' A name change in column 0 is passed with the old value as the key, because

@@ -50,7 +50,7 @@ Partial Public Class frmMap_Area
         dt = New DataTable("tblMapArea")
 
         ' The attributes come from the .dbf beside the shape file, with the same base name.
-        dt = GaltaRio.UserInterface.Mapping.ShapeFileReader.GetDbfTable(sLayerDir & "\" & sLayerName & ".dbf")
+        dt = GaltaRio.UserInterface.Mapping.ShapeFileReader.GetDbfTable(sLayerDir & "/" & sLayerName & ".dbf")
         dt.DefaultView.AllowNew = False
         dt.DefaultView.AllowDelete = False
         ' The first column becomes the key, so duplicate or empty values in it make setting
@@ -227,20 +227,20 @@ Partial Public Class frmMap_Area
                     Dim shpBytes() As Byte
                     Dim shxBytes() As Byte
                     Dim dbfBytes() As Byte
-                    fStream = New System.IO.FileStream(sLayerDir & "\" & sLayerName & ".shp", System.IO.FileMode.Open)
+                    fStream = New System.IO.FileStream(sLayerDir & "/" & sLayerName & ".shp", System.IO.FileMode.Open)
                     ' Each buffer is sized to the file length; CInt throws on files over 2 GB.
                     ReDim shpBytes(CInt(fStream.Length - 1))
                     fStream.Read(shpBytes, 0, CInt(fStream.Length))
                     fStream.Close()
                     oDR.Item("Layer_Shp") = shpBytes
 
-                    fStream = New System.IO.FileStream(sLayerDir & "\" & sLayerName & ".shx", System.IO.FileMode.Open)
+                    fStream = New System.IO.FileStream(sLayerDir & "/" & sLayerName & ".shx", System.IO.FileMode.Open)
                     ReDim shxBytes(CInt(fStream.Length - 1))
                     fStream.Read(shxBytes, 0, CInt(fStream.Length))
                     fStream.Close()
                     oDR.Item("Layer_Shx") = shxBytes
 
-                    fStream = New System.IO.FileStream(sLayerDir & "\" & sLayerName & ".dbf", System.IO.FileMode.Open)
+                    fStream = New System.IO.FileStream(sLayerDir & "/" & sLayerName & ".dbf", System.IO.FileMode.Open)
                     ReDim dbfBytes(CInt(fStream.Length - 1))
                     fStream.Read(dbfBytes, 0, CInt(fStream.Length))
                     fStream.Close()

@@ -194,7 +194,7 @@ Partial Public Class frmMap_Area
                             End If
                             ' The layer is registered from the split copy in the temp folder,
                             ' not from the source map.
-                            lnLayerId = InsertLayer(lsTempFolder & "\" & lsShpName & ".Shp", False)
+                            lnLayerId = InsertLayer(lsTempFolder & "/" & lsShpName & ".Shp", False)
                             If lnLayerId <> -1 Then
                                 'Save Map file type metadata
                                 AddAreaMapMetadata(lnLayerId, lsShpName, "")
@@ -349,7 +349,7 @@ Partial Public Class frmMap_Area
 
                 GaltaRio.UserInterface.Mapping.ShapeFileReader.CreateBlockFile(txtLevelName.Text.Trim(), txtBlockName.Text.Trim(), lhtblock, lsTempFolder, lsShpName, GaltaRio.UserInterface.Mapping.ShapeType.Polygon)
 
-                lnLayerId = InsertLayer(lsTempFolder & "\" & lsShpName & ".shp", False)
+                lnLayerId = InsertLayer(lsTempFolder & "/" & lsShpName & ".shp", False)
                 If lnLayerId <> -1 Then
                     'Save Map file type metadata
                     AddAreaMapMetadata(lnLayerId, lsShpName, "")
@@ -403,7 +403,7 @@ Partial Public Class frmMap_Area
             lsMapFilePath = moMap.Layers(0).LayerPath
             lsFolder = Path.GetDirectoryName(lsMapFilePath)
             lsFile = Path.GetFileNameWithoutExtension(lsMapFilePath)
-            GaltaRio.UserInterface.Mapping.ShapeFileReader.SetDbfTable(CType(ugMapArea.DataSource, DataTable), lsFolder & "\" & lsFile & ".dbf")
+            GaltaRio.UserInterface.Mapping.ShapeFileReader.SetDbfTable(CType(ugMapArea.DataSource, DataTable), lsFolder & "/" & lsFile & ".dbf")
         End If
     End Sub
 

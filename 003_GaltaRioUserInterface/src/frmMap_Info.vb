@@ -129,7 +129,7 @@ Public Class frmMap_Info
 						'XML Exists write to File
 						Dim sXML As String = dt.Rows(0).Item(0)
 						' The files md.xml, md.xsl and md.html are overwritten on every call.
-						Dim sw As New System.IO.StreamWriter(gsFldrTemp & "\md.xml")
+						Dim sw As New System.IO.StreamWriter(gsFldrTemp & "/md.xml")
 						sw.Write(sXML)
 						sw.Close()
 						sw = Nothing
@@ -140,7 +140,7 @@ Public Class frmMap_Info
 
 						If IsNothing(dt) Then
 							Try
-								wbInfo.Navigate(gsFldrTemp & "\md.xml", v, e, e, e)
+								wbInfo.Navigate(gsFldrTemp & "/md.xml", v, e, e, e)
 								wbInfo.Tag = -1
 							Catch ex As Exception
 								Console.Write(ex.Message)
@@ -148,19 +148,19 @@ Public Class frmMap_Info
 						Else
 							If dt.Rows.Count = 0 Then
 								Try
-									wbInfo.Navigate(gsFldrTemp & "\md.xml", v, e, e, e)
+									wbInfo.Navigate(gsFldrTemp & "/md.xml", v, e, e, e)
 									wbInfo.Tag = -1
 								Catch ex As Exception
 									Console.Write(ex.Message)
 								End Try
 							Else
 								Dim sXSL As String = dt.Rows(0).Item("XSLT_Text")
-								sw = New System.IO.StreamWriter(gsFldrTemp & "\md.xsl")
+								sw = New System.IO.StreamWriter(gsFldrTemp & "/md.xsl")
 								sw.Write(sXSL)
 								sw.Close()
 								sw = Nothing
 
-								sw = New System.IO.StreamWriter(gsFldrTemp & "\md.html")
+								sw = New System.IO.StreamWriter(gsFldrTemp & "/md.html")
 								sw.WriteLine("<html>")
 								sw.WriteLine("<body><script type=" & Chr(34) & "text/javascript" & Chr(34) & ">")
 								sw.WriteLine("var xml = new ActiveXObject(" & Chr(34) & "Microsoft.XMLDOM" & Chr(34) & ")")
@@ -177,7 +177,7 @@ Public Class frmMap_Info
 								sw = Nothing
 
 								Try
-									wbInfo.Navigate(gsFldrTemp & "\md.html", v, e, e, e)
+									wbInfo.Navigate(gsFldrTemp & "/md.html", v, e, e, e)
 									' Tag holds the XSLT_NId of a styled page, or -1 when the raw
 									' XML is shown.
 									wbInfo.Tag = dt.Rows(0).Item("XSLT_NId")
@@ -185,7 +185,7 @@ Public Class frmMap_Info
 									' If the styled page cannot be opened, the raw XML is shown
 									' instead.
 									Try
-										wbInfo.Navigate(gsFldrTemp & "\md.xml", v, e, e, e)
+										wbInfo.Navigate(gsFldrTemp & "/md.xml", v, e, e, e)
 										wbInfo.Tag = -1
 									Catch inner As Exception
 										Console.Write(inner.Message)
@@ -227,7 +227,7 @@ Public Class frmMap_Info
 				msMap.GetMapImage(gsFldrTemp, miElementNId.ToString, "png", True)
 				msMap.Dispose()
 
-				fs = New System.IO.FileStream(gsFldrTemp & "\" & miElementNId.ToString & ".png", System.IO.FileMode.Open, System.IO.FileAccess.Read)
+				fs = New System.IO.FileStream(gsFldrTemp & "/" & miElementNId.ToString & ".png", System.IO.FileMode.Open, System.IO.FileAccess.Read)
 				picMap.Image = Image.FromStream(fs)
 				fs.Close()
 				fs.Dispose()

@@ -57,7 +57,7 @@ Public Class frmMap_Select
             SetMRU(MRU_KEY.MRU_TEMPLATES, cmbFilePath.Text, cmbFilePath, False)
             If cmbFilePath.Text <> "" Then
                 Me.DI5_SelectionList.diprop_Address = cmbFilePath.Text
-                mFilePath = cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
+                mFilePath = cmbFilePath.Text & "/" & Me.DI5_SelectionList.diprop_GetSelectedItems
             End If
         Catch ex As Exception
         End Try
@@ -185,7 +185,7 @@ Public Class frmMap_Select
         gsMap_SrcDatabasePath = mFilePath & Me.DI5_SelectionList.diprop_GetSelectedItems  'Store path of user selected File
         ' The working copy always has this one fixed name, so each new selection overwrites the
         ' previous one.
-        gsMap_TempDatabasePath = gsFldrTemp & "\Map_Temp.tpl"
+        gsMap_TempDatabasePath = gsFldrTemp & "/Map_Temp.tpl"
 
         'Check if selected file is of proper database type -DIV5.0
         If IsGaltaRio5Database(gsMap_SrcDatabasePath) = False Then
