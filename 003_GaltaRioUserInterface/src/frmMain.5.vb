@@ -99,6 +99,8 @@ Partial Public Class frmMain
               End If
 
               AppGeneral.gsMAP_LastActiveForm = ""
+              ' No map link is in use once its tab is closed, so the next Mapping link opens the module.
+              AppGeneral.geMapLink = AppGeneral.MapLink.NoneType
 
           Case "MDU"   ' Metadata Update
               If Not (CheckCurrentMDUOperations()) Then

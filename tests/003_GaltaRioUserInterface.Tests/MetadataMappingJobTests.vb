@@ -1,0 +1,278 @@
+Imports GaltaRio.UserInterface
+Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
+
+''' <summary>
+''' One test per job of the Metadata, Mapping and SDMX registry modules, each opened from its link
+''' in the main window's task boxes. Opening a template runs up to the Jet call, which Mono's OleDb
+''' refuses, so the file is reported as not a database.
+''' </summary>
+<Collection("DataAdmin")>
+Public Class MetadataMappingJobTests
+    Private ReadOnly mo As DataAdmin2
+
+    Public Sub New(ByVal oApp As DataAdmin2)
+        mo = oApp
+    End Sub
+
+    Private Sub ClickLink(ByVal sName As String)
+        Dim oLink As LinkLabel = CType(DataAdmin2.Member(mo.Main, sName), LinkLabel)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oLink, New Object() {New LinkLabelLinkClickedEventArgs(oLink.Links(0))})
+        Application.DoEvents()
+    End Sub
+
+    Private Function Child(ByVal sName As String) As Form
+        Return mo.Main.MdiChildren.FirstOrDefault(Function(f) f.Name = sName)
+    End Function
+
+    ''' <summary>Closes the module's tab with the main window's close button.</summary>
+    Private Sub CloseTab(ByVal sCode As String)
+        Dim oTabs As TabControl = CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl)
+        For Each oPage As TabPage In oTabs.TabPages
+            If CStr(oPage.Tag) = sCode Then
+                oTabs.SelectedTab = oPage
+                DataAdmin2.Invoke(mo.Main, "picCloseApp_Click", mo.Main, EventArgs.Empty)
+                Exit For
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Answers the next message box with btnOK and counts it.</summary>
+    Private Function AnswerOK() As Integer()
+        Dim iShown() As Integer = {0}
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then
+                                            oTimer.Stop()
+                                            iShown(0) += 1
+                                            CType(oForm.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Return iShown
+    End Function
+
+    ''' <summary>Chooses a .tpl file of a first step (its folder, then the file) and presses Next.</summary>
+    Private Function NextWithTemplate(ByVal oStep As Form) As String
+        Dim sFolder As String = Path.Combine(mo.AppDir, "Data" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(sFolder)
+        File.WriteAllBytes(sFolder & "/World.tpl", New Byte() {0, 1, 0, 0})
+        Dim oCombo As ComboBox = CType(DataAdmin2.Member(oStep, "cmbFilePath"), ComboBox)
+        oCombo.Items.Add(sFolder)
+        oCombo.SelectedIndex = oCombo.Items.Count - 1
+        CType(DataAdmin2.Member(oStep, "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList).diprop_SetSelectedItems = "World.tpl"
+        Dim iShown() As Integer = AnswerOK()
+        DataAdmin2.Invoke(oStep, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Assert.Equal(1, iShown(0))
+        Return sFolder & "/World.tpl"
+    End Function
+
+    <Fact>
+    Public Sub J003_M1_MetadataOpensTheTemplateUpToJetAndTheEditorBuildsItsFormFromTheShippedMask()
+        ClickLink("lnkMDU_Open")
+        Dim oSelect As Form = Child("frmMDO_Select")
+        Assert.NotNull(oSelect)
+        Assert.Equal(NextWithTemplate(oSelect), DataAdmin2.G("gMD_SrcDatabasePath"))
+        Assert.Null(Child("frmMDO_Metadata"))
+        CloseTab("MDO")
+
+        ' frmMDO_Edit hosts 001's editor on md.xml in the temp folder with the shipped mask.
+        Dim sTemp As String = CStr(DataAdmin2.G("gsFldrTemp"))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates/Metadata/XML/Ind.xml"), sTemp & "/md.xml", True)
+        Using oEdit As New frmMDO_Edit(7, "I")
+            Dim oEditor As MetaDataEditor.uctMetaDataEditor = CType(DataAdmin2.Member(oEdit, "DI5_MetaDataEditor"), MetaDataEditor.uctMetaDataEditor)
+            oEditor.di_prp_Language = "en"
+            oEditor.di_prp_XMLFile = sTemp & "/md.xml"
+            oEditor.di_prp_Mask = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates/Metadata/Mask/IndMask.xml")
+            Dim oBoxes As List(Of RichTextBox) = AllOf(Of RichTextBox)(oEditor).Where(Function(r) r.Parent IsNot Nothing AndAlso r.Parent.Name <> "tabXSLT").ToList()
+            Assert.True(oBoxes.Count >= 3)
+            oBoxes(0).Text = "Share of children under five"
+            oEditor.di_met_Save()
+        End Using
+        Dim oXml As New Xml.XmlDocument
+        oXml.Load(sTemp & "/md.xml")
+        Assert.Equal("Share of children under five", oXml.SelectSingleNode("/Indicator/Definition").InnerText)
+    End Sub
+
+    Private Shared Function AllOf(Of T As Control)(ByVal oParent As Control) As List(Of T)
+        Dim oList As New List(Of T)
+        For Each oCtrl As Control In oParent.Controls
+            If TypeOf oCtrl Is T Then oList.Add(CType(oCtrl, T))
+            oList.AddRange(AllOf(Of T)(oCtrl))
+        Next
+        Return oList
+    End Function
+
+    ''' <summary>Opens the map step of a Mapping link after its template is chosen, as Next does once Jet opens it.</summary>
+    Private Function MapStep(ByVal sLink As String) As Form
+        ClickLink(sLink)
+        Dim oSelect As Form = Child("frmMap_Select")
+        Assert.NotNull(oSelect)
+        Assert.Equal(NextWithTemplate(oSelect), DataAdmin2.G("gsMap_SrcDatabasePath"))
+        Run("AppGeneral", "FindAndDisplayThisAppForm", "MAP", "frmMap_Area")
+        Application.DoEvents()
+        Return Child("frmMap_Area")
+    End Function
+
+    Private Shared Sub Run(ByVal sModule As String, ByVal sName As String, ByVal ParamArray oArgs() As Object)
+        DataAdmin2.T(sModule).GetMethods(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).First(Function(m) m.Name = sName AndAlso m.GetParameters().Length = oArgs.Length).Invoke(Nothing, oArgs)
+    End Sub
+
+    Private Shared Sub LoadShapes(ByVal oArea As Form)
+        CType(DataAdmin2.Member(oArea, "txtShapeFile"), TextBox).Text = WriteAreas() & "/areas.shp"
+        DataAdmin2.Invoke(oArea, "LoadShapeFile")
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub J003_A1_AreaMapsReadAndDrawTheShapeFileAndSelectAllItsAreas()
+        Dim oArea As Form = MapStep("lnkMAP_AREA")
+        Try
+            Assert.NotNull(oArea)
+            LoadShapes(oArea)
+            Assert.Equal("areas", CType(DataAdmin2.Member(oArea, "txtMapName"), TextBox).Text)
+            Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = CType(DataAdmin2.Member(oArea, "ugMapArea"), Infragistics.Win.UltraWinGrid.UltraGrid)
+            Assert.Equal(2, CType(oGrid.DataSource, DataTable).Rows.Count)
+            Dim oSel As ListView = CType(DataAdmin2.Member(oArea, "lvSel"), ListView)
+            Assert.Equal({"KEN", "TZA"}, oSel.Items.Cast(Of ListViewItem).Select(Function(i) i.Text.Trim).OrderBy(Function(s) s).ToArray())
+            DataAdmin2.Invoke(oArea, "SetMapImage")
+            Dim oMap As Drawing.Bitmap = CType(CType(DataAdmin2.Member(oArea, "picMap"), PictureBox).Image, Drawing.Bitmap)
+            Assert.NotNull(oMap)
+            Assert.Contains(Enumerable.Range(0, oMap.Width).Select(Function(x) oMap.GetPixel(x, oMap.Height \ 2).ToArgb()), Function(c) c <> oMap.GetPixel(0, 0).ToArgb())
+        Finally
+            CloseTab("MAP")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_A2_FeatureMapsLoadTheShapesWithoutSelectingAreas()
+        Dim oArea As Form = MapStep("lnkMAP_Features")
+        Try
+            Assert.Equal("Step 2 - Features", CType(DataAdmin2.G("garrMAPForms"), String(,))(1, 1))
+            LoadShapes(oArea)
+            Assert.Equal(2, CType(CType(DataAdmin2.Member(oArea, "ugMapArea"), Infragistics.Win.UltraWinGrid.UltraGrid).DataSource, DataTable).Rows.Count)
+            Assert.Empty(CType(DataAdmin2.Member(oArea, "lvSel"), ListView).Items)
+        Finally
+            CloseTab("MAP")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_A3_BlocksAskForABlockNameInsteadOfAShapeFile()
+        Dim oArea As Form = MapStep("lnkMAP_Blocks")
+        Try
+            ' The block fields replace the shape file once the template's areas are read (Jet); the
+            ' step's captions are set before.
+            Assert.Equal(3, CInt(DataAdmin2.G("geMapLink")))
+            Assert.Equal("Step 2 - Groups", CType(DataAdmin2.G("garrMAPForms"), String(,))(1, 1))
+            Assert.Equal("Area ID", CType(DataAdmin2.Member(oArea, "lblLevelName"), Label).Text)
+        Finally
+            CloseTab("MAP")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_Q1_SdmxRegistryIsAddedListedAndUpdated()
+        mo.SetPref("pi", "pisdmx", "True")
+        DataAdmin2.Run("AppGeneral", "LoadPrefrences")
+        Dim oDone As Timer = Nothing
+        Try
+            ClickLink("lnkDT_Synchronize")
+            Dim oMaster As Form = Child("frmSDMXRegistryMaster")
+            Assert.NotNull(oMaster)
+            Dim oTimer As New Timer With {.Interval = 200}
+            AddHandler oTimer.Tick, Sub()
+                                        For Each oForm As Form In Application.OpenForms
+                                            If oForm.Name = "frmSDMXRegistryDetails" OrElse TypeOf oForm Is frmSDMXRegistryDetails Then
+                                                oTimer.Stop()
+                                                CType(DataAdmin2.Member(oForm, "txtName"), TextBox).Text = "Local registry"
+                                                CType(DataAdmin2.Member(oForm, "txtURL"), TextBox).Text = "http://127.0.0.1/registry"
+                                                CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
+                                                Exit For
+                                            End If
+                                        Next
+                                    End Sub
+            oTimer.Start()
+            DataAdmin2.Invoke(oMaster, "btnNew_Click", oMaster, EventArgs.Empty)
+            Assert.Equal("http://127.0.0.1/registry", mo.Pref("sdmx_registry", "sr1.registry_url"))
+            Dim oCombo As ComboBox = CType(DataAdmin2.Member(oMaster, "cmbOnlineDB"), ComboBox)
+            Assert.Equal({"Local registry"}, oCombo.Items.Cast(Of String).ToArray())
+            oCombo.SelectedIndex = 0
+            Assert.Equal(5, CType(DataAdmin2.Member(oMaster, "lstDataSets"), ListView).Items.Count)
+
+            ' The update step fills the five categories in about 20 seconds, then says so in a message box.
+            Dim iDone() As Integer = {0}
+            oDone = New Timer With {.Interval = 500}
+            AddHandler oDone.Tick, Sub()
+                                       For Each oForm As Form In Application.OpenForms
+                                           If oForm.GetType().FullName.StartsWith("System.Windows.Forms.MessageBox") Then iDone(0) += 1 : oForm.Close() : Exit For
+                                       Next
+                                   End Sub
+            oDone.Start()
+            DataAdmin2.Invoke(oMaster, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+            Application.DoEvents()
+            Dim oUpdate As Form = Child("frmSDMXRegistryUpdate")
+            Assert.NotNull(oUpdate)
+            Assert.True(iDone(0) >= 1)
+            Assert.All(CType(DataAdmin2.Member(oUpdate, "lstDataSets"), ListView).Items.Cast(Of ListViewItem)(), Sub(i) Assert.True(i.Checked))
+        Finally
+            If oDone IsNot Nothing Then oDone.Stop()
+            CloseTab("REG")
+            mo.SetPref("pi", "pisdmx", "False")
+            DataAdmin2.Run("AppGeneral", "LoadPrefrences")
+        End Try
+    End Sub
+
+    Private Shared Sub BigEndian(ByVal w As BinaryWriter, ByVal v As Integer)
+        Dim b As Byte() = BitConverter.GetBytes(v)
+        Array.Reverse(b)
+        w.Write(b)
+    End Sub
+
+    ''' <summary>Writes areas.shp/.shx/.dbf: two squares, KEN at x 0-10 and TZA at x 20-30.</summary>
+    Private Shared Function WriteAreas() As String
+        Dim sFolder As String = Path.Combine(Path.GetTempPath(), "mapjob_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(sFolder)
+        Dim xs As Double() = {0, 20}
+        Dim iContent As Integer = 4 + 32 + 4 + 4 + 4 + 5 * 16
+        Using shp As New BinaryWriter(File.Create(sFolder & "/areas.shp")), shx As New BinaryWriter(File.Create(sFolder & "/areas.shx"))
+            For Each w As BinaryWriter In {shp, shx}
+                BigEndian(w, 9994)
+                For i As Integer = 1 To 5 : BigEndian(w, 0) : Next
+                BigEndian(w, If(w Is shp, 50 + 2 * (4 + iContent \ 2), 50 + 8))
+                w.Write(1000) : w.Write(5)
+                w.Write(0.0R) : w.Write(0.0R) : w.Write(30.0R) : w.Write(10.0R)
+                For i As Integer = 1 To 4 : w.Write(0.0R) : Next
+            Next
+            For r As Integer = 0 To 1
+                BigEndian(shx, 50 + r * (4 + iContent \ 2)) : BigEndian(shx, iContent \ 2)
+                BigEndian(shp, r + 1) : BigEndian(shp, iContent \ 2)
+                shp.Write(5)
+                shp.Write(xs(r)) : shp.Write(0.0R) : shp.Write(xs(r) + 10) : shp.Write(10.0R)
+                shp.Write(1) : shp.Write(5) : shp.Write(0)
+                For Each p As Double() In {New Double() {0, 0}, New Double() {0, 10}, New Double() {10, 10}, New Double() {10, 0}, New Double() {0, 0}}
+                    shp.Write(xs(r) + p(0)) : shp.Write(p(1))
+                Next
+            Next
+        End Using
+        Using dbf As New BinaryWriter(File.Create(sFolder & "/areas.dbf"))
+            dbf.Write(CByte(3)) : dbf.Write(New Byte() {126, 1, 1})
+            dbf.Write(2) : dbf.Write(CShort(32 + 64 + 1)) : dbf.Write(CShort(1 + 10 + 20))
+            dbf.Write(New Byte(19) {})
+            For Each f As Object() In {New Object() {"AREA_ID", 10}, New Object() {"AREA_NAME", 20}}
+                Dim bName(10) As Byte
+                Text.Encoding.ASCII.GetBytes(CStr(f(0))).CopyTo(bName, 0)
+                dbf.Write(bName) : dbf.Write(CByte(AscW("C"c))) : dbf.Write(New Byte(3) {})
+                dbf.Write(CByte(f(1))) : dbf.Write(CByte(0)) : dbf.Write(New Byte(13) {})
+            Next
+            dbf.Write(CByte(&HD))
+            For Each rec As String() In {New String() {"KEN", "Kenya"}, New String() {"TZA", "Tanzania"}}
+                dbf.Write(Text.Encoding.ASCII.GetBytes(" " & rec(0).PadRight(10) & rec(1).PadRight(20)))
+            Next
+            dbf.Write(CByte(&H1A))
+        End Using
+        Return sFolder
+    End Function
+End Class
