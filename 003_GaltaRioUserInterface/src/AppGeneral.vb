@@ -83,6 +83,10 @@ Module AppGeneral
         MRU_SPO = 7
         MRU_DX_LANGUAGE = 8
         MRU_WDI = 9
+        ' Step 1 of 014 names its two folder lists by these keys: the same sections as the
+        ' spreadsheet and database lists.
+        XLS_KEY = MRU_SPREADSHEETS
+        MDB_KEY = MRU_DATABASES
     End Enum
 #End If
 

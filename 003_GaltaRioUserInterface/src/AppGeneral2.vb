@@ -219,7 +219,11 @@ Module AppGeneral2
             If sDestFile.Length > 0 Then
                 sTmpFileName = sDestFile
             Else
+#If DX_IMPORT_COMMENTS Then
+                sTmpFileName = TempFolderPath & "\" & Path.GetFileNameWithoutExtension(sSourceDB) & Now.ToString("yyyyMMddHHmmss") & Path.GetExtension(sSourceDB)
+#Else
                 sTmpFileName = gsFldrTemp & "\" & Path.GetFileNameWithoutExtension(sSourceDB) & ExportData.GetDateTimeStamp() & "." & Path.GetExtension(sSourceDB)
+#End If
             End If
 
             ' JetEngine.CompactDatabase will not write over an existing file, so any file already
@@ -484,6 +488,7 @@ Module AppGeneral2
     ''' The title gets the current module's file or item name in brackets. For DT, a NEW operation
     ''' shows the database file and an open one shows the opened file, file name only.
     ''' </summary>
+#If Not DX_IMPORT_COMMENTS Then
     Sub SetMainFormText()
         gfrmMain.Text = gsAppName        'added as mainparent not updating
 
@@ -567,6 +572,7 @@ Module AppGeneral2
         End Select
         gfrmMain.Text = gsAppName & sTitleAddendum
     End Sub
+#End If
 
     Public Sub GarbageCollector()
         System.GC.Collect()
@@ -578,6 +584,7 @@ Module AppGeneral2
     ''' Checks indicator, time, area and source in that order. The first empty selection shows its
     ''' message, opens that selection form and returns False.
     ''' </summary>
+#If Not DX_IMPORT_COMMENTS Then
     Public Function DE_bCheckValues() As Boolean
         DE_bCheckValues = True
         If goUserSelection.Indicators.Length = 0 Then
@@ -602,6 +609,7 @@ Module AppGeneral2
             Return False
         End If
     End Function
+#End If
 
     Public Function DE_bCheckDatabase() As Boolean
         DE_bCheckDatabase = True
@@ -755,7 +763,11 @@ Module AppGeneral2
         Dim oCtrl As Object
         If bFormAlso Then oFrm.Mirrored = gbRTL 'IMPORTANT LINE for RTL Support changes
         For Each oCtrl In oFrm.Controls
+#If DX_IMPORT_COMMENTS Then
+            If TypeOf oCtrl Is GaltaRio.Lib.DI_LibRTL.RTLListView Or TypeOf oCtrl Is GaltaRio.Lib.DI_LibRTL.RTLPanel Then
+#Else
             If TypeOf oCtrl Is RTLListView Or TypeOf oCtrl Is RTLPanel Then
+#End If
                 oCtrl.Mirrored = gbRTL 'IMPORTANT LINE for RTL Support changes
                 If gbRTL Then
                     oCtrl.RightToLeft = RightToLeft.Yes
@@ -838,6 +850,7 @@ Module AppGeneral2
     End Function
 
     ' ------------------ Resets gloval Forms to avoid form rendering problem
+#If Not DX_IMPORT_COMMENTS Then
     Public Sub InitGlobalForms()
         ' Any other reference to the old instances now points to disposed forms.
         gfrmDTImport.Dispose()
@@ -849,6 +862,7 @@ Module AppGeneral2
         gfrmDELookin = New frmDE_LookIn
 
     End Sub
+#End If
 
     Public Sub GridReSize(ByVal oGrid As DataGrid)
         Dim oTblStyle As DataGridTableStyle
@@ -911,6 +925,7 @@ Module AppGeneral2
 
         Return False
     End Function
+#If Not DX_IMPORT_COMMENTS Then
     Public Sub SetGridAppearance(ByVal oGrid As DataGrid)
         With oGrid
             .ContextMenu = gfrmMain.mnuCTX
@@ -923,6 +938,7 @@ Module AppGeneral2
 
         End With
     End Sub
+#End If
 
     Public Sub SetGridImageLabel(ByVal lblImg As Label, ByVal iWidth As Integer)
         ' Widths above 21 become 17. Smaller widths are kept, so 30 becomes 17 and 20 stays 20.
@@ -1154,6 +1170,7 @@ Module AppGeneral2
 
 #End Region
 
+#If Not DX_IMPORT_COMMENTS Then
     ''' <summary>
     ''' Removes data values whose indicator, unit, subgroup or area no longer match, then deletes
     ''' the orphaned footnotes. ChangedDataNids then checks notes against the deleted data ids. Any
@@ -1741,6 +1758,7 @@ Module AppGeneral2
             End Try
         End If
     End Sub
+#End If
 
 #Region "Functions for Deleting DI5 tbls rows w.r.t. DT"
 

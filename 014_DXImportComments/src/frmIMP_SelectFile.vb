@@ -142,7 +142,7 @@ Public Class frmIMP_SelectFile
 
                     ' The first database in the wrong format clears the whole selection and blanks
                     ' the path, so Next and Goto will refuse to continue.
-                    If AppGeneral2.IsDevInfo5Database(gsArray(i)) = False Then
+                    If AppGeneral2.IsGaltaRio5Database(gsArray(i)) = False Then
                         AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                         DI5_SelectionList1.diprop_ClearSelectedItems = True
                         AppGeneral.gsExcelfilePath = ""
