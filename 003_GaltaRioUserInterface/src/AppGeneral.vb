@@ -65,7 +65,7 @@ Module AppGeneral
     Public gsAppPath As String = Application.StartupPath
     Public DAApplicationPath As String = String.Empty
     Public DataFolderPath As String = String.Empty
-    Public TempFolderPath As String = gsAppPath & "\bin\temp"
+    Public TempFolderPath As String = gsAppPath & "/bin/temp"
     Public SrcDataBasePrefix As String = "UT_"
 
 #End Region
@@ -432,7 +432,7 @@ Module AppGeneral
                     gsAppLngCode = gsAppLngCode.Replace(" ", "")
                 End If
             End If
-            gsFldrLanguages = DAApplicationPath & "\Language\"
+            gsFldrLanguages = DAApplicationPath & "/Language/"
 
             If Directory.Exists(DAApplicationPath) Then
                 ' LoadPrefrences runs after the command-line language is chosen. When pref.xml
@@ -809,17 +809,22 @@ Module AppGeneral
     Public Sub LoadSystemFile()
         Dim oIniFile As DI5_IniFileReader
 
-        If Not IO.File.Exists(DAApplicationPath & "\da.xml") Then
+        If Not IO.File.Exists(DAApplicationPath & "/da.xml") Then
             DAApplicationPath = "" ' Data admin is nolonger existing any more
             Exit Sub
         End If
 
 
-        oIniFile = New DI5_IniFileReader(DAApplicationPath & "\da.xml")
+        oIniFile = New DI5_IniFileReader(DAApplicationPath & "/da.xml")
 
         With oIniFile
             Try
                 DataFolderPath = .GetIniValue("locations", "def_data_folder")
+                ' 014 reads these three but its first copy never set them: the Data Admin's
+                ' template folder, spreadsheet folder (import logs) and import mapping file.
+                gsFldrTemplates = DAApplicationPath & "/" & .GetIniValue("locations", "templates") & "/"
+                gsFldrDefSpreadsheets = DAApplicationPath & "/" & .GetIniValue("locations", "def_spreadsheet_folder") & "/"
+                gsIMPMappingFile = DAApplicationPath & "/" & .GetIniValue("locations", "system") & "/" & .GetIniValue("file_names", "imp_mapping_file")
                 gsButtonFont = .GetIniValue("command_buttons", "font")
                 giButtonFontSize = CInt(.GetIniValue("command_buttons", "size"))
                 giButtonFontStyle = CInt(.GetIniValue("command_buttons", "style"))

@@ -220,7 +220,7 @@ Module AppGeneral2
                 sTmpFileName = sDestFile
             Else
 #If DX_IMPORT_COMMENTS Then
-                sTmpFileName = TempFolderPath & "\" & Path.GetFileNameWithoutExtension(sSourceDB) & Now.ToString("yyyyMMddHHmmss") & Path.GetExtension(sSourceDB)
+                sTmpFileName = TempFolderPath & "/" & Path.GetFileNameWithoutExtension(sSourceDB) & Now.ToString("yyyyMMddHHmmss") & Path.GetExtension(sSourceDB)
 #Else
                 sTmpFileName = gsFldrTemp & "\" & Path.GetFileNameWithoutExtension(sSourceDB) & ExportData.GetDateTimeStamp() & "." & Path.GetExtension(sSourceDB)
 #End If

@@ -70,7 +70,7 @@ Public Class frmIMP_SelectDataBase
     ''' </summary>
     Public Shared Function BuildWorkingCopy(ByVal sTarget As String, ByVal bDatabase As Boolean) As Boolean
         If sTarget Is Nothing OrElse Not IO.File.Exists(sTarget) Then Return False
-        If String.IsNullOrEmpty(AppGeneral.gsTemp_Path) Then AppGeneral.gsTemp_Path = AppGeneral.TempFolderPath & "\Imp_To.mdb"
+        If String.IsNullOrEmpty(AppGeneral.gsTemp_Path) Then AppGeneral.gsTemp_Path = AppGeneral.TempFolderPath & "/Imp_To.mdb"
         AppGeneral.CheckTemperoryFolder()
         IO.File.Copy(sTarget, AppGeneral.gsTemp_Path, True)
         IO.File.SetAttributes(AppGeneral.gsTemp_Path, IO.FileAttributes.Normal)

@@ -66,7 +66,7 @@ Public Class frmIMP_SelectFile
         ' Already selected items are kept when the folder address changes.
         DI5_SelectionList1.diprop_ClearListOnAddressChange = False
         AppGeneral.disableAllToolBarButtons(DI5_ToolBar1)
-        AppGeneral.gsTemp_Path = AppGeneral.TempFolderPath & "\Imp_To.mdb"
+        AppGeneral.gsTemp_Path = AppGeneral.TempFolderPath & "/Imp_To.mdb"
         If RdSpreadsheet.Checked = True Then
             DI5_SelectionList1.diprop_SetTextFormat = "Data_"
             DI5_SelectionList1.diprop_Extension = ".xls"
