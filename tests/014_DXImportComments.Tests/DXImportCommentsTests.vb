@@ -1,0 +1,170 @@
+Imports DI5_MessageBox
+Imports GaltaRio.Lib.DI_LibRTL
+
+''' <summary>One short test per job J014.1-J014.10, each from the program's start.</summary>
+Public Class DXImportCommentsTests
+    Implements IDisposable
+
+    Public Sub New()
+        StartProgram()
+        AppGeneral.gbPiSP2 = True
+        clsImpMapping.CheckAndCreateImpMappedFile(AppGeneral.gsIMPMappingFile)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If AppGeneral.goFrmMain IsNot Nothing Then AppGeneral.goFrmMain.Dispose()
+        AppGeneral.goFrmMain = Nothing
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub Start_ShowsStep1_InMainWindow()
+        Assert.Equal("DX Import Comments", AppGeneral.goFrmMain.Text)
+        Assert.True(AppGeneral.ArrayForms(0).Visible)
+        Assert.Equal(9, AppGeneral.ArrayForms.Count(Function(f) f IsNot Nothing))
+        Assert.NotNull(AppGeneral.goFrmMain.savetplFile)
+        Assert.EndsWith("/System/IMP_Mapping.xml", AppGeneral.gsIMPMappingFile)
+    End Sub
+
+    ''' <summary>J014.1: a spreadsheet made here is chosen in step 1 and read back.</summary>
+    <Fact>
+    Public Sub J014_1_ChooseSourceSpreadsheet()
+        Dim sFolder As String = LayoutRoot & "/sheets"
+        Directory.CreateDirectory(sFolder)
+        Dim oXl As New Microsoft.Office.Interop.Excel.Application()
+        Dim oBook As Microsoft.Office.Interop.Excel.Workbook = oXl.Workbooks.Add()
+        Dim oSheet As Microsoft.Office.Interop.Excel.Worksheet = CType(oBook.ActiveSheet, Microsoft.Office.Interop.Excel.Worksheet)
+        oSheet.Cells(1, 1) = "Indicator"
+        oSheet.Cells(2, 1) = "Literacy rate"
+        oBook.SaveAs(sFolder & "/Data_Test.xls")
+        oBook.Close()
+
+        Dim frm As Form = AppGeneral.ArrayForms(0)
+        Dim oList As DI5_SelectionList.DI5_SelectionList = Ctl(Of DI5_SelectionList.DI5_SelectionList)(frm, "DI5_SelectionList1")
+        oList.diprop_Address = sFolder
+        oList.diprop_SetSelectedItems = "Data_Test.xls"
+        CallPrivate(frm, "DI5_SelectionList1_DoubleClickAVL")
+
+        Assert.True(AppGeneral.gbIMP_Fileselected)
+        Assert.False(AppGeneral.gbExcelorMDB)
+        Assert.Equal("Data_Test.xls", AppGeneral.gsExcelfilenames)
+        Assert.True(File.Exists(AppGeneral.gsExcelfilePath))
+        Dim oRead As Microsoft.Office.Interop.Excel.Workbook = oXl.Workbooks.Open(AppGeneral.gsExcelfilePath)
+        Dim oRSheet As Microsoft.Office.Interop.Excel.Worksheet = CType(oRead.ActiveSheet, Microsoft.Office.Interop.Excel.Worksheet)
+        Assert.Equal("Literacy rate", CStr(CType(oRSheet.Cells(2, 1), Microsoft.Office.Interop.Excel.Range).Value))
+        oRead.Close()
+    End Sub
+
+    ''' <summary>J014.2: step 2 builds the working copy Imp_To.mdb and opens it (the Jet call).</summary>
+    <Fact>
+    Public Sub J014_2_BuildWorkingCopy_UpToJet()
+        Dim sTarget As String = LayoutRoot & "/Target.mdb"
+        File.WriteAllText(sTarget, "not an Access file")
+        AppGeneral.gsTemp_Path = AppGeneral.TempFolderPath & "/Imp_To.mdb"
+        Assert.True(frmIMP_SelectDataBase.BuildWorkingCopy(sTarget, True))
+        Assert.True(File.Exists(AppGeneral.gsTemp_Path))
+        Assert.True(AppGeneral.gbIMP_SelectedDatabase)
+        Assert.True(AppGeneral.IsTableStructureNeedsChange)
+        Assert.Equal(sTarget, AppGeneral.gsIMP_Filename)
+        Assert.True(JetCallFails())
+        Assert.NotNull(AppGeneral.goIMP_QueriesTarget)
+    End Sub
+
+    Private Sub ApplyMatch(ByVal iStep As Integer, ByVal sHandler As String, ByVal sUnmatched As String, ByVal sTarget As String)
+        AppGeneral.gbExcelorMDB = True
+        Assert.True(JetCallFails())
+        Dim frm As Form = AppGeneral.ArrayForms(iStep)
+        Dim cmb As ComboBox = Ctl(Of ComboBox)(frm, "cmbAvalablelist")
+        cmb.Items.Clear()
+        cmb.Items.Add(New ValueDescriptionPair(sTarget, "Ggid-target"))
+        cmb.SelectedIndex = 0
+        SelectOne(Ctl(Of ListView)(frm, "LstLinking"), sUnmatched, "gid-unmatched")
+        ' The pairing is recorded; the next statement is the update on the Jet working copy.
+        Assert.ThrowsAny(Of Exception)(Sub() CallPrivate(frm, sHandler, frm, EventArgs.Empty))
+    End Sub
+
+    <Fact>
+    Public Sub J014_3_MatchIndicator_UpToJet()
+        ApplyMatch(2, "BtnApply_Click_1", "Literacy", "Literacy rate")
+        Assert.Equal(1, clsImpMapping.mdtbMappedIND.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub J014_4_MatchUnit_UpToJet()
+        ApplyMatch(3, "BtnApply_Click", "Pct", "Percent")
+        Assert.Equal(1, clsImpMapping.mdtbMappedUnit.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub J014_5_MatchSubgroup_UpToJet()
+        ApplyMatch(4, "BtnApply_Click", "All", "Total")
+        Assert.Equal(1, clsImpMapping.mdtbMappedSubgroup.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub J014_6_MatchIUS_UpToJet()
+        AppGeneral.gbExcelorMDB = True
+        Assert.True(JetCallFails())
+        Dim frm As Form = AppGeneral.ArrayForms(5)
+        SelectOne(Ctl(Of ListView)(frm, "LstIUSSelected"), "Literacy", "ind{{~}}unit{{~}}sg", "Percent", "Total")
+        SelectOne(Ctl(Of ListView)(frm, "LstLinking"), "Literacy rate", "42")
+        Dim ex As Exception = Record.Exception(Sub() CallPrivate(frm, "BtnApply_Click", frm, EventArgs.Empty))
+        Assert.NotNull(ex)
+    End Sub
+
+    <Fact>
+    Public Sub J014_7_MatchArea_UpToJet()
+        AppGeneral.gbExcelorMDB = True
+        Assert.True(JetCallFails())
+        Dim frm As Form = AppGeneral.ArrayForms(6)
+        SelectOne(Ctl(Of ListView)(frm, "LstUnmatchedArea"), "Kenia", "AGID", "KEN")
+        SelectOne(Ctl(Of ListView)(frm, "LstLinking"), "Kenya", "7", "KEN001")
+        Assert.ThrowsAny(Of Exception)(Sub() CallPrivate(frm, "BtnApply_Click", frm, EventArgs.Empty))
+        Assert.Equal(1, clsImpMapping.mdtbMappedArea.Rows.Count)
+    End Sub
+
+    ''' <summary>J014.8: the import of a source database begins with opening it on Jet.</summary>
+    <Fact>
+    Public Sub J014_8_ImportDataAndNotes_UpToJet()
+        AppGeneral.gbExcelorMDB = True
+        Dim sSrc As String = LayoutRoot & "/Source.mdb"
+        File.WriteAllText(sSrc, "not an Access file")
+        AppGeneral.gsExcelfilePath = sSrc
+        AppGeneral.gsExcelfilenames = "Source.mdb"
+        AppGeneral.goIMP_QueriesSource = Nothing
+        Dim frm As Form = AppGeneral.ArrayForms(7)
+        Using oDriver As New UiDriver("OK")
+            Dim ex As Exception = Record.Exception(Sub() CallPrivate(frm, "Savedata"))
+            For i As Integer = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
+        End Using
+        Assert.NotNull(AppGeneral.goIMP_QueriesSource)
+    End Sub
+
+    ''' <summary>J014.9: Finish asks for the database name in the main window's savetplFile, then logs and compacts (Jet).</summary>
+    <Fact>
+    Public Sub J014_9_SaveImportedDatabase_UpToJet()
+        AppGeneral.gsIMP_Filename = "Target.mdb"
+        AppGeneral.gbIMP_SelectedDatabase = True
+        Dim sOut As String = LayoutRoot & "/Imported.mdb"
+        Dim frm As Form = AppGeneral.ArrayForms(8)
+        Using oDriver As New UiDriver("OK", ChooseFile(sOut))
+            Dim ex As Exception = Record.Exception(Sub() CallPrivate(frm, "uc_DI5_NavigationBar1_DINav_Finish_Clicked"))
+        End Using
+        Assert.Equal(sOut, AppGeneral.goFrmMain.savetplFile.FileName)
+        Assert.Equal("Microsoft Access(*.mdb)|*.mdb", AppGeneral.goFrmMain.savetplFile.Filter)
+    End Sub
+
+    ''' <summary>J014.10: the toolbar's Save copies the mapping file to the chosen .xml.</summary>
+    <Fact>
+    Public Sub J014_10_SaveMappingFile()
+        clsImpMapping.InsertUNIT_Mapping("Percent", "gid-p", "", "Pct")
+        clsImpMapping.CreateIMPMappingXMLFile(AppGeneral.gsIMPMappingFile)
+        Dim sOut As String = LayoutRoot & "/MyMapping.xml"
+        Dim frm As Form = AppGeneral.ArrayForms(8)
+        Using oDriver As New UiDriver("OK", ChooseFile(sOut))
+            CallPrivate(frm, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 10)
+        End Using
+        Assert.True(File.Exists(sOut))
+        Assert.Contains("Pct", File.ReadAllText(sOut))
+    End Sub
+End Class
