@@ -66,7 +66,7 @@ Public Class frmIMP_SelectFile
         ' Already selected items are kept when the folder address changes.
         DI5_SelectionList1.diprop_ClearListOnAddressChange = False
         AppGeneral.disableAllToolBarButtons(DI5_ToolBar1)
-        AppGeneral.gsTemp_Path = AppGeneral.TempFolderPath & "\Imp_To.mdb"
+        AppGeneral.gsTemp_Path = AppGeneral.TempFolderPath & "/Imp_To.mdb"
         If RdSpreadsheet.Checked = True Then
             DI5_SelectionList1.diprop_SetTextFormat = "Data_"
             DI5_SelectionList1.diprop_Extension = ".xls"
@@ -142,7 +142,7 @@ Public Class frmIMP_SelectFile
 
                     ' The first database in the wrong format clears the whole selection and blanks
                     ' the path, so Next and Goto will refuse to continue.
-                    If AppGeneral2.IsDevInfo5Database(gsArray(i)) = False Then
+                    If AppGeneral2.IsGaltaRio5Database(gsArray(i)) = False Then
                         AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                         DI5_SelectionList1.diprop_ClearSelectedItems = True
                         AppGeneral.gsExcelfilePath = ""
