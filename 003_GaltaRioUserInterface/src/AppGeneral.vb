@@ -2322,21 +2322,22 @@ Module AppGeneral
     ''' Shows a module's form by name: the loaded one if there is one, else a new one. It becomes
     ''' the module's current form, and the module's other forms are hidden.
     ''' </summary>
-    Public Sub FindAndDisplayThisAppForm(ByVal sAppName As String, ByVal sFrmName As String)
+    Public Function FindAndDisplayThisAppForm(ByVal sAppName As String, ByVal sFrmName As String) As Boolean
         Dim oForm As Form
-        If sFrmName Is Nothing OrElse sFrmName.Length = 0 Then Exit Sub
+        If sFrmName Is Nothing OrElse sFrmName.Length = 0 Then Return False
         gsCurrentApp = sAppName
         oForm = IsFormLoaded(sFrmName)
         If oForm Is Nothing Then
             oForm = NewAppForm(sFrmName)
-            If oForm Is Nothing Then Exit Sub
+            If oForm Is Nothing Then Return False
             AddThisChildForm(oForm, False)
         End If
         HideAppForms(sAppName, oForm)
         SetCurrentFormForThisApp(sAppName, oForm.Name)
         oForm.Show()
         oForm.BringToFront()
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>
     ''' A new form of the program by its class name (any case), as the module steps name them;
@@ -2465,9 +2466,9 @@ Module AppGeneral
 
     ''' <summary>
     ''' Writes the Data Entry working copy back: to sFileName when given (Save As, which then
-    ''' becomes the database of the module), else to the database it was opened from.
+    ''' becomes the database of the module), else to the database it was opened from. True when saved.
     ''' </summary>
-    Public Sub DE_SaveData(Optional ByVal sFileName As String = "", Optional ByVal bSaveAs As Boolean = False)
+    Public Function DE_SaveData(Optional ByVal sFileName As String = "", Optional ByVal bSaveAs As Boolean = False) As Boolean
         Dim sDest As String = sFileName
         Try
             If sDest.Length = 0 Then sDest = DE_Module.goUserSelection.DBSource & DE_Module.goUserSelection.SelectedDbName
@@ -2480,10 +2481,12 @@ Module AppGeneral
                 gsDE_Filename = Path.GetFileName(sDest)
             End If
             gbDE_AppSaved = True
+            Return True
         Catch ex As Exception
             ShowErrorMessage(ex)
+            Return False
         End Try
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Saves a customization: the files of the working folder (temp\customization) go to the Info

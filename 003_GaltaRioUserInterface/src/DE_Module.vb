@@ -787,4 +787,32 @@ Module DE_Module
     End Enum
 
 
+#Region "Online users' access"
+    ''' <summary>What a user of an online database may change (User_Access.Access_To A, T or D).</summary>
+    Public Enum AccessTo As Integer
+        All = 0
+        Time = 1
+        Data = 3
+    End Enum
+
+    ''' <summary>The access of the user logged in to the online database (frmDE_Select).</summary>
+    Public geUserAccess As AccessTo
+
+    ''' <summary>
+    ''' Whether a Data Entry step may add, edit or delete its elements: always for an offline
+    ''' database; online, All allows every step and Time allows the time periods (frmDE_Time).
+    ''' </summary>
+    Public Function DE_Usermanagement_setting(ByVal sFormName As String) As Boolean
+        If geDBLocation <> DBLocation.online Then Return True
+        Select Case geUserAccess
+            Case AccessTo.All
+                Return True
+            Case AccessTo.Time
+                Return String.Compare(sFormName, "frmDE_Time", True) = 0
+            Case Else
+                Return False
+        End Select
+    End Function
+#End Region
+
 End Module

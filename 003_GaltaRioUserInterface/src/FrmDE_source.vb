@@ -976,8 +976,8 @@ Public Class FrmDE_source
             lstSel.Columns.Clear()
             ' Each call rebuilds the single column at 95% of the panel width. Example: a panel of
             ' 244 gives about 232.
-            .Columns.Add(GetLngStringValue(xMlDoc, "SOURCECOMMON"), pnlAvl.Width * 0.95, HorizontalAlignment.Left)
-            lstSel.Columns.Add(GetLngStringValue(xMlDoc, "SOURCECOMMON"), pnlSel.Width * 0.95, HorizontalAlignment.Left)
+            .Columns.Add(GetLngStringValue(xMlDoc, "SOURCECOMMON"), CInt(pnlAvl.Width * 0.95), HorizontalAlignment.Left)
+            lstSel.Columns.Add(GetLngStringValue(xMlDoc, "SOURCECOMMON"), CInt(pnlSel.Width * 0.95), HorizontalAlignment.Left)
 
         End With
         xMlDoc = Nothing

@@ -336,7 +336,7 @@ Public Class FrmDE_Sort
 
         ' The visible column uses 95% of the list width. The two zero-width columns hide the
         ' direction subitem.
-        lstSortAvl.Columns.Add(GetLngStringValue(xdSortlng, "SORT"), lstSortAvl.Width * 0.95, HorizontalAlignment.Left)
+        lstSortAvl.Columns.Add(GetLngStringValue(xdSortlng, "SORT"), CInt(lstSortAvl.Width * 0.95), HorizontalAlignment.Left)
         lstSortAvl.Columns.Add("", 0, HorizontalAlignment.Left)
         lstSortAvl.Columns.Add("", 0, HorizontalAlignment.Left)
         lstSortAvl.SmallImageList = gfrmMain.imgIUS
@@ -350,7 +350,7 @@ Public Class FrmDE_Sort
 
         '/// to get selected items
 
-        lstSortSel.Columns.Add(GetLngStringValue(xdSortlng, "SORT"), lstSortSel.Width * 0.95, HorizontalAlignment.Left)
+        lstSortSel.Columns.Add(GetLngStringValue(xdSortlng, "SORT"), CInt(lstSortSel.Width * 0.95), HorizontalAlignment.Left)
         lstSortSel.Columns.Add("", 0, HorizontalAlignment.Left)
         lstSortSel.Columns.Add("", 0, HorizontalAlignment.Left)
         lstSortSel.SmallImageList = gfrmMain.imgIUS

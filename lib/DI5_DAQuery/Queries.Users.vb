@@ -32,9 +32,9 @@ Partial Public Class Queries
         Return "SELECT User_NId, isAdmin FROM User WHERE User_Name = " & Q(sUserName) & " AND User_PWD = " & Q(sPassword) & " AND isAdmin = 1"
     End Function
 
-    ''' <summary>The users of a dataset (User_NId, User_Name, User_PWD, Access_To).</summary>
+    ''' <summary>The users of a dataset (User_NId, User_Name, User_PWD, isAdmin, isLoggedIn, Access_To, Last_Login, Last_Logout).</summary>
     Public Function UserMgmt_GetUsers(ByVal sDBPrefix As String) As String
-        Return "SELECT U.User_NId, U.User_Name, U.User_PWD, UA.Access_To FROM User U INNER JOIN User_Access UA ON U.User_NId = UA.User_NId" & _
+        Return "SELECT U.User_NId, U.User_Name, U.User_PWD, U.isAdmin, U.isLoggedIn, UA.Access_To, UA.Last_Login, UA.Last_Logout FROM User U INNER JOIN User_Access UA ON U.User_NId = UA.User_NId" & _
                " WHERE UA.DB_Prefix = " & Q(sDBPrefix) & " ORDER BY U.User_Name"
     End Function
 

@@ -236,6 +236,8 @@ namespace Infragistics.Win.UltraWinGrid
             column.SortIndicator = descending ? SortIndicator.Descending : SortIndicator.Ascending;
             return columns.Count - 1;
         }
+        // Group-by rows are not drawn over DataGridView: a group-by column sorts like any other.
+        public int Add(UltraGridColumn column, bool descending, bool groupBy) => Add(column, descending);
         public void Clear() => columns.Clear();
         public IEnumerator GetEnumerator() => columns.GetEnumerator();
     }
