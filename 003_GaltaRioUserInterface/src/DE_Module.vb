@@ -347,36 +347,36 @@ Module DE_Module
             frmHome1 = New frmHome
             AppGeneral.AddThisChildForm(frmHome1, False)
 
-            Dim oForm As Form
-            oForm = AppGeneral.NewAppForm("frmDE_Indicator")
+            Dim oForm As frmDE_Indicator
+            oForm = New frmDE_Indicator
             AppGeneral.AddThisChildForm(oForm, False)
 
-            Dim oForm2 As Form
-            oForm2 = AppGeneral.NewAppForm("frmDE_Time")
+            Dim oForm2 As frmDE_Time
+            oForm2 = New frmDE_Time
             AppGeneral.AddThisChildForm(oForm2, False)
         End If
 
         If iLoadType = 1 Then
-            Dim oForm As Form
-            oForm = AppGeneral.NewAppForm("frmDE_Indicator")
+            Dim oForm As frmDE_Indicator
+            oForm = New frmDE_Indicator
             AppGeneral.AddThisChildForm(oForm, False)
         End If
 
         If iLoadType = 2 Then
-            Dim oForm As Form
-            oForm = AppGeneral.NewAppForm("frmDE_Time")
+            Dim oForm As frmDE_Time
+            oForm = New frmDE_Time
             AppGeneral.AddThisChildForm(oForm, False)
         End If
 
         If iLoadType = 3 Then
-            Dim oForm As Form
-            oForm = AppGeneral.NewAppForm("FrmDE_Area")
+            Dim oForm As FrmDE_Area
+            oForm = New FrmDE_Area
             AppGeneral.AddThisChildForm(oForm, False)
         End If
 
         If iLoadType = 4 Then
-            Dim oform As Form
-            oform = AppGeneral.NewAppForm("FrmDE_source")
+            Dim oform As FrmDE_source
+            oform = New FrmDE_source
             AppGeneral.AddThisChildForm(oform, False)
         End If
 

@@ -42,7 +42,7 @@ Partial Public Class frmMain
         AddNewTabFor(sAppName)
         Select Case sAppName
             Case "DE"
-                oChildFrm = AppGeneral.NewAppForm("frmDE_Select")
+                oChildFrm = New frmDE_Select()
             Case "DT"
                 oChildFrm = New frmDT_Indicator()
             Case "DL"
