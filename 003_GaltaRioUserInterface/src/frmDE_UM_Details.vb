@@ -84,20 +84,8 @@ Public Class frmDE_UM_Details
 
     ''' <summary>Runs sSql on the Data Entry database with the values as parameters in place of {0}, {1}...</summary>
     Private Sub RunCommand(ByVal sSql As String, ByVal ParamArray oValues() As Object)
-        Dim oCmd As DbCommand = AppGeneral.goDE_DB.GetConnection.CreateCommand()
-        Dim sMarks(oValues.Length - 1) As Object
-        Dim oParam As DbParameter
-        Dim i As Integer
-        Dim bOleDb As Boolean = TypeOf oCmd Is OleDb.OleDbCommand
-        For i = 0 To oValues.Length - 1
-            oParam = oCmd.CreateParameter()
-            oParam.ParameterName = "@p" & i
-            oParam.Value = oValues(i)
-            oCmd.Parameters.Add(oParam)
-            sMarks(i) = If(bOleDb, "?", "@p" & i)
-        Next
-        oCmd.CommandText = String.Format(sSql, sMarks)
-        If oCmd.Connection.State <> ConnectionState.Open Then oCmd.Connection.Open()
-        oCmd.ExecuteNonQuery()
+        Using oCmd As DbCommand = Queries.QueryBase.NewCommand(AppGeneral.goDE_DB, sSql, oValues)
+            oCmd.ExecuteNonQuery()
+        End Using
     End Sub
 End Class
