@@ -94,7 +94,7 @@ Public Class frmDE_Select
 
 			End Select
 
-			mFilePath = Me.cmbFilePath.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
+			mFilePath = Me.cmbFilePath.Text & "/" & Me.DI5_SelectionList.diprop_GetSelectedItems
 
 		Catch ex As Exception
 			ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
@@ -230,7 +230,7 @@ Public Class frmDE_Select
 	End Sub
 
 	Private Function UserCheck(ByVal sUserName As String, ByVal sPassward As String) As Boolean
-		Dim dr As OleDbDataReader
+		Dim dr As Common.DbDataReader
 
 		Try
 			Try
@@ -263,6 +263,8 @@ Public Class frmDE_Select
 
 						Return True
 					End If
+					' A reader with no rows is closed too, before the second lookup runs.
+					If Not IsNothing(dr) Then .Close()
 
 				End With
 
@@ -511,7 +513,7 @@ Public Class frmDE_Select
 		objTable.Columns.Add("DisplayText")
 		objTable.Rows.Clear()
 		' gsAppPath is joined with a backslash, so it must not end with one.
-		objIni = New DI5_IniFileReader(gsAppPath & "\pref.xml")
+		objIni = New DI5_IniFileReader(gsAppPath & "/pref.xml")
 
 		If Not IsNothing(objIni.AllKeysInSection("onlinedb")) Then
 			' Each online connection takes seven keys under "onlinedb" (name, data_source,
@@ -597,7 +599,7 @@ Public Class frmDE_Select
 			End If
 
 		Else
-			Dim objIni As New DI5_IniFileReader(gsAppPath & "\Pref.xml")
+			Dim objIni As New DI5_IniFileReader(gsAppPath & "/pref.xml")
 
 			geDBLocation = DBLocation.online
 
@@ -740,7 +742,7 @@ Public Class frmDE_Select
 			' moves to the next index and tries again: with gDE_TempFileIndex at 0 it tries
 			' gsFldrTemp\DE_Temp0.tpl, then DE_Temp1.tpl, and so on. The index is kept for
 			' later calls.
-			gDE_TempDatabasePath = gsFldrTemp & "\DE_Temp" & gDE_TempFileIndex & ".tpl"
+			gDE_TempDatabasePath = gsFldrTemp & "/DE_Temp" & gDE_TempFileIndex & ".tpl"
 
 			Try
 

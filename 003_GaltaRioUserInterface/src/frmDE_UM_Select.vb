@@ -179,7 +179,7 @@ Public Class frmDE_UM_Select
             End If
         Else
             Dim DIrf As DI5_INIFile.DI5_IniFileReader
-            DIrf = New DI5_IniFileReader(gsAppPath & "\Pref.xml")
+            DIrf = New DI5_IniFileReader(gsAppPath & "/pref.xml")
             geDBLocation = DE_Module.DBLocation.online
             goUserSelection.DbName = DIrf.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".name")
             goUserSelection.DBSource = DIrf.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".data_source")
@@ -231,7 +231,7 @@ Public Class frmDE_UM_Select
         dt.Columns.Add("DisplayText")
         dt.Rows.Clear()
         Dim DIrf As DI5_INIFile.DI5_IniFileReader
-        DIrf = New DI5_IniFileReader(gsAppPath & "\pref.xml")
+        DIrf = New DI5_IniFileReader(gsAppPath & "/pref.xml")
         If IsNothing(DIrf.AllKeysInSection("onlinedb")) = False Then
             Dim i As Integer
             For i = 1 To CInt(DIrf.AllKeysInSection("onlinedb").Count / 7)

@@ -7,9 +7,9 @@ Partial Public Class Queries
         Return Q(DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss"))
     End Function
 
-    ''' <summary>User_NId and Access_To of a user with this name and password on the dataset.</summary>
+    ''' <summary>Access_To and User_NId of a user with this name and password on the dataset.</summary>
     Public Function User_Authenticate(ByVal sUserName As String, ByVal sPassword As String, ByVal sDBPrefix As String) As String
-        Return "SELECT U.User_NId, UA.Access_To FROM User U INNER JOIN User_Access UA ON U.User_NId = UA.User_NId" & _
+        Return "SELECT UA.Access_To, U.User_NId FROM User U INNER JOIN User_Access UA ON U.User_NId = UA.User_NId" & _
                " WHERE U.User_Name = " & Q(sUserName) & " AND U.User_PWD = " & Q(sPassword) & " AND UA.DB_Prefix = " & Q(sDBPrefix)
     End Function
 

@@ -1,0 +1,107 @@
+Imports GaltaRio.UserInterface
+Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
+
+''' <summary>
+''' An online DevInfo database on this machine's MariaDB (the lib.Data.Tests table set, dataset
+''' UT in English) with one indicator, area, time period and source, an administrator "admin"
+''' and a user "timer" who may change time periods only.
+''' </summary>
+Public Class DataEntryDb
+    Inherits MariaDbFixture
+
+    Public Sub New()
+        Using oDB As DI5_DB.DataBase = Open()
+            DevInfoTables.Create(oDB)
+            For Each sSql As String In {
+                "INSERT INTO DB_Available_Databases (AvlDB_Name, AvlDB_Prefix, AvlDB_Default) VALUES ('Test data', 'UT', 1)",
+                "INSERT INTO UT_Language (Language_Name, Language_Code, Language_Default) VALUES ('English', 'en', 1)",
+                "INSERT INTO UT_Indicator_en (Indicator_Name, Indicator_Global) VALUES ('Literacy rate', 0)",
+                "INSERT INTO UT_Unit_en (Unit_Name, Unit_Global) VALUES ('Percent', 0)",
+                "INSERT INTO UT_Subgroup_Vals_en (Subgroup_Val, Subgroup_Val_Global) VALUES ('Total', 0)",
+                "INSERT INTO UT_Indicator_Unit_Subgroup (Indicator_NId, Unit_NId, Subgroup_Val_NId) VALUES (1, 1, 1)",
+                "INSERT INTO UT_Indicator_Classifications_en (IC_Parent_NId, IC_Name, IC_Global, IC_Type) VALUES (-1, 'Education', 0, 'SC')",
+                "INSERT INTO UT_Indicator_Classifications_en (IC_Parent_NId, IC_Name, IC_Global, IC_Type) VALUES (-1, 'UNESCO', 0, 'SR')",
+                "INSERT INTO UT_Indicator_Classifications_en (IC_Parent_NId, IC_Name, IC_Global, IC_Type) VALUES (2, 'UNESCO_Survey 2005', 0, 'SR')",
+                "INSERT INTO UT_Indicator_Classifications_IUS (IC_NId, IUSNId) VALUES (1, 1)",
+                "INSERT INTO UT_Area_en (Area_Parent_NId, Area_ID, Area_Name, Area_Level, Area_Global) VALUES (-1, 'WLD', 'World', 1, 0)",
+                "INSERT INTO UT_Area_en (Area_Parent_NId, Area_ID, Area_Name, Area_Level, Area_Global) VALUES (1, 'IND', 'India', 2, 0)",
+                "INSERT INTO UT_TimePeriod (TimePeriod) VALUES ('2005')",
+                "INSERT INTO UT_Data (IUSNId, TimePeriod_NId, Area_NId, Source_NId, Data_Value) VALUES (1, 1, 2, 3, '61.0')",
+                "INSERT INTO User (User_Name, User_PWD, isAdmin, isLoggedIn) VALUES ('admin', 'secret', 1, 0)",
+                "INSERT INTO User (User_Name, User_PWD, isAdmin, isLoggedIn) VALUES ('timer', 'clock', 0, 0)",
+                "INSERT INTO User_Access (User_NId, DB_Prefix, Access_To) VALUES (1, 'UT', 'A')",
+                "INSERT INTO User_Access (User_NId, DB_Prefix, Access_To) VALUES (2, 'UT', 'T')"}
+                oDB.ExecuteNonQuery(sSql)
+            Next
+        End Using
+    End Sub
+End Class
+
+''' <summary>One test per job of the Data Entry and Users modules, opened from the main window's task box links.</summary>
+<Collection("DataAdmin")>
+Public Class DataEntryJobTests
+    Implements IClassFixture(Of DataEntryDb)
+
+    Private ReadOnly mo As DataAdmin2
+    Private ReadOnly moDb As DataEntryDb
+
+    Public Sub New(ByVal oApp As DataAdmin2, ByVal oDb As DataEntryDb)
+        mo = oApp
+        moDb = oDb
+        mo.SetPref("onlinedb", "db1.connection_name", "This machine")
+        mo.SetPref("onlinedb", "db1.name", oDb.Name)
+        mo.SetPref("onlinedb", "db1.data_source", MariaDbFixture.Server)
+        mo.SetPref("onlinedb", "db1.data_prefix", "UT_")
+        mo.SetPref("onlinedb", "db1.data_type", "3")
+        mo.SetPref("onlinedb", "db1.uid", MariaDbFixture.User)
+        mo.SetPref("onlinedb", "db1.pwd", MariaDbFixture.Password)
+    End Sub
+
+    Private Shared Function Loaded(ByVal sName As String) As Form
+        Return CType(DataAdmin2.Run("AppGeneral", "IsFormLoaded", sName), Form)
+    End Function
+
+    ''' <summary>Picks the online dataset in a select form's connection box and types the user's name and password.</summary>
+    Private Shared Sub PickOnline(ByVal oForm As Form, ByVal sTabs As String, ByVal sUser As String, ByVal sPassword As String)
+        Dim oTabs As TabControl = CType(DataAdmin2.Member(oForm, sTabs), TabControl)
+        oTabs.SelectedIndex = oTabs.TabCount - 1
+        Application.DoEvents()
+        Dim oOnline As Object = DataAdmin2.Member(oForm, "DI5_DBConnectOnline1")
+        CType(DataAdmin2.Member(oOnline, "cmbOnline"), ComboBox).SelectedIndex = 1
+        Dim oList As ListView = CType(DataAdmin2.Member(oOnline, "lstOnline"), ListView)
+        oList.Items(0).Selected = True
+        CType(DataAdmin2.Member(oOnline, "txtUserName"), TextBox).Text = sUser
+        CType(DataAdmin2.Member(oOnline, "txtPassword"), TextBox).Text = sPassword
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Shot(ByVal sName As String)
+        If Environment.GetEnvironmentVariable("DE_SHOTS") Is Nothing Then Exit Sub
+        Application.DoEvents()
+        Process.Start("import", "-window root /tmp/shots/" & sName & ".png").WaitForExit()
+    End Sub
+
+    Private Function LogIn(ByVal sUser As String, ByVal sPassword As String) As Form
+        DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DE")
+        Dim oSelect As Form = Loaded("frmDE_Select")
+        Shot("de_select")
+        PickOnline(oSelect, "tabDE", sUser, sPassword)
+        Shot("de_select_online")
+        DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Application.DoEvents()
+        Return oSelect
+    End Function
+
+    <Fact>
+    Public Sub J003_E1_E5_DataEntryOpensAnOnlineDatabaseForAUserAndGoesOnToTheIndicators()
+        LogIn("timer", "clock")
+        Dim oIndicator As Form = Loaded("frmDE_Indicator")
+        Shot("de_indicator")
+        Assert.NotNull(oIndicator)
+        Assert.True(oIndicator.Visible)
+        Assert.Equal("Test data", DataAdmin2.G("gsDE_Filename"))
+        Assert.Equal(2, DataAdmin2.G("giUser_Nid"))
+        Assert.True(CBool(DataAdmin2.Run("DE_Module", "DE_Usermanagement_setting", "frmDE_Time")))
+        Assert.False(CBool(DataAdmin2.Run("DE_Module", "DE_Usermanagement_setting", "FrmDE_source")))
+    End Sub
+End Class
