@@ -1732,7 +1732,7 @@ Module AppGeneral2
         'truncates transaction log after cyrstal report's changes
         If geDBLocation = DBLocation.online Then
             ' This is SQL Server syntax, so it is sent only for the online location.
-            Dim sQ As String = " backup log [" & CType(goDE_DB.GetConnection, OleDb.OleDbConnection).Database & "] with Truncate_Only"
+            Dim sQ As String = " backup log [" & goDE_DB.GetConnection.Database & "] with Truncate_Only"
 
             Try
                 goDE_DB.ExecuteNonQuery(sQ)

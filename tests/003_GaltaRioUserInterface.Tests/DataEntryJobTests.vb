@@ -75,6 +75,22 @@ Public Class DataEntryJobTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Closes the message boxes (after an online login the SQL Server log truncation fails on MySQL).</summary>
+    Private Shared Function AnswerOK() As Timer
+        Dim oTimer As New Timer With {.Interval = 300}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then
+                                            Shot("message")
+                                            oForm.Close()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Return oTimer
+    End Function
+
     Private Shared Sub Shot(ByVal sName As String)
         If Environment.GetEnvironmentVariable("DE_SHOTS") Is Nothing Then Exit Sub
         Application.DoEvents()
@@ -82,12 +98,15 @@ Public Class DataEntryJobTests
     End Sub
 
     Private Function LogIn(ByVal sUser As String, ByVal sPassword As String) As Form
+        DataAdmin2.SetG("gbPiSP2", False)
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DE")
         Dim oSelect As Form = Loaded("frmDE_Select")
         Shot("de_select")
         PickOnline(oSelect, "tabDE", sUser, sPassword)
         Shot("de_select_online")
+        Dim oTimer As Timer = AnswerOK()
         DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        oTimer.Stop()
         Application.DoEvents()
         Return oSelect
     End Function
