@@ -6,7 +6,7 @@ Imports GaltaRio.UserInterface.Queries
 Module DE_Module
 
     Public Const DI_APP_SYS_FILE As String = "DI5UI.xml"
-    Public Const DI_APP_PREF_FILE As String = "Pref.xml"
+    Public Const DI_APP_PREF_FILE As String = "pref.xml"
 
     Private oXMLReader As DI5_INIFile.DI5_IniFileReader
 
@@ -468,7 +468,7 @@ Module DE_Module
     ''' </summary>
     Friend Sub SavePrefrences()
 
-        Dim oIni As New DI5_INIFile.DI5_IniFileReader(gsAppPath + "\" & DI_APP_PREF_FILE)
+        Dim oIni As New DI5_INIFile.DI5_IniFileReader(gsAppPath + "/" & DI_APP_PREF_FILE)
         Dim sSection As String
 
         sSection = "general"
@@ -522,7 +522,7 @@ Module DE_Module
         oIni.SetIniValue(sSection, "area", goUserSelection.Areas)
 
         ' The output path is the same one the reader was opened on, gsAppPath plus Pref.xml.
-        oIni.OutputFilename = gsAppPath + "\" & DI_APP_PREF_FILE
+        oIni.OutputFilename = gsAppPath + "/" & DI_APP_PREF_FILE
         oIni.Save()
         oIni = Nothing
 

@@ -118,7 +118,7 @@ Public Class frmDE_UM_Select
             Return False
         End If
 
-        Dim dr As OleDb.OleDbDataReader
+        Dim dr As Common.DbDataReader
         dr = goDE_DB.ExecuteReader(goDE_Queries.UserMgmt_Authenticate(RemoveQuotes(sUserName), RemoveQuotes(sPassword.Trim())), CommandBehavior.Default)
         With dr
             If Not IsNothing(dr) AndAlso .HasRows Then

@@ -63,9 +63,11 @@ Public Class DataEntryJobTests
 
     ''' <summary>Picks the online dataset in a select form's connection box and types the user's name and password.</summary>
     Private Shared Sub PickOnline(ByVal oForm As Form, ByVal sTabs As String, ByVal sUser As String, ByVal sPassword As String)
-        Dim oTabs As TabControl = CType(DataAdmin2.Member(oForm, sTabs), TabControl)
-        oTabs.SelectedIndex = oTabs.TabCount - 1
-        Application.DoEvents()
+        If sTabs IsNot Nothing Then
+            Dim oTabs As TabControl = CType(DataAdmin2.Member(oForm, sTabs), TabControl)
+            oTabs.SelectedIndex = oTabs.TabCount - 1
+            Application.DoEvents()
+        End If
         Dim oOnline As Object = DataAdmin2.Member(oForm, "DI5_DBConnectOnline1")
         CType(DataAdmin2.Member(oOnline, "cmbOnline"), ComboBox).SelectedIndex = 1
         Dim oList As ListView = CType(DataAdmin2.Member(oOnline, "lstOnline"), ListView)
@@ -122,5 +124,40 @@ Public Class DataEntryJobTests
         Assert.Equal(2, DataAdmin2.G("giUser_Nid"))
         Assert.True(CBool(DataAdmin2.Run("DE_Module", "DE_Usermanagement_setting", "frmDE_Time")))
         Assert.False(CBool(DataAdmin2.Run("DE_Module", "DE_Usermanagement_setting", "FrmDE_source")))
+    End Sub
+
+    <Fact>
+    Public Sub J003_U1_UsersManageListsTheDatasetsUsersAndAddsOneWithItsAccess()
+        DataAdmin2.SetG("gbPiSP2", False)
+        DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DU")
+        Dim oSelect As Form = Loaded("frmDE_UM_Select")
+        PickOnline(oSelect, Nothing, "admin", "secret")
+        Dim oTimer As Timer = AnswerOK()
+        DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        oTimer.Stop()
+        Dim oManage As Form = Loaded("frmDE_UM_Manage")
+        Shot("um_manage")
+        Dim oGrid As Object = DataAdmin2.Member(oManage, "UltraGridUsers")
+        Assert.Equal(2, CType(oGrid.DataSource, DataTable).Rows.Count)
+
+        Dim oFill As New Timer With {.Interval = 300}
+        AddHandler oFill.Tick, Sub()
+                                   For Each oForm As Form In Application.OpenForms
+                                       If TypeOf oForm Is frmDE_UM_Details Then
+                                           oFill.Stop()
+                                           CType(DataAdmin2.Member(oForm, "txtUserName"), TextBox).Text = "editor"
+                                           CType(DataAdmin2.Member(oForm, "txtPassword"), TextBox).Text = "pen"
+                                           CType(DataAdmin2.Member(oForm, "cmbAccess"), ComboBox).SelectedIndex = 1
+                                           Shot("um_details")
+                                           CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        oFill.Start()
+        DataAdmin2.Invoke(oManage, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.New_button))
+        Dim oUsers As DataTable = CType(oGrid.DataSource, DataTable)
+        Assert.Equal(3, oUsers.Rows.Count)
+        Assert.Equal("T", oUsers.Select("User_Name = 'editor'")(0)("Access_To").ToString)
     End Sub
 End Class
