@@ -160,4 +160,17 @@ Public Class DataEntryJobTests
         Assert.Equal(3, oUsers.Rows.Count)
         Assert.Equal("T", oUsers.Select("User_Name = 'editor'")(0)("Access_To").ToString)
     End Sub
+
+    <Fact>
+    Public Sub J003_6_SaveAsCopiesTheWorkingCopyToTheNewFileBeforeReopeningItWithJet()
+        Dim sWork As String = Path.Combine(mo.AppDir, "DE_Temp0.tpl")
+        Dim sSaveAs As String = Path.Combine(mo.AppDir, "Saved.mdb")
+        File.WriteAllText(sWork, "working copy")
+        DataAdmin2.SetG("gDE_TempDatabasePath", sWork)
+        Dim oTimer As Timer = AnswerOK()
+        ' Jet (OleDb) is not on this machine: the reopening of the working copy fails after the copy.
+        DataAdmin2.Run("AppGeneral", "DE_SaveData", sSaveAs, True)
+        oTimer.Stop()
+        Assert.Equal("working copy", File.ReadAllText(sSaveAs))
+    End Sub
 End Class
