@@ -40,7 +40,7 @@ End Class
 ''' <summary>One test per job of the Data Entry and Users modules, opened from the main window's task box links.</summary>
 <Collection("DataAdmin")>
 Public Class DataEntryJobTests
-    Implements IClassFixture(Of DataEntryDb)
+    Implements IClassFixture(Of DataEntryDb), IDisposable
 
     Private ReadOnly mo As DataAdmin2
     Private ReadOnly moDb As DataEntryDb
@@ -55,6 +55,17 @@ Public Class DataEntryJobTests
         mo.SetPref("onlinedb", "db1.data_type", "3")
         mo.SetPref("onlinedb", "db1.uid", MariaDbFixture.User)
         mo.SetPref("onlinedb", "db1.pwd", MariaDbFixture.Password)
+    End Sub
+
+    ''' <summary>Closes the Data Entry and Users tabs, so the shell's exit test finds only its own.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim oTabs As TabControl = CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl)
+        For Each oPage As TabPage In New ArrayList(oTabs.TabPages)
+            If CStr(oPage.Tag) = "DE" OrElse CStr(oPage.Tag) = "DU" Then
+                DataAdmin2.Run("AppGeneral", "CloseThisApp", CStr(oPage.Tag))
+                oTabs.TabPages.Remove(oPage)
+            End If
+        Next
     End Sub
 
     Private Shared Function Loaded(ByVal sName As String) As Form
