@@ -484,7 +484,7 @@ Module DE_Module
         sSection = "language"
         oIni.SetIniValue(sSection, "languagename", gsLngName)
         oIni.SetIniValue(sSection, "fontname", gsAppFontName)
-        oIni.SetIniValue(sSection, "fontstyle", giAppFontStyle.ToString)
+        oIni.SetIniValue(sSection, "fontstyle", CInt(giAppFontStyle).ToString)
         oIni.SetIniValue(sSection, "fontsize", giAppFontSize.ToString)
 
         sSection = "indicator"
