@@ -2614,6 +2614,41 @@ Module AppGeneral
     End Sub
 #End Region
 
+#Region "Customization settings files (DC_ steps)"
+    ''' <summary>The customization's working folder, filled by frmDC_ProductInfo.</summary>
+    Private Function DC_WorkFolder() As String
+        Return gsFldrTemp & "/customization/"
+    End Function
+
+    ''' <summary>Writes one value of the customization's DI5UI.xml.</summary>
+    Public Sub updateDI5UIFile(ByVal sSection As String, ByVal sKey As String, ByVal sValue As String)
+        Dim oIniFile As New DI5_INIFile.DI5_IniFileReader(DC_WorkFolder() & "DI5UI.xml")
+        oIniFile.SetIniValue(sSection, sKey, sValue)
+        oIniFile.Save()
+    End Sub
+
+    ''' <summary>Reads one value of the customization's DI5UI.xml ("" when it is missing).</summary>
+    Public Function getValueFrmDI5UI(ByVal sSection As String, ByVal sKey As String) As String
+        Return New DI5_INIFile.DI5_IniFileReader(DC_WorkFolder() & "DI5UI.xml").GetIniValue(sSection, sKey)
+    End Function
+
+    ''' <summary>Writes one value of the customization's Pref.xml; bFlag goes to the reader as the callers pass it.</summary>
+    Public Sub UpdatePrefFile(ByVal sSection As String, ByVal sKey As String, ByVal sValue As String, ByVal bFlag As Boolean)
+        Dim oIniFile As New DI5_INIFile.DI5_IniFileReader(DC_WorkFolder() & "Pref.xml", bFlag)
+        oIniFile.SetIniValue(sSection, sKey, sValue)
+        oIniFile.Save()
+    End Sub
+
+    ' Moved from frmDC_Misc, where it was private.
+    Public Function browseColor(ByVal LastSelColor As System.Drawing.Color) As System.Drawing.Color
+        With gfrmMain.ColorDialog
+            .Color = LastSelColor
+        End With
+        gfrmMain.ColorDialog.ShowDialog()
+        Return gfrmMain.ColorDialog.Color
+    End Function
+#End Region
+
 #End Region
 #End If
 

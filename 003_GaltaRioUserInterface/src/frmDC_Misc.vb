@@ -142,14 +142,6 @@ Partial Public Class frmDC_Misc
         updateDI5UIFile("graphics", "sellistbgcolor", System.Drawing.ColorTranslator.ToHtml(lbl_DispSelLstBgCol.BackColor))
     End Sub
 
-    Private Function browseColor(ByVal LastSelColor As System.Drawing.Color) As System.Drawing.Color
-        With gfrmMain.ColorDialog
-            .Color = LastSelColor
-        End With
-        gfrmMain.ColorDialog.ShowDialog()
-        Return gfrmMain.ColorDialog.Color
-    End Function
-
     Private Sub load_values()
         getValueFrmPREF()
 

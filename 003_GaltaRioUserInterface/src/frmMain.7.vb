@@ -54,7 +54,7 @@ Partial Public Class frmMain
             Case "DU"
                 oChildFrm = New frmDE_UM_Select
             Case "DC"
-                oChildFrm = AppGeneral.NewAppForm("frmDC_ProductInfo")
+                oChildFrm = New frmDC_ProductInfo
             Case "MAP"
                 oChildFrm = New frmMap_Select
             Case "MDO"
