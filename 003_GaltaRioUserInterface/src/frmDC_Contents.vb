@@ -50,20 +50,20 @@ Public Class frmDC_Contents
     ''' Field initializers run in declaration order, so this must stay above the paths built from
     ''' it. Each path ends with a backslash so that file names can be appended directly.
     ''' </summary>
-    Private msFldrPath As String = AppGeneral.gsFldrTemp & "\" & "customization" & "\"
-    Private msLngFldrPath As String = msFldrPath & "language" & "\"
-    Private msButtonImageFldrPath As String = msFldrPath & "\" & "bin" & _
-                    "\" & "Graphics" & "\" & "Adaptation" & "\" & "Buttons" & "\"
-    Private msDataFldrPath As String = msFldrPath & "Data" & "\"
-    Private msMapsFldrPath As String = msFldrPath & "Maps" & "\"
-    Private msTourFldrPath As String = msFldrPath & "Content" & "\" & "Tour" & "\"
-    Private msHelpFldrPath As String = msFldrPath & "Content" & "\" & "Help" & "\"
-    Private msSoundFldrPath As String = msFldrPath & "Bin" & "\" & "sounds" & "\"
-    Private msProductFldrPath As String = msFldrPath & "Content" & "\" & "Information" & _
-                                       "\" & "Product" & "\"
-    Private msOrganizationFldrPath As String = msFldrPath & "Content" & "\" & "Information" & "\" & "Organization" & "\"
-    Private msLinkFldrPath As String = msFldrPath & "Content" & "\" & "Information" & "\" & "Link" & "\"
-    Private msPresentationFldrPath As String = msFldrPath & "Gallery" & "\" & "Presentations" & "\"
+    Private msFldrPath As String = AppGeneral.gsFldrTemp & "/" & "customization" & "/"
+    Private msLngFldrPath As String = msFldrPath & "language" & "/"
+    Private msButtonImageFldrPath As String = msFldrPath & "/" & "Bin" & _
+                    "/" & "graphics" & "/" & "Adaptation" & "/" & "Buttons" & "/"
+    Private msDataFldrPath As String = msFldrPath & "Data" & "/"
+    Private msMapsFldrPath As String = msFldrPath & "Maps" & "/"
+    Private msTourFldrPath As String = msFldrPath & "Content" & "/" & "Tour" & "/"
+    Private msHelpFldrPath As String = msFldrPath & "Content" & "/" & "Help" & "/"
+    Private msSoundFldrPath As String = msFldrPath & "Bin" & "/" & "sounds" & "/"
+    Private msProductFldrPath As String = msFldrPath & "Content" & "/" & "Information" & _
+                                       "/" & "Product" & "/"
+    Private msOrganizationFldrPath As String = msFldrPath & "Content" & "/" & "Information" & "/" & "Organization" & "/"
+    Private msLinkFldrPath As String = msFldrPath & "Content" & "/" & "Information" & "/" & "Link" & "/"
+    Private msPresentationFldrPath As String = msFldrPath & "Gallery" & "/" & "Presentations" & "/"
 #End Region
 
     Public Sub New()
@@ -428,18 +428,18 @@ Public Class frmDC_Contents
             ' A shapefile is accepted only with a .dbf and a .shx of the same base name in the
             ' same folder. For example, C:\gis\roads.shp needs roads.dbf and roads.shx beside it.
             ' Any other file is skipped without a message.
-            If System.IO.File.Exists(sClsNameOnly & "\" & sClsName & ".dbf") = False Then
+            If System.IO.File.Exists(sClsNameOnly & "/" & sClsName & ".dbf") = False Then
                 Flag = False
             End If
-            If System.IO.File.Exists(sClsNameOnly & "\" & sClsName & ".shx") = False Then
+            If System.IO.File.Exists(sClsNameOnly & "/" & sClsName & ".shx") = False Then
                 Flag = False
             End If
 
             If Flag = True Then
                 ' All three parts are copied with overwrite and no prompt, unlike copy_File.
                 System.IO.File.Copy(sTemp_Value, trgFldrPath & sClsName & ".shp", True)
-                System.IO.File.Copy(sClsNameOnly & "\" & sClsName & ".dbf", trgFldrPath & "\" & sClsName & ".dbf", True)
-                System.IO.File.Copy(sClsNameOnly & "\" & sClsName & ".shx", trgFldrPath & "\" & sClsName & ".shx", True)
+                System.IO.File.Copy(sClsNameOnly & "/" & sClsName & ".dbf", trgFldrPath & "/" & sClsName & ".dbf", True)
+                System.IO.File.Copy(sClsNameOnly & "/" & sClsName & ".shx", trgFldrPath & "/" & sClsName & ".shx", True)
                 lstVew_Map.Items.Add(sClsName & ".shp")
             End If
             'Step Progress bar
@@ -866,7 +866,7 @@ Public Class frmDC_Contents
         Dim sDefLangName As String = String.Empty
         ' This is the same file as msFldrPath & "Pref.xml". On failure the error is shown and an
         ' empty name is returned.
-        Dim sPrefFile As String = gsFldrTemp & "\" & "customization" & "\" & "Pref.xml"
+        Dim sPrefFile As String = gsFldrTemp & "/" & "customization" & "/" & "Pref.xml"
         Try
             iniFileReader = New DI5_INIFile.DI5_IniFileReader(sPrefFile)
             With iniFileReader

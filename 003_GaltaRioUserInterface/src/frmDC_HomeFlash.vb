@@ -28,13 +28,13 @@ Partial Public Class frmDC_HomeFlash
     ''' All paths hang off AppGeneral.gsFldrTemp and are fixed when the form is built. A later
     ''' change to gsFldrTemp does not reach them.
     ''' </summary>
-    Private msFldrPath As String = AppGeneral.gsFldrTemp & "\customization\"
-    Private msFlashFldr As String = msFldrPath & "bin\graphics\Adaptation\ClassicView\Flash\"
-    Private msFlashImageFldr As String = msFlashFldr & "Images\"
+    Private msFldrPath As String = AppGeneral.gsFldrTemp & "/customization/"
+    Private msFlashFldr As String = msFldrPath & "Bin/graphics/Adaptation/ClassicView/Flash/"
+    Private msFlashImageFldr As String = msFlashFldr & "Images/"
     Private msFlashFile As String = msFlashFldr & "home.swf"
     Private msFlashTxtFile As String = msFlashFldr & "var.txt"
     Private msFlashBGIMG As String = msFlashImageFldr & "bg.jpg"
-    Private msFlashPreludeIMG As String = msFldrPath & "Bin\graphics\Adaptation\ClassicView\prelude.jpg"
+    Private msFlashPreludeIMG As String = msFldrPath & "Bin/graphics/Adaptation/ClassicView/prelude.jpg"
 
     ''' <summary>
     ''' The letter a to e is the position within a group and the digit 1 to 7 is the group number,

@@ -7,13 +7,13 @@ Public Class frmDC_HomeFlash_New
     ''' All paths are fixed when the form is created, from the temp folder at that moment. A later
     ''' change to gsFldrTemp does not reach this form.
     ''' </summary>
-    Dim msFldrPath As String = AppGeneral.gsFldrTemp & "\customization\"
-    Dim msFlashFldr As String = msFldrPath & "bin\graphics\Adaptation\Flash\"
-    Dim msFlashImageFldr As String = msFlashFldr & "Images\"
+    Dim msFldrPath As String = AppGeneral.gsFldrTemp & "/customization/"
+    Dim msFlashFldr As String = msFldrPath & "Bin/graphics/Adaptation/Flash/"
+    Dim msFlashImageFldr As String = msFlashFldr & "Images/"
 
     Dim msFlashFile As String = msFlashFldr & "home.swf"
     Dim msFlashTxtFile As String = msFlashFldr & "var.txt"
-    Dim msXMLFlashFile As String = msFlashFldr & "\slideshow.xml"
+    Dim msXMLFlashFile As String = msFlashFldr & "/slideshow.xml"
 
     Dim msFlashBGIMG As String = msFlashImageFldr & "bg.jpg"
 
@@ -660,7 +660,7 @@ Public Class frmDC_HomeFlash_New
 
                     ' Only existing files are listed, slot 1 to 7, so empty slots leave no entry
                     ' and the later slots close the gap.
-                    If File.Exists(msFlashImageFldr & "\" & ArrAlph(i) & iCnt & ".jpg") Then
+                    If File.Exists(msFlashImageFldr & "/" & ArrAlph(i) & iCnt & ".jpg") Then
                         ' Every picture gets the same fixed caption text.
                         oWriter.WriteLine("<image>" & "<file>" & ArrAlph(i) & iCnt & ".jpg" & "</file>" & "<caption><![CDATA[Original Damaged Photo - Scanned]]></caption>" & "</image>")
                     End If

@@ -6,11 +6,11 @@ Imports System.Xml
 Partial Public Class frmDC_HomePage
     Inherits RTLForm
 
-  Private msFldrPath As String = gsFldrTemp & "\customization\"
+  Private msFldrPath As String = gsFldrTemp & "/customization/"
 
-  Private Const msProdImg As String = "Bin\graphics\Adaptation\ClassicView\bannerleft.gif"
-  Private Const msImgBttm As String = "Bin\graphics\Adaptation\ClassicView\BannerBottom.gif"
-  Private Const msStartUpImg As String = "Bin\graphics\Adaptation\ClassicView\BannerBottom_Link.gif"
+  Private Const msProdImg As String = "Bin/graphics/Adaptation/ClassicView/bannerleft.gif"
+  Private Const msImgBttm As String = "Bin/graphics/Adaptation/ClassicView/BannerBottom.gif"
+  Private Const msStartUpImg As String = "Bin/graphics/Adaptation/ClassicView/BannerBottom_Link.gif"
 
   Private mbShowHomeBGImage As Boolean
 
@@ -169,7 +169,7 @@ Partial Public Class frmDC_HomePage
   End Sub
   Private Function copyFile(ByVal sFileNameWPath As String, ByVal targetfile As String) As Boolean
     Try
-      Dim strTargetfile As String = msFldrPath & "\" & targetfile
+      Dim strTargetfile As String = msFldrPath & "/" & targetfile
       File.Copy(sFileNameWPath, strTargetfile, True)
     Catch ex As Exception
       AppGeneral.ShowErrorMessage(ex)
@@ -188,7 +188,7 @@ Partial Public Class frmDC_HomePage
     End Try
   End Sub
   Private Sub getValueFrmDI5UI()
-    Dim filename As String = gsFldrTemp & "\customization\DI5UI.xml"
+    Dim filename As String = gsFldrTemp & "/customization/DI5UI.xml"
     Dim ini As DI5_INIFile.DI5_IniFileReader
     Try
       ini = New DI5_INIFile.DI5_IniFileReader(filename)

@@ -11,16 +11,16 @@ Partial Public Class frmDC_HomePage2
     ''' paths, e.g. gsFldrTemp &amp;
     ''' "\customization\Bin\graphics\Adaptation\ClassicView\SPLASH_area.gif".
     ''' </summary>
-    Private msFldrPath As String = gsFldrTemp & "\customization\"
+    Private msFldrPath As String = gsFldrTemp & "/customization/"
 
     ''' <summary>
     ''' Each constant serves twice: its file name is the name suggested when picking an image, and
     ''' the full relative path is where the copy is kept under msFldrPath.
     ''' </summary>
-    Private Const msAreaImg As String = "Bin\graphics\Adaptation\ClassicView\SPLASH_area.gif"
-    Private Const msDataImg As String = "Bin\graphics\Adaptation\ClassicView\SPLASH_Data.gif"
-    Private Const msIndicatorImg As String = "Bin\graphics\Adaptation\ClassicView\SPLASH_Indicator.gif"
-    Private Const msTimeImg As String = "Bin\graphics\Adaptation\ClassicView\SPLASH_Years.gif"
+    Private Const msAreaImg As String = "Bin/graphics/Adaptation/ClassicView/SPLASH_area.gif"
+    Private Const msDataImg As String = "Bin/graphics/Adaptation/ClassicView/SPLASH_Data.gif"
+    Private Const msIndicatorImg As String = "Bin/graphics/Adaptation/ClassicView/SPLASH_Indicator.gif"
+    Private Const msTimeImg As String = "Bin/graphics/Adaptation/ClassicView/SPLASH_Years.gif"
 
     Public Sub New()
         MyBase.New()
@@ -335,7 +335,7 @@ Partial Public Class frmDC_HomePage2
         Dim di5ini As DI5_INIFile.DI5_IniFileReader
         ' This is the same customization folder as msFldrPath. The settings file is read as
         ' sections and keys, and all keys come from the "Graphics" section.
-        Dim msINIFilePATH As String = gsFldrTemp & "\customization\DI5UI.xml"
+        Dim msINIFilePATH As String = gsFldrTemp & "/customization/DI5UI.xml"
         Try
             di5ini = New DI5_INIFile.DI5_IniFileReader(msINIFilePATH)
 

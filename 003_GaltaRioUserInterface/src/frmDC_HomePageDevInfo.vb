@@ -13,12 +13,12 @@ Public Class frmDC_HomePageDevInfo
     ''' These paths are built once, when the form is created, so a later change to gsFldrTemp does
     ''' not move them. The picked files are always copied to these fixed names.
     ''' </summary>
-    Private msFldrPath As String = gsFldrTemp & "\customization\"
-    Private msTopImg As String = msFldrPath & "Bin\graphics\Adaptation\homepage\top_.png"
-    Private msBttmImg As String = msFldrPath & "Bin\graphics\Adaptation\homepage\bottom_.png"
-    Private msLeftImg As String = msFldrPath & "Bin\graphics\Adaptation\homepage\left.png"
-    Private msRighImg As String = msFldrPath & "Bin\graphics\Adaptation\homepage\right.png"
-    Private msProdImg As String = msFldrPath & "Bin\graphics\Adaptation\logos\bannerleft.gif"
+    Private msFldrPath As String = gsFldrTemp & "/customization/"
+    Private msTopImg As String = msFldrPath & "Bin/graphics/Adaptation/homepage/top_.png"
+    Private msBttmImg As String = msFldrPath & "Bin/graphics/Adaptation/homepage/bottom_.png"
+    Private msLeftImg As String = msFldrPath & "Bin/graphics/Adaptation/homepage/left.png"
+    Private msRighImg As String = msFldrPath & "Bin/graphics/Adaptation/homepage/right.png"
+    Private msProdImg As String = msFldrPath & "Bin/graphics/Adaptation/logos/bannerleft.gif"
 
     Public Sub New()
         InitializeComponent()

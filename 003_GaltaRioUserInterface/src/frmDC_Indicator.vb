@@ -186,7 +186,7 @@ Public Class frmDC_Indicator
         Dim objPrefReader As DI5_INIFile.DI5_IniFileReader
         Dim sPrefFile As String
         Dim oTemp As Object
-        sPrefFile = gsFldrTemp & "\customization\pref.xml"
+        sPrefFile = gsFldrTemp & "/customization/Pref.xml"
         Try
             objPrefReader = New DI5_INIFile.DI5_IniFileReader(sPrefFile)
             With objPrefReader
@@ -210,7 +210,7 @@ Public Class frmDC_Indicator
         Dim objPrefReader As DI5_INIFile.DI5_IniFileReader
         Dim sPrefFile As String
         Dim obj As Object
-        sPrefFile = gsFldrTemp & "\customization\pref.xml"
+        sPrefFile = gsFldrTemp & "/customization/Pref.xml"
         Try
             objPrefReader = New DI5_INIFile.DI5_IniFileReader(sPrefFile)
             With objPrefReader

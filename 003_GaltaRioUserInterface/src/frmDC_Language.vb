@@ -7,8 +7,8 @@ Public Class frmDC_Language
     ''' Field initializers run in declaration order, so this must stay above msLngFldrPath, which is
     ''' built from it.
     ''' </summary>
-    Private msFldrPath As String = gsFldrTemp & "\customization\"
-    Private msLngFldrPath As String = msFldrPath & "language\"
+    Private msFldrPath As String = gsFldrTemp & "/customization/"
+    Private msLngFldrPath As String = msFldrPath & "language/"
     ''' <summary>
     ''' Index of the row showing "yes" in the Default column, or -1 when no row is marked.
     ''' </summary>
@@ -266,7 +266,7 @@ Public Class frmDC_Language
 
     Private Sub showDefaultLanguage()
         If (lstVew_LngName.Items.Count > 0) Then
-            Dim fileLocation As String = gsFldrTemp & "\customization\Pref.xml" 'default location
+            Dim fileLocation As String = gsFldrTemp & "/customization/Pref.xml" 'default location
             Dim te As DI5_INIFile.DI5_IniFileReader
             Dim defaultLang As String
             Dim i As Integer
@@ -413,7 +413,7 @@ Public Class frmDC_Language
     ''' present in the lists blank their text box.
     ''' </summary>
     Private Sub getValueFrmPREF()
-        Dim fileLocation As String = gsFldrTemp & "\customization\Pref.xml" 'default location
+        Dim fileLocation As String = gsFldrTemp & "/customization/Pref.xml" 'default location
         Dim te As DI5_INIFile.DI5_IniFileReader
         Try
             te = New DI5_INIFile.DI5_IniFileReader(fileLocation)

@@ -155,7 +155,7 @@ Partial Public Class frmDC_Misc
         Dim objDIIniFileReader As DI5_INIFile.DI5_IniFileReader
 
         ' Get the file name with path
-        sPrefFile = gsFldrTemp & "\customization\" & "Pref.xml"
+        sPrefFile = gsFldrTemp & "/customization/" & "Pref.xml"
 
         Try
             ' Initialize File object with file that we want to read

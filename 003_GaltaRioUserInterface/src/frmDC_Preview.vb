@@ -33,10 +33,10 @@ Public Class frmDC_Preview
     ''' msAdaptationFldr must stay below them. With gsFldrTemp "T", msLngFldrPath is
     ''' "T\customization\language\".
     ''' </summary>
-    Private msFldrPath As String = AppGeneral.gsFldrTemp & "\customization\"
-    Private msLngFldrPath As String = msFldrPath & "language\"
-    Private msAdaptationFldr As String = msFldrPath & "Bin\graphics\Adaptation\"
-    Private msRequiredFldrsPath As String = AppGeneral.gsAppPath & "\bin\Adaptation_Setup\" 'to replace old bg.gif and welcome image
+    Private msFldrPath As String = AppGeneral.gsFldrTemp & "/customization/"
+    Private msLngFldrPath As String = msFldrPath & "language/"
+    Private msAdaptationFldr As String = msFldrPath & "Bin/graphics/Adaptation/"
+    Private msRequiredFldrsPath As String = AppGeneral.gsAppPath & "/bin/Adaptation_Setup/" 'to replace old bg.gif and welcome image
     Private mbShowHomePgBGImage As Boolean
     Private mHomePgBGColor As Color
     Private msCustomizedDefaultLngFile As String
@@ -46,25 +46,25 @@ Public Class frmDC_Preview
     Private moPrevSender As Object
     Private msHomeBGImg As String = msAdaptationFldr & "bg.jpg"
     'Added for classic view
-    Private msPreludeImg As String = msAdaptationFldr & "ClassicView\prelude.jpg"
-    Private msProdImg As String = msAdaptationFldr & "ClassicView\bannerleft.gif"
-    Private msImgBttm As String = msAdaptationFldr & "ClassicView\BannerBottom.gif"
-    Private msStartUpImg As String = msAdaptationFldr & "ClassicView\BannerBottom_Link.gif"
-    Private msAreaImg As String = msAdaptationFldr & "ClassicView\SPLASH_area.gif"
-    Private msDataImg As String = msAdaptationFldr & "ClassicView\SPLASH_Data.gif"
-    Private msIndicatorImg As String = msAdaptationFldr & "ClassicView\SPLASH_Indicator.gif"
-    Private msTimeImg As String = msAdaptationFldr & "ClassicView\SPLASH_Years.gif"
-    Private msFlashFile_CView As String = msAdaptationFldr & "ClassicView\Flash\home.swf"
+    Private msPreludeImg As String = msAdaptationFldr & "ClassicView/prelude.jpg"
+    Private msProdImg As String = msAdaptationFldr & "ClassicView/bannerleft.gif"
+    Private msImgBttm As String = msAdaptationFldr & "ClassicView/BannerBottom.gif"
+    Private msStartUpImg As String = msAdaptationFldr & "ClassicView/BannerBottom_Link.gif"
+    Private msAreaImg As String = msAdaptationFldr & "ClassicView/SPLASH_area.gif"
+    Private msDataImg As String = msAdaptationFldr & "ClassicView/SPLASH_Data.gif"
+    Private msIndicatorImg As String = msAdaptationFldr & "ClassicView/SPLASH_Indicator.gif"
+    Private msTimeImg As String = msAdaptationFldr & "ClassicView/SPLASH_Years.gif"
+    Private msFlashFile_CView As String = msAdaptationFldr & "ClassicView/Flash/home.swf"
 
-    Private msTopImg As String = msAdaptationFldr & "homepage\top_.png"
-    Private msBttmImg As String = msAdaptationFldr & "homepage\bottom_.png"
-    Private msLeftImg As String = msAdaptationFldr & "homepage\left.png"
-    Private msRighImg As String = msAdaptationFldr & "homepage\right.png"
-    Private msFlashFile_NewView As String = msAdaptationFldr & "Flash\home.swf"
+    Private msTopImg As String = msAdaptationFldr & "homepage/top_.png"
+    Private msBttmImg As String = msAdaptationFldr & "homepage/bottom_.png"
+    Private msLeftImg As String = msAdaptationFldr & "homepage/left.png"
+    Private msRighImg As String = msAdaptationFldr & "homepage/right.png"
+    Private msFlashFile_NewView As String = msAdaptationFldr & "Flash/home.swf"
     ''' <summary>
     ''' Same folder as msAdaptationFldr plus "logos\", but built directly from msFldrPath.
     ''' </summary>
-    Private msProdImg_NewView As String = msFldrPath & "Bin\graphics\Adaptation\logos\bannerleft.gif"
+    Private msProdImg_NewView As String = msFldrPath & "Bin/graphics/Adaptation/logos/bannerleft.gif"
 
 #End Region 'End Private Variables
 
@@ -359,7 +359,7 @@ Public Class frmDC_Preview
         Dim iSpace As Integer = 0
         Dim maxheight As Integer = 0
         Dim iMaxHeight As Integer
-        Dim sImagePath As String = Me.msFldrPath & "\bin\Graphics\Adaptation\Buttons\"
+        Dim sImagePath As String = Me.msFldrPath & "/Bin/graphics/Adaptation/Buttons/"
 
         Dim hpButtons As New GaltaRio.Lib.DI_LibBAL.HomePage.UI.Buttons.DIHomePageButtons
 
@@ -530,7 +530,7 @@ Public Class frmDC_Preview
         Dim objIniFile As DI5_INIFile.DI5_IniFileReader
         Dim sLngName As String = String.Empty
 
-        msIniFile = AppGeneral.gsFldrTemp & "\customization\Pref.xml"
+        msIniFile = AppGeneral.gsFldrTemp & "/customization/Pref.xml"
 
         Try
             objIniFile = New DI5_INIFile.DI5_IniFileReader(msIniFile)
@@ -652,7 +652,7 @@ Public Class frmDC_Preview
         'findDefaultLngFile : Find customized default language file in temp folder
 
         Dim objIniFile As DI5_INIFile.DI5_IniFileReader
-        Dim PrefFileName As String = AppGeneral.gsFldrTemp & "\customization\Pref.xml"
+        Dim PrefFileName As String = AppGeneral.gsFldrTemp & "/customization/Pref.xml"
         Dim LanguageFileName As String
 
         Try

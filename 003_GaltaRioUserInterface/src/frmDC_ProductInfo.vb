@@ -10,20 +10,20 @@ Partial Public Class frmDC_ProductInfo
     ''' Field initializers run when the form is constructed, so gsFldrTemp must already be set by
     ''' then.
     ''' </summary>
-    Private msFldrPath As String = gsFldrTemp & "\customization\"
-    Private Const msHomeBGImg As String = "Bin\graphics\Adaptation\bg.jpg"
-    Private Const msProductIcon As String = "Bin\graphics\Adaptation\DI.ico"
-    Private Const msProductBanner As String = "Bin\graphics\Adaptation\logos\Product_banner.png"
+    Private msFldrPath As String = gsFldrTemp & "/customization/"
+    Private Const msHomeBGImg As String = "Bin/graphics/Adaptation/bg.jpg"
+    Private Const msProductIcon As String = "Bin/graphics/Adaptation/DI.ico"
+    Private Const msProductBanner As String = "Bin/graphics/Adaptation/logos/Product_banner.png"
     ''' <summary>
     ''' The timestamp makes this name differ for each form instance, so load_defaultValue finds the
     ''' shortcut icon by scanning the Shortcut folder for any .ico rather than by this name.
     ''' </summary>
-    Private msProdShrtIcon As String = "Bin\graphics\Adaptation\Shortcut\Dev" & ExportData.GetDateTimeStamp & ".ICO"
-    Private msLngFldrPath As String = msFldrPath & "language\"
-    Private msTopImg1 As String = msFldrPath & "Bin\graphics\Adaptation\homepage\top.png"
-    Private msTopImg As String = msFldrPath & "Bin\graphics\Adaptation\homepage\top_.png"
-    Private msBttmImg1 As String = msFldrPath & "Bin\graphics\Adaptation\homepage\bottom.png"
-    Private msBttmImg As String = msFldrPath & "Bin\graphics\Adaptation\homepage\bottom_.png"
+    Private msProdShrtIcon As String = "Bin/graphics/Adaptation/Shortcut/Dev" & ExportData.GetDateTimeStamp & ".ICO"
+    Private msLngFldrPath As String = msFldrPath & "language/"
+    Private msTopImg1 As String = msFldrPath & "Bin/graphics/Adaptation/homepage/top.png"
+    Private msTopImg As String = msFldrPath & "Bin/graphics/Adaptation/homepage/top_.png"
+    Private msBttmImg1 As String = msFldrPath & "Bin/graphics/Adaptation/homepage/bottom.png"
+    Private msBttmImg As String = msFldrPath & "Bin/graphics/Adaptation/homepage/bottom_.png"
 
     Public Sub New()
         MyBase.New()
@@ -273,7 +273,7 @@ Partial Public Class frmDC_ProductInfo
 
                             ' The folder is emptied so the new icon is the only .ico left, because
                             ' load_defaultValue shows the first .ico it finds there.
-                            dirInfo = New DirectoryInfo(msFldrPath & "Bin\graphics\Adaptation\Shortcut\")
+                            dirInfo = New DirectoryInfo(msFldrPath & "Bin/graphics/Adaptation/Shortcut/")
                             If dirInfo.GetFiles.Length > 0 Then
                                 For Each fInfo In dirInfo.GetFiles
                                     IO.File.Delete(fInfo.FullName)
@@ -338,10 +338,10 @@ Partial Public Class frmDC_ProductInfo
             sSourcePath = gsFldrAdaptation
             gsDC_NewCustomization = "New Adaptation"
         Else
-            sSourcePath = gsFldrEditAdaptation & "\"
+            sSourcePath = gsFldrEditAdaptation & "/"
         End If
 
-        sDestinationPath = gsFldrTemp & "\customization"
+        sDestinationPath = gsFldrTemp & "/customization"
 
         'if folder exists. remove all the read-only files and subdirectories. Delete this folder at the end.
         If Directory.Exists(sDestinationPath) Then
@@ -360,8 +360,8 @@ Partial Public Class frmDC_ProductInfo
         ' Top-level files are copied here and are not counted on the progress bar;
         ' copyDirectoryAndFiles handles only subfolders.
         For Each info In infoSourceDir.GetFiles()
-            File.Copy(info.FullName, sDestinationPath & "\" & info.Name)
-            File.SetAttributes(sDestinationPath & "\" & info.Name, FileAttributes.Normal)
+            File.Copy(info.FullName, sDestinationPath & "/" & info.Name)
+            File.SetAttributes(sDestinationPath & "/" & info.Name, FileAttributes.Normal)
         Next
 
         Cursor = Cursors.WaitCursor
@@ -393,7 +393,7 @@ Partial Public Class frmDC_ProductInfo
         goStatusBar.progressBar.Value = goStatusBar.progressBar.Value + 1
 
         For Each subDir In subDirs
-            sDestinationPath = trgPath & "\" & subDir.Name
+            sDestinationPath = trgPath & "/" & subDir.Name
             'create directory in dest folder
             Directory.CreateDirectory(sDestinationPath)
             TargetDir = New DirectoryInfo(sDestinationPath)
@@ -401,7 +401,7 @@ Partial Public Class frmDC_ProductInfo
 
             'copy files in the subdir to folder
             For Each info In subDir.GetFiles
-                trgfullPath = sDestinationPath & "\" & info.Name
+                trgfullPath = sDestinationPath & "/" & info.Name
                 File.Copy(info.FullName, trgfullPath)
                 File.SetAttributes(trgfullPath, FileAttributes.Normal)
                 goStatusBar.progressBar.Value = goStatusBar.progressBar.Value + 1
@@ -470,7 +470,7 @@ Partial Public Class frmDC_ProductInfo
             loadImage(PictBx_HomeBGImg, msFldrPath & msHomeBGImg)
             loadImage(PictBx_ProdBannerImg, msFldrPath & msProductBanner)
 
-            dirInfo = New DirectoryInfo(msFldrPath & "Bin\graphics\Adaptation\Shortcut\")
+            dirInfo = New DirectoryInfo(msFldrPath & "Bin/graphics/Adaptation/Shortcut/")
             If dirInfo.GetFiles.Length > 0 Then
                 For Each fInfo In dirInfo.GetFiles
                     ' The first loadable .ico wins; on a load error the search stops and the box

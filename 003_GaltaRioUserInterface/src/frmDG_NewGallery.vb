@@ -18,7 +18,7 @@ Public Class frmDG_NewGallery
     ''' The trailing backslash means later concatenations produce doubled separators, which Windows
     ''' path handling accepts.
     ''' </summary>
-    Dim msTempGalleryFldr As String = gsFldrTemp & "\Gallery\"
+    Dim msTempGalleryFldr As String = gsFldrTemp & "/Gallery/"
 
 
     Dim xlApp As Object
@@ -150,13 +150,13 @@ Public Class frmDG_NewGallery
             Case "cmdsrc"
                 ' The trailing backslash is stored with the path. The text box shows the same
                 ' value.
-                msSrcFldr = srcFldr & "\"
+                msSrcFldr = srcFldr & "/"
                 txtSrc.Text = msSrcFldr
                 'Copy Excel file from SRC-> TEMP
                 copyDirectoryFldr(msSrcFldr, Me.msTempGalleryFldr, fileType.Excel, True)
 
             Case "cmdDestination"
-                msDestFldr = srcFldr & "\"
+                msDestFldr = srcFldr & "/"
                 txtDestination.Text = msDestFldr
         End Select
     End Sub
@@ -179,7 +179,7 @@ Public Class frmDG_NewGallery
         Dim outputFilePath As String
 
 
-        outputFilePath = msDestFldr & "\index.html"
+        outputFilePath = msDestFldr & "/index.html"
 
         Try
 
@@ -221,7 +221,7 @@ Public Class frmDG_NewGallery
 
             output.WriteLine("<table cellpadding=""1"" border=""0"" class=""bodytext"">")
 
-            writeMHT_TO_HTML(Me.msDestFldr & "\mht files\", output, True)
+            writeMHT_TO_HTML(Me.msDestFldr & "/mht files/", output, True)
 
             output.WriteLine("</table>")
             output.WriteLine("</body>")
@@ -259,7 +259,7 @@ Public Class frmDG_NewGallery
                 ' The link target is rebuilt with a ".MHT" extension from the file's full local
                 ' path. Links are absolute paths on this machine, not paths relative to
                 ' index.html.
-                sMHTPath = IO.Path.GetDirectoryName(oFileInfo.FullName) & "\" & IO.Path.GetFileNameWithoutExtension(oFileInfo.Name) & ".MHT"
+                sMHTPath = IO.Path.GetDirectoryName(oFileInfo.FullName) & "/" & IO.Path.GetFileNameWithoutExtension(oFileInfo.Name) & ".MHT"
                 oMHT = New IO.FileInfo(sMHTPath)
                 writetopLevelFles_HTML(output, oMHT)
             Next
@@ -311,7 +311,7 @@ Public Class frmDG_NewGallery
                 writeSubFilesHeader_Html(output)
 
                 For Each oFileInfo In oStartSubDir.GetFiles '
-                    sMHTPath = IO.Path.GetDirectoryName(oFileInfo.FullName) & "\" & IO.Path.GetFileNameWithoutExtension(oFileInfo.Name) & ".MHT"
+                    sMHTPath = IO.Path.GetDirectoryName(oFileInfo.FullName) & "/" & IO.Path.GetFileNameWithoutExtension(oFileInfo.Name) & ".MHT"
                     oMHT = New IO.FileInfo(sMHTPath)
                     writeSubfiles_Html(output, oMHT)
 
@@ -444,25 +444,25 @@ Public Class frmDG_NewGallery
             ' Windows paths are case-insensitive, so "mht files" and "MHT FILES" name the same
             ' folder. Attributes are reset to Normal first, because Directory.Delete fails on
             ' read-only files.
-            If IO.Directory.Exists(msDestFldr & "\mht files\") Then
+            If IO.Directory.Exists(msDestFldr & "/mht files/") Then
                 'Added to Fix bug ref 4422
-                SetDirectoryAndFilesAttribute(New IO.DirectoryInfo(msDestFldr & "\MHT FILES"), IO.FileAttributes.Normal)
-                IO.Directory.Delete(msDestFldr & "\MHT FILES\", True)
+                SetDirectoryAndFilesAttribute(New IO.DirectoryInfo(msDestFldr & "/mht files"), IO.FileAttributes.Normal)
+                IO.Directory.Delete(msDestFldr & "/mht files/", True)
             End If
             ' The filter compares lowercased extensions, so the ".MHT" files made by
             ' fileConversion match ".mht". The target folder is deleted and recreated before
             ' copying.
-            copyDirectoryFldr(Me.msTempGalleryFldr, msDestFldr & "\mht files\", fileType.MHT)
+            copyDirectoryFldr(Me.msTempGalleryFldr, msDestFldr & "/mht files/", fileType.MHT)
 
             'Added to Fix bug ref 5584 - Need to set the file attribute to normal
-            Dim orgFileInfo As New IO.DirectoryInfo(msDestFldr & "\mht files\")
+            Dim orgFileInfo As New IO.DirectoryInfo(msDestFldr & "/mht files/")
             orgFileInfo.Attributes = IO.FileAttributes.Normal
 
             ' The index must be written after the MHT copy, because writeMHT_TO_HTML lists the
             ' files found in the destination "mht files" folder.
             makeHTMlFile()
             'Copy From template -> gallery -
-            copyDirectoryFldr(gsFldrTemplates & "\gallery\", msDestFldr & "\", CType(3, fileType), False)
+            copyDirectoryFldr(gsFldrTemplates & "/gallery/", msDestFldr & "/", CType(3, fileType), False)
 
             ' The logo is copied after the template copy, which creates destination\images when
             ' the template has that subfolder. If it does not, File.Copy throws and the error is
@@ -470,7 +470,7 @@ Public Class frmDG_NewGallery
             If IO.File.Exists(msLogoFilePath) Then
                 Try
                     Dim sImagePath As String
-                    sImagePath = msDestFldr & "\images\" & IO.Path.GetFileName(Me.msLogoFilePath)
+                    sImagePath = msDestFldr & "/images/" & IO.Path.GetFileName(Me.msLogoFilePath)
                     If IO.File.Exists(sImagePath) Then IO.File.Delete(sImagePath)
                     IO.File.Copy(msLogoFilePath, sImagePath, True)
 
@@ -486,7 +486,7 @@ Public Class frmDG_NewGallery
         End Try
 
         Dim HTMLFile As String
-        HTMLFile = msDestFldr & "\index.html"
+        HTMLFile = msDestFldr & "/index.html"
         'Show to the user.
         If IO.File.Exists(HTMLFile) Then
             Try
@@ -531,7 +531,7 @@ Public Class frmDG_NewGallery
             ' Root-level files are converted only when the extension is exactly ".xls",
             ' case-sensitive. Subfolder files go through ConvertAllFilesToMHT without this check.
             If oFileInfo.Extension = ".xls" Then
-                fileConversion(sSrcDirPath & "\" & oFileInfo.Name)
+                fileConversion(sSrcDirPath & "/" & oFileInfo.Name)
             End If
         Next
         iTotCount = countSubDirAndFiles(oSrcDir)
@@ -579,7 +579,7 @@ Public Class frmDG_NewGallery
                     'Convert sub files for each subfolder
                     If bCopyToTrg Then
                         'Write Name to Html file for MHT files
-                        sMHTPath = IO.Path.GetDirectoryName(oFileInfo.FullName) & "\" & IO.Path.GetFileNameWithoutExtension(oFileInfo.Name) & ".MHT"
+                        sMHTPath = IO.Path.GetDirectoryName(oFileInfo.FullName) & "/" & IO.Path.GetFileNameWithoutExtension(oFileInfo.Name) & ".MHT"
                         oMHT = New IO.FileInfo(sMHTPath)
                         writeSubfiles_Html(output, oMHT)
                     Else
@@ -610,7 +610,7 @@ Public Class frmDG_NewGallery
         Dim mhFile As Object
         ' The web archive is written next to its spreadsheet in the temp folder, with the same
         ' base name and a ".MHT" extension.
-        mhFile = IO.Path.GetDirectoryName(sfilename) & "\" & IO.Path.GetFileNameWithoutExtension(sfilename) & ".MHT"
+        mhFile = IO.Path.GetDirectoryName(sfilename) & "/" & IO.Path.GetFileNameWithoutExtension(sfilename) & ".MHT"
         Try
             objExcel = xlApp.Workbooks.Open(sfilename)
             objExcel.SaveAs(mhFile, Excel.XlFileFormat.xlWebArchive) ' 45 -> mhTml
@@ -670,15 +670,15 @@ Public Class frmDG_NewGallery
         For Each oFileInfo In oSrcDir.GetFiles '
             If oFileInfo.Extension.ToLower = FileExtension And bFilterWExtention Then
                 ' With extension 
-                IO.File.Copy(oFileInfo.FullName, sTrgDirPath & "\" & oFileInfo.Name, True)
+                IO.File.Copy(oFileInfo.FullName, sTrgDirPath & "/" & oFileInfo.Name, True)
                 'Added to Fix bug ref 5584 - Need to set the file attribute to normal
-                IO.File.SetAttributes(sTrgDirPath & "\" & oFileInfo.Name, IO.FileAttributes.Normal)
+                IO.File.SetAttributes(sTrgDirPath & "/" & oFileInfo.Name, IO.FileAttributes.Normal)
 
             ElseIf bFilterWExtention = False Then
                 'Without extension
-                IO.File.Copy(oFileInfo.FullName, sTrgDirPath & "\" & oFileInfo.Name, True)
+                IO.File.Copy(oFileInfo.FullName, sTrgDirPath & "/" & oFileInfo.Name, True)
                 'Added to Fix bug ref 5584 - Need to set the file attribute to normal
-                IO.File.SetAttributes(sTrgDirPath & "\" & oFileInfo.Name, IO.FileAttributes.Normal)
+                IO.File.SetAttributes(sTrgDirPath & "/" & oFileInfo.Name, IO.FileAttributes.Normal)
             End If
         Next
 
@@ -709,7 +709,7 @@ Public Class frmDG_NewGallery
         goStatusBar.progressBar.Value += 1
 
         For Each oSubDir In subSrcDirectories
-            sTrgSubDirPath = trgPath & "\" & oSubDir.Name
+            sTrgSubDirPath = trgPath & "/" & oSubDir.Name
             ' CreateDirectory does nothing when the folder already exists, so copying into a
             ' populated destination merges rather than fails.
             IO.Directory.CreateDirectory(sTrgSubDirPath)
@@ -723,13 +723,13 @@ Public Class frmDG_NewGallery
                 'Modified on 1 Nov 07 to fix issue #4422 - Folder deleted after Gallery generated
                 'Changes done to set file attribute to normal
                 If oFileInfofile.Extension.ToLower = FileExtension And bFilterWExtention Then
-                    sFilePath = sTrgSubDirPath & "\" & oFileInfofile.Name
+                    sFilePath = sTrgSubDirPath & "/" & oFileInfofile.Name
                     IO.File.Copy(oFileInfofile.FullName, sFilePath, True)
                     'Added to Fix bug ref 5584 - Need to set the file attribute to normal
                     IO.File.SetAttributes(sFilePath, IO.FileAttributes.Normal)
 
                 ElseIf bFilterWExtention = False Then
-                    sFilePath = sTrgSubDirPath & "\" & oFileInfofile.Name
+                    sFilePath = sTrgSubDirPath & "/" & oFileInfofile.Name
                     IO.File.Copy(oFileInfofile.FullName, sFilePath, True)
                     'Added to Fix bug ref 5584 - Need to set the file attribute to normal
                     IO.File.SetAttributes(sFilePath, IO.FileAttributes.Normal)

@@ -368,7 +368,7 @@ Partial Public Class frmMain
                 Me.Refresh()
                 ' For a chosen folder ...\Sample this gives ...\Sample\Info\, and
                 ' gsDC_NewCustomization becomes "Sample".
-                gsFldrEditAdaptation = FldrBrwDlg.SelectedPath & "\Info\"
+                gsFldrEditAdaptation = FldrBrwDlg.SelectedPath & "/Info/"
                 ' Both files must exist, or the module is not started. Cancelling the folder
                 ' dialog does nothing and shows no message.
                 If File.Exists(gsFldrEditAdaptation & "DI5UI.xml") = True And File.Exists(gsFldrEditAdaptation & "Pref.xml") = True Then

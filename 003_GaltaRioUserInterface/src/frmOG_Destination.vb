@@ -154,7 +154,7 @@ Public Class frmOG_Destination
         If objFolderBrowser.ShowDialog = Windows.Forms.DialogResult.OK AndAlso objFolderBrowser.SelectedPath.Length > 0 Then
             ' The gallery always goes into a DI5_Gallery subfolder of the chosen path: picking
             ' C:\Data stores C:\Data\DI5_Gallery.
-            goOnlineGallery.DestinationFolder = objFolderBrowser.SelectedPath & "\DI5_Gallery"
+            goOnlineGallery.DestinationFolder = objFolderBrowser.SelectedPath & "/DI5_Gallery"
             ' Runs after DestinationFolder is set, so the folder it prepares is the new subfolder.
             goOnlineGallery.InitializeFolder()
 

@@ -98,7 +98,7 @@ Partial Public Class frmOG_Select
         Dim sFileNames() As String = Split(Me.DI5_SelectionList.diprop_GetSelectedItems, "{[~]}")
         Dim icnt As Integer
         For icnt = 0 To sFileNames.Length - 1
-            sFileNames(icnt) = cmbFilePath.Text & "\" & sFileNames(icnt)
+            sFileNames(icnt) = cmbFilePath.Text & "/" & sFileNames(icnt)
         Next icnt
         goOnlineGallery.FileNames = sFileNames
     End Sub
