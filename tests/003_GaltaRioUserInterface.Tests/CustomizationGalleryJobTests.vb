@@ -1,0 +1,151 @@
+Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
+
+''' <summary>One test per job of the Customization (DC_) and Gallery (DG_, OG_) modules, opened from the main window's task box links.</summary>
+<Collection("DataAdmin")>
+Public Class CustomizationGalleryJobTests
+    Private ReadOnly mo As DataAdmin2
+
+    Public Sub New(ByVal oApp As DataAdmin2)
+        mo = oApp
+    End Sub
+
+    Private ReadOnly Property Work() As String
+        Get
+            Return CStr(DataAdmin2.G("gsFldrTemp")) & "/customization/"
+        End Get
+    End Property
+
+    Private Function Child(ByVal sName As String) As Form
+        Return Array.Find(mo.Main.MdiChildren, Function(oForm) oForm.Name = sName)
+    End Function
+
+    ''' <summary>Copies a folder of the shipped data (003_GaltaRioUserInterface/data) into the program's folder.</summary>
+    Private Shared Sub CopyData(ByVal sName As String, ByVal sDest As String)
+        Dim oDir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not Directory.Exists(Path.Combine(oDir.FullName, "003_GaltaRioUserInterface"))
+            oDir = oDir.Parent
+        End While
+        Dim sSrc As String = Path.Combine(oDir.FullName, "003_GaltaRioUserInterface", "data", sName)
+        For Each sFile As String In Directory.GetFiles(sSrc, "*", SearchOption.AllDirectories)
+            Directory.CreateDirectory(Path.GetDirectoryName(sDest & sFile.Substring(sSrc.Length + 1)))
+            File.Copy(sFile, sDest & sFile.Substring(sSrc.Length + 1), True)
+        Next
+    End Sub
+
+    ''' <summary>Customization -> New on the main window, from the shipped default customization.</summary>
+    Private Sub NewCustomization()
+        CopyData("Adaptations", CStr(DataAdmin2.G("gsFldrAdaptation")))
+        For Each oPage As TabPage In CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages
+            If CStr(oPage.Tag) = "DC" Then
+                DataAdmin2.SetG("gbDC_AppSaved", True)
+                DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oPage)
+            End If
+        Next
+        DataAdmin2.Invoke(mo.Main, "lnkDC_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDC_New"), Nothing)
+        Application.DoEvents()
+    End Sub
+
+    Private Function ShowStep(ByVal sForm As String) As Form
+        DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "DC", sForm)
+        Application.DoEvents()
+        Return Child(sForm)
+    End Function
+
+    ''' <summary>Answers the next message box with the named button.</summary>
+    Private Shared Sub Answer(ByVal sButton As String)
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then
+                                            oTimer.Stop()
+                                            CType(oForm.Controls.Find(sButton, True)(0), Button).PerformClick()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+    End Sub
+
+    <Fact>
+    Public Sub J003_C1_NewCustomizationWritesTheProductNameToDI5UI()
+        NewCustomization()
+        Dim oForm As Form = Child("frmDC_ProductInfo")
+        Assert.NotNull(oForm)
+        Assert.True(File.Exists(Work & "language/DI_English [en].xml"))
+        CType(DataAdmin2.Member(oForm, "txtProductName"), TextBox).Text = "Atlas"
+        Assert.Equal("Atlas", DataAdmin2.Run("AppGeneral", "getValueFrmDI5UI", "application", "app_name"))
+        Assert.Equal("Atlas 5.0", File.ReadAllText(Work & "product.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub J003_C2_HomePageLinkSettingGoesToDI5UI()
+        NewCustomization()
+        Dim oForm As Form = ShowStep("frmDC_HomePage")
+        Dim oCheck As CheckBox = CType(DataAdmin2.Member(oForm, "chkBx_ImgLink"), CheckBox)
+        oCheck.Checked = Not oCheck.Checked
+        Assert.Equal(oCheck.Checked.ToString.ToLower, DataAdmin2.Run("AppGeneral", "getValueFrmDI5UI", "general", "show_link_home_page"))
+        Assert.NotNull(ShowStep("frmDC_Language"))
+    End Sub
+
+    <Fact>
+    Public Sub J003_C3_IndicatorStepSavesItsTreesToPref()
+        NewCustomization()
+        Dim oForm As Form = ShowStep("frmDC_Indicator")
+        CType(DataAdmin2.Member(oForm, "chkShowIUS"), CheckBox).Checked = True
+        DataAdmin2.Invoke(oForm, "setValueInPref")
+        Assert.Equal("True", New DI5_INIFile.DI5_IniFileReader(Work & "Pref.xml").GetIniValue("indicator", "showIUS"))
+    End Sub
+
+    <Fact>
+    Public Sub J003_C4_PreviewShowsTheProductName()
+        NewCustomization()
+        CType(DataAdmin2.Member(Child("frmDC_ProductInfo"), "txtProductName"), TextBox).Text = "Atlas"
+        Dim oForm As Form = ShowStep("frmDC_Preview")
+        Assert.NotNull(oForm)
+        Assert.Same(oForm, mo.Main.ActiveMdiChild)
+    End Sub
+
+    <Fact>
+    Public Sub J003_C5_SaveAsWritesTheCustomizationFolder()
+        NewCustomization()
+        CType(DataAdmin2.Member(Child("frmDC_ProductInfo"), "txtProductName"), TextBox).Text = "Saved"
+        Assert.True(CBool(DataAdmin2.Run("AppGeneral", "DC_SaveValues")))
+        Dim sInfo As String = CStr(DataAdmin2.G("gsFldrAdaptation")) & "New Adaptation/Info/"
+        Assert.Equal("Saved", New DI5_INIFile.DI5_IniFileReader(sInfo & "DI5UI.xml").GetIniValue("application", "app_name"))
+        Assert.True(File.Exists(sInfo & "Pref.xml"))
+    End Sub
+
+    <Fact>
+    Public Sub J003_G1_StandardGalleryWritesIndexAndMhtFiles()
+        DataAdmin2.Invoke(mo.Main, "lnkDG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDG_New"), Nothing)
+        Application.DoEvents()
+        Dim oForm As Form = Child("frmDG_NewGallery")
+        Assert.NotNull(oForm)
+        CopyData("Templates/gallery", CStr(DataAdmin2.G("gsFldrTemplates")) & "gallery/")
+        Dim sSrc As String = mo.AppDir & "/galsrc/"
+        Dim sDest As String = mo.AppDir & "/galdest/"
+        Directory.CreateDirectory(sSrc)
+        Directory.CreateDirectory(sDest)
+        Dim oBook As Microsoft.Office.Interop.Excel.Workbook = New Microsoft.Office.Interop.Excel.Application().Workbooks.Add()
+        oBook.SaveAs(sSrc & "Table.xls")
+        Dim sTemp As String = CStr(DataAdmin2.Member(oForm, "msTempGalleryFldr"))
+        Directory.CreateDirectory(sTemp)
+        File.Copy(sSrc & "Table.xls", sTemp & "Table.xls", True)
+        CType(DataAdmin2.Member(oForm, "txtSrc"), TextBox).Text = sSrc
+        CType(DataAdmin2.Member(oForm, "txtDestination"), TextBox).Text = sDest
+        oForm.GetType().GetField("msDestFldr", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oForm, sDest)
+        ' The finished gallery is shown in the browser, which is not here: its error box is answered.
+        Answer("btnOK")
+        DataAdmin2.Invoke(oForm, "save_values")
+        Assert.True(File.Exists(sDest & "mht files/Table.MHT"))
+        Assert.Contains("Table", File.ReadAllText(sDest & "index.html"))
+    End Sub
+
+    <Fact>
+    Public Sub J003_G2_OnlineGalleryOpensItsSelectStep()
+        DataAdmin2.Invoke(mo.Main, "lnlOG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnlOG_New"), Nothing)
+        Application.DoEvents()
+        Assert.NotNull(Child("frmOG_Select"))
+        Assert.NotNull(DataAdmin2.G("goOnlineGallery"))
+    End Sub
+End Class
