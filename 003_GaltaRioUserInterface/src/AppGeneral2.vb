@@ -1409,7 +1409,7 @@ Module AppGeneral2
                 aSubFolderInfo = New DirectoryInfo(sSubFoldereName)
                 aSubFolderInfo.Attributes = attribute
                 For Each oFile As System.IO.FileInfo In aSrcSubDir.GetFiles
-                    sFilename = sSubFoldereName & "\" & oFile.Name
+                    sFilename = sSubFoldereName & "/" & oFile.Name
                     File.SetAttributes(sFilename, attribute)
                 Next
                 Dim oDirInfo As DirectoryInfo
