@@ -3,10 +3,23 @@ Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
 ''' <summary>One test per job of the Customization (DC_) and Gallery (DG_, OG_) modules, opened from the main window's task box links.</summary>
 <Collection("DataAdmin")>
 Public Class CustomizationGalleryJobTests
+    Implements IDisposable
     Private ReadOnly mo As DataAdmin2
 
     Public Sub New(ByVal oApp As DataAdmin2)
         mo = oApp
+    End Sub
+
+    ''' <summary>Closes the module tabs that a test opened, so the shared main window is left as it was.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DataAdmin2.SetG("gbDC_AppSaved", True)
+        For Each oPage As TabPage In CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages
+            If CStr(oPage.Tag) = "DC" OrElse CStr(oPage.Tag) = "DG" OrElse CStr(oPage.Tag) = "OG" Then DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oPage)
+        Next
+        DataAdmin2.SetG("gsDC_NewCustomization", "")
+        DataAdmin2.SetG("gsCurrentDC_Operation", "")
+        DataAdmin2.Run("AppGeneral2", "SetMainFormText")
+        Application.DoEvents()
     End Sub
 
     Private ReadOnly Property Work() As String
@@ -35,12 +48,6 @@ Public Class CustomizationGalleryJobTests
     ''' <summary>Customization -> New on the main window, from the shipped default customization.</summary>
     Private Sub NewCustomization()
         CopyData("Adaptations", CStr(DataAdmin2.G("gsFldrAdaptation")))
-        For Each oPage As TabPage In CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages
-            If CStr(oPage.Tag) = "DC" Then
-                DataAdmin2.SetG("gbDC_AppSaved", True)
-                DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oPage)
-            End If
-        Next
         DataAdmin2.Invoke(mo.Main, "lnkDC_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDC_New"), Nothing)
         Application.DoEvents()
     End Sub
@@ -97,12 +104,12 @@ Public Class CustomizationGalleryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_C4_PreviewShowsTheProductName()
+    Public Sub J003_C4_PreviewTakesTheHomePageColourOfTheCustomization()
         NewCustomization()
-        CType(DataAdmin2.Member(Child("frmDC_ProductInfo"), "txtProductName"), TextBox).Text = "Atlas"
+        DataAdmin2.Run("AppGeneral", "updateDI5UIFile", "general", "home_page_bg_color", "#FF0000")
         Dim oForm As Form = ShowStep("frmDC_Preview")
-        Assert.NotNull(oForm)
         Assert.Same(oForm, mo.Main.ActiveMdiChild)
+        Assert.Equal(Drawing.Color.FromArgb(255, 0, 0).ToArgb, CType(DataAdmin2.Member(oForm, "mHomePgBGColor"), Drawing.Color).ToArgb)
     End Sub
 
     <Fact>
