@@ -146,6 +146,7 @@ Module AppGeneral
         MRU_SPS = 6
         MRU_SPO = 7
         MRU_DX_LANGUAGE = 8
+        DADEDBPATH = 9
     End Enum
 
     Public Const INDICATOR_TYPE As String = "I"
@@ -233,7 +234,7 @@ Module AppGeneral
     Public goDlgsave As New SaveFileDialog
     Public goDlgfld As New FolderBrowserDialog
     Public gsAppPath As String = Application.StartupPath
-    Public gsTempFldrPath As String = gsAppPath & "\bin\temp\"
+    Public gsTempFldrPath As String = gsAppPath & "/bin/temp/"
     Public gsDBFilepath As String = ""
     Public gsTempDBFilepath As String = gsTempFldrPath & gsDBFilepath
     Public gsLastSelectedFile As String = ""
@@ -367,7 +368,7 @@ Module AppGeneral
                 gsDAAppPath = "C:\devinfo\DevInfo 5.0 Data Admin"
             End If
 
-            gsFldrLanguages = gsDAAppPath & "\Language\"
+            gsFldrLanguages = gsDAAppPath & "/Language/"
             ' If the folder is missing, gsDAAppPath is cleared instead of loading preferences from
             ' it.
             If Directory.Exists(gsDAAppPath) Then
@@ -383,8 +384,8 @@ Module AppGeneral
 
         ' The bin folder also holds DX_Pref.xml, and the temp folder holds the working copy of the
         ' database.
-        If Not Directory.Exists(gsAppPath & "\bin") Then
-            Directory.CreateDirectory(gsAppPath & "\bin")
+        If Not Directory.Exists(gsAppPath & "/bin") Then
+            Directory.CreateDirectory(gsAppPath & "/bin")
             Directory.CreateDirectory(gsTempFldrPath)
         End If
 
@@ -588,17 +589,17 @@ Module AppGeneral
 
             .diprop_Font = New Font(gsAppFontName, giAppFontSize, CType(giAppFontStyle, FontStyle))
             'set the captions of the selection list in the user's language
-            .dimet_SetCaptions(DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "AVAILABLE"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "SELECTED"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "FILES"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "AVAILABLE"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "SELECTED"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "FILES"))
 
-            .dimet_SetCaptions(DI5_SelListCaptionFor.RemoveAllButton, _
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, _
                                 GetLngStringValue(oXML, "REMOVEALL"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.RemoveHighlighted, _
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, _
                                 GetLngStringValue(oXML, "REMOVEHIGHLIGHTED"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.SelectAllButton, _
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, _
                                 GetLngStringValue(oXML, "SELECTALL"))
-            .dimet_SetCaptions(DI5_SelListCaptionFor.SelectHighlighted, _
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, _
                                 GetLngStringValue(oXML, "SELECTHIGHLIGHTED"))
             .SetListsLayout()
         End With
@@ -1116,7 +1117,7 @@ Module AppGeneral
 
     Friend Sub SavePrefrences(ByVal sPath As String)
 
-        Dim oXMLPrefFileReader As New DI5_INIFile.DI5_IniFileReader(sPath & "\" & DA_APP_PREF_FILE)
+        Dim oXMLPrefFileReader As New DI5_INIFile.DI5_IniFileReader(sPath & "/" & DA_APP_PREF_FILE)
         Dim sSection As String = "database"
 
         ' An offline database is always an Access file, whatever server type was chosen before.
@@ -1151,7 +1152,7 @@ Module AppGeneral
         oXMLPrefFileReader.SetIniValue(sSection, "username", gsUserName)
         oXMLPrefFileReader.SetIniValue(sSection, "pwd", gsPassword)
         oXMLPrefFileReader.SetIniValue(sSection, "dataprefix", goDE_Queries.TablePrefix)
-        oXMLPrefFileReader.OutputFilename = sPath & "\" & DA_APP_PREF_FILE
+        oXMLPrefFileReader.OutputFilename = sPath & "/" & DA_APP_PREF_FILE
         oXMLPrefFileReader.Save()
 
         oXMLPrefFileReader = Nothing
@@ -1360,9 +1361,8 @@ Module AppGeneral
     Public Sub TruncateTransactionLog()
 
         If geDBLocation = DBLocation.online Then
-            ' This is SQL Server syntax, and GetConnection must return an OleDbConnection. The
-            ' cast sits outside the Try, so a failed cast is not caught here.
-            Dim sQuery As String = " backup log [" & CType(goDE_DB.GetConnection, System.Data.OleDb.OleDbConnection).Database & "] with Truncate_Only"
+            ' This is SQL Server syntax; another server reports it as an error.
+            Dim sQuery As String = " backup log [" & CType(goDE_DB.GetConnection, System.Data.Common.DbConnection).Database & "] with Truncate_Only"
             Try
                 goDE_DB.ExecuteNonQuery(sQuery)
             Catch ex As Exception
@@ -1408,7 +1408,9 @@ Module AppGeneral
         ' bringing it to front switches the wizard page.
         For iCount = 0 To UBound(goFormsArray, 1)
             goFormsArray(iCount).MdiParent = goFrmMain
-            goFormsArray(iCount).Dock = DockStyle.Fill
+            ' Mono lays a docked MDI child out over and over without end, so there the steps keep
+            ' their own size (maximised or as designed) instead.
+            If Type.GetType("Mono.Runtime") Is Nothing Then goFormsArray(iCount).Dock = DockStyle.Fill
             goFormsArray(iCount).FormBorderStyle = FormBorderStyle.None
         Next
 
@@ -1475,12 +1477,12 @@ Module AppGeneral
 
         ' Without da.xml the Data Admin path is cleared, and later lookups under that folder are
         ' skipped.
-        If Not File.Exists(gsDAAppPath & "\" & DA_APP_SYS_FILE) Then
+        If Not File.Exists(gsDAAppPath & "/" & DA_APP_SYS_FILE) Then
             gsDAAppPath = ""
             Exit Sub
         End If
 
-        Dim oXMLSysFileReader As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "\" & DA_APP_SYS_FILE)
+        Dim oXMLSysFileReader As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_SYS_FILE)
 
         Try
             With oXMLSysFileReader
@@ -1571,6 +1573,8 @@ Module AppGeneral
                 sSection = "mru_spss_spo"
             Case MRU_KEY.MRU_DX_LANGUAGE
                 sSection = "mru_dx_language"
+            Case MRU_KEY.DADEDBPATH
+                sSection = "mru_dadedbpath"
         End Select
         Return sSection
     End Function
