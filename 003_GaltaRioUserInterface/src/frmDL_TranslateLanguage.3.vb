@@ -635,7 +635,7 @@ Partial Public Class frmDL_TranslateLanguage
                 lngNameSQL = moDA_SrcQueries.get_languageName(source_code)
                 ' This was previously executed against whichever database was in gDBW.
                 ' Now we need to execute it on gDL_newCopiedFile.
-                gDL_SrcDB = New DI5_DB.DataBase(gnCURNT_APP, gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
+                gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "<DB_PASSWORD>", "", "")
                 ' If the code has no row in the language table, Rows(0) throws. The error is
                 ' shown and mSrcLngName keeps its previous value.
                 mSrcLngName = CStr(gDL_SrcDB.ExecuteDataset(lngNameSQL).Tables(0).Rows(0).Item(0))

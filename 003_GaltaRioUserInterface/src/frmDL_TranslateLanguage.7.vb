@@ -460,8 +460,8 @@ Partial Public Class frmDL_TranslateLanguage
 
 		' Source translation can export with no tree selection. Database translation needs the
 		' selected node for the file and table name.
-		If Not IsNothing(oSelctedNode) Or gDL_TranslationType = TranslationType.SourceTranslation Then
-			If gDL_TranslationType = TranslationType.SourceTranslation Then
+		If Not IsNothing(oSelctedNode) Or gDL_TranslationType = TranslationType.InterfaceString Then
+			If gDL_TranslationType = TranslationType.InterfaceString Then
 				SaveFileDialog1.FileName = mSrcLngName & " " & gDL_trglng
 			Else
 				SaveFileDialog1.FileName = Path.GetFileNameWithoutExtension(gdL_selectedFile) & " " & mSrcLngName & " " & gDL_trglng
@@ -499,7 +499,7 @@ Partial Public Class frmDL_TranslateLanguage
 						Case ".html"
 							sTmpFileName = ExportData.ExportDataValues(moDL_UltraGrid, ExportData.DI5ExportType.HTML, "", False, Nothing, "", gDL_TranslationType, "")
 						Case ".xls"
-							If gDL_TranslationType = TranslationType.SourceTranslation Then
+							If gDL_TranslationType = TranslationType.InterfaceString Then
 								ExportData.ExportDataValues(moDL_UltraGrid, ExportData.DI5ExportType.XLS, "", True, Nothing, "", gDL_TranslationType, "")
 							Else
 								sTblName = oSelctedNode.Tag.ToString().ToUpper()
@@ -511,7 +511,7 @@ Partial Public Class frmDL_TranslateLanguage
 								ExportData.ExportDataValues(moDL_UltraGrid, ExportData.DI5ExportType.XLS, "", True, Nothing, "", gDL_TranslationType, sTblName)
 							End If
 						Case ".xml"
-							If gDL_TranslationType = TranslationType.SourceTranslation Then
+							If gDL_TranslationType = TranslationType.InterfaceString Then
 								sTmpFileName = Export_XMLFile()
 							Else
 								sTmpFileName = Export_XMLDatabaseFile()

@@ -2,7 +2,7 @@
 ''' Editor of an assistant text (the Assistant and Topic_Intro columns of the language tables):
 ''' prp_SetValue shows a text, prp_GetValue gives it back as edited, as rich text when it came
 ''' as rich text (or the editor started empty) and as plain text otherwise. The text is edited
-''' in a TX TextControl (txtCtrl), with a button bar, a ruler and a status bar that the host
+''' in a TX TextControl (txtCtrl), with an Edit menu, a button bar, a ruler and a status bar that the host
 ''' shows or hides; keys released in the text reach the host as this control's KeyUp.
 ''' </summary>
 Public Class DI5_Assistant
@@ -13,6 +13,7 @@ Public Class DI5_Assistant
     Private ReadOnly moRulerBar As New Panel
     Private ReadOnly moStatusBar As New StatusStrip
     Private ReadOnly moStatusText As New ToolStripStatusLabel
+    Private ReadOnly moMenuStrip As New MenuStrip
     Private mbRtf As Boolean
 
     Public Sub New()
@@ -27,9 +28,16 @@ Public Class DI5_Assistant
         moRulerBar.Height = 16
         AddHandler moRulerBar.Paint, AddressOf moRulerBar_Paint
         moStatusBar.Items.Add(moStatusText)
+        Dim oEditMenu As New ToolStripMenuItem("Edit")
+        oEditMenu.DropDownItems.Add("Cut", Nothing, Sub() txtCtrl.Cut())
+        oEditMenu.DropDownItems.Add("Copy", Nothing, Sub() txtCtrl.Copy())
+        oEditMenu.DropDownItems.Add("Paste", Nothing, Sub() txtCtrl.Paste())
+        oEditMenu.DropDownItems.Add("Select All", Nothing, Sub() txtCtrl.SelectAll())
+        moMenuStrip.Items.Add(oEditMenu)
         Controls.Add(txtCtrl)
         Controls.Add(moRulerBar)
         Controls.Add(moButtonBar)
+        Controls.Add(moMenuStrip)
         Controls.Add(moStatusBar)
     End Sub
 
@@ -67,6 +75,12 @@ Public Class DI5_Assistant
     Public WriteOnly Property prp_ShowStatusBar() As Boolean
         Set(ByVal value As Boolean)
             moStatusBar.Visible = value
+        End Set
+    End Property
+
+    Public WriteOnly Property prp_ShowMenuStrip() As Boolean
+        Set(ByVal value As Boolean)
+            moMenuStrip.Visible = value
         End Set
     End Property
 
