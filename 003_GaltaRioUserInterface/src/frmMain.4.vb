@@ -235,7 +235,7 @@ Partial Public Class frmMain
             Dim liRetVal As DI5_MessageBox.frmMessage.Msg_Buttons
             liRetVal = ShowMsg(MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
             If liRetVal = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
-                Dim mFrmDLTrns As Object = AppGeneral.NewAppForm("frmDL_TranslateLanguage")
+                Dim mFrmDLTrns As New frmDL_TranslateLanguage
                 ' The tab is removed only when saving reports success. On failure it stays open
                 ' with its data.
                 If mFrmDLTrns.DL_Save_Data() = True Then

@@ -498,8 +498,8 @@ Partial Public Class frmMain
           lsMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
 
           If lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
-            Dim dlTransAppForm As Object
-            dlTransAppForm = AppGeneral.NewAppForm("frmDL_TranslateLanguage")
+            Dim dlTransAppForm As frmDL_TranslateLanguage
+            dlTransAppForm = New frmDL_TranslateLanguage
             ' Yes saves through a new frmDL_TranslateLanguage instance. A False result keeps the
             ' tab open.
             If dlTransAppForm.DL_Save_Data() = False Then

@@ -541,7 +541,7 @@ Partial Public Class frmMain
                 Case "FRMDT_SG_LOCATION"
                     showSpellChecker(CObj(gfrmMain.ActiveMdiChild).UltraGridLoc)
                 Case "FRMDL_TRANSLATELANGUAGE"
-                    showSpellChecker(CObj(gfrmMain.ActiveMdiChild).moDL_UltraGrid)
+                    showSpellChecker(CType(gfrmMain.ActiveMdiChild, frmDL_TranslateLanguage).moDL_UltraGrid)
                 Case Else
                     ' This exit also skips the options step below, so an unlisted form never opens
                     ' the language dialog.

@@ -93,7 +93,7 @@ Partial Public Class frmMain
 				lfrmLocation.UltraGridLoc = oObject
 				
 			Case "FRMDL_TRANSLATELANGUAGE"
-				Dim lfrmTrans As Object
+				Dim lfrmTrans As frmDL_TranslateLanguage
 				lfrmTrans = gfrmMain.ActiveMdiChild
 				oObject = lfrmTrans.moDL_UltraGrid
 				showFindAndReplace(oObject)
