@@ -102,7 +102,7 @@ Public Class FrmDL_NewLanguage
 
         Dim oFStream As FileStream = Nothing
         Dim loFilePath As String
-        loFilePath = AppGeneral.gsFldrTemplates & "\Destination_Language.xml"
+        loFilePath = AppGeneral.gsFldrTemplates & "/Destination_Language.xml"
         Dim objXMLReader As XmlTextReader = Nothing
         Try
             oFStream = New FileStream(loFilePath, FileMode.Open)
@@ -158,7 +158,7 @@ Public Class FrmDL_NewLanguage
                     Next
                     ' user wants to modify , Therefore remove the filter first. 
                     mDataset.Tables(0).DefaultView.RowFilter = ""
-                    Dim sFilePath As String = AppGeneral.gsFldrTemplates & "\Destination_Language.xml"
+                    Dim sFilePath As String = AppGeneral.gsFldrTemplates & "/Destination_Language.xml"
                     mDataset.WriteXml(sFilePath)      ' Write to the XML. 
                     ' Lets listeners reload the language list after the file is rewritten.
                     RaiseEvent DestinationFileChanged()
@@ -200,7 +200,7 @@ Public Class FrmDL_NewLanguage
                     End If
                     objrow.Item(3) = "1.0"
                     mDataset.Tables(0).Rows.Add(objrow)
-                    Dim sFilePath As String = AppGeneral.gsFldrTemplates & "\Destination_Language.xml"
+                    Dim sFilePath As String = AppGeneral.gsFldrTemplates & "/Destination_Language.xml"
                     mDataset.WriteXml(sFilePath)      ' Write to the XML. 
                     RaiseEvent DestinationFileChanged()
                 Else

@@ -318,9 +318,9 @@ Public Class frmDL_InfoEdit
             If System.IO.File.Exists(gsFldrTemp & "\mdOrg.rtf") Then System.IO.File.Delete(gsFldrTemp & "\mdOrg.rtf")
             If System.IO.File.Exists(gsFldrTemp & "\mdEdit.rtf") Then System.IO.File.Delete(gsFldrTemp & "\mdEdit.rtf")
 
-            If System.IO.File.Exists(gsFldrTemp & "\md.xml") Then System.IO.File.Delete(gsFldrTemp & "\md.xml")
-            If System.IO.File.Exists(gsFldrTemp & "\md.xsl") Then System.IO.File.Delete(gsFldrTemp & "\md.xsl")
-            If System.IO.File.Exists(gsFldrTemp & "\md.html") Then System.IO.File.Delete(gsFldrTemp & "\md.html")
+            If System.IO.File.Exists(gsFldrTemp & "/md.xml") Then System.IO.File.Delete(gsFldrTemp & "/md.xml")
+            If System.IO.File.Exists(gsFldrTemp & "/md.xsl") Then System.IO.File.Delete(gsFldrTemp & "/md.xsl")
+            If System.IO.File.Exists(gsFldrTemp & "/md.html") Then System.IO.File.Delete(gsFldrTemp & "/md.html")
 
         Catch ex As Exception
 
@@ -331,11 +331,11 @@ Public Class frmDL_InfoEdit
         Dim sSaveLang As String
 
         ' Delete original metadata files.
-        If System.IO.File.Exists(gsFldrTemp & "\mdEdit.xml") Then System.IO.File.Delete(gsFldrTemp & "\mdEdit.xml")
-        If System.IO.File.Exists(gsFldrTemp & "\mdOrg.xml") Then System.IO.File.Delete(gsFldrTemp & "\mdOrg.xml")
+        If System.IO.File.Exists(gsFldrTemp & "/mdEdit.xml") Then System.IO.File.Delete(gsFldrTemp & "/mdEdit.xml")
+        If System.IO.File.Exists(gsFldrTemp & "/mdOrg.xml") Then System.IO.File.Delete(gsFldrTemp & "/mdOrg.xml")
         Call SetMetadataInfo("mdOrg", miElementNId)
-        If System.IO.File.Exists(gsFldrTemp & "\mdOrg.xml") Then
-            moxmldoc.Load(gsFldrTemp & "\mdOrg.xml")
+        If System.IO.File.Exists(gsFldrTemp & "/mdOrg.xml") Then
+            moxmldoc.Load(gsFldrTemp & "/mdOrg.xml")
             DisplayXmlNode(moxmldoc, tvOrg.Nodes)
             ' Expand root node.
             tvOrg.Nodes.Item(0).Expand()
@@ -350,8 +350,8 @@ Public Class frmDL_InfoEdit
         Call SetMetadataInfo("mdEdit", miElementNId)
         ' The edit document loads last, so moxmldoc ends holding it, and UpdateXML saves that. If
         ' no edit file is produced, moxmldoc still holds the original document.
-        If System.IO.File.Exists(gsFldrTemp & "\mdEdit.xml") Then
-            moxmldoc.Load(gsFldrTemp & "\mdEdit.xml")
+        If System.IO.File.Exists(gsFldrTemp & "/mdEdit.xml") Then
+            moxmldoc.Load(gsFldrTemp & "/mdEdit.xml")
             DisplayXmlNode(moxmldoc, tvEdit.Nodes)
             ' Expand root node.
             tvEdit.Nodes.Item(0).Expand()
@@ -363,8 +363,8 @@ Public Class frmDL_InfoEdit
             ' language so the user starts from a copy.
             moDL_Queries.Language = Replace(sSaveLang, "_", "")
             Call SetMetadataInfo("mdEdit", miElementNId)
-            If System.IO.File.Exists(gsFldrTemp & "\mdEdit.xml") Then
-                moxmldoc.Load(gsFldrTemp & "\mdEdit.xml")
+            If System.IO.File.Exists(gsFldrTemp & "/mdEdit.xml") Then
+                moxmldoc.Load(gsFldrTemp & "/mdEdit.xml")
                 DisplayXmlNode(moxmldoc, tvEdit.Nodes)
                 ' Expand root node.
                 tvEdit.Nodes.Item(0).Expand()
@@ -417,7 +417,7 @@ Public Class frmDL_InfoEdit
                 If dtbl.Rows(0).Item(0).ToString.Trim.Length = 0 Then Exit Sub
                 mbNoXml = False
                 sXmlText = CType(dtbl.Rows(0).Item(0), String)
-                oWrite = New StreamWriter(gsFldrTemp & "\" & sFileName & ".xml")
+                oWrite = New StreamWriter(gsFldrTemp & "/" & sFileName & ".xml")
                 oWrite.Write(sXmlText)
                 oWrite.Close()
                 oWrite = Nothing
@@ -432,8 +432,8 @@ Public Class frmDL_InfoEdit
                 ' no .xsl or .html.
                 If IsNothing(dtbl) OrElse dtbl.Rows.Count = 0 Then
                     ' copy default XSLT with appropriate filename
-                    If System.IO.File.Exists(gsFldrTemplates & "\XSLT\" & sXsltFilename) Then
-                        System.IO.File.Copy(gsFldrTemplates & "\XSLT\" & sXsltFilename, gsFldrTemp & "\" & sFileName & ".xsl", True)
+                    If System.IO.File.Exists(gsFldrTemplates & "/XSLT/" & sXsltFilename) Then
+                        System.IO.File.Copy(gsFldrTemplates & "/XSLT/" & sXsltFilename, gsFldrTemp & "/" & sFileName & ".xsl", True)
                     Else
                         Try
                         Catch ex
@@ -443,14 +443,14 @@ Public Class frmDL_InfoEdit
                     End If
                 Else
                     sXsltText = CType(dtbl.Rows(0).Item("XSLT_Text"), String)
-                    oWrite = New StreamWriter(gsFldrTemp & "\" & sFileName & ".xsl")
+                    oWrite = New StreamWriter(gsFldrTemp & "/" & sFileName & ".xsl")
                     oWrite.Write(sXsltText)
                     oWrite.Close()
                     oWrite = Nothing
                 End If
 
                 ' Write temporary HTML file.
-                oWrite = New StreamWriter(gsFldrTemp & "\" & sFileName & ".html")
+                oWrite = New StreamWriter(gsFldrTemp & "/" & sFileName & ".html")
                 oWrite.WriteLine("<html>")
                 oWrite.WriteLine("<body><script type=""text/javascript"">")
                 oWrite.WriteLine("var xml = new ActiveXObject(""Microsoft.XMLDOM"")")

@@ -348,7 +348,7 @@ Public Class frmDL_SelectLanguage
 
     Private Sub copy_file(ByVal filePath As String)
 
-        gDL_newCopiedFile = gsFldrTemp & "\Language_Temp.xml"
+        gDL_newCopiedFile = gsFldrTemp & "/Language_Temp.xml"
         Try
 
             ' The temporary copy always has the same path, so an earlier copy is overwritten.
@@ -446,7 +446,7 @@ Public Class frmDL_SelectLanguage
 
             If oDLS_FileNameCheck.IsFileNameValid = True Then
 
-                copy_file(cmbSource.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems)
+                copy_file(cmbSource.Text & "/" & Me.DI5_SelectionList.diprop_GetSelectedItems)
                 ' The language is the file name without its extension, so "French.xml" gives
                 ' "French".
                 gDL_srclng = IO.Path.GetFileNameWithoutExtension(Me.DI5_SelectionList.diprop_GetSelectedItems)

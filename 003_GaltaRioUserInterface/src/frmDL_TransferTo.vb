@@ -371,7 +371,7 @@ Public Class frmDL_TransferTo
         Dim xmlReader As System.Xml.XmlTextReader
         Dim mDataset As New DataSet("DevInfo5")
 
-        lsXmlFileName = gsFldrTemplates & "\" & "Destination_Language.xml"
+        lsXmlFileName = gsFldrTemplates & "/" & "Destination_Language.xml"
         Try
 
             lfileStr = New System.IO.FileStream(lsXmlFileName, IO.FileMode.Open)
@@ -432,7 +432,7 @@ Public Class frmDL_TransferTo
 
             mDataset = New System.Data.DataSet("DevInfo5")
             'Language file in Template Folder
-            lsXmlFileName = gsFldrTemplates & "\" & "Destination_Language.xml"
+            lsXmlFileName = gsFldrTemplates & "/" & "Destination_Language.xml"
             Try
                 lfileStr = New System.IO.FileStream(lsXmlFileName, IO.FileMode.Open)
                 xmlReader = New System.Xml.XmlTextReader(lfileStr)
@@ -526,7 +526,7 @@ Public Class frmDL_TransferTo
 
         Dim source_xmlFilename As String
         'to read settings from xml file with destination_language
-        source_xmlFilename = gsFldrTemplates & "\" & "Destination_Language.xml"
+        source_xmlFilename = gsFldrTemplates & "/" & "Destination_Language.xml"
 
         lfileStr = New System.IO.FileStream(source_xmlFilename, IO.FileMode.Open)
         xmlReader = New System.Xml.XmlTextReader(lfileStr)

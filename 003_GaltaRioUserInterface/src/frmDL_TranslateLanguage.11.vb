@@ -41,7 +41,7 @@ Partial Public Class frmDL_TranslateLanguage
         End If
         moDL_UltraGrid.Refresh()
         Dim sTargetFileName As String
-        sTargetFileName = gsFldrTemp & "\Export_All_Table.xls"
+        sTargetFileName = gsFldrTemp & "/Export_All_Table.xls"
 
         Try
             If File.Exists(sTargetFileName) Then
@@ -119,7 +119,7 @@ Partial Public Class frmDL_TranslateLanguage
         End Try
         System.GC.WaitForPendingFinalizers()
         Dim str As String
-        str = Path.GetDirectoryName(sTrgFilePath) & "\" & MakeValidFileName(Path.GetFileNameWithoutExtension(sTrgFilePath)) & ".xls"
+        str = Path.GetDirectoryName(sTrgFilePath) & "/" & MakeValidFileName(Path.GetFileNameWithoutExtension(sTrgFilePath)) & ".xls"
         Try
             ' File.Copy without overwrite fails if the target exists, so any existing file is
             ' deleted first.

@@ -333,10 +333,10 @@ Partial Public Class frmDL_TranslateLanguage
         ' below). tmp_file is set only when not exporting, which is the only case that uses
         ' it.
         If exporting Then
-            TempFileName = gsFldrTemp & "\" & "Export_XML.xml"
+            TempFileName = gsFldrTemp & "/" & "Export_XML.xml"
 
         Else
-            TempFileName = gsFldrTemp & "\" & gDL_trglng & ".xml"
+            TempFileName = gsFldrTemp & "/" & gDL_trglng & ".xml"
             tmp_file = gDL_trglng & ".xml"
         End If
 
@@ -361,7 +361,7 @@ Partial Public Class frmDL_TranslateLanguage
 
             Dim viewDlView As DataView
             Dim aRow As DataRow
-            Dim destLangFileName As String = gsFldrTemplates & "\Destination_Language.xml"
+            Dim destLangFileName As String = gsFldrTemplates & "/Destination_Language.xml"
 
             Try
                 Dim fileStream1 As System.IO.FileStream = New System.IO.FileStream(destLangFileName, IO.FileMode.Open)
@@ -513,7 +513,7 @@ Partial Public Class frmDL_TranslateLanguage
         ' Without a dialog, the target is always the originally selected file in
         ' gdL_lastSelectedPath.
         If bShowSaveDialog = False Then
-            trg_path = gdL_lastSelectedPath & "\" & gdL_selectedFile
+            trg_path = gdL_lastSelectedPath & "/" & gdL_selectedFile
             checkAndCopy(trg_path, tempfilepath, bFinishBtnClicked)
         Else
             If gDL_TranslationType = AppGeneral.enumDL_Type.SPREADSHEET Then
@@ -528,7 +528,7 @@ Partial Public Class frmDL_TranslateLanguage
                 SaveFileDialog1.Filter = "XML Files(*.xml)|*.xml"
             End If
 
-            SaveFileDialog1.InitialDirectory = gdL_lastSelectedPath & "\"
+            SaveFileDialog1.InitialDirectory = gdL_lastSelectedPath & "/"
 
             ' Only XML types get the name check. The SPREADSHEET and MDB types both take the
             ' else branch, which proposes a ".mdb" file name.

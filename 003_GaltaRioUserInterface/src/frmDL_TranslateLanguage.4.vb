@@ -453,7 +453,7 @@ Partial Public Class frmDL_TranslateLanguage
         ' translation type is 0, which needs no node.
         If Not IsNothing(selectedNode) Or AppGeneral.gDL_TranslationType = 0 Then
             OpenFileDialog1.FileName = ""
-            OpenFileDialog1.InitialDirectory = AppGeneral.gsAppPath & "\Language"
+            OpenFileDialog1.InitialDirectory = AppGeneral.gsAppPath & "/Language"
             Dim filter As String = "XML Files(*.xml)|*.xml|" _
             & "Microsoft Excel Files(*.xls)|*.xls"
 

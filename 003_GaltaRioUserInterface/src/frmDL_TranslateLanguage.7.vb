@@ -467,7 +467,7 @@ Partial Public Class frmDL_TranslateLanguage
 				SaveFileDialog1.FileName = Path.GetFileNameWithoutExtension(gdL_selectedFile) & " " & mSrcLngName & " " & gDL_trglng
 			End If
 			SaveFileDialog1.FileName = MakeValidFileName(SaveFileDialog1.FileName)
-			SaveFileDialog1.InitialDirectory = gsAppPath & "\Language"
+			SaveFileDialog1.InitialDirectory = gsAppPath & "/Language"
 
 			SaveFileDialog1.Filter = "XML Files(*.xml)|*.xml|Microsoft Excel Files(*.xls)|*.xls|Microsoft Excel Files(*.csv files)|*.csv|Adodbe PDF(*.pdf)|*.pdf|Html Files(*.html)|*.html"
 			If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -569,7 +569,7 @@ Partial Public Class frmDL_TranslateLanguage
 
 		' The export is written to a fixed name in the temp folder. The caller copies it to
 		' the chosen path.
-		Dim strFinalFile As String = sFolder & "\" & "Export_XML" & ".xml"
+		Dim strFinalFile As String = sFolder & "/" & "Export_XML" & ".xml"
 
 		write_key_Attribute(True, True, True)
 
@@ -579,7 +579,7 @@ Partial Public Class frmDL_TranslateLanguage
 	Private Function Export_XMLDatabaseFile() As String
 		Dim sFolder As String = gsFldrTemp
 
-		Dim strFinalFile As String = sFolder & "\" & "Export_XML" & ".xml"
+		Dim strFinalFile As String = sFolder & "/" & "Export_XML" & ".xml"
 
 		Try
 			Dim dsExport As New DataSet

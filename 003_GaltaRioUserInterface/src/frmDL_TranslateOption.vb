@@ -337,7 +337,7 @@ Public Class frmDL_TranslateOption
         ' Only template and database files are checked on double-click. An invalid pick is
         ' cleared, so set_values then rejects the empty selection.
         If Not AppGeneral.gDL_TranslationType = TranslationType.InterfaceString AndAlso Not Me.DI5_SelectionList.diprop_GetSelectedItems = "" Then
-            If Not AppGeneral2.IsGaltaRio5Database(Me.cmbFile.Text & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems) Then
+            If Not AppGeneral2.IsGaltaRio5Database(Me.cmbFile.Text & "/" & Me.DI5_SelectionList.diprop_GetSelectedItems) Then
                 AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Me.DI5_SelectionList.diprop_ClearSelectedItems = True
             End If
@@ -429,7 +429,7 @@ Public Class frmDL_TranslateOption
         ' set_values compares the current selection against gdL_selectedFile to decide whether to
         ' copy again.
         AppGeneral.gdL_selectedFile = Me.DI5_SelectionList.diprop_GetSelectedItems
-        mSelectedFilePath = filepath & "\" & Me.DI5_SelectionList.diprop_GetSelectedItems
+        mSelectedFilePath = filepath & "/" & Me.DI5_SelectionList.diprop_GetSelectedItems
         AppGeneral.goStatusBar.progressBar.Value = 2
         Call copy_file()
         AppGeneral.goStatusBar.progressBar.Value = 3
@@ -449,7 +449,7 @@ Public Class frmDL_TranslateOption
 
         Dim FinalPath As String
         If AppGeneral.gDL_TranslationType = TranslationType.InterfaceString Then
-            AppGeneral.gDL_xmlLanguage_file = AppGeneral.gsFldrTemp & "\" & fi.Name
+            AppGeneral.gDL_xmlLanguage_file = AppGeneral.gsFldrTemp & "/" & fi.Name
             AppGeneral.gDL_newCopiedFile = ""
             FinalPath = AppGeneral.gDL_xmlLanguage_file
         Else
@@ -457,9 +457,9 @@ Public Class frmDL_TranslateOption
             AppGeneral.gDL_xmlLanguage_file = ""
             AppGeneral.gDL_bDatabaseChange = False  'set to false if any new file is selected
             If AppGeneral.gDL_TranslationType = TranslationType.Database Then
-                AppGeneral.gDL_newCopiedFile = AppGeneral.gsFldrTemp & "\" & "Language_Temp.mdb"
+                AppGeneral.gDL_newCopiedFile = AppGeneral.gsFldrTemp & "/" & "Language_Temp.mdb"
             Else
-                AppGeneral.gDL_newCopiedFile = AppGeneral.gsFldrTemp & "\" & "Language_Temp.tpl"
+                AppGeneral.gDL_newCopiedFile = AppGeneral.gsFldrTemp & "/" & "Language_Temp.tpl"
             End If
 
             FinalPath = AppGeneral.gDL_newCopiedFile
