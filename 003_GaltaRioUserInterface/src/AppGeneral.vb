@@ -1851,11 +1851,12 @@ Module AppGeneral
         Blocks = 3
     End Enum
 
-    ''' <summary>The kind of source a language translation reads.</summary>
+    ''' <summary>The kind of source a language translation reads, compared with gDL_TranslationType
+    ''' (the interface strings are an XML file, a template is saved as a .tpl, a database as a .mdb).</summary>
     Public Enum enumDL_Type
-        MDB = 0
+        XML = 0
         SPREADSHEET = 1
-        XML = 2
+        MDB = 2
     End Enum
 #End Region
 
