@@ -74,4 +74,18 @@ Public Class LanguageJobTests
             CloseLanguageTab()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub J003_L6_ReplaceAllChangesEveryTranslatedStringThatHoldsTheText()
+        Try
+            Dim oTr As Form = OpenXmlTranslation()
+            DataAdmin2.Invoke(oTr, "mFrmFindAndReplace_findValue", "Area", FrmDL_FindAndReplace.SearchColumn.TranslatedColumn, True, True, False, False, True, "Zone")
+            Dim oDt As DataTable = CType(DataAdmin2.Member(oTr, "moDL_UltraGrid").DataSource, DataTable)
+            Dim oRow As DataRow = oDt.Select("[Key Value] = 'AREANAME'")(0)
+            Assert.Equal("Zone Name", oRow(2))
+            Assert.Equal("Area Name", oRow(1))
+        Finally
+            CloseLanguageTab()
+        End Try
+    End Sub
 End Class
