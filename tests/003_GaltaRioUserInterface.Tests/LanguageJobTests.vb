@@ -88,4 +88,24 @@ Public Class LanguageJobTests
             CloseLanguageTab()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub J003_L3_ANewTranslationGoesToTheTargetLanguageChosenFromTheList()
+        Try
+            DataAdmin2.Invoke(mo.Main, "lnkDL_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDL_New"), Nothing)
+            DataAdmin2.Invoke(Child("frmDL_TranslateOption"), "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+            Dim oSel As Form = Child("frmDL_SelectLanguage")
+            DataAdmin2.Member(oSel, "DI5_SelectionList").diprop_SetSelectedItems = "DI_English [en].xml"
+            DataAdmin2.Invoke(oSel, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+            Dim oTo As Form = Child("frmDL_TransferTo")
+            Assert.Contains("French [fr]", CType(DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_HashTableName, Hashtable).Keys.Cast(Of String))
+            DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_SetSelectedItems = "French [fr]"
+            DataAdmin2.Invoke(oTo, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+            Assert.Equal("French [fr]", DataAdmin2.G("gDL_trglng"))
+            Dim oDt As DataTable = CType(DataAdmin2.Member(Child("frmDL_TranslateLanguage"), "moDL_UltraGrid").DataSource, DataTable)
+            Assert.Equal("TargetString_French [fr]", oDt.Columns(2).ColumnName)
+        Finally
+            CloseLanguageTab()
+        End Try
+    End Sub
 End Class
