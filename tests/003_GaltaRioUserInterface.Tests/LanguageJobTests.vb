@@ -43,6 +43,7 @@ Public Class LanguageJobTests
         For Each oPage As TabPage In CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages
             If CStr(oPage.Tag) = "DL" Then DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oPage) : Exit For
         Next
+        DataAdmin2.Run("AppGeneral2", "SetMainFormText")
     End Sub
 
     <Fact>
