@@ -6,7 +6,7 @@ Imports GaltaRio.UserInterface.Queries
 Module DE_Module
 
     Public Const DI_APP_SYS_FILE As String = "DI5UI.xml"
-    Public Const DI_APP_PREF_FILE As String = "Pref.xml"
+    Public Const DI_APP_PREF_FILE As String = "pref.xml"
 
     Private oXMLReader As DI5_INIFile.DI5_IniFileReader
 
@@ -98,6 +98,7 @@ Module DE_Module
     End Enum
 
     Public Enum DBLocation
+        NONE = 0
         online = 1
         offline = 2
     End Enum
@@ -347,36 +348,36 @@ Module DE_Module
             frmHome1 = New frmHome
             AppGeneral.AddThisChildForm(frmHome1, False)
 
-            Dim oForm As Form
-            oForm = AppGeneral.NewAppForm("frmDE_Indicator")
+            Dim oForm As frmDE_Indicator
+            oForm = New frmDE_Indicator
             AppGeneral.AddThisChildForm(oForm, False)
 
-            Dim oForm2 As Form
-            oForm2 = AppGeneral.NewAppForm("frmDE_Time")
+            Dim oForm2 As frmDE_Time
+            oForm2 = New frmDE_Time
             AppGeneral.AddThisChildForm(oForm2, False)
         End If
 
         If iLoadType = 1 Then
-            Dim oForm As Form
-            oForm = AppGeneral.NewAppForm("frmDE_Indicator")
+            Dim oForm As frmDE_Indicator
+            oForm = New frmDE_Indicator
             AppGeneral.AddThisChildForm(oForm, False)
         End If
 
         If iLoadType = 2 Then
-            Dim oForm As Form
-            oForm = AppGeneral.NewAppForm("frmDE_Time")
+            Dim oForm As frmDE_Time
+            oForm = New frmDE_Time
             AppGeneral.AddThisChildForm(oForm, False)
         End If
 
         If iLoadType = 3 Then
-            Dim oForm As Form
-            oForm = AppGeneral.NewAppForm("FrmDE_Area")
+            Dim oForm As FrmDE_Area
+            oForm = New FrmDE_Area
             AppGeneral.AddThisChildForm(oForm, False)
         End If
 
         If iLoadType = 4 Then
-            Dim oform As Form
-            oform = AppGeneral.NewAppForm("FrmDE_source")
+            Dim oform As FrmDE_source
+            oform = New FrmDE_source
             AppGeneral.AddThisChildForm(oform, False)
         End If
 
@@ -468,7 +469,7 @@ Module DE_Module
     ''' </summary>
     Friend Sub SavePrefrences()
 
-        Dim oIni As New DI5_INIFile.DI5_IniFileReader(gsAppPath + "\" & DI_APP_PREF_FILE)
+        Dim oIni As New DI5_INIFile.DI5_IniFileReader(gsAppPath + "/" & DI_APP_PREF_FILE)
         Dim sSection As String
 
         sSection = "general"
@@ -522,7 +523,7 @@ Module DE_Module
         oIni.SetIniValue(sSection, "area", goUserSelection.Areas)
 
         ' The output path is the same one the reader was opened on, gsAppPath plus Pref.xml.
-        oIni.OutputFilename = gsAppPath + "\" & DI_APP_PREF_FILE
+        oIni.OutputFilename = gsAppPath + "/" & DI_APP_PREF_FILE
         oIni.Save()
         oIni = Nothing
 
@@ -786,5 +787,33 @@ Module DE_Module
         IMG_IDX_FOLDER_OPEN
     End Enum
 
+
+#Region "Online users' access"
+    ''' <summary>What a user of an online database may change (User_Access.Access_To A, T or D).</summary>
+    Public Enum AccessTo As Integer
+        All = 0
+        Time = 1
+        Data = 3
+    End Enum
+
+    ''' <summary>The access of the user logged in to the online database (frmDE_Select).</summary>
+    Public geUserAccess As AccessTo
+
+    ''' <summary>
+    ''' Whether a Data Entry step may add, edit or delete its elements: always for an offline
+    ''' database; online, All allows every step and Time allows the time periods (frmDE_Time).
+    ''' </summary>
+    Public Function DE_Usermanagement_setting(ByVal sFormName As String) As Boolean
+        If geDBLocation <> DBLocation.online Then Return True
+        Select Case geUserAccess
+            Case AccessTo.All
+                Return True
+            Case AccessTo.Time
+                Return String.Compare(sFormName, "frmDE_Time", True) = 0
+            Case Else
+                Return False
+        End Select
+    End Function
+#End Region
 
 End Module
