@@ -11,7 +11,10 @@ Public Class LanguageJobTests
         mo = oApp
         msWork = mo.AppDir & "/work" & Guid.NewGuid().ToString("N")
         Directory.CreateDirectory(msWork)
-        File.Copy(mo.AppDir & "/Language/DI_English [en].xml", msWork & "/DI_French [fr].xml")
+        Dim sXml As String = "<?xml version=""1.0""?><!DOCTYPE language [<!ELEMENT language (item*)><!ELEMENT item EMPTY><!ATTLIST item id ID #REQUIRED value CDATA #REQUIRED>]>" & _
+            "<language><item id=""ABOUT"" value=""About"" /><item id=""APPLY"" value=""Apply"" /><item id=""AREANAME"" value=""Area Name"" /></language>"
+        File.WriteAllText(mo.AppDir & "/Language/DI_Source [en].xml", sXml)
+        File.WriteAllText(msWork & "/DI_French [fr].xml", sXml)
         Directory.CreateDirectory(mo.AppDir & "/Templates")
         File.Copy(AppDomain.CurrentDomain.BaseDirectory & "/Templates/Destination_Language.xml", mo.AppDir & "/Templates/Destination_Language.xml", True)
     End Sub
@@ -32,7 +35,7 @@ Public Class LanguageJobTests
         oList.diprop_SetSelectedItems = "DI_French [fr].xml"
         DataAdmin2.Invoke(oOpt, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         Dim oSel As Form = Child("frmDL_SelectLanguage")
-        DataAdmin2.Member(oSel, "DI5_SelectionList").diprop_SetSelectedItems = "DI_English [en].xml"
+        DataAdmin2.Member(oSel, "DI5_SelectionList").diprop_SetSelectedItems = "DI_Source [en].xml"
         DataAdmin2.Invoke(oSel, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         Dim oTo As Form = Child("frmDL_TransferTo")
         If oTo IsNot Nothing Then DataAdmin2.Invoke(oTo, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
@@ -52,7 +55,7 @@ Public Class LanguageJobTests
             Dim oTr As Form = OpenXmlTranslation()
             Assert.NotNull(oTr)
             Dim oDt As DataTable = CType(DataAdmin2.Member(oTr, "moDL_UltraGrid").DataSource, DataTable)
-            Assert.Equal("SourceString_DI_English [en]", oDt.Columns(1).ColumnName)
+            Assert.Equal("SourceString_DI_Source [en]", oDt.Columns(1).ColumnName)
             Assert.Equal("TargetString_DI_French [fr]", oDt.Columns(2).ColumnName)
             Assert.Equal("ABOUT", oDt.Rows(0)(0))
             Assert.Equal("About", oDt.Rows(0)(1))
@@ -96,7 +99,7 @@ Public Class LanguageJobTests
             DataAdmin2.Invoke(mo.Main, "lnkDL_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDL_New"), Nothing)
             DataAdmin2.Invoke(Child("frmDL_TranslateOption"), "uc_DI5_NavigationBar1_DINav_Next_Clicked")
             Dim oSel As Form = Child("frmDL_SelectLanguage")
-            DataAdmin2.Member(oSel, "DI5_SelectionList").diprop_SetSelectedItems = "DI_English [en].xml"
+            DataAdmin2.Member(oSel, "DI5_SelectionList").diprop_SetSelectedItems = "DI_Source [en].xml"
             DataAdmin2.Invoke(oSel, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
             Dim oTo As Form = Child("frmDL_TransferTo")
             Assert.Contains("French [fr]", CType(DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_HashTableName, Hashtable).Keys.Cast(Of String))
