@@ -460,14 +460,14 @@ Partial Public Class frmDL_TranslateLanguage
 
 		' Source translation can export with no tree selection. Database translation needs the
 		' selected node for the file and table name.
-		If Not IsNothing(oSelctedNode) Or gDL_TranslationType = TranslationType.SourceTranslation Then
-			If gDL_TranslationType = TranslationType.SourceTranslation Then
+		If Not IsNothing(oSelctedNode) Or gDL_TranslationType = TranslationType.InterfaceString Then
+			If gDL_TranslationType = TranslationType.InterfaceString Then
 				SaveFileDialog1.FileName = mSrcLngName & " " & gDL_trglng
 			Else
 				SaveFileDialog1.FileName = Path.GetFileNameWithoutExtension(gdL_selectedFile) & " " & mSrcLngName & " " & gDL_trglng
 			End If
 			SaveFileDialog1.FileName = MakeValidFileName(SaveFileDialog1.FileName)
-			SaveFileDialog1.InitialDirectory = gsAppPath & "\Language"
+			SaveFileDialog1.InitialDirectory = gsAppPath & "/Language"
 
 			SaveFileDialog1.Filter = "XML Files(*.xml)|*.xml|Microsoft Excel Files(*.xls)|*.xls|Microsoft Excel Files(*.csv files)|*.csv|Adodbe PDF(*.pdf)|*.pdf|Html Files(*.html)|*.html"
 			If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -499,7 +499,7 @@ Partial Public Class frmDL_TranslateLanguage
 						Case ".html"
 							sTmpFileName = ExportData.ExportDataValues(moDL_UltraGrid, ExportData.DI5ExportType.HTML, "", False, Nothing, "", gDL_TranslationType, "")
 						Case ".xls"
-							If gDL_TranslationType = TranslationType.SourceTranslation Then
+							If gDL_TranslationType = TranslationType.InterfaceString Then
 								ExportData.ExportDataValues(moDL_UltraGrid, ExportData.DI5ExportType.XLS, "", True, Nothing, "", gDL_TranslationType, "")
 							Else
 								sTblName = oSelctedNode.Tag.ToString().ToUpper()
@@ -511,7 +511,7 @@ Partial Public Class frmDL_TranslateLanguage
 								ExportData.ExportDataValues(moDL_UltraGrid, ExportData.DI5ExportType.XLS, "", True, Nothing, "", gDL_TranslationType, sTblName)
 							End If
 						Case ".xml"
-							If gDL_TranslationType = TranslationType.SourceTranslation Then
+							If gDL_TranslationType = TranslationType.InterfaceString Then
 								sTmpFileName = Export_XMLFile()
 							Else
 								sTmpFileName = Export_XMLDatabaseFile()
@@ -569,7 +569,7 @@ Partial Public Class frmDL_TranslateLanguage
 
 		' The export is written to a fixed name in the temp folder. The caller copies it to
 		' the chosen path.
-		Dim strFinalFile As String = sFolder & "\" & "Export_XML" & ".xml"
+		Dim strFinalFile As String = sFolder & "/" & "Export_XML" & ".xml"
 
 		write_key_Attribute(True, True, True)
 
@@ -579,7 +579,7 @@ Partial Public Class frmDL_TranslateLanguage
 	Private Function Export_XMLDatabaseFile() As String
 		Dim sFolder As String = gsFldrTemp
 
-		Dim strFinalFile As String = sFolder & "\" & "Export_XML" & ".xml"
+		Dim strFinalFile As String = sFolder & "/" & "Export_XML" & ".xml"
 
 		Try
 			Dim dsExport As New DataSet
