@@ -44,7 +44,7 @@ Partial Public Class frmEXP_Process
             ' "/".
             If Mid(sFileName, sFileName.Length) = "\" Or Mid(sFileName, sFileName.Length) = "/" Then
             Else
-                sFileName &= "\"
+                sFileName &= "/"
             End If
 
             If AppGeneral.gbExp_OneWorkbook Then

@@ -355,8 +355,8 @@ Public Class frmSPT_Process
                 System.IO.File.Delete(temp_File)
             End If
             ' The copy is moved aside and then compacted back under its own name, because the
-            ' compacted output needs a path that is not in use. If compacting fails, the file
-            ' is left under the _temp name and the error is shown.
+            ' compacted output needs a path that is not in use. CompactDataBase shows its own
+            ' error and returns False, and the _temp file is deleted either way.
             System.IO.File.Move(srcFilename, temp_File)
             CompactDataBase(temp_File, srcFilename)
             System.IO.File.Delete(temp_File)

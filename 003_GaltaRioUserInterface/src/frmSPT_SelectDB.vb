@@ -40,7 +40,7 @@ Public Class frmSPT_SelectDB
         Call EnableDisableToolBar()
         Me.Refresh()
 
-        ' Next starts disabled until a database is picked.
+        ' Next starts disabled until a database is picked (double-clicked and opened).
         uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = False
 
     End Sub
@@ -176,6 +176,7 @@ Public Class frmSPT_SelectDB
 
             geDBLocation = DBLocation.offline
             Call ConnectDatabase()
+            uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
 
         Else
             gsSPT_DbFldrPath = ""

@@ -3,15 +3,44 @@ Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
 
 ''' <summary>
 ''' The Tools box's Import, Export and Split wizards, and the grid exports to spreadsheets and SDMX.
-''' The wizards' database steps need MS Access (Jet), which is not on this machine; the tests take
-''' each job as far as its own code runs here.
+''' The wizards open their databases through MS Access (Jet), which is not on this machine: the
+''' tests take each job as far as its own code runs here. The export's later steps read through
+''' QueryBase, so they run on the Data Entry tests' MariaDB dataset as they would on an Access file.
 ''' </summary>
 <Collection("DataAdmin")>
 Public Class ImportExportSplitTests
+    Implements IClassFixture(Of DataEntryDb), IDisposable
     Private ReadOnly mo As DataAdmin2
+    Private ReadOnly moDb As DataEntryDb
+    Private ReadOnly msPref As String
 
-    Public Sub New(ByVal oApp As DataAdmin2)
+    Public Sub New(ByVal oApp As DataAdmin2, ByVal oDb As DataEntryDb)
         mo = oApp
+        moDb = oDb
+        msPref = File.ReadAllText(mo.AppDir & "/pref.xml")
+        ' A dataset's elements carry their GIds, which the data-entry sheets write.
+        Using oConnection As DI5_DB.DataBase = oDb.Open()
+            For Each sTable As String In {"Indicator", "Unit", "Subgroup_Val"}
+                oConnection.ExecuteNonQuery("UPDATE UT_" & If(sTable = "Subgroup_Val", "Subgroup_Vals", sTable) & "_en SET " & sTable & "_GId = '" & sTable.ToUpper() & "_1'")
+            Next
+        End Using
+        ' The shipped spreadsheet templates that the export copies.
+        Directory.CreateDirectory(mo.AppDir & "/Templates")
+        For Each sFile As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates"), "*.xls")
+            File.Copy(sFile, mo.AppDir & "/Templates/" & Path.GetFileName(sFile), True)
+        Next
+    End Sub
+
+    ''' <summary>Closes the wizards' tabs and puts back the folder lists of pref.xml, so each test starts its wizard afresh.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim oTabs As TabControl = CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl)
+        For Each oPage As TabPage In New ArrayList(oTabs.TabPages)
+            If {"IMP", "EXP", "SPT"}.Contains(CStr(oPage.Tag)) Then
+                DataAdmin2.Run("AppGeneral", "CloseThisApp", CStr(oPage.Tag))
+                oTabs.TabPages.Remove(oPage)
+            End If
+        Next
+        File.WriteAllText(mo.AppDir & "/pref.xml", msPref)
     End Sub
 
     Private Function Shown(ByVal sFormName As String) As Form
@@ -19,6 +48,70 @@ Public Class ImportExportSplitTests
             If String.Compare(oForm.Name, sFormName, True) = 0 AndAlso oForm.Visible Then Return oForm
         Next
         Return Nothing
+    End Function
+
+    ''' <summary>Closes the message boxes that come up, keeping their texts.</summary>
+    Private Shared Function AnswerOK(ByVal oTexts As List(Of String)) As Timer
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If TypeOf oForm Is DI5_MessageBox.frmMessage AndAlso oForm.Visible Then
+                                            oTexts.Add(String.Join(" ", oForm.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                            oForm.Close()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Return oTimer
+    End Function
+
+    ''' <summary>The export tab with a database file chosen and open, as step 1 leaves the selection once the file opens.</summary>
+    Private Sub OpenExportDatabase(ByVal sIndicators As String, ByVal sAreas As String)
+        Dim sFolder As String = Path.Combine(mo.AppDir, "Db" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(sFolder)
+        File.WriteAllText(sFolder & "/Health.mdb", "")
+        DataAdmin2.Invoke(mo.Main, "RunThisApplication", "EXP")
+        Dim oList As DI5_SelectionList.DI5_SelectionList = CType(DataAdmin2.Member(Shown("frmEXP_SelectDB"), "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList)
+        oList.diprop_Extension = ".mdb"
+        oList.diprop_Address = sFolder
+        oList.diprop_SetSelectedItems = "Health.mdb"
+        DataAdmin2.SetG("gbEXP_SelectedDatabase", True)
+        DataAdmin2.SetG("goDBConnection_EXP", Nothing)
+        With CType(DataAdmin2.G("goUserSelection_EXP"), GaltaRio.UserInterface.Queries.UserSelections)
+            .ResetData()
+            .ServerType = DI5_DB.DBServerType.MySql : .DbName = moDb.Name : .DBSource = MariaDbFixture.Server
+            .UserName = MariaDbFixture.User : .Password = MariaDbFixture.Password : .DataPrefix = "UT_" : .DefaultLanguage = "_en"
+            .Indicators = sIndicators : .Time = "1" : .Areas = sAreas
+        End With
+    End Sub
+
+    ''' <summary>The options step with the named boxes ticked and a new folder, then Next; the process step exports when it is activated.</summary>
+    Private Function ExportWith(ByVal ParamArray sBoxes() As String) As String
+        Dim sFolder As String = Path.Combine(mo.AppDir, "Export" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(sFolder)
+        Dim oOptions As Form = Shown("frmEXP_Options")
+        For Each sBox As String In sBoxes
+            CType(DataAdmin2.Member(oOptions, sBox), CheckBox).Checked = True
+        Next
+        CType(DataAdmin2.Member(oOptions, "txtFolderLocation"), TextBox).Text = sFolder
+        DataAdmin2.Invoke(oOptions, "frmEXP_Options_Activated", Nothing, EventArgs.Empty)
+        DataAdmin2.Invoke(oOptions, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Timer = AnswerOK(oTexts)
+        DataAdmin2.Invoke(Shown("frmEXP_Sort"), "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        DataAdmin2.Invoke(Shown("frmEXP_Process"), "frmEXP_Process_Activated", Nothing, EventArgs.Empty)
+        oTimer.Stop()
+        Assert.True(oTexts.Count = 0, String.Join("|", oTexts))
+        Return sFolder
+    End Function
+
+    ''' <summary>The texts of a row's first cells in a workbook's first sheet.</summary>
+    Private Shared Function Cells(ByVal sFile As String, ByVal iRow As Integer, ByVal iColumns As Integer) As String()
+        Using oStream As New FileStream(sFile, FileMode.Open, FileAccess.Read)
+            Dim oRow As NPOI.SS.UserModel.IRow = New NPOI.HSSF.UserModel.HSSFWorkbook(oStream).GetSheetAt(0).GetRow(iRow - 1)
+            Return Enumerable.Range(0, iColumns).Select(Function(c) If(oRow?.GetCell(c)?.ToString, "")).ToArray()
+        End Using
     End Function
 
     Private Function Export(ByVal sColumns As String, ByVal eType As String, ByVal oTable As DataTable) As String
@@ -66,9 +159,41 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
-    Public Sub J003_X1_ExportOpensItsFirstStepAndAGridIsWrittenToAWorkbook()
-        DataAdmin2.Invoke(mo.Main, "RunThisApplication", "EXP")
+    Public Sub J003_X1_ExportWritesTheSelectedDataAndTheAreaListToWorkbooks()
+        OpenExportDatabase("1", "1,2")
         Assert.NotNull(Shown("frmEXP_SelectDB"))
+        DataAdmin2.Invoke(Shown("frmEXP_SelectDB"), "uc_DI5_NavigationBar1_DINav_FormSelection_Changed", "frmEXP_Options")
+        Dim sFolder As String = ExportWith("chkDSE", "chkArea")
+        Dim sData As String = Path.Combine(sFolder, "Data_" & moDb.Name & ".xls")
+        Assert.Equal({"Sector", "Education"}, Cells(sData, 3, 2))
+        Assert.Equal({"Indicator", "Literacy rate"}, Cells(sData, 5, 2))
+        Assert.Equal({"2005", "IND", "India", "61.0", "Total", "UNESCO_Survey 2005"}, Cells(sData, 11, 6))
+        Assert.Equal({"", ""}, Cells(sData, 12, 2))
+        Assert.Equal({"WLD", "World", "1", "", ""}, Cells(Path.Combine(sFolder, "Area.xls"), 6, 5))
+        Assert.Equal({"IND", "India", "2", "", "WLD"}, Cells(Path.Combine(sFolder, "Area.xls"), 7, 5))
+    End Sub
+
+    <Fact>
+    Public Sub J003_X1_BlankSheetsHoldEachSelectedAreaInTheOrderChosenAtTheSortStep()
+        OpenExportDatabase("1", "1,2")
+        DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "EXP", "frmEXP_Sort")
+        Dim oSort As Form = Shown("frmEXP_Sort")
+        Dim oAvl As ListView = CType(DataAdmin2.Member(oSort, "lstSortAvl"), ListView)
+        Dim oSel As ListView = CType(DataAdmin2.Member(oSort, "lstSortSel"), ListView)
+        oAvl.Items.Cast(Of ListViewItem)().First(Function(i) CStr(i.Tag) = "Area_ID").Selected = True
+        DataAdmin2.Invoke(oSort, "lstSortAvl_SelectItems", Nothing, EventArgs.Empty)
+        oSel.Items(0).Selected = True
+        DataAdmin2.Invoke(oSort, "lstSortSel_MouseUp", oSel, New MouseEventArgs(MouseButtons.Left, 1, oSel.Items(0).Bounds.X + 1, 1, 0))
+        Assert.Equal("Area_ID DESC", DataAdmin2.G("gsEXP_Sort"))
+        DataAdmin2.Invoke(oSort, "uc_DI5_NavigationBar1_DINav_FormSelection_Changed", "frmEXP_Options")
+        Dim sData As String = Path.Combine(ExportWith("chkDSE", "chkDSE_Blank"), "Data_" & moDb.Name & ".xls")
+        Assert.Equal({"2005", "WLD", "World", " "}, Cells(sData, 11, 4))
+        Assert.Equal({"2005", "IND", "India", " "}, Cells(sData, 12, 4))
+        DataAdmin2.SetG("gsEXP_Sort", "")
+    End Sub
+
+    <Fact>
+    Public Sub J003_X1_AGridIsWrittenToAWorkbook()
         Dim oTable As New DataTable
         oTable.Columns.Add("Indicator_Name")
         oTable.Columns.Add("Unit_Name")
@@ -112,9 +237,37 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
-    Public Sub J003_P1_SplitOpensItsFirstStepFromTheToolsBox()
+    Public Sub J003_P1_SplitCopiesTheDatabaseForTheChosenIndicatorAndRunsUpToTheJetCall()
+        Dim sFolder As String = Path.Combine(mo.AppDir, "Split" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(sFolder & "/Out")
+        File.WriteAllText(sFolder & "/Health.mdb", "")
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "SPT")
-        Assert.NotNull(Shown("frmSPT_SelectDB"))
-        Assert.Equal("frmSPT_Process", CType(DataAdmin2.G("garrSPTForms"), String(,))(3, 0))
+        Dim oStep1 As Form = Shown("frmSPT_SelectDB")
+        Dim oList As DI5_SelectionList.DI5_SelectionList = CType(DataAdmin2.Member(oStep1, "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList)
+        oList.diprop_Address = sFolder
+        oList.diprop_SetSelectedItems = "Health.mdb"
+        ' What opening the file leaves: its path, and the selection that the element lists read.
+        DataAdmin2.SetG("gsSPT_DbFldrPath", sFolder & "/Health.mdb")
+        With CType(DataAdmin2.G("goUserSelection_SPT"), GaltaRio.UserInterface.Queries.UserSelections)
+            .ServerType = DI5_DB.DBServerType.MySql : .DbName = moDb.Name : .DBSource = MariaDbFixture.Server
+            .UserName = MariaDbFixture.User : .Password = MariaDbFixture.Password : .DataPrefix = "UT_" : .DefaultLanguage = "_en"
+        End With
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Timer = AnswerOK(oTexts)
+        DataAdmin2.Invoke(oStep1, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Dim oElements As Form = Shown("frmSPT_Elements")
+        DataAdmin2.Invoke(oElements, "AddToList", True, "1", "Literacy rate", "False", True)
+        DataAdmin2.Invoke(oElements, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Assert.Equal("Literacy rate{[~]}1", DataAdmin2.G("gsSPT_SelectedValues"))
+        Dim oOptions As Form = Shown("frmSPT_Options")
+        Dim oCombo As ComboBox = CType(DataAdmin2.Member(oOptions, "cmbFile"), ComboBox)
+        oCombo.SelectedIndex = oCombo.Items.Add(sFolder & "/Out")
+        DataAdmin2.Invoke(oOptions, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        DataAdmin2.Invoke(Shown("frmSPT_Process"), "frmMDU_Selection_Activated", Nothing, EventArgs.Empty)
+        oTimer.Stop()
+        ' The copy is made and named for its selection; trimming it and compacting it need Jet.
+        Assert.Equal("Health_Literacy rate.mdb", DataAdmin2.Member(Shown("frmSPT_Process"), "msExcelFiles"))
+        Assert.Contains(oTexts, Function(s) s.Contains("OleDb is not implemented") AndAlso s.Contains("deleteReocrdsFrmDatabase"))
+        Assert.Contains(oTexts, Function(s) s.Contains("Compacting an Access database"))
     End Sub
 End Class

@@ -186,7 +186,16 @@ Namespace Queries
             End If
             Using oCmd As DbCommand = NewCommand(moDB, sSql, oValues)
                 Using oReader As DbDataReader = oCmd.ExecuteReader()
-                    oTable.Load(oReader)
+                    ' Row by row: DataTable.Load would take the keys of the joined tables for its own
+                    ' and merge the rows that repeat one, such as several values of one IUS.
+                    For i As Integer = 0 To oReader.FieldCount - 1
+                        oTable.Columns.Add(oReader.GetName(i), oReader.GetFieldType(i))
+                    Next
+                    While oReader.Read()
+                        Dim oRow(oReader.FieldCount - 1) As Object
+                        oReader.GetValues(oRow)
+                        oTable.Rows.Add(oRow)
+                    End While
                 End Using
             End Using
             Records = oTable.Rows.Count
