@@ -159,6 +159,27 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
+    Public Sub J003_I1_TheTemplateImportDialogHandsBackTheChosenMetadataFile()
+        Dim sFolder As String = Path.Combine(mo.AppDir, "Metadata" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(sFolder)
+        File.WriteAllText(sFolder & "/Literacy.xml", "<Metadata />")
+        Dim oDialog As New frmImport_DES With {.FileType = frmImport_DES.InformationType.MD_XML}
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    oTimer.Stop()
+                                    CType(DataAdmin2.Member(oDialog, "txtFolderLocation"), TextBox).Text = sFolder
+                                    Dim oList As DI5_SelectionList.DI5_SelectionList = CType(DataAdmin2.Member(oDialog, "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList)
+                                    oList.diprop_Extension = ".xml"
+                                    oList.diprop_Address = sFolder
+                                    oList.diprop_SetSelectedItems = "Literacy.xml"
+                                    CType(DataAdmin2.Member(oDialog, "cmdOK"), Button).PerformClick()
+                                End Sub
+        oTimer.Start()
+        oDialog.ShowDialog()
+        Assert.Equal(sFolder & "/Literacy.xml", oDialog.BrowsedFile)
+    End Sub
+
+    <Fact>
     Public Sub J003_X1_ExportWritesTheSelectedDataAndTheAreaListToWorkbooks()
         OpenExportDatabase("1", "1,2")
         Assert.NotNull(Shown("frmEXP_SelectDB"))
@@ -193,12 +214,22 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
-    Public Sub J003_X1_AGridIsWrittenToAWorkbook()
+    Public Sub J003_X1_AGridIsWrittenToAWorkbookInTheFormatChosenInTheExportOptions()
+        Dim oOptions As New frmExportOptions
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    oTimer.Stop()
+                                    CType(DataAdmin2.Member(oOptions, "radXLS"), RadioButton).Checked = True
+                                    CType(DataAdmin2.Member(oOptions, "cmdOK"), Button).PerformClick()
+                                End Sub
+        oTimer.Start()
+        oOptions.ShowDialog()
+        Assert.False(oOptions.IsCanceled)
         Dim oTable As New DataTable
         oTable.Columns.Add("Indicator_Name")
         oTable.Columns.Add("Unit_Name")
         oTable.Rows.Add("Literacy rate", "Percent")
-        Dim sFile As String = Export("", "XLS", oTable)
+        Dim sFile As String = Export("", DataAdmin2.Member(oOptions, "GetExportOption").ToString(), oTable)
         Assert.True(File.Exists(sFile), sFile)
         Dim oExcel As New Microsoft.Office.Interop.Excel.Application
         Dim oBook As Microsoft.Office.Interop.Excel.Workbook = oExcel.Workbooks.Open(sFile)
