@@ -123,7 +123,7 @@ Public Class ImportExportSplitTests
     End Function
 
     <Fact>
-    Public Sub J003_I1_ImportTakesTheChosenSpreadsheetsAndGoesOnToTheTargetStep()
+    Public Sub J003_I1_ImportTakesTheChosenSpreadsheetsAndOpensACopyOfTheTargetUpToJet()
         Dim sFolder As String = mo.AppDir & "/ImportSource"
         Directory.CreateDirectory(sFolder)
         File.WriteAllText(sFolder & "/Data_Literacy.xls", "")
@@ -138,8 +138,19 @@ Public Class ImportExportSplitTests
         Assert.Equal(Path.Combine(sFolder, "Data_Literacy.xls"), CStr(DataAdmin2.G("gsExcelfilePath")))
         Assert.False(CBool(DataAdmin2.G("gbExcelorMDB")))
         DataAdmin2.Invoke(oStep1, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-        Assert.NotNull(Shown("frmIMP_SelectDataBase"))
+        Dim oStep2 As Form = Shown("frmIMP_SelectDataBase")
         Assert.Equal(CStr(DataAdmin2.G("gsFldrTemp")) & "/ImpMapping.xml", CStr(DataAdmin2.G("gsIMPMappingFile")))
+        ' The target: the import works on a copy of it, which it opens through Jet.
+        File.WriteAllText(sFolder & "/Target.mdb", "target")
+        CType(DataAdmin2.Member(oStep2, "cmbFile"), ComboBox).Text = sFolder
+        oList = CType(DataAdmin2.Member(oStep2, "DI5_SelectionList1"), DI5_SelectionList.DI5_SelectionList)
+        oList.diprop_Extension = ".mdb"
+        oList.diprop_Address = sFolder
+        oList.diprop_SetSelectedItems = "Target.mdb"
+        DataAdmin2.SetG("gsIMP_Path", sFolder & "/Target.mdb")
+        Dim oError As Exception = Assert.ThrowsAny(Of Exception)(Sub() DataAdmin2.Invoke(oStep2, "uc_DI5_NavigationBar1_DINav_Next_Clicked"))
+        Assert.IsType(Of NotImplementedException)(oError.GetBaseException())
+        Assert.Equal("target", File.ReadAllText(CStr(DataAdmin2.G("gsTemp_Path"))))
     End Sub
 
     <Fact>
