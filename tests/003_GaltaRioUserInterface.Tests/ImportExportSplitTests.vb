@@ -225,6 +225,35 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
+    Public Sub J003_X1_AUnitPickedAtTheElementsStepNarrowsTheExportToIt()
+        Using oConnection As DI5_DB.DataBase = moDb.Open()
+            oConnection.ExecuteNonQuery("INSERT INTO UT_Unit_en (Unit_NId, Unit_Name, Unit_GId, Unit_Global) VALUES (2, 'Number', 'NUMBER', 0)")
+            oConnection.ExecuteNonQuery("INSERT INTO UT_Indicator_Unit_Subgroup (IUSNId, Indicator_NId, Unit_NId, Subgroup_Val_NId) VALUES (2, 1, 2, 1)")
+            oConnection.ExecuteNonQuery("INSERT INTO UT_Data (IUSNId, TimePeriod_NId, Area_NId, Source_NId, Data_Value) VALUES (2, 1, 2, 3, '7')")
+            Try
+                OpenExportDatabase("1", "2")
+                DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "EXP", "frmEXP_Elements")
+                Dim oElements As Form = Shown("frmEXP_Elements")
+                CType(DataAdmin2.Member(oElements, "tbElements"), TabControl).SelectedIndex = 1
+                Dim oAvl As ListView = CType(DataAdmin2.Member(oElements, "lstAvl"), ListView)
+                Assert.Equal({"Number", "Percent"}, oAvl.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
+                oAvl.Items(1).Selected = True
+                DataAdmin2.Invoke(oElements, "Add_Highlighted", Nothing, EventArgs.Empty)
+                DataAdmin2.Invoke(oElements, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+                Using oStream As New FileStream(Path.Combine(ExportWith("chkDSE"), "Data_" & moDb.Name & ".xls"), FileMode.Open, FileAccess.Read)
+                    Dim oBook As New NPOI.HSSF.UserModel.HSSFWorkbook(oStream)
+                    Assert.Equal(1, oBook.NumberOfSheets)
+                    Assert.Equal("Percent", oBook.GetSheetAt(0).GetRow(6).GetCell(1).ToString())
+                End Using
+            Finally
+                oConnection.ExecuteNonQuery("DELETE FROM UT_Data WHERE IUSNId = 2")
+                oConnection.ExecuteNonQuery("DELETE FROM UT_Indicator_Unit_Subgroup WHERE IUSNId = 2")
+                oConnection.ExecuteNonQuery("DELETE FROM UT_Unit_en WHERE Unit_NId = 2")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub J003_X1_AGridIsWrittenToAWorkbookInTheFormatChosenInTheExportOptions()
         Dim oOptions As New frmExportOptions
         Dim oTimer As New Timer With {.Interval = 200}
