@@ -52,7 +52,7 @@ Public Class DXNotesTests
         MakeOnlineDataset()
         Using oAnswer As New DialogAnswer("OK")
             LoginOnline("Admin", "wrong")
-            Assert.Equal({"Invalid value."}, oAnswer.Messages.ToArray)
+            Assert.Equal({"The value is not valid."}, oAnswer.Messages.ToArray)
         End Using
         Assert.Equal(0, Count("User", "isLoggedIn = 1"))
         Assert.False(oFrmArray(1).Visible)
@@ -72,7 +72,7 @@ Public Class DXNotesTests
         ' Opening it asks MS Access (Jet) whether it is a DevInfo database; without Jet it is refused.
         Using oAnswer As New DialogAnswer("OK")
             CallPrivate(oStep, "DI5_SelectionList_DoubleClickAVL")
-            Assert.Equal({"This is not a valid selection."}, oAnswer.Messages.ToArray)
+            Assert.Equal({"The file selection is not valid."}, oAnswer.Messages.ToArray)
         End Using
         Assert.Equal(sFolder, Pref("pref.xml", "mru_databases", "mru1"))
     End Sub
@@ -113,7 +113,7 @@ Public Class DXNotesTests
         oStep.txtEMail.Text = "asha@example.org"
         Using oAnswer As New DialogAnswer("OK")
             oStep.btnSave.PerformClick()
-            Assert.Equal({"This entry already exists."}, oAnswer.Messages.ToArray)
+            Assert.Equal({"The entry already exists."}, oAnswer.Messages.ToArray)
         End Using
         Assert.Equal(1, Count("UT_Notes_Profile"))
     End Sub
@@ -127,7 +127,7 @@ Public Class DXNotesTests
         oStep.FillRecord()
         Using oAnswer As New DialogAnswer("Yes")
             CallPrivate(oStep, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 4)
-            Assert.Equal({"Do you want to delete the selected entries?"}, oAnswer.Messages.ToArray)
+            Assert.Equal({"Do you want to delete the selected records?"}, oAnswer.Messages.ToArray)
         End Using
         Assert.Equal(0, Count("UT_Notes_Profile"))
         Assert.Equal(0, Count("UT_Notes_en"))
@@ -174,7 +174,7 @@ Public Class DXNotesTests
             oStep.UltraGridInd.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.AppendRow)
             oStep.UltraGridInd.Rows(2).Cells(1).Value = "SURVEY"
             oStep.UltraGridInd.UpdateData()
-            Assert.Equal({"This entry already exists."}, oAnswer.Messages.ToArray)
+            Assert.Equal({"The entry already exists."}, oAnswer.Messages.ToArray)
         End Using
         Assert.Equal(2, Count("UT_Notes_Classification_en"))
 

@@ -36,7 +36,7 @@ Public Class DXAppConvTests
         ' IsDevInfo4_Database counts the [GUId] rows through Jet, which this machine lacks.
         Using oDriver As New UiDriver("OK")
             CallPrivate(frm, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-            Assert.Equal({"Invalid File Selection"}, oDriver.Messages.ToArray())
+            Assert.Equal({"The file selection is not valid."}, oDriver.Messages.ToArray())
         End Using
         Assert.Null(g_SourceDb.FileNameWPath)
         Assert.False(gbDBCSrcFileChanged)
@@ -59,7 +59,7 @@ Public Class DXAppConvTests
         ' The question offers Yes and Cancel; only Yes leaves.
         Using oDriver As New UiDriver("Cancel")
             CallPrivate(goFormsArray(0), "uc_DI5_NavigationBar1_DINav_Cancel_Clicked")
-            Assert.Equal({"Confirm to exit"}, oDriver.Messages.ToArray())
+            Assert.Equal({"Do you want to exit?"}, oDriver.Messages.ToArray())
         End Using
         Assert.True(gofrmMain.Visible)
     End Sub
@@ -85,7 +85,7 @@ Public Class DXAppConvTests
         Directory.Delete(sMaps, True)
         Using oDriver As New UiDriver("OK")
             CallPrivate(frm, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-            Assert.Equal({"Select database or template in step 2"}, oDriver.Messages.ToArray())
+            Assert.Equal({"Select a database."}, oDriver.Messages.ToArray())
         End Using
         Assert.Equal(0, giCurrentFormIndex)
     End Sub
@@ -135,6 +135,8 @@ Public Class DXAppConvTests
         Dim sRoot As String = StartProgram()
         LeaveClosedConnection()
         Dim frm As FrmDBCon_Subgroup = ShowAvailableSubgroups(CType(goFormsArray(2), FrmDBCon_Subgroup))
+        Dim sDaXml As String = sRoot & "/dataadmin/da.xml"
+        File.WriteAllText(sDaXml, File.ReadAllText(sDaXml).Replace("""registry_filename"" value=""""", """registry_filename"" value=""DI_Registry.mdb"""))
         CallPrivate(frm, "FindRegistryPath")
         Using oDriver As New UiDriver("OK")
             frm.chkRegistry.Checked = True

@@ -202,7 +202,7 @@ namespace DX_STATA.Tests
             }))
             {
                 Step2.btnTime.PerformClick();
-                Assert.Equal(new[] { "Invalid value." }, oAnswer.Messages);
+                Assert.Equal(new[] { "The value is not valid." }, oAnswer.Messages);
             }
             Assert.Equal("", Step2.txtTime.Text);
         }

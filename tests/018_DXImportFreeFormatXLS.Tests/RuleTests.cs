@@ -54,7 +54,7 @@ namespace DX_Import_Free_Format_XLS.Tests
 
             string asked = Answer("btnOK", () => Click(source.btnOK));
 
-            Assert.Equal("Enter the source.", asked);
+            Assert.Equal("Select a source.", asked);
             Assert.Null(chosen);
             Assert.True(source.Visible);
         }
