@@ -608,7 +608,8 @@ Public Class frmDC_HomeFlash_New
         'file closed in finally block
         Dim oWriter As StreamWriter
         ' The writer is opened outside the Try below, so a failure to create the file propagates
-        ' to the caller instead of being shown here.
+        ' to the caller instead of being shown here. A new customization has no Flash folder yet.
+        Directory.CreateDirectory(msFlashFldr)
         oWriter = New StreamWriter(msXMLFlashFile)
 
         Try

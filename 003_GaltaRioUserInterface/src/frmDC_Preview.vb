@@ -94,10 +94,11 @@ Public Class frmDC_Preview
         getValueFrmDI5UI()
         Me.ActivateForm()
         ' Without the classic view its tab is removed and the other layout is shown; otherwise the
-        ' classic tab is selected.
+        ' classic tab is selected. The other tab is selected first, so that removing the selected
+        ' one shows it (Mono's TabControl does not show the page that moves into the removed index).
         If AppGeneral.gbDC_ClassicVewAval = False Then
-            Me.TabControl1.TabPages.Remove(Me.tb_ClassicView)
             Me.TabControl1.SelectedTab = Me.tb_GaltaRio
+            Me.TabControl1.TabPages.Remove(Me.tb_ClassicView)
         Else
             Me.TabControl1.SelectedTab = Me.tb_ClassicView
         End If

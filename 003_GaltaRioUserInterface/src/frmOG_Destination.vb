@@ -80,7 +80,7 @@ Public Class frmOG_Destination
 
         Dim oLngDom As System.Xml.XmlDocument = GetLanguageFile("")
 
-        uc_DI5_CaptionBar.diprop_CaptionLeft = GetLngStringValue(oLngDom, "OG_STEP3")
+        uc_DI5_CaptionBar.diprop_CaptionLeft = GetLngStringValue(oLngDom, "OG_STEP_3")
 
         SetToolBarText(oLngDom, DI5_ToolBar1)
 

@@ -157,7 +157,7 @@ Public Class frmOG_Keywords
         ApplyFont(Me) 'Apply user font settings
         Dim xnSelected As Xml.XmlDocument = GetLanguageFile("")
         ' Call subs to fill the text of captionbar,menu,toolbar,navigationbar
-        Me.uc_DI5_CaptionBar.diprop_CaptionLeft = GetLngStringValue(xnSelected, "OG_STEP2")
+        Me.uc_DI5_CaptionBar.diprop_CaptionLeft = GetLngStringValue(xnSelected, "OG_STEP_2")
         SetToolBarText(xnSelected, Me.DI5_ToolBar1)
         Me.uc_DI5_NavigationBar1.diprop_SetForms = garrOGForms
         SetNavigationBarText(xnSelected, Me.uc_DI5_NavigationBar1)

@@ -138,7 +138,7 @@ Public Class frmOG_Publish
     oXmlLngFile = AppGeneral2.GetLanguageFile("")     'Apply Language Support
 
     Me.clmFiles.Text = AppGeneral2.GetLngStringValue(oXmlLngFile, "GAL_PUB")
-    uc_DI5_CaptionBar.diprop_CaptionLeft = AppGeneral2.GetLngStringValue(oXmlLngFile, "OG_STEP4")
+    uc_DI5_CaptionBar.diprop_CaptionLeft = AppGeneral2.GetLngStringValue(oXmlLngFile, "OG_STEP_4")
 
     AppGeneral.SetToolBarText(oXmlLngFile, DI5_ToolBar1)
     uc_DI5_NavigationBar1.diprop_SetForms = AppGeneral.garrOGForms

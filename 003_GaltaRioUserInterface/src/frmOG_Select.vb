@@ -147,7 +147,7 @@ Partial Public Class frmOG_Select
         btnOpen.Width = 25
         btnOpen.Height = 21
         Dim oDoc As Xml.XmlDocument = GetLanguageFile("")
-        uc_DI5_CaptionBar.diprop_CaptionLeft = GetLngStringValue(oDoc, "OG_STEP1")
+        uc_DI5_CaptionBar.diprop_CaptionLeft = GetLngStringValue(oDoc, "OG_STEP_1")
         SetToolBarText(oDoc, DI5_ToolBar1)
 
         uc_DI5_NavigationBar1.diprop_SetForms = garrOGForms
