@@ -46,10 +46,10 @@ Public Class frmDC_Language
         LoadFontSettings()
         disableAllToolBarButtons(DI5_ToolBar1)
         If gsCurrentDC_Operation = "OPEN" And Not gsFldrEditAdaptation Is Nothing Then
-            displayLangFiles(lstVew_LngName, msLngFldrPath, False, "")
+            displayLangFiles(lstVew_LngName, msLngFldrPath, False, ".xml")
             showDefaultLanguage()
         ElseIf gsCurrentDC_Operation = "NEW" Then
-            displayLangFiles(lstVew_LngName, msLngFldrPath, False, "")
+            displayLangFiles(lstVew_LngName, msLngFldrPath, False, ".xml")
             showDefaultLanguage()
         End If
         ' Entering this step marks the application as unsaved.

@@ -44,8 +44,8 @@ Partial Public Class frmOG_Select
         ApplyUserPreferences()
         EnableDisableToolBar()
         SetSelection()
-        uc_DI5_NavigationBar1.diprop_EnableButton(5) = False
-        uc_DI5_NavigationBar1.diprop_EnableButton(3) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.PREVIOUS_BUTTON) = False
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Next_Clicked() Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
         If mbFormLoad = False Then Exit Sub
