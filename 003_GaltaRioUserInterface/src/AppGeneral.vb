@@ -2514,8 +2514,10 @@ Module AppGeneral
                 sDest = gsFldrAdaptation & gsDC_NewCustomization & "/Info/"
             End If
             Directory.CreateDirectory(sDest)
-            For Each sFile In Directory.GetFiles(sWork)
-                File.Copy(sFile, sDest & Path.GetFileName(sFile), True)
+            ' Open copies the whole Info folder back (images and languages included), so all of it is saved.
+            For Each sFile In Directory.GetFiles(sWork, "*", SearchOption.AllDirectories)
+                Directory.CreateDirectory(Path.GetDirectoryName(sDest & sFile.Substring(sWork.Length)))
+                File.Copy(sFile, sDest & sFile.Substring(sWork.Length), True)
             Next
             gbDC_AppSaved = True
             Return True
@@ -2807,14 +2809,15 @@ Module AppGeneral
 
     ''' <summary>
     ''' Lists the files of a folder (only those with sExtension when it is given), each item
-    ''' holding the file name; bClear empties the list first.
+    ''' holding the file name, with its extension only when bShowExtension is set (the language
+    ''' step names its files without ".xml").
     ''' </summary>
-    Public Sub displayLangFiles(ByVal oListView As ListView, ByVal sFolder As String, ByVal bClear As Boolean, ByVal sExtension As String)
-        If bClear Then oListView.Items.Clear()
+    Public Sub displayLangFiles(ByVal oListView As ListView, ByVal sFolder As String, ByVal bShowExtension As Boolean, ByVal sExtension As String)
+        oListView.Items.Clear()
         If Not Directory.Exists(sFolder) Then Exit Sub
         For Each sFile As String In Directory.GetFiles(sFolder)
             If sExtension.Length = 0 OrElse String.Compare(Path.GetExtension(sFile), sExtension, True) = 0 Then
-                oListView.Items.Add(Path.GetFileName(sFile)).Tag = sFile
+                oListView.Items.Add(If(bShowExtension, Path.GetFileName(sFile), Path.GetFileNameWithoutExtension(sFile))).Tag = sFile
             End If
         Next
     End Sub
