@@ -73,6 +73,30 @@ Public Class CustomizationGalleryJobTests
         oTimer.Start()
     End Sub
 
+    Private Shared Function FindButton(ByVal oParent As Control, ByVal sText As String) As Button
+        For Each oCtrl As Control In oParent.Controls
+            If TypeOf oCtrl Is Button AndAlso oCtrl.Text = sText Then Return CType(oCtrl, Button)
+            Dim oButton As Button = FindButton(oCtrl, sText)
+            If oButton IsNot Nothing Then Return oButton
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Presses OK on the next folder dialog, which keeps the path it was given.</summary>
+    Private Shared Sub AnswerFolderDialog()
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If oForm.Modal AndAlso FindButton(oForm, "OK") IsNot Nothing Then
+                                            oTimer.Stop()
+                                            FindButton(oForm, "OK").PerformClick()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+    End Sub
+
     <Fact>
     Public Sub J003_C1_NewCustomizationWritesTheProductNameToDI5UI()
         NewCustomization()
@@ -82,6 +106,22 @@ Public Class CustomizationGalleryJobTests
         CType(DataAdmin2.Member(oForm, "txtProductName"), TextBox).Text = "Atlas"
         Assert.Equal("Atlas", DataAdmin2.Run("AppGeneral", "getValueFrmDI5UI", "application", "app_name"))
         Assert.Equal("Atlas 5.0", File.ReadAllText(Work & "product.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub J003_C1_OpenTakesBackASavedCustomizationWithItsFolders()
+        NewCustomization()
+        CType(DataAdmin2.Member(Child("frmDC_ProductInfo"), "txtProductName"), TextBox).Text = "Opened"
+        Assert.True(CBool(DataAdmin2.Run("AppGeneral", "DC_SaveValues")))
+        Dispose()
+        CType(DataAdmin2.Member(mo.Main, "FldrBrwDlg"), FolderBrowserDialog).SelectedPath = CStr(DataAdmin2.G("gsFldrAdaptation")) & "New Adaptation"
+        AnswerFolderDialog()
+        DataAdmin2.Invoke(mo.Main, "lnkDC_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDC_Open"), Nothing)
+        Application.DoEvents()
+        Assert.Equal("Opened", CType(DataAdmin2.Member(Child("frmDC_ProductInfo"), "txtProductName"), TextBox).Text)
+        Assert.True(File.Exists(Work & "language/DI_English [en].xml"))
+        Dim oLanguages As ListView = CType(DataAdmin2.Member(ShowStep("frmDC_Language"), "lstVew_LngName"), ListView)
+        Assert.Equal("DI_English [en]", oLanguages.Items(0).Text)
     End Sub
 
     <Fact>
@@ -149,10 +189,25 @@ Public Class CustomizationGalleryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_G2_OnlineGalleryOpensItsSelectStep()
+    Public Sub J003_G2_OnlineGalleryTakesTheChosenWorkbooksToItsKeywordStep()
         DataAdmin2.Invoke(mo.Main, "lnlOG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnlOG_New"), Nothing)
         Application.DoEvents()
-        Assert.NotNull(Child("frmOG_Select"))
-        Assert.NotNull(DataAdmin2.G("goOnlineGallery"))
+        Dim oSelect As Form = Child("frmOG_Select")
+        Dim sSrc As String = mo.AppDir & "/ogsrc"
+        Directory.CreateDirectory(sSrc)
+        Call New Microsoft.Office.Interop.Excel.Application().Workbooks.Add().SaveAs(sSrc & "/Rainfall - Table.xls")
+        Dim oPath As ComboBox = CType(DataAdmin2.Member(oSelect, "cmbFilePath"), ComboBox)
+        oPath.Items.Add(sSrc)
+        oPath.SelectedIndex = 0
+        DataAdmin2.Member(oSelect, "DI5_SelectionList").diprop_SetSelectedItems = "Rainfall - Table.xls"
+        Assert.True(CType(DataAdmin2.Member(DataAdmin2.Member(oSelect, "uc_DI5_NavigationBar1"), "btnNext"), Button).Enabled)
+        DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Application.DoEvents()
+        Dim oKeywords As Form = Child("frmOG_Keywords")
+        Assert.Same(oKeywords, mo.Main.ActiveMdiChild)
+        Assert.Equal(New String() {sSrc & "/Rainfall - Table.xls"}, DataAdmin2.G("goOnlineGallery").FileNames)
+        Assert.Equal("Rainfall - Table.xls", CType(DataAdmin2.Member(oKeywords, "lstFiles"), ListBox).Items(0))
+        ' Excel is started for the keywords; showing the workbook in it goes through user32, which is not here.
+        Assert.NotNull(DataAdmin2.G("goOnlineGallery").ExcelApp.ExcelApp)
     End Sub
 End Class
