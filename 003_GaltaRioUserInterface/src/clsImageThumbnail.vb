@@ -227,11 +227,11 @@ Public Class OnlineGallery
     ''' The DestinationFolder setter rebuilds these paths. Set DestinationFolder before calling
     ''' InitializeFolder or StartBuild.
     ''' </summary>
-    Private msPresentationFolder As String = msTempFolder & "\presentations"
-    Private msXMLFolder As String = msTempFolder & "\xml"
-    Private msImageFolder As String = msTempFolder & "\images\data"
-    Private msJSFileName As String = msTempFolder & "\filenames.js"
-    Private msWebTemplate As String = gsAppPath & "\bin\templates\gallery\online"
+    Private msPresentationFolder As String = msTempFolder & "/presentations"
+    Private msXMLFolder As String = msTempFolder & "/xml"
+    Private msImageFolder As String = msTempFolder & "/images/data"
+    Private msJSFileName As String = msTempFolder & "/filenames.js"
+    Private msWebTemplate As String = gsAppPath & "/bin/templates/gallery/online"
     Private Enum PRESFILETYPE
         tbl = 0
         map = 1
@@ -249,10 +249,10 @@ Public Class OnlineGallery
         End Get
         Set(ByVal Value As String)
             msTempFolder = Value
-            msPresentationFolder = msTempFolder & "\presentations"
-            msXMLFolder = msTempFolder & "\xml"
-            msImageFolder = msTempFolder & "\images\data"
-            msJSFileName = msTempFolder & "\filenames.js"
+            msPresentationFolder = msTempFolder & "/presentations"
+            msXMLFolder = msTempFolder & "/xml"
+            msImageFolder = msTempFolder & "/images/data"
+            msJSFileName = msTempFolder & "/filenames.js"
         End Set
     End Property
 
@@ -510,8 +510,8 @@ Public Class OnlineGallery
         ' so 15.5 and 16.5 both give 16.
         sXMLFileName = iLength.ToString() + "_" + iFirstChar.ToString + "_" + Math.Round((iRwSum / 20), 0).ToString + ".xml"
 
-        If File.Exists(msXMLFolder & "\" & sXMLFileName) Then
-            xmlKeywords.Load(msXMLFolder & "\" & sXMLFileName)
+        If File.Exists(msXMLFolder & "/" & sXMLFileName) Then
+            xmlKeywords.Load(msXMLFolder & "/" & sXMLFileName)
         Else
             xmlKeywords.LoadXml("<?xml version='1.0'?><root></root>")
         End If
@@ -547,7 +547,7 @@ Public Class OnlineGallery
 
             ' Each call reloads and rewrites the file, so ids from all workbooks of one build
             ' accumulate in it.
-            xmlKeywords.Save(msXMLFolder & "\" & sXMLFileName)
+            xmlKeywords.Save(msXMLFolder & "/" & sXMLFileName)
         Catch ex As Exception
             Throw ex
         Finally
@@ -845,7 +845,7 @@ Public Class OnlineGallery
                         Try
                             ' Thumbnail failures are swallowed so that keyword indexing still runs
                             ' for the file.
-                            GetThumbnail(mExcelWorkBook, msImageFolder & "\" & Replace(IO.Path.GetFileNameWithoutExtension(sFileName), "  ", " ") & ".gif")
+                            GetThumbnail(mExcelWorkBook, msImageFolder & "/" & Replace(IO.Path.GetFileNameWithoutExtension(sFileName), "  ", " ") & ".gif")
                         Catch
                         End Try
 
@@ -962,8 +962,8 @@ Public Class OnlineGallery
     Private Sub TransformCopy(ByVal sSourceFileName As String)
         Dim p_MapChart As Excel.Chart
 
-        Dim sExcelFileName As String = msPresentationFolder & "\" & Replace(IO.Path.GetFileNameWithoutExtension(sSourceFileName), "  ", " ") & ".xls"
-        Dim sHtmlFileName As String = msPresentationFolder & "\" & Replace(IO.Path.GetFileNameWithoutExtension(sSourceFileName), "  ", " ") & ".mht"
+        Dim sExcelFileName As String = msPresentationFolder & "/" & Replace(IO.Path.GetFileNameWithoutExtension(sSourceFileName), "  ", " ") & ".xls"
+        Dim sHtmlFileName As String = msPresentationFolder & "/" & Replace(IO.Path.GetFileNameWithoutExtension(sSourceFileName), "  ", " ") & ".mht"
         With goOnlineGallery.ExcelApp.ExcelApp
             ' Works through the shared goOnlineGallery instance's Excel, not moExcel, and opens
             ' the source writable because it is saved back.
