@@ -210,4 +210,24 @@ Public Class CustomizationGalleryJobTests
         ' Excel is started for the keywords; showing the workbook in it goes through user32, which is not here.
         Assert.NotNull(DataAdmin2.G("goOnlineGallery").ExcelApp.ExcelApp)
     End Sub
+    <Fact>
+    Public Sub J003_G2_PublishCopiesEachWorkbookIntoTheGallery()
+        DataAdmin2.Invoke(mo.Main, "lnlOG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnlOG_New"), Nothing)
+        Application.DoEvents()
+        Dim sFile As String = mo.AppDir & "/ogpub/Rainfall - Table.xls"
+        Directory.CreateDirectory(mo.AppDir & "/ogpub")
+        Call New Microsoft.Office.Interop.Excel.Application().Workbooks.Add().SaveAs(sFile)
+        Dim oGallery As Object = DataAdmin2.G("goOnlineGallery")
+        oGallery.FileNames = New String() {sFile}
+        ' The destination step sets this through its folder dialog.
+        oGallery.DestinationFolder = mo.AppDir & "/ogdest/DI5_Gallery"
+        DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "OG", "frmOG_Publish")
+        Application.DoEvents()
+        Dim oProgress As ListView = CType(DataAdmin2.Member(Child("frmOG_Publish"), "lstProgress"), ListView)
+        Assert.Equal("Rainfall - Table.xls", oProgress.Items(0).Text.Trim)
+        Dim sDest As String = mo.AppDir & "/ogdest/DI5_Gallery/"
+        Assert.True(File.Exists(sDest & "presentations/Rainfall - Table.xls"))
+        Assert.True(File.Exists(sDest & "presentations/Rainfall - Table.mht"))
+        Assert.Equal("var rfileNames=['rainfall'] ", File.ReadAllLines(sDest & "filenames.js")(0))
+    End Sub
 End Class
