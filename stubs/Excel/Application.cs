@@ -29,8 +29,9 @@ namespace Microsoft.Office.Interop.Excel
             WindowState = XlWindowState.xlNormal;
         }
 
-        /// <summary>Saves every open workbook that has a file name.</summary>
-        public void Save() { foreach (Workbook oBook in _workbooks) oBook.Save(); }
+        /// <summary>Excel saves the workspace (which windows are open) here, not the workbooks; the
+        /// stand-in keeps no workspace, so nothing is written.</summary>
+        public void Save() { }
         public Workbooks Workbooks { get { return _workbooks; } }
         public Workbook ActiveWorkbook { get { return _activeWorkbook; } }
         public object ActiveSheet { get { return _activeWorkbook == null ? null : _activeWorkbook.ActiveSheet; } }
