@@ -233,6 +233,12 @@ Partial Public Class FrmDE_DataEntry
 
     Private Sub FrmDE_DataEntry_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ApplyUserPreferences()
+        ' The grid is built on the first visit and again after the selections of the earlier
+        ' steps changed, so values typed but not saved stay while the user only comes back.
+        If mdTAble Is Nothing OrElse gbde_Selectionchange Then
+            gbde_Selectionchange = False
+            ActivateForm()
+        End If
 
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None
         Me.Refresh()

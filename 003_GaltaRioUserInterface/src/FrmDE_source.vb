@@ -1281,16 +1281,16 @@ Public Class FrmDE_source
             If IsNothing(child.SelectedNode) Then Exit Sub
             If child.SelectedNode.Tag = -1 Then Exit Sub
             frmInfo = New frmDE_Information
-            frmInfo.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.Source, -1, -1, child.SelectedNode.Tag, -1, True)
+            frmInfo.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.SourceMetadata, -1, -1, child.SelectedNode.Tag, -1, True)
 
         ElseIf ctrlName = "lstavl" Then
             If lstAvl.SelectedItems.Count = 0 Then Exit Sub
             frmInfo = New frmDE_Information
-            frmInfo.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.Source, -1, -1, lstAvl.SelectedItems(0).Tag, -1, True)
+            frmInfo.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.SourceMetadata, -1, -1, lstAvl.SelectedItems(0).Tag, -1, True)
         ElseIf ctrlName = "lstsel" Then
             If lstSel.SelectedItems.Count = 0 Then Exit Sub
             frmInfo = New frmDE_Information
-            frmInfo.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.Source, -1, -1, lstSel.SelectedItems(0).Tag, -1, True)
+            frmInfo.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.SourceMetadata, -1, -1, lstSel.SelectedItems(0).Tag, -1, True)
         End If
         If frmInfo Is Nothing Then Exit Sub
         frmInfo.ShowDialog()

@@ -1408,37 +1408,37 @@ Partial Public Class frmDE_Indicator
                 ' The root node (Tag -1) has no information sheet.
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
                 oInfo = New GaltaRio.UserInterface.frmDE_Information
-                oInfo.SetParams(Queries.InformationSheets.Indicator, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
+                oInfo.SetParams(Queries.InformationSheets.IndicatorMetadata, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
 
             Case Is = "tvwgoal"
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
                 oInfo = New GaltaRio.UserInterface.frmDE_Information
-                oInfo.SetParams(Queries.InformationSheets.Indicator, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
+                oInfo.SetParams(Queries.InformationSheets.IndicatorMetadata, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
 
             Case Is = "tvwtheme"
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
                 oInfo = New GaltaRio.UserInterface.frmDE_Information
-                oInfo.SetParams(Queries.InformationSheets.Indicator, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
+                oInfo.SetParams(Queries.InformationSheets.IndicatorMetadata, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
 
             Case Is = "tvwinstitution"
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
                 oInfo = New GaltaRio.UserInterface.frmDE_Information
-                oInfo.SetParams(Queries.InformationSheets.Indicator, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
+                oInfo.SetParams(Queries.InformationSheets.IndicatorMetadata, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
 
             Case Is = "tvwconvention"
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
                 oInfo = New GaltaRio.UserInterface.frmDE_Information
-                oInfo.SetParams(Queries.InformationSheets.Indicator, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
+                oInfo.SetParams(Queries.InformationSheets.IndicatorMetadata, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
 
             Case Is = "tvwframework"
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
                 If oTvw.SelectedNode.Tag = -1 Then Exit Sub
                 oInfo = New GaltaRio.UserInterface.frmDE_Information
-                oInfo.SetParams(Queries.InformationSheets.Indicator, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
+                oInfo.SetParams(Queries.InformationSheets.IndicatorMetadata, CInt(oTvw.SelectedNode.Tag), -1, -1, -1, True)
 
             Case Is = "tvwsource"
                 Dim oTvw As TreeView = CType(Me.ActiveControl, TreeView)
@@ -1446,7 +1446,7 @@ Partial Public Class frmDE_Indicator
                 oInfo = New GaltaRio.UserInterface.frmDE_Information
                 ' Source nodes open the Source sheet with the id in the fourth argument. The
                 ' other trees open the Indicator sheet with it in the second.
-                oInfo.SetParams(Queries.InformationSheets.Source, -1, -1, CInt(oTvw.SelectedNode.Tag), -1, True)
+                oInfo.SetParams(Queries.InformationSheets.SourceMetadata, -1, -1, CInt(oTvw.SelectedNode.Tag), -1, True)
 
             Case Is = "lstavl"
                 ' Only the first highlighted row is shown.

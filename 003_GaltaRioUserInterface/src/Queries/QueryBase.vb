@@ -53,11 +53,11 @@ Namespace Queries
 
         ''' <summary>
         ''' The indicators (or, with ShowIUS, the IUS) of a classification's IUS links; all of them
-        ''' when sICNId is empty.
+        ''' when iICNId is -1.
         ''' </summary>
-        Public Function Indicator_GetAvailable(ByVal sICNId As String, ByVal bSupressPaging As Boolean, ByVal iClassification As Integer) As DataView
-            If sICNId = "" OrElse sICNId = "-1" Then Return IUSQuery("", New Object() {})
-            Return IUSQuery(" WHERE IUS.IUSNId IN (SELECT IUSNId FROM " & Tbl("Indicator_Classifications_IUS", False) & " WHERE IC_NId = {0})", New Object() {CInt(sICNId)})
+        Public Function Indicator_GetAvailable(ByVal iICNId As Integer, ByVal bSupressPaging As Boolean, ByVal iClassification As Integer) As DataView
+            If iICNId = -1 Then Return IUSQuery("", New Object() {})
+            Return IUSQuery(" WHERE IUS.IUSNId IN (SELECT IUSNId FROM " & Tbl("Indicator_Classifications_IUS", False) & " WHERE IC_NId = {0})", New Object() {iICNId})
         End Function
 
         ''' <summary>The selected indicators (or IUS) by their comma list of NIds.</summary>
