@@ -1412,7 +1412,7 @@ Partial Public Class FrmDE_Area
         Try
             frmInfo.DBConnection = goDE_DB
             frmInfo.DBQuery = goDE_Queries
-            frmInfo.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.AreaMetaData, -1, AreaNid, -1, -1, True)
+            frmInfo.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.Area, -1, AreaNid, -1, -1, True)
             frmInfo.ShowDialog()
             frmInfo = Nothing
         Catch ex As Exception

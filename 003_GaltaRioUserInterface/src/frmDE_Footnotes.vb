@@ -316,11 +316,10 @@ Public Class frmDE_Footnotes
         'Create DataSet
         moDS_Ind = New DataSet
 
-        ' Each call replaces moDS_Ind with a fresh dataset. Fill opens and closes the connection
-        ' itself if it is closed.
-        moDA_Ind = New OleDb.OleDbDataAdapter(AppGeneral.goDE_Queries.Select_Footnotes, AppGeneral.goDE_DB.GetConnection)
-
-        moDA_Ind.Fill(moDS_Ind, DATA_SET_TBL_NAME)
+        ' Each call replaces moDS_Ind with a fresh dataset, read through the database object of
+        ' the module so that an online database is read as well as an Access file.
+        moDS_Ind = AppGeneral.goDE_DB.ExecuteDataset(AppGeneral.goDE_Queries.Select_Footnotes)
+        moDS_Ind.Tables(0).TableName = DATA_SET_TBL_NAME
     End Sub
 
     Private Sub GetFootnote()

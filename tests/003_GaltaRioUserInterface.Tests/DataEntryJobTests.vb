@@ -27,6 +27,14 @@ Public Class DataEntryDb
                 "INSERT INTO UT_Area_en (Area_Parent_NId, Area_ID, Area_Name, Area_Level, Area_Global) VALUES (1, 'IND', 'India', 2, 0)",
                 "INSERT INTO UT_TimePeriod (TimePeriod) VALUES ('2005')",
                 "INSERT INTO UT_Data (IUSNId, TimePeriod_NId, Area_NId, Source_NId, Data_Value) VALUES (1, 1, 2, 3, '61.0')",
+                "INSERT INTO UT_Area_en (Area_Parent_NId, Area_ID, Area_Name, Area_Level, Area_Global) VALUES (1, 'NPL', 'Nepal', 2, 0)",
+                "INSERT INTO UT_Data (IUSNId, TimePeriod_NId, Area_NId, Source_NId, Data_Value) VALUES (1, 1, 3, 3, '45.5')",
+                "INSERT INTO UT_FootNote_en (FootNote) VALUES ('Provisional')",
+                "UPDATE UT_Indicator_Classifications_en SET IC_Info = '<source><title>Household survey</title></source>' WHERE IC_NId = 3",
+                "CREATE TABLE UT_XSLT (XSLT_NId INT AUTO_INCREMENT PRIMARY KEY, XSLT_Text TEXT, XSLT_File VARCHAR(255))",
+                "CREATE TABLE UT_Element_XSLT (Element_XSLT_NId INT AUTO_INCREMENT PRIMARY KEY, Element_NId INT, Element_Type VARCHAR(2), XSLT_NId INT)",
+                "INSERT INTO UT_XSLT (XSLT_Text, XSLT_File) VALUES ('<xsl:stylesheet version=""1.0""/>', 'Source.xsl')",
+                "INSERT INTO UT_Element_XSLT (Element_NId, Element_Type, XSLT_NId) VALUES (3, 'S', 1)",
                 "INSERT INTO User (User_Name, User_PWD, isAdmin, isLoggedIn) VALUES ('admin', 'secret', 1, 0)",
                 "INSERT INTO User (User_Name, User_PWD, isAdmin, isLoggedIn) VALUES ('timer', 'clock', 0, 0)",
                 "INSERT INTO User_Access (User_NId, DB_Prefix, Access_To) VALUES (1, 'UT', 'A')",
@@ -48,6 +56,10 @@ Public Class DataEntryJobTests
     Public Sub New(ByVal oApp As DataAdmin2, ByVal oDb As DataEntryDb)
         mo = oApp
         moDb = oDb
+        ' The art of the IUS button and of a footnoted value, which the steps load and the shipped Images folder lacks.
+        For Each sImage As String In {"IUS_normal.png", "IUS_down.png", "Comments.gif"}
+            If Not File.Exists(mo.AppDir & "/Images/" & sImage) Then Call New System.Drawing.Bitmap(16, 16).Save(mo.AppDir & "/Images/" & sImage)
+        Next
         mo.SetPref("onlinedb", "db1.connection_name", "This machine")
         mo.SetPref("onlinedb", "db1.name", oDb.Name)
         mo.SetPref("onlinedb", "db1.data_source", MariaDbFixture.Server)
@@ -95,6 +107,7 @@ Public Class DataEntryJobTests
                                     For Each oForm As Form In Application.OpenForms
                                         If TypeOf oForm Is DI5_MessageBox.frmMessage Then
                                             Shot("message")
+                                            Console.WriteLine("MSG: " & CType(DataAdmin2.Member(oForm, "txtMessage"), TextBox).Text)
                                             oForm.Close()
                                             Exit For
                                         End If
@@ -183,5 +196,124 @@ Public Class DataEntryJobTests
         DataAdmin2.Run("AppGeneral", "DE_SaveData", sSaveAs, True)
         oTimer.Stop()
         Assert.Equal("working copy", File.ReadAllText(sSaveAs))
+    End Sub
+    Private Shared Sub Click(ByVal oForm As Form, ByVal sButton As String)
+        CType(DataAdmin2.Member(oForm, sButton), Button).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function NextStep(ByVal oForm As Form, ByVal sNext As String) As Form
+        DataAdmin2.Invoke(oForm, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Application.DoEvents()
+        Return Loaded(sNext)
+    End Function
+
+    ''' <summary>Picks the indicators of the Education sector, every time period, then auto-selects the areas and sources that have data for them.</summary>
+    Private Function PickElements() As Form
+        LogIn("admin", "secret")
+        Dim oIndicator As Form = Loaded("frmDE_Indicator")
+        Dim oTree As TreeView = CType(DataAdmin2.Member(oIndicator, "m_TvwArray"), TreeView())(0)
+        oTree.SelectedNode = oTree.Nodes(0).Nodes(0)
+        DataAdmin2.Invoke(oIndicator, "tvw_AfterSelect", oTree, New TreeViewEventArgs(oTree.SelectedNode, TreeViewAction.ByMouse))
+        Click(oIndicator, "btnAvlSelAll")
+        Shot("de_indicator_picked")
+        Dim oTime As Form = NextStep(oIndicator, "frmDE_Time")
+        Click(oTime, "btnSelectAll")
+        Shot("de_time_picked")
+        Dim oArea As Form = NextStep(oTime, "FrmDE_Area")
+        Click(oArea, "btntrautoselect")
+        Shot("de_area_picked")
+        Dim oSource As Form = NextStep(oArea, "FrmDE_source")
+        Click(oSource, "btnTrAutoselect")
+        Shot("de_source_picked")
+        Return oSource
+    End Function
+
+    <Fact>
+    Public Sub J003_E2_IndicatorsTimeAreasAndSourcesArePickedWithAutoSelectByTheirData()
+        Dim oTimer As Timer = AnswerOK()
+        PickElements()
+        oTimer.Stop()
+        Dim oSel As Object = DataAdmin2.T("DE_Module").GetField("goUserSelection").GetValue(Nothing)
+        Assert.Equal("1", oSel.Indicators)
+        Assert.Equal("1", oSel.Time)
+        Assert.Equal("2,3", oSel.Areas)
+        Assert.Equal("3", oSel.Source)
+    End Sub
+    ''' <summary>A timer that waits for a dialog of this type to open and then acts on it, as its user would.</summary>
+    Private Shared Function OnDialog(ByVal sType As String, ByVal oAct As Action(Of Form)) As Timer
+        Dim oTimer As New Timer With {.Interval = 300}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If oForm.GetType.Name = sType AndAlso oForm.Visible Then
+                                            oTimer.Stop()
+                                            Shot(sType)
+                                            oAct(oForm)
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Return oTimer
+    End Function
+
+    <Fact>
+    Public Sub J003_E3_TheGridOfTheSelectionsTakesDecimalsASortAndAFootnote()
+        DataAdmin2.T("DE_Module").GetField("gsDataViewCols").SetValue(Nothing, "timeperiod,area_id,area_name,indicator_name,data_value,unit_name,subgroup_val,source_name")
+        Dim oTimer As Timer = AnswerOK()
+        Dim oEntry As Form = NextStep(PickElements(), "FrmDE_DataEntry")
+        Shot("de_entry")
+        Dim oTable As DataTable = CType(DataAdmin2.Member(oEntry, "mDT_Source"), DataTable)
+        Dim oGrid As Object = DataAdmin2.Member(oEntry, "UltraGrid")
+        Assert.Equal(2, oGrid.Rows.Count)
+
+        DataAdmin2.Invoke(oEntry, "MenuDecimal_Click", Nothing, EventArgs.Empty)
+        Dim oDecimal As Form = CType(DataAdmin2.Member(oEntry, "ofrm_Decimal"), Form)
+        CType(DataAdmin2.Member(oDecimal, "CmbDecimal"), ComboBox).SelectedIndex = 2
+        Click(oDecimal, "BtnOk")
+
+        OnDialog("FrmDE_Sort", Sub(oSort)
+                                   Dim oAvl As ListView = CType(DataAdmin2.Member(oSort, "lstSortAvl"), ListView)
+                                   For Each oItem As ListViewItem In oAvl.Items
+                                       oItem.Selected = (CStr(oItem.Tag) = "Data")
+                                   Next
+                                   Click(oSort, "btnSortSelect")
+                                   Click(oSort, "btnOk")
+                               End Sub)
+        DataAdmin2.Invoke(oEntry, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.Sort_button))
+        Assert.Equal("Nepal", oGrid.Rows(0).Cells(2).Value)
+        Assert.Equal("61.00", oGrid.Rows(1).Cells(3).Value)
+
+        oGrid.ActiveRow = oGrid.Rows(1)
+        OnDialog("frmDE_Footnotes", Sub(oNotes)
+                                        CType(DataAdmin2.Member(oNotes, "lstAvl"), ListView).Items(0).Selected = True
+                                        Click(oNotes, "btnAvlSelHighlite")
+                                        Click(oNotes, "BtnOk")
+                                    End Sub)
+        DataAdmin2.Invoke(oEntry, "MnuFootnotes_Click", Nothing, EventArgs.Empty)
+        oTimer.Stop()
+        Shot("de_entry_done")
+        Assert.Equal(1, CInt(oGrid.Rows(1).Cells(17).Value))
+    End Sub
+
+    <Fact>
+    Public Sub J003_E4_TheInformationSheetOfASelectedSourceShowsItsNameAndItsMetadataThroughItsStyleSheet()
+        Dim oTimer As Timer = AnswerOK()
+        Dim oSource As Form = PickElements()
+        Dim oSel As ListView = CType(DataAdmin2.Member(oSource, "lstSel"), ListView)
+        oSel.Items(0).Selected = True
+        oSource.ActiveControl = oSel
+        Dim sName As String = Nothing
+        Dim oSheet As Object = Nothing
+        OnDialog("frmDE_Information", Sub(oInfo)
+                                          sName = CType(DataAdmin2.Member(oInfo, "lblSrcName"), Label).Text
+                                          oSheet = CType(DataAdmin2.Member(oInfo, "WBInfo"), Control).Tag
+                                          oInfo.Close()
+                                      End Sub)
+        DataAdmin2.Invoke(oSource, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 5)
+        oTimer.Stop()
+        Assert.Equal("UNESCO_Survey 2005", sName)
+        ' The source's metadata is shown through the style sheet linked to it.
+        Assert.Equal(1, CInt(oSheet))
     End Sub
 End Class
