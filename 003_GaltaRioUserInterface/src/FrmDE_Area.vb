@@ -168,7 +168,7 @@ Partial Public Class FrmDE_Area
 
         ' Colours are read as HTML colour text from the "graphics" section of da.xml, for
         ' example "#RRGGBB" or a colour name.
-        Dim refINI As New DI5_IniFileReader(gsAppPath & "\da.xml")
+        Dim refINI As New DI5_IniFileReader(gsAppPath & "/da.xml")
         With refINI
             moMapCanvasClr = System.Drawing.ColorTranslator.FromHtml(.GetIniValue("graphics", "area_map_canvas_clr"))
 
@@ -491,7 +491,7 @@ Partial Public Class FrmDE_Area
         eMapFunction = MapFunction.MapSelect '- 1
         UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.SetHighlighter)
         DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SetHighlighter) = True
-        picMap.Cursor = New Cursor(gsFldrImages & "\Select_to_highlight.CUR")
+        picMap.Cursor = New Cursor(gsFldrImages & "/Select_to_highlight.CUR")
     End Sub
 
     Private Sub DI5_ToolBar2_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar2.DI_ToolBar_Button_Clicked
@@ -671,7 +671,7 @@ Partial Public Class FrmDE_Area
         ElseIf eMapFunction = MapFunction.Pan Then
 
             moMap.Pan(mi_MouseX, mi_MouseY, e.X, e.Y)
-            picMap.Cursor = New Cursor(gsFldrImages & "\pan_up.cur")
+            picMap.Cursor = New Cursor(gsFldrImages & "/pan_up.cur")
             picMap.Refresh()
 
         ElseIf eMapFunction = MapFunction.MapSelect Then
@@ -1276,11 +1276,11 @@ Partial Public Class FrmDE_Area
         If trvArea.SelectedNode.Tag = -1 Then Exit Sub
 
         ' gsFldrStock must end with a path separator; none is inserted here.
-        If Directory.Exists(gsFldrStock & "Map\SpatialMaps") = False Then
-            Directory.CreateDirectory(gsFldrStock & "Map\SpatialMaps")
+        If Directory.Exists(gsFldrStock & "Map/SpatialMaps") = False Then
+            Directory.CreateDirectory(gsFldrStock & "Map/SpatialMaps")
         End If
 
-        dvTheme = DE_Module.ExecuteMethod("Area_GetMap", CInt(trvArea.SelectedNode.Tag), gsFldrStock & "Map\SpatialMaps")
+        dvTheme = DE_Module.ExecuteMethod("Area_GetMap", CInt(trvArea.SelectedNode.Tag), gsFldrStock & "Map/SpatialMaps")
 
         If dvTheme.Count = 0 Then Exit Sub
         If IsDBNull(dvTheme.Item(0).Item(0)) Then Exit Sub

@@ -68,9 +68,9 @@ Partial Public Class frmDE_Autoselect
         If chkAsk.Checked Then
             gbUseAutoselect = False
             Dim objIniFile As DI5_INIFile.DI5_IniFileReader
-            objIniFile = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\Pref.xml")
+            objIniFile = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/pref.xml")
             objIniFile.SetIniValue("general", "use_autoselect", gbUseAutoselect.ToString)
-            objIniFile.OutputFilename = gsAppPath & "\Pref.xml"
+            objIniFile.OutputFilename = gsAppPath & "/pref.xml"
             objIniFile.Save()
             objIniFile = Nothing
         End If

@@ -894,7 +894,7 @@ Partial Public Class frmDE_Indicator
     Private Sub FillClassification()
 
         Dim oRowView As DataRowView
-        Dim gsTempDirectory As String = gsFldrTemp + "\CF.xml"
+        Dim gsTempDirectory As String = gsFldrTemp + "/CF.xml"
         Dim sContent As String = ""
 
         ' A CF.xml left from an earlier load is deleted first.

@@ -21,10 +21,10 @@ Public Class frmDE_Information
 
     Dim moMap As Mapping.Map
     ''' <summary>
-    ''' Rendered sheets are written here as md.xml, md.xsl and md.html. The names are fixed, so
-    ''' each call overwrites the previous sheet.
+    ''' Rendered sheets are written to the program's temp folder as md.xml, md.xsl and md.html.
+    ''' The names are fixed, so each call overwrites the previous sheet.
     ''' </summary>
-    Dim msFldrTemp As String = gsAppPath & "\bin\Temp"
+    Dim msFldrTemp As String = gsFldrTemp
     Dim objWBState As AxHost.State
     Dim InfoType As Queries.InformationSheets
     Dim miItemId As Int32
@@ -70,13 +70,13 @@ Public Class frmDE_Information
                 ' LoadFile is given a path, so the RTF goes through a temp file first. If
                 ' loading fails, the error is only written to the console and the box keeps
                 ' its old text.
-                Dim sw As New System.IO.StreamWriter(gsFldrTemp & "\md.rtf")
+                Dim sw As New System.IO.StreamWriter(gsFldrTemp & "/md.rtf")
 
                 sw.Write(strConText)
                 sw.Close()
                 sw = Nothing
                 Try
-                    rtbinfo.LoadFile(gsFldrTemp & "\md.rtf")
+                    rtbinfo.LoadFile(gsFldrTemp & "/md.rtf")
                 Catch ex As Exception
                     Console.Write(ex.Message)
                 End Try
@@ -290,7 +290,7 @@ Public Class frmDE_Information
 
         'XX: Get the map file for the area from the Geography table linking
         'to Spatial_maps
-        objData = ExecuteMethod("Area_GetMap", iAreaNId, gsAppPath & "\Map\SpatialMaps")
+        objData = ExecuteMethod("Area_GetMap", iAreaNId, gsAppPath & "/Map/SpatialMaps")
         ' With no map file, moMap stays as it was, so Paint draws nothing for a new dialog.
         If objData.Count = 0 Then Exit Sub
         If IsDBNull(objData(0).Item(0)) Then Exit Sub
@@ -421,8 +421,7 @@ Public Class frmDE_Information
         dtData = ExecuteMethod("GetMetadataInfo", doctype, ElementNId).Table
 
         If gbPiSP2 = True Then
-            ' Icons are saved to gsFldrTemp as "<Icon_NId>.<Icon_Type>". That folder is built
-            ' separately from msFldrTemp.
+            ' Icons are saved to gsFldrTemp as "<Icon_NId>.<Icon_Type>".
             LoadImage(ElementNId, sFlag)
         End If
 
@@ -430,7 +429,7 @@ Public Class frmDE_Information
         ElseIf dtData.Rows.Count > 0 AndAlso Not IsNothing(dtData.Rows(0).Item(0)) AndAlso dtData.Rows(0).Item(0).ToString.Trim.Length > 0 Then
 
             Dim strConText As String = dtData.Rows(0).Item(0)
-            Dim sw As New System.IO.StreamWriter(msFldrTemp & "\md.xml")
+            Dim sw As New System.IO.StreamWriter(msFldrTemp & "/md.xml")
             sw.Write(strConText)
             sw.Close()
             sw = Nothing
@@ -450,7 +449,7 @@ Public Class frmDE_Information
             ' With no stylesheet, the raw XML is shown. A Tag of -1 marks that case.
             If IsNothing(dtData) Then
                 Try
-                    WBInfo.Navigate(msFldrTemp & "\md.xml", FlagNA, FlagNT, FlagNT, FlagNT)
+                    WBInfo.Navigate(msFldrTemp & "/md.xml", FlagNA, FlagNT, FlagNT, FlagNT)
 
 
                     WBInfo.Tag = -1
@@ -459,7 +458,7 @@ Public Class frmDE_Information
                 End Try
             ElseIf dtData.Rows.Count = 0 Then
                 Try
-                    WBInfo.Navigate(msFldrTemp & "\md.xml", FlagNA, FlagNT, FlagNT, FlagNT)
+                    WBInfo.Navigate(msFldrTemp & "/md.xml", FlagNA, FlagNT, FlagNT, FlagNT)
 
 
                     WBInfo.Tag = -1
@@ -470,7 +469,7 @@ Public Class frmDE_Information
             Else
                 strConText = dtData.Rows(0).Item("XSLT_Text")
 
-                sw = New System.IO.StreamWriter(msFldrTemp & "\md.xsl")
+                sw = New System.IO.StreamWriter(msFldrTemp & "/md.xsl")
                 sw.Write(strConText)
                 sw.Close()
                 sw = Nothing
@@ -478,7 +477,7 @@ Public Class frmDE_Information
                 ' The page loads md.xml and md.xsl by relative name, so all three files must
                 ' stay in the same folder. The transform runs through the MSXML ActiveX object
                 ' inside the browser.
-                sw = New System.IO.StreamWriter(msFldrTemp & "\md.html")
+                sw = New System.IO.StreamWriter(msFldrTemp & "/md.html")
                 sw.WriteLine("<html>")
                 sw.WriteLine("<body><script type=""text/javascript"">")
                 sw.WriteLine("var xml = new ActiveXObject(""Microsoft.XMLDOM"")")
@@ -493,14 +492,14 @@ Public Class frmDE_Information
                 sw = Nothing
 
                 Try
-                    WBInfo.Navigate(msFldrTemp & "\md.html", FlagNA, FlagNT, FlagNT, FlagNT)
+                    WBInfo.Navigate(msFldrTemp & "/md.html", FlagNA, FlagNT, FlagNT, FlagNT)
                     ' The Tag holds the NId of the stylesheet in use.
                     WBInfo.Tag = dtData.Rows(0).Item("XSLT_NId")
                 Catch ex As Exception
                     '' When no metadata exists for a element it was throwing exception since
                     '' md.html was not created in above conditions so
                     Try
-                        WBInfo.Navigate(msFldrTemp & "\md.xml", FlagNA, FlagNT, FlagNT, FlagNT)
+                        WBInfo.Navigate(msFldrTemp & "/md.xml", FlagNA, FlagNT, FlagNT, FlagNT)
                         WBInfo.Tag = -1
                     Catch ex2 As Exception
                         Console.Write(ex2.Message)

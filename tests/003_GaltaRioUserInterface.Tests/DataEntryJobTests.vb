@@ -208,8 +208,12 @@ Public Class DataEntryJobTests
         Return Loaded(sNext)
     End Function
 
-    ''' <summary>Picks the indicators of the Education sector, every time period, then auto-selects the areas and sources that have data for them.</summary>
-    Private Function PickElements() As Form
+    ''' <summary>
+    ''' Picks the indicators of the Education sector, every time period, then auto-selects the
+    ''' areas and sources that have data for them (with bAsk, answering the auto-select dialog).
+    ''' </summary>
+    Private Function PickElements(Optional ByVal bAsk As Boolean = False) As Form
+        DataAdmin2.T("DE_Module").GetField("gbUseAutoselect").SetValue(Nothing, bAsk)
         LogIn("admin", "secret")
         Dim oIndicator As Form = Loaded("frmDE_Indicator")
         Dim oTree As TreeView = CType(DataAdmin2.Member(oIndicator, "m_TvwArray"), TreeView())(0)
@@ -221,25 +225,43 @@ Public Class DataEntryJobTests
         Click(oTime, "btnSelectAll")
         Shot("de_time_picked")
         Dim oArea As Form = NextStep(oTime, "FrmDE_Area")
+        If bAsk Then OnDialog("frmDE_Autoselect", Sub(oAsk) Click(oAsk, "btnOK"))
         Click(oArea, "btntrautoselect")
         Shot("de_area_picked")
         Dim oSource As Form = NextStep(oArea, "FrmDE_source")
+        If bAsk Then OnDialog("frmDE_Autoselect", Sub(oAsk) Click(oAsk, "btnOK"))
         Click(oSource, "btnTrAutoselect")
         Shot("de_source_picked")
+        DataAdmin2.T("DE_Module").GetField("gbUseAutoselect").SetValue(Nothing, False)
         Return oSource
     End Function
 
     <Fact>
-    Public Sub J003_E2_IndicatorsTimeAreasAndSourcesArePickedWithAutoSelectByTheirData()
+    Public Sub J003_E2_IndicatorsTimeAreasAndSourcesArePickedWithAutoSelectByTheirDataAndATimePeriodIsAdded()
         Dim oTimer As Timer = AnswerOK()
-        PickElements()
-        oTimer.Stop()
+        Dim oSource As Form = PickElements(True)
         Dim oSel As Object = DataAdmin2.T("DE_Module").GetField("goUserSelection").GetValue(Nothing)
         Assert.Equal("1", oSel.Indicators)
         Assert.Equal("1", oSel.Time)
         Assert.Equal("2,3", oSel.Areas)
         Assert.Equal("3", oSel.Source)
+
+        DataAdmin2.Invoke(oSource, "uc_DI5_NavigationBar1_DINav_FormSelection_Changed", "frmDE_Time")
+        Dim oTime As Form = Loaded("frmDE_Time")
+        OnDialog("FrmDE_AddDate", Sub(oAdd)
+                                      DataAdmin2.Member(oAdd, "AxMaskEdBox").Text = "2010"
+                                      CType(DataAdmin2.Member(oAdd, "BtnApply"), Button).Enabled = True
+                                      Click(oAdd, "BtnOk")
+                                  End Sub)
+        DataAdmin2.Invoke(oTime, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.New_button))
+        oTimer.Stop()
+        Assert.Equal(2, CType(DataAdmin2.Member(oTime, "lstAvl"), ListView).Items.Count)
+        Using oDB As DI5_DB.DataBase = moDb.Open()
+            Assert.Equal(1L, CLng(oDB.ExecuteScalar("SELECT COUNT(*) FROM UT_TimePeriod WHERE TimePeriod = '2010'")))
+            oDB.ExecuteNonQuery("DELETE FROM UT_TimePeriod WHERE TimePeriod = '2010'")
+        End Using
     End Sub
+
     ''' <summary>A timer that waits for a dialog of this type to open and then acts on it, as its user would.</summary>
     Private Shared Function OnDialog(ByVal sType As String, ByVal oAct As Action(Of Form)) As Timer
         Dim oTimer As New Timer With {.Interval = 300}
