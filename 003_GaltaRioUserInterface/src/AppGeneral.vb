@@ -1400,7 +1400,7 @@ Module AppGeneral
     ''' Unlike LanguageTblInformation, this never leaves out the current language.
     ''' </summary>
     Public Function LanguageTblInformationForDE() As String
-        Dim oReader As OleDbDataReader
+        Dim oReader As System.Data.Common.DbDataReader
         oReader = goDE_DB.ExecuteReader(goDE_Queries.GetDefaultLanguages("", True), CommandBehavior.Default)
         LanguageTblInformationForDE = ""
         With oReader
@@ -1418,7 +1418,7 @@ Module AppGeneral
     ''' Reads the import target database, not goDT_DB. Every language is included.
     ''' </summary>
     Public Function LanguageTblInformationForImport() As String
-        Dim oReader As OleDbDataReader
+        Dim oReader As System.Data.Common.DbDataReader
         oReader = goIMP_ConnectionTarget.ExecuteReader(goIMP_QueriesTarget.GetDefaultLanguages("", True), CommandBehavior.Default)
         LanguageTblInformationForImport = ""
         With oReader

@@ -8,9 +8,9 @@ Partial Public Class Queries
         Return Tbl(sName, False) & sLanguageSuffix
     End Function
 
-    ''' <summary>Data_NId of the value of an IUS, time period, area and source.</summary>
+    ''' <summary>Data_NId and Data_Value of the value of an IUS, time period, area and source.</summary>
     Public Function Check_Existance(ByVal sIUSNId As String, ByVal sTimePeriodNId As String, ByVal sAreaNId As String, ByVal sSourceNId As String) As String
-        Return "SELECT Data_NId FROM " & Tbl("Data", False) & " WHERE IUSNId = " & N(sIUSNId) & " AND TimePeriod_NId = " & N(sTimePeriodNId) & _
+        Return "SELECT Data_NId, Data_Value FROM " & Tbl("Data", False) & " WHERE IUSNId = " & N(sIUSNId) & " AND TimePeriod_NId = " & N(sTimePeriodNId) & _
                " AND Area_NId = " & N(sAreaNId) & " AND Source_NId = " & N(sSourceNId)
     End Function
 
