@@ -250,8 +250,8 @@ Module AppGeneral
     ''' There are five wizard steps, indices 0 to 4. Column 0 holds the form name and column 1 holds
     ''' its localised caption.
     ''' </summary>
-    Public gsFormsArray(4, 1) As String
-    Public goFormsArray(4) As Form
+    Public gsFormsArray(5, 1) As String
+    Public goFormsArray(5) As Form
     Public giCurrentFormIndex As Integer = 0
 
 #End Region
@@ -1392,17 +1392,20 @@ Module AppGeneral
         gsFormsArray(1, 1) = GetLngStringValue(xmlLng, "DXA_STEP_2")
         gsFormsArray(2, 0) = "frmTopicIntro"
         gsFormsArray(2, 1) = GetLngStringValue(xmlLng, "DXA_STEP_3")
-        gsFormsArray(3, 0) = "frmContent"
-        gsFormsArray(3, 1) = GetLngStringValue(xmlLng, "DXA_STEP_4")
-        gsFormsArray(4, 0) = "frmViewSeq"
-        gsFormsArray(4, 1) = GetLngStringValue(xmlLng, "DXA_STEP_5")
+        gsFormsArray(3, 0) = "frmIndicator"
+        gsFormsArray(3, 1) = GetLngStringValue(xmlLng, "INDICATOR")
+        gsFormsArray(4, 0) = "frmContent"
+        gsFormsArray(4, 1) = GetLngStringValue(xmlLng, "DXA_STEP_4")
+        gsFormsArray(5, 0) = "frmViewSeq"
+        gsFormsArray(5, 1) = GetLngStringValue(xmlLng, "DXA_STEP_5")
         xmlLng = Nothing
 
         goFormsArray(0) = New frmSelectDatabase
         goFormsArray(1) = New frmTopics
         goFormsArray(2) = New frmTopicIntro
-        goFormsArray(3) = New frmContent
-        goFormsArray(4) = New frmViewSeq
+        goFormsArray(3) = New frmIndicator
+        goFormsArray(4) = New frmContent
+        goFormsArray(5) = New frmViewSeq
 
         ' Each step form becomes a borderless MDI child filling frmMain, so showing one and
         ' bringing it to front switches the wizard page.
@@ -1425,7 +1428,7 @@ Module AppGeneral
 
         ' When the current form is at index i, the loop reads i+1 into sNextForm and then stops,
         ' and sPrevForm holds index i-1. For example, with "frmTopicIntro", NEXT gives
-        ' "frmContent" and PREV gives "frmTopics". For the first form PREV gives "". For the last
+        ' "frmIndicator" and PREV gives "frmTopics". For the first form PREV gives "". For the last
         ' form, or a name not in the list, NEXT gives the last form's own name.
         For iCount = 0 To UBound(arrForms, 1)
             sNextForm = arrForms(iCount, 0)
@@ -1458,11 +1461,14 @@ Module AppGeneral
             Case "frmTopicIntro"
                 giCurrentFormIndex = 2
                 goFrmMain.Text = APP_TITLE
-            Case "frmContent"
+            Case "frmIndicator"
                 giCurrentFormIndex = 3
                 goFrmMain.Text = APP_TITLE
-            Case "frmViewSeq"
+            Case "frmContent"
                 giCurrentFormIndex = 4
+                goFrmMain.Text = APP_TITLE
+            Case "frmViewSeq"
+                giCurrentFormIndex = 5
                 goFrmMain.Text = APP_TITLE
         End Select
 

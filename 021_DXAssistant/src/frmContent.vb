@@ -141,7 +141,7 @@ Public Class frmContent
 
     Public Sub ApplyUserPreferences()
         'Captions
-        ucDI5CaptionBar.diprop_CaptionLeft = gsFormsArray(3, 1) 'Assistant is the third form
+        ucDI5CaptionBar.diprop_CaptionLeft = gsFormsArray(4, 1) 'Assistant is the fourth form
 
         'Language
         Dim xmlLangDoc As Xml.XmlDocument
@@ -247,7 +247,14 @@ Public Class frmContent
 
                 goDI5UIProc.StartInfo.Arguments = gsDI5Path & " /t DXA"
                 goDI5UIProc.StartInfo.UseShellExecute = False
-                goDI5UIProc.Start()
+                Try
+                    goDI5UIProc.Start()
+                Catch ex As Exception
+                    ' No viewer was started: goDI5UIProc is cleared, as when the viewer exits.
+                    goDI5UIProc = Nothing
+                    ShowErrorMessage(ex)
+                    Exit Sub
+                End Try
 
                 ' Exited is raised only when EnableRaisingEvents is True.
                 goDI5UIProc.EnableRaisingEvents = True

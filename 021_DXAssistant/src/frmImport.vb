@@ -300,10 +300,10 @@ Public Class frmImport
                                         If GetTopicNid(sINDID) = -1 Then
                                             InsertTopicInDB(sINDID, sIUSNames, dv(0)("Topic_Intro").ToString)
                                         End If
-                                        ' Slot 3 of goFormsArray must hold a frmContent. Any other
+                                        ' Slot 4 of goFormsArray must hold a frmContent. Any other
                                         ' form there throws, the Catch below reports it, and the
                                         ' loop moves on to the next item.
-                                        CType(goFormsArray(3), frmContent).SaveAssistantContent(sINDID, sIUSNames, sType, dv(0)("Assistant"), True)
+                                        CType(goFormsArray(4), frmContent).SaveAssistantContent(sINDID, sIUSNames, sType, dv(0)("Assistant"), True)
                                     End If
                                 Catch ex As Exception
                                     ShowErrorMessage(ex)

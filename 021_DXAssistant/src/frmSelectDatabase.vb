@@ -169,13 +169,13 @@ Public Class frmSelectDatabase
         ' this block.
         If Not cmbFilePath.Text & "/" & DI5_SelectionList.diprop_GetSelectedItems = gsLastSelectedFile Then
             If gbSaveDatabase Then
-                ' Only Yes saves through the content form at goFormsArray(3). No and Cancel both
+                ' Only Yes saves through the content form at goFormsArray(4). No and Cancel both
                 ' go on with the switch.
                 Select Case ShowMsg(geMessageStrings.SAVEFILE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing)
                     Case DI5_MessageBox.frmMessage.Msg_Buttons.Yes
-                        DirectCast(goFormsArray(3), frmContent).SaveTempChanges()
-                        DirectCast(goFormsArray(3), frmContent).UpdateOriginalFile()
-                        DirectCast(goFormsArray(3), frmContent).saveChanges(False)
+                        DirectCast(goFormsArray(4), frmContent).SaveTempChanges()
+                        DirectCast(goFormsArray(4), frmContent).UpdateOriginalFile()
+                        DirectCast(goFormsArray(4), frmContent).saveChanges(False)
                 End Select
             End If
             gbSaveDatabase = False

@@ -106,7 +106,7 @@ Public Class frmViewSeq
     Public Sub ApplyUserPreferences()
         Dim lXd As XmlDocument = GetLanguageFile("")
 
-        Me.ucDI5CaptionBar.diprop_CaptionLeft = gsFormsArray(4, 1)
+        Me.ucDI5CaptionBar.diprop_CaptionLeft = gsFormsArray(5, 1)
         MakeNavigationCombo(Me.ucDI5NavigationBar)
         Me.ucDI5NavigationBar.diprop_SelectedItem = Me.Name
         Dim tooltip1 As New ToolTip()

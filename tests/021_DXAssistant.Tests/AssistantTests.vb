@@ -142,8 +142,14 @@ Public Class AssistantTests
         Assert.Contains("Pick an indicator from the list.", sEnglish)
         Assert.Equal(sEnglish, CStr(Scalar("SELECT Assistant FROM UT_Assistant_fr WHERE Assistant_Type = 'I'")))
         ' Coming to the step starts the DevInfo viewer beside it, with the language written into its
-        ' pref.xml; the viewer (C:\devinfo\DI5UI.exe) is not here.
-        Assert.ThrowsAny(Of ComponentModel.Win32Exception)(Sub() CallPrivate(frm, "frmContent_Activated", Nothing, EventArgs.Empty))
+        ' pref.xml; the viewer (C:\devinfo\DI5UI.exe) is not here: its failed start is reported and the
+        ' step still shows its topic.
+        Using oDriver As New UiDriver("OK")
+            CallPrivate(frm, "frmContent_Activated", Nothing, EventArgs.Empty)
+            Assert.Contains("DI5UI.exe", Assert.Single(oDriver.Messages))
+        End Using
+        Assert.Null(goDI5UIProc)
+        Assert.Equal("Health", frm.lblTopic.Text)
         Assert.Equal("DI_English [en]", New DI5_IniFileReader(sRoot & "/da/pref.xml").GetIniValue("language", "dblanguagename"))
     End Sub
 
@@ -180,7 +186,7 @@ Public Class AssistantTests
         AddTopic("Health")
         WriteSection(INDICATOR_TYPE, "Indicators first.")
         WriteSection(AREA_TYPE, "Areas second.")
-        Dim frm As frmViewSeq = CType(goFormsArray(4), frmViewSeq)
+        Dim frm As frmViewSeq = CType(goFormsArray(5), frmViewSeq)
         CallPrivate(frm, "FillList")
         Assert.Equal({INDICATOR_TYPE, AREA_TYPE}, frm.lstSel.Items.Cast(Of ListViewItem)().Select(Function(o) CStr(o.Tag)).ToArray())
         frm.lstSel.Items(1).Selected = True
@@ -191,18 +197,23 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_10_An_indicator_picked_for_the_topic_is_saved_in_every_language()
+    Public Sub J021_10_The_indicator_step_after_the_introduction_links_the_topic_to_the_indicator_picked()
         MakeAssistantDatabase()
         ResetProgram()
         OpenOnline()
         AddTopic("Health")
-        Using frm As New frmIndicator
-            CallPrivate(frm, "FillList")
-            Assert.Equal({"Infant mortality rate", "Literacy rate"}, frm.lstAvl.Items.Cast(Of ListViewItem)().Select(Function(o) o.Text).ToArray())
-            frm.lstAvl.Items(1).Selected = True
-            frm.Add_Highlighted(Nothing, EventArgs.Empty)
-            CallPrivate(frm, "ucDI5ToolBar_DI_ToolBar_Button_Clicked", 3)
+        CallPrivate(goFormsArray(2), "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Assert.Equal(3, giCurrentFormIndex)
+        Dim frm As frmIndicator = CType(goFormsArray(3), frmIndicator)
+        CallPrivate(frm, "Frm_Activated", Nothing, EventArgs.Empty)
+        Assert.Equal({"Infant mortality rate", "Literacy rate"}, frm.lstAvl.Items.Cast(Of ListViewItem)().Select(Function(o) o.Text).ToArray())
+        frm.lstAvl.Items(1).Selected = True
+        frm.Add_Highlighted(Nothing, EventArgs.Empty)
+        ' Next saves the pick and goes on to the content step, which shows it (the viewer it starts is not here).
+        Using New UiDriver("OK")
+            CallPrivate(frm, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         End Using
+        Assert.Equal(4, giCurrentFormIndex)
         Assert.Equal("Literacy rate", gsIndicatorOrIUS)
         ' The topic is found by its name, which only the current language's table holds as it stands.
         Assert.Equal("LIT", Scalar("SELECT Indicator_GId FROM UT_Assistant_Topic_en WHERE Topic_Name = 'Health'"))
