@@ -1411,8 +1411,9 @@ Module AppGeneral
         ' bringing it to front switches the wizard page.
         For iCount = 0 To UBound(goFormsArray, 1)
             goFormsArray(iCount).MdiParent = goFrmMain
-            ' Mono lays a docked MDI child out over and over without end, so there the steps keep
-            ' their own size (maximised or as designed) instead.
+            ' Mono's MDI holds a maximised child (as the steps make themselves on Load) at its maximised
+            ' bounds while the dock layout sets it to the client area, each undoing the other without
+            ' end; so under Mono the steps are not docked.
             If Type.GetType("Mono.Runtime") Is Nothing Then goFormsArray(iCount).Dock = DockStyle.Fill
             goFormsArray(iCount).FormBorderStyle = FormBorderStyle.None
         Next
