@@ -629,11 +629,7 @@ Public Class frmDE_Footnotes
 
             AppGeneral2.TruncateTransactionLog()
 
-            If lstAvl.SelectedItems.Count = 0 Then
-                lstAvl.Items(0).Tag = myID
-            Else
-                lstAvl.SelectedItems(0).Tag = myID
-            End If
+            lstAvl.Items(e.Item).Tag = myID
 
             SetCount()
 

@@ -237,7 +237,7 @@ Public Class DataEntryJobTests
     End Function
 
     <Fact>
-    Public Sub J003_E2_IndicatorsTimeAreasAndSourcesArePickedWithAutoSelectByTheirDataAndATimePeriodIsAdded()
+    Public Sub J003_E2_IndicatorsTimeAreasAndSourcesArePickedWithAutoSelectByTheirDataAndASourceAndATimePeriodAreAdded()
         Dim oTimer As Timer = AnswerOK()
         Dim oSource As Form = PickElements(True)
         Dim oSel As Object = DataAdmin2.T("DE_Module").GetField("goUserSelection").GetValue(Nothing)
@@ -245,6 +245,21 @@ Public Class DataEntryJobTests
         Assert.Equal("1", oSel.Time)
         Assert.Equal("2,3", oSel.Areas)
         Assert.Equal("3", oSel.Source)
+
+        ' A source is added below its publisher through the source step's New button.
+        Directory.CreateDirectory(mo.AppDir & "/Templates")
+        File.Copy(AppDomain.CurrentDomain.BaseDirectory & "/Templates/iso.xml", mo.AppDir & "/Templates/iso.xml", True)
+        OnDialog("FrmDE_AddSource", Sub(oAdd)
+                                        CType(DataAdmin2.Member(oAdd, "cmbISOCode"), ComboBox).Text = "UNESCO"
+                                        CType(DataAdmin2.Member(oAdd, "cmbAbbreviation"), ComboBox).Text = "Census"
+                                        CType(DataAdmin2.Member(oAdd, "CmbYear"), ComboBox).Text = "2010"
+                                        Click(oAdd, "btnOK")
+                                    End Sub)
+        DataAdmin2.Invoke(oSource, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 1)
+        Using oDB As DI5_DB.DataBase = moDb.Open()
+            Assert.Equal(1L, CLng(oDB.ExecuteScalar("SELECT COUNT(*) FROM UT_Indicator_Classifications_en WHERE IC_Name = 'UNESCO_Census_2010' AND IC_Parent_NId = 2 AND IC_Type = 'SR'")))
+            oDB.ExecuteNonQuery("DELETE FROM UT_Indicator_Classifications_en WHERE IC_Name = 'UNESCO_Census_2010'")
+        End Using
 
         DataAdmin2.Invoke(oSource, "uc_DI5_NavigationBar1_DINav_FormSelection_Changed", "frmDE_Time")
         Dim oTime As Form = Loaded("frmDE_Time")
@@ -279,8 +294,18 @@ Public Class DataEntryJobTests
         Return oTimer
     End Function
 
+    ''' <summary>Types a list item's new label into the editor that its BeginEdit opened, and presses Enter.</summary>
+    Private Shared Sub TypeLabel(ByVal oList As ListView, ByVal sText As String)
+        Const INSIDE As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim oItems As Object = GetType(ListView).GetField("item_control", INSIDE).GetValue(oList)
+        Dim oEditor As TextBox = CType(CObj(oItems).GetType().GetField("edit_text_box", INSIDE).GetValue(oItems), TextBox)
+        oEditor.Text = sText
+        oEditor.GetType().GetMethod("OnKeyDown", INSIDE).Invoke(oEditor, {New KeyEventArgs(Keys.Enter)})
+        Application.DoEvents()
+    End Sub
+
     <Fact>
-    Public Sub J003_E3_TheGridOfTheSelectionsTakesDecimalsASortAndAFootnote()
+    Public Sub J003_E3_TheGridOfTheSelectionsTakesDecimalsASortAndFootnotesAndIsSaved()
         DataAdmin2.T("DE_Module").GetField("gsDataViewCols").SetValue(Nothing, "timeperiod,area_id,area_name,indicator_name,data_value,unit_name,subgroup_val,source_name")
         Dim oTimer As Timer = AnswerOK()
         Dim oEntry As Form = NextStep(PickElements(), "FrmDE_DataEntry")
@@ -306,16 +331,52 @@ Public Class DataEntryJobTests
         Assert.Equal("Nepal", oGrid.Rows(0).Cells(2).Value)
         Assert.Equal("61.00", oGrid.Rows(1).Cells(3).Value)
 
+        ' A footnote is typed in as a new item of the list (the toolbar's Add opens its label) and given to India.
         oGrid.ActiveRow = oGrid.Rows(1)
         OnDialog("frmDE_Footnotes", Sub(oNotes)
-                                        CType(DataAdmin2.Member(oNotes, "lstAvl"), ListView).Items(0).Selected = True
+                                        Dim oAvl As ListView = CType(DataAdmin2.Member(oNotes, "lstAvl"), ListView)
+                                        DataAdmin2.Invoke(oNotes, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.DiToolBarButtons.ADD))
+                                        Dim oNew As ListViewItem = oAvl.Items(oAvl.Items.Count - 1)
+                                        TypeLabel(oAvl, "Estimated")
+                                        oNew.Selected = True
                                         Click(oNotes, "btnAvlSelHighlite")
                                         Click(oNotes, "BtnOk")
                                     End Sub)
         DataAdmin2.Invoke(oEntry, "MnuFootnotes_Click", Nothing, EventArgs.Empty)
-        oTimer.Stop()
+        Dim iEstimated As Integer
+        Using oDB As DI5_DB.DataBase = moDb.Open()
+            iEstimated = CInt(oDB.ExecuteScalar("SELECT FootNote_NId FROM UT_FootNote_en WHERE FootNote = 'Estimated'"))
+        End Using
+        Assert.Equal(iEstimated, CInt(oGrid.Rows(1).Cells(17).Value))
+
+        ' A new value for Nepal, then the toolbar's Save writes the grid to the database.
+        oGrid.ActiveRow = oGrid.Rows(0)
+        oGrid.Rows(0).Cells(3).Value = "47.5"
+        DataAdmin2.Invoke(oEntry, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.Save_button))
         Shot("de_entry_done")
-        Assert.Equal(1, CInt(oGrid.Rows(1).Cells(17).Value))
+        Using oDB As DI5_DB.DataBase = moDb.Open()
+            Dim oRows As DataTable = oDB.ExecuteDataset("SELECT Data_Value, FootNote_NId FROM UT_Data WHERE IUSNId = 1 AND TimePeriod_NId = 1 AND Source_NId = 3 ORDER BY Area_NId").Tables(0)
+            Assert.Equal(2, oRows.Rows.Count)
+            Assert.Equal("61.00", oRows.Rows(0)("Data_Value"))
+            Assert.Equal(iEstimated, CInt(oRows.Rows(0)("FootNote_NId")))
+            Assert.Equal("47.50", oRows.Rows(1)("Data_Value"))
+        End Using
+
+        ' Deleting the footnote drops it from the database and from every value that has it.
+        oGrid.ActiveRow = oGrid.Rows(1)
+        OnDialog("frmDE_Footnotes", Sub(oNotes)
+                                        For Each oItem As ListViewItem In CType(DataAdmin2.Member(oNotes, "lstAvl"), ListView).Items
+                                            oItem.Selected = (oItem.Text = "Estimated")
+                                        Next
+                                        DataAdmin2.Invoke(oNotes, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.DiToolBarButtons.DELETE))
+                                        Click(oNotes, "BtnOk")
+                                    End Sub)
+        DataAdmin2.Invoke(oEntry, "MnuFootnotes_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(-1, CInt(oGrid.Rows(1).Cells(17).Value))
+        Using oDB As DI5_DB.DataBase = moDb.Open()
+            Assert.Equal("Provisional", oDB.ExecuteScalar("SELECT GROUP_CONCAT(FootNote) FROM UT_FootNote_en"))
+        End Using
+        oTimer.Stop()
     End Sub
 
     <Fact>
