@@ -147,7 +147,7 @@ Public Class frmIMP_IndMatch
         If gbPiSP2 Then
             clsImpMapping.CreateIMPMappingXMLFile(gsIMPMappingFile)
         End If
-        AppGeneral.FindAndDisplayThisAppForm("IMP")
+        AppGeneral.FindAndDisplayThisAppForm(sFormName)
     End Sub
 
     Private Sub pnlList_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlList.Resize

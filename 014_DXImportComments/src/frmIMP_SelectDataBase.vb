@@ -121,6 +121,16 @@ Public Class frmIMP_SelectDataBase
         AppGeneral.FindAndDisplayThisAppForm(AppGeneral.GetNavigationForm(AppGeneral.ArrayFormsName, Me.Name, "PREVIOUS"))
     End Sub
 
+    ''' <summary>Goto: as from step 1, the steps after this one need the target opened by Next.</summary>
+    Private Sub uc_DI5_NavigationBar1_DINav_FormSelection_Changed(ByVal sFormName As String) Handles uc_DI5_NavigationBar1.DINav_FormSelection_Changed
+        If AppGeneral.goIMP_ConnectionTarget Is Nothing AndAlso sFormName.ToLower() <> "frmimp_selectfile" AndAlso sFormName.ToLower() <> Me.Name.ToLower() Then
+            AppGeneral.ShowMsg(AppGeneral.MessageStrings.Select_Database, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
+            uc_DI5_NavigationBar1.diprop_SelectedItem = Me.Name
+            Exit Sub
+        End If
+        AppGeneral.FindAndDisplayThisAppForm(sFormName)
+    End Sub
+
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing) = frmMessage.Msg_Buttons.Yes Then
             AppGeneral.CancelApplication()
