@@ -55,19 +55,25 @@ Public Class DXImportCommentsTests
         oRead.Close()
     End Sub
 
-    ''' <summary>J014.2: step 2 builds the working copy Imp_To.mdb and opens it (the Jet call).</summary>
+    ''' <summary>J014.2: step 2's Next copies the chosen database to the working copy Imp_To.mdb, then opens it on Jet (the host call), whose error the step shows while it stays on step 2.</summary>
     <Fact>
     Public Sub J014_2_BuildWorkingCopy_UpToJet()
         Dim sTarget As String = LayoutRoot & "/Target.mdb"
         File.WriteAllText(sTarget, "not an Access file")
         AppGeneral.gsTemp_Path = AppGeneral.TempFolderPath & "/Imp_To.mdb"
-        Assert.True(frmIMP_SelectDataBase.BuildWorkingCopy(sTarget, True))
-        Assert.True(File.Exists(AppGeneral.gsTemp_Path))
+        Dim frm As Form = AppGeneral.ArrayForms(1)
+        Ctl(Of RadioButton)(frm, "RdDatabase").Checked = True
+        Ctl(Of TextBox)(frm, "txtFile").Text = sTarget
+        Using oDriver As New UiDriver("OK")
+            CallPrivate(frm, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+            Assert.Contains("OleDb", String.Join("|", oDriver.Messages))
+        End Using
+        Assert.Equal("not an Access file", File.ReadAllText(AppGeneral.gsTemp_Path))
         Assert.True(AppGeneral.gbIMP_SelectedDatabase)
         Assert.True(AppGeneral.IsTableStructureNeedsChange)
         Assert.Equal(sTarget, AppGeneral.gsIMP_Filename)
-        Assert.True(JetCallFails())
-        Assert.NotNull(AppGeneral.goIMP_QueriesTarget)
+        Assert.Null(AppGeneral.goIMP_ConnectionTarget)
+        Assert.False(AppGeneral.ArrayForms(2).Visible)
     End Sub
 
     Private Sub ApplyMatch(ByVal iStep As Integer, ByVal sHandler As String, ByVal sUnmatched As String, ByVal sTarget As String)
@@ -79,8 +85,9 @@ Public Class DXImportCommentsTests
         cmb.Items.Add(New ValueDescriptionPair(sTarget, "Ggid-target"))
         cmb.SelectedIndex = 0
         SelectOne(Ctl(Of ListView)(frm, "LstLinking"), sUnmatched, "gid-unmatched")
-        ' The pairing is recorded; the next statement is the update on the Jet working copy.
-        Assert.ThrowsAny(Of Exception)(Sub() CallPrivate(frm, sHandler, frm, EventArgs.Empty))
+        ' The pairing is recorded; the next statement is the update on the Jet working copy, whose
+        ' connection could not be opened here.
+        Assert.IsType(Of NullReferenceException)(Record.Exception(Sub() CallPrivate(frm, sHandler, frm, EventArgs.Empty)))
     End Sub
 
     <Fact>
@@ -109,7 +116,20 @@ Public Class DXImportCommentsTests
         SelectOne(Ctl(Of ListView)(frm, "LstIUSSelected"), "Literacy", "ind{{~}}unit{{~}}sg", "Percent", "Total")
         SelectOne(Ctl(Of ListView)(frm, "LstLinking"), "Literacy rate", "42")
         Dim ex As Exception = Record.Exception(Sub() CallPrivate(frm, "BtnApply_Click", frm, EventArgs.Empty))
-        Assert.NotNull(ex)
+        ' Stopped at the update on the target connection (Jet), not before it.
+        Assert.IsType(Of NullReferenceException)(ex)
+    End Sub
+
+    ''' <summary>Goto: step 3 shows the chosen step; step 2 keeps the user until the target is open.</summary>
+    <Fact>
+    Public Sub Goto_ShowsChosenStep_AfterTheTarget()
+        CallPrivate(AppGeneral.ArrayForms(2), "uc_DI5_NavigationBar1_DINav_FormSelection_Changed", "frmIMP_SelectDataBase")
+        Assert.True(AppGeneral.ArrayForms(1).Visible)
+        Using oDriver As New UiDriver("OK")
+            CallPrivate(AppGeneral.ArrayForms(1), "uc_DI5_NavigationBar1_DINav_FormSelection_Changed", "frmIMP_IndMatch")
+            Assert.Equal(1, oDriver.Messages.Count)
+        End Using
+        Assert.False(AppGeneral.ArrayForms(2).Visible)
     End Sub
 
     <Fact>
