@@ -164,6 +164,119 @@ Public Class ShellJobTests
         End Try
     End Sub
     <Fact>
+    Public Sub J003_12_SupportHandsTheMailtoLinkToTheSystem()
+        ' The system looks the link up as a program on PATH first; one named after it records its start.
+        Dim sBin As String = mo.AppDir & "/mailbin"
+        Dim sOut As String = mo.AppDir & "/mail.txt"
+        Directory.CreateDirectory(sBin)
+        File.WriteAllText(sBin & "/mailto:support@helpdesk.example", "#!/bin/sh" & vbLf & "echo ""$0"" > """ & sOut & """" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x """ & sBin & "/mailto:support@helpdesk.example""").WaitForExit()
+        Dim sPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", sBin & ":" & sPath)
+        Try
+            DataAdmin2.Invoke(mo.Main, "mnuHelpDesk_Click", mo.Main, EventArgs.Empty)
+            Dim dtEnd As Date = Date.Now.AddSeconds(10)
+            While Not File.Exists(sOut) AndAlso Date.Now < dtEnd
+                Threading.Thread.Sleep(100)
+            End While
+            Assert.Equal(sBin & "/mailto:support@helpdesk.example", File.ReadAllText(sOut).Trim)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", sPath)
+        End Try
+    End Sub
+
+    ''' <summary>Language → New, interface strings from a small English file into French: the translation grid, active in the main window.</summary>
+    Private Function OpenTranslationGrid() As DataTable
+        File.WriteAllText(mo.AppDir & "/Language/DI_Shell [en].xml", "<?xml version=""1.0""?><!DOCTYPE language [<!ELEMENT language (item*)><!ELEMENT item EMPTY><!ATTLIST item id ID #REQUIRED value CDATA #REQUIRED>]>" & _
+            "<language><item id=""ABOUT"" value=""About"" /><item id=""APPLY"" value=""Aply"" /></language>")
+        Directory.CreateDirectory(mo.AppDir & "/Templates")
+        File.Copy(AppDomain.CurrentDomain.BaseDirectory & "/Templates/Destination_Language.xml", mo.AppDir & "/Templates/Destination_Language.xml", True)
+        DataAdmin2.Invoke(mo.Main, "lnkDL_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDL_New"), Nothing)
+        DataAdmin2.Invoke(mo.Main.ActiveMdiChild, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        DataAdmin2.Member(mo.Main.ActiveMdiChild, "DI5_SelectionList").diprop_SetSelectedItems = "DI_Shell [en].xml"
+        DataAdmin2.Invoke(mo.Main.ActiveMdiChild, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        DataAdmin2.Member(mo.Main.ActiveMdiChild, "DI5_SelectionList").diprop_SetSelectedItems = "French [fr]"
+        DataAdmin2.Invoke(mo.Main.ActiveMdiChild, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Assert.Equal("frmDL_TranslateLanguage", mo.Main.ActiveMdiChild.Name)
+        Return CType(DataAdmin2.Member(mo.Main.ActiveMdiChild, "moDL_UltraGrid").DataSource, DataTable)
+    End Function
+
+    Private Sub CloseTranslation()
+        File.Delete(mo.AppDir & "/Language/DI_Shell [en].xml")
+        Dim oTab As TabPage = TabFor("DL")
+        If oTab IsNot Nothing Then DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oTab)
+        DataAdmin2.Run("AppGeneral2", "SetMainFormText")
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action while a timer hands each dialog that opens to oAnswer once. Message boxes are
+    ''' cancelled or closed: Mono's RichTextBox layout may throw inside the spelling dialog, and with no
+    ''' user at the screen Mono then asks the main window to close, which the shell confirms first.
+    ''' </summary>
+    Private Shared Sub WithDialogs(ByVal oAnswer As Action(Of Form), ByVal oAction As Action)
+        Dim oDone As New HashSet(Of Form)
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                        If Not oForm.Visible OrElse oForm.IsMdiChild OrElse TypeOf oForm Is frmMain OrElse oDone.Contains(oForm) Then Continue For
+                                        oDone.Add(oForm)
+                                        If TypeOf oForm Is DI5_MessageBox.frmMessage AndAlso oForm.Controls.Find("btnCancel", True).Length > 0 Then
+                                            CType(oForm.Controls.Find("btnCancel", True)(0), Button).PerformClick()
+                                        ElseIf TypeOf oForm Is DI5_MessageBox.frmMessage OrElse oForm.GetType().Name = "MessageBoxForm" Then
+                                            oForm.Close()
+                                        Else
+                                            oAnswer(oForm)
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Try
+            oAction()
+        Finally
+            oTimer.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_13_SpellingChangesTheMisspeltWordInTheOpenGrid()
+        Try
+            Dim oDt As DataTable = OpenTranslationGrid()
+            Assert.Equal("#Aply", oDt.Rows(1)(2))
+            WithDialogs(Sub(oForm)
+                            If TypeOf oForm Is frmSpelling Then
+                                CType(DataAdmin2.Member(oForm, "cmdOK"), Button).PerformClick()
+                            ElseIf TypeOf oForm Is frmWordSpellChecker Then
+                                CType(DataAdmin2.Member(oForm, "lstBxSuggestion"), ListBox).SelectedItem = "Apply"
+                                CType(DataAdmin2.Member(oForm, "cmdChange"), Button).PerformClick()
+                            End If
+                        End Sub, Sub() DataAdmin2.Invoke(mo.Main, "Menuspelling_Click_1", mo.Main, EventArgs.Empty))
+            Assert.Equal("#Apply", oDt.Rows(1)(2))
+            Assert.Equal("#About", oDt.Rows(0)(2))
+        Finally
+            CloseTranslation()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_14_FindAndReplaceAllChangesTheTranslatedColumnOfTheOpenGrid()
+        Try
+            Dim oDt As DataTable = OpenTranslationGrid()
+            WithDialogs(Sub(oForm)
+                            CType(DataAdmin2.Member(oForm, "cmbFindText"), ComboBox).Text = "about"
+                            CType(DataAdmin2.Member(oForm, "cmbReplaceText"), ComboBox).Text = "A propos"
+                            CType(DataAdmin2.Member(oForm, "rdBtnTrgLang"), RadioButton).Checked = True
+                            CType(DataAdmin2.Member(oForm, "btnReplaceAll"), Button).PerformClick()
+                            CType(DataAdmin2.Member(oForm, "btnClose"), Button).PerformClick()
+                        End Sub, Sub() DataAdmin2.Invoke(mo.Main, "mnuFind_Click", mo.Main, EventArgs.Empty))
+            Assert.Equal("#A propos", oDt.Rows(0)(2))
+            Assert.Equal("About", oDt.Rows(0)(1))
+            Assert.Equal("#Aply", oDt.Rows(1)(2))
+        Finally
+            CloseTranslation()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J003_15_ContextCommandsSelectAndUnselectTheListItems()
         Dim oMenu As ContextMenu = CType(DataAdmin2.Member(mo.Main, "mnuCTX"), ContextMenu)
         Dim oList As New ListView With {.CheckBoxes = True}
