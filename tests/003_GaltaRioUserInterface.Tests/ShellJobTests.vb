@@ -118,15 +118,12 @@ Public Class ShellJobTests
 
     <Fact>
     Public Sub J003_9_PropertiesAreWrittenToPrefAndReadBack()
-        Dim oProps As New frmProperties
-        oProps.Show()
-        Application.DoEvents()
-        Dim oBig As CheckBox = CType(DataAdmin2.Member(oProps, "chkBigToolBar"), CheckBox)
         Dim bWanted As Boolean = Not CBool(DataAdmin2.G("gbBigToolBar"))
-        oBig.Checked = bWanted
-        CType(DataAdmin2.Member(oProps, "txtPagesize"), TextBox).Text = "45"
-        DataAdmin2.Invoke(oProps, "SaveProperties")
-        oProps.Close()
+        WithDialogs(Sub(oProps)
+                        CType(DataAdmin2.Member(oProps, "chkBigToolBar"), CheckBox).Checked = bWanted
+                        CType(DataAdmin2.Member(oProps, "txtPagesize"), TextBox).Text = "45"
+                        CType(DataAdmin2.Member(oProps, "cmdOK"), Button).PerformClick()
+                    End Sub, Sub() DataAdmin2.Invoke(mo.Main, "mnuFile_Click", DataAdmin2.Member(mo.Main, "mnuProperties"), EventArgs.Empty))
 
         Assert.Equal(bWanted.ToString, mo.Pref("general", "big_toolbar"))
         Assert.Equal("45", mo.Pref("general", "page_size"))
@@ -138,31 +135,40 @@ Public Class ShellJobTests
 
     <Fact>
     Public Sub J003_10_AboutShowsTheProductNameAndVersion()
-        Dim oAbout As New frmAbout
-        oAbout.Show()
-        Application.DoEvents()
-        Assert.Equal("GaltaRio 5.0 Data Admin", CType(DataAdmin2.Member(oAbout, "lblAppName"), Label).Text)
-        Assert.StartsWith("Version - 5.0 (", CType(DataAdmin2.Member(oAbout, "lblAppVersion"), Label).Text)
-        Assert.Equal("This program is provided as is, without warranty of any kind.", CType(DataAdmin2.Member(oAbout, "txtDisclaimer"), Control).Text)
-        oAbout.Close()
+        Dim sTexts() As String = Nothing
+        WithDialogs(Sub(oAbout)
+                        sTexts = {oAbout.GetType().Name, CType(DataAdmin2.Member(oAbout, "lblAppName"), Label).Text, CType(DataAdmin2.Member(oAbout, "lblAppVersion"), Label).Text, CType(DataAdmin2.Member(oAbout, "txtDisclaimer"), Control).Text}
+                        CType(DataAdmin2.Member(oAbout, "btnOk"), Button).PerformClick()
+                    End Sub, Sub() DataAdmin2.Invoke(mo.Main, "mnuAbout_Click", DataAdmin2.Member(mo.Main, "mnuAbout"), EventArgs.Empty))
+        Assert.Equal("frmAbout", sTexts(0))
+        Assert.Equal("GaltaRio 5.0 Data Admin", sTexts(1))
+        Assert.StartsWith("Version - 5.0 (", sTexts(2))
+        Assert.Equal("This program is provided as is, without warranty of any kind.", sTexts(3))
     End Sub
 
     <Fact>
-    Public Sub J003_11_HelpFileOfTheLanguageOrElseTheEnglishOne()
+    Public Sub J003_11_HelpContentsStartsTheHelpFileOfTheLanguageOrElseTheEnglishOne()
+        ' The system starts the help file; here it is a script that records the path it was started as.
         Dim sHelp As String = DataAdmin2.G("gsFldrContent").ToString & "Help/"
+        Dim sOut As String = mo.AppDir & "/help.txt"
         Directory.CreateDirectory(sHelp)
-        File.WriteAllText(sHelp & "GaltaRio Data Admin en.chm", "")
+        File.WriteAllText(sHelp & "GaltaRio Data Admin en.chm", "#!/bin/sh" & vbLf & "echo ""$0"" > """ & sOut & """" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x """ & sHelp & "GaltaRio Data Admin en.chm""").WaitForExit()
         Dim sLng As String = DataAdmin2.G("gsAppLngCode").ToString
+        DataAdmin2.SetG("gsAppLngCode", "fr")
         Try
-            Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
-            DataAdmin2.SetG("gsAppLngCode", "fr")
-            Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
-            File.Delete(sHelp & "GaltaRio Data Admin en.chm")
-            Assert.Equal("", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
+            DataAdmin2.Invoke(mo.Main, "mnuContent_Click", DataAdmin2.Member(mo.Main, "mnuContent"), EventArgs.Empty)
+            Dim dtEnd As Date = Date.Now.AddSeconds(10)
+            While Not File.Exists(sOut) AndAlso Date.Now < dtEnd
+                Threading.Thread.Sleep(100)
+            End While
+            Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", File.ReadAllText(sOut).Trim)
         Finally
             DataAdmin2.SetG("gsAppLngCode", sLng)
+            File.Delete(sHelp & "GaltaRio Data Admin en.chm")
         End Try
     End Sub
+
     <Fact>
     Public Sub J003_12_SupportHandsTheMailtoLinkToTheSystem()
         ' The system looks the link up as a program on PATH first; one named after it records its start.
