@@ -118,15 +118,12 @@ Public Class ShellJobTests
 
     <Fact>
     Public Sub J003_9_PropertiesAreWrittenToPrefAndReadBack()
-        Dim oProps As New frmProperties
-        oProps.Show()
-        Application.DoEvents()
-        Dim oBig As CheckBox = CType(DataAdmin2.Member(oProps, "chkBigToolBar"), CheckBox)
         Dim bWanted As Boolean = Not CBool(DataAdmin2.G("gbBigToolBar"))
-        oBig.Checked = bWanted
-        CType(DataAdmin2.Member(oProps, "txtPagesize"), TextBox).Text = "45"
-        DataAdmin2.Invoke(oProps, "SaveProperties")
-        oProps.Close()
+        WithDialogs(Sub(oProps)
+                        CType(DataAdmin2.Member(oProps, "chkBigToolBar"), CheckBox).Checked = bWanted
+                        CType(DataAdmin2.Member(oProps, "txtPagesize"), TextBox).Text = "45"
+                        CType(DataAdmin2.Member(oProps, "cmdOK"), Button).PerformClick()
+                    End Sub, Sub() DataAdmin2.Invoke(mo.Main, "mnuFile_Click", DataAdmin2.Member(mo.Main, "mnuProperties"), EventArgs.Empty))
 
         Assert.Equal(bWanted.ToString, mo.Pref("general", "big_toolbar"))
         Assert.Equal("45", mo.Pref("general", "page_size"))
@@ -138,31 +135,153 @@ Public Class ShellJobTests
 
     <Fact>
     Public Sub J003_10_AboutShowsTheProductNameAndVersion()
-        Dim oAbout As New frmAbout
-        oAbout.Show()
-        Application.DoEvents()
-        Assert.Equal("GaltaRio 5.0 Data Admin", CType(DataAdmin2.Member(oAbout, "lblAppName"), Label).Text)
-        Assert.StartsWith("Version - 5.0 (", CType(DataAdmin2.Member(oAbout, "lblAppVersion"), Label).Text)
-        Assert.Equal("This program is provided as is, without warranty of any kind.", CType(DataAdmin2.Member(oAbout, "txtDisclaimer"), Control).Text)
-        oAbout.Close()
+        Dim sTexts() As String = Nothing
+        WithDialogs(Sub(oAbout)
+                        sTexts = {oAbout.GetType().Name, CType(DataAdmin2.Member(oAbout, "lblAppName"), Label).Text, CType(DataAdmin2.Member(oAbout, "lblAppVersion"), Label).Text, CType(DataAdmin2.Member(oAbout, "txtDisclaimer"), Control).Text}
+                        CType(DataAdmin2.Member(oAbout, "btnOk"), Button).PerformClick()
+                    End Sub, Sub() DataAdmin2.Invoke(mo.Main, "mnuAbout_Click", DataAdmin2.Member(mo.Main, "mnuAbout"), EventArgs.Empty))
+        Assert.Equal("frmAbout", sTexts(0))
+        Assert.Equal("GaltaRio 5.0 Data Admin", sTexts(1))
+        Assert.StartsWith("Version - 5.0 (", sTexts(2))
+        Assert.Equal("This program is provided as is, without warranty of any kind.", sTexts(3))
     End Sub
 
     <Fact>
-    Public Sub J003_11_HelpFileOfTheLanguageOrElseTheEnglishOne()
+    Public Sub J003_11_HelpContentsStartsTheHelpFileOfTheLanguageOrElseTheEnglishOne()
+        ' The system starts the help file; here it is a script that records the path it was started as.
         Dim sHelp As String = DataAdmin2.G("gsFldrContent").ToString & "Help/"
+        Dim sOut As String = mo.AppDir & "/help.txt"
         Directory.CreateDirectory(sHelp)
-        File.WriteAllText(sHelp & "GaltaRio Data Admin en.chm", "")
+        File.WriteAllText(sHelp & "GaltaRio Data Admin en.chm", "#!/bin/sh" & vbLf & "echo ""$0"" > """ & sOut & """" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x """ & sHelp & "GaltaRio Data Admin en.chm""").WaitForExit()
         Dim sLng As String = DataAdmin2.G("gsAppLngCode").ToString
+        DataAdmin2.SetG("gsAppLngCode", "fr")
         Try
-            Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
-            DataAdmin2.SetG("gsAppLngCode", "fr")
-            Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
-            File.Delete(sHelp & "GaltaRio Data Admin en.chm")
-            Assert.Equal("", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
+            DataAdmin2.Invoke(mo.Main, "mnuContent_Click", DataAdmin2.Member(mo.Main, "mnuContent"), EventArgs.Empty)
+            Dim dtEnd As Date = Date.Now.AddSeconds(10)
+            While Not File.Exists(sOut) AndAlso Date.Now < dtEnd
+                Threading.Thread.Sleep(100)
+            End While
+            Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", File.ReadAllText(sOut).Trim)
         Finally
             DataAdmin2.SetG("gsAppLngCode", sLng)
+            File.Delete(sHelp & "GaltaRio Data Admin en.chm")
         End Try
     End Sub
+
+    <Fact>
+    Public Sub J003_12_SupportHandsTheMailtoLinkToTheSystem()
+        ' The system looks the link up as a program on PATH first; one named after it records its start.
+        Dim sBin As String = mo.AppDir & "/mailbin"
+        Dim sOut As String = mo.AppDir & "/mail.txt"
+        Directory.CreateDirectory(sBin)
+        File.WriteAllText(sBin & "/mailto:support@helpdesk.example", "#!/bin/sh" & vbLf & "echo ""$0"" > """ & sOut & """" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x """ & sBin & "/mailto:support@helpdesk.example""").WaitForExit()
+        Dim sPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", sBin & ":" & sPath)
+        Try
+            DataAdmin2.Invoke(mo.Main, "mnuHelpDesk_Click", mo.Main, EventArgs.Empty)
+            Dim dtEnd As Date = Date.Now.AddSeconds(10)
+            While Not File.Exists(sOut) AndAlso Date.Now < dtEnd
+                Threading.Thread.Sleep(100)
+            End While
+            Assert.Equal(sBin & "/mailto:support@helpdesk.example", File.ReadAllText(sOut).Trim)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", sPath)
+        End Try
+    End Sub
+
+    ''' <summary>Language → New, interface strings from a small English file into French: the translation grid, active in the main window.</summary>
+    Private Function OpenTranslationGrid() As DataTable
+        File.WriteAllText(mo.AppDir & "/Language/DI_Shell [en].xml", "<?xml version=""1.0""?><!DOCTYPE language [<!ELEMENT language (item*)><!ELEMENT item EMPTY><!ATTLIST item id ID #REQUIRED value CDATA #REQUIRED>]>" & _
+            "<language><item id=""ABOUT"" value=""About"" /><item id=""APPLY"" value=""Aply"" /></language>")
+        Directory.CreateDirectory(mo.AppDir & "/Templates")
+        File.Copy(AppDomain.CurrentDomain.BaseDirectory & "/Templates/Destination_Language.xml", mo.AppDir & "/Templates/Destination_Language.xml", True)
+        DataAdmin2.Invoke(mo.Main, "lnkDL_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDL_New"), Nothing)
+        DataAdmin2.Invoke(mo.Main.ActiveMdiChild, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        DataAdmin2.Member(mo.Main.ActiveMdiChild, "DI5_SelectionList").diprop_SetSelectedItems = "DI_Shell [en].xml"
+        DataAdmin2.Invoke(mo.Main.ActiveMdiChild, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        DataAdmin2.Member(mo.Main.ActiveMdiChild, "DI5_SelectionList").diprop_SetSelectedItems = "French [fr]"
+        DataAdmin2.Invoke(mo.Main.ActiveMdiChild, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Assert.Equal("frmDL_TranslateLanguage", mo.Main.ActiveMdiChild.Name)
+        Return CType(DataAdmin2.Member(mo.Main.ActiveMdiChild, "moDL_UltraGrid").DataSource, DataTable)
+    End Function
+
+    Private Sub CloseTranslation()
+        File.Delete(mo.AppDir & "/Language/DI_Shell [en].xml")
+        Dim oTab As TabPage = TabFor("DL")
+        If oTab IsNot Nothing Then DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oTab)
+        DataAdmin2.Run("AppGeneral2", "SetMainFormText")
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action while a timer hands each dialog that opens to oAnswer once. Message boxes are
+    ''' cancelled or closed: Mono's RichTextBox layout may throw inside the spelling dialog, and with no
+    ''' user at the screen Mono then asks the main window to close, which the shell confirms first.
+    ''' </summary>
+    Private Shared Sub WithDialogs(ByVal oAnswer As Action(Of Form), ByVal oAction As Action)
+        Dim oDone As New HashSet(Of Form)
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                        If Not oForm.Visible OrElse oForm.IsMdiChild OrElse TypeOf oForm Is frmMain OrElse oDone.Contains(oForm) Then Continue For
+                                        oDone.Add(oForm)
+                                        If TypeOf oForm Is DI5_MessageBox.frmMessage AndAlso oForm.Controls.Find("btnCancel", True).Length > 0 Then
+                                            CType(oForm.Controls.Find("btnCancel", True)(0), Button).PerformClick()
+                                        ElseIf TypeOf oForm Is DI5_MessageBox.frmMessage OrElse oForm.GetType().Name = "MessageBoxForm" Then
+                                            oForm.Close()
+                                        Else
+                                            oAnswer(oForm)
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Try
+            oAction()
+        Finally
+            oTimer.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_13_SpellingChangesTheMisspeltWordInTheOpenGrid()
+        Try
+            Dim oDt As DataTable = OpenTranslationGrid()
+            Assert.Equal("#Aply", oDt.Rows(1)(2))
+            WithDialogs(Sub(oForm)
+                            If TypeOf oForm Is frmSpelling Then
+                                CType(DataAdmin2.Member(oForm, "cmdOK"), Button).PerformClick()
+                            ElseIf TypeOf oForm Is frmWordSpellChecker Then
+                                CType(DataAdmin2.Member(oForm, "lstBxSuggestion"), ListBox).SelectedItem = "Apply"
+                                CType(DataAdmin2.Member(oForm, "cmdChange"), Button).PerformClick()
+                            End If
+                        End Sub, Sub() DataAdmin2.Invoke(mo.Main, "Menuspelling_Click_1", mo.Main, EventArgs.Empty))
+            Assert.Equal("#Apply", oDt.Rows(1)(2))
+            Assert.Equal("#About", oDt.Rows(0)(2))
+        Finally
+            CloseTranslation()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_14_FindAndReplaceAllChangesTheTranslatedColumnOfTheOpenGrid()
+        Try
+            Dim oDt As DataTable = OpenTranslationGrid()
+            WithDialogs(Sub(oForm)
+                            CType(DataAdmin2.Member(oForm, "cmbFindText"), ComboBox).Text = "about"
+                            CType(DataAdmin2.Member(oForm, "cmbReplaceText"), ComboBox).Text = "A propos"
+                            CType(DataAdmin2.Member(oForm, "rdBtnTrgLang"), RadioButton).Checked = True
+                            CType(DataAdmin2.Member(oForm, "btnReplaceAll"), Button).PerformClick()
+                            CType(DataAdmin2.Member(oForm, "btnClose"), Button).PerformClick()
+                        End Sub, Sub() DataAdmin2.Invoke(mo.Main, "mnuFind_Click", mo.Main, EventArgs.Empty))
+            Assert.Equal("#A propos", oDt.Rows(0)(2))
+            Assert.Equal("About", oDt.Rows(0)(1))
+            Assert.Equal("#Aply", oDt.Rows(1)(2))
+        Finally
+            CloseTranslation()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub J003_15_ContextCommandsSelectAndUnselectTheListItems()
         Dim oMenu As ContextMenu = CType(DataAdmin2.Member(mo.Main, "mnuCTX"), ContextMenu)
