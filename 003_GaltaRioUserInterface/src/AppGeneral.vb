@@ -2011,7 +2011,8 @@ Module AppGeneral
 #Region "Start: system file and preferences"
     ''' <summary>
     ''' Reads da.xml beside the program: the application name and version, the folders (names under
-    ''' the program folder; the paths end with a separator) and the command-button font.
+    ''' the program folder; the paths end with a separator), the command-button font and the
+    ''' gradient colours of the panels and toolbars.
     ''' </summary>
     Public Sub LoadSystemFile()
         Dim oIniFile As DI5_IniFileReader
@@ -2038,6 +2039,11 @@ Module AppGeneral
                 gsButtonFont = .GetIniValue("command_buttons", "font")
                 giButtonFontSize = CInt(.GetIniValue("command_buttons", "size"))
                 giButtonFontStyle = CInt(.GetIniValue("command_buttons", "style"))
+                DE_Module.goGradColor_bg = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_bg"))
+                DE_Module.goGradColor_1 = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_1"))
+                DE_Module.goGradColor_2 = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_2"))
+                DE_Module.goGradColor_TLB_1 = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_tlb_1"))
+                DE_Module.goGradColor_TLB_2 = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_tlb_2"))
                 If Not Directory.Exists(gsFldrTemp) Then Directory.CreateDirectory(gsFldrTemp)
             Catch ex As System.Exception
                 ShowErrorMessage(ex)
