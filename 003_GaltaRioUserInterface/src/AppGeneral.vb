@@ -358,6 +358,11 @@ Module AppGeneral
 
 #If DX_IMPORT_COMMENTS Then
     Public gsAppName As String = "DX Import Comments"
+    ' Step 2 is 003's frmIMP_SelectDataBase, which names the step array, the temp folder and the
+    ' main window as 003 does: here they are 014's ArrayFormsName, TempFolderPath and goFrmMain.
+    Public garrIMPForms As String(,) = ArrayFormsName
+    Public gsFldrTemp As String = TempFolderPath
+    Public gfrmMain As frmMain
 #Else
     Public gsAppName As String
 #End If
@@ -378,6 +383,8 @@ Module AppGeneral
         gsAppLngCode = ""
 
         goFrmMain = New frmMain
+        gfrmMain = goFrmMain
+        gsCurrentApp = "IMP"
         goGlobalColor = goFrmMain.ForeColor
         ' Find the path of data administrator from the registry
 
@@ -774,6 +781,18 @@ Module AppGeneral
         End If
         ArrayForms(CurrentFormIndex).Show()
         ArrayForms(CurrentFormIndex).BringToFront()
+    End Sub
+
+    ''' <summary>
+    ''' 003's call form (module code, form name in any case), used by the shared step 2: 014 has
+    ''' one module, the import, so the form is looked up by name in its step array.
+    ''' </summary>
+    Public Sub FindAndDisplayThisAppForm(ByVal sAppName As String, ByVal sFrmName As String)
+        Dim iCount As Integer
+        For iCount = 0 To ITOTALFORMS
+            If String.Compare(ArrayFormsName(iCount, 0), sFrmName, True) = 0 Then sFrmName = ArrayFormsName(iCount, 0)
+        Next
+        FindAndDisplayThisAppForm(sFrmName)
     End Sub
 #End If
 

@@ -488,12 +488,12 @@ Module AppGeneral2
     ''' The title gets the current module's file or item name in brackets. For DT, a NEW operation
     ''' shows the database file and an open one shows the opened file, file name only.
     ''' </summary>
-#If Not DX_IMPORT_COMMENTS Then
     Sub SetMainFormText()
         gfrmMain.Text = gsAppName        'added as mainparent not updating
 
         Dim sTitleAddendum As String = ""
         Select Case gsCurrentApp
+#If Not DX_IMPORT_COMMENTS Then
             Case "DT"
                 If gsCurrentDT_Operation = "NEW" Then
                     If Not gsCurrentDT_DB_File Is Nothing Then
@@ -561,6 +561,7 @@ Module AppGeneral2
                         sTitleAddendum = " [" & gsDE_Filename & "]"
                     End If
                 End If
+#End If
             Case "IMP"
                 If Not IsNothing(gsIMP_Filename) Then
                     If gsIMP_Filename.Length > 0 Then
@@ -572,7 +573,6 @@ Module AppGeneral2
         End Select
         gfrmMain.Text = gsAppName & sTitleAddendum
     End Sub
-#End If
 
     Public Sub GarbageCollector()
         System.GC.Collect()
@@ -1464,6 +1464,7 @@ Module AppGeneral2
 
     End Sub
 
+#End If
     ''' <summary>
     ''' Each value maps to one section of pref.xml through findMRUString.
     ''' </summary>
@@ -1595,6 +1596,7 @@ Module AppGeneral2
         oIni = Nothing
 
     End Sub
+#If Not DX_IMPORT_COMMENTS Then
 
     Public Sub SetUpdateAndDeleteCommand(ByRef oDA As OleDb.OleDbDataAdapter, ByRef oDS As DataSet, ByRef oConnection As OleDb.OleDbConnection, ByVal sDT_Name As String, ByVal sTablePrefix As String, ByVal sLngCode As String)
 

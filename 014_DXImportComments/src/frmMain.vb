@@ -7,6 +7,13 @@ Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents savetplFile As System.Windows.Forms.SaveFileDialog
+    ' Step 2 (003's) closes its module's tab on Cancel; the import is 014's only module, so
+    ' closing it ends the program (after step 2's own question).
+    Friend TabControlMain As New TabControl
+
+    Friend Sub RemoveTabPage(ByVal tp As TabPage)
+        AppGeneral.CancelApplication()
+    End Sub
 
     Public Sub New()
         MyBase.New()
