@@ -55,23 +55,40 @@ Public Class DXImportCommentsTests
         oRead.Close()
     End Sub
 
-    ''' <summary>J014.2: step 2's Next copies the chosen database to the working copy Imp_To.mdb, then opens it on Jet (the host call), whose error the step shows while it stays on step 2.</summary>
+    ''' <summary>
+    ''' J014.2: in step 2 (part 003's) a double-click checks the chosen database on Jet, which refuses
+    ''' it here; for a DevInfo database it keeps the path, and Next copies it to the working copy
+    ''' Imp_To.mdb, names it in the title, and opens it on Jet (the host call) before the work
+    ''' tables and the spreadsheet import, staying on step 2.
+    ''' </summary>
     <Fact>
-    Public Sub J014_2_BuildWorkingCopy_UpToJet()
-        Dim sTarget As String = LayoutRoot & "/Target.mdb"
-        File.WriteAllText(sTarget, "not an Access file")
-        AppGeneral.gsTemp_Path = AppGeneral.TempFolderPath & "/Imp_To.mdb"
+    Public Sub J014_2_TargetToWorkingCopy_UpToJet()
+        Dim sFolder As String = LayoutRoot & "/targets"
+        Directory.CreateDirectory(sFolder)
+        File.WriteAllText(sFolder & "/Target.mdb", "not an Access file")
+        AppGeneral.gsExcelfilePath = LayoutRoot & "/Data_Test.xls"
+        AppGeneral.gbExcelorMDB = False
+        AppGeneral.FindAndDisplayThisAppForm("frmIMP_SelectDataBase")
         Dim frm As Form = AppGeneral.ArrayForms(1)
-        Ctl(Of RadioButton)(frm, "RdDatabase").Checked = True
-        Ctl(Of TextBox)(frm, "txtFile").Text = sTarget
+        CallPrivate(frm, "RdDatabase_Click", frm, EventArgs.Empty)
+        Dim oList As DI5_SelectionList.DI5_SelectionList = Ctl(Of DI5_SelectionList.DI5_SelectionList)(frm, "DI5_SelectionList1")
+        Ctl(Of ComboBox)(frm, "cmbFile").Text = sFolder
+        oList.diprop_Address = sFolder
+        oList.diprop_SetSelectedItems = "Target.mdb"
         Using oDriver As New UiDriver("OK")
-            CallPrivate(frm, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-            Assert.Contains("OleDb", String.Join("|", oDriver.Messages))
+            CallPrivate(frm, "DI5_SelectionList1_DoubleClickAVL")
+            Assert.Equal(1, oDriver.Messages.Count)
         End Using
+        Assert.Equal("", AppGeneral.gsIMP_Path)
+
+        oList.diprop_SetSelectedItems = "Target.mdb"
+        AppGeneral.gsIMP_Path = sFolder & "/Target.mdb"
+        Dim ex As Exception = Record.Exception(Sub() CallPrivate(frm, "uc_DI5_NavigationBar1_DINav_Next_Clicked"))
+        Assert.IsType(Of NotImplementedException)(ex)
         Assert.Equal("not an Access file", File.ReadAllText(AppGeneral.gsTemp_Path))
+        Assert.Equal("Target.mdb", AppGeneral.gsIMP_Filename)
+        Assert.Equal("DX Import Comments [Target.mdb]", AppGeneral.goFrmMain.Text)
         Assert.True(AppGeneral.gbIMP_SelectedDatabase)
-        Assert.True(AppGeneral.IsTableStructureNeedsChange)
-        Assert.Equal(sTarget, AppGeneral.gsIMP_Filename)
         Assert.Null(AppGeneral.goIMP_ConnectionTarget)
         Assert.False(AppGeneral.ArrayForms(2).Visible)
     End Sub

@@ -26,11 +26,12 @@ Friend Module TestSupport
         AppGeneral.gsAppLng = "DI_English [en]"
         AppGeneral.gsAppLngCode = "en"
         AppGeneral.gsFldrLanguages = AppGeneral.DAApplicationPath & "/Language/"
-        AppGeneral.TempFolderPath = sRoot & "/bin/temp"
         Directory.CreateDirectory(AppGeneral.TempFolderPath)
         AppGeneral.LoadSystemFile()
         AppGeneral.LoadPrefrences()
         AppGeneral.goFrmMain = New frmMain()
+        AppGeneral.gfrmMain = AppGeneral.goFrmMain
+        AppGeneral.gsCurrentApp = "IMP"
         GetType(AppGeneral).GetMethod("LoadForms", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, Nothing)
         AppGeneral.goFrmMain.Show()
         Application.DoEvents()
@@ -72,14 +73,9 @@ Friend Module TestSupport
         oItem.Selected = True
     End Sub
 
-    ''' <summary>The target's Jet working copy cannot open here: the MS Access host call.</summary>
+    ''' <summary>Step 2 opens the target's Jet working copy (ChangeDatabase): the MS Access host call, which fails here.</summary>
     Public Function JetCallFails() As Boolean
-        Try
-            frmIMP_SelectDataBase.OpenTarget()
-            Return False
-        Catch ex As Exception
-            Return True
-        End Try
+        Return Record.Exception(Sub() CallPrivate(AppGeneral.ArrayForms(1), "ChangeDatabase")) IsNot Nothing
     End Function
 End Module
 
