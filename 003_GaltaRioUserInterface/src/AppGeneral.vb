@@ -385,6 +385,7 @@ Module AppGeneral
         goFrmMain = New frmMain
         gfrmMain = goFrmMain
         gsCurrentApp = "IMP"
+        goDA_Queries = New DI5_DAQuery.Queries
         goGlobalColor = goFrmMain.ForeColor
         ' Find the path of data administrator from the registry
 

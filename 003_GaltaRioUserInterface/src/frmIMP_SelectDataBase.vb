@@ -1709,6 +1709,7 @@ Public Class frmIMP_SelectDataBase
           System.IO.File.Copy(AppGeneral.gsIMP_Path, AppGeneral.gsTemp_Path)
         End If
         AppGeneral.gsIMP_Filename = IO.Path.GetFileName(AppGeneral.gsIMP_Path)
+        AppGeneral.IsTableStructureNeedsChange = True ' a new working copy: 014's step 8 adds its Notes_Data column
         AppGeneral2.SetMainFormText()
       Catch ex As Exception
         MsgBox(ex.Message)

@@ -83,12 +83,14 @@ Public Class DXImportCommentsTests
 
         oList.diprop_SetSelectedItems = "Target.mdb"
         AppGeneral.gsIMP_Path = sFolder & "/Target.mdb"
+        Assert.False(AppGeneral.IsTableStructureNeedsChange)
         Dim ex As Exception = Record.Exception(Sub() CallPrivate(frm, "uc_DI5_NavigationBar1_DINav_Next_Clicked"))
         Assert.IsType(Of NotImplementedException)(ex)
         Assert.Equal("not an Access file", File.ReadAllText(AppGeneral.gsTemp_Path))
         Assert.Equal("Target.mdb", AppGeneral.gsIMP_Filename)
         Assert.Equal("DX Import Comments [Target.mdb]", AppGeneral.goFrmMain.Text)
         Assert.True(AppGeneral.gbIMP_SelectedDatabase)
+        Assert.True(AppGeneral.IsTableStructureNeedsChange)
         Assert.Null(AppGeneral.goIMP_ConnectionTarget)
         Assert.False(AppGeneral.ArrayForms(2).Visible)
     End Sub
