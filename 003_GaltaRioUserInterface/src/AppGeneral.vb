@@ -1920,7 +1920,7 @@ Module AppGeneral
     Public gDL_xmlLanguage_file As String
     Public gDL_bDatabaseChange As Boolean
     Public gdL_DataTable As DataTable
-    Public gdL_SelectedTblName As String
+    Public gdL_SelectedTblName As String = ""
     Public gdL_selectedFile As String
     Public gdL_lastSelectedPath As String
     Public gdl_NewLanguage As String

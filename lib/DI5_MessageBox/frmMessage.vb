@@ -68,8 +68,8 @@ Public Class frmMessage
         lnkEmail.Visible = False
 
         pnlButtons.FlowDirection = FlowDirection.RightToLeft
-        pnlButtons.Location = New Point(100, 110)
-        pnlButtons.Size = New Size(312, 34)
+        pnlButtons.Location = New Point(14, 110)
+        pnlButtons.Size = New Size(398, 34)
 
         Me.Controls.Add(picIcon)
         Me.Controls.Add(txtMessage)

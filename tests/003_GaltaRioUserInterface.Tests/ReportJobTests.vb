@@ -64,7 +64,7 @@ Public Class ReportJobTests
     ''' and acts on the dialog's thread.
     ''' </summary>
     Private Function AnswerDialogs(ByVal oTexts As List(Of String), Optional ByVal sSaveAs As String = "") As Threading.Timer
-        Dim oDone As New HashSet(Of Form)
+        Dim oDone As New Dictionary(Of Form, Date)
         Dim oSave As SaveFileDialog = CType(DataAdmin2.Member(mo.Main, "savetplFile"), SaveFileDialog)
         Return New Threading.Timer(
             Sub(state)
@@ -73,7 +73,8 @@ Public Class ReportJobTests
                     Dim oDlg As Form = CType(DataAdmin2.Member(oSave, "form"), Form)
                     If sSaveAs <> "" AndAlso oDlg IsNot Nothing Then oForms.Add(oDlg)
                     For Each oForm As Form In oForms
-                        If oForm.IsDisposed OrElse Not oForm.Visible OrElse oDone.Contains(oForm) Then Continue For
+                        ' A dialog still open 3 s after its answer (the click came before it was ready) is answered again.
+                        If oForm.IsDisposed OrElse Not oForm.Visible OrElse (oDone.ContainsKey(oForm) AndAlso (Date.Now - oDone(oForm)).TotalSeconds < 3) Then Continue For
                         Dim oAct As Action = Nothing
                         If TypeOf oForm Is DI5_MessageBox.frmMessage Then
                             oAct = Sub()
@@ -98,7 +99,7 @@ Public Class ReportJobTests
                                    End Sub
                         End If
                         If oAct IsNot Nothing Then
-                            oDone.Add(oForm)
+                            oDone(oForm) = Date.Now
                             oForm.BeginInvoke(oAct)
                         End If
                     Next
