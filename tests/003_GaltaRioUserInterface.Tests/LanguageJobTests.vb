@@ -49,6 +49,42 @@ Public Class LanguageJobTests
         DataAdmin2.Run("AppGeneral2", "SetMainFormText")
     End Sub
 
+    ''' <summary>
+    ''' Answers the dialogs as they come: a message box with Yes to all (else its default button),
+    ''' keeping its text; a file dialog with the next of the given paths; and hands the dialog of
+    ''' type oDialog to a check once it waits for the user (no message box open over its load).
+    ''' </summary>
+    Private Function Answer(ByVal sShown As List(Of String), Optional ByVal sFiles As Queue(Of String) = Nothing, Optional ByVal oDialog As Type = Nothing, Optional ByVal oCheck As Action(Of Form) = Nothing) As Timer
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    Dim oForms() As Form = Application.OpenForms.Cast(Of Form).ToArray()
+                                    Dim oMessage As Form = oForms.OfType(Of DI5_MessageBox.frmMessage).FirstOrDefault()
+                                    If oMessage IsNot Nothing Then
+                                        sShown.Add(oMessage.Controls.OfType(Of TextBox).First().Text)
+                                        Dim oYesToAll As Button = oMessage.Controls.Find("btnYesToAll", True).OfType(Of Button).FirstOrDefault()
+                                        CType(If(oYesToAll, oMessage.AcceptButton), Button).PerformClick()
+                                        Exit Sub
+                                    End If
+                                    For Each oForm As Form In oForms
+                                        If oForm.GetType().Name = "DialogForm" AndAlso oForm.Visible Then
+                                            AllControls(oForm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = sFiles.Dequeue()
+                                            CType(oForm.AcceptButton, Button).PerformClick()
+                                            Exit Sub
+                                        ElseIf oDialog IsNot Nothing AndAlso oForm.GetType() Is oDialog AndAlso oForm.Visible Then
+                                            oDialog = Nothing
+                                            oForm.BeginInvoke(New MethodInvoker(Sub() oCheck(oForm)))
+                                            Exit Sub
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Return oTimer
+    End Function
+
+    Private Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
+        Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
     <Fact>
     Public Sub J003_L1_ChoosingTheFileAndTheSourceLanguageShowsBothSideBySide()
         Try
@@ -108,6 +144,99 @@ Public Class LanguageJobTests
             Assert.Equal("French [fr]", DataAdmin2.G("gDL_trglng"))
             Dim oDt As DataTable = CType(DataAdmin2.Member(Child("frmDL_TranslateLanguage"), "moDL_UltraGrid").DataSource, DataTable)
             Assert.Equal("TargetString_French [fr]", oDt.Columns(2).ColumnName)
+        Finally
+            CloseLanguageTab()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_L1_L2_ATranslationGoesOutToAWorkbookAndComesBackFromItIntoTheLanguageFile()
+        Dim sBook As String = msWork & "/French.xls"
+        Try
+            Dim oTr As Form = OpenXmlTranslation()
+            Dim sShown As New List(Of String)
+            Dim oTimer As Timer = Answer(sShown, New Queue(Of String)({sBook, sBook}))
+            DataAdmin2.Invoke(oTr, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 10)
+            Dim oExcel As New Microsoft.Office.Interop.Excel.Application
+            Dim oSheet As Object = oExcel.Workbooks.Open(sBook).Worksheets(1)
+            Assert.Equal("DI_French [fr]", oSheet.Cells(1, 3).Value)
+            Assert.Equal("AREANAME", oSheet.Cells(4, 1).Value)
+            oSheet.Cells(4, 3).Value = "Nom de zone"
+            oExcel.Workbooks(1).Close(True)
+            DataAdmin2.Invoke(oTr, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 9)
+            oTimer.Stop()
+            DataAdmin2.Invoke(oTr, "write_key_Attribute", False, False, False)
+            Dim oXml As New Xml.XmlDocument
+            oXml.Load(msWork & "/DI_French [fr].xml")
+            Assert.Equal("Nom de zone", oXml.SelectSingleNode("/root/Row[@key='AREANAME']/@value").Value)
+            Assert.Equal("About", oXml.SelectSingleNode("/root/Row[@key='ABOUT']/@value").Value)
+            Assert.Equal("Nom de zone", oExcel.Workbooks.Open(sBook).Worksheets(1).Cells(4, 3).Value)
+            oExcel.Quit()
+        Finally
+            CloseLanguageTab()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The translate step on a table of a database: its node chosen in the tree, and the grid
+    ''' holding the rows that the choice reads from the Access copy (given here without the
+    ''' tree's handlers, as Jet is not here).
+    ''' </summary>
+    Private Function DatabaseTableGrid(ByVal sTable As String) As Infragistics.Win.UltraWinGrid.UltraGrid
+        Dim oTr As Form = OpenXmlTranslation()
+        Dim oTreeProperty As PropertyInfo = oTr.GetType().GetProperty("trview", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+        Dim oTree As TreeView = CType(oTreeProperty.GetValue(oTr, Nothing), TreeView)
+        oTreeProperty.SetValue(oTr, Nothing, Nothing)
+        Dim oTables As TreeNode = oTree.Nodes.Add("Tables")
+        oTables.Tag = "ParentNode"
+        Dim oNode As TreeNode = oTables.Nodes.Add(sTable)
+        oNode.Tag = sTable
+        oTree.SelectedNode = oNode
+        oTreeProperty.SetValue(oTr, oTree, Nothing)
+        Dim oDt As New DataTable
+        oDt.Columns.Add("NId", GetType(Integer))
+        oDt.Columns.Add("Source")
+        oDt.Columns.Add("Target")
+        oDt.Rows.Add(7, "Births", "")
+        Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = CType(DataAdmin2.Member(oTr, "moDL_UltraGrid"), Infragistics.Win.UltraWinGrid.UltraGrid)
+        oGrid.DataSource = oDt
+        Application.DoEvents()
+        Return oGrid
+    End Function
+
+    <Fact>
+    Public Sub J003_L4_AValueTypedForAnElementGoesIntoItsInformationXmlAtItsPlaceAndOnToTheDatabaseCopyUpToJet()
+        DataAdmin2.SetG("gDL_trglng", "French [fr]")
+        Dim oEdit As New frmDL_InfoEdit(7, "I", 0, False)
+        Assert.Contains("OleDbConnection", Assert.ThrowsAny(Of Exception)(Sub() DataAdmin2.Invoke(oEdit, "frmMDO_Edit_Load", oEdit, EventArgs.Empty)).ToString())
+        Dim oXml As Xml.XmlDocument = CType(DataAdmin2.Member(oEdit, "moxmldoc"), Xml.XmlDocument)
+        oXml.LoadXml("<?xml version=""1.0""?><Indicator><Definition>Births</Definition><Source>UN</Source></Indicator>")
+        Dim oTree As TreeView = CType(DataAdmin2.Member(oEdit, "tvEdit"), TreeView)
+        oEdit.DisplayXmlNode(oXml, oTree.Nodes)
+        oTree.Nodes(0).Tag = "Root"
+        oTree.SelectedNode = oTree.Nodes(0).Nodes(1).Nodes(1).Nodes(0)
+        CType(DataAdmin2.Member(oEdit, "txtValue"), TextBox).Text = "UNICEF"
+        DataAdmin2.Invoke(oEdit, "txtValue_Leave", oEdit, EventArgs.Empty)
+        Assert.Equal("UNICEF", oXml.SelectSingleNode("/Indicator/Source").InnerText)
+        Assert.Equal("Births", oXml.SelectSingleNode("/Indicator/Definition").InnerText)
+        Assert.Contains("OleDbConnection", Assert.ThrowsAny(Of Exception)(Sub() DataAdmin2.Invoke(oEdit, "cmdOK_Click", oEdit, EventArgs.Empty)).ToString())
+        oEdit.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub J003_L5_ATopicsCellButtonOpensItsIntroductionInTwoEditorsAndReadsTheDatabaseCopyUpToJet()
+        Dim sShown As New List(Of String)
+        Try
+            Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = DatabaseTableGrid("Assistant_Topic")
+            Dim sTarget As String = Nothing
+            Dim oTimer As Timer = Answer(sShown, Nothing, GetType(frmDL_TopicIntro), Sub(oIntro)
+                                                                                          sTarget = CStr(DataAdmin2.Member(oIntro, "msTrgLngcode"))
+                                                                                          CType(DataAdmin2.Member(oIntro, "cmdOK"), Button).PerformClick()
+                                                                                      End Sub)
+            DataAdmin2.Invoke(oGrid.FindForm(), "moDL_UltraGrid_ClickCellButton", oGrid, New Infragistics.Win.UltraWinGrid.CellEventArgs(oGrid.Rows(0).Cells(2)))
+            oTimer.Stop()
+            Assert.Equal("_fr", sTarget)
+            Assert.Contains("OleDb", sShown(0))
         Finally
             CloseLanguageTab()
         End Try
