@@ -109,12 +109,12 @@ Public Class frmDL_InfoEdit
             ' A missing file is ignored. SetRtfInfo writes nothing when no row is found and
             ' ClearRtfInfo deletes the file when the text is blank, so the box stays cleared.
             Try
-                rtbOrgInfo.LoadFile(gsFldrTemp & "\mdOrg.rtf")
+                rtbOrgInfo.LoadFile(gsFldrTemp & "/mdOrg.rtf")
             Catch ex As Exception
             End Try
 
             Try
-                rtbEditInfo.LoadFile(gsFldrTemp & "\mdEdit.rtf")
+                rtbEditInfo.LoadFile(gsFldrTemp & "/mdEdit.rtf")
             Catch ex As Exception
             End Try
 
@@ -278,8 +278,8 @@ Public Class frmDL_InfoEdit
         Dim sSaveLang As String
 
         If msElementType = "IC" Then
-            rtbEditInfo.SaveFile(gsFldrTemp & "\md.rtf")
-            sr = New IO.StreamReader(gsFldrTemp & "\md.rtf")
+            rtbEditInfo.SaveFile(gsFldrTemp & "/md.rtf")
+            sr = New IO.StreamReader(gsFldrTemp & "/md.rtf")
             Do
                 sLine = sr.ReadLine()
                 sText = sText & sLine
@@ -315,8 +315,8 @@ Public Class frmDL_InfoEdit
 
     Private Sub ClearFiles()
         Try
-            If System.IO.File.Exists(gsFldrTemp & "\mdOrg.rtf") Then System.IO.File.Delete(gsFldrTemp & "\mdOrg.rtf")
-            If System.IO.File.Exists(gsFldrTemp & "\mdEdit.rtf") Then System.IO.File.Delete(gsFldrTemp & "\mdEdit.rtf")
+            If System.IO.File.Exists(gsFldrTemp & "/mdOrg.rtf") Then System.IO.File.Delete(gsFldrTemp & "/mdOrg.rtf")
+            If System.IO.File.Exists(gsFldrTemp & "/mdEdit.rtf") Then System.IO.File.Delete(gsFldrTemp & "/mdEdit.rtf")
 
             If System.IO.File.Exists(gsFldrTemp & "/md.xml") Then System.IO.File.Delete(gsFldrTemp & "/md.xml")
             If System.IO.File.Exists(gsFldrTemp & "/md.xsl") Then System.IO.File.Delete(gsFldrTemp & "/md.xsl")
@@ -471,7 +471,7 @@ Public Class frmDL_InfoEdit
     Private Sub SetRtfInfo(ByVal ElementNId As String, ByVal bTarget As Boolean)
         Dim dtbl As DataTable
         ' bTarget picks the edit copy file, otherwise the original file.
-        Dim sFile As String = CType(IIf(bTarget, "\mdEdit.rtf", "\mdOrg.rtf"), String)
+        Dim sFile As String = CType(IIf(bTarget, "/mdEdit.rtf", "/mdOrg.rtf"), String)
         Dim sXmlText As String
 
         dtbl = gDL_SrcDB.ExecuteDataset(moDL_Queries.GetMetadataInfo("IC", ElementNId)).Tables(0)
@@ -494,9 +494,9 @@ Public Class frmDL_InfoEdit
 
         Try
             If bTarget Then
-                If File.Exists(gsFldrTemp & "\mdEdit.rtf") Then File.Delete(gsFldrTemp & "\mdEdit.rtf")
+                If File.Exists(gsFldrTemp & "/mdEdit.rtf") Then File.Delete(gsFldrTemp & "/mdEdit.rtf")
             Else
-                If File.Exists(gsFldrTemp & "\mdOrg.rtf") Then File.Delete(gsFldrTemp & "\mdOrg.rtf")
+                If File.Exists(gsFldrTemp & "/mdOrg.rtf") Then File.Delete(gsFldrTemp & "/mdOrg.rtf")
             End If
 
         Catch ex As Exception
