@@ -177,6 +177,25 @@ Public Class LanguageJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub J003_L1_ATemplateToTranslateIsCopiedForTheStepsThatReadItsLanguages()
+        Try
+            File.WriteAllBytes(msWork & "/World.tpl", New Byte() {0, 1, 0, 0})
+            DataAdmin2.Invoke(mo.Main, "lnkDL_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDL_Open"), Nothing)
+            Dim oOpt As Form = Child("frmDL_TranslateOption")
+            CType(DataAdmin2.Member(oOpt, "optTemplate"), RadioButton).Checked = True
+            Dim oCmb As ComboBox = CType(DataAdmin2.Member(oOpt, "cmbFile"), ComboBox)
+            oCmb.SelectedIndex = oCmb.Items.Add(msWork)
+            DataAdmin2.Member(oOpt, "DI5_SelectionList").diprop_SetSelectedItems = "World.tpl"
+            Assert.True(CBool(DataAdmin2.Invoke(oOpt, "set_values")))
+            Assert.Equal(1, DataAdmin2.G("gDL_TranslationType"))
+            Assert.EndsWith("/Language_Temp.tpl", CStr(DataAdmin2.G("gDL_newCopiedFile")))
+            Assert.Equal(File.ReadAllBytes(msWork & "/World.tpl"), File.ReadAllBytes(CStr(DataAdmin2.G("gDL_newCopiedFile"))))
+        Finally
+            CloseLanguageTab()
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The translate step on a table of a database: its node chosen in the tree, and the grid
     ''' holding the rows that the choice reads from the Access copy (given here without the
