@@ -1400,7 +1400,7 @@ Module AppGeneral
     ''' Unlike LanguageTblInformation, this never leaves out the current language.
     ''' </summary>
     Public Function LanguageTblInformationForDE() As String
-        Dim oReader As OleDbDataReader
+        Dim oReader As System.Data.Common.DbDataReader
         oReader = goDE_DB.ExecuteReader(goDE_Queries.GetDefaultLanguages("", True), CommandBehavior.Default)
         LanguageTblInformationForDE = ""
         With oReader
@@ -1418,7 +1418,7 @@ Module AppGeneral
     ''' Reads the import target database, not goDT_DB. Every language is included.
     ''' </summary>
     Public Function LanguageTblInformationForImport() As String
-        Dim oReader As OleDbDataReader
+        Dim oReader As System.Data.Common.DbDataReader
         oReader = goIMP_ConnectionTarget.ExecuteReader(goIMP_QueriesTarget.GetDefaultLanguages("", True), CommandBehavior.Default)
         LanguageTblInformationForImport = ""
         With oReader
@@ -2011,7 +2011,8 @@ Module AppGeneral
 #Region "Start: system file and preferences"
     ''' <summary>
     ''' Reads da.xml beside the program: the application name and version, the folders (names under
-    ''' the program folder; the paths end with a separator) and the command-button font.
+    ''' the program folder; the paths end with a separator), the command-button font and the
+    ''' gradient colours of the panels and toolbars.
     ''' </summary>
     Public Sub LoadSystemFile()
         Dim oIniFile As DI5_IniFileReader
@@ -2038,6 +2039,11 @@ Module AppGeneral
                 gsButtonFont = .GetIniValue("command_buttons", "font")
                 giButtonFontSize = CInt(.GetIniValue("command_buttons", "size"))
                 giButtonFontStyle = CInt(.GetIniValue("command_buttons", "style"))
+                DE_Module.goGradColor_bg = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_bg"))
+                DE_Module.goGradColor_1 = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_1"))
+                DE_Module.goGradColor_2 = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_2"))
+                DE_Module.goGradColor_TLB_1 = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_tlb_1"))
+                DE_Module.goGradColor_TLB_2 = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_tlb_2"))
                 If Not Directory.Exists(gsFldrTemp) Then Directory.CreateDirectory(gsFldrTemp)
             Catch ex As System.Exception
                 ShowErrorMessage(ex)
@@ -2514,8 +2520,10 @@ Module AppGeneral
                 sDest = gsFldrAdaptation & gsDC_NewCustomization & "/Info/"
             End If
             Directory.CreateDirectory(sDest)
-            For Each sFile In Directory.GetFiles(sWork)
-                File.Copy(sFile, sDest & Path.GetFileName(sFile), True)
+            ' Open copies the whole Info folder back (images and languages included), so all of it is saved.
+            For Each sFile In Directory.GetFiles(sWork, "*", SearchOption.AllDirectories)
+                Directory.CreateDirectory(Path.GetDirectoryName(sDest & sFile.Substring(sWork.Length)))
+                File.Copy(sFile, sDest & sFile.Substring(sWork.Length), True)
             Next
             gbDC_AppSaved = True
             Return True
@@ -2807,14 +2815,15 @@ Module AppGeneral
 
     ''' <summary>
     ''' Lists the files of a folder (only those with sExtension when it is given), each item
-    ''' holding the file name; bClear empties the list first.
+    ''' holding the file name, with its extension only when bShowExtension is set (the language
+    ''' step names its files without ".xml").
     ''' </summary>
-    Public Sub displayLangFiles(ByVal oListView As ListView, ByVal sFolder As String, ByVal bClear As Boolean, ByVal sExtension As String)
-        If bClear Then oListView.Items.Clear()
+    Public Sub displayLangFiles(ByVal oListView As ListView, ByVal sFolder As String, ByVal bShowExtension As Boolean, ByVal sExtension As String)
+        oListView.Items.Clear()
         If Not Directory.Exists(sFolder) Then Exit Sub
         For Each sFile As String In Directory.GetFiles(sFolder)
             If sExtension.Length = 0 OrElse String.Compare(Path.GetExtension(sFile), sExtension, True) = 0 Then
-                oListView.Items.Add(Path.GetFileName(sFile)).Tag = sFile
+                oListView.Items.Add(If(bShowExtension, Path.GetFileName(sFile), Path.GetFileNameWithoutExtension(sFile))).Tag = sFile
             End If
         Next
     End Sub
