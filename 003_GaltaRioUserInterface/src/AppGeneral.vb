@@ -358,6 +358,11 @@ Module AppGeneral
 
 #If DX_IMPORT_COMMENTS Then
     Public gsAppName As String = "DX Import Comments"
+    ' Step 2 is 003's frmIMP_SelectDataBase, which names the step array, the temp folder and the
+    ' main window as 003 does: here they are 014's ArrayFormsName, TempFolderPath and goFrmMain.
+    Public garrIMPForms As String(,) = ArrayFormsName
+    Public gsFldrTemp As String = TempFolderPath
+    Public gfrmMain As frmMain
 #Else
     Public gsAppName As String
 #End If
@@ -378,6 +383,9 @@ Module AppGeneral
         gsAppLngCode = ""
 
         goFrmMain = New frmMain
+        gfrmMain = goFrmMain
+        gsCurrentApp = "IMP"
+        goDA_Queries = New DI5_DAQuery.Queries
         goGlobalColor = goFrmMain.ForeColor
         ' Find the path of data administrator from the registry
 
@@ -774,6 +782,18 @@ Module AppGeneral
         End If
         ArrayForms(CurrentFormIndex).Show()
         ArrayForms(CurrentFormIndex).BringToFront()
+    End Sub
+
+    ''' <summary>
+    ''' 003's call form (module code, form name in any case), used by the shared step 2: 014 has
+    ''' one module, the import, so the form is looked up by name in its step array.
+    ''' </summary>
+    Public Sub FindAndDisplayThisAppForm(ByVal sAppName As String, ByVal sFrmName As String)
+        Dim iCount As Integer
+        For iCount = 0 To ITOTALFORMS
+            If String.Compare(ArrayFormsName(iCount, 0), sFrmName, True) = 0 Then sFrmName = ArrayFormsName(iCount, 0)
+        Next
+        FindAndDisplayThisAppForm(sFrmName)
     End Sub
 #End If
 
@@ -1400,7 +1420,7 @@ Module AppGeneral
     ''' Unlike LanguageTblInformation, this never leaves out the current language.
     ''' </summary>
     Public Function LanguageTblInformationForDE() As String
-        Dim oReader As OleDbDataReader
+        Dim oReader As System.Data.Common.DbDataReader
         oReader = goDE_DB.ExecuteReader(goDE_Queries.GetDefaultLanguages("", True), CommandBehavior.Default)
         LanguageTblInformationForDE = ""
         With oReader
@@ -1418,7 +1438,7 @@ Module AppGeneral
     ''' Reads the import target database, not goDT_DB. Every language is included.
     ''' </summary>
     Public Function LanguageTblInformationForImport() As String
-        Dim oReader As OleDbDataReader
+        Dim oReader As System.Data.Common.DbDataReader
         oReader = goIMP_ConnectionTarget.ExecuteReader(goIMP_QueriesTarget.GetDefaultLanguages("", True), CommandBehavior.Default)
         LanguageTblInformationForImport = ""
         With oReader
@@ -1920,7 +1940,7 @@ Module AppGeneral
     Public gDL_xmlLanguage_file As String
     Public gDL_bDatabaseChange As Boolean
     Public gdL_DataTable As DataTable
-    Public gdL_SelectedTblName As String
+    Public gdL_SelectedTblName As String = ""
     Public gdL_selectedFile As String
     Public gdL_lastSelectedPath As String
     Public gdl_NewLanguage As String
@@ -2011,7 +2031,8 @@ Module AppGeneral
 #Region "Start: system file and preferences"
     ''' <summary>
     ''' Reads da.xml beside the program: the application name and version, the folders (names under
-    ''' the program folder; the paths end with a separator) and the command-button font.
+    ''' the program folder; the paths end with a separator), the command-button font and the
+    ''' gradient colours of the panels and toolbars.
     ''' </summary>
     Public Sub LoadSystemFile()
         Dim oIniFile As DI5_IniFileReader
@@ -2038,6 +2059,11 @@ Module AppGeneral
                 gsButtonFont = .GetIniValue("command_buttons", "font")
                 giButtonFontSize = CInt(.GetIniValue("command_buttons", "size"))
                 giButtonFontStyle = CInt(.GetIniValue("command_buttons", "style"))
+                DE_Module.goGradColor_bg = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_bg"))
+                DE_Module.goGradColor_1 = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_1"))
+                DE_Module.goGradColor_2 = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_2"))
+                DE_Module.goGradColor_TLB_1 = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_tlb_1"))
+                DE_Module.goGradColor_TLB_2 = ColorTranslator.FromHtml(.GetIniValue("graphics", "gradcolor_tlb_2"))
                 If Not Directory.Exists(gsFldrTemp) Then Directory.CreateDirectory(gsFldrTemp)
             Catch ex As System.Exception
                 ShowErrorMessage(ex)
@@ -2514,8 +2540,10 @@ Module AppGeneral
                 sDest = gsFldrAdaptation & gsDC_NewCustomization & "/Info/"
             End If
             Directory.CreateDirectory(sDest)
-            For Each sFile In Directory.GetFiles(sWork)
-                File.Copy(sFile, sDest & Path.GetFileName(sFile), True)
+            ' Open copies the whole Info folder back (images and languages included), so all of it is saved.
+            For Each sFile In Directory.GetFiles(sWork, "*", SearchOption.AllDirectories)
+                Directory.CreateDirectory(Path.GetDirectoryName(sDest & sFile.Substring(sWork.Length)))
+                File.Copy(sFile, sDest & sFile.Substring(sWork.Length), True)
             Next
             gbDC_AppSaved = True
             Return True
@@ -2807,14 +2835,15 @@ Module AppGeneral
 
     ''' <summary>
     ''' Lists the files of a folder (only those with sExtension when it is given), each item
-    ''' holding the file name; bClear empties the list first.
+    ''' holding the file name, with its extension only when bShowExtension is set (the language
+    ''' step names its files without ".xml").
     ''' </summary>
-    Public Sub displayLangFiles(ByVal oListView As ListView, ByVal sFolder As String, ByVal bClear As Boolean, ByVal sExtension As String)
-        If bClear Then oListView.Items.Clear()
+    Public Sub displayLangFiles(ByVal oListView As ListView, ByVal sFolder As String, ByVal bShowExtension As Boolean, ByVal sExtension As String)
+        oListView.Items.Clear()
         If Not Directory.Exists(sFolder) Then Exit Sub
         For Each sFile As String In Directory.GetFiles(sFolder)
             If sExtension.Length = 0 OrElse String.Compare(Path.GetExtension(sFile), sExtension, True) = 0 Then
-                oListView.Items.Add(Path.GetFileName(sFile)).Tag = sFile
+                oListView.Items.Add(If(bShowExtension, Path.GetFileName(sFile), Path.GetFileNameWithoutExtension(sFile))).Tag = sFile
             End If
         Next
     End Sub
