@@ -174,20 +174,15 @@ Public Class ImportExportSplitTests
         Dim sFolder As String = Path.Combine(mo.AppDir, "Metadata" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(sFolder)
         File.WriteAllText(sFolder & "/Literacy.xml", "<Metadata />")
-        Dim oDialog As New frmImport_DES With {.FileType = frmImport_DES.InformationType.MD_XML}
-        Dim oTimer As New Timer With {.Interval = 200}
-        AddHandler oTimer.Tick, Sub()
-                                    oTimer.Stop()
-                                    CType(DataAdmin2.Member(oDialog, "txtFolderLocation"), TextBox).Text = sFolder
-                                    Dim oList As DI5_SelectionList.DI5_SelectionList = CType(DataAdmin2.Member(oDialog, "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList)
-                                    oList.diprop_Extension = ".xml"
-                                    oList.diprop_Address = sFolder
-                                    oList.diprop_SetSelectedItems = "Literacy.xml"
-                                    CType(DataAdmin2.Member(oDialog, "cmdOK"), Button).PerformClick()
-                                End Sub
-        oTimer.Start()
-        oDialog.ShowDialog()
-        Assert.Equal(sFolder & "/Literacy.xml", oDialog.BrowsedFile)
+        Using oDialog As New frmImport_DES With {.FileType = frmImport_DES.InformationType.MD_XML}
+            CType(DataAdmin2.Member(oDialog, "txtFolderLocation"), TextBox).Text = sFolder
+            Dim oList As DI5_SelectionList.DI5_SelectionList = CType(DataAdmin2.Member(oDialog, "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList)
+            oList.diprop_Extension = ".xml"
+            oList.diprop_Address = sFolder
+            oList.diprop_SetSelectedItems = "Literacy.xml"
+            DataAdmin2.Invoke(oDialog, "cmdOK_Click", Nothing, EventArgs.Empty)
+            Assert.Equal(sFolder & "/Literacy.xml", oDialog.BrowsedFile)
+        End Using
     End Sub
 
     <Fact>
