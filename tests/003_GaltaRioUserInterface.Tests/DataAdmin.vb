@@ -85,6 +85,22 @@ Public Class DataAdmin
         Return oObj.GetType().GetMethod(sName, ALL).Invoke(oObj, oArgs)
     End Function
 
+    ''' <summary>Closes the message boxes that come up, keeping their texts when a list is given.</summary>
+    Public Shared Function AnswerOK(Optional ByVal oTexts As List(Of String) = Nothing) As Timer
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If TypeOf oForm Is DI5_MessageBox.frmMessage AndAlso oForm.Visible Then
+                                            If oTexts IsNot Nothing Then oTexts.Add(String.Join(" ", oForm.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                            oForm.Close()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Return oTimer
+    End Function
+
     Public Function Pref(ByVal sSection As String, ByVal sKey As String) As String
         Return New DI5_INIFile.DI5_IniFileReader(AppDir & "/pref.xml").GetIniValue(sSection, sKey)
     End Function

@@ -100,23 +100,6 @@ Public Class DataEntryJobTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Closes the message boxes (after an online login the SQL Server log truncation fails on MySQL).</summary>
-    Private Shared Function AnswerOK() As Timer
-        Dim oTimer As New Timer With {.Interval = 300}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms
-                                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then
-                                            Shot("message")
-                                            Console.WriteLine("MSG: " & CType(DataAdmin2.Member(oForm, "txtMessage"), TextBox).Text)
-                                            oForm.Close()
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        oTimer.Start()
-        Return oTimer
-    End Function
-
     Private Shared Sub Shot(ByVal sName As String)
         If Environment.GetEnvironmentVariable("DE_SHOTS") Is Nothing Then Exit Sub
         Application.DoEvents()
@@ -130,7 +113,7 @@ Public Class DataEntryJobTests
         Shot("de_select")
         PickOnline(oSelect, "tabDE", sUser, sPassword)
         Shot("de_select_online")
-        Dim oTimer As Timer = AnswerOK()
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
         DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         oTimer.Stop()
         Application.DoEvents()
@@ -156,7 +139,7 @@ Public Class DataEntryJobTests
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DU")
         Dim oSelect As Form = Loaded("frmDE_UM_Select")
         PickOnline(oSelect, Nothing, "admin", "secret")
-        Dim oTimer As Timer = AnswerOK()
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
         DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         oTimer.Stop()
         Dim oManage As Form = Loaded("frmDE_UM_Manage")
@@ -191,7 +174,7 @@ Public Class DataEntryJobTests
         Dim sSaveAs As String = Path.Combine(mo.AppDir, "Saved.mdb")
         File.WriteAllText(sWork, "working copy")
         DataAdmin2.SetG("gDE_TempDatabasePath", sWork)
-        Dim oTimer As Timer = AnswerOK()
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
         ' Jet (OleDb) is not on this machine: the reopening of the working copy fails after the copy.
         DataAdmin2.Run("AppGeneral", "DE_SaveData", sSaveAs, True)
         oTimer.Stop()
@@ -238,7 +221,7 @@ Public Class DataEntryJobTests
 
     <Fact>
     Public Sub J003_E2_IndicatorsTimeAreasAndSourcesArePickedWithAutoSelectByTheirDataAndASourceAndATimePeriodAreAdded()
-        Dim oTimer As Timer = AnswerOK()
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
         Dim oSource As Form = PickElements(True)
         Dim oSel As Object = DataAdmin2.T("DE_Module").GetField("goUserSelection").GetValue(Nothing)
         Assert.Equal("1", oSel.Indicators)
@@ -307,7 +290,7 @@ Public Class DataEntryJobTests
     <Fact>
     Public Sub J003_E3_TheGridOfTheSelectionsTakesDecimalsASortAndFootnotesAndIsSaved()
         DataAdmin2.T("DE_Module").GetField("gsDataViewCols").SetValue(Nothing, "timeperiod,area_id,area_name,indicator_name,data_value,unit_name,subgroup_val,source_name")
-        Dim oTimer As Timer = AnswerOK()
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
         Dim oEntry As Form = NextStep(PickElements(), "FrmDE_DataEntry")
         Shot("de_entry")
         Dim oTable As DataTable = CType(DataAdmin2.Member(oEntry, "mDT_Source"), DataTable)
@@ -381,7 +364,7 @@ Public Class DataEntryJobTests
 
     <Fact>
     Public Sub J003_E4_TheInformationSheetOfASelectedSourceShowsItsNameAndItsMetadataThroughItsStyleSheet()
-        Dim oTimer As Timer = AnswerOK()
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
         Dim oSource As Form = PickElements()
         Dim oSel As ListView = CType(DataAdmin2.Member(oSource, "lstSel"), ListView)
         oSel.Items(0).Selected = True

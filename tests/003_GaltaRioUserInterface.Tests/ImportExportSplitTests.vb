@@ -50,22 +50,6 @@ Public Class ImportExportSplitTests
         Return Nothing
     End Function
 
-    ''' <summary>Closes the message boxes that come up, keeping their texts.</summary>
-    Private Shared Function AnswerOK(ByVal oTexts As List(Of String)) As Timer
-        Dim oTimer As New Timer With {.Interval = 200}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms
-                                        If TypeOf oForm Is DI5_MessageBox.frmMessage AndAlso oForm.Visible Then
-                                            oTexts.Add(String.Join(" ", oForm.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                                            oForm.Close()
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        oTimer.Start()
-        Return oTimer
-    End Function
-
     ''' <summary>The export tab with a database file chosen and open, as step 1 leaves the selection once the file opens.</summary>
     Private Sub OpenExportDatabase(ByVal sIndicators As String, ByVal sAreas As String)
         Dim sFolder As String = Path.Combine(mo.AppDir, "Db" & Guid.NewGuid().ToString("N"))
@@ -98,7 +82,7 @@ Public Class ImportExportSplitTests
         DataAdmin2.Invoke(oOptions, "frmEXP_Options_Activated", Nothing, EventArgs.Empty)
         DataAdmin2.Invoke(oOptions, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         Dim oTexts As New List(Of String)
-        Dim oTimer As Timer = AnswerOK(oTexts)
+        Dim oTimer As Timer = DataAdmin2.AnswerOK(oTexts)
         DataAdmin2.Invoke(Shown("frmEXP_Sort"), "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         DataAdmin2.Invoke(Shown("frmEXP_Process"), "frmEXP_Process_Activated", Nothing, EventArgs.Empty)
         oTimer.Stop()
@@ -319,7 +303,7 @@ Public Class ImportExportSplitTests
             .UserName = MariaDbFixture.User : .Password = MariaDbFixture.Password : .DataPrefix = "UT_" : .DefaultLanguage = "_en"
         End With
         Dim oTexts As New List(Of String)
-        Dim oTimer As Timer = AnswerOK(oTexts)
+        Dim oTimer As Timer = DataAdmin2.AnswerOK(oTexts)
         DataAdmin2.Invoke(oStep1, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         Dim oElements As Form = Shown("frmSPT_Elements")
         DataAdmin2.Invoke(oElements, "AddToList", True, "1", "Literacy rate", "False", True)
