@@ -2422,61 +2422,56 @@ Module AppGeneral
 #End Region
 
 #Region "Module objects and saving"
+    ''' <summary>Disposes a module's database or queries object, if it has one, and clears it.</summary>
+    Private Sub Release(Of T As {Class, IDisposable})(ByRef oObject As T)
+        If oObject IsNot Nothing Then oObject.Dispose()
+        oObject = Nothing
+    End Sub
+
     Public Sub Init_DT_Objects()
-        If goDT_DB IsNot Nothing Then goDT_DB.Dispose()
-        goDT_DB = Nothing
+        Release(goDT_DB)
         gbDT_AppSaved = False
     End Sub
 
     Public Sub Init_DE_Objects()
-        If goDE_DB IsNot Nothing Then goDE_DB.Dispose()
-        goDE_DB = Nothing
+        Release(goDE_DB)
         goDE_Queries = New DI5_DAQuery.Queries
         gbDE_AppSaved = False
     End Sub
 
     Public Sub Init_DL_Objects()
-        If gDL_SrcDB IsNot Nothing Then gDL_SrcDB.Dispose()
-        gDL_SrcDB = Nothing
+        Release(gDL_SrcDB)
         gdL_DataTable = Nothing
         gbDL_AppSaved = False
     End Sub
 
     Public Sub Init_DRC_Objects()
-        If goDBConnection_DRC IsNot Nothing Then goDBConnection_DRC.Dispose()
-        goDBConnection_DRC = Nothing
+        Release(goDBConnection_DRC)
         goUserSelection_DRC = New Queries.UserSelections
         goDRC_queies = New DI5_DAQuery.Queries
     End Sub
 
     Public Sub Init_DCR_Objects()
-        If gDCR_DB IsNot Nothing Then gDCR_DB.Dispose()
-        gDCR_DB = Nothing
-        If goDBConnection_DCR IsNot Nothing Then goDBConnection_DCR.Dispose()
-        goDBConnection_DCR = Nothing
+        Release(gDCR_DB)
+        Release(goDBConnection_DCR)
         goUserSelection_DCR = New Queries.UserSelections
         goDCR_Queries = New DI5_DAQuery.Queries
     End Sub
 
     Public Sub Init_MD_Objects()
-        If goMD_DB IsNot Nothing Then goMD_DB.Dispose()
-        goMD_DB = Nothing
+        MD_Removeconnection()
     End Sub
 
     Public Sub Init_REC_SRC_Objects()
-        If gREC_SrcDB IsNot Nothing Then gREC_SrcDB.Dispose()
-        gREC_SrcDB = Nothing
-        If goDBConnection_REC_SRC IsNot Nothing Then goDBConnection_REC_SRC.Dispose()
-        goDBConnection_REC_SRC = Nothing
+        Release(gREC_SrcDB)
+        Release(goDBConnection_REC_SRC)
         goUserSelection_REC_SRC = New Queries.UserSelections
         goREC_SRC_Queries = New DI5_DAQuery.Queries
     End Sub
 
     Public Sub Init_SPT_Objects()
-        If goSPT_SrcDB IsNot Nothing Then goSPT_SrcDB.Dispose()
-        goSPT_SrcDB = Nothing
-        If goDBConnection_SPT IsNot Nothing Then goDBConnection_SPT.Dispose()
-        goDBConnection_SPT = Nothing
+        Release(goSPT_SrcDB)
+        Release(goDBConnection_SPT)
     End Sub
 
     ''' <summary>
@@ -2565,8 +2560,7 @@ Module AppGeneral
     End Sub
 
     Public Sub MAP_Removeconnection()
-        If goMap_DB IsNot Nothing Then goMap_DB.Dispose()
-        goMap_DB = Nothing
+        Release(goMap_DB)
     End Sub
 
     ''' <summary>Writes the Metadata working copy back to the database it was opened from.</summary>
@@ -2583,8 +2577,7 @@ Module AppGeneral
     End Function
 
     Public Sub MD_Removeconnection()
-        If goMD_DB IsNot Nothing Then goMD_DB.Dispose()
-        goMD_DB = Nothing
+        Release(goMD_DB)
     End Sub
 
     ''' <summary>Closes the online gallery's Excel and its workbooks.</summary>
