@@ -29,6 +29,7 @@ Partial Class frmSelectDatabase
     Friend WithEvents tbPgOffline As RTLTabPage
     Friend WithEvents tbPgOnline As RTLTabPage
     Friend WithEvents pnlDEOnline As RTLPanel
+    Friend WithEvents btnNew As System.Windows.Forms.Button
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -49,6 +50,7 @@ Partial Class frmSelectDatabase
         Me.tbPgOnline = New RTLTabPage
         Me.pnlDEOnline = New RTLPanel
         Me.DI5_DBConnectOnline1 = New DI5_DBConnectOnline.DI5_DBConnectOnline
+        Me.btnNew = New System.Windows.Forms.Button
         Me.PnlTop.SuspendLayout()
         Me.PnlMain.SuspendLayout()
         Me.PnlSelectedFile.SuspendLayout()
@@ -218,6 +220,7 @@ Partial Class frmSelectDatabase
         '
         Me.pnlDEOnline.BackColor = System.Drawing.Color.White
         Me.pnlDEOnline.Controls.Add(Me.DI5_DBConnectOnline1)
+        Me.pnlDEOnline.Controls.Add(Me.btnNew)
         Me.pnlDEOnline.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlDEOnline.Location = New System.Drawing.Point(0, 0)
         Me.pnlDEOnline.Name = "pnlDEOnline"
@@ -235,6 +238,14 @@ Partial Class frmSelectDatabase
         Me.DI5_DBConnectOnline1.Name = "DI5_DBConnectOnline1"
         Me.DI5_DBConnectOnline1.Size = New System.Drawing.Size(656, 334)
         Me.DI5_DBConnectOnline1.TabIndex = 0
+        '
+        'btnNew
+        '
+        Me.btnNew.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.btnNew.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.btnNew.Name = "btnNew"
+        Me.btnNew.Size = New System.Drawing.Size(656, 23)
+        Me.btnNew.TabIndex = 1
         '
         'frmSelectDatabase
         '

@@ -326,7 +326,14 @@ Public Class frmSelectDatabase
     End Sub
 
     Private Sub FillOnlineCombo()
+        ' Setting the path lists the saved connections again.
+        DI5_DBConnectOnline1.ApplicationPath = gsDAAppPath
+    End Sub
 
+    Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNew.Click
+        Dim locForm As New frmSelectDBOnline
+        locForm.ShowDialog()
+        If Not locForm.mbCanceled Then Me.FillOnlineCombo()
     End Sub
 
     Private Sub ChangeDatabase(ByVal eLocation As DBLocation, ByVal sDBName As String)
@@ -399,6 +406,7 @@ Public Class frmSelectDatabase
         End With
         tbPgOffline.Text = GetLngStringValue(xmlDoc, "OFFLINE")
         tbPgOnline.Text = GetLngStringValue(xmlDoc, "ONLINE")
+        btnNew.Text = GetLngStringValue(xmlDoc, "NEWCONNECTION")
         msOnlineCap = GetLngStringValue(xmlDoc, "ONLINE")
         Call SetNavigationBarText(xmlDoc, uc_DI5_NavigationBar1)
         Call SetSelectionList(xmlDoc, Me.DI5_SelectionList)

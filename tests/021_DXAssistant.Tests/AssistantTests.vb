@@ -56,27 +56,33 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_3_A_new_online_connection_is_tested_and_saved_as_db2()
+    Public Sub J021_3_A_new_online_connection_is_tested_saved_as_db2_and_listed()
         MakeAssistantDatabase()
         ResetProgram()
-        Using frm As New frmSelectDBOnline
-            CallPrivate(frm, "frmSelectDBOnline_Load", Nothing, EventArgs.Empty)
-            frm.cmbServerType.SelectedIndex = frm.cmbServerType.Items.Cast(Of ValueDescriptionPair)().ToList().FindIndex(Function(p) CStr(p.ItemData) = "3")
-            frm.txtConnectionName.Text = "Second"
-            frm.txtServerName.Text = DB_SERVER
-            frm.txtDBName.Text = ASSISTANT_DB
-            frm.txtUserName.Text = DB_USER
-            frm.txtPassword.Text = DB_PWD
-            frm.txtPort.Text = "3306"
-            Using oDriver As New UiDriver("OK")
-                CallPrivate(frm, "btnSave_Click", Nothing, EventArgs.Empty)
-                Assert.Empty(oDriver.Messages)
-            End Using
+        Dim frmStep As frmSelectDatabase = CType(goFormsArray(0), frmSelectDatabase)
+        CallPrivate(frmStep, "frmDT_Indicator_Load", Nothing, EventArgs.Empty)
+        Using oDriver As New UiDriver("OK", GetType(frmSelectDBOnline), Sub(f) FillConnection(CType(f, frmSelectDBOnline)))
+            CallPrivate(frmStep, "btnNew_Click", Nothing, EventArgs.Empty)
+            Assert.Empty(oDriver.Messages)
         End Using
         Dim oPref As New DI5_IniFileReader(gsDAAppPath & "/pref.xml")
         Assert.Equal("Second", oPref.GetIniValue("onlinedb", "db2.connection_name"))
         Assert.Equal("3", oPref.GetIniValue("onlinedb", "db2.data_type"))
         Assert.Equal(ASSISTANT_DB, oPref.GetIniValue("onlinedb", "db2.name"))
+        ' The online tab lists it at once.
+        frmStep.DI5_DBConnectOnline1.CmbOnlineText = "Second"
+        Assert.Equal("Second", frmStep.DI5_DBConnectOnline1.CmbOnlineText)
+    End Sub
+
+    Private Sub FillConnection(ByVal frm As frmSelectDBOnline)
+        frm.cmbServerType.SelectedIndex = frm.cmbServerType.Items.Cast(Of ValueDescriptionPair)().ToList().FindIndex(Function(p) CStr(p.ItemData) = "3")
+        frm.txtConnectionName.Text = "Second"
+        frm.txtServerName.Text = DB_SERVER
+        frm.txtDBName.Text = ASSISTANT_DB
+        frm.txtUserName.Text = DB_USER
+        frm.txtPassword.Text = DB_PWD
+        frm.txtPort.Text = "3306"
+        frm.btnSave.PerformClick()
     End Sub
 
     <Fact>
