@@ -2768,12 +2768,9 @@ Module AppGeneral
         Dim oRow As DataRow
         For Each oRow In oTables.Rows
             If CStr(oRow("TABLE_NAME")).StartsWith(sPrefix & "_Subgroup_Vals_", StringComparison.OrdinalIgnoreCase) Then
-                Dim oCmd As System.Data.Common.DbCommand = oDB.GetConnection.CreateCommand
-                oCmd.CommandText = "DELETE FROM " & CStr(oRow("TABLE_NAME")) & " WHERE Subgroup_Val_Age = ?"
-                Dim oPrm As System.Data.Common.DbParameter = oCmd.CreateParameter
-                oPrm.Value = CInt(sAgeNId)
-                oCmd.Parameters.Add(oPrm)
-                oCmd.ExecuteNonQuery()
+                Using oCmd As System.Data.Common.DbCommand = Queries.QueryBase.NewCommand(oDB, "DELETE FROM " & CStr(oRow("TABLE_NAME")) & " WHERE Subgroup_Val_Age = {0}", CInt(sAgeNId))
+                    oCmd.ExecuteNonQuery()
+                End Using
             End If
         Next
     End Sub
