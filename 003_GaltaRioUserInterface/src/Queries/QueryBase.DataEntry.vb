@@ -17,9 +17,8 @@ Namespace Queries
             If iLevel > 0 Then sWhere &= " AND Area_Level = {" & oValues.Count & "}" : oValues.Add(iLevel)
             If bAutoSelect Then
                 sWhere &= " AND Area_NId IN (SELECT Area_NId FROM " & Tbl("Data", False) & " WHERE 1 = 1"
-                If bIndicator Then sWhere &= " AND IUSNId IN (SELECT IUSNId FROM " & Tbl("Indicator_Unit_Subgroup", False) & " WHERE " & If(UserSelections.ShowIUS, "IUSNId", "Indicator_NId") & _
-                                             InList(UserSelections.Indicators, oValues.Count) & ")" : oValues.AddRange(SplitIds(UserSelections.Indicators))
-                If bTime Then sWhere &= " AND TimePeriod_NId" & InList(UserSelections.Time, oValues.Count) : oValues.AddRange(SplitIds(UserSelections.Time))
+                If bIndicator Then sWhere &= AndInSelectedIUS("IUSNId", oValues)
+                If bTime Then sWhere &= AndIn("TimePeriod_NId", UserSelections.Time, oValues)
                 sWhere &= ")"
             End If
             Dim oAreas As DataView = Query("SELECT " & AREA_COLUMNS & " FROM " & Tbl("Area") & sWhere & " ORDER BY Area_Level, Area_Name", oValues.ToArray)
@@ -73,10 +72,9 @@ Namespace Queries
             Dim sWhere As String = " WHERE IC_Type = {0} AND IC_Parent_NId " & If(iParentNId = -1, "<> -1", "= {1}")
             Dim oValues As New List(Of Object)(If(iParentNId = -1, New Object() {"SR"}, New Object() {"SR", iParentNId}))
             sWhere &= " AND IC_NId IN (SELECT Source_NId FROM " & Tbl("Data", False) & " WHERE 1 = 1"
-            If bArea Then sWhere &= " AND Area_NId" & InList(UserSelections.Areas, oValues.Count) : oValues.AddRange(SplitIds(UserSelections.Areas))
-            If bIndicator Then sWhere &= " AND IUSNId IN (SELECT IUSNId FROM " & Tbl("Indicator_Unit_Subgroup", False) & " WHERE " & If(UserSelections.ShowIUS, "IUSNId", "Indicator_NId") & _
-                                         InList(UserSelections.Indicators, oValues.Count) & ")" : oValues.AddRange(SplitIds(UserSelections.Indicators))
-            If bTime Then sWhere &= " AND TimePeriod_NId" & InList(UserSelections.Time, oValues.Count) : oValues.AddRange(SplitIds(UserSelections.Time))
+            If bArea Then sWhere &= AndIn("Area_NId", UserSelections.Areas, oValues)
+            If bIndicator Then sWhere &= AndInSelectedIUS("IUSNId", oValues)
+            If bTime Then sWhere &= AndIn("TimePeriod_NId", UserSelections.Time, oValues)
             Return Query("SELECT IC_NId AS IC_NID, IC_Name FROM " & Tbl("Indicator_Classifications") & sWhere & ") ORDER BY IC_Name", oValues.ToArray)
         End Function
 

@@ -60,7 +60,7 @@ Namespace Queries
         Public Function Data_GetAutoSelect_Exp() As DataView
             Dim oValues As New List(Of Object)
             Dim sWhere As String = ExportFilter(oValues, "D.TimePeriod_NId", "D.Area_NId")
-            If UserSelections.Source <> "" Then sWhere &= " AND D.Source_NId" & InList(UserSelections.Source, oValues.Count) : oValues.AddRange(SplitIds(UserSelections.Source))
+            If UserSelections.Source <> "" Then sWhere &= AndIn("D.Source_NId", UserSelections.Source, oValues)
             Return Query("SELECT" & DATA_COLUMNS & "T.TimePeriod, A.Area_ID, A.Area_Name, D.Data_Value, C.IC_Name, F.FootNote AS Footnote, D.Data_Denominator FROM ((((((((" & _
                 Tbl("Data", False) & " D INNER JOIN " & Tbl("Indicator_Unit_Subgroup", False) & " IUS ON D.IUSNId = IUS.IUSNId)" & _
                 " INNER JOIN " & Tbl("Indicator") & " I ON IUS.Indicator_NId = I.Indicator_NId) INNER JOIN " & Tbl("Unit") & " U ON IUS.Unit_NId = U.Unit_NId)" & _
@@ -89,7 +89,7 @@ Namespace Queries
                 For Each oFilter As String() In New String()() {New String() {If(.ShowIUS, "IUS.IUSNId", "IUS.Indicator_NId"), .Indicators}, _
                         New String() {"IUS.Unit_NId", .Unit_Exp}, New String() {"IUS.Subgroup_Val_NId", .SG_Exp}, _
                         New String() {sTimeColumn, .Time}, New String() {sAreaColumn, .Areas}}
-                    If oFilter(1) <> "" Then sWhere &= " AND " & oFilter(0) & InList(oFilter(1), oValues.Count) : oValues.AddRange(SplitIds(oFilter(1)))
+                    If oFilter(1) <> "" Then sWhere &= AndIn(oFilter(0), oFilter(1), oValues)
                 Next
             End With
             Return sWhere

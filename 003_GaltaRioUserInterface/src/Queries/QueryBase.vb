@@ -74,8 +74,8 @@ Namespace Queries
         Public Function Indicator_GetAutoSelect(ByVal iICNId As Integer, ByVal bTime As Boolean, ByVal bArea As Boolean, ByVal sSearch As String) As DataView
             Dim sWhere As String = " WHERE IUS.IUSNId IN (SELECT IUSNId FROM " & Tbl("Data", False) & " WHERE 1 = 1"
             Dim oValues As New List(Of Object)
-            If bTime Then sWhere &= " AND TimePeriod_NId" & InList(UserSelections.Time, oValues.Count) : oValues.AddRange(SplitIds(UserSelections.Time))
-            If bArea Then sWhere &= " AND Area_NId" & InList(UserSelections.Areas, oValues.Count) : oValues.AddRange(SplitIds(UserSelections.Areas))
+            If bTime Then sWhere &= AndIn("TimePeriod_NId", UserSelections.Time, oValues)
+            If bArea Then sWhere &= AndIn("Area_NId", UserSelections.Areas, oValues)
             sWhere &= ")"
             If iICNId <> -1 Then sWhere &= " AND IUS.IUSNId IN (SELECT IUSNId FROM " & Tbl("Indicator_Classifications_IUS", False) & " WHERE IC_NId = {" & oValues.Count & "})" : oValues.Add(iICNId)
             If sSearch <> "" Then sWhere &= " AND I.Indicator_Name LIKE {" & oValues.Count & "}" : oValues.Add("%" & sSearch & "%")
@@ -102,8 +102,8 @@ Namespace Queries
         Public Function Time_GetAutoSelect(ByVal bIndicator As Boolean, ByVal bArea As Boolean) As DataView
             Dim sWhere As String = ""
             Dim oValues As New List(Of Object)
-            If bIndicator Then sWhere &= " AND D.IUSNId IN (SELECT IUSNId FROM " & Tbl("Indicator_Unit_Subgroup", False) & " WHERE " & If(UserSelections.ShowIUS, "IUSNId", "Indicator_NId") & InList(UserSelections.Indicators, 0) & ")" : oValues.AddRange(SplitIds(UserSelections.Indicators))
-            If bArea Then sWhere &= " AND D.Area_NId" & InList(UserSelections.Areas, oValues.Count) : oValues.AddRange(SplitIds(UserSelections.Areas))
+            If bIndicator Then sWhere &= AndInSelectedIUS("D.IUSNId", oValues)
+            If bArea Then sWhere &= AndIn("D.Area_NId", UserSelections.Areas, oValues)
             Return Query("SELECT DISTINCT T.TimePeriod_NId AS TimePeriod_NID, T.TimePeriod FROM " & Tbl("TimePeriod", False) & " T INNER JOIN " & Tbl("Data", False) & _
                          " D ON T.TimePeriod_NId = D.TimePeriod_NId WHERE 1 = 1" & sWhere & " ORDER BY T.TimePeriod", oValues.ToArray)
         End Function
@@ -174,6 +174,21 @@ Namespace Queries
                 sMarks.Add("{" & (iFirst + i) & "}")
             Next
             Return " IN (" & If(sMarks.Count = 0, "NULL", String.Join(", ", sMarks.ToArray)) & ")"
+        End Function
+
+        ''' <summary>" AND column IN (...)" for the ids of a comma list, which are added to oValues (after the values already there).</summary>
+        Private Shared Function AndIn(ByVal sColumn As String, ByVal sNIds As String, ByVal oValues As List(Of Object)) As String
+            Dim sAnd As String = " AND " & sColumn & InList(sNIds, oValues.Count)
+            oValues.AddRange(SplitIds(sNIds))
+            Return sAnd
+        End Function
+
+        ''' <summary>" AND column IN (SELECT IUSNId ...)": the IUS of the selected indicators (with ShowIUS, the selected IUS), their ids added to oValues.</summary>
+        Private Function AndInSelectedIUS(ByVal sColumn As String, ByVal oValues As List(Of Object)) As String
+            Dim sAnd As String = " AND " & sColumn & " IN (SELECT IUSNId FROM " & Tbl("Indicator_Unit_Subgroup", False) & " WHERE " & _
+                If(UserSelections.ShowIUS, "IUSNId", "Indicator_NId") & InList(UserSelections.Indicators, oValues.Count) & ")"
+            oValues.AddRange(SplitIds(UserSelections.Indicators))
+            Return sAnd
         End Function
 
         ''' <summary>Runs sSql with the values as parameters in place of {0}, {1}... and sets the paging figures.</summary>
