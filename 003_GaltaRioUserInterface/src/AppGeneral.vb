@@ -362,7 +362,11 @@ Module AppGeneral
     ' main window as 003 does: here they are 014's ArrayFormsName, TempFolderPath and goFrmMain.
     Public garrIMPForms As String(,) = ArrayFormsName
     Public gsFldrTemp As String = TempFolderPath
-    Public gfrmMain As frmMain
+    Public ReadOnly Property gfrmMain As frmMain
+        Get
+            Return goFrmMain
+        End Get
+    End Property
 #Else
     Public gsAppName As String
 #End If
@@ -383,7 +387,6 @@ Module AppGeneral
         gsAppLngCode = ""
 
         goFrmMain = New frmMain
-        gfrmMain = goFrmMain
         gsCurrentApp = "IMP"
         goDA_Queries = New DI5_DAQuery.Queries
         goGlobalColor = goFrmMain.ForeColor

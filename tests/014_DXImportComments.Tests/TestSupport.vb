@@ -30,7 +30,6 @@ Friend Module TestSupport
         AppGeneral.LoadSystemFile()
         AppGeneral.LoadPrefrences()
         AppGeneral.goFrmMain = New frmMain()
-        AppGeneral.gfrmMain = AppGeneral.goFrmMain
         AppGeneral.gsCurrentApp = "IMP"
         GetType(AppGeneral).GetMethod("LoadForms", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, Nothing)
         AppGeneral.goFrmMain.Show()
