@@ -2528,7 +2528,7 @@ Module AppGeneral
     ''' adaptation folder.
     ''' </summary>
     Public Function DC_SaveValues() As Boolean
-        Dim sWork As String = gsFldrTemp & "/customization/"
+        Dim sWork As String = DC_WorkFolder()
         Dim sDest As String
         Dim sFile As String
         Try
