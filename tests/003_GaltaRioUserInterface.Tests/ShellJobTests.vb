@@ -155,14 +155,19 @@ Public Class ShellJobTests
         File.WriteAllText(sHelp & "GaltaRio Data Admin en.chm", "#!/bin/sh" & vbLf & "echo ""$0"" > """ & sOut & """" & vbLf)
         Diagnostics.Process.Start("chmod", "+x """ & sHelp & "GaltaRio Data Admin en.chm""").WaitForExit()
         Dim sLng As String = DataAdmin2.G("gsAppLngCode").ToString
-        DataAdmin2.SetG("gsAppLngCode", "fr")
         Try
+            DataAdmin2.SetG("gsAppLngCode", "en")
+            Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
+            DataAdmin2.SetG("gsAppLngCode", "fr")
             DataAdmin2.Invoke(mo.Main, "mnuContent_Click", DataAdmin2.Member(mo.Main, "mnuContent"), EventArgs.Empty)
             Dim dtEnd As Date = Date.Now.AddSeconds(10)
             While Not File.Exists(sOut) AndAlso Date.Now < dtEnd
                 Threading.Thread.Sleep(100)
             End While
             Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", File.ReadAllText(sOut).Trim)
+            ' With no help file at all there is nothing to start.
+            File.Delete(sHelp & "GaltaRio Data Admin en.chm")
+            Assert.Equal("", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
         Finally
             DataAdmin2.SetG("gsAppLngCode", sLng)
             File.Delete(sHelp & "GaltaRio Data Admin en.chm")
