@@ -105,9 +105,12 @@ Public Class DataAdmin
         Return New DI5_INIFile.DI5_IniFileReader(AppDir & "/pref.xml").GetIniValue(sSection, sKey)
     End Function
 
-    Public Sub SetPref(ByVal sSection As String, ByVal sKey As String, ByVal sValue As String)
+    ''' <summary>Sets keys of one section of pref.xml, given as key, value, key, value ..., and saves the file once.</summary>
+    Public Sub SetPref(ByVal sSection As String, ByVal ParamArray sKeysAndValues() As String)
         Dim oIni As New DI5_INIFile.DI5_IniFileReader(AppDir & "/pref.xml")
-        oIni.SetIniValue(sSection, sKey, sValue)
+        For i As Integer = 0 To sKeysAndValues.Length - 2 Step 2
+            oIni.SetIniValue(sSection, sKeysAndValues(i), sKeysAndValues(i + 1))
+        Next
         oIni.OutputFilename = AppDir & "/pref.xml"
         oIni.Save()
     End Sub

@@ -60,13 +60,8 @@ Public Class DataEntryJobTests
         For Each sImage As String In {"IUS_normal.png", "IUS_down.png", "Comments.gif"}
             If Not File.Exists(mo.AppDir & "/Images/" & sImage) Then Call New System.Drawing.Bitmap(16, 16).Save(mo.AppDir & "/Images/" & sImage)
         Next
-        mo.SetPref("onlinedb", "db1.connection_name", "This machine")
-        mo.SetPref("onlinedb", "db1.name", oDb.Name)
-        mo.SetPref("onlinedb", "db1.data_source", MariaDbFixture.Server)
-        mo.SetPref("onlinedb", "db1.data_prefix", "UT_")
-        mo.SetPref("onlinedb", "db1.data_type", "3")
-        mo.SetPref("onlinedb", "db1.uid", MariaDbFixture.User)
-        mo.SetPref("onlinedb", "db1.pwd", MariaDbFixture.Password)
+        mo.SetPref("onlinedb", "db1.connection_name", "This machine", "db1.name", oDb.Name, "db1.data_source", MariaDbFixture.Server,
+                   "db1.data_prefix", "UT_", "db1.data_type", "3", "db1.uid", MariaDbFixture.User, "db1.pwd", MariaDbFixture.Password)
     End Sub
 
     ''' <summary>Closes the Data Entry and Users tabs, so the shell's exit test finds only its own.</summary>
@@ -100,19 +95,11 @@ Public Class DataEntryJobTests
         Application.DoEvents()
     End Sub
 
-    Private Shared Sub Shot(ByVal sName As String)
-        If Environment.GetEnvironmentVariable("DE_SHOTS") Is Nothing Then Exit Sub
-        Application.DoEvents()
-        Process.Start("import", "-window root /tmp/shots/" & sName & ".png").WaitForExit()
-    End Sub
-
     Private Function LogIn(ByVal sUser As String, ByVal sPassword As String) As Form
         DataAdmin2.SetG("gbPiSP2", False)
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DE")
         Dim oSelect As Form = Loaded("frmDE_Select")
-        Shot("de_select")
         PickOnline(oSelect, "tabDE", sUser, sPassword)
-        Shot("de_select_online")
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         oTimer.Stop()
@@ -124,7 +111,6 @@ Public Class DataEntryJobTests
     Public Sub J003_E1_E5_DataEntryOpensAnOnlineDatabaseForAUserAndGoesOnToTheIndicators()
         LogIn("timer", "clock")
         Dim oIndicator As Form = Loaded("frmDE_Indicator")
-        Shot("de_indicator")
         Assert.NotNull(oIndicator)
         Assert.True(oIndicator.Visible)
         Assert.Equal("Test data", DataAdmin2.G("gsDE_Filename"))
@@ -143,7 +129,6 @@ Public Class DataEntryJobTests
         DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         oTimer.Stop()
         Dim oManage As Form = Loaded("frmDE_UM_Manage")
-        Shot("um_manage")
         Dim oGrid As Object = DataAdmin2.Member(oManage, "UltraGridUsers")
         Assert.Equal(2, CType(oGrid.DataSource, DataTable).Rows.Count)
 
@@ -155,7 +140,6 @@ Public Class DataEntryJobTests
                                            CType(DataAdmin2.Member(oForm, "txtUserName"), TextBox).Text = "editor"
                                            CType(DataAdmin2.Member(oForm, "txtPassword"), TextBox).Text = "pen"
                                            CType(DataAdmin2.Member(oForm, "cmbAccess"), ComboBox).SelectedIndex = 1
-                                           Shot("um_details")
                                            CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
                                            Exit For
                                        End If
@@ -203,18 +187,14 @@ Public Class DataEntryJobTests
         oTree.SelectedNode = oTree.Nodes(0).Nodes(0)
         DataAdmin2.Invoke(oIndicator, "tvw_AfterSelect", oTree, New TreeViewEventArgs(oTree.SelectedNode, TreeViewAction.ByMouse))
         Click(oIndicator, "btnAvlSelAll")
-        Shot("de_indicator_picked")
         Dim oTime As Form = NextStep(oIndicator, "frmDE_Time")
         Click(oTime, "btnSelectAll")
-        Shot("de_time_picked")
         Dim oArea As Form = NextStep(oTime, "FrmDE_Area")
         If bAsk Then OnDialog("frmDE_Autoselect", Sub(oAsk) Click(oAsk, "btnOK"))
         Click(oArea, "btntrautoselect")
-        Shot("de_area_picked")
         Dim oSource As Form = NextStep(oArea, "FrmDE_source")
         If bAsk Then OnDialog("frmDE_Autoselect", Sub(oAsk) Click(oAsk, "btnOK"))
         Click(oSource, "btnTrAutoselect")
-        Shot("de_source_picked")
         DataAdmin2.T("DE_Module").GetField("gbUseAutoselect").SetValue(Nothing, False)
         Return oSource
     End Function
@@ -267,7 +247,6 @@ Public Class DataEntryJobTests
                                     For Each oForm As Form In Application.OpenForms
                                         If oForm.GetType.Name = sType AndAlso oForm.Visible Then
                                             oTimer.Stop()
-                                            Shot(sType)
                                             oAct(oForm)
                                             Exit For
                                         End If
@@ -292,7 +271,6 @@ Public Class DataEntryJobTests
         DataAdmin2.T("DE_Module").GetField("gsDataViewCols").SetValue(Nothing, "timeperiod,area_id,area_name,indicator_name,data_value,unit_name,subgroup_val,source_name")
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         Dim oEntry As Form = NextStep(PickElements(), "FrmDE_DataEntry")
-        Shot("de_entry")
         Dim oTable As DataTable = CType(DataAdmin2.Member(oEntry, "mDT_Source"), DataTable)
         Dim oGrid As Object = DataAdmin2.Member(oEntry, "UltraGrid")
         Assert.Equal(2, oGrid.Rows.Count)
@@ -336,7 +314,6 @@ Public Class DataEntryJobTests
         oGrid.ActiveRow = oGrid.Rows(0)
         oGrid.Rows(0).Cells(3).Value = "47.5"
         DataAdmin2.Invoke(oEntry, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.Save_button))
-        Shot("de_entry_done")
         Using oDB As DI5_DB.DataBase = moDb.Open()
             Dim oRows As DataTable = oDB.ExecuteDataset("SELECT Data_Value, FootNote_NId FROM UT_Data WHERE IUSNId = 1 AND TimePeriod_NId = 1 AND Source_NId = 3 ORDER BY Area_NId").Tables(0)
             Assert.Equal(2, oRows.Rows.Count)

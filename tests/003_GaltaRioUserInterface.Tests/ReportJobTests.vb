@@ -28,7 +28,7 @@ Public Class ReportJobTests
             oForm.Dispose()
         Next
         File.WriteAllText(mo.AppDir & "/pref.xml", msPref)
-        StopAnswering(oTimer)
+        oTimer.Dispose()
     End Sub
 
     Private Function Step1(ByVal sLink As String, ByVal sForm As String) As Form
@@ -107,10 +107,6 @@ Public Class ReportJobTests
             End Sub, Nothing, 300, 150)
     End Function
 
-    Private Shared Sub StopAnswering(ByVal oTimer As Threading.Timer)
-        oTimer.Dispose()
-    End Sub
-
     Private Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
         Return oParent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
@@ -151,7 +147,7 @@ Public Class ReportJobTests
         Dim oForm As Form = Step1("lnkDBSummaryReport_LinkClicked", "frmDSR_DataSummaryReport")
         Choose(oForm, "cmbFile", "DI5_SelectionList", MadeFolder("Health.mdb"), "Health.mdb")
         Dim bDone As Boolean = CBool(DataAdmin2.Invoke(oForm, "createDataSummaryReport"))
-        StopAnswering(oTimer)
+        oTimer.Dispose()
         Assert.False(bDone)
         Assert.Contains(oTexts, Function(s) s.Contains("OleDb") OrElse s.Contains("NotImplemented") OrElse s.Contains("Jet"))
     End Sub
@@ -169,7 +165,7 @@ Public Class ReportJobTests
         End With
         CType(DataAdmin2.Member(oForm, "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList).diprop_SetSelectedItems = DB
         Dim bDone As Boolean = CBool(DataAdmin2.Invoke(oForm, "createExcel_RC_Report"))
-        StopAnswering(oTimer)
+        oTimer.Dispose()
         Assert.True(bDone, String.Join("|", oTexts))
 
         Using oStream As New FileStream(sXls, FileMode.Open, FileAccess.Read)
@@ -196,7 +192,7 @@ Public Class ReportJobTests
         Dim oTarget As Form = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDCR_TargetDB")
         Choose(oTarget, "cmbFilePath", "DI5_SelectionList", sFolder, "Target.mdb")
         DataAdmin2.Invoke(oTarget, "GenerateReport")
-        StopAnswering(oTimer)
+        oTimer.Dispose()
         Assert.Equal("target bytes", File.ReadAllText(CStr(DataAdmin2.G("gDCR_TempDatabasePath"))))
         Assert.Contains(oTexts, Function(s) s.Contains("OleDb") OrElse s.Contains("NotImplemented") OrElse s.Contains("Jet"))
     End Sub
@@ -208,7 +204,7 @@ Public Class ReportJobTests
         Dim oForm As Form = Step1("lnkREC_SRC_LinkClicked", "frmREC_SRC_SelectDB")
         Choose(oForm, "cmbFilePath", "DI5_SelectionList", MadeFolder("Sources.mdb"), "Sources.mdb")
         Dim oError As Exception = Record.Exception(Sub() DataAdmin2.Invoke(oForm, "ConnectDatabase"))
-        StopAnswering(oTimer)
+        oTimer.Dispose()
         Assert.Equal("target bytes", File.ReadAllText(CStr(DataAdmin2.G("gREC_SRC_TempDatabasePath"))))
         Assert.Contains("OleDb", oError.ToString())
     End Sub
@@ -224,7 +220,7 @@ Public Class ReportJobTests
         Dim oChecker As Object = Activator.CreateInstance(DataAdmin2.T("WordSpellChecker"), oDB, New Microsoft.Office.Interop.Word.ApplicationClass, oQueries)
         oDB.ExecuteNonQuery("DELETE FROM UT_Indicator_en WHERE Indicator_NId = 2")
         oChecker.StartSpellChecker("Indicator")
-        StopAnswering(oTimer)
+        oTimer.Dispose()
         Assert.Equal("Health workers", oDB.ExecuteScalar("SELECT Indicator_Name FROM UT_Indicator_en WHERE Indicator_NId = 1"))
         Assert.Contains("Spell Checker", oTexts)
         oDB.Dispose()

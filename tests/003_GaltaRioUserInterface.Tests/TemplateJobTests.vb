@@ -134,8 +134,7 @@ Public Class TemplateJobTests
 
     <Fact>
     Public Sub J003_T6_AreaStepsOpenInTheirOrder()
-        Dim oNames As Form = OpenStep("frmDT_AreaNames")
-        For Each sForm As String In New String() {"frmDT_AreaMaps", "frmDT_AreaLevels", "frmDT_AreaMapLayers", "frmDT_Area", "frmDT_AreaFeatures", "frmDT_AreaBlocks"}
+        For Each sForm As String In New String() {"frmDT_AreaNames", "frmDT_AreaMaps", "frmDT_AreaLevels", "frmDT_AreaMapLayers", "frmDT_Area", "frmDT_AreaFeatures", "frmDT_AreaBlocks"}
             OpenStep(sForm)
         Next
     End Sub
