@@ -55,8 +55,7 @@ Public Class ShellJobTests
 
     <Fact>
     Public Sub J003_2_DailyUpdateCheckRecordsTodayWhenAutoUpdateIsOn()
-        mo.SetPref("pi", "piau", "True")
-        mo.SetPref("pi", "pilaudt", "")
+        mo.SetPref("pi", "piau", "True", "pilaudt", "")
         Try
             DataAdmin2.Run("AppGeneral2", "CheckUpdateCall")
             Assert.Equal(Date.Today, CDate(mo.Pref("pi", "pilaudt")).Date)
@@ -98,12 +97,23 @@ Public Class ShellJobTests
         Assert.Empty(oResult.Errors)
         Dim oLink As New LinkLabel With {.Name = "Echo.exe"}
         DataAdmin2.Invoke(mo.Main, "InvokeExecutable", oLink, EventArgs.Empty)
+        Assert.Equal("/a|" & mo.AppDir, WrittenText(sOut))
+    End Sub
+
+    ''' <summary>Makes sFile a script that writes the path it was started as to sOut.</summary>
+    Private Shared Sub WriteRecorder(ByVal sFile As String, ByVal sOut As String)
+        File.WriteAllText(sFile, "#!/bin/sh" & vbLf & "echo ""$0"" > """ & sOut & """" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x """ & sFile & """").WaitForExit()
+    End Sub
+
+    ''' <summary>What a program that the system started wrote to sOut, once the file is there (waiting up to 20 seconds).</summary>
+    Private Shared Function WrittenText(ByVal sOut As String) As String
         Dim dtEnd As Date = Date.Now.AddSeconds(20)
         While Not File.Exists(sOut) AndAlso Date.Now < dtEnd
-            Threading.Thread.Sleep(200)
+            Threading.Thread.Sleep(100)
         End While
-        Assert.Equal("/a|" & mo.AppDir, File.ReadAllText(sOut))
-    End Sub
+        Return File.ReadAllText(sOut)
+    End Function
 
     <Fact>
     Public Sub J003_8_ClosingATabClosesItsModuleForms()
@@ -152,19 +162,14 @@ Public Class ShellJobTests
         Dim sHelp As String = DataAdmin2.G("gsFldrContent").ToString & "Help/"
         Dim sOut As String = mo.AppDir & "/help.txt"
         Directory.CreateDirectory(sHelp)
-        File.WriteAllText(sHelp & "GaltaRio Data Admin en.chm", "#!/bin/sh" & vbLf & "echo ""$0"" > """ & sOut & """" & vbLf)
-        Diagnostics.Process.Start("chmod", "+x """ & sHelp & "GaltaRio Data Admin en.chm""").WaitForExit()
+        WriteRecorder(sHelp & "GaltaRio Data Admin en.chm", sOut)
         Dim sLng As String = DataAdmin2.G("gsAppLngCode").ToString
         Try
             DataAdmin2.SetG("gsAppLngCode", "en")
             Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
             DataAdmin2.SetG("gsAppLngCode", "fr")
             DataAdmin2.Invoke(mo.Main, "mnuContent_Click", DataAdmin2.Member(mo.Main, "mnuContent"), EventArgs.Empty)
-            Dim dtEnd As Date = Date.Now.AddSeconds(10)
-            While Not File.Exists(sOut) AndAlso Date.Now < dtEnd
-                Threading.Thread.Sleep(100)
-            End While
-            Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", File.ReadAllText(sOut).Trim)
+            Assert.Equal(sHelp & "GaltaRio Data Admin en.chm", WrittenText(sOut).Trim)
             ' With no help file at all there is nothing to start.
             File.Delete(sHelp & "GaltaRio Data Admin en.chm")
             Assert.Equal("", DataAdmin2.Run("AppGeneral2", "GetFileName", sHelp, "help_file_name", "help_file_ext"))
@@ -180,17 +185,12 @@ Public Class ShellJobTests
         Dim sBin As String = mo.AppDir & "/mailbin"
         Dim sOut As String = mo.AppDir & "/mail.txt"
         Directory.CreateDirectory(sBin)
-        File.WriteAllText(sBin & "/mailto:support@helpdesk.example", "#!/bin/sh" & vbLf & "echo ""$0"" > """ & sOut & """" & vbLf)
-        Diagnostics.Process.Start("chmod", "+x """ & sBin & "/mailto:support@helpdesk.example""").WaitForExit()
+        WriteRecorder(sBin & "/mailto:support@helpdesk.example", sOut)
         Dim sPath As String = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", sBin & ":" & sPath)
         Try
             DataAdmin2.Invoke(mo.Main, "mnuHelpDesk_Click", mo.Main, EventArgs.Empty)
-            Dim dtEnd As Date = Date.Now.AddSeconds(10)
-            While Not File.Exists(sOut) AndAlso Date.Now < dtEnd
-                Threading.Thread.Sleep(100)
-            End While
-            Assert.Equal(sBin & "/mailto:support@helpdesk.example", File.ReadAllText(sOut).Trim)
+            Assert.Equal(sBin & "/mailto:support@helpdesk.example", WrittenText(sOut).Trim)
         Finally
             Environment.SetEnvironmentVariable("PATH", sPath)
         End Try
