@@ -73,23 +73,15 @@ Public Class CustomizationGalleryJobTests
         oTimer.Start()
     End Sub
 
-    Private Shared Function FindButton(ByVal oParent As Control, ByVal sText As String) As Button
-        For Each oCtrl As Control In oParent.Controls
-            If TypeOf oCtrl Is Button AndAlso oCtrl.Text = sText Then Return CType(oCtrl, Button)
-            Dim oButton As Button = FindButton(oCtrl, sText)
-            If oButton IsNot Nothing Then Return oButton
-        Next
-        Return Nothing
-    End Function
-
     ''' <summary>Presses OK on the next folder dialog, which keeps the path it was given.</summary>
     Private Shared Sub AnswerFolderDialog()
         Dim oTimer As New Timer With {.Interval = 200}
         AddHandler oTimer.Tick, Sub()
                                     For Each oForm As Form In Application.OpenForms
-                                        If oForm.Modal AndAlso FindButton(oForm, "OK") IsNot Nothing Then
+                                        Dim oOK As Button = DataAdmin2.AllControls(oForm).OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "OK")
+                                        If oForm.Modal AndAlso oOK IsNot Nothing Then
                                             oTimer.Stop()
-                                            FindButton(oForm, "OK").PerformClick()
+                                            oOK.PerformClick()
                                             Exit For
                                         End If
                                     Next

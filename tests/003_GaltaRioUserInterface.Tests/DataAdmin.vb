@@ -85,6 +85,11 @@ Public Class DataAdmin
         Return oObj.GetType().GetMethod(sName, ALL).Invoke(oObj, oArgs)
     End Function
 
+    ''' <summary>Every control under oParent, at any depth, each before its own children.</summary>
+    Public Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
+        Return oParent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
     ''' <summary>Closes the message boxes that come up, keeping their texts when a list is given.</summary>
     Public Shared Function AnswerOK(Optional ByVal oTexts As List(Of String) = Nothing) As Timer
         Dim oTimer As New Timer With {.Interval = 200}

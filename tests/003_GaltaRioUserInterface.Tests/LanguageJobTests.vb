@@ -67,7 +67,7 @@ Public Class LanguageJobTests
                                     End If
                                     For Each oForm As Form In oForms
                                         If oForm.GetType().Name = "DialogForm" AndAlso oForm.Visible Then
-                                            AllControls(oForm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = sFiles.Dequeue()
+                                            DataAdmin2.AllControls(oForm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = sFiles.Dequeue()
                                             CType(oForm.AcceptButton, Button).PerformClick()
                                             Exit Sub
                                         ElseIf oDialog IsNot Nothing AndAlso oForm.GetType() Is oDialog AndAlso oForm.Visible Then
@@ -79,10 +79,6 @@ Public Class LanguageJobTests
                                 End Sub
         oTimer.Start()
         Return oTimer
-    End Function
-
-    Private Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
-        Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 
     <Fact>

@@ -86,7 +86,7 @@ Public Class MetadataMappingJobTests
             oEditor.di_prp_Language = "en"
             oEditor.di_prp_XMLFile = sTemp & "/md.xml"
             oEditor.di_prp_Mask = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates/Metadata/Mask/IndMask.xml")
-            Dim oBoxes As List(Of RichTextBox) = AllOf(Of RichTextBox)(oEditor).Where(Function(r) r.Parent IsNot Nothing AndAlso r.Parent.Name <> "tabXSLT").ToList()
+            Dim oBoxes As List(Of RichTextBox) = DataAdmin2.AllControls(oEditor).OfType(Of RichTextBox)().Where(Function(r) r.Parent IsNot Nothing AndAlso r.Parent.Name <> "tabXSLT").ToList()
             Assert.True(oBoxes.Count >= 3)
             oBoxes(0).Text = "Share of children under five"
             oEditor.di_met_Save()
@@ -96,29 +96,16 @@ Public Class MetadataMappingJobTests
         Assert.Equal("Share of children under five", oXml.SelectSingleNode("/Indicator/Definition").InnerText)
     End Sub
 
-    Private Shared Function AllOf(Of T As Control)(ByVal oParent As Control) As List(Of T)
-        Dim oList As New List(Of T)
-        For Each oCtrl As Control In oParent.Controls
-            If TypeOf oCtrl Is T Then oList.Add(CType(oCtrl, T))
-            oList.AddRange(AllOf(Of T)(oCtrl))
-        Next
-        Return oList
-    End Function
-
     ''' <summary>Opens the map step of a Mapping link after its template is chosen, as Next does once Jet opens it.</summary>
     Private Function MapStep(ByVal sLink As String) As Form
         ClickLink(sLink)
         Dim oSelect As Form = Child("frmMap_Select")
         Assert.NotNull(oSelect)
         Assert.Equal(NextWithTemplate(oSelect), DataAdmin2.G("gsMap_SrcDatabasePath"))
-        Run("AppGeneral", "FindAndDisplayThisAppForm", "MAP", "frmMap_Area")
+        DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "MAP", "frmMap_Area")
         Application.DoEvents()
         Return Child("frmMap_Area")
     End Function
-
-    Private Shared Sub Run(ByVal sModule As String, ByVal sName As String, ByVal ParamArray oArgs() As Object)
-        DataAdmin2.T(sModule).GetMethods(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).First(Function(m) m.Name = sName AndAlso m.GetParameters().Length = oArgs.Length).Invoke(Nothing, oArgs)
-    End Sub
 
     Private Shared Sub LoadShapes(ByVal oArea As Form)
         CType(DataAdmin2.Member(oArea, "txtShapeFile"), TextBox).Text = WriteAreas() & "/areas.shp"

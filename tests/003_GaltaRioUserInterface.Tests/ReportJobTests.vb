@@ -78,8 +78,8 @@ Public Class ReportJobTests
                         Dim oAct As Action = Nothing
                         If TypeOf oForm Is DI5_MessageBox.frmMessage Then
                             oAct = Sub()
-                                       oTexts.Add(String.Join(" ", AllControls(oForm).Select(Function(c) c.Text)))
-                                       CType(AllControls(oForm).First(Function(c) c.Name = "btnOK" OrElse c.Name = "btnYes"), Button).PerformClick()
+                                       oTexts.Add(String.Join(" ", DataAdmin2.AllControls(oForm).Select(Function(c) c.Text)))
+                                       CType(DataAdmin2.AllControls(oForm).First(Function(c) c.Name = "btnOK" OrElse c.Name = "btnYes"), Button).PerformClick()
                                    End Sub
                         ElseIf oForm.GetType().Name = "frmWordSpellChecker" Then
                             oAct = Sub()
@@ -105,10 +105,6 @@ Public Class ReportJobTests
                     Next
                 End SyncLock
             End Sub, Nothing, 300, 150)
-    End Function
-
-    Private Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
-        Return oParent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 
     ''' <summary>A MariaDB dataset UT_ in English: two IUS with a range, data in and out of range, and an indicator name misspelt.</summary>
