@@ -58,37 +58,6 @@ Public Class CustomizationGalleryJobTests
         Return Child(sForm)
     End Function
 
-    ''' <summary>Answers the next message box with the named button.</summary>
-    Private Shared Sub Answer(ByVal sButton As String)
-        Dim oTimer As New Timer With {.Interval = 200}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms
-                                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then
-                                            oTimer.Stop()
-                                            CType(oForm.Controls.Find(sButton, True)(0), Button).PerformClick()
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        oTimer.Start()
-    End Sub
-
-    ''' <summary>Presses OK on the next folder dialog, which keeps the path it was given.</summary>
-    Private Shared Sub AnswerFolderDialog()
-        Dim oTimer As New Timer With {.Interval = 200}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms
-                                        Dim oOK As Button = DataAdmin2.AllControls(oForm).OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "OK")
-                                        If oForm.Modal AndAlso oOK IsNot Nothing Then
-                                            oTimer.Stop()
-                                            oOK.PerformClick()
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        oTimer.Start()
-    End Sub
-
     <Fact>
     Public Sub J003_C1_NewCustomizationWritesTheProductNameToDI5UI()
         NewCustomization()
@@ -107,7 +76,8 @@ Public Class CustomizationGalleryJobTests
         Assert.True(CBool(DataAdmin2.Run("AppGeneral", "DC_SaveValues")))
         Dispose()
         CType(DataAdmin2.Member(mo.Main, "FldrBrwDlg"), FolderBrowserDialog).SelectedPath = CStr(DataAdmin2.G("gsFldrAdaptation")) & "New Adaptation"
-        AnswerFolderDialog()
+        ' OK on the folder dialog (Mono's common dialog form), which keeps the path it was given.
+        DataAdmin2.OnDialog("DialogForm", Sub(oDialog) DataAdmin2.AllControls(oDialog).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
         DataAdmin2.Invoke(mo.Main, "lnkDC_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDC_Open"), Nothing)
         Application.DoEvents()
         Assert.Equal("Opened", CType(DataAdmin2.Member(Child("frmDC_ProductInfo"), "txtProductName"), TextBox).Text)
@@ -174,8 +144,9 @@ Public Class CustomizationGalleryJobTests
         CType(DataAdmin2.Member(oForm, "txtDestination"), TextBox).Text = sDest
         oForm.GetType().GetField("msDestFldr", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oForm, sDest)
         ' The finished gallery is shown in the browser, which is not here: its error box is answered.
-        Answer("btnOK")
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
         DataAdmin2.Invoke(oForm, "save_values")
+        oTimer.Stop()
         Assert.True(File.Exists(sDest & "mht files/Table.MHT"))
         Assert.Contains("Table", File.ReadAllText(sDest & "index.html"))
     End Sub

@@ -106,6 +106,22 @@ Public Class DataAdmin
         Return oTimer
     End Function
 
+    ''' <summary>A timer that waits for a dialog of this type to open and then acts on it once, as its user would.</summary>
+    Public Shared Function OnDialog(ByVal sType As String, ByVal oAct As Action(Of Form)) As Timer
+        Dim oTimer As New Timer With {.Interval = 300}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If oForm.GetType.Name = sType AndAlso oForm.Visible Then
+                                            oTimer.Stop()
+                                            oAct(oForm)
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Return oTimer
+    End Function
+
     Public Function Pref(ByVal sSection As String, ByVal sKey As String) As String
         Return New DI5_INIFile.DI5_IniFileReader(AppDir & "/pref.xml").GetIniValue(sSection, sKey)
     End Function

@@ -132,20 +132,12 @@ Public Class DataEntryJobTests
         Dim oGrid As Object = DataAdmin2.Member(oManage, "UltraGridUsers")
         Assert.Equal(2, CType(oGrid.DataSource, DataTable).Rows.Count)
 
-        Dim oFill As New Timer With {.Interval = 300}
-        AddHandler oFill.Tick, Sub()
-                                   For Each oForm As Form In Application.OpenForms
-                                       If TypeOf oForm Is frmDE_UM_Details Then
-                                           oFill.Stop()
-                                           CType(DataAdmin2.Member(oForm, "txtUserName"), TextBox).Text = "editor"
-                                           CType(DataAdmin2.Member(oForm, "txtPassword"), TextBox).Text = "pen"
-                                           CType(DataAdmin2.Member(oForm, "cmbAccess"), ComboBox).SelectedIndex = 1
-                                           CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        oFill.Start()
+        DataAdmin2.OnDialog("frmDE_UM_Details", Sub(oForm)
+                                                    CType(DataAdmin2.Member(oForm, "txtUserName"), TextBox).Text = "editor"
+                                                    CType(DataAdmin2.Member(oForm, "txtPassword"), TextBox).Text = "pen"
+                                                    CType(DataAdmin2.Member(oForm, "cmbAccess"), ComboBox).SelectedIndex = 1
+                                                    CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
+                                                End Sub)
         DataAdmin2.Invoke(oManage, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.New_button))
         Dim oUsers As DataTable = CType(oGrid.DataSource, DataTable)
         Assert.Equal(3, oUsers.Rows.Count)
@@ -190,10 +182,10 @@ Public Class DataEntryJobTests
         Dim oTime As Form = NextStep(oIndicator, "frmDE_Time")
         Click(oTime, "btnSelectAll")
         Dim oArea As Form = NextStep(oTime, "FrmDE_Area")
-        If bAsk Then OnDialog("frmDE_Autoselect", Sub(oAsk) Click(oAsk, "btnOK"))
+        If bAsk Then DataAdmin2.OnDialog("frmDE_Autoselect", Sub(oAsk) Click(oAsk, "btnOK"))
         Click(oArea, "btntrautoselect")
         Dim oSource As Form = NextStep(oArea, "FrmDE_source")
-        If bAsk Then OnDialog("frmDE_Autoselect", Sub(oAsk) Click(oAsk, "btnOK"))
+        If bAsk Then DataAdmin2.OnDialog("frmDE_Autoselect", Sub(oAsk) Click(oAsk, "btnOK"))
         Click(oSource, "btnTrAutoselect")
         DataAdmin2.T("DE_Module").GetField("gbUseAutoselect").SetValue(Nothing, False)
         Return oSource
@@ -212,7 +204,7 @@ Public Class DataEntryJobTests
         ' A source is added below its publisher through the source step's New button.
         Directory.CreateDirectory(mo.AppDir & "/Templates")
         File.Copy(AppDomain.CurrentDomain.BaseDirectory & "/Templates/iso.xml", mo.AppDir & "/Templates/iso.xml", True)
-        OnDialog("FrmDE_AddSource", Sub(oAdd)
+        DataAdmin2.OnDialog("FrmDE_AddSource", Sub(oAdd)
                                         CType(DataAdmin2.Member(oAdd, "cmbISOCode"), ComboBox).Text = "UNESCO"
                                         CType(DataAdmin2.Member(oAdd, "cmbAbbreviation"), ComboBox).Text = "Census"
                                         CType(DataAdmin2.Member(oAdd, "CmbYear"), ComboBox).Text = "2010"
@@ -226,7 +218,7 @@ Public Class DataEntryJobTests
 
         DataAdmin2.Invoke(oSource, "uc_DI5_NavigationBar1_DINav_FormSelection_Changed", "frmDE_Time")
         Dim oTime As Form = Loaded("frmDE_Time")
-        OnDialog("FrmDE_AddDate", Sub(oAdd)
+        DataAdmin2.OnDialog("FrmDE_AddDate", Sub(oAdd)
                                       DataAdmin2.Member(oAdd, "AxMaskEdBox").Text = "2010"
                                       CType(DataAdmin2.Member(oAdd, "BtnApply"), Button).Enabled = True
                                       Click(oAdd, "BtnOk")
@@ -239,22 +231,6 @@ Public Class DataEntryJobTests
             oDB.ExecuteNonQuery("DELETE FROM UT_TimePeriod WHERE TimePeriod = '2010'")
         End Using
     End Sub
-
-    ''' <summary>A timer that waits for a dialog of this type to open and then acts on it, as its user would.</summary>
-    Private Shared Function OnDialog(ByVal sType As String, ByVal oAct As Action(Of Form)) As Timer
-        Dim oTimer As New Timer With {.Interval = 300}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms
-                                        If oForm.GetType.Name = sType AndAlso oForm.Visible Then
-                                            oTimer.Stop()
-                                            oAct(oForm)
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        oTimer.Start()
-        Return oTimer
-    End Function
 
     ''' <summary>Types a list item's new label into the editor that its BeginEdit opened, and presses Enter.</summary>
     Private Shared Sub TypeLabel(ByVal oList As ListView, ByVal sText As String)
@@ -280,7 +256,7 @@ Public Class DataEntryJobTests
         CType(DataAdmin2.Member(oDecimal, "CmbDecimal"), ComboBox).SelectedIndex = 2
         Click(oDecimal, "BtnOk")
 
-        OnDialog("FrmDE_Sort", Sub(oSort)
+        DataAdmin2.OnDialog("FrmDE_Sort", Sub(oSort)
                                    Dim oAvl As ListView = CType(DataAdmin2.Member(oSort, "lstSortAvl"), ListView)
                                    For Each oItem As ListViewItem In oAvl.Items
                                        oItem.Selected = (CStr(oItem.Tag) = "Data")
@@ -294,7 +270,7 @@ Public Class DataEntryJobTests
 
         ' A footnote is typed in as a new item of the list (the toolbar's Add opens its label) and given to India.
         oGrid.ActiveRow = oGrid.Rows(1)
-        OnDialog("frmDE_Footnotes", Sub(oNotes)
+        DataAdmin2.OnDialog("frmDE_Footnotes", Sub(oNotes)
                                         Dim oAvl As ListView = CType(DataAdmin2.Member(oNotes, "lstAvl"), ListView)
                                         DataAdmin2.Invoke(oNotes, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.DiToolBarButtons.ADD))
                                         Dim oNew As ListViewItem = oAvl.Items(oAvl.Items.Count - 1)
@@ -324,7 +300,7 @@ Public Class DataEntryJobTests
 
         ' Deleting the footnote drops it from the database and from every value that has it.
         oGrid.ActiveRow = oGrid.Rows(1)
-        OnDialog("frmDE_Footnotes", Sub(oNotes)
+        DataAdmin2.OnDialog("frmDE_Footnotes", Sub(oNotes)
                                         For Each oItem As ListViewItem In CType(DataAdmin2.Member(oNotes, "lstAvl"), ListView).Items
                                             oItem.Selected = (oItem.Text = "Estimated")
                                         Next
@@ -348,7 +324,7 @@ Public Class DataEntryJobTests
         oSource.ActiveControl = oSel
         Dim sName As String = Nothing
         Dim oSheet As Object = Nothing
-        OnDialog("frmDE_Information", Sub(oInfo)
+        DataAdmin2.OnDialog("frmDE_Information", Sub(oInfo)
                                           sName = CType(DataAdmin2.Member(oInfo, "lblSrcName"), Label).Text
                                           oSheet = CType(DataAdmin2.Member(oInfo, "WBInfo"), Control).Tag
                                           oInfo.Close()

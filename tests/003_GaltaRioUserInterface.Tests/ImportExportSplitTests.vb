@@ -235,13 +235,10 @@ Public Class ImportExportSplitTests
     <Fact>
     Public Sub J003_X1_AGridIsWrittenToAWorkbookInTheFormatChosenInTheExportOptions()
         Dim oOptions As New frmExportOptions
-        Dim oTimer As New Timer With {.Interval = 200}
-        AddHandler oTimer.Tick, Sub()
-                                    oTimer.Stop()
-                                    CType(DataAdmin2.Member(oOptions, "radXLS"), RadioButton).Checked = True
-                                    CType(DataAdmin2.Member(oOptions, "cmdOK"), Button).PerformClick()
-                                End Sub
-        oTimer.Start()
+        DataAdmin2.OnDialog("frmExportOptions", Sub(oForm)
+                                                    CType(DataAdmin2.Member(oForm, "radXLS"), RadioButton).Checked = True
+                                                    CType(DataAdmin2.Member(oForm, "cmdOK"), Button).PerformClick()
+                                                End Sub)
         oOptions.ShowDialog()
         Assert.False(oOptions.IsCanceled)
         Dim oTable As New DataTable

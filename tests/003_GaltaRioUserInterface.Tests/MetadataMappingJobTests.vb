@@ -36,24 +36,6 @@ Public Class MetadataMappingJobTests
         Next
     End Sub
 
-    ''' <summary>Answers the next message box with btnOK and counts it.</summary>
-    Private Function AnswerOK() As Integer()
-        Dim iShown() As Integer = {0}
-        Dim oTimer As New Timer With {.Interval = 200}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms
-                                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then
-                                            oTimer.Stop()
-                                            iShown(0) += 1
-                                            CType(oForm.Controls.Find("btnOK", True)(0), Button).PerformClick()
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        oTimer.Start()
-        Return iShown
-    End Function
-
     ''' <summary>Chooses a .tpl file of a first step (its folder, then the file) and presses Next.</summary>
     Private Function NextWithTemplate(ByVal oStep As Form) As String
         Dim sFolder As String = Path.Combine(mo.AppDir, "Data" & Guid.NewGuid().ToString("N"))
@@ -63,9 +45,11 @@ Public Class MetadataMappingJobTests
         oCombo.Items.Add(sFolder)
         oCombo.SelectedIndex = oCombo.Items.Count - 1
         CType(DataAdmin2.Member(oStep, "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList).diprop_SetSelectedItems = "World.tpl"
-        Dim iShown() As Integer = AnswerOK()
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Timer = DataAdmin2.AnswerOK(oTexts)
         DataAdmin2.Invoke(oStep, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-        Assert.Equal(1, iShown(0))
+        oTimer.Stop()
+        Assert.Single(oTexts)
         Return sFolder & "/World.tpl"
     End Function
 
@@ -169,19 +153,11 @@ Public Class MetadataMappingJobTests
             ClickLink("lnkDT_Synchronize")
             Dim oMaster As Form = Child("frmSDMXRegistryMaster")
             Assert.NotNull(oMaster)
-            Dim oTimer As New Timer With {.Interval = 200}
-            AddHandler oTimer.Tick, Sub()
-                                        For Each oForm As Form In Application.OpenForms
-                                            If oForm.Name = "frmSDMXRegistryDetails" OrElse TypeOf oForm Is frmSDMXRegistryDetails Then
-                                                oTimer.Stop()
-                                                CType(DataAdmin2.Member(oForm, "txtName"), TextBox).Text = "Local registry"
-                                                CType(DataAdmin2.Member(oForm, "txtURL"), TextBox).Text = "http://127.0.0.1/registry"
-                                                CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
-                                                Exit For
-                                            End If
-                                        Next
-                                    End Sub
-            oTimer.Start()
+            DataAdmin2.OnDialog("frmSDMXRegistryDetails", Sub(oForm)
+                                                              CType(DataAdmin2.Member(oForm, "txtName"), TextBox).Text = "Local registry"
+                                                              CType(DataAdmin2.Member(oForm, "txtURL"), TextBox).Text = "http://127.0.0.1/registry"
+                                                              CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
+                                                          End Sub)
             DataAdmin2.Invoke(oMaster, "btnNew_Click", oMaster, EventArgs.Empty)
             Assert.Equal("http://127.0.0.1/registry", mo.Pref("sdmx_registry", "sr1.registry_url"))
             Dim oCombo As ComboBox = CType(DataAdmin2.Member(oMaster, "cmbOnlineDB"), ComboBox)
