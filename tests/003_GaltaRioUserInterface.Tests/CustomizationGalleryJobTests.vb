@@ -13,12 +13,9 @@ Public Class CustomizationGalleryJobTests
     ''' <summary>Closes the module tabs that a test opened, so the shared main window is left as it was.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         DataAdmin2.SetG("gbDC_AppSaved", True)
-        For Each oPage As TabPage In CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages
-            If CStr(oPage.Tag) = "DC" OrElse CStr(oPage.Tag) = "DG" OrElse CStr(oPage.Tag) = "OG" Then DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oPage)
-        Next
+        mo.CloseTabs("DC", "DG", "OG")
         DataAdmin2.SetG("gsDC_NewCustomization", "")
         DataAdmin2.SetG("gsCurrentDC_Operation", "")
-        DataAdmin2.Run("AppGeneral2", "SetMainFormText")
         Application.DoEvents()
     End Sub
 

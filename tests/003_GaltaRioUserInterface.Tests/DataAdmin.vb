@@ -122,6 +122,17 @@ Public Class DataAdmin
         Return oTimer
     End Function
 
+    ''' <summary>
+    ''' Closes the main window's tabs of these modules (every tab when none is named) through its own
+    ''' RemoveTabPage, then sets the window's title again, as its close button does.
+    ''' </summary>
+    Public Sub CloseTabs(ByVal ParamArray sTags() As String)
+        For Each oPage As TabPage In CType(Member(Main, "TabControlMain"), TabControl).TabPages.Cast(Of TabPage)().ToList()
+            If sTags.Length = 0 OrElse sTags.Contains(CStr(oPage.Tag)) Then Invoke(Main, "RemoveTabPage", oPage)
+        Next
+        Run("AppGeneral2", "SetMainFormText")
+    End Sub
+
     Public Function Pref(ByVal sSection As String, ByVal sKey As String) As String
         Return New DI5_INIFile.DI5_IniFileReader(AppDir & "/pref.xml").GetIniValue(sSection, sKey)
     End Function

@@ -66,13 +66,7 @@ Public Class DataEntryJobTests
 
     ''' <summary>Closes the Data Entry and Users tabs, so the shell's exit test finds only its own.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dim oTabs As TabControl = CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl)
-        For Each oPage As TabPage In New ArrayList(oTabs.TabPages)
-            If CStr(oPage.Tag) = "DE" OrElse CStr(oPage.Tag) = "DU" Then
-                DataAdmin2.Run("AppGeneral", "CloseThisApp", CStr(oPage.Tag))
-                oTabs.TabPages.Remove(oPage)
-            End If
-        Next
+        mo.CloseTabs("DE", "DU")
     End Sub
 
     Private Shared Function Loaded(ByVal sName As String) As Form

@@ -33,13 +33,7 @@ Public Class ImportExportSplitTests
 
     ''' <summary>Closes the wizards' tabs and puts back the folder lists of pref.xml, so each test starts its wizard afresh.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dim oTabs As TabControl = CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl)
-        For Each oPage As TabPage In New ArrayList(oTabs.TabPages)
-            If {"IMP", "EXP", "SPT"}.Contains(CStr(oPage.Tag)) Then
-                DataAdmin2.Run("AppGeneral", "CloseThisApp", CStr(oPage.Tag))
-                oTabs.TabPages.Remove(oPage)
-            End If
-        Next
+        mo.CloseTabs("IMP", "EXP", "SPT")
         File.WriteAllText(mo.AppDir & "/pref.xml", msPref)
     End Sub
 

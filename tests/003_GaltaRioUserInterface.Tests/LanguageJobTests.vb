@@ -42,13 +42,6 @@ Public Class LanguageJobTests
         Return Child("frmDL_TranslateLanguage")
     End Function
 
-    Private Sub CloseLanguageTab()
-        For Each oPage As TabPage In CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages
-            If CStr(oPage.Tag) = "DL" Then DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oPage) : Exit For
-        Next
-        DataAdmin2.Run("AppGeneral2", "SetMainFormText")
-    End Sub
-
     ''' <summary>
     ''' Answers the dialogs as they come: a message box with Yes to all (else its default button),
     ''' keeping its text; a file dialog with the next of the given paths; and hands the dialog of
@@ -92,7 +85,7 @@ Public Class LanguageJobTests
             Assert.Equal("ABOUT", oDt.Rows(0)(0))
             Assert.Equal("About", oDt.Rows(0)(1))
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 
@@ -107,7 +100,7 @@ Public Class LanguageJobTests
             Assert.Equal("A propos", oXml.SelectSingleNode("/root/Row[@key='ABOUT']/@value").Value)
             Assert.Equal("Apply", oXml.SelectSingleNode("/root/Row[@key='APPLY']/@value").Value)
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 
@@ -121,7 +114,7 @@ Public Class LanguageJobTests
             Assert.Equal("Zone Name", oRow(2))
             Assert.Equal("Area Name", oRow(1))
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 
@@ -141,7 +134,7 @@ Public Class LanguageJobTests
             Dim oDt As DataTable = CType(DataAdmin2.Member(Child("frmDL_TranslateLanguage"), "moDL_UltraGrid").DataSource, DataTable)
             Assert.Equal("TargetString_French [fr]", oDt.Columns(2).ColumnName)
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 
@@ -169,7 +162,7 @@ Public Class LanguageJobTests
             Assert.Equal("Nom de zone", oExcel.Workbooks.Open(sBook).Worksheets(1).Cells(4, 3).Value)
             oExcel.Quit()
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 
@@ -188,7 +181,7 @@ Public Class LanguageJobTests
             Assert.EndsWith("/Language_Temp.tpl", CStr(DataAdmin2.G("gDL_newCopiedFile")))
             Assert.Equal(File.ReadAllBytes(msWork & "/World.tpl"), File.ReadAllBytes(CStr(DataAdmin2.G("gDL_newCopiedFile"))))
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 
@@ -253,7 +246,7 @@ Public Class LanguageJobTests
             Assert.Equal("_fr", sTarget)
             Assert.Contains("OleDb", sShown(0))
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 End Class

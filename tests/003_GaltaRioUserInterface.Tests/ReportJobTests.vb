@@ -21,9 +21,7 @@ Public Class ReportJobTests
     ''' <summary>Closes the tabs the job opened and puts back the folder lists of pref.xml, so the shared main window is as it was.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Dim oTimer As Threading.Timer = AnswerDialogs(New List(Of String))
-        For Each oPage As TabPage In CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages.Cast(Of TabPage)().ToList()
-            DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oPage)
-        Next
+        mo.CloseTabs()
         For Each oForm As Form In mo.Main.MdiChildren.Where(Function(f) f.Name <> "frmHome").ToList()
             oForm.Dispose()
         Next

@@ -214,9 +214,7 @@ Public Class ShellJobTests
 
     Private Sub CloseTranslation()
         File.Delete(mo.AppDir & "/Language/DI_Shell [en].xml")
-        Dim oTab As TabPage = TabFor("DL")
-        If oTab IsNot Nothing Then DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oTab)
-        DataAdmin2.Run("AppGeneral2", "SetMainFormText")
+        mo.CloseTabs("DL")
     End Sub
 
     ''' <summary>
