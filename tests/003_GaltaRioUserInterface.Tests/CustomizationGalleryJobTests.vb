@@ -29,22 +29,9 @@ Public Class CustomizationGalleryJobTests
         Return Array.Find(mo.Main.MdiChildren, Function(oForm) oForm.Name = sName)
     End Function
 
-    ''' <summary>Copies a folder of the shipped data (003_GaltaRioUserInterface/data) into the program's folder.</summary>
-    Private Shared Sub CopyData(ByVal sName As String, ByVal sDest As String)
-        Dim oDir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not Directory.Exists(Path.Combine(oDir.FullName, "003_GaltaRioUserInterface"))
-            oDir = oDir.Parent
-        End While
-        Dim sSrc As String = Path.Combine(oDir.FullName, "003_GaltaRioUserInterface", "data", sName)
-        For Each sFile As String In Directory.GetFiles(sSrc, "*", SearchOption.AllDirectories)
-            Directory.CreateDirectory(Path.GetDirectoryName(sDest & sFile.Substring(sSrc.Length + 1)))
-            File.Copy(sFile, sDest & sFile.Substring(sSrc.Length + 1), True)
-        Next
-    End Sub
-
     ''' <summary>Customization -> New on the main window, from the shipped default customization.</summary>
     Private Sub NewCustomization()
-        CopyData("Adaptations", CStr(DataAdmin2.G("gsFldrAdaptation")))
+        DataAdmin2.CopyData("Adaptations", CStr(DataAdmin2.G("gsFldrAdaptation")))
         DataAdmin2.Invoke(mo.Main, "lnkDC_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDC_New"), Nothing)
         Application.DoEvents()
     End Sub
@@ -127,7 +114,6 @@ Public Class CustomizationGalleryJobTests
         Application.DoEvents()
         Dim oForm As Form = Child("frmDG_NewGallery")
         Assert.NotNull(oForm)
-        CopyData("Templates/gallery", CStr(DataAdmin2.G("gsFldrTemplates")) & "gallery/")
         Dim sSrc As String = mo.AppDir & "/galsrc/"
         Dim sDest As String = mo.AppDir & "/galdest/"
         Directory.CreateDirectory(sSrc)

@@ -20,10 +20,9 @@ Public Class DataAdmin
         File.Copy(sData & "/pref.xml", AppDir & "/pref.xml")
         File.Copy(sData & "/da.xml", AppDir & "/da.xml")
         File.Copy(sData & "/Language/DI_English [en].xml", AppDir & "/Language/DI_English [en].xml")
-        Directory.CreateDirectory(AppDir & "/Images")
-        For Each sImage As String In Directory.GetFiles(sData & "/Images")
-            File.Copy(sImage, AppDir & "/Images/" & Path.GetFileName(sImage))
-        Next
+        CopyData("Images", AppDir & "/Images/")
+        ' The shipped templates, which the modules only read, once for every test.
+        CopyData("Templates", AppDir & "/Templates/")
         Directory.CreateDirectory(AppDir & "/DataExchange")
         File.WriteAllText(AppDir & "/DataExchange/Tool.exe", "")
 
@@ -40,6 +39,15 @@ Public Class DataAdmin
         SetG("gfrmMain", Main)
         Main.Show()
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>Copies a folder of the shipped data (003_GaltaRioUserInterface/data) into sDest, which ends with a slash.</summary>
+    Public Shared Sub CopyData(ByVal sName As String, ByVal sDest As String)
+        Dim sSrc As String = Path.Combine(FindData(), sName)
+        For Each sFile As String In Directory.GetFiles(sSrc, "*", SearchOption.AllDirectories)
+            Directory.CreateDirectory(Path.GetDirectoryName(sDest & sFile.Substring(sSrc.Length + 1)))
+            File.Copy(sFile, sDest & sFile.Substring(sSrc.Length + 1), True)
+        Next
     End Sub
 
     Private Shared Function FindData() As String

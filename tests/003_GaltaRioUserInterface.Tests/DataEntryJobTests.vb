@@ -196,8 +196,6 @@ Public Class DataEntryJobTests
         Assert.Equal("3", oSel.Source)
 
         ' A source is added below its publisher through the source step's New button.
-        Directory.CreateDirectory(mo.AppDir & "/Templates")
-        File.Copy(AppDomain.CurrentDomain.BaseDirectory & "/Templates/iso.xml", mo.AppDir & "/Templates/iso.xml", True)
         DataAdmin2.OnDialog("FrmDE_AddSource", Sub(oAdd)
                                         CType(DataAdmin2.Member(oAdd, "cmbISOCode"), ComboBox).Text = "UNESCO"
                                         CType(DataAdmin2.Member(oAdd, "cmbAbbreviation"), ComboBox).Text = "Census"

@@ -24,11 +24,6 @@ Public Class ImportExportSplitTests
                 oConnection.ExecuteNonQuery("UPDATE UT_" & If(sTable = "Subgroup_Val", "Subgroup_Vals", sTable) & "_en SET " & sTable & "_GId = '" & sTable.ToUpper() & "_1'")
             Next
         End Using
-        ' The shipped spreadsheet templates that the export copies.
-        Directory.CreateDirectory(mo.AppDir & "/Templates")
-        For Each sFile As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates"), "*.xls")
-            File.Copy(sFile, mo.AppDir & "/Templates/" & Path.GetFileName(sFile), True)
-        Next
     End Sub
 
     ''' <summary>Closes the wizards' tabs and puts back the folder lists of pref.xml, so each test starts its wizard afresh.</summary>

@@ -15,8 +15,6 @@ Public Class LanguageJobTests
             "<language><item id=""ABOUT"" value=""About"" /><item id=""APPLY"" value=""Apply"" /><item id=""AREANAME"" value=""Area Name"" /></language>"
         File.WriteAllText(mo.AppDir & "/Language/DI_Source [en].xml", sXml)
         File.WriteAllText(msWork & "/DI_French [fr].xml", sXml)
-        Directory.CreateDirectory(mo.AppDir & "/Templates")
-        File.Copy(AppDomain.CurrentDomain.BaseDirectory & "/Templates/Destination_Language.xml", mo.AppDir & "/Templates/Destination_Language.xml", True)
     End Sub
 
     Private Function Child(ByVal sName As String) As Form

@@ -200,8 +200,6 @@ Public Class ShellJobTests
     Private Function OpenTranslationGrid() As DataTable
         File.WriteAllText(mo.AppDir & "/Language/DI_Shell [en].xml", "<?xml version=""1.0""?><!DOCTYPE language [<!ELEMENT language (item*)><!ELEMENT item EMPTY><!ATTLIST item id ID #REQUIRED value CDATA #REQUIRED>]>" & _
             "<language><item id=""ABOUT"" value=""About"" /><item id=""APPLY"" value=""Aply"" /></language>")
-        Directory.CreateDirectory(mo.AppDir & "/Templates")
-        File.Copy(AppDomain.CurrentDomain.BaseDirectory & "/Templates/Destination_Language.xml", mo.AppDir & "/Templates/Destination_Language.xml", True)
         DataAdmin2.Invoke(mo.Main, "lnkDL_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDL_New"), Nothing)
         DataAdmin2.Invoke(mo.Main.ActiveMdiChild, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         DataAdmin2.Member(mo.Main.ActiveMdiChild, "DI5_SelectionList").diprop_SetSelectedItems = "DI_Shell [en].xml"
