@@ -168,3 +168,16 @@ End Class
 Public Class DataAdminCollection
     Implements ICollectionFixture(Of DataAdmin)
 End Class
+
+''' <summary>A MariaDB test database of the 003 tests, whose dataset UT_ in English a module opens as an online database.</summary>
+Public Class DataAdminDb
+    Inherits MariaDbFixture
+
+    ''' <summary>Points a module's user selection at the dataset, as opening it online does.</summary>
+    Public Sub SelectIn(ByVal oSelection As GaltaRio.UserInterface.Queries.UserSelections)
+        With oSelection
+            .ServerType = DI5_DB.DBServerType.MySql : .DbName = Name : .DBSource = Server
+            .UserName = User : .Password = Password : .DataPrefix = "UT_" : .DefaultLanguage = "_en"
+        End With
+    End Sub
+End Class

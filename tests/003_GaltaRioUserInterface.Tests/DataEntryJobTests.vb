@@ -7,7 +7,7 @@ Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
 ''' and a user "timer" who may change time periods only.
 ''' </summary>
 Public Class DataEntryDb
-    Inherits MariaDbFixture
+    Inherits DataAdminDb
 
     Public Sub New()
         Using oDB As DI5_DB.DataBase = Open()

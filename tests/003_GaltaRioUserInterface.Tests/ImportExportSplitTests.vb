@@ -51,12 +51,10 @@ Public Class ImportExportSplitTests
         oList.diprop_SetSelectedItems = "Health.mdb"
         DataAdmin2.SetG("gbEXP_SelectedDatabase", True)
         DataAdmin2.SetG("goDBConnection_EXP", Nothing)
-        With CType(DataAdmin2.G("goUserSelection_EXP"), GaltaRio.UserInterface.Queries.UserSelections)
-            .ResetData()
-            .ServerType = DI5_DB.DBServerType.MySql : .DbName = moDb.Name : .DBSource = MariaDbFixture.Server
-            .UserName = MariaDbFixture.User : .Password = MariaDbFixture.Password : .DataPrefix = "UT_" : .DefaultLanguage = "_en"
-            .Indicators = sIndicators : .Time = "1" : .Areas = sAreas
-        End With
+        Dim oSelection As GaltaRio.UserInterface.Queries.UserSelections = CType(DataAdmin2.G("goUserSelection_EXP"), GaltaRio.UserInterface.Queries.UserSelections)
+        oSelection.ResetData()
+        moDb.SelectIn(oSelection)
+        oSelection.Indicators = sIndicators : oSelection.Time = "1" : oSelection.Areas = sAreas
     End Sub
 
     ''' <summary>The options step with the named boxes ticked and a new folder, then Next; the process step exports when it is activated.</summary>
@@ -284,10 +282,7 @@ Public Class ImportExportSplitTests
         oList.diprop_SetSelectedItems = "Health.mdb"
         ' What opening the file leaves: its path, and the selection that the element lists read.
         DataAdmin2.SetG("gsSPT_DbFldrPath", sFolder & "/Health.mdb")
-        With CType(DataAdmin2.G("goUserSelection_SPT"), GaltaRio.UserInterface.Queries.UserSelections)
-            .ServerType = DI5_DB.DBServerType.MySql : .DbName = moDb.Name : .DBSource = MariaDbFixture.Server
-            .UserName = MariaDbFixture.User : .Password = MariaDbFixture.Password : .DataPrefix = "UT_" : .DefaultLanguage = "_en"
-        End With
+        moDb.SelectIn(CType(DataAdmin2.G("goUserSelection_SPT"), GaltaRio.UserInterface.Queries.UserSelections))
         Dim oTexts As New List(Of String)
         Dim oTimer As Timer = DataAdmin2.AnswerOK(oTexts)
         DataAdmin2.Invoke(oStep1, "uc_DI5_NavigationBar1_DINav_Next_Clicked")

@@ -1,20 +1,47 @@
 Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
 
 ''' <summary>
+''' A MariaDB dataset UT_ in English on the lib.Data.Tests table set: two IUS with a range, data in
+''' and out of range, and an indicator name misspelt.
+''' </summary>
+Public Class ReportDb
+    Inherits DataAdminDb
+
+    ''' <summary>Makes the tables and their rows anew (a test may change them) and opens the dataset.</summary>
+    Public Function Made() As DI5_DB.DataBase
+        Dim oDB As DI5_DB.DataBase = Open()
+        DevInfoTables.Create(oDB)
+        For Each sSql As String In {
+            "INSERT INTO UT_Indicator_en (Indicator_NId, Indicator_Name) VALUES (1, 'Helth workers'), (2, 'Population')",
+            "INSERT INTO UT_Unit_en (Unit_NId, Unit_Name) VALUES (1, 'Percent')",
+            "INSERT INTO UT_Subgroup_Vals_en (Subgroup_Val_NId, Subgroup_Val) VALUES (1, 'Total')",
+            "INSERT INTO UT_Indicator_Unit_Subgroup (IUSNId, Indicator_NId, Unit_NId, Subgroup_Val_NId, Min_Value, Max_Value) VALUES (1, 1, 1, 1, 0, 100), (2, 2, 1, 1, 0, 0)",
+            "INSERT INTO UT_TimePeriod (TimePeriod_NId, TimePeriod) VALUES (1, '2005'), (2, '2006')",
+            "INSERT INTO UT_Area_en (Area_NId, Area_ID, Area_Name) VALUES (1, 'AFR', 'Africa'), (2, 'ASI', 'Asia')",
+            "INSERT INTO UT_Indicator_Classifications_en (IC_NId, IC_Name) VALUES (1, 'Survey_2005')",
+            "INSERT INTO UT_Data (Data_NId, IUSNId, TimePeriod_NId, Area_NId, Source_NId, Data_Value) VALUES (1, 1, 1, 1, 1, '45'), (2, 1, 1, 2, 1, '120.5'), (3, 1, 2, 1, 1, '-3'), (4, 2, 1, 1, 1, '5000')"}
+            oDB.ExecuteNonQuery(sSql)
+        Next
+        Return oDB
+    End Function
+End Class
+
+''' <summary>
 ''' One test per job of the Reports, Recommended Sources and Spell Checker modules, each opened from
 ''' its task-box link. MS Access is not here: the Access steps run up to the Jet call; the range
 ''' check and the spell check of table text run on a MariaDB dataset made here.
 ''' </summary>
 <Collection("DataAdmin")>
 Public Class ReportJobTests
-    Implements IDisposable
+    Implements IClassFixture(Of ReportDb), IDisposable
     Private ReadOnly mo As DataAdmin2
-    Private Const DB As String = "galtario_rep28"
+    Private ReadOnly moDb As ReportDb
 
     Private ReadOnly msPref As String
 
-    Public Sub New(ByVal oApp As DataAdmin2)
+    Public Sub New(ByVal oApp As DataAdmin2, ByVal oDb As ReportDb)
         mo = oApp
+        moDb = oDb
         msPref = File.ReadAllText(mo.AppDir & "/pref.xml")
     End Sub
 
@@ -105,35 +132,6 @@ Public Class ReportJobTests
             End Sub, Nothing, 300, 150)
     End Function
 
-    ''' <summary>A MariaDB dataset UT_ in English: two IUS with a range, data in and out of range, and an indicator name misspelt.</summary>
-    Private Shared Function MadeDataset() As DI5_DB.DataBase
-        Using oServer As New DI5_DB.DataBase(DI5_DB.DBServerType.MySql, "", "devinfo", "127.0.0.1", "devinfo")
-            oServer.ExecuteNonQuery("DROP DATABASE IF EXISTS " & DB)
-            oServer.ExecuteNonQuery("CREATE DATABASE " & DB)
-        End Using
-        Dim oDB As New DI5_DB.DataBase(DI5_DB.DBServerType.MySql, DB, "devinfo", "127.0.0.1", "devinfo")
-        For Each sSql As String In {
-            "CREATE TABLE UT_Indicator_en (Indicator_NId INT, Indicator_Name VARCHAR(255))",
-            "INSERT INTO UT_Indicator_en VALUES (1, 'Helth workers'), (2, 'Population')",
-            "CREATE TABLE UT_Unit_en (Unit_NId INT, Unit_Name VARCHAR(255))",
-            "INSERT INTO UT_Unit_en VALUES (1, 'Percent')",
-            "CREATE TABLE UT_Subgroup_Vals_en (Subgroup_Val_NId INT, Subgroup_Val VARCHAR(255))",
-            "INSERT INTO UT_Subgroup_Vals_en VALUES (1, 'Total')",
-            "CREATE TABLE UT_Indicator_Unit_Subgroup (IUSNId INT, Indicator_NId INT, Unit_NId INT, Subgroup_Val_NId INT, Min_Value DOUBLE, Max_Value DOUBLE)",
-            "INSERT INTO UT_Indicator_Unit_Subgroup VALUES (1, 1, 1, 1, 0, 100), (2, 2, 1, 1, 0, 0)",
-            "CREATE TABLE UT_TimePeriod (TimePeriod_NId INT, TimePeriod VARCHAR(20))",
-            "INSERT INTO UT_TimePeriod VALUES (1, '2005'), (2, '2006')",
-            "CREATE TABLE UT_Area_en (Area_NId INT, Area_ID VARCHAR(20), Area_Name VARCHAR(255))",
-            "INSERT INTO UT_Area_en VALUES (1, 'AFR', 'Africa'), (2, 'ASI', 'Asia')",
-            "CREATE TABLE UT_Indicator_Classifications_en (IC_NId INT, IC_Name VARCHAR(255))",
-            "INSERT INTO UT_Indicator_Classifications_en VALUES (1, 'Survey_2005')",
-            "CREATE TABLE UT_Data (Data_NId INT, IUSNId INT, TimePeriod_NId INT, Area_NId INT, Source_NId INT, Data_Value VARCHAR(50))",
-            "INSERT INTO UT_Data VALUES (1, 1, 1, 1, 1, '45'), (2, 1, 1, 2, 1, '120.5'), (3, 1, 2, 1, 1, '-3'), (4, 2, 1, 1, 1, '5000')"}
-            oDB.ExecuteNonQuery(sSql)
-        Next
-        Return oDB
-    End Function
-
     <Fact>
     Public Sub J003_R1_SummaryReportRunsUpToTheJetCall()
         Dim oTexts As New List(Of String)
@@ -148,16 +146,13 @@ Public Class ReportJobTests
 
     <Fact>
     Public Sub J003_R2_RangeCheckReportListsTheValuesOutsideTheirRangeInAnExcelFile()
-        MadeDataset().Dispose()
+        moDb.Made().Dispose()
         Dim sXls As String = Path.Combine(mo.AppDir, "RangeCheck.xls")
         Dim oTexts As New List(Of String)
         Dim oTimer As Threading.Timer = AnswerDialogs(oTexts, sXls)
         Dim oForm As Form = Step1("LinkLabel11_LinkClicked", "frmDRC_RangeCheckReport")
-        With CType(DataAdmin2.G("goUserSelection_DRC"), GaltaRio.UserInterface.Queries.UserSelections)
-            .ServerType = DI5_DB.DBServerType.MySql : .DbName = DB : .DBSource = "127.0.0.1"
-            .UserName = "devinfo" : .Password = "devinfo" : .DataPrefix = "UT_" : .DefaultLanguage = "_en"
-        End With
-        CType(DataAdmin2.Member(oForm, "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList).diprop_SetSelectedItems = DB
+        moDb.SelectIn(CType(DataAdmin2.G("goUserSelection_DRC"), GaltaRio.UserInterface.Queries.UserSelections))
+        CType(DataAdmin2.Member(oForm, "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList).diprop_SetSelectedItems = moDb.Name
         Dim bDone As Boolean = CBool(DataAdmin2.Invoke(oForm, "createExcel_RC_Report"))
         oTimer.Dispose()
         Assert.True(bDone, String.Join("|", oTexts))
@@ -208,8 +203,8 @@ Public Class ReportJobTests
         Dim oTexts As New List(Of String)
         Dim oTimer As Threading.Timer = AnswerDialogs(oTexts)
         Step1("LnkSPL_LinkClicked", "frmSPL_SelectDatabase")
-        Dim oDB As DI5_DB.DataBase = MadeDataset()
-        Dim oQueries As New DI5_DAQuery.Queries With {.TablePrefix = "UT", .Language = "en"}
+        Dim oDB As DI5_DB.DataBase = moDb.Made()
+        Dim oQueries As DI5_DAQuery.Queries = DevInfoTables.NewQueries()
         DataAdmin2.SetG("goSPL_SrcDB", oDB)
         Dim oChecker As Object = Activator.CreateInstance(DataAdmin2.T("WordSpellChecker"), oDB, New Microsoft.Office.Interop.Word.ApplicationClass, oQueries)
         oDB.ExecuteNonQuery("DELETE FROM UT_Indicator_en WHERE Indicator_NId = 2")
