@@ -13,12 +13,9 @@ Public Class CustomizationGalleryJobTests
     ''' <summary>Closes the module tabs that a test opened, so the shared main window is left as it was.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         DataAdmin2.SetG("gbDC_AppSaved", True)
-        For Each oPage As TabPage In CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages
-            If CStr(oPage.Tag) = "DC" OrElse CStr(oPage.Tag) = "DG" OrElse CStr(oPage.Tag) = "OG" Then DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oPage)
-        Next
+        mo.CloseTabs("DC", "DG", "OG")
         DataAdmin2.SetG("gsDC_NewCustomization", "")
         DataAdmin2.SetG("gsCurrentDC_Operation", "")
-        DataAdmin2.Run("AppGeneral2", "SetMainFormText")
         Application.DoEvents()
     End Sub
 
@@ -32,22 +29,9 @@ Public Class CustomizationGalleryJobTests
         Return Array.Find(mo.Main.MdiChildren, Function(oForm) oForm.Name = sName)
     End Function
 
-    ''' <summary>Copies a folder of the shipped data (003_GaltaRioUserInterface/data) into the program's folder.</summary>
-    Private Shared Sub CopyData(ByVal sName As String, ByVal sDest As String)
-        Dim oDir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not Directory.Exists(Path.Combine(oDir.FullName, "003_GaltaRioUserInterface"))
-            oDir = oDir.Parent
-        End While
-        Dim sSrc As String = Path.Combine(oDir.FullName, "003_GaltaRioUserInterface", "data", sName)
-        For Each sFile As String In Directory.GetFiles(sSrc, "*", SearchOption.AllDirectories)
-            Directory.CreateDirectory(Path.GetDirectoryName(sDest & sFile.Substring(sSrc.Length + 1)))
-            File.Copy(sFile, sDest & sFile.Substring(sSrc.Length + 1), True)
-        Next
-    End Sub
-
     ''' <summary>Customization -> New on the main window, from the shipped default customization.</summary>
     Private Sub NewCustomization()
-        CopyData("Adaptations", CStr(DataAdmin2.G("gsFldrAdaptation")))
+        DataAdmin2.CopyData("Adaptations", CStr(DataAdmin2.G("gsFldrAdaptation")))
         DataAdmin2.Invoke(mo.Main, "lnkDC_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDC_New"), Nothing)
         Application.DoEvents()
     End Sub
@@ -57,45 +41,6 @@ Public Class CustomizationGalleryJobTests
         Application.DoEvents()
         Return Child(sForm)
     End Function
-
-    ''' <summary>Answers the next message box with the named button.</summary>
-    Private Shared Sub Answer(ByVal sButton As String)
-        Dim oTimer As New Timer With {.Interval = 200}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms
-                                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then
-                                            oTimer.Stop()
-                                            CType(oForm.Controls.Find(sButton, True)(0), Button).PerformClick()
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        oTimer.Start()
-    End Sub
-
-    Private Shared Function FindButton(ByVal oParent As Control, ByVal sText As String) As Button
-        For Each oCtrl As Control In oParent.Controls
-            If TypeOf oCtrl Is Button AndAlso oCtrl.Text = sText Then Return CType(oCtrl, Button)
-            Dim oButton As Button = FindButton(oCtrl, sText)
-            If oButton IsNot Nothing Then Return oButton
-        Next
-        Return Nothing
-    End Function
-
-    ''' <summary>Presses OK on the next folder dialog, which keeps the path it was given.</summary>
-    Private Shared Sub AnswerFolderDialog()
-        Dim oTimer As New Timer With {.Interval = 200}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms
-                                        If oForm.Modal AndAlso FindButton(oForm, "OK") IsNot Nothing Then
-                                            oTimer.Stop()
-                                            FindButton(oForm, "OK").PerformClick()
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        oTimer.Start()
-    End Sub
 
     <Fact>
     Public Sub J003_C1_NewCustomizationWritesTheProductNameToDI5UI()
@@ -115,7 +60,8 @@ Public Class CustomizationGalleryJobTests
         Assert.True(CBool(DataAdmin2.Run("AppGeneral", "DC_SaveValues")))
         Dispose()
         CType(DataAdmin2.Member(mo.Main, "FldrBrwDlg"), FolderBrowserDialog).SelectedPath = CStr(DataAdmin2.G("gsFldrAdaptation")) & "New Adaptation"
-        AnswerFolderDialog()
+        ' OK on the folder dialog (Mono's common dialog form), which keeps the path it was given.
+        DataAdmin2.OnDialog("DialogForm", Sub(oDialog) DataAdmin2.AllControls(oDialog).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
         DataAdmin2.Invoke(mo.Main, "lnkDC_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDC_Open"), Nothing)
         Application.DoEvents()
         Assert.Equal("Opened", CType(DataAdmin2.Member(Child("frmDC_ProductInfo"), "txtProductName"), TextBox).Text)
@@ -168,7 +114,6 @@ Public Class CustomizationGalleryJobTests
         Application.DoEvents()
         Dim oForm As Form = Child("frmDG_NewGallery")
         Assert.NotNull(oForm)
-        CopyData("Templates/gallery", CStr(DataAdmin2.G("gsFldrTemplates")) & "gallery/")
         Dim sSrc As String = mo.AppDir & "/galsrc/"
         Dim sDest As String = mo.AppDir & "/galdest/"
         Directory.CreateDirectory(sSrc)
@@ -182,8 +127,9 @@ Public Class CustomizationGalleryJobTests
         CType(DataAdmin2.Member(oForm, "txtDestination"), TextBox).Text = sDest
         oForm.GetType().GetField("msDestFldr", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oForm, sDest)
         ' The finished gallery is shown in the browser, which is not here: its error box is answered.
-        Answer("btnOK")
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
         DataAdmin2.Invoke(oForm, "save_values")
+        oTimer.Stop()
         Assert.True(File.Exists(sDest & "mht files/Table.MHT"))
         Assert.Contains("Table", File.ReadAllText(sDest & "index.html"))
     End Sub

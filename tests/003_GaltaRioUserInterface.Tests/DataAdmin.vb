@@ -20,10 +20,9 @@ Public Class DataAdmin
         File.Copy(sData & "/pref.xml", AppDir & "/pref.xml")
         File.Copy(sData & "/da.xml", AppDir & "/da.xml")
         File.Copy(sData & "/Language/DI_English [en].xml", AppDir & "/Language/DI_English [en].xml")
-        Directory.CreateDirectory(AppDir & "/Images")
-        For Each sImage As String In Directory.GetFiles(sData & "/Images")
-            File.Copy(sImage, AppDir & "/Images/" & Path.GetFileName(sImage))
-        Next
+        CopyData("Images", AppDir & "/Images/")
+        ' The shipped templates, which the modules only read, once for every test.
+        CopyData("Templates", AppDir & "/Templates/")
         Directory.CreateDirectory(AppDir & "/DataExchange")
         File.WriteAllText(AppDir & "/DataExchange/Tool.exe", "")
 
@@ -40,6 +39,15 @@ Public Class DataAdmin
         SetG("gfrmMain", Main)
         Main.Show()
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>Copies a folder of the shipped data (003_GaltaRioUserInterface/data) into sDest, which ends with a slash.</summary>
+    Public Shared Sub CopyData(ByVal sName As String, ByVal sDest As String)
+        Dim sSrc As String = Path.Combine(FindData(), sName)
+        For Each sFile As String In Directory.GetFiles(sSrc, "*", SearchOption.AllDirectories)
+            Directory.CreateDirectory(Path.GetDirectoryName(sDest & sFile.Substring(sSrc.Length + 1)))
+            File.Copy(sFile, sDest & sFile.Substring(sSrc.Length + 1), True)
+        Next
     End Sub
 
     Private Shared Function FindData() As String
@@ -85,6 +93,11 @@ Public Class DataAdmin
         Return oObj.GetType().GetMethod(sName, ALL).Invoke(oObj, oArgs)
     End Function
 
+    ''' <summary>Every control under oParent, at any depth, each before its own children.</summary>
+    Public Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
+        Return oParent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
     ''' <summary>Closes the message boxes that come up, keeping their texts when a list is given.</summary>
     Public Shared Function AnswerOK(Optional ByVal oTexts As List(Of String) = Nothing) As Timer
         Dim oTimer As New Timer With {.Interval = 200}
@@ -101,13 +114,43 @@ Public Class DataAdmin
         Return oTimer
     End Function
 
+    ''' <summary>A timer that waits for a dialog of this type to open and then acts on it once, as its user would.</summary>
+    Public Shared Function OnDialog(ByVal sType As String, ByVal oAct As Action(Of Form)) As Timer
+        Dim oTimer As New Timer With {.Interval = 300}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If oForm.GetType.Name = sType AndAlso oForm.Visible Then
+                                            oTimer.Stop()
+                                            oAct(oForm)
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Return oTimer
+    End Function
+
+    ''' <summary>
+    ''' Closes the main window's tabs of these modules (every tab when none is named) through its own
+    ''' RemoveTabPage, then sets the window's title again, as its close button does.
+    ''' </summary>
+    Public Sub CloseTabs(ByVal ParamArray sTags() As String)
+        For Each oPage As TabPage In CType(Member(Main, "TabControlMain"), TabControl).TabPages.Cast(Of TabPage)().ToList()
+            If sTags.Length = 0 OrElse sTags.Contains(CStr(oPage.Tag)) Then Invoke(Main, "RemoveTabPage", oPage)
+        Next
+        Run("AppGeneral2", "SetMainFormText")
+    End Sub
+
     Public Function Pref(ByVal sSection As String, ByVal sKey As String) As String
         Return New DI5_INIFile.DI5_IniFileReader(AppDir & "/pref.xml").GetIniValue(sSection, sKey)
     End Function
 
-    Public Sub SetPref(ByVal sSection As String, ByVal sKey As String, ByVal sValue As String)
+    ''' <summary>Sets keys of one section of pref.xml, given as key, value, key, value ..., and saves the file once.</summary>
+    Public Sub SetPref(ByVal sSection As String, ByVal ParamArray sKeysAndValues() As String)
         Dim oIni As New DI5_INIFile.DI5_IniFileReader(AppDir & "/pref.xml")
-        oIni.SetIniValue(sSection, sKey, sValue)
+        For i As Integer = 0 To sKeysAndValues.Length - 2 Step 2
+            oIni.SetIniValue(sSection, sKeysAndValues(i), sKeysAndValues(i + 1))
+        Next
         oIni.OutputFilename = AppDir & "/pref.xml"
         oIni.Save()
     End Sub
@@ -124,4 +167,17 @@ End Class
 <CollectionDefinition("DataAdmin")>
 Public Class DataAdminCollection
     Implements ICollectionFixture(Of DataAdmin)
+End Class
+
+''' <summary>A MariaDB test database of the 003 tests, whose dataset UT_ in English a module opens as an online database.</summary>
+Public Class DataAdminDb
+    Inherits MariaDbFixture
+
+    ''' <summary>Points a module's user selection at the dataset, as opening it online does.</summary>
+    Public Sub SelectIn(ByVal oSelection As GaltaRio.UserInterface.Queries.UserSelections)
+        With oSelection
+            .ServerType = DI5_DB.DBServerType.MySql : .DbName = Name : .DBSource = Server
+            .UserName = User : .Password = Password : .DataPrefix = "UT_" : .DefaultLanguage = "_en"
+        End With
+    End Sub
 End Class

@@ -7,7 +7,7 @@ Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
 ''' and a user "timer" who may change time periods only.
 ''' </summary>
 Public Class DataEntryDb
-    Inherits MariaDbFixture
+    Inherits DataAdminDb
 
     Public Sub New()
         Using oDB As DI5_DB.DataBase = Open()
@@ -60,24 +60,13 @@ Public Class DataEntryJobTests
         For Each sImage As String In {"IUS_normal.png", "IUS_down.png", "Comments.gif"}
             If Not File.Exists(mo.AppDir & "/Images/" & sImage) Then Call New System.Drawing.Bitmap(16, 16).Save(mo.AppDir & "/Images/" & sImage)
         Next
-        mo.SetPref("onlinedb", "db1.connection_name", "This machine")
-        mo.SetPref("onlinedb", "db1.name", oDb.Name)
-        mo.SetPref("onlinedb", "db1.data_source", MariaDbFixture.Server)
-        mo.SetPref("onlinedb", "db1.data_prefix", "UT_")
-        mo.SetPref("onlinedb", "db1.data_type", "3")
-        mo.SetPref("onlinedb", "db1.uid", MariaDbFixture.User)
-        mo.SetPref("onlinedb", "db1.pwd", MariaDbFixture.Password)
+        mo.SetPref("onlinedb", "db1.connection_name", "This machine", "db1.name", oDb.Name, "db1.data_source", MariaDbFixture.Server,
+                   "db1.data_prefix", "UT_", "db1.data_type", "3", "db1.uid", MariaDbFixture.User, "db1.pwd", MariaDbFixture.Password)
     End Sub
 
     ''' <summary>Closes the Data Entry and Users tabs, so the shell's exit test finds only its own.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dim oTabs As TabControl = CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl)
-        For Each oPage As TabPage In New ArrayList(oTabs.TabPages)
-            If CStr(oPage.Tag) = "DE" OrElse CStr(oPage.Tag) = "DU" Then
-                DataAdmin2.Run("AppGeneral", "CloseThisApp", CStr(oPage.Tag))
-                oTabs.TabPages.Remove(oPage)
-            End If
-        Next
+        mo.CloseTabs("DE", "DU")
     End Sub
 
     Private Shared Function Loaded(ByVal sName As String) As Form
@@ -100,19 +89,11 @@ Public Class DataEntryJobTests
         Application.DoEvents()
     End Sub
 
-    Private Shared Sub Shot(ByVal sName As String)
-        If Environment.GetEnvironmentVariable("DE_SHOTS") Is Nothing Then Exit Sub
-        Application.DoEvents()
-        Process.Start("import", "-window root /tmp/shots/" & sName & ".png").WaitForExit()
-    End Sub
-
     Private Function LogIn(ByVal sUser As String, ByVal sPassword As String) As Form
         DataAdmin2.SetG("gbPiSP2", False)
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DE")
         Dim oSelect As Form = Loaded("frmDE_Select")
-        Shot("de_select")
         PickOnline(oSelect, "tabDE", sUser, sPassword)
-        Shot("de_select_online")
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         oTimer.Stop()
@@ -124,7 +105,6 @@ Public Class DataEntryJobTests
     Public Sub J003_E1_E5_DataEntryOpensAnOnlineDatabaseForAUserAndGoesOnToTheIndicators()
         LogIn("timer", "clock")
         Dim oIndicator As Form = Loaded("frmDE_Indicator")
-        Shot("de_indicator")
         Assert.NotNull(oIndicator)
         Assert.True(oIndicator.Visible)
         Assert.Equal("Test data", DataAdmin2.G("gsDE_Filename"))
@@ -143,25 +123,15 @@ Public Class DataEntryJobTests
         DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         oTimer.Stop()
         Dim oManage As Form = Loaded("frmDE_UM_Manage")
-        Shot("um_manage")
         Dim oGrid As Object = DataAdmin2.Member(oManage, "UltraGridUsers")
         Assert.Equal(2, CType(oGrid.DataSource, DataTable).Rows.Count)
 
-        Dim oFill As New Timer With {.Interval = 300}
-        AddHandler oFill.Tick, Sub()
-                                   For Each oForm As Form In Application.OpenForms
-                                       If TypeOf oForm Is frmDE_UM_Details Then
-                                           oFill.Stop()
-                                           CType(DataAdmin2.Member(oForm, "txtUserName"), TextBox).Text = "editor"
-                                           CType(DataAdmin2.Member(oForm, "txtPassword"), TextBox).Text = "pen"
-                                           CType(DataAdmin2.Member(oForm, "cmbAccess"), ComboBox).SelectedIndex = 1
-                                           Shot("um_details")
-                                           CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        oFill.Start()
+        DataAdmin2.OnDialog("frmDE_UM_Details", Sub(oForm)
+                                                    CType(DataAdmin2.Member(oForm, "txtUserName"), TextBox).Text = "editor"
+                                                    CType(DataAdmin2.Member(oForm, "txtPassword"), TextBox).Text = "pen"
+                                                    CType(DataAdmin2.Member(oForm, "cmbAccess"), ComboBox).SelectedIndex = 1
+                                                    CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
+                                                End Sub)
         DataAdmin2.Invoke(oManage, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.New_button))
         Dim oUsers As DataTable = CType(oGrid.DataSource, DataTable)
         Assert.Equal(3, oUsers.Rows.Count)
@@ -203,18 +173,14 @@ Public Class DataEntryJobTests
         oTree.SelectedNode = oTree.Nodes(0).Nodes(0)
         DataAdmin2.Invoke(oIndicator, "tvw_AfterSelect", oTree, New TreeViewEventArgs(oTree.SelectedNode, TreeViewAction.ByMouse))
         Click(oIndicator, "btnAvlSelAll")
-        Shot("de_indicator_picked")
         Dim oTime As Form = NextStep(oIndicator, "frmDE_Time")
         Click(oTime, "btnSelectAll")
-        Shot("de_time_picked")
         Dim oArea As Form = NextStep(oTime, "FrmDE_Area")
-        If bAsk Then OnDialog("frmDE_Autoselect", Sub(oAsk) Click(oAsk, "btnOK"))
+        If bAsk Then DataAdmin2.OnDialog("frmDE_Autoselect", Sub(oAsk) Click(oAsk, "btnOK"))
         Click(oArea, "btntrautoselect")
-        Shot("de_area_picked")
         Dim oSource As Form = NextStep(oArea, "FrmDE_source")
-        If bAsk Then OnDialog("frmDE_Autoselect", Sub(oAsk) Click(oAsk, "btnOK"))
+        If bAsk Then DataAdmin2.OnDialog("frmDE_Autoselect", Sub(oAsk) Click(oAsk, "btnOK"))
         Click(oSource, "btnTrAutoselect")
-        Shot("de_source_picked")
         DataAdmin2.T("DE_Module").GetField("gbUseAutoselect").SetValue(Nothing, False)
         Return oSource
     End Function
@@ -230,9 +196,7 @@ Public Class DataEntryJobTests
         Assert.Equal("3", oSel.Source)
 
         ' A source is added below its publisher through the source step's New button.
-        Directory.CreateDirectory(mo.AppDir & "/Templates")
-        File.Copy(AppDomain.CurrentDomain.BaseDirectory & "/Templates/iso.xml", mo.AppDir & "/Templates/iso.xml", True)
-        OnDialog("FrmDE_AddSource", Sub(oAdd)
+        DataAdmin2.OnDialog("FrmDE_AddSource", Sub(oAdd)
                                         CType(DataAdmin2.Member(oAdd, "cmbISOCode"), ComboBox).Text = "UNESCO"
                                         CType(DataAdmin2.Member(oAdd, "cmbAbbreviation"), ComboBox).Text = "Census"
                                         CType(DataAdmin2.Member(oAdd, "CmbYear"), ComboBox).Text = "2010"
@@ -246,7 +210,7 @@ Public Class DataEntryJobTests
 
         DataAdmin2.Invoke(oSource, "uc_DI5_NavigationBar1_DINav_FormSelection_Changed", "frmDE_Time")
         Dim oTime As Form = Loaded("frmDE_Time")
-        OnDialog("FrmDE_AddDate", Sub(oAdd)
+        DataAdmin2.OnDialog("FrmDE_AddDate", Sub(oAdd)
                                       DataAdmin2.Member(oAdd, "AxMaskEdBox").Text = "2010"
                                       CType(DataAdmin2.Member(oAdd, "BtnApply"), Button).Enabled = True
                                       Click(oAdd, "BtnOk")
@@ -259,23 +223,6 @@ Public Class DataEntryJobTests
             oDB.ExecuteNonQuery("DELETE FROM UT_TimePeriod WHERE TimePeriod = '2010'")
         End Using
     End Sub
-
-    ''' <summary>A timer that waits for a dialog of this type to open and then acts on it, as its user would.</summary>
-    Private Shared Function OnDialog(ByVal sType As String, ByVal oAct As Action(Of Form)) As Timer
-        Dim oTimer As New Timer With {.Interval = 300}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms
-                                        If oForm.GetType.Name = sType AndAlso oForm.Visible Then
-                                            oTimer.Stop()
-                                            Shot(sType)
-                                            oAct(oForm)
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        oTimer.Start()
-        Return oTimer
-    End Function
 
     ''' <summary>Types a list item's new label into the editor that its BeginEdit opened, and presses Enter.</summary>
     Private Shared Sub TypeLabel(ByVal oList As ListView, ByVal sText As String)
@@ -292,7 +239,6 @@ Public Class DataEntryJobTests
         DataAdmin2.T("DE_Module").GetField("gsDataViewCols").SetValue(Nothing, "timeperiod,area_id,area_name,indicator_name,data_value,unit_name,subgroup_val,source_name")
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         Dim oEntry As Form = NextStep(PickElements(), "FrmDE_DataEntry")
-        Shot("de_entry")
         Dim oTable As DataTable = CType(DataAdmin2.Member(oEntry, "mDT_Source"), DataTable)
         Dim oGrid As Object = DataAdmin2.Member(oEntry, "UltraGrid")
         Assert.Equal(2, oGrid.Rows.Count)
@@ -302,7 +248,7 @@ Public Class DataEntryJobTests
         CType(DataAdmin2.Member(oDecimal, "CmbDecimal"), ComboBox).SelectedIndex = 2
         Click(oDecimal, "BtnOk")
 
-        OnDialog("FrmDE_Sort", Sub(oSort)
+        DataAdmin2.OnDialog("FrmDE_Sort", Sub(oSort)
                                    Dim oAvl As ListView = CType(DataAdmin2.Member(oSort, "lstSortAvl"), ListView)
                                    For Each oItem As ListViewItem In oAvl.Items
                                        oItem.Selected = (CStr(oItem.Tag) = "Data")
@@ -316,7 +262,7 @@ Public Class DataEntryJobTests
 
         ' A footnote is typed in as a new item of the list (the toolbar's Add opens its label) and given to India.
         oGrid.ActiveRow = oGrid.Rows(1)
-        OnDialog("frmDE_Footnotes", Sub(oNotes)
+        DataAdmin2.OnDialog("frmDE_Footnotes", Sub(oNotes)
                                         Dim oAvl As ListView = CType(DataAdmin2.Member(oNotes, "lstAvl"), ListView)
                                         DataAdmin2.Invoke(oNotes, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.DiToolBarButtons.ADD))
                                         Dim oNew As ListViewItem = oAvl.Items(oAvl.Items.Count - 1)
@@ -336,7 +282,6 @@ Public Class DataEntryJobTests
         oGrid.ActiveRow = oGrid.Rows(0)
         oGrid.Rows(0).Cells(3).Value = "47.5"
         DataAdmin2.Invoke(oEntry, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.Save_button))
-        Shot("de_entry_done")
         Using oDB As DI5_DB.DataBase = moDb.Open()
             Dim oRows As DataTable = oDB.ExecuteDataset("SELECT Data_Value, FootNote_NId FROM UT_Data WHERE IUSNId = 1 AND TimePeriod_NId = 1 AND Source_NId = 3 ORDER BY Area_NId").Tables(0)
             Assert.Equal(2, oRows.Rows.Count)
@@ -347,7 +292,7 @@ Public Class DataEntryJobTests
 
         ' Deleting the footnote drops it from the database and from every value that has it.
         oGrid.ActiveRow = oGrid.Rows(1)
-        OnDialog("frmDE_Footnotes", Sub(oNotes)
+        DataAdmin2.OnDialog("frmDE_Footnotes", Sub(oNotes)
                                         For Each oItem As ListViewItem In CType(DataAdmin2.Member(oNotes, "lstAvl"), ListView).Items
                                             oItem.Selected = (oItem.Text = "Estimated")
                                         Next
@@ -371,7 +316,7 @@ Public Class DataEntryJobTests
         oSource.ActiveControl = oSel
         Dim sName As String = Nothing
         Dim oSheet As Object = Nothing
-        OnDialog("frmDE_Information", Sub(oInfo)
+        DataAdmin2.OnDialog("frmDE_Information", Sub(oInfo)
                                           sName = CType(DataAdmin2.Member(oInfo, "lblSrcName"), Label).Text
                                           oSheet = CType(DataAdmin2.Member(oInfo, "WBInfo"), Control).Tag
                                           oInfo.Close()

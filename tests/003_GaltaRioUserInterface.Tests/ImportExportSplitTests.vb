@@ -24,22 +24,11 @@ Public Class ImportExportSplitTests
                 oConnection.ExecuteNonQuery("UPDATE UT_" & If(sTable = "Subgroup_Val", "Subgroup_Vals", sTable) & "_en SET " & sTable & "_GId = '" & sTable.ToUpper() & "_1'")
             Next
         End Using
-        ' The shipped spreadsheet templates that the export copies.
-        Directory.CreateDirectory(mo.AppDir & "/Templates")
-        For Each sFile As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates"), "*.xls")
-            File.Copy(sFile, mo.AppDir & "/Templates/" & Path.GetFileName(sFile), True)
-        Next
     End Sub
 
     ''' <summary>Closes the wizards' tabs and puts back the folder lists of pref.xml, so each test starts its wizard afresh.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dim oTabs As TabControl = CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl)
-        For Each oPage As TabPage In New ArrayList(oTabs.TabPages)
-            If {"IMP", "EXP", "SPT"}.Contains(CStr(oPage.Tag)) Then
-                DataAdmin2.Run("AppGeneral", "CloseThisApp", CStr(oPage.Tag))
-                oTabs.TabPages.Remove(oPage)
-            End If
-        Next
+        mo.CloseTabs("IMP", "EXP", "SPT")
         File.WriteAllText(mo.AppDir & "/pref.xml", msPref)
     End Sub
 
@@ -62,12 +51,10 @@ Public Class ImportExportSplitTests
         oList.diprop_SetSelectedItems = "Health.mdb"
         DataAdmin2.SetG("gbEXP_SelectedDatabase", True)
         DataAdmin2.SetG("goDBConnection_EXP", Nothing)
-        With CType(DataAdmin2.G("goUserSelection_EXP"), GaltaRio.UserInterface.Queries.UserSelections)
-            .ResetData()
-            .ServerType = DI5_DB.DBServerType.MySql : .DbName = moDb.Name : .DBSource = MariaDbFixture.Server
-            .UserName = MariaDbFixture.User : .Password = MariaDbFixture.Password : .DataPrefix = "UT_" : .DefaultLanguage = "_en"
-            .Indicators = sIndicators : .Time = "1" : .Areas = sAreas
-        End With
+        Dim oSelection As GaltaRio.UserInterface.Queries.UserSelections = CType(DataAdmin2.G("goUserSelection_EXP"), GaltaRio.UserInterface.Queries.UserSelections)
+        oSelection.ResetData()
+        moDb.SelectIn(oSelection)
+        oSelection.Indicators = sIndicators : oSelection.Time = "1" : oSelection.Areas = sAreas
     End Sub
 
     ''' <summary>The options step with the named boxes ticked and a new folder, then Next; the process step exports when it is activated.</summary>
@@ -235,13 +222,10 @@ Public Class ImportExportSplitTests
     <Fact>
     Public Sub J003_X1_AGridIsWrittenToAWorkbookInTheFormatChosenInTheExportOptions()
         Dim oOptions As New frmExportOptions
-        Dim oTimer As New Timer With {.Interval = 200}
-        AddHandler oTimer.Tick, Sub()
-                                    oTimer.Stop()
-                                    CType(DataAdmin2.Member(oOptions, "radXLS"), RadioButton).Checked = True
-                                    CType(DataAdmin2.Member(oOptions, "cmdOK"), Button).PerformClick()
-                                End Sub
-        oTimer.Start()
+        DataAdmin2.OnDialog("frmExportOptions", Sub(oForm)
+                                                    CType(DataAdmin2.Member(oForm, "radXLS"), RadioButton).Checked = True
+                                                    CType(DataAdmin2.Member(oForm, "cmdOK"), Button).PerformClick()
+                                                End Sub)
         oOptions.ShowDialog()
         Assert.False(oOptions.IsCanceled)
         Dim oTable As New DataTable
@@ -298,10 +282,7 @@ Public Class ImportExportSplitTests
         oList.diprop_SetSelectedItems = "Health.mdb"
         ' What opening the file leaves: its path, and the selection that the element lists read.
         DataAdmin2.SetG("gsSPT_DbFldrPath", sFolder & "/Health.mdb")
-        With CType(DataAdmin2.G("goUserSelection_SPT"), GaltaRio.UserInterface.Queries.UserSelections)
-            .ServerType = DI5_DB.DBServerType.MySql : .DbName = moDb.Name : .DBSource = MariaDbFixture.Server
-            .UserName = MariaDbFixture.User : .Password = MariaDbFixture.Password : .DataPrefix = "UT_" : .DefaultLanguage = "_en"
-        End With
+        moDb.SelectIn(CType(DataAdmin2.G("goUserSelection_SPT"), GaltaRio.UserInterface.Queries.UserSelections))
         Dim oTexts As New List(Of String)
         Dim oTimer As Timer = DataAdmin2.AnswerOK(oTexts)
         DataAdmin2.Invoke(oStep1, "uc_DI5_NavigationBar1_DINav_Next_Clicked")

@@ -15,8 +15,6 @@ Public Class LanguageJobTests
             "<language><item id=""ABOUT"" value=""About"" /><item id=""APPLY"" value=""Apply"" /><item id=""AREANAME"" value=""Area Name"" /></language>"
         File.WriteAllText(mo.AppDir & "/Language/DI_Source [en].xml", sXml)
         File.WriteAllText(msWork & "/DI_French [fr].xml", sXml)
-        Directory.CreateDirectory(mo.AppDir & "/Templates")
-        File.Copy(AppDomain.CurrentDomain.BaseDirectory & "/Templates/Destination_Language.xml", mo.AppDir & "/Templates/Destination_Language.xml", True)
     End Sub
 
     Private Function Child(ByVal sName As String) As Form
@@ -42,13 +40,6 @@ Public Class LanguageJobTests
         Return Child("frmDL_TranslateLanguage")
     End Function
 
-    Private Sub CloseLanguageTab()
-        For Each oPage As TabPage In CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages
-            If CStr(oPage.Tag) = "DL" Then DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oPage) : Exit For
-        Next
-        DataAdmin2.Run("AppGeneral2", "SetMainFormText")
-    End Sub
-
     ''' <summary>
     ''' Answers the dialogs as they come: a message box with Yes to all (else its default button),
     ''' keeping its text; a file dialog with the next of the given paths; and hands the dialog of
@@ -67,7 +58,7 @@ Public Class LanguageJobTests
                                     End If
                                     For Each oForm As Form In oForms
                                         If oForm.GetType().Name = "DialogForm" AndAlso oForm.Visible Then
-                                            AllControls(oForm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = sFiles.Dequeue()
+                                            DataAdmin2.AllControls(oForm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = sFiles.Dequeue()
                                             CType(oForm.AcceptButton, Button).PerformClick()
                                             Exit Sub
                                         ElseIf oDialog IsNot Nothing AndAlso oForm.GetType() Is oDialog AndAlso oForm.Visible Then
@@ -81,10 +72,6 @@ Public Class LanguageJobTests
         Return oTimer
     End Function
 
-    Private Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
-        Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
     <Fact>
     Public Sub J003_L1_ChoosingTheFileAndTheSourceLanguageShowsBothSideBySide()
         Try
@@ -96,7 +83,7 @@ Public Class LanguageJobTests
             Assert.Equal("ABOUT", oDt.Rows(0)(0))
             Assert.Equal("About", oDt.Rows(0)(1))
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 
@@ -111,7 +98,7 @@ Public Class LanguageJobTests
             Assert.Equal("A propos", oXml.SelectSingleNode("/root/Row[@key='ABOUT']/@value").Value)
             Assert.Equal("Apply", oXml.SelectSingleNode("/root/Row[@key='APPLY']/@value").Value)
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 
@@ -125,7 +112,7 @@ Public Class LanguageJobTests
             Assert.Equal("Zone Name", oRow(2))
             Assert.Equal("Area Name", oRow(1))
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 
@@ -145,7 +132,7 @@ Public Class LanguageJobTests
             Dim oDt As DataTable = CType(DataAdmin2.Member(Child("frmDL_TranslateLanguage"), "moDL_UltraGrid").DataSource, DataTable)
             Assert.Equal("TargetString_French [fr]", oDt.Columns(2).ColumnName)
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 
@@ -173,7 +160,7 @@ Public Class LanguageJobTests
             Assert.Equal("Nom de zone", oExcel.Workbooks.Open(sBook).Worksheets(1).Cells(4, 3).Value)
             oExcel.Quit()
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 
@@ -192,7 +179,7 @@ Public Class LanguageJobTests
             Assert.EndsWith("/Language_Temp.tpl", CStr(DataAdmin2.G("gDL_newCopiedFile")))
             Assert.Equal(File.ReadAllBytes(msWork & "/World.tpl"), File.ReadAllBytes(CStr(DataAdmin2.G("gDL_newCopiedFile"))))
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 
@@ -257,7 +244,7 @@ Public Class LanguageJobTests
             Assert.Equal("_fr", sTarget)
             Assert.Contains("OleDb", sShown(0))
         Finally
-            CloseLanguageTab()
+            mo.CloseTabs("DL")
         End Try
     End Sub
 End Class

@@ -36,24 +36,6 @@ Public Class MetadataMappingJobTests
         Next
     End Sub
 
-    ''' <summary>Answers the next message box with btnOK and counts it.</summary>
-    Private Function AnswerOK() As Integer()
-        Dim iShown() As Integer = {0}
-        Dim oTimer As New Timer With {.Interval = 200}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms
-                                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then
-                                            oTimer.Stop()
-                                            iShown(0) += 1
-                                            CType(oForm.Controls.Find("btnOK", True)(0), Button).PerformClick()
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        oTimer.Start()
-        Return iShown
-    End Function
-
     ''' <summary>Chooses a .tpl file of a first step (its folder, then the file) and presses Next.</summary>
     Private Function NextWithTemplate(ByVal oStep As Form) As String
         Dim sFolder As String = Path.Combine(mo.AppDir, "Data" & Guid.NewGuid().ToString("N"))
@@ -63,9 +45,11 @@ Public Class MetadataMappingJobTests
         oCombo.Items.Add(sFolder)
         oCombo.SelectedIndex = oCombo.Items.Count - 1
         CType(DataAdmin2.Member(oStep, "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList).diprop_SetSelectedItems = "World.tpl"
-        Dim iShown() As Integer = AnswerOK()
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Timer = DataAdmin2.AnswerOK(oTexts)
         DataAdmin2.Invoke(oStep, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-        Assert.Equal(1, iShown(0))
+        oTimer.Stop()
+        Assert.Single(oTexts)
         Return sFolder & "/World.tpl"
     End Function
 
@@ -86,7 +70,7 @@ Public Class MetadataMappingJobTests
             oEditor.di_prp_Language = "en"
             oEditor.di_prp_XMLFile = sTemp & "/md.xml"
             oEditor.di_prp_Mask = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates/Metadata/Mask/IndMask.xml")
-            Dim oBoxes As List(Of RichTextBox) = AllOf(Of RichTextBox)(oEditor).Where(Function(r) r.Parent IsNot Nothing AndAlso r.Parent.Name <> "tabXSLT").ToList()
+            Dim oBoxes As List(Of RichTextBox) = DataAdmin2.AllControls(oEditor).OfType(Of RichTextBox)().Where(Function(r) r.Parent IsNot Nothing AndAlso r.Parent.Name <> "tabXSLT").ToList()
             Assert.True(oBoxes.Count >= 3)
             oBoxes(0).Text = "Share of children under five"
             oEditor.di_met_Save()
@@ -96,29 +80,16 @@ Public Class MetadataMappingJobTests
         Assert.Equal("Share of children under five", oXml.SelectSingleNode("/Indicator/Definition").InnerText)
     End Sub
 
-    Private Shared Function AllOf(Of T As Control)(ByVal oParent As Control) As List(Of T)
-        Dim oList As New List(Of T)
-        For Each oCtrl As Control In oParent.Controls
-            If TypeOf oCtrl Is T Then oList.Add(CType(oCtrl, T))
-            oList.AddRange(AllOf(Of T)(oCtrl))
-        Next
-        Return oList
-    End Function
-
     ''' <summary>Opens the map step of a Mapping link after its template is chosen, as Next does once Jet opens it.</summary>
     Private Function MapStep(ByVal sLink As String) As Form
         ClickLink(sLink)
         Dim oSelect As Form = Child("frmMap_Select")
         Assert.NotNull(oSelect)
         Assert.Equal(NextWithTemplate(oSelect), DataAdmin2.G("gsMap_SrcDatabasePath"))
-        Run("AppGeneral", "FindAndDisplayThisAppForm", "MAP", "frmMap_Area")
+        DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "MAP", "frmMap_Area")
         Application.DoEvents()
         Return Child("frmMap_Area")
     End Function
-
-    Private Shared Sub Run(ByVal sModule As String, ByVal sName As String, ByVal ParamArray oArgs() As Object)
-        DataAdmin2.T(sModule).GetMethods(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).First(Function(m) m.Name = sName AndAlso m.GetParameters().Length = oArgs.Length).Invoke(Nothing, oArgs)
-    End Sub
 
     Private Shared Sub LoadShapes(ByVal oArea As Form)
         CType(DataAdmin2.Member(oArea, "txtShapeFile"), TextBox).Text = WriteAreas() & "/areas.shp"
@@ -182,19 +153,11 @@ Public Class MetadataMappingJobTests
             ClickLink("lnkDT_Synchronize")
             Dim oMaster As Form = Child("frmSDMXRegistryMaster")
             Assert.NotNull(oMaster)
-            Dim oTimer As New Timer With {.Interval = 200}
-            AddHandler oTimer.Tick, Sub()
-                                        For Each oForm As Form In Application.OpenForms
-                                            If oForm.Name = "frmSDMXRegistryDetails" OrElse TypeOf oForm Is frmSDMXRegistryDetails Then
-                                                oTimer.Stop()
-                                                CType(DataAdmin2.Member(oForm, "txtName"), TextBox).Text = "Local registry"
-                                                CType(DataAdmin2.Member(oForm, "txtURL"), TextBox).Text = "http://127.0.0.1/registry"
-                                                CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
-                                                Exit For
-                                            End If
-                                        Next
-                                    End Sub
-            oTimer.Start()
+            DataAdmin2.OnDialog("frmSDMXRegistryDetails", Sub(oForm)
+                                                              CType(DataAdmin2.Member(oForm, "txtName"), TextBox).Text = "Local registry"
+                                                              CType(DataAdmin2.Member(oForm, "txtURL"), TextBox).Text = "http://127.0.0.1/registry"
+                                                              CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
+                                                          End Sub)
             DataAdmin2.Invoke(oMaster, "btnNew_Click", oMaster, EventArgs.Empty)
             Assert.Equal("http://127.0.0.1/registry", mo.Pref("sdmx_registry", "sr1.registry_url"))
             Dim oCombo As ComboBox = CType(DataAdmin2.Member(oMaster, "cmbOnlineDB"), ComboBox)
