@@ -154,6 +154,8 @@ Public Class AssistantTests
             CallPrivate(frm, "frmContent_Activated", Nothing, EventArgs.Empty)
             Assert.Contains("DI5UI.exe", Assert.Single(oDriver.Messages))
         End Using
+        ' The assistant docks at the right of the screen, where the viewer leaves it room.
+        Assert.Equal({giWidth - DXA_Width, DXA_Width, giHeight}, {goFrmMain.Left, goFrmMain.Width, goFrmMain.Height})
         Assert.Null(goDI5UIProc)
         Assert.Equal("Health", frm.lblTopic.Text)
         Assert.Equal("DI_English [en]", New DI5_IniFileReader(sRoot & "/da/pref.xml").GetIniValue("language", "dblanguagename"))

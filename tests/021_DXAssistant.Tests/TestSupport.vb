@@ -13,7 +13,7 @@ Friend Module TestSupport
     Public Const DB_PWD As String = "devinfo"
     Public Const ASSISTANT_DB As String = "dx021_assistant"
 
-    ''' <summary>Lays the folders out anew, points the program's paths at them and loads its steps, as main does.</summary>
+    ''' <summary>Lays the folders out anew, points the program's paths at them, loads its steps and shows the main window, as main does.</summary>
     Public Function ResetProgram() As String
         Dim sRoot As String = Path.Combine(Path.GetTempPath(), "dx021_" & Guid.NewGuid.ToString("N"))
         Dim sOut As String = AppDomain.CurrentDomain.BaseDirectory
@@ -37,6 +37,7 @@ Friend Module TestSupport
         SaveConnection()
         goFrmMain = New frmMain
         GetType(frmMain).Assembly.GetType("DX_Assistant.AppGeneral").GetMethod("LoadForms", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, Nothing)
+        goFrmMain.Show()
         Return sRoot
     End Function
 
