@@ -247,7 +247,7 @@ Module AppGeneral
     Public gsDataFldrpath As String = ""
     Public gbRTL As Boolean = False
     ''' <summary>
-    ''' There are five wizard steps, indices 0 to 4. Column 0 holds the form name and column 1 holds
+    ''' There are six wizard steps, indices 0 to 5. Column 0 holds the form name and column 1 holds
     ''' its localised caption.
     ''' </summary>
     Public gsFormsArray(5, 1) As String

@@ -141,7 +141,7 @@ Public Class frmContent
 
     Public Sub ApplyUserPreferences()
         'Captions
-        ucDI5CaptionBar.diprop_CaptionLeft = gsFormsArray(4, 1) 'Assistant is the fourth form
+        ucDI5CaptionBar.diprop_CaptionLeft = gsFormsArray(4, 1) 'Assistant is the fifth form
 
         'Language
         Dim xmlLangDoc As Xml.XmlDocument
