@@ -56,16 +56,6 @@ Friend Module TestSupport
         goDBCSrcDB.Dispose()
     End Sub
 
-    ''' <summary>Calls a handler or helper of a form that the program itself calls through events.</summary>
-    Public Function CallPrivate(ByVal oTarget As Object, ByVal sMethod As String, ByVal ParamArray args() As Object) As Object
-        Dim oMethod As MethodInfo = oTarget.GetType().GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-        Try
-            Return oMethod.Invoke(oTarget, args)
-        Catch ex As TargetInvocationException
-            Throw ex.InnerException
-        End Try
-    End Function
-
     ''' <summary>Sets a form's field that the program fills from the database.</summary>
     Public Sub SetPrivate(ByVal oTarget As Object, ByVal sField As String, ByVal oValue As Object)
         oTarget.GetType().GetField(sField, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(oTarget, oValue)

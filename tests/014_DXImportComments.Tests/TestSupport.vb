@@ -49,16 +49,6 @@ Friend Module TestSupport
         Return CType(oForm.GetType().GetField("_" & sName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.IgnoreCase).GetValue(oForm), T)
     End Function
 
-    ''' <summary>Calls a handler of a form that the program calls through events.</summary>
-    Public Function CallPrivate(ByVal oTarget As Object, ByVal sMethod As String, ByVal ParamArray args() As Object) As Object
-        Dim oMethod As MethodInfo = oTarget.GetType().GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-        Try
-            Return oMethod.Invoke(oTarget, args)
-        Catch ex As TargetInvocationException
-            Throw ex.InnerException
-        End Try
-    End Function
-
     ''' <summary>A list with one selected item (text, tag, sub-items), its handle made so the selection counts.</summary>
     Public Sub SelectOne(ByVal lst As ListView, ByVal sText As String, ByVal oTag As Object, ByVal ParamArray sSub() As String)
         Dim h As IntPtr = lst.Handle

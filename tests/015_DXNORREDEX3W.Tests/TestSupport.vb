@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports MySql.Data.MySqlClient
 
 ''' <summary>
@@ -53,57 +52,4 @@ Friend Module TestSupport
         oPref.OutputFilename = gsAppBinPath & "DX_Pref.xml"
         oPref.Save()
     End Sub
-
-    ''' <summary>Calls a handler or helper of a form that the program itself calls through events.</summary>
-    Public Function CallPrivate(ByVal oTarget As Object, ByVal sMethod As String, ByVal ParamArray args() As Object) As Object
-        Dim oMethod As MethodInfo = oTarget.GetType().GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-        Try
-            Return oMethod.Invoke(oTarget, args)
-        Catch ex As TargetInvocationException
-            Throw ex.InnerException
-        End Try
-    End Function
 End Module
-
-''' <summary>
-''' While it lives, answers every message box with the named button (keeping the texts shown) and
-''' runs the given action once on each dialog of the given type when it is shown.
-''' </summary>
-Friend Class UiDriver
-    Implements IDisposable
-
-    Public ReadOnly Messages As New List(Of String)
-    Private WithEvents moTimer As New Timer
-    Private msButton As String
-    Private moDialogType As Type
-    Private moAction As Action(Of Form)
-    Private moDone As New HashSet(Of Form)
-
-    Public Sub New(ByVal sButton As String, Optional ByVal oDialogType As Type = Nothing, Optional ByVal oAction As Action(Of Form) = Nothing)
-        msButton = sButton
-        moDialogType = oDialogType
-        moAction = oAction
-        moTimer.Interval = 100
-        moTimer.Start()
-    End Sub
-
-    Private Sub moTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles moTimer.Tick
-        For Each oForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If Not oForm.Visible OrElse moDone.Contains(oForm) Then Continue For
-            If TypeOf oForm Is DI5_MessageBox.frmMessage Then
-                moDone.Add(oForm)
-                Messages.Add(oForm.Controls.OfType(Of TextBox)().First().Text)
-                Dim oButtons As Control() = oForm.Controls.Find("btn" & msButton, True)
-                CType(If(oButtons.Length > 0, oButtons(0), oForm.AcceptButton), Button).PerformClick()
-            ElseIf moDialogType IsNot Nothing AndAlso oForm.GetType() Is moDialogType Then
-                moDone.Add(oForm)
-                moAction(oForm)
-            End If
-        Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        moTimer.Stop()
-        moTimer.Dispose()
-    End Sub
-End Class
