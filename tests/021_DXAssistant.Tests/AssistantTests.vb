@@ -3,6 +3,11 @@ Imports DI5_INIFile
 ''' <summary>One test per job of DX Assistant, through the steps as the program joins them.</summary>
 <Collection("DX Assistant")>
 Public Class AssistantTests
+    Implements IClassFixture(Of MariaDbFixture)
+
+    Public Sub New(ByVal oDatabase As MariaDbFixture)
+        Database = oDatabase
+    End Sub
 
     <Fact>
     Public Sub J021_1_Offline_Next_copies_the_picked_file_and_opens_the_copy_with_Jet()
@@ -38,7 +43,7 @@ Public Class AssistantTests
         Assert.IsType(Of DBNull)(Scalar("SELECT Last_Logout FROM User_Access WHERE User_NId = 1"))
         Dim oPref As New DI5_IniFileReader(gsDAAppPath & "/pref.xml")
         Assert.Equal("3", oPref.GetIniValue("database", "servertype"))
-        Assert.Equal(ASSISTANT_DB, oPref.GetIniValue("database", "dbname"))
+        Assert.Equal(Database.Name, oPref.GetIniValue("database", "dbname"))
         Assert.Equal("UT_", oPref.GetIniValue("database", "dataprefix"))
         ' The log truncation is SQL Server's; MariaDB refuses it, and that is the one message.
         Assert.Single(oMessages)
@@ -68,7 +73,7 @@ Public Class AssistantTests
         Dim oPref As New DI5_IniFileReader(gsDAAppPath & "/pref.xml")
         Assert.Equal("Second", oPref.GetIniValue("onlinedb", "db2.connection_name"))
         Assert.Equal("3", oPref.GetIniValue("onlinedb", "db2.data_type"))
-        Assert.Equal(ASSISTANT_DB, oPref.GetIniValue("onlinedb", "db2.name"))
+        Assert.Equal(Database.Name, oPref.GetIniValue("onlinedb", "db2.name"))
         ' The online tab lists it at once.
         frmStep.DI5_DBConnectOnline1.CmbOnlineText = "Second"
         Assert.Equal("Second", frmStep.DI5_DBConnectOnline1.CmbOnlineText)
@@ -77,10 +82,10 @@ Public Class AssistantTests
     Private Sub FillConnection(ByVal frm As frmSelectDBOnline)
         frm.cmbServerType.SelectedIndex = frm.cmbServerType.Items.Cast(Of ValueDescriptionPair)().ToList().FindIndex(Function(p) CStr(p.ItemData) = "3")
         frm.txtConnectionName.Text = "Second"
-        frm.txtServerName.Text = DB_SERVER
-        frm.txtDBName.Text = ASSISTANT_DB
-        frm.txtUserName.Text = DB_USER
-        frm.txtPassword.Text = DB_PWD
+        frm.txtServerName.Text = MariaDbFixture.Server
+        frm.txtDBName.Text = Database.Name
+        frm.txtUserName.Text = MariaDbFixture.User
+        frm.txtPassword.Text = MariaDbFixture.Password
         frm.txtPort.Text = "3306"
         frm.btnSave.PerformClick()
     End Sub

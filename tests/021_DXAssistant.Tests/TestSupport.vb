@@ -1,5 +1,4 @@
 Imports System.Reflection
-Imports MySql.Data.MySqlClient
 
 ''' <summary>
 ''' What the tests share: the program's folders laid out in a temporary directory (the Data Admin
@@ -8,10 +7,8 @@ Imports MySql.Data.MySqlClient
 ''' </summary>
 Friend Module TestSupport
 
-    Public Const DB_SERVER As String = "127.0.0.1"
-    Public Const DB_USER As String = "devinfo"
-    Public Const DB_PWD As String = "devinfo"
-    Public Const ASSISTANT_DB As String = "dx021_assistant"
+    ''' <summary>The test database on this machine's MariaDB, the tests' class fixture.</summary>
+    Public Database As MariaDbFixture
 
     ''' <summary>Lays the folders out anew, points the program's paths at them, loads its steps and shows the main window, as main does.</summary>
     Public Function ResetProgram() As String
@@ -41,34 +38,29 @@ Friend Module TestSupport
         Return sRoot
     End Function
 
-    ''' <summary>The assistant database of assistant.sql: dataset UT in English and French, user ann.</summary>
+    ''' <summary>
+    ''' The assistant database made anew: the DevInfo tables, then assistant.sql's French and eBook
+    ''' tables and rows (dataset UT in English and French, user ann).
+    ''' </summary>
     Public Sub MakeAssistantDatabase()
-        Using oConnection As New MySqlConnection("server=" & DB_SERVER & ";uid=" & DB_USER & ";pwd=" & DB_PWD)
-            oConnection.Open()
-            For Each sSql As String In {"DROP DATABASE IF EXISTS " & ASSISTANT_DB, "CREATE DATABASE " & ASSISTANT_DB, "USE " & ASSISTANT_DB, _
-                                        File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "assistant.sql"))}
-                Using oCommand As New MySqlCommand(sSql, oConnection)
-                    oCommand.ExecuteNonQuery()
-                End Using
-            Next
+        Using oDB As DI5_DB.DataBase = Database.Open()
+            DevInfoTables.Create(oDB)
+            oDB.ExecuteNonQuery(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "assistant.sql")))
         End Using
     End Sub
 
     ''' <summary>The value of the first column of the first row of a query on the assistant database.</summary>
     Public Function Scalar(ByVal sSql As String) As Object
-        Using oConnection As New MySqlConnection("server=" & DB_SERVER & ";uid=" & DB_USER & ";pwd=" & DB_PWD & ";database=" & ASSISTANT_DB)
-            oConnection.Open()
-            Using oCommand As New MySqlCommand(sSql, oConnection)
-                Return oCommand.ExecuteScalar()
-            End Using
+        Using oDB As DI5_DB.DataBase = Database.Open()
+            Return oDB.ExecuteScalar(sSql)
         End Using
     End Function
 
     ''' <summary>The assistant database as online connection db1 of the Data Admin's pref.xml.</summary>
     Private Sub SaveConnection()
         Dim oPref As New DI5_INIFile.DI5_IniFileReader(gsDAAppPath & "/pref.xml")
-        For Each kv As String() In {New String() {"connection_name", "Assistant"}, New String() {"data_type", "3"}, New String() {"data_source", DB_SERVER}, _
-                                    New String() {"name", ASSISTANT_DB}, New String() {"uid", DB_USER}, New String() {"pwd", DB_PWD}, New String() {"port", "3306"}}
+        For Each kv As String() In {New String() {"connection_name", "Assistant"}, New String() {"data_type", "3"}, New String() {"data_source", MariaDbFixture.Server}, _
+                                    New String() {"name", Database.Name}, New String() {"uid", MariaDbFixture.User}, New String() {"pwd", MariaDbFixture.Password}, New String() {"port", "3306"}}
             oPref.SetIniValue("onlinedb", "db1." & kv(0), kv(1))
         Next
         oPref.OutputFilename = gsDAAppPath & "/pref.xml"
