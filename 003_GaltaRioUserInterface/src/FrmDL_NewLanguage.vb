@@ -48,7 +48,7 @@ Public Class FrmDL_NewLanguage
         End If
     End Sub
 
-    Private Sub FrmDL_FindAndReplace_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub FrmDL_FindAndReplace_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
         ApplyUserPreferences()
     End Sub
 

@@ -116,23 +116,65 @@ Public Class LanguageJobTests
         End Try
     End Sub
 
+    ''' <summary>Language → New, interface strings, the English source: the step that chooses the target language.</summary>
+    Private Function TargetStep() As Form
+        DataAdmin2.Invoke(mo.Main, "lnkDL_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDL_New"), Nothing)
+        DataAdmin2.Invoke(Child("frmDL_TranslateOption"), "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Dim oSel As Form = Child("frmDL_SelectLanguage")
+        DataAdmin2.Member(oSel, "DI5_SelectionList").diprop_SetSelectedItems = "DI_Source [en].xml"
+        DataAdmin2.Invoke(oSel, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Return Child("frmDL_TransferTo")
+    End Function
+
     <Fact>
     Public Sub J003_L3_ANewTranslationGoesToTheTargetLanguageChosenFromTheList()
         Try
-            DataAdmin2.Invoke(mo.Main, "lnkDL_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDL_New"), Nothing)
-            DataAdmin2.Invoke(Child("frmDL_TranslateOption"), "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-            Dim oSel As Form = Child("frmDL_SelectLanguage")
-            DataAdmin2.Member(oSel, "DI5_SelectionList").diprop_SetSelectedItems = "DI_Source [en].xml"
-            DataAdmin2.Invoke(oSel, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-            Dim oTo As Form = Child("frmDL_TransferTo")
+            Dim oTo As Form = TargetStep()
             Assert.Contains("French [fr]", CType(DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_HashTableName, Hashtable).Keys.Cast(Of String))
             DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_SetSelectedItems = "French [fr]"
             DataAdmin2.Invoke(oTo, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
             Assert.Equal("French [fr]", DataAdmin2.G("gDL_trglng"))
-            Dim oDt As DataTable = CType(DataAdmin2.Member(Child("frmDL_TranslateLanguage"), "moDL_UltraGrid").DataSource, DataTable)
+            Dim oTr As Form = Child("frmDL_TranslateLanguage")
+            Dim oDt As DataTable = CType(DataAdmin2.Member(oTr, "moDL_UltraGrid").DataSource, DataTable)
             Assert.Equal("TargetString_French [fr]", oDt.Columns(2).ColumnName)
+            oDt.Rows(0)(2) = "A propos"
+            ' Save asks for the file, writes the language's header rows and every string, and closes the tab.
+            Dim sShown As New List(Of String)
+            Dim oTimer As Timer = Answer(sShown, New Queue(Of String)({msWork & "/French [fr].xml"}))
+            DataAdmin2.Invoke(oTr, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 3)
+            oTimer.Stop()
+            Assert.Empty(sShown)
+            Dim oXml As New Xml.XmlDocument
+            oXml.Load(msWork & "/French [fr].xml")
+            Assert.Equal({"fr", "ltr", "1.0", "A propos", "#Apply"}, {"LANGUAGE_CODE", "PAGEDIRECTION", "FILE_VERSION", "ABOUT", "APPLY"}.Select(Function(k) oXml.SelectSingleNode("/root/Row[@key='" & k & "']/@value").Value).ToArray())
         Finally
             mo.CloseTabs("DL")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_L3_ANewLanguageAddedOnTheTargetStepJoinsTheListWithItsPageDirection()
+        Dim sList As String = mo.AppDir & "/Templates/Destination_Language.xml"
+        Dim sOld As String = File.ReadAllText(sList)
+        Try
+            Dim oTo As Form = TargetStep()
+            Dim sShown As New List(Of String)
+            Dim oTimer As Timer = Answer(sShown, Nothing, GetType(FrmDL_NewLanguage), Sub(oNew)
+                                                                                          CType(DataAdmin2.Member(oNew, "txtBx_LngName"), TextBox).Text = "German"
+                                                                                          CType(DataAdmin2.Member(oNew, "txtBx_Code"), TextBox).Text = "de"
+                                                                                          CType(DataAdmin2.Member(oNew, "cmdOk"), Button).PerformClick()
+                                                                                          If oNew.Visible Then oNew.Close()
+                                                                                      End Sub)
+            DataAdmin2.Invoke(oTo, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 1)
+            oTimer.Stop()
+            Assert.Empty(sShown)
+            Assert.Contains("DI_German [de]", CType(DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_HashTableName, Hashtable).Keys.Cast(Of String))
+            Dim oXml As New Xml.XmlDocument
+            oXml.Load(sList)
+            Assert.Equal("de ltr 1.0", String.Join(" ", oXml.SelectSingleNode("//Destination[LANGUAGE_NAME='DI_German [de]']").ChildNodes.Cast(Of Xml.XmlNode).Skip(1).Select(Function(n) n.InnerText)))
+        Finally
+            mo.CloseTabs("DL")
+            File.WriteAllText(sList, sOld)
         End Try
     End Sub
 
