@@ -130,9 +130,10 @@ Public Class frmFindAndReplace
     End Sub
     ''' <summary>
     ''' This runs each time the dialog regains focus, so captions and the mapping settings are
-    ''' reapplied on every activation.
+    ''' reapplied on every activation. Shown runs it too: a modal dialog under Mono with no window
+    ''' manager is never activated.
     ''' </summary>
-    Private Sub FrmDL_FindAndReplace_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub FrmDL_FindAndReplace_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
         ApplyUserPreferences()
         If meSetModuleName = eModuleName.MAPPING Then
             prp_AllowEditing = False

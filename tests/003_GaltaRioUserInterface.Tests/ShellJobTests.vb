@@ -268,7 +268,9 @@ Public Class ShellJobTests
     Public Sub J003_14_FindAndReplaceAllChangesTheTranslatedColumnOfTheOpenGrid()
         Try
             Dim oDt As DataTable = OpenTranslationGrid()
+            Dim sLabels() As String = Nothing
             WithDialogs(Sub(oForm)
+                            sLabels = {"lblFindWhat", "lblReplaceWith", "chkBoxMatchCase", "rdBtnTrgLang"}.Select(Function(n) CType(DataAdmin2.Member(oForm, n), Control).Text).ToArray()
                             CType(DataAdmin2.Member(oForm, "cmbFindText"), ComboBox).Text = "about"
                             CType(DataAdmin2.Member(oForm, "cmbReplaceText"), ComboBox).Text = "A propos"
                             CType(DataAdmin2.Member(oForm, "rdBtnTrgLang"), RadioButton).Checked = True
@@ -278,6 +280,7 @@ Public Class ShellJobTests
             Assert.Equal("#A propos", oDt.Rows(0)(2))
             Assert.Equal("About", oDt.Rows(0)(1))
             Assert.Equal("#Aply", oDt.Rows(1)(2))
+            Assert.Equal({"Find", "Replace", "Match case", "Translated language"}, sLabels)
         Finally
             CloseTranslation()
         End Try
