@@ -132,7 +132,7 @@ Public Class frmSDMXRegistryMaster
         Dim xmlSectionNode As XmlNode
         For Each xmlCurrentNode In xmlSdmxDoc.GetElementsByTagName("section")
             ' The section name is matched without regard to case.
-            If xmlCurrentNode.Attributes.Item("name").Value.ToLower = REGISTRY_SECTION.ToLower Then
+            If xmlCurrentNode.Attributes("name").Value.ToLower = REGISTRY_SECTION.ToLower Then
                 xmlSectionNode = xmlCurrentNode
                 Exit For
             End If
@@ -148,9 +148,9 @@ Public Class frmSDMXRegistryMaster
         For Each xmlCurrentNode In xmlSectionNode.ChildNodes
             bAddNode = True
             ' Both the name key and the url key of the chosen registry are dropped.
-            If xmlCurrentNode.Attributes.Item("key").Value = "sr" & ID & REGISTRY_NAME_KEY Then
+            If xmlCurrentNode.Attributes("key").Value = "sr" & ID & REGISTRY_NAME_KEY Then
                 bAddNode = False
-            ElseIf xmlCurrentNode.Attributes.Item("key").Value = "sr" & ID & REGISTRY_URL_KEY Then
+            ElseIf xmlCurrentNode.Attributes("key").Value = "sr" & ID & REGISTRY_URL_KEY Then
                 bAddNode = False
             End If
             If bAddNode = True Then

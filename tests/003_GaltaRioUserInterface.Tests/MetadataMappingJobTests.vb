@@ -188,6 +188,29 @@ Public Class MetadataMappingJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub J003_Q1_DeleteDropsTheChosenRegistryAndNumbersTheNextOneDown()
+        Dim sPref As String = File.ReadAllText(mo.AppDir & "/pref.xml")
+        mo.SetPref("pi", "pisdmx", "True")
+        mo.SetPref("sdmx_registry", "sr1.registry_name", "Alpha", "sr1.registry_url", "http://127.0.0.1/a", "sr2.registry_name", "Beta", "sr2.registry_url", "http://127.0.0.1/b")
+        DataAdmin2.Run("AppGeneral", "LoadPrefrences")
+        Try
+            ClickLink("lnkDT_Synchronize")
+            Dim oMaster As Form = Child("frmSDMXRegistryMaster")
+            Dim oCombo As ComboBox = CType(DataAdmin2.Member(oMaster, "cmbOnlineDB"), ComboBox)
+            oCombo.SelectedItem = "Alpha"
+            CType(DataAdmin2.Member(oMaster, "btnDelete"), Button).PerformClick()
+            Assert.Equal("Beta", mo.Pref("sdmx_registry", "sr1.registry_name"))
+            Assert.Equal("http://127.0.0.1/b", mo.Pref("sdmx_registry", "sr1.registry_url"))
+            Assert.Equal("", mo.Pref("sdmx_registry", "sr2.registry_name"))
+            Assert.Equal({"Beta"}, oCombo.Items.Cast(Of String).ToArray())
+        Finally
+            CloseTab("REG")
+            File.WriteAllText(mo.AppDir & "/pref.xml", sPref)
+            DataAdmin2.Run("AppGeneral", "LoadPrefrences")
+        End Try
+    End Sub
+
     Private Shared Sub BigEndian(ByVal w As BinaryWriter, ByVal v As Integer)
         Dim b As Byte() = BitConverter.GetBytes(v)
         Array.Reverse(b)
