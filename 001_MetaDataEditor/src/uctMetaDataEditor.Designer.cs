@@ -592,7 +592,7 @@ namespace MetaDataEditor
                                 if (xd.DocumentElement.ChildNodes[i].SelectNodes("Type")[0].InnerXml == "Element")
                                 {
                                     LoadControl(nCounter, sCaption, 1);
-                                    rtbDataValue[nCounter].Text = (dom.DocumentElement.InnerXml).TrimStart();
+                                    rtbDataValue[nCounter].Text = RemoveCharacterEntities(dom.DocumentElement.InnerXml.TrimStart());
                                     nCounter += 1;
                                 }
                                 else if (xd.DocumentElement.ChildNodes[i].SelectNodes("Type")[0].InnerXml == "Attribute")
@@ -633,7 +633,7 @@ namespace MetaDataEditor
                                     if (nFlag == sPos.Length)
                                     {
                                         LoadControl(nCounter, "", 1);
-                                        rtbDataValue[nCounter].Text = objNode1.InnerXml.TrimStart();
+                                        rtbDataValue[nCounter].Text = RemoveCharacterEntities(objNode1.InnerXml.TrimStart());
                                         nCounter += 1;
                                     }
                                 }
@@ -878,7 +878,7 @@ namespace MetaDataEditor
                             {
                                 if (xd.DocumentElement.ChildNodes[i].SelectNodes("Type")[0].InnerXml == "Element")
                                 {
-                                    dom.DocumentElement.InnerXml = rtbDataValue[nCounter].Text;
+                                    dom.DocumentElement.InnerXml = SetCharacterEntities(rtbDataValue[nCounter].Text);
                                     nCounter += 1;
                                 }
                                 else if (xd.DocumentElement.ChildNodes[i].SelectNodes("Type")[0].InnerXml == "Attribute")
@@ -917,7 +917,7 @@ namespace MetaDataEditor
                                     }
                                     if (nFlag == sPos.Length)
                                     {
-                                        objNode1.InnerXml = rtbDataValue[nCounter].Text;
+                                        objNode1.InnerXml = SetCharacterEntities(rtbDataValue[nCounter].Text);
                                         nCounter += 1;
                                     }
                                 }

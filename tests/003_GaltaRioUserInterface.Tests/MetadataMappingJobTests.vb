@@ -72,12 +72,18 @@ Public Class MetadataMappingJobTests
             oEditor.di_prp_Mask = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates/Metadata/Mask/IndMask.xml")
             Dim oBoxes As List(Of RichTextBox) = DataAdmin2.AllControls(oEditor).OfType(Of RichTextBox)().Where(Function(r) r.Parent IsNot Nothing AndAlso r.Parent.Name <> "tabXSLT").ToList()
             Assert.True(oBoxes.Count >= 3)
-            oBoxes(0).Text = "Share of children under five"
+            oBoxes(0).Text = "Water & sanitation"
+            oBoxes(1).Text = "Share of households"
             oEditor.di_met_Save()
+            ' Saving builds the form again from the file.
+            oBoxes = DataAdmin2.AllControls(oEditor).OfType(Of RichTextBox)().Where(Function(r) r.Parent IsNot Nothing AndAlso r.Parent.Name <> "tabXSLT").ToList()
+            Assert.Equal({"Water & sanitation", "Share of households", ""}, oBoxes.Take(3).Select(Function(r) r.Text).ToArray())
         End Using
         Dim oXml As New Xml.XmlDocument
         oXml.Load(sTemp & "/md.xml")
-        Assert.Equal("Share of children under five", oXml.SelectSingleNode("/Indicator/Definition").InnerText)
+        Assert.Equal("Water & sanitation", oXml.SelectSingleNode("/Indicator/Definition").InnerText)
+        Assert.Equal("Share of households", oXml.SelectSingleNode("/Indicator/Method").InnerText)
+        Assert.Equal("", oXml.SelectSingleNode("/Indicator/Source").InnerText)
     End Sub
 
     ''' <summary>Opens the map step of a Mapping link after its template is chosen, as Next does once Jet opens it.</summary>
