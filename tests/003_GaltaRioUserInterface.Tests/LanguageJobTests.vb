@@ -160,6 +160,7 @@ Public Class LanguageJobTests
             Dim oTo As Form = TargetStep()
             Dim sShown As New List(Of String)
             Dim oTimer As Timer = Answer(sShown, Nothing, GetType(FrmDL_NewLanguage), Sub(oNew)
+                                                                                          sShown.AddRange({"lblLangName", "lblLangCode", "lblPgDirection"}.Select(Function(n) CType(DataAdmin2.Member(oNew, n), Label).Text))
                                                                                           CType(DataAdmin2.Member(oNew, "txtBx_LngName"), TextBox).Text = "German"
                                                                                           CType(DataAdmin2.Member(oNew, "txtBx_Code"), TextBox).Text = "de"
                                                                                           CType(DataAdmin2.Member(oNew, "cmdOk"), Button).PerformClick()
@@ -167,7 +168,7 @@ Public Class LanguageJobTests
                                                                                       End Sub)
             DataAdmin2.Invoke(oTo, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 1)
             oTimer.Stop()
-            Assert.Empty(sShown)
+            Assert.Equal({"Language name", "Language code", "Right to left"}, sShown)
             Assert.Contains("DI_German [de]", CType(DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_HashTableName, Hashtable).Keys.Cast(Of String))
             Dim oXml As New Xml.XmlDocument
             oXml.Load(sList)
