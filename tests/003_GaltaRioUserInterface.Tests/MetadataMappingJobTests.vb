@@ -72,12 +72,18 @@ Public Class MetadataMappingJobTests
             oEditor.di_prp_Mask = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates/Metadata/Mask/IndMask.xml")
             Dim oBoxes As List(Of RichTextBox) = DataAdmin2.AllControls(oEditor).OfType(Of RichTextBox)().Where(Function(r) r.Parent IsNot Nothing AndAlso r.Parent.Name <> "tabXSLT").ToList()
             Assert.True(oBoxes.Count >= 3)
-            oBoxes(0).Text = "Share of children under five"
+            oBoxes(0).Text = "Water & sanitation"
+            oBoxes(1).Text = "Share of households"
             oEditor.di_met_Save()
+            ' Saving builds the form again from the file.
+            oBoxes = DataAdmin2.AllControls(oEditor).OfType(Of RichTextBox)().Where(Function(r) r.Parent IsNot Nothing AndAlso r.Parent.Name <> "tabXSLT").ToList()
+            Assert.Equal({"Water & sanitation", "Share of households", ""}, oBoxes.Take(3).Select(Function(r) r.Text).ToArray())
         End Using
         Dim oXml As New Xml.XmlDocument
         oXml.Load(sTemp & "/md.xml")
-        Assert.Equal("Share of children under five", oXml.SelectSingleNode("/Indicator/Definition").InnerText)
+        Assert.Equal("Water & sanitation", oXml.SelectSingleNode("/Indicator/Definition").InnerText)
+        Assert.Equal("Share of households", oXml.SelectSingleNode("/Indicator/Method").InnerText)
+        Assert.Equal("", oXml.SelectSingleNode("/Indicator/Source").InnerText)
     End Sub
 
     ''' <summary>Opens the map step of a Mapping link after its template is chosen, as Next does once Jet opens it.</summary>
@@ -184,6 +190,29 @@ Public Class MetadataMappingJobTests
             If oDone IsNot Nothing Then oDone.Stop()
             CloseTab("REG")
             mo.SetPref("pi", "pisdmx", "False")
+            DataAdmin2.Run("AppGeneral", "LoadPrefrences")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J003_Q1_DeleteDropsTheChosenRegistryAndNumbersTheNextOneDown()
+        Dim sPref As String = File.ReadAllText(mo.AppDir & "/pref.xml")
+        mo.SetPref("pi", "pisdmx", "True")
+        mo.SetPref("sdmx_registry", "sr1.registry_name", "Alpha", "sr1.registry_url", "http://127.0.0.1/a", "sr2.registry_name", "Beta", "sr2.registry_url", "http://127.0.0.1/b")
+        DataAdmin2.Run("AppGeneral", "LoadPrefrences")
+        Try
+            ClickLink("lnkDT_Synchronize")
+            Dim oMaster As Form = Child("frmSDMXRegistryMaster")
+            Dim oCombo As ComboBox = CType(DataAdmin2.Member(oMaster, "cmbOnlineDB"), ComboBox)
+            oCombo.SelectedItem = "Alpha"
+            CType(DataAdmin2.Member(oMaster, "btnDelete"), Button).PerformClick()
+            Assert.Equal("Beta", mo.Pref("sdmx_registry", "sr1.registry_name"))
+            Assert.Equal("http://127.0.0.1/b", mo.Pref("sdmx_registry", "sr1.registry_url"))
+            Assert.Equal("", mo.Pref("sdmx_registry", "sr2.registry_name"))
+            Assert.Equal({"Beta"}, oCombo.Items.Cast(Of String).ToArray())
+        Finally
+            CloseTab("REG")
+            File.WriteAllText(mo.AppDir & "/pref.xml", sPref)
             DataAdmin2.Run("AppGeneral", "LoadPrefrences")
         End Try
     End Sub
