@@ -156,27 +156,36 @@ Public Class DXNotesTests
         oImport.Dispose()
     End Sub
 
+    ''' <summary>Clicks the grid's add row, types the text and presses Return, as a user does.</summary>
+    Private Shared Sub TypeInAddRow(ByVal oUltraGrid As Infragistics.Win.UltraWinGrid.UltraGrid, ByVal sText As String)
+        Dim oGrid As DataGridView = oUltraGrid.Controls.OfType(Of DataGridView).First
+        oGrid.CurrentCell = oGrid.Rows(oGrid.Rows.Count - 1).Cells(1)
+        oGrid.BeginEdit(True)
+        oGrid.EditingControl.Text = sText
+        Dim oKey As Message = Message.Create(oGrid.EditingControl.Handle, &H100, New IntPtr(Keys.Return), IntPtr.Zero)
+        oGrid.EditingControl.PreProcessMessage(oKey)
+        Application.DoEvents()
+    End Sub
+
     <Fact>
     Public Sub J011_3_CommentTypes_AddRefuseDuplicateDelete()
         ReachStep4()
         Dim oStep As Frm_DX_Classifications = CType(oFrmArray(2), Frm_DX_Classifications)
         oStep.Show()
         oStep.GetClassifications()
-        ' Typing a name in the grid's add row appends a row, which is committed on leaving it.
-        Assert.True(oStep.UltraGridInd.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.AppendRow))
-        oStep.UltraGridInd.Rows(1).Cells(1).Value = "Household survey"
-        oStep.UltraGridInd.UpdateData()
+        ' Names typed into the grid's add row and Return are stored, one after the other.
+        TypeInAddRow(oStep.UltraGridInd, "Household survey")
+        TypeInAddRow(oStep.UltraGridInd, "Data quality")
         Assert.Equal(1, Count("UT_Notes_Classification_en", "Classification_Name = 'Household survey'"))
-        Assert.Equal(2, oStep.UltraGridInd.Rows.Count)
+        Assert.Equal(1, Count("UT_Notes_Classification_en", "Classification_Name = 'Data quality'"))
+        Assert.Equal(3, oStep.UltraGridInd.Rows.Count)
 
         ' The same name again (in another case) is refused.
         Using oAnswer As New DialogAnswer("OK")
-            oStep.UltraGridInd.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.AppendRow)
-            oStep.UltraGridInd.Rows(2).Cells(1).Value = "SURVEY"
-            oStep.UltraGridInd.UpdateData()
+            TypeInAddRow(oStep.UltraGridInd, "SURVEY")
             Assert.Equal({"The entry already exists."}, oAnswer.Messages.ToArray)
         End Using
-        Assert.Equal(2, Count("UT_Notes_Classification_en"))
+        Assert.Equal(3, Count("UT_Notes_Classification_en"))
 
         ' Delete takes the comments of that type with it.
         Execute("INSERT INTO UT_Notes_en (Profile_NId, Classification_NId, Notes) VALUES (" & gsProfileNId & ", 1, 'Estimate')", _

@@ -20,7 +20,9 @@ namespace Infragistics.Win.UltraWinGrid
         private IBindingList boundList;
         private int lastRowIndex = -1;
         private bool binding, deleting, syncing, columnsDirty;
-        private UltraGridRow leavingRow, committingRow;
+        private UltraGridRow leavingRow, committingRow, addedRow;
+        private bool addAnnounced;
+        internal bool holdingAdd;
         private readonly System.Collections.Generic.List<string> unboundOrder = new System.Collections.Generic.List<string>();
         private readonly System.Collections.Generic.Dictionary<string, UltraGridColumn> retired =
             new System.Collections.Generic.Dictionary<string, UltraGridColumn>(StringComparer.OrdinalIgnoreCase);
@@ -421,8 +423,15 @@ namespace Infragistics.Win.UltraWinGrid
         private void TrySetCurrent(DataGridViewCell cell)
         {
             var current = Grid.CurrentCell;
+            int row = cell?.RowIndex ?? -1, col = cell?.ColumnIndex ?? -1;
             if (current != null && (cell == null || cell.RowIndex != current.RowIndex) && !current.OwningRow.IsNewRow && !binding && !deleting)
                 if (!CommitRow(RowFor(current.OwningRow))) return;
+            // A handler of the commit may have bound the data again: the cell in the same place is meant.
+            if (cell != null && cell.DataGridView != Grid)
+            {
+                if (row < 0 || row >= Grid.Rows.Count || col >= Grid.Columns.Count) return;
+                cell = Grid.Rows[row].Cells[col];
+            }
             try { Grid.CurrentCell = cell; }
             catch (InvalidOperationException) { }
         }
@@ -475,6 +484,18 @@ namespace Infragistics.Win.UltraWinGrid
             }
             AfterRowUpdate?.Invoke(this, new RowEventArgs(row));
             return true;
+        }
+
+        internal bool CommitAddedRow()
+        {
+            var row = addedRow;
+            addedRow = null;
+            if (row == null || !addAnnounced || !Holds(row.GridRow) || !(row.ListObject is DataRowView drv) || !drv.IsNew) return true;
+            if (CommitRow(row)) return true;
+            addedRow = row;
+            leavingRow = null;
+            BeginInvokeIfCreated(() => { if (Holds(row.GridRow)) TrySetCurrent(row.GridRow.Cells[Grid.CurrentCell?.ColumnIndex ?? FirstVisibleColumn()]); });
+            return false;
         }
 
         internal void CancelRow(UltraGridRow row)
@@ -553,7 +574,13 @@ namespace Infragistics.Win.UltraWinGrid
                 case UltraGridAction.EnterEditMode:
                     return cell != null && Grid.BeginEdit(true);
                 case UltraGridAction.ExitEditMode:
-                    return !Grid.IsCurrentCellInEditMode || Grid.EndEdit();
+                    if (!Grid.IsCurrentCellInEditMode) return true;
+                    // The row stays current with its changes pending, also the add row (Mono moves on to a new one).
+                    var editRow = cell.OwningRow;
+                    holdingAdd = true;
+                    try { if (!Grid.EndEdit()) return false; } finally { holdingAdd = false; }
+                    if (Grid.CurrentCell?.OwningRow != editRow && Holds(editRow)) { TrySetCurrent(editRow.Cells[col]); leavingRow = null; }
+                    return true;
                 case UltraGridAction.CommitRow:
                 case UltraGridAction.CommitRowUpdate:
                     return CommitRow(ActiveRow);
@@ -641,7 +668,10 @@ namespace Infragistics.Win.UltraWinGrid
             SpecialKeys pressed = ((keyData & Keys.Shift) != 0 ? SpecialKeys.Shift : 0) | ((keyData & Keys.Control) != 0 ? SpecialKeys.Ctrl : 0) | ((keyData & Keys.Alt) != 0 ? SpecialKeys.Alt : 0);
             var mapping = KeyActionMappings.Find(key, pressed, CurrentState);
             if (mapping == null) return false;
-            PerformAction(mapping.ActionCode);
+            // The grid raises KeyDown first; a handler that handles the key stops the action.
+            var args = new KeyEventArgs(keyData);
+            OnKeyDown(args);
+            if (!args.Handled) PerformAction(mapping.ActionCode);
             return true;
         }
 
@@ -677,7 +707,17 @@ namespace Infragistics.Win.UltraWinGrid
                 ctl.KeyDown += (o, k) => OnKeyDown(k);
                 ctl.KeyUp += (o, k) => OnKeyUp(k);
                 ctl.KeyPress += (o, k) => OnKeyPress(k);
-                ctl.TextChanged += (o, k) => { if (Grid.IsCurrentCellInEditMode && ActiveCell != null) CellChange?.Invoke(this, new CellEventArgs(ActiveCell)); };
+                ctl.TextChanged += (o, k) =>
+                {
+                    if (!Grid.IsCurrentCellInEditMode) return;
+                    if (addedRow != null && !addAnnounced && Grid.CurrentCell.OwningRow == addedRow.GridRow && ctl.Text != Convert.ToString(Grid.CurrentCell.FormattedValue))
+                    {
+                        addAnnounced = true;
+                        addedRow.DataChanged = true;
+                        AfterRowInsert?.Invoke(this, new RowEventArgs(addedRow));
+                    }
+                    if (ActiveCell != null) CellChange?.Invoke(this, new CellEventArgs(ActiveCell));
+                };
             };
             Grid.CurrentCellDirtyStateChanged += (s, e) =>
             {
@@ -727,13 +767,13 @@ namespace Infragistics.Win.UltraWinGrid
                     if (!CommitRow(row) && row.Index >= 0) row.Activated = true;
                 });
             };
+            // The add row becomes a row of the data when the user starts typing in it: AfterRowInsert then.
             Grid.UserAddedRow += (s, e) =>
             {
-                int index = e.Row.IsNewRow ? e.Row.Index - 1 : e.Row.Index;
-                if (index < 0) return;
-                var row = RowFor(Grid.Rows[index]);
-                row.DataChanged = true;
-                AfterRowInsert?.Invoke(this, new RowEventArgs(row));
+                int index = e.Row.IsNewRow && KeyOf(e.Row) == e.Row ? e.Row.Index - 1 : e.Row.Index;
+                if (binding || index < 0) return;
+                addedRow = RowFor(Grid.Rows[index]);
+                addAnnounced = false;
             };
             Grid.CurrentCellChanged += (s, e) =>
             {
@@ -943,6 +983,16 @@ namespace Infragistics.Win.UltraWinGrid
         {
             private readonly UltraGrid owner;
             public InnerGrid(UltraGrid owner) { this.owner = owner; }
+            private bool addingRow;
+
+            // Mono's DataGridView adds the row again while it moves onto the row it adds: one row is added.
+            // The row the user typed in is committed before the DataGridView adds the next one.
+            protected override void OnUserAddedRow(DataGridViewRowEventArgs e)
+            {
+                if (addingRow || owner.holdingAdd || !owner.CommitAddedRow() || e.Row.DataGridView != this) return;
+                addingRow = true;
+                try { base.OnUserAddedRow(e); } finally { addingRow = false; }
+            }
 
             protected override bool ProcessCmdKey(ref Message msg, Keys keyData)
             {
