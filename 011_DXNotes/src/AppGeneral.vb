@@ -1803,7 +1803,7 @@ Module AppGeneral
 
         If mbDI5UILoaded Then Exit Sub
         If Not IsNothing(goDI5UIProc) Then Exit Sub
-        If Not File.Exists(sFldr & "Language\" & gsAppLng & ".xml") Then
+        If Not File.Exists(sFldr & "/Language/" & gsAppLng & ".xml") Then
             showMsg(geMessageStrings.LANGUAGE_FILE_NOT_FOUND, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
             ' When the language file is missing, the DIInfo navigation button is enabled again and
             ' no process starts.
@@ -1821,7 +1821,14 @@ Module AppGeneral
         goDI5UIProc.StartInfo.FileName = "C:\DevInfo\DI5UI.exe"
         goDI5UIProc.StartInfo.Arguments = gsDI5Path & " " & args
         goDI5UIProc.StartInfo.UseShellExecute = False
-        goDI5UIProc.Start()
+        Try
+            goDI5UIProc.Start()
+        Catch ex As Exception
+            ' No viewer was started: the step stays open without it.
+            goDI5UIProc = Nothing
+            ShowErrorMessage(ex)
+            Exit Sub
+        End Try
         goDI5UIProc.EnableRaisingEvents = True
 
     End Sub

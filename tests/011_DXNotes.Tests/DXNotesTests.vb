@@ -241,6 +241,23 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
+    Public Sub J011_4_ManageComments_WithoutTheViewer_TheFailedStartIsReportedAndTheStepStaysOpen()
+        ReachStep4()
+        FindAndDisplayThisAppForm("Frm_DX_Classifications")
+        Dim oStep3 As Form = oFrmArray(2)
+        ' Next finds the language file and tries to start the viewer, which is not installed here.
+        Using oAnswer As New DialogAnswer("OK")
+            AllControls(oStep3).OfType(Of Button).First(Function(b) b.Text = "Next").PerformClick()
+            Assert.Contains("DI5UI.exe", oAnswer.Messages.Single)
+        End Using
+        ' The program goes on with step 4 open; only the viewer's window message enables the comments.
+        Dim oStep As Frm_DX_Notes = CType(oFrmArray(3), Frm_DX_Notes)
+        Assert.True(oStep.Visible)
+        Assert.False(gFrmMain.IsDisposed)
+        Assert.False(oStep.uctNotes1.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub J011_4_ManageComments_FiltersByDataViewDatabaseAndAuthor()
         ReachStep4()
         Execute("INSERT INTO UT_Notes_Profile (Profile_Name, Profile_EMail) VALUES ('Li Wei', 'li@example.org')", _
