@@ -186,7 +186,7 @@ Partial Public Class Frm_DX_Notes
         uctNotes1.di_prp_Captions.Organization = AppGeneral.GetLngStringValue(AppGeneral.GetLanguageFile(""), "ORGANIZATION")
         uctNotes1.di_prp_Captions.OrganizationType = AppGeneral.GetLngStringValue(AppGeneral.GetLanguageFile(""), "NOTES_ORGANIZATIONTYPE")
         uctNotes1.di_prp_Captions.Country = AppGeneral.GetLngStringValue(AppGeneral.GetLanguageFile(""), "NOTES_COUNTRY")
-        uctNotes1.di_prp_Captions.EMailAddress = AppGeneral.GetLngStringValue(AppGeneral.GetLanguageFile(""), "EMAIL")
+        uctNotes1.di_prp_Captions.EMailAddress = AppGeneral.GetLngStringValue(AppGeneral.GetLanguageFile(""), "NOTES_EMAIL")
 
         uctNotes1.di_prp_Captions.ProfileDetails = AppGeneral.GetLngStringValue(AppGeneral.GetLanguageFile(""), "NOTES_PROFILEDETAILS")
         uctNotes1.di_prp_Captions.OK = AppGeneral.GetLngStringValue(AppGeneral.GetLanguageFile(""), "OK")

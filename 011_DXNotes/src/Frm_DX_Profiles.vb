@@ -87,8 +87,8 @@ Public Class Frm_DX_Profiles
             If AppGeneral.GetLngStringValue(oXmlDoc, "NOTES_COUNTRY").Length <> 0 Then
                 lblCountry.Text = AppGeneral.GetLngStringValue(oXmlDoc, "NOTES_COUNTRY")
             End If
-            If AppGeneral.GetLngStringValue(oXmlDoc, "EMAIL").Length <> 0 Then
-                lblEMail.Text = AppGeneral.GetLngStringValue(oXmlDoc, "EMAIL")
+            If AppGeneral.GetLngStringValue(oXmlDoc, "NOTES_EMAIL").Length <> 0 Then
+                lblEMail.Text = AppGeneral.GetLngStringValue(oXmlDoc, "NOTES_EMAIL")
             End If
         Catch ex As Exception
 

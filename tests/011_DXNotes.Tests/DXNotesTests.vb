@@ -88,6 +88,7 @@ Public Class DXNotesTests
         oStep.txtCountry.Text = "India"
         oStep.txtOrg.Text = "NSO"
         oStep.txtOrgType.Text = "Government"
+        Assert.Equal("E-mail", oStep.lblEMail.Text)
         oStep.btnSave.PerformClick()
         Assert.Equal(1, Count("UT_Notes_Profile", "Profile_Name = 'Asha Rao' AND Profile_Org = 'NSO'"))
         Assert.Equal("Asha Rao", oStep.ComboBox1.Text)
