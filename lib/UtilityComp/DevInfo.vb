@@ -7,6 +7,7 @@ Public Class DevInfo
 
     Private Const DA_SYSTEM_FILE As String = "da.xml"
     Private Const PREF_FILE As String = "pref.xml"
+    Private Const LANGUAGE_FOLDER As String = "Language"
 
     ''' <summary>
     ''' Splits the tool's command line into (0) the Data Admin folder given after "/a", without a
@@ -36,17 +37,18 @@ Public Class DevInfo
     End Function
 
     ''' <summary>
-    ''' The installed user interface folder, whose pref.xml the tools read: the nearest folder,
-    ''' from the running program's folder upwards, that holds pref.xml; "" when there is none.
+    ''' The installed user interface folder, whose pref.xml and Language folder the tools read: the
+    ''' nearest folder, from the running program's folder upwards, that holds both (a tool's own
+    ''' pref.xml beside it is not the interface's); "" when there is none.
     ''' </summary>
     Public Shared Function GetDevInfoUserInterfacePath() As String
-        Return FindFolderWith(PREF_FILE)
+        Return FindFolderWith(PREF_FILE, LANGUAGE_FOLDER)
     End Function
 
-    Private Shared Function FindFolderWith(ByVal sFileName As String) As String
+    Private Shared Function FindFolderWith(ByVal sFileName As String, Optional ByVal sFolderName As String = "") As String
         Dim oDir As IO.DirectoryInfo = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         While oDir IsNot Nothing
-            If IO.File.Exists(IO.Path.Combine(oDir.FullName, sFileName)) Then Return oDir.FullName
+            If IO.File.Exists(IO.Path.Combine(oDir.FullName, sFileName)) AndAlso IO.Directory.Exists(IO.Path.Combine(oDir.FullName, sFolderName)) Then Return oDir.FullName
             oDir = oDir.Parent
         End While
         Return ""
