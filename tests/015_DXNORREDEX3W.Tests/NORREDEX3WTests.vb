@@ -20,9 +20,17 @@ Public Class NORREDEX3WTests
         Dim sBin As String = ResetProgram()
         MakeNorredexDatabase()
         Dim frm As New frmMain
+        frm.Show()
+        frm.Width += 300
+        ' The image-only buttons show their placeholder art beside the combo, inside the panel.
+        For Each btn As Button In {frm.btnNew, frm.btnDelete}
+            Assert.NotNull(btn.Image)
+            Assert.False(btn.Bounds.IntersectsWith(frm.cmbOnlineDB.Bounds))
+            Assert.True(frm.pnlMain.ClientRectangle.Contains(btn.Bounds))
+        Next
         For Each sName As String In {"3W one", "3W two"}
             Using New UiDriver("OK", GetType(frmRemote), Sub(f) FillRemote(f, sName))
-                CallPrivate(frm, "btnNew_Click", Nothing, EventArgs.Empty)
+                frm.btnNew.PerformClick()
             End Using
         Next
         Assert.Equal({"3W one", "3W two"}, frm.cmbOnlineDB.Items.Cast(Of String)().ToArray())
@@ -32,11 +40,12 @@ Public Class NORREDEX3WTests
         Assert.Equal(NORREDEX_DB, oPref.GetIniValue("onlinedb", "db2.name"))
 
         frm.cmbOnlineDB.SelectedIndex = 0
-        CallPrivate(frm, "btnDelete_Click", Nothing, EventArgs.Empty)
+        frm.btnDelete.PerformClick()
         oPref = New DI5_IniFileReader(sBin & "DX_Pref.xml")
         Assert.Equal(7, oPref.AllKeysInSection("onlinedb").Count)
         Assert.Equal("3W two", oPref.GetIniValue("onlinedb", "db1.connection_name"))
         Assert.Equal({"3W two"}, frm.cmbOnlineDB.Items.Cast(Of String)().ToArray())
+        frm.Close()
     End Sub
 
     <Fact>
