@@ -12,7 +12,8 @@ End Enum
 ''' <summary>
 ''' Two lists side by side: the available items (the files of one extension in diprop_Address, or
 ''' the keys of a hash table) and the selected ones, with buttons that move highlighted or all items
-''' between them. A double-click moves one item and raises DoubleClickAVL or DoubleClickSEL.
+''' between them. Each move by the user (button, double-click, drag) raises DoubleClickAVL when items
+''' go to the selected list and DoubleClickSEL when they go back: the callers read the selection there.
 ''' Several selected items are returned joined with "{[~]}".
 ''' </summary>
 Public Class DI5_SelectionList
@@ -62,10 +63,10 @@ Public Class DI5_SelectionList
         lblTitle.Text = "Files"
         lblAvl.Text = "Available"
         lblSel.Text = "Selected"
-        btnSelHighlighted.Text = ">"
-        btnSelAll.Text = ">>"
-        btnRemHighlighted.Text = "<"
-        btnRemAll.Text = "<<"
+        btnSelHighlighted.Text = "Select Highlighted"
+        btnSelAll.Text = "Select All"
+        btnRemHighlighted.Text = "Remove Highlighted"
+        btnRemAll.Text = "Remove All"
         For Each lbl As Label In New Label() {lblTitle, lblAvl, lblSel}
             lbl.AutoSize = False
             lbl.BackColor = Color.Transparent
@@ -295,7 +296,9 @@ Public Class DI5_SelectionList
 #End Region
 
 #Region " Methods "
+    ''' <summary>An empty caption (a key the language file lacks) keeps the default text.</summary>
     Public Sub dimet_SetCaptions(ByVal eCaption As DI5_SelListCaptionFor, ByVal sCaption As String)
+        If String.IsNullOrEmpty(sCaption) Then Exit Sub
         Select Case eCaption
             Case DI5_SelListCaptionFor.AvailableList : lblAvl.Text = sCaption
             Case DI5_SelListCaptionFor.SelectedList : lblSel.Text = sCaption
@@ -399,32 +402,35 @@ Public Class DI5_SelectionList
         Next
     End Sub
 
+    ''' <summary>A move by the user: the items move, then the form is told which way they went.</summary>
+    Private Sub UserMove(ByVal oItems() As ListViewItem, ByVal lstFrom As ListView, ByVal lstTo As ListView)
+        If oItems.Length = 0 Then Exit Sub
+        MoveItems(oItems, lstFrom, lstTo)
+        If lstTo Is lstSel Then RaiseEvent DoubleClickAVL() Else RaiseEvent DoubleClickSEL()
+    End Sub
+
     Private Sub btnSelHighlighted_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelHighlighted.Click
-        MoveItems(HighlightedItems(lstAvl), lstAvl, lstSel)
+        UserMove(HighlightedItems(lstAvl), lstAvl, lstSel)
     End Sub
 
     Public Sub btnTrSelAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelAll.Click
-        MoveItems(AllItems(lstAvl), lstAvl, lstSel)
+        UserMove(AllItems(lstAvl), lstAvl, lstSel)
     End Sub
 
     Private Sub btnRemHighlighted_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRemHighlighted.Click
-        MoveItems(HighlightedItems(lstSel), lstSel, lstAvl)
+        UserMove(HighlightedItems(lstSel), lstSel, lstAvl)
     End Sub
 
     Private Sub btnRemAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRemAll.Click
-        MoveItems(AllItems(lstSel), lstSel, lstAvl)
+        UserMove(AllItems(lstSel), lstSel, lstAvl)
     End Sub
 
     Private Sub lstAvl_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles lstAvl.DoubleClick
-        If lstAvl.SelectedItems.Count = 0 Then Exit Sub
-        MoveItems(HighlightedItems(lstAvl), lstAvl, lstSel)
-        RaiseEvent DoubleClickAVL()
+        UserMove(HighlightedItems(lstAvl), lstAvl, lstSel)
     End Sub
 
     Private Sub lstSel_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles lstSel.DoubleClick
-        If lstSel.SelectedItems.Count = 0 Then Exit Sub
-        MoveItems(HighlightedItems(lstSel), lstSel, lstAvl)
-        RaiseEvent DoubleClickSEL()
+        UserMove(HighlightedItems(lstSel), lstSel, lstAvl)
     End Sub
 
     Private Sub lstAvl_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lstAvl.Click
@@ -441,7 +447,7 @@ Public Class DI5_SelectionList
 
     Private Sub List_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles lstAvl.DragDrop, lstSel.DragDrop
         Dim oData() As Object = CType(e.Data.GetData(GetType(Object())), Object())
-        If oData(0) IsNot sender Then MoveItems(CType(oData(1), ListViewItem()), CType(oData(0), ListView), CType(sender, ListView))
+        If oData(0) IsNot sender Then UserMove(CType(oData(1), ListViewItem()), CType(oData(0), ListView), CType(sender, ListView))
     End Sub
 
     Protected Overrides Sub OnResize(ByVal e As EventArgs)

@@ -98,18 +98,29 @@ Public Class ImportExportSplitTests
         Dim sFolder As String = mo.AppDir & "/ImportSource"
         Directory.CreateDirectory(sFolder)
         File.WriteAllText(sFolder & "/Data_Literacy.xls", "")
+        File.WriteAllText(sFolder & "/Data_Health.xls", "")
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "IMP")
         Dim oStep1 As Form = Shown("frmIMP_SelectFile")
         Assert.NotNull(oStep1)
         CType(DataAdmin2.Member(oStep1, "cmbFile"), ComboBox).Text = sFolder
         Dim oList As DI5_SelectionList.DI5_SelectionList = CType(DataAdmin2.Member(oStep1, "DI5_SelectionList1"), DI5_SelectionList.DI5_SelectionList)
+        Dim oNext As Button = CType(DataAdmin2.Member(DataAdmin2.Member(oStep1, "uc_DI5_NavigationBar1"), "btnNext"), Button)
         oList.diprop_Address = sFolder
-        oList.diprop_SetSelectedItems = "Data_Literacy.xls"
-        DataAdmin2.Invoke(oStep1, "DI5_SelectionList1_DoubleClickAVL")
-        Assert.Equal(Path.Combine(sFolder, "Data_Literacy.xls"), CStr(DataAdmin2.G("gsExcelfilePath")))
+        ' The workbooks chosen with Select All and put back with Remove All: Next refuses.
+        CType(DataAdmin2.Member(oList, "btnSelAll"), Button).PerformClick()
+        CType(DataAdmin2.Member(oList, "btnRemAll"), Button).PerformClick()
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Timer = DataAdmin2.AnswerOK(oTexts)
+        oNext.PerformClick()
+        oTimer.Stop()
+        Assert.Equal(1, oTexts.Count)
+        Assert.Null(Shown("frmIMP_SelectDataBase"))
+        CType(DataAdmin2.Member(oList, "btnSelAll"), Button).PerformClick()
+        Assert.Equal(Path.Combine(sFolder, "Data_Health.xls") & "{[~]}" & Path.Combine(sFolder, "Data_Literacy.xls"), CStr(DataAdmin2.G("gsExcelfilePath")))
         Assert.False(CBool(DataAdmin2.G("gbExcelorMDB")))
-        DataAdmin2.Invoke(oStep1, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        oNext.PerformClick()
         Dim oStep2 As Form = Shown("frmIMP_SelectDataBase")
+        Assert.NotNull(oStep2)
         Assert.Equal(CStr(DataAdmin2.G("gsFldrTemp")) & "/ImpMapping.xml", CStr(DataAdmin2.G("gsIMPMappingFile")))
         ' The target: the import works on a copy of it, which it opens through Jet.
         File.WriteAllText(sFolder & "/Target.mdb", "target")

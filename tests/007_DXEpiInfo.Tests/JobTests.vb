@@ -14,7 +14,11 @@ Public Class JobTests
         Dim frm As frmSelectHTML = CType(AppGeneral.oFormsArray(0), frmSelectHTML)
         frm.cmbFile.Items.Add(sDir)
         frm.cmbFile.SelectedIndex = frm.cmbFile.Items.Count - 1
-        frm.ucDI5SelectionList.diprop_SetSelectedItems = "epi.htm"
+        ' With no language file the list keeps its own captions, and its buttons choose the file.
+        Dim oList As Control = frm.ucDI5SelectionList
+        Assert.Equal({"Files", "Available", "Selected"}, oList.Controls.OfType(Of Label)().Select(Function(l) l.Text).ToArray())
+        oList.Controls.OfType(Of ListView)().First().Items(0).Selected = True
+        oList.Controls.OfType(Of Button)().First(Function(b) b.Text = "Select Highlighted").PerformClick()
 
         Call_(frm, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
 

@@ -26,33 +26,52 @@ Public Class DXImportCommentsTests
         Assert.EndsWith("/System/IMP_Mapping.xml", AppGeneral.gsIMPMappingFile)
     End Sub
 
-    ''' <summary>J014.1: a spreadsheet made here is chosen in step 1 and read back.</summary>
+    Private Shared Sub Press(ByVal oBar As Control, ByVal sText As String)
+        oBar.Controls.OfType(Of Button)().First(Function(b) b.Text = sText).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' J014.1: two spreadsheets made here are chosen in step 1 with Select All, read back, and
+    ''' taken by Next to step 2; Remove All puts them back, and Next then refuses.
+    ''' </summary>
     <Fact>
     Public Sub J014_1_ChooseSourceSpreadsheet()
         Dim sFolder As String = LayoutRoot & "/sheets"
         Directory.CreateDirectory(sFolder)
         Dim oXl As New Microsoft.Office.Interop.Excel.Application()
-        Dim oBook As Microsoft.Office.Interop.Excel.Workbook = oXl.Workbooks.Add()
-        Dim oSheet As Microsoft.Office.Interop.Excel.Worksheet = CType(oBook.ActiveSheet, Microsoft.Office.Interop.Excel.Worksheet)
-        oSheet.Cells(1, 1) = "Indicator"
-        oSheet.Cells(2, 1) = "Literacy rate"
-        oBook.SaveAs(sFolder & "/Data_Test.xls")
-        oBook.Close()
+        For Each sBook As String In {"Data_Test", "Data_Second"}
+            Dim oBook As Microsoft.Office.Interop.Excel.Workbook = oXl.Workbooks.Add()
+            Dim oSheet As Microsoft.Office.Interop.Excel.Worksheet = CType(oBook.ActiveSheet, Microsoft.Office.Interop.Excel.Worksheet)
+            oSheet.Cells(1, 1) = "Indicator"
+            oSheet.Cells(2, 1) = "Literacy rate"
+            oBook.SaveAs(sFolder & "/" & sBook & ".xls")
+            oBook.Close()
+        Next
 
         Dim frm As Form = AppGeneral.ArrayForms(0)
         Dim oList As DI5_SelectionList.DI5_SelectionList = Ctl(Of DI5_SelectionList.DI5_SelectionList)(frm, "DI5_SelectionList1")
+        Dim oNav As Control = Ctl(Of Control)(frm, "uc_DI5_NavigationBar1")
         oList.diprop_Address = sFolder
-        oList.diprop_SetSelectedItems = "Data_Test.xls"
-        CallPrivate(frm, "DI5_SelectionList1_DoubleClickAVL")
+        Press(oList, "Select All")
 
         Assert.True(AppGeneral.gbIMP_Fileselected)
         Assert.False(AppGeneral.gbExcelorMDB)
-        Assert.Equal("Data_Test.xls", AppGeneral.gsExcelfilenames)
-        Assert.True(File.Exists(AppGeneral.gsExcelfilePath))
-        Dim oRead As Microsoft.Office.Interop.Excel.Workbook = oXl.Workbooks.Open(AppGeneral.gsExcelfilePath)
+        Assert.Equal("Data_Second.xls{[~]}Data_Test.xls", AppGeneral.gsExcelfilenames)
+        Dim oRead As Microsoft.Office.Interop.Excel.Workbook = oXl.Workbooks.Open(Split(AppGeneral.gsExcelfilePath, "{[~]}")(1))
         Dim oRSheet As Microsoft.Office.Interop.Excel.Worksheet = CType(oRead.ActiveSheet, Microsoft.Office.Interop.Excel.Worksheet)
         Assert.Equal("Literacy rate", CStr(CType(oRSheet.Cells(2, 1), Microsoft.Office.Interop.Excel.Range).Value))
         oRead.Close()
+        Press(oNav, "Next")
+        Assert.True(AppGeneral.ArrayForms(1).Visible)
+
+        AppGeneral.FindAndDisplayThisAppForm("frmIMP_SelectFile")
+        Press(oList, "Remove All")
+        Using oDriver As New UiDriver("OK")
+            Press(oNav, "Next")
+            Assert.Equal(1, oDriver.Messages.Count)
+        End Using
+        Assert.Equal("", AppGeneral.gsExcelfilePath)
+        Assert.Equal(0, frm.Parent.Controls.GetChildIndex(frm))
     End Sub
 
     ''' <summary>

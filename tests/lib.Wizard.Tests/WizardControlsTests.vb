@@ -141,6 +141,9 @@ Public Class WizardControlsTests
             File.WriteAllText(Path.Combine(sFolder, sFile), "")
         Next
         Dim sel As New DI5_SelectionList.DI5_SelectionList
+        Dim sEvents As New List(Of String)
+        AddHandler sel.DoubleClickAVL, Sub() sEvents.Add("AVL " & sel.diprop_GetSelectedItems)
+        AddHandler sel.DoubleClickSEL, Sub() sEvents.Add("SEL " & sel.diprop_GetSelectedItems)
         Using frm As Form = Host(sel)
             sel.diprop_Extension = ".mdb"
             sel.diprop_Address = sFolder
@@ -148,17 +151,19 @@ Public Class WizardControlsTests
             Assert.Equal(New String() {"Census.mdb", "Health.mdb"}, lstAvl.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
 
             lstAvl.Items(1).Selected = True
-            Click(Child(Of Button)(sel, ">"))
+            Click(Child(Of Button)(sel, "Select Highlighted"))
             Assert.Equal("Health.mdb", sel.diprop_GetSelectedItems)
             Assert.Equal(Path.Combine(sFolder, "Health.mdb"), sel.diprop_GetFilenameWithPath)
 
-            Click(Child(Of Button)(sel, ">>"))
+            Click(Child(Of Button)(sel, "Select All"))
             Assert.Equal("Census.mdb{[~]}Health.mdb", sel.diprop_GetSelectedItems)
             Assert.Equal(0, lstAvl.Items.Count)
 
-            sel.diprop_ClearSelectedItems = True
+            Click(Child(Of Button)(sel, "Remove All"))
             Assert.Equal("", sel.diprop_GetSelectedItems)
             Assert.Equal(2, lstAvl.Items.Count)
+            ' Each move by a button tells the form, which reads the selection in its handler.
+            Assert.Equal({"AVL Health.mdb", "AVL Census.mdb{[~]}Health.mdb", "SEL "}, sEvents.ToArray())
         End Using
     End Sub
 
