@@ -5,10 +5,11 @@ Namespace Forms.Controls
     ''' <summary>
     ''' Flat image button of the list panels (select, remove, move up ...). It paints a vertical
     ''' gradient that changes while the mouse is over it (HoverColor1/2) and while it is pressed
-    ''' (ClickColor1/2), with a border whose colour follows the same states.
+    ''' (ClickColor1/2), with a border whose colour follows the same states. It is no Button: the
+    ''' forms' font pass (ApplyFont) gives every Button the 75 x 21 size of a text button.
     ''' </summary>
     Public Class DI5_HoverGradientButton
-        Inherits System.Windows.Forms.Button
+        Inherits System.Windows.Forms.ButtonBase
 
         Private Enum ButtonState
             Normal

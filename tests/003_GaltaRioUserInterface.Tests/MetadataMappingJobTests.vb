@@ -205,7 +205,10 @@ Public Class MetadataMappingJobTests
             Dim oMaster As Form = Child("frmSDMXRegistryMaster")
             Dim oCombo As ComboBox = CType(DataAdmin2.Member(oMaster, "cmbOnlineDB"), ComboBox)
             oCombo.SelectedItem = "Alpha"
-            CType(DataAdmin2.Member(oMaster, "btnDelete"), Button).PerformClick()
+            ' The image-only New and Delete keep their designer size: a font pass leaves them side by side.
+            Dim oNew As Control = CType(DataAdmin2.Member(oMaster, "btnNew"), Control), oDelete As Control = CType(DataAdmin2.Member(oMaster, "btnDelete"), Control)
+            Assert.False(oNew.Bounds.IntersectsWith(oDelete.Bounds))
+            DataAdmin2.Invoke(oDelete, "OnClick", EventArgs.Empty)
             Assert.Equal("Beta", mo.Pref("sdmx_registry", "sr1.registry_name"))
             Assert.Equal("http://127.0.0.1/b", mo.Pref("sdmx_registry", "sr1.registry_url"))
             Assert.Equal("", mo.Pref("sdmx_registry", "sr2.registry_name"))

@@ -23,14 +23,14 @@ Public Class NORREDEX3WTests
         frm.Show()
         frm.Width += 300
         ' The image-only buttons show their placeholder art beside the combo, inside the panel.
-        For Each btn As Button In {frm.btnNew, frm.btnDelete}
+        For Each btn As ButtonBase In {frm.btnNew, frm.btnDelete}
             Assert.NotNull(btn.Image)
             Assert.False(btn.Bounds.IntersectsWith(frm.cmbOnlineDB.Bounds))
             Assert.True(frm.pnlMain.ClientRectangle.Contains(btn.Bounds))
         Next
         For Each sName As String In {"3W one", "3W two"}
             Using New UiDriver("OK", GetType(frmRemote), Sub(f) FillRemote(f, sName))
-                frm.btnNew.PerformClick()
+                CallPrivate(frm.btnNew, "OnClick", EventArgs.Empty)
             End Using
         Next
         Assert.Equal({"3W one", "3W two"}, frm.cmbOnlineDB.Items.Cast(Of String)().ToArray())
@@ -40,7 +40,7 @@ Public Class NORREDEX3WTests
         Assert.Equal(NORREDEX_DB, oPref.GetIniValue("onlinedb", "db2.name"))
 
         frm.cmbOnlineDB.SelectedIndex = 0
-        frm.btnDelete.PerformClick()
+        CallPrivate(frm.btnDelete, "OnClick", EventArgs.Empty)
         oPref = New DI5_IniFileReader(sBin & "DX_Pref.xml")
         Assert.Equal(7, oPref.AllKeysInSection("onlinedb").Count)
         Assert.Equal("3W two", oPref.GetIniValue("onlinedb", "db1.connection_name"))
