@@ -26,9 +26,10 @@ Public Class frmMain
 
 	End Sub
 
-	Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-		' Closing is cancelled when clearObjects(True) returns False.
-		If clearObjects(True) = False Then
+	Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
+		' Closing is cancelled when clearObjects(True) returns False. The closing that its
+		' Application.Exit raises comes after the exit is decided, and asks nothing.
+		If e.CloseReason <> CloseReason.ApplicationExitCall AndAlso clearObjects(True) = False Then
 			e.Cancel = True
 		End If
     End Sub

@@ -241,16 +241,15 @@ Public Class JobTests
         Start()
         [Global].gbSaved = True
         [Global].gDBConnection = Nothing
-        ' Closing the main window asks to confirm (Yes); Mono raises the closing again from the
-        ' nested Application.Exit, and that second question is answered No.
+        ' Cancel asks to confirm once (Yes); a second question (answered No) would keep the window.
         Dim iAsked As Integer = 0
-        WithModals(Sub() Call_([Global].gFrmMain, "MenuItem2_Click", Nothing, EventArgs.Empty),
+        WithModals(Sub() ClickButton([Global].oFormsArray(0), "Cancel"),
                    Sub(f)
                        iAsked += 1
                        ClickButton(f, If(iAsked = 1, "Yes", "No"))
                    End Sub)
         Application.DoEvents()
-        Assert.True(iAsked >= 1)
+        Assert.Equal(1, iAsked)
         Assert.False([Global].gFrmMain.Visible)
     End Sub
 End Class
