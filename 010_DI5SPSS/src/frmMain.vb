@@ -28,9 +28,10 @@ Public Class frmMain
         ApplyLanguageSettings()
     End Sub
 
-    Private Sub frm_Main_Closing(ByVal p_eventSender As Object, ByVal p_eventArgs As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' A False result keeps the main window open.
-        If AppGeneral.ClearObjects(True) = False Then
+    Private Sub frm_Main_Closing(ByVal p_eventSender As Object, ByVal p_eventArgs As FormClosingEventArgs) Handles MyBase.FormClosing
+        ' A False result keeps the main window open. The closing that its Application.Exit raises
+        ' comes after the exit is decided, and asks nothing.
+        If p_eventArgs.CloseReason <> CloseReason.ApplicationExitCall AndAlso AppGeneral.ClearObjects(True) = False Then
             p_eventArgs.Cancel = True
         End If
     End Sub

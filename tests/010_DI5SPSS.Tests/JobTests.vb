@@ -3,9 +3,8 @@ Imports NPOI.HSSF.UserModel
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 <Assembly: TestCaseOrderer("DI5_SPSS.Tests.FinishLast", "010_DI5SPSS.Tests")>
 
-''' <summary>One test per job of the tool, each through its own forms and handlers (one collection with RuleTests, so that Finish runs last of all).</summary>
-<Collection("DI5SPSS")>
-Public Class JobTests
+''' <summary>One test per job of the tool, each through its own forms and handlers (one class with RuleTests, so that Finish runs last of all).</summary>
+Partial Public Class JobTests
 
     Private Shared Function SelectIn(ByVal oCombo As ComboBox, ByVal sDir As String) As String
         oCombo.Items.Add(sDir)
@@ -230,7 +229,17 @@ Public Class JobTests
         Call_(frm, "moFrmTime_AddTime", "2005")
         frm.nudDecimal.Value = 1
 
-        WithModals(Sub() Call_(frm, "ucDI5NavigationBar_DINav_Finish_Clicked"))
+        ' Finish ends the program, and the closing that this raises asks nothing (a question would
+        ' be answered Yes, a second one No; the failed start of the workbook's viewer is closed).
+        Dim iAsked As Integer = 0
+        WithModals(Sub() Call_(frm, "ucDI5NavigationBar_DINav_Finish_Clicked"),
+                   Sub(f)
+                       If f.Controls.Find("btnYes", True).Length = 0 Then f.Close() : Return
+                       iAsked += 1
+                       CType(f.Controls.Find(If(iAsked = 1, "btnYes", "btnNo"), True)(0), Button).PerformClick()
+                   End Sub)
+        Assert.Equal(0, iAsked)
+        Assert.True(AppGeneral.goFrmMain.IsDisposed)
 
         Using oStream As New FileStream(Path.Combine(sDir, "Data_tables.xls"), FileMode.Open, FileAccess.Read)
             Dim oBook As New HSSFWorkbook(oStream)

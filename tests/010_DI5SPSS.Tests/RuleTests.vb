@@ -1,6 +1,5 @@
-''' <summary>The rules the jobs rest on: includes followed, shared defaults, which mapping wins.</summary>
-<Collection("DI5SPSS")>
-Public Class RuleTests
+''' <summary>The rules the jobs rest on: includes followed, shared defaults, which mapping wins (in the jobs' class, so that Finish runs last of all).</summary>
+Partial Public Class JobTests
 
     <Fact>
     Public Sub J010_1_IncludedSyntax_IsRewrittenToo()
