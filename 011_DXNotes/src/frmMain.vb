@@ -55,10 +55,11 @@ Partial Public Class frmMain
     '*   frmMain_FormClosing                                     *
     '*   Function Closes the forms                               *
     '*************************************************************
-    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
 
-        ' ClearObjects returning False cancels the close and keeps the form open.
-        If AppGeneral.ClearObjects(True) = False Then
+        ' ClearObjects returning False cancels the close and keeps the form open. The closing that
+        ' its Application.Exit raises comes after the exit is decided, and asks nothing.
+        If e.CloseReason <> CloseReason.ApplicationExitCall AndAlso AppGeneral.ClearObjects(True) = False Then
             e.Cancel = True
         End If
     End Sub

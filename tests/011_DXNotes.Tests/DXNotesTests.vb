@@ -299,7 +299,7 @@ Public Class DXNotesTests
         oPref.SetIniValue("mru_notes_data", "profile", "7")
         oPref.Save()
 
-        ' Finish ends the program; the main window asks first, and the test answers No.
+        ' Finish ends the program without a question (one would be answered No).
         Using oAnswer As New DialogAnswer("No")
             CallPrivate(oFrmArray(3), "uc_DI5_NavigationBar1_DINav_Finish_Clicked")
         End Using
@@ -309,16 +309,22 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_6_ExitAsksFirst_AboutShowsTheProgram()
-        Using oAnswer As New DialogAnswer("No")
-            CallPrivate(gFrmMain, "MenuExit_Click", gFrmMain, EventArgs.Empty)
-            Assert.Equal({"Do you want to exit?"}, oAnswer.Messages.ToArray)
-        End Using
-        Assert.False(gFrmMain.IsDisposed)
-
+    Public Sub J011_6_ExitAsksOnce_AboutShowsTheProgram()
         Using oAnswer As New DialogAnswer("OK", "frmAbout")
             CallPrivate(gFrmMain, "MenuAbout_Click", gFrmMain, EventArgs.Empty)
             Assert.Equal({"DX Comments"}, oAnswer.Closed.ToArray)
         End Using
+
+        Using oAnswer As New DialogAnswer("No")
+            gFrmMain.mnuExit.PerformClick()
+            Assert.Equal({"Do you want to exit?"}, oAnswer.Messages.ToArray)
+        End Using
+        Assert.False(gFrmMain.IsDisposed)
+        ' One Yes ends the program; a second question would be answered No and keep it.
+        Using oAnswer As New DialogAnswer("Yes,No")
+            gFrmMain.mnuExit.PerformClick()
+            Assert.Equal({"Do you want to exit?"}, oAnswer.Messages.ToArray)
+        End Using
+        Assert.True(gFrmMain.IsDisposed)
     End Sub
 End Class

@@ -187,7 +187,9 @@ Friend Class DialogAnswer
             If Not oForm.Visible Then Continue For
             If TypeOf oForm Is DI5_MessageBox.frmMessage Then
                 Messages.Add(oForm.Controls.OfType(Of TextBox)().First().Text)
-                Dim oButtons As Control() = oForm.Controls.Find("btn" & msButton, True)
+                ' "Yes,No" answers the first message Yes and the later ones No.
+                Dim sButtons() As String = msButton.Split(","c)
+                Dim oButtons As Control() = oForm.Controls.Find("btn" & sButtons(Math.Min(Messages.Count, sButtons.Length) - 1), True)
                 CType(If(oButtons.Length > 0, oButtons(0), oForm.AcceptButton), Button).PerformClick()
             ElseIf oForm.GetType.Name = "MessageBoxForm" Then
                 Dim oText As FieldInfo = oForm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
