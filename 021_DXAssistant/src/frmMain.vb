@@ -53,10 +53,11 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub frm_Main_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frm_Main_Closing(ByVal sender As System.Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
 
-        ' If ClearObjects returns False, the close is cancelled and the form stays open.
-        If Not ClearObjects(True) Then
+        ' If ClearObjects returns False, the close is cancelled and the form stays open. The closing
+        ' that its Application.Exit raises comes after the exit is decided, and asks nothing.
+        If e.CloseReason <> CloseReason.ApplicationExitCall AndAlso Not ClearObjects(True) Then
             e.Cancel = True
         End If
 

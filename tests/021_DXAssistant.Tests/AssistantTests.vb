@@ -1,5 +1,7 @@
 Imports DI5_INIFile
 
+<Assembly: TestCaseOrderer("DX_Assistant.Tests.FinishLast", "021_DXAssistant.Tests")>
+
 ''' <summary>One test per job of DX Assistant, through the steps as the program joins them.</summary>
 <Collection("DX Assistant")>
 Public Class AssistantTests
@@ -192,7 +194,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_9_Moving_a_section_up_saves_the_viewing_order()
+    Public Sub J021_9_Finish_saves_the_viewing_order_of_a_section_moved_up_and_ends_the_program()
         MakeAssistantDatabase()
         ResetProgram()
         OpenOnline()
@@ -204,7 +206,12 @@ Public Class AssistantTests
         Assert.Equal({INDICATOR_TYPE, AREA_TYPE}, frm.lstSel.Items.Cast(Of ListViewItem)().Select(Function(o) CStr(o.Tag)).ToArray())
         frm.lstSel.Items(1).Selected = True
         CallPrivate(frm, "btnDVUp_Click", Nothing, EventArgs.Empty)
-        frm.SaveSequences()
+        ' Finish asks nothing (a question would be answered No and keep the program).
+        Using oDriver As New UiDriver("No")
+            CallPrivate(frm, "ucDI5NavigationBar_DINav_Finish_Clicked")
+            Assert.Empty(oDriver.Messages)
+        End Using
+        Assert.True(goFrmMain.IsDisposed)
         Assert.Equal(AREA_TYPE, Scalar("SELECT Assistant_Type FROM UT_Assistant_en ORDER BY Assistant_Order LIMIT 1"))
         Assert.Equal(AREA_TYPE, Scalar("SELECT Assistant_Type FROM UT_Assistant_fr ORDER BY Assistant_Order LIMIT 1"))
     End Sub

@@ -111,3 +111,11 @@ Friend Module TestSupport
         Return frm
     End Function
 End Module
+
+''' <summary>Runs Finish last: it ends the program (Application.Exit), after which this Mono shows no new main window in the same process.</summary>
+Public Class FinishLast
+    Implements Xunit.Sdk.ITestCaseOrderer
+    Public Function OrderTestCases(Of TTestCase As Xunit.Abstractions.ITestCase)(ByVal testCases As IEnumerable(Of TTestCase)) As IEnumerable(Of TTestCase) Implements Xunit.Sdk.ITestCaseOrderer.OrderTestCases
+        Return testCases.OrderBy(Function(t) t.TestMethod.Method.Name.Contains("_Finish_"))
+    End Function
+End Class
