@@ -203,7 +203,7 @@ Public Class DI5_ToolBar
                 txtSearch.Margin = New Padding(miHorizontalSpacing, If(mbBigToolBar, 10, 2), 0, 0)
                 pnlButtons.Controls.Add(txtSearch)
             End If
-            Dim chk As New CheckBox
+            Dim chk As New BarButton
             chk.Appearance = Appearance.Button
             chk.AutoCheck = oButton.Checkable
             chk.TextAlign = ContentAlignment.MiddleCenter
@@ -260,6 +260,15 @@ Public Class DI5_ToolBar
         oButton.Checked = CType(sender, CheckBox).Checked
         RaiseEvent DI_ToolBar_Button_Clicked(oButton.Location)
     End Sub
+
+    ''' <summary>A bar button that a click leaves the focus with the form's control, as the forms read ActiveControl.</summary>
+    Private Class BarButton
+        Inherits CheckBox
+
+        Public Sub New()
+            SetStyle(ControlStyles.Selectable, False)
+        End Sub
+    End Class
 
     ''' <summary>Enter in the search box works as a click on the Search button.</summary>
     Private Sub txtSearch_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtSearch.KeyDown

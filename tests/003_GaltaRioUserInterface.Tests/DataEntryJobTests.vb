@@ -321,7 +321,7 @@ Public Class DataEntryJobTests
                                           oSheet = CType(DataAdmin2.Member(oInfo, "WBInfo"), Control).Tag
                                           oInfo.Close()
                                       End Sub)
-        DataAdmin2.Invoke(oSource, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 5)
+        ClickToolBar(CType(DataAdmin2.Member(oSource, "DI5_ToolBar1"), DI5_ToolBar.DI5_ToolBar), 5)
         oTimer.Stop()
         Assert.Equal("UNESCO_Survey 2005", sName)
         ' The source's metadata is shown through the style sheet linked to it.
