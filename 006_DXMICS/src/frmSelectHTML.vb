@@ -170,7 +170,7 @@ Public Class frmSelectHTML
         Dim objLang As Xml.XmlDocument = GetLanguageFile()
         SetToolBarText(objLang, oCtrl)
         With oCtrl
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.All, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Information_button, True)
             .diMet_LoadToolBarButtons()
         End With
         objLang = Nothing

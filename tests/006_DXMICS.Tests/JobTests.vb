@@ -30,7 +30,7 @@ Public Class JobTests
         Dim frm As frmSelectHTML = CType(AppGeneral.oFormsArray(0), frmSelectHTML)
         Call_(frm, "DI5_SelectionList2_ClickAVL", "mics.htm")
         Dim oShown As New List(Of String)
-        WithModals(Sub() Call_(frm, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 5),
+        WithModals(Sub() ClickToolBar(frm.ucDI5ToolBar, 5),
                    Sub(f)
                        oShown.Add(f.GetType().Name & ":" & CStr(Field(f, "mFileName")))
                        f.Close()
