@@ -196,7 +196,7 @@ Public Class JobTests
         [Global].gbReloadDataset = False
         Dim frm As frmMultipleQuestions = CType([Global].oFormsArray(5), frmMultipleQuestions)
         Call_(frm, "frmOpen_Activated", frm, EventArgs.Empty)
-        Call_(frm, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 1)
+        ClickToolBar(frm.DI5_ToolBar1, 1)
         frm.TreeView1.SelectedNode = frm.TreeView1.Nodes(0).Nodes(0)
         For Each item As ListViewItem In frm.lvwQuestions.Items
             item.Checked = True
