@@ -415,8 +415,8 @@ Partial Public Class frmMapping
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DataLinkage, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.MetadataLinkage, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ViewLog, False)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.RowData, True)
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.ColumnData, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Thesaurus, False)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.VariableInfo, False)
 
@@ -461,11 +461,11 @@ Partial Public Class frmMapping
                     Me.Cursor = Cursors.Default
                 End Try
                 Me.Cursor = Cursors.Default
-            Case DI5_ToolBar.clsButton.ButtonTypes.ColumnData
+            Case DI5_ToolBar.clsButton.ButtonTypes.Import_button
 
                 ImportDXS("", False)
 
-            Case DI5_ToolBar.clsButton.ButtonTypes.RowData
+            Case DI5_ToolBar.clsButton.ButtonTypes.Export_button
 
                 ExportToDXSFile()
 

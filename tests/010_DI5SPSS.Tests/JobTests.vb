@@ -159,7 +159,7 @@ Public Class JobTests
     Private Shared Function ExportMappings(ByVal frm As frmMapping, ByVal sDir As String) As String
         AppGeneral.gsLastSelectedFile = sDir & "/tables.sps"
         AppGeneral.gsDXSFldr = sDir & "/"
-        WithModals(Sub() Call_(frm, "DI5ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.RowData)))
+        WithModals(Sub() ClickToolBar(frm.ucDI5ToolBar, DI5_ToolBar.clsButton.ButtonTypes.Export_button))
         Return Path.Combine(sDir, "tables.dxs")
     End Function
 
@@ -183,7 +183,7 @@ Public Class JobTests
         Dim sDxs As String = ExportMappings(frm, NewFolder())
 
         frm = MappingOn(bPolioFirst:=True)
-        WithModals(Sub() Call_(frm, "DI5ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.ColumnData)),
+        WithModals(Sub() ClickToolBar(frm.ucDI5ToolBar, DI5_ToolBar.clsButton.ButtonTypes.Import_button),
                    Sub(f)
                        Dim o As frmImpOption = CType(f, frmImpOption)
                        o.chkCols.Checked = True

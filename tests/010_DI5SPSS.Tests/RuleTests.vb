@@ -30,7 +30,7 @@ Public Class RuleTests
         Dim sDxs As String = Path.Combine(NewFolder(), "tables.dxs")
         AppGeneral.gsLastSelectedFile = Path.ChangeExtension(sDxs, ".sps")
         AppGeneral.gsDXSFldr = Path.GetDirectoryName(sDxs) & "/"
-        WithModals(Sub() Call_(frm, "DI5ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.RowData)))
+        WithModals(Sub() ClickToolBar(frm.ucDI5ToolBar, DI5_ToolBar.clsButton.ButtonTypes.Export_button))
         AppGeneral.gsMultiple_AreaID = "N01"
         AppGeneral.gsMultiple_AreaName = "North"
         AppGeneral.gsMultiple_Timeperiod = "2005"

@@ -70,8 +70,13 @@ Friend Module Wizard
                                        seen.Add(f)
                                        If f.GetType().FullName.Contains("CommonDialog") Then
                                            Dim oDialog As FileDialog = If(sFile = "", CType(AppGeneral.goDlgsave, FileDialog), AppGeneral.goDlgopen)
-                                           If sFile <> "" Then CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(oDialog), ComboBox).Text = sFile
-                                           GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oDialog, New Object() {Nothing, EventArgs.Empty})
+                                           If GetType(FileDialog).GetField("form", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(oDialog) IsNot f Then
+                                               ' The other file dialog than the one the test answers is cancelled.
+                                               f.Close()
+                                           Else
+                                               If sFile <> "" Then CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(oDialog), ComboBox).Text = sFile
+                                               GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oDialog, New Object() {Nothing, EventArgs.Empty})
+                                           End If
                                        ElseIf handler IsNot Nothing Then
                                            handler(f)
                                        Else
