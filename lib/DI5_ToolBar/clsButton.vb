@@ -45,7 +45,6 @@ Public Class clsButton
         btnNewDatabase = 1
         btnNewDS = 1
         btnOrientation = 1
-        btnSpel = 1
         ButtonAddCopy = 1
         CancelChanges = 1
         ClearAll = 1
@@ -275,6 +274,7 @@ Public Class clsButton
         btnFilePrintPreview = 9
         btnMap_Query = 9
         btnPrefrences = 9
+        btnSpel = 9
         btnUpdateRelations = 9
         BUTTON_CUSTOMISE = 9
         Button_GotoDBCreator = 9

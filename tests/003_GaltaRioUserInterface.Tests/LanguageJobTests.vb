@@ -126,6 +126,14 @@ Public Class LanguageJobTests
             DataAdmin2.Invoke(oSel, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
             Dim oTo As Form = Child("frmDL_TransferTo")
             Assert.Contains("French [fr]", CType(DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_HashTableName, Hashtable).Keys.Cast(Of String))
+            ' The target step's New button opens the dialog that adds a language to the list.
+            Dim sNew As String = Nothing
+            DataAdmin2.OnDialog("FrmDL_NewLanguage", Sub(oNew)
+                                                         sNew = oNew.Name
+                                                         oNew.Close()
+                                                     End Sub)
+            ClickToolBar(CType(DataAdmin2.Member(oTo, "DI5_ToolBar1"), DI5_ToolBar.DI5_ToolBar), DI5_ToolBar.clsButton.ButtonTypes.btnNewDS)
+            Assert.Equal("FrmDL_NewLanguage", sNew)
             DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_SetSelectedItems = "French [fr]"
             DataAdmin2.Invoke(oTo, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
             Assert.Equal("French [fr]", DataAdmin2.G("gDL_trglng"))
