@@ -76,7 +76,6 @@ Public Class clsButton
         btnEditSaveAs = 2
         btnFileSave = 2
         btnImportDataNew = 2
-        btnLanguageList = 2
         btnMapNav_NewProject = 2
         btnMapNav_Paste = 2
         btnRekeyStart = 2
@@ -123,7 +122,6 @@ Public Class clsButton
         BTN_RESET = 4
         btnEditCut = 4
         btnImportDataFiles = 4
-        btnLabelSearch = 4
         btnMap_ZoomOut = 4
         btnMapAPI = 4
         Button_Reports = 4
@@ -327,6 +325,7 @@ Public Class clsButton
         UNDERLINE = 10
         btnExportTextEntry = 11
         btnhelp = 11
+        btnLabelSearch = 11
         btnRedo = 11
         btnToggleOnOff = 11
         btnToolProperties = 11
@@ -351,6 +350,7 @@ Public Class clsButton
         ValidValues = 11
         BTN_DEIMPORT = 12
         btnExportLibraryMeta = 12
+        btnLanguageList = 12
         btnLoadAction = 12
         btnTimePeriod = 12
         btnToolBackup = 12
