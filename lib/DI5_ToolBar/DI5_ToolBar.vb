@@ -181,7 +181,7 @@ Public Class DI5_ToolBar
     End Sub
 
     Public Sub diMet_ButtonsText(ByVal eButton As clsButton.ButtonTypes, ByVal sText As String)
-        GetButton(eButton).Text = sText
+        GetButton(eButton).Text = If(sText, "")
     End Sub
 
     ''' <summary>Moves a button to another location; its clicks then report the new location.</summary>
@@ -197,7 +197,7 @@ Public Class DI5_ToolBar
         pnlButtons.SuspendLayout()
         pnlButtons.Controls.Clear()
         For Each oButton As clsButton In moButtons.Values
-            If Not oButton.Visible Then Continue For
+            If Not oButton.Visible OrElse oButton.Text Is Nothing Then Continue For
             If oButton Is moSearchButton Then
                 txtSearch.Width = 120
                 txtSearch.Margin = New Padding(miHorizontalSpacing, If(mbBigToolBar, 10, 2), 0, 0)
@@ -222,11 +222,14 @@ Public Class DI5_ToolBar
     End Sub
 #End Region
 
-    ''' <summary>The button at the type's location; a location that the bar lacks gets a button.</summary>
+    ''' <summary>
+    ''' The button at the type's location. A location that the bar lacks gets a button, which is laid
+    ''' out once a form gives it a text: enabling a button that the bar lacks puts up nothing.
+    ''' </summary>
     Private Function GetButton(ByVal eButton As clsButton.ButtonTypes) As clsButton
         Dim oButton As clsButton = Nothing
         If Not moButtons.TryGetValue(CInt(eButton), oButton) Then
-            oButton = New clsButton(CInt(eButton), eButton.ToString())
+            oButton = New clsButton(CInt(eButton), Nothing)
             moButtons(CInt(eButton)) = oButton
         End If
         Return oButton

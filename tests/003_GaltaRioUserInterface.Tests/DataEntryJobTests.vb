@@ -242,6 +242,9 @@ Public Class DataEntryJobTests
         Dim oTable As DataTable = CType(DataAdmin2.Member(oEntry, "mDT_Source"), DataTable)
         Dim oGrid As Object = DataAdmin2.Member(oEntry, "UltraGrid")
         Assert.Equal(2, oGrid.Rows.Count)
+        ' The bar shows its buttons by their texts, none by a button type's name.
+        Dim oBar As Control = CType(DataAdmin2.Member(oEntry, "DI5_ToolBar1"), Control).Controls(0)
+        Assert.DoesNotContain(oBar.Controls.OfType(Of CheckBox)(), Function(c) [Enum].IsDefined(GetType(DI5_ToolBar.clsButton.ButtonTypes), c.Text))
 
         DataAdmin2.Invoke(oEntry, "MenuDecimal_Click", Nothing, EventArgs.Empty)
         Dim oDecimal As Form = CType(DataAdmin2.Member(oEntry, "ofrm_Decimal"), Form)
