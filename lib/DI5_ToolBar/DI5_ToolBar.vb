@@ -181,7 +181,7 @@ Public Class DI5_ToolBar
     End Sub
 
     Public Sub diMet_ButtonsText(ByVal eButton As clsButton.ButtonTypes, ByVal sText As String)
-        GetButton(eButton).Text = sText
+        GetButton(eButton).Text = If(sText, "")
     End Sub
 
     ''' <summary>Moves a button to another location; its clicks then report the new location.</summary>
@@ -197,13 +197,13 @@ Public Class DI5_ToolBar
         pnlButtons.SuspendLayout()
         pnlButtons.Controls.Clear()
         For Each oButton As clsButton In moButtons.Values
-            If Not oButton.Visible Then Continue For
+            If Not oButton.Visible OrElse oButton.Text Is Nothing Then Continue For
             If oButton Is moSearchButton Then
                 txtSearch.Width = 120
                 txtSearch.Margin = New Padding(miHorizontalSpacing, If(mbBigToolBar, 10, 2), 0, 0)
                 pnlButtons.Controls.Add(txtSearch)
             End If
-            Dim chk As New CheckBox
+            Dim chk As New BarButton
             chk.Appearance = Appearance.Button
             chk.AutoCheck = oButton.Checkable
             chk.TextAlign = ContentAlignment.MiddleCenter
@@ -222,11 +222,14 @@ Public Class DI5_ToolBar
     End Sub
 #End Region
 
-    ''' <summary>The button at the type's location; a location that the bar lacks gets a button.</summary>
+    ''' <summary>
+    ''' The button at the type's location. A location that the bar lacks gets a button, which is laid
+    ''' out once a form gives it a text: enabling a button that the bar lacks puts up nothing.
+    ''' </summary>
     Private Function GetButton(ByVal eButton As clsButton.ButtonTypes) As clsButton
         Dim oButton As clsButton = Nothing
         If Not moButtons.TryGetValue(CInt(eButton), oButton) Then
-            oButton = New clsButton(CInt(eButton), eButton.ToString())
+            oButton = New clsButton(CInt(eButton), Nothing)
             moButtons(CInt(eButton)) = oButton
         End If
         Return oButton
@@ -260,6 +263,15 @@ Public Class DI5_ToolBar
         oButton.Checked = CType(sender, CheckBox).Checked
         RaiseEvent DI_ToolBar_Button_Clicked(oButton.Location)
     End Sub
+
+    ''' <summary>A bar button that a click leaves the focus with the form's control, as the forms read ActiveControl.</summary>
+    Private Class BarButton
+        Inherits CheckBox
+
+        Public Sub New()
+            SetStyle(ControlStyles.Selectable, False)
+        End Sub
+    End Class
 
     ''' <summary>Enter in the search box works as a click on the Search button.</summary>
     Private Sub txtSearch_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtSearch.KeyDown

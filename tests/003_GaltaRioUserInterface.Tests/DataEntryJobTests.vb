@@ -242,6 +242,9 @@ Public Class DataEntryJobTests
         Dim oTable As DataTable = CType(DataAdmin2.Member(oEntry, "mDT_Source"), DataTable)
         Dim oGrid As Object = DataAdmin2.Member(oEntry, "UltraGrid")
         Assert.Equal(2, oGrid.Rows.Count)
+        ' The bar shows its buttons by their texts, none by a button type's name.
+        Dim oBar As Control = CType(DataAdmin2.Member(oEntry, "DI5_ToolBar1"), Control).Controls(0)
+        Assert.DoesNotContain(oBar.Controls.OfType(Of CheckBox)(), Function(c) [Enum].IsDefined(GetType(DI5_ToolBar.clsButton.ButtonTypes), c.Text))
 
         DataAdmin2.Invoke(oEntry, "MenuDecimal_Click", Nothing, EventArgs.Empty)
         Dim oDecimal As Form = CType(DataAdmin2.Member(oEntry, "ofrm_Decimal"), Form)
@@ -321,7 +324,7 @@ Public Class DataEntryJobTests
                                           oSheet = CType(DataAdmin2.Member(oInfo, "WBInfo"), Control).Tag
                                           oInfo.Close()
                                       End Sub)
-        DataAdmin2.Invoke(oSource, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 5)
+        ClickToolBar(CType(DataAdmin2.Member(oSource, "DI5_ToolBar1"), DI5_ToolBar.DI5_ToolBar), 5)
         oTimer.Stop()
         Assert.Equal("UNESCO_Survey 2005", sName)
         ' The source's metadata is shown through the style sheet linked to it.
