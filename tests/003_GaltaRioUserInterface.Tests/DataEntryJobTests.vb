@@ -151,7 +151,7 @@ Public Class DataEntryJobTests
         Assert.Equal("working copy", File.ReadAllText(sSaveAs))
     End Sub
     Private Shared Sub Click(ByVal oForm As Form, ByVal sButton As String)
-        CType(DataAdmin2.Member(oForm, sButton), Button).PerformClick()
+        DataAdmin2.Invoke(DataAdmin2.Member(oForm, sButton), "OnClick", EventArgs.Empty)
         Application.DoEvents()
     End Sub
 
