@@ -2,21 +2,22 @@ Partial Public Class Queries
     ' The assistant of a dataset, one set of tables per language, named by the caller:
     ' Assistant_Topic_<lng> (Topic_NId, Topic_Name, Indicator_GId, Topic_Intro), Assistant_<lng>
     ' (Assistant_NId, Topic_NId, Assistant_Type, Assistant, Assistant_Order) and
-    ' Assistant_eBook_<lng> (EBook_NId, EBook: the PDF). bOnline makes the tables for a SQL
-    ' Server database, else for MS Access.
+    ' Assistant_eBook_<lng> (EBook_NId, EBook: the PDF). bOnline makes the tables for the online
+    ' database of server type iServerType (SQL Server when not given, as in the notes tables), else
+    ' for MS Access.
 
-    Public Function CreateAssistantTopicTbl(ByVal sTable As String, ByVal bOnline As Boolean) As String
-        Return "CREATE TABLE " & sTable & " (Topic_NId " & AutoKey(bOnline, 0) & ", Topic_Name " & TextType(bOnline, 0, 255) & _
-               ", Indicator_GId " & TextType(bOnline, 0, 255) & ", Topic_Intro " & TextType(bOnline, 0, 1000) & ")"
+    Public Function CreateAssistantTopicTbl(ByVal sTable As String, ByVal bOnline As Boolean, Optional ByVal iServerType As Integer = 0) As String
+        Return "CREATE TABLE " & sTable & " (Topic_NId " & AutoKey(bOnline, iServerType) & ", Topic_Name " & TextType(bOnline, iServerType, 255) & _
+               ", Indicator_GId " & TextType(bOnline, iServerType, 255) & ", Topic_Intro " & TextType(bOnline, iServerType, 1000) & ")"
     End Function
 
-    Public Function CreateAssistantTbl(ByVal sTable As String, ByVal bOnline As Boolean) As String
-        Return "CREATE TABLE " & sTable & " (Assistant_NId " & AutoKey(bOnline, 0) & ", Topic_NId INT, Assistant_Type " & TextType(bOnline, 0, 50) & _
-               ", Assistant " & TextType(bOnline, 0, 1000) & ", Assistant_Order INT)"
+    Public Function CreateAssistantTbl(ByVal sTable As String, ByVal bOnline As Boolean, Optional ByVal iServerType As Integer = 0) As String
+        Return "CREATE TABLE " & sTable & " (Assistant_NId " & AutoKey(bOnline, iServerType) & ", Topic_NId INT, Assistant_Type " & TextType(bOnline, iServerType, 50) & _
+               ", Assistant " & TextType(bOnline, iServerType, 1000) & ", Assistant_Order INT)"
     End Function
 
-    Public Function CreateAssistantEBookTbl(ByVal sTable As String, ByVal bOnline As Boolean) As String
-        Return "CREATE TABLE " & sTable & " (EBook_NId " & AutoKey(bOnline, 0) & ", EBook " & If(bOnline, "IMAGE", "LONGBINARY") & ")"
+    Public Function CreateAssistantEBookTbl(ByVal sTable As String, ByVal bOnline As Boolean, Optional ByVal iServerType As Integer = 0) As String
+        Return "CREATE TABLE " & sTable & " (EBook_NId " & AutoKey(bOnline, iServerType) & ", EBook " & BinaryType(bOnline, iServerType) & ")"
     End Function
 
     ''' <summary>The rows of an assistant table, with a WHERE (and ORDER BY) clause of the caller's.</summary>

@@ -32,6 +32,15 @@ Partial Public Class Queries
         Return "DATETIME"
     End Function
 
+    Private Shared Function BinaryType(ByVal bOnline As Boolean, ByVal iServerType As Integer) As String
+        If Not bOnline Then Return "LONGBINARY"
+        Select Case iServerType
+            Case 3 : Return "LONGBLOB"
+            Case 2 : Return "BLOB"
+            Case Else : Return "IMAGE"
+        End Select
+    End Function
+
     Private Shared Function FlagType(ByVal bOnline As Boolean, ByVal iServerType As Integer) As String
         If Not bOnline Then Return "YESNO"
         Select Case iServerType
