@@ -34,7 +34,7 @@ Public Class frmTopics
     Private Sub Frm_SelectTemplate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.WindowState = FormWindowState.Normal
         ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = True
-        ' All buttons are disabled first, so only the four enabled in SetToolBarButtons are
+        ' All buttons are disabled first, so only the five enabled in SetToolBarButtons are
         ' active.
         AppGeneral.DisableAllToolBarButtons(ucDI5ToolBar)
         Me.SetToolBarButtons()
@@ -302,6 +302,7 @@ Public Class frmTopics
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.New_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Save_button, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, True)
             .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Import_button, True)
 
             .diMet_LoadToolBarButtons()
@@ -503,9 +504,9 @@ Public Class frmTopics
                         lsEBookTable = AppGeneral.gsTblPrefix & "Assistant_eBook_" & lodrWrRow("Language_Code").ToString
                         lsTopicTable = AppGeneral.gsTblPrefix & "Assistant_Topic_" & lodrWrRow("Language_Code").ToString
                         Try
-                            goDE_DB.ExecuteNonQuery(goDE_Queries.CreateAssistantEBookTbl(lsEBookTable, True))
-                            goDE_DB.ExecuteNonQuery(goDE_Queries.CreateAssistantTbl(lsAssistantTblName, True))
-                            goDE_DB.ExecuteNonQuery(goDE_Queries.CreateAssistantTopicTbl(lsTopicTable, True))
+                            goDE_DB.ExecuteNonQuery(goDE_Queries.CreateAssistantEBookTbl(lsEBookTable, True, AppGeneral.gsServerType))
+                            goDE_DB.ExecuteNonQuery(goDE_Queries.CreateAssistantTbl(lsAssistantTblName, True, AppGeneral.gsServerType))
+                            goDE_DB.ExecuteNonQuery(goDE_Queries.CreateAssistantTopicTbl(lsTopicTable, True, AppGeneral.gsServerType))
                         Catch ex As Exception
                             AppGeneral.ShowErrorMessage(ex)
                         End Try

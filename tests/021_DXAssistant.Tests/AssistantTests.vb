@@ -91,26 +91,33 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_4_Topics_are_added_in_every_language_renamed_and_deleted()
+    Public Sub J021_4_Step_2_makes_the_tables_and_its_toolbar_adds_renames_and_deletes_topics()
         MakeAssistantDatabase()
         ResetProgram()
         OpenOnline()
+        ' The database has no assistant tables: step 2 makes them, for MySQL, in both languages.
         Dim frm As frmTopics = AddTopic("Health")
-        Assert.Equal("Health", Scalar("SELECT Topic_Name FROM UT_Assistant_Topic_en"))
-        Assert.Equal("# Health", Scalar("SELECT Topic_Name FROM UT_Assistant_Topic_fr"))
+        AddTopic("Water")
+        Assert.Equal(6L, CLng(Scalar("SELECT COUNT(*) FROM information_schema.tables WHERE table_schema = DATABASE() AND table_name LIKE 'UT\_Assistant%'")))
+        Assert.Equal("Health,Water", Scalar("SELECT GROUP_CONCAT(Topic_Name ORDER BY Topic_NId) FROM UT_Assistant_Topic_en"))
+        Assert.Equal("# Health,# Water", Scalar("SELECT GROUP_CONCAT(Topic_Name ORDER BY Topic_NId) FROM UT_Assistant_Topic_fr"))
+
+        ' A name that the list holds is refused.
+        AddTopic("Water")
+        Assert.Equal(2L, CLng(Scalar("SELECT COUNT(*) FROM UT_Assistant_Topic_en")))
 
         CallPrivate(frm, "ucDI5SelectionList_ClickAVL", "Health")
         Using New UiDriver("OK", GetType(frmCreateTopics), Sub(f) TypeTopic(f, "Nutrition"))
-            CallPrivate(frm, "ucDI5ToolBar_DI_ToolBar_Button_Clicked", 2)
+            ClickToolBar(frm.ucDI5ToolBar, 2)
         End Using
-        Assert.Equal("Nutrition", Scalar("SELECT Topic_Name FROM UT_Assistant_Topic_en"))
+        Assert.Equal("Nutrition,Water", Scalar("SELECT GROUP_CONCAT(Topic_Name ORDER BY Topic_NId) FROM UT_Assistant_Topic_en"))
 
-        CallPrivate(frm, "ucDI5SelectionList_ClickAVL", "Nutrition")
+        CallPrivate(frm, "ucDI5SelectionList_ClickAVL", "Water")
         Using New UiDriver("Yes")
-            CallPrivate(frm, "ucDI5ToolBar_DI_ToolBar_Button_Clicked", 4)
+            ClickToolBar(frm.ucDI5ToolBar, 4)
         End Using
-        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM UT_Assistant_Topic_en")))
-        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM UT_Assistant_Topic_fr")))
+        Assert.Equal("Nutrition", Scalar("SELECT GROUP_CONCAT(Topic_Name) FROM UT_Assistant_Topic_en"))
+        Assert.Equal("# Health", Scalar("SELECT GROUP_CONCAT(Topic_Name) FROM UT_Assistant_Topic_fr"))
     End Sub
 
     <Fact>
@@ -172,6 +179,7 @@ Public Class AssistantTests
         ResetProgram()
         OpenOnline()
         AddTopic("Health")
+        Scalar("INSERT INTO UT_Assistant_eBook_en (EBook) VALUES ('old book')")
         Dim frm As frmContent = WriteSection(INDICATOR_TYPE, "Pick an indicator from the list.")
         WriteSection(AREA_TYPE, "Pick the areas to show.")
         Using oDriver As New UiDriver("OK")

@@ -39,8 +39,8 @@ Friend Module TestSupport
     End Function
 
     ''' <summary>
-    ''' The assistant database made anew: the DevInfo tables, then assistant.sql's French and eBook
-    ''' tables and rows (dataset UT in English and French, user ann).
+    ''' The assistant database made anew: the DevInfo tables, then assistant.sql's rows (dataset UT in
+    ''' English and French, user ann), without the assistant tables, which step 2 makes.
     ''' </summary>
     Public Sub MakeAssistantDatabase()
         Using oDB As DI5_DB.DataBase = Database.Open()
@@ -84,14 +84,20 @@ Friend Module TestSupport
     ''' <summary>Step 2 as it opens (tables checked, topics listed), then topic sName added through its dialog.</summary>
     Public Function AddTopic(ByVal sName As String) As frmTopics
         Dim frm As frmTopics = CType(goFormsArray(1), frmTopics)
-        CallPrivate(frm, "Frm_Activated", Nothing, EventArgs.Empty)
-        Using New UiDriver("OK", GetType(frmCreateTopics), Sub(f) TypeTopic(f, sName))
-            CallPrivate(frm, "ucDI5ToolBar_DI_ToolBar_Button_Clicked", 1)
+        ' A message shown by the dialog's OK is answered by the first driver while the second waits on it.
+        Using oMessages As New UiDriver("OK"), oDialog As New UiDriver("OK", GetType(frmCreateTopics), Sub(f) TypeTopic(f, sName))
+            CallPrivate(frm, "Frm_Activated", Nothing, EventArgs.Empty)
+            ClickToolBar(frm.ucDI5ToolBar, 1)
+            gsTopicName = sName
+            giTopicNid = GetTopicNid(sName)
         End Using
-        gsTopicName = sName
-        giTopicNid = GetTopicNid(sName)
         Return frm
     End Function
+
+    ''' <summary>Clicks the button at location iLocation of a step's toolbar, as the user does.</summary>
+    Public Sub ClickToolBar(ByVal oToolBar As DI5_ToolBar.DI5_ToolBar, ByVal iLocation As Integer)
+        CallPrivate(oToolBar.Controls(0).Controls.OfType(Of CheckBox)().Single(Function(c) CType(c.Tag, DI5_ToolBar.clsButton).Location = iLocation), "OnClick", EventArgs.Empty)
+    End Sub
 
     Public Sub TypeTopic(ByVal oForm As Form, ByVal sName As String)
         Dim frm As frmCreateTopics = CType(oForm, frmCreateTopics)

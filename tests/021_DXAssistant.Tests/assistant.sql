@@ -1,11 +1,6 @@
-DROP TABLE IF EXISTS UT_Assistant_Topic_fr, UT_Assistant_fr, UT_Assistant_eBook_en, UT_Assistant_eBook_fr;
+DROP TABLE IF EXISTS UT_Assistant_Topic_en, UT_Assistant_en, UT_Assistant_Topic_fr, UT_Assistant_fr, UT_Assistant_eBook_en, UT_Assistant_eBook_fr;
 INSERT INTO DB_Available_Databases (AvlDB_Name, AvlDB_Prefix, AvlDB_Default) VALUES ('Assistant sample', 'UT', 1);
 INSERT INTO UT_Language (Language_Name, Language_Code, Language_Default) VALUES ('English [en]', 'en', 1), ('French [fr]', 'fr', 0);
 INSERT INTO User (User_Name, User_PWD, isAdmin, isLoggedIn) VALUES ('ann', 'secret', 0, 0);
 INSERT INTO User_Access (User_NId, DB_Prefix, Access_To, Last_Logout) VALUES (1, 'UT', 'A', '2026-01-01 10:00:00');
 INSERT INTO UT_Indicator_en (Indicator_Name, Indicator_GId, Indicator_Info, Indicator_Global) VALUES ('Infant mortality rate', 'IMR', '', 1), ('Literacy rate', 'LIT', '', 0);
-CREATE TABLE UT_Assistant_Topic_fr (Topic_NId INT AUTO_INCREMENT PRIMARY KEY, Topic_Name VARCHAR(255), Indicator_GId VARCHAR(255), Topic_Intro TEXT);
-CREATE TABLE UT_Assistant_fr (Assistant_NId INT AUTO_INCREMENT PRIMARY KEY, Topic_NId INT, Assistant_Type VARCHAR(50), Assistant TEXT, Assistant_Order INT);
-CREATE TABLE UT_Assistant_eBook_en (EBook_NId INT AUTO_INCREMENT PRIMARY KEY, EBook LONGBLOB);
-CREATE TABLE UT_Assistant_eBook_fr (EBook_NId INT AUTO_INCREMENT PRIMARY KEY, EBook LONGBLOB);
-INSERT INTO UT_Assistant_eBook_en (EBook) VALUES ('old book');
