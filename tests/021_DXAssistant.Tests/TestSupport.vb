@@ -94,11 +94,6 @@ Friend Module TestSupport
         Return frm
     End Function
 
-    ''' <summary>Clicks the button at location iLocation of a step's toolbar, as the user does.</summary>
-    Public Sub ClickToolBar(ByVal oToolBar As DI5_ToolBar.DI5_ToolBar, ByVal iLocation As Integer)
-        CallPrivate(oToolBar.Controls(0).Controls.OfType(Of CheckBox)().Single(Function(c) CType(c.Tag, DI5_ToolBar.clsButton).Location = iLocation), "OnClick", EventArgs.Empty)
-    End Sub
-
     Public Sub TypeTopic(ByVal oForm As Form, ByVal sName As String)
         Dim frm As frmCreateTopics = CType(oForm, frmCreateTopics)
         frm.txtTopic.Text = sName
