@@ -158,6 +158,7 @@ Public Class frmOG_Publish
 
   End Sub
   Private Sub ErrorNotify_Sink(ByVal sFileName As String, ByVal sError As String)
+    AppGeneral.ShowErrorMessage(New Exception(sError) With {.Source = sFileName})
   End Sub
 
   Private Sub NewFileLoaded_Sink(ByVal sFileName As String)

@@ -236,7 +236,9 @@ ErrHandler:
             .Visible = False
         End With
 
-        ' Excel stays running and hidden, only moved out of the panel.
+        ' Excel stays running and hidden, only moved out of the panel. As in Close, a failed
+        ' window call is skipped so that the caller's step still goes on.
+        On Error Resume Next
         c = SetParent(mxlHwnd, GetDesktopWindow())
 
         xlApp.Visible = False

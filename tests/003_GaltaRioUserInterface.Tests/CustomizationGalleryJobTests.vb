@@ -135,7 +135,7 @@ Public Class CustomizationGalleryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_G2_OnlineGalleryTakesTheChosenWorkbooksToItsKeywordStep()
+    Public Sub J003_G2_OnlineGalleryTakesTheChosenWorkbooksThroughItsKeywordStep()
         DataAdmin2.Invoke(mo.Main, "lnlOG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnlOG_New"), Nothing)
         Application.DoEvents()
         Dim oSelect As Form = Child("frmOG_Select")
@@ -153,27 +153,39 @@ Public Class CustomizationGalleryJobTests
         Assert.Same(oKeywords, mo.Main.ActiveMdiChild)
         Assert.Equal(New String() {sSrc & "/Rainfall - Table.xls"}, DataAdmin2.G("goOnlineGallery").FileNames)
         Assert.Equal("Rainfall - Table.xls", CType(DataAdmin2.Member(oKeywords, "lstFiles"), ListBox).Items(0))
-        ' Excel is started for the keywords; showing the workbook in it goes through user32, which is not here.
         Assert.NotNull(DataAdmin2.G("goOnlineGallery").ExcelApp.ExcelApp)
+        ' Next saves the workbook and detaches Excel (a user32 call, not here) before the destination step.
+        CType(DataAdmin2.Member(DataAdmin2.Member(oKeywords, "uc_DI5_NavigationBar1"), "btnNext"), Button).PerformClick()
+        Application.DoEvents()
+        Assert.Same(Child("frmOG_Destination"), mo.Main.ActiveMdiChild)
     End Sub
     <Fact>
-    Public Sub J003_G2_PublishCopiesEachWorkbookIntoTheGallery()
+    Public Sub J003_G2_PublishCopiesEachWorkbookIntoTheGalleryAndShowsAKeywordFailure()
         DataAdmin2.Invoke(mo.Main, "lnlOG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnlOG_New"), Nothing)
         Application.DoEvents()
         Dim sFile As String = mo.AppDir & "/ogpub/Rainfall - Table.xls"
+        Dim sBroken As String = mo.AppDir & "/ogpub/Broken - Table.xls"
         Directory.CreateDirectory(mo.AppDir & "/ogpub")
         Call New Microsoft.Office.Interop.Excel.Application().Workbooks.Add().SaveAs(sFile)
+        ' A data sheet with one used cell gives no table of keywords.
+        Dim oBroken As Object = New Microsoft.Office.Interop.Excel.Application().Workbooks.Add()
+        oBroken.Worksheets(1).Cells(1, 1).Value = "only"
+        oBroken.SaveAs(sBroken)
         Dim oGallery As Object = DataAdmin2.G("goOnlineGallery")
-        oGallery.FileNames = New String() {sFile}
+        oGallery.FileNames = New String() {sFile, sBroken}
         ' The destination step sets this through its folder dialog.
         oGallery.DestinationFolder = mo.AppDir & "/ogdest/DI5_Gallery"
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Timer = DataAdmin2.AnswerOK(oTexts)
         DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "OG", "frmOG_Publish")
         Application.DoEvents()
+        oTimer.Stop()
+        Assert.Contains(oTexts, Function(s) s.Contains(sBroken))
         Dim oProgress As ListView = CType(DataAdmin2.Member(Child("frmOG_Publish"), "lstProgress"), ListView)
         Assert.Equal("Rainfall - Table.xls", oProgress.Items(0).Text.Trim)
         Dim sDest As String = mo.AppDir & "/ogdest/DI5_Gallery/"
         Assert.True(File.Exists(sDest & "presentations/Rainfall - Table.xls"))
         Assert.True(File.Exists(sDest & "presentations/Rainfall - Table.mht"))
-        Assert.Equal("var rfileNames=['rainfall'] ", File.ReadAllLines(sDest & "filenames.js")(0))
+        Assert.Equal("var rfileNames=['rainfall','broken'] ", File.ReadAllLines(sDest & "filenames.js")(0))
     End Sub
 End Class
