@@ -64,7 +64,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Next_Clicked() Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
-
+        FindAndDisplayThisAppForm("VALID", GetNavigationForm(garrVALIDForms, Me.Name, "NEXT"))
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
@@ -76,7 +76,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked
-
+        FindAndDisplayThisAppForm("VALID", GetNavigationForm(garrVALIDForms, Me.Name, "PREV"))
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Finish_Clicked() Handles uc_DI5_NavigationBar1.DINav_Finish_Clicked
@@ -98,7 +98,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_FormSelection_Changed(ByVal sFormName As String) Handles uc_DI5_NavigationBar1.DINav_FormSelection_Changed
-
+        FindAndDisplayThisAppForm("VALID", sFormName)
     End Sub
 
     Sub ApplyUserPreferences()

@@ -218,4 +218,21 @@ Public Class TemplateJobTests
         Assert.Equal("Deaths", CStr(oSheet.Cells(4, 1).Value))
         Assert.Equal(7, CInt(oArgs(2)))
     End Sub
+
+    <Fact>
+    Public Sub J003_T10_ValidateNextAndGotoOpenTheIndicatorAndLanguageSteps()
+        AnswerAll(Sub() DataAdmin2.Invoke(mo.Main, "RunThisApplication", "VALID"))
+        Dim oSelect As Form = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDT_selectDB_Validate")
+        Dim oNavigation As Object = DataAdmin2.Member(oSelect, "uc_DI5_NavigationBar1")
+        ' Hiding a step activates the Template steps that other tests left open, and their Jet calls fail.
+        AnswerAll(Sub() CType(DataAdmin2.Member(oNavigation, "btnNext"), Button).PerformClick())
+        Dim oIndicator As Form = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDT_ValidateIndicator")
+        Assert.True(oIndicator.Visible)
+        Assert.False(oSelect.Visible)
+        AnswerAll(Sub() CType(DataAdmin2.Member(DataAdmin2.Member(oIndicator, "uc_DI5_NavigationBar1"), "btnBack"), Button).PerformClick())
+        Assert.True(oSelect.Visible)
+        ' Goto on the first step, as its list's third entry is chosen.
+        AnswerAll(Sub() CType(DataAdmin2.Member(oNavigation, "cmbGoto"), ComboBox).SelectedIndex = 2)
+        Assert.True(mo.Main.MdiChildren.First(Function(f) f.Name = "frmDT_ValidateLanguage").Visible)
+    End Sub
 End Class
