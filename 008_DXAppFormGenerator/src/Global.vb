@@ -1231,8 +1231,7 @@ Module [Global]
     ''' <summary>
     ''' Language-based messages use the key "MSG_" plus the enum number. Question_Text,
     ''' Question_Not_Found, String_Not_Found and Invalid_Page_No use their own DX_FG_ keys. Unlisted
-    ''' values, such as Connection_Failed, show empty text. gFrmMain must exist because its font is
-    ''' used.
+    ''' values show empty text. gFrmMain must exist because its font is used.
     ''' </summary>
     Public Function showMsg(ByVal eMessageString As MessageStrings, Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.Information, Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As DI5_MessageBox.frmMessage.Msg_Buttons
         Dim oMsg As New DI5_MessageBox.frmMessage
@@ -1263,6 +1262,10 @@ Module [Global]
                 Case MessageStrings.Confirm_to_exit
                     strVal = GetLngString(xmlLngFile, "MSG_" & CInt(eMessageString))
                 Case MessageStrings.Select_Database
+                    strVal = GetLngString(xmlLngFile, "MSG_" & CInt(eMessageString))
+                Case MessageStrings.Connection_Failed
+                    strVal = GetLngString(xmlLngFile, "MSG_" & CInt(eMessageString))
+                Case MessageStrings.Select_Database_Template
                     strVal = GetLngString(xmlLngFile, "MSG_" & CInt(eMessageString))
 
                 Case MessageStrings.Invalid_file_format

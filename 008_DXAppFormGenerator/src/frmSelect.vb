@@ -30,6 +30,7 @@ Public Class frmSelect
         Bopen.SetBounds(706, 29, 25, 21)
         Bopen.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Bopen.Text = "..."
+        PCombo.Width = Me.ClientSize.Width
         PCombo.Controls.AddRange(New Control() {rbDatabase, rbTemplate, cmbFile, Bopen})
         PCombo.Dock = DockStyle.Top
         PCombo.Height = 56

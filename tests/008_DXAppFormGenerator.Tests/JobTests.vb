@@ -40,15 +40,30 @@ Public Class JobTests
         Dim frm As frmSelect = CType([Global].oFormsArray(1), frmSelect)
         Assert.StartsWith("Driver={Microsoft Access Driver (*.mdb)};Dbq=" & sFile & ";Uid=Admin;", Database.GetConnectionString(Database.DBServerType.MS_ACCESS, sFile, "pw"))
 
-        ' MS Access (Jet) is not on this machine: the open fails, no connection is kept, and Next stays.
+        ' Step 1's Next (New) shows step 2, whose folder button lies inside the step.
+        Dim frmOpen As frmOpen = CType([Global].oFormsArray(0), frmOpen)
+        frmOpen.RdNew.Checked = True
+        [Global].gbNewFile = True
+        CType(Field(frmOpen.uc_DI5_NavigationBar1, "btnNext"), Button).PerformClick()
+        Application.DoEvents()
+        Assert.Equal(1, [Global].iCurrentFormIndex)
+        Assert.InRange(frm.Bopen.Right, frm.cmbFile.Right, frm.PCombo.ClientSize.Width)
+
+        ' MS Access (Jet) is not on this machine: the open fails and says so, no connection is kept,
+        ' and Next stays, asking for a database.
+        Dim texts As New List(Of String)
+        Dim readText As Action(Of Form) = Sub(f)
+                                              texts.Add(CType(Field(f, "txtMessage"), TextBox).Text)
+                                              f.Close()
+                                          End Sub
         Dim bOpened As Boolean = True
-        Dim shown As List(Of Form) = WithModals(Sub() bOpened = frm.connectDatabase(sFile))
+        WithModals(Sub() bOpened = frm.connectDatabase(sFile), readText)
         Assert.False(bOpened)
-        Assert.Single(shown)
         Assert.Null([Global].gDBConnection)
         Assert.Null([Global].gQuery)
-        WithModals(Sub() CallOn(GetType(frmWizardStep), frm, "uc_DI5_NavigationBar1_DINav_Next_Clicked"))
-        Assert.Equal(0, [Global].iCurrentFormIndex)
+        WithModals(Sub() CType(Field(frm.uc_DI5_NavigationBar1, "btnNext"), Button).PerformClick(), readText)
+        Assert.Equal(1, [Global].iCurrentFormIndex)
+        Assert.Equal({"The connection failed.", "Please select a database or template."}, texts.ToArray())
     End Sub
 
     <Fact>
