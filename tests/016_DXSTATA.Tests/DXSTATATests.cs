@@ -161,6 +161,21 @@ namespace DX_STATA.Tests
         }
 
         [Fact]
+        public void FinishWithoutTheTemplateShowsTheFailedCopyAndWritesNothing()
+        {
+            string sTarget = Path.Combine(Root, "literacy.mdb");
+            GoToMapping("literacy.xml");
+
+            using (DialogAnswer oAnswer = new DialogAnswer("OK").On("DialogForm", oForm => SaveAs(sTarget)))
+            {
+                ClickButton(Step2.ucDI5NavigationBar, "Finish");
+
+                Assert.Contains("New Template.tpl", oAnswer.Messages.Single());
+                Assert.False(File.Exists(sTarget));
+            }
+        }
+
+        [Fact]
         public void J016_7_BackGotoAndCancelWithConfirmation()
         {
             GoToMapping("literacy.xml");

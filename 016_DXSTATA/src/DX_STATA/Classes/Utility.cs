@@ -637,6 +637,7 @@ namespace DX_STATA.Classes
         #region Messages
         public static void ShowErrorMessage(System.Exception ex)
         {
+            ShowMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, false, ex);
         }
 
         public static DI5_MessageBox.frmMessage.Msg_Buttons ShowMsg(MessageStrings geMessageStrings)
