@@ -34,6 +34,9 @@ Public Class frmWordSpellChecker
             msTestText = value
             ' Empty text leaves the box as it was.
             If msTestText.Length > 0 Then
+                ' The box's handle is made before the text goes in: Mono's RichTextBox fails to lay out
+                ' a new SelectionFont on text that it was given before it had a handle.
+                Dim hBox As IntPtr = rtxt.Handle
                 rtxt.Text = msTestText
                 rtxt.SelectionColor = Color.Red
                 rtxt.SelectionFont = New Font(rtxt.Font.Name, 1)

@@ -246,9 +246,17 @@ Public Class ShellJobTests
 
     <Fact>
     Public Sub J003_13_SpellingChangesTheMisspeltWordInTheOpenGrid()
+        ' An error left to the message loop makes Mono close the main window: Mono's RichTextBox
+        ' threw one as the spelling dialog opened on text with spaces in a font that it had laid out
+        ' before (here by the first cell's dialog).
+        Dim oErrors As New List(Of Exception)
+        Dim oOnError As New Threading.ThreadExceptionEventHandler(Sub(sender, e) oErrors.Add(e.Exception))
+        AddHandler Application.ThreadException, oOnError
         Try
             Dim oDt As DataTable = OpenTranslationGrid()
             Assert.Equal("#Aply", oDt.Rows(1)(2))
+            oDt.Rows(0)(2) = "Aply the program"
+            oDt.Rows(1)(2) = "Aply the program"
             WithDialogs(Sub(oForm)
                             If TypeOf oForm Is frmSpelling Then
                                 CType(DataAdmin2.Member(oForm, "cmdOK"), Button).PerformClick()
@@ -256,10 +264,12 @@ Public Class ShellJobTests
                                 CType(DataAdmin2.Member(oForm, "lstBxSuggestion"), ListBox).SelectedItem = "Apply"
                                 CType(DataAdmin2.Member(oForm, "cmdChange"), Button).PerformClick()
                             End If
-                        End Sub, Sub() DataAdmin2.Invoke(mo.Main, "Menuspelling_Click_1", mo.Main, EventArgs.Empty))
-            Assert.Equal("#Apply", oDt.Rows(1)(2))
-            Assert.Equal("#About", oDt.Rows(0)(2))
+                        End Sub, Sub() CType(DataAdmin2.Member(mo.Main, "mnuSpelling"), MenuItem).PerformClick())
+            Assert.Equal("Apply the program", oDt.Rows(0)(2))
+            Assert.Equal("Apply the program", oDt.Rows(1)(2))
+            Assert.Empty(oErrors)
         Finally
+            RemoveHandler Application.ThreadException, oOnError
             CloseTranslation()
         End Try
     End Sub
