@@ -27,7 +27,7 @@ Public Class frmSelect
         cmbFile.SetBounds(15, 29, 685, 21)
         cmbFile.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
         cmbFile.DropDownStyle = ComboBoxStyle.DropDownList
-        Bopen.SetBounds(706, 29, 25, 21)
+        Bopen.SetBounds(706, 29, 25, 22)
         Bopen.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Bopen.Text = "..."
         PCombo.Width = Me.ClientSize.Width
