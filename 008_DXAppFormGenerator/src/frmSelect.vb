@@ -27,9 +27,10 @@ Public Class frmSelect
         cmbFile.SetBounds(15, 29, 685, 21)
         cmbFile.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
         cmbFile.DropDownStyle = ComboBoxStyle.DropDownList
-        Bopen.SetBounds(706, 29, 25, 21)
+        Bopen.SetBounds(706, 29, 25, 22)
         Bopen.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Bopen.Text = "..."
+        PCombo.Width = Me.ClientSize.Width
         PCombo.Controls.AddRange(New Control() {rbDatabase, rbTemplate, cmbFile, Bopen})
         PCombo.Dock = DockStyle.Top
         PCombo.Height = 56
