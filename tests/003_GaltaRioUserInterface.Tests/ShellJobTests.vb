@@ -217,8 +217,7 @@ Public Class ShellJobTests
 
     ''' <summary>
     ''' Runs the action while a timer hands each dialog that opens to oAnswer once. Message boxes are
-    ''' cancelled or closed: Mono's RichTextBox layout may throw inside the spelling dialog, and with no
-    ''' user at the screen Mono then asks the main window to close, which the shell confirms first.
+    ''' cancelled or closed, so that a question to close the main window is answered No.
     ''' </summary>
     Private Shared Sub WithDialogs(ByVal oAnswer As Action(Of Form), ByVal oAction As Action)
         Dim oDone As New HashSet(Of Form)
