@@ -172,7 +172,7 @@ Public Class frmDT_Information
     End Sub
 
     Friend Function GetInfo(ByVal iInfoType As Queries.InformationSheets, ByVal iItemNId As Integer) As Boolean
-        Dim reader As OleDb.OleDbDataReader
+        Dim reader As Common.DbDataReader
         Dim bStatus As Boolean
         Dim bExist As Boolean = True
         Dim iAreaLvl As Integer
@@ -232,7 +232,7 @@ Public Class frmDT_Information
 
         Try
             Dim sMetadataInfo As String = ""
-            Dim reader As OleDb.OleDbDataReader
+            Dim reader As Common.DbDataReader
             Dim sInfoFile As String
 
             reader = _DBConnection.ExecuteReader((_DBQuery.GetInformation(0, iItemID)), CommandBehavior.Default)

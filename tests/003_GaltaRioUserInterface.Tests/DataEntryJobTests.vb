@@ -311,7 +311,7 @@ Public Class DataEntryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_E4_TheInformationSheetOfASelectedSourceShowsItsNameAndItsMetadataThroughItsStyleSheet()
+    Public Sub J003_E4_TheInformationSheetsOfASelectedSourceAndAreaShowTheirNamesAndTheSourceItsMetadataThroughItsStyleSheet()
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         Dim oSource As Form = PickElements()
         Dim oSel As ListView = CType(DataAdmin2.Member(oSource, "lstSel"), ListView)
@@ -329,5 +329,19 @@ Public Class DataEntryJobTests
         Assert.Equal("UNESCO_Survey 2005", sName)
         ' The source's metadata is shown through the style sheet linked to it.
         Assert.Equal(1, CInt(oSheet))
+
+        ' The area step's sheet names the area read through the dataset's own provider.
+        Dim oArea As Form = Loaded("FrmDE_Area")
+        Dim oAreaSel As ListView = CType(DataAdmin2.Member(oArea, "lstSel"), ListView)
+        oAreaSel.Items(0).Selected = True
+        oArea.ActiveControl = oAreaSel
+        DataAdmin2.OnDialog("frmDT_Information", Sub(oInfo)
+                                                     sName = CType(DataAdmin2.Member(oInfo, "lblAreaName"), Label).Text
+                                                     oInfo.Close()
+                                                 End Sub)
+        oTimer = DataAdmin2.AnswerOK()
+        ClickToolBar(CType(DataAdmin2.Member(oArea, "DI5_ToolBar1"), DI5_ToolBar.DI5_ToolBar), 5)
+        oTimer.Stop()
+        Assert.Equal("India (IND)", sName)
     End Sub
 End Class
