@@ -311,7 +311,7 @@ Public Class DataEntryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_E4_TheInformationSheetsOfASelectedSourceAndAreaShowTheirNamesAndTheSourceItsMetadataThroughItsStyleSheet()
+    Public Sub J003_E4_TheInformationSheetsOfASelectedSourceAndAreaShowTheirNamesAndTheSourcesMetadataThroughItsStyleSheet()
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         Dim oSource As Form = PickElements()
         Dim oSel As ListView = CType(DataAdmin2.Member(oSource, "lstSel"), ListView)
