@@ -2374,6 +2374,9 @@ Module AppGeneral
         HideAppForms(sAppName, oForm)
         SetCurrentFormForThisApp(sAppName, oForm.Name)
         oForm.Show()
+        ' Under Mono, Show puts the form first in the MDI list before its window is mapped, unraised;
+        ' moved back and then to the front, it comes over the form that hiding the others raised.
+        oForm.SendToBack()
         oForm.BringToFront()
         Return True
     End Function
@@ -2404,6 +2407,8 @@ Module AppGeneral
             If oChild IsNot oForm AndAlso oChild.Name <> "frmHome" Then oChild.Hide()
         Next
         oForm.Show()
+        ' Moved back and then to the front, as in FindAndDisplayThisAppForm, so that Mono stacks it.
+        oForm.SendToBack()
         oForm.BringToFront()
     End Sub
 

@@ -235,4 +235,40 @@ Public Class TemplateJobTests
         AnswerAll(Sub() CType(DataAdmin2.Member(oNavigation, "cmbGoto"), ComboBox).SelectedIndex = 2)
         Assert.True(mo.Main.MdiChildren.First(Function(f) f.Name = "frmDT_ValidateLanguage").Visible)
     End Sub
+
+    Private Declare Function XOpenDisplay Lib "libX11" (ByVal pName As IntPtr) As IntPtr
+    Private Declare Function XDefaultRootWindow Lib "libX11" (ByVal pDisplay As IntPtr) As IntPtr
+    Private Declare Function XTranslateCoordinates Lib "libX11" (ByVal pDisplay As IntPtr, ByVal pSrc As IntPtr, ByVal pDest As IntPtr, ByVal iX As Integer, ByVal iY As Integer, ByRef iDestX As Integer, ByRef iDestY As Integer, ByRef pChild As IntPtr) As Boolean
+    Private Declare Function XCloseDisplay Lib "libX11" (ByVal pDisplay As IntPtr) As Integer
+
+    ''' <summary>The name of the form that the X server shows in the middle of this MDI child: the deepest window there under the main window's MDI area.</summary>
+    Private Shared Function FormOnScreen(ByVal oForm As Form) As String
+        Application.DoEvents()
+        Threading.Thread.Sleep(100)
+        Dim oPoint As Drawing.Point = oForm.PointToScreen(New Drawing.Point(oForm.Width \ 2, oForm.Height \ 2))
+        Dim pDisplay As IntPtr = XOpenDisplay(IntPtr.Zero)
+        Dim pWindow As IntPtr, pChild As IntPtr = oForm.Parent.Handle, iX, iY As Integer
+        Do
+            pWindow = pChild
+            XTranslateCoordinates(pDisplay, XDefaultRootWindow(pDisplay), pWindow, oPoint.X, oPoint.Y, iX, iY, pChild)
+        Loop While pChild <> IntPtr.Zero
+        XCloseDisplay(pDisplay)
+        Return Control.FromChildHandle(pWindow)?.FindForm()?.Name
+    End Function
+
+    <Fact>
+    Public Sub J003_T10_BackAndNextShowTheirStepInFrontOnTheScreen()
+        mo.CloseTabs("VALID")
+        AnswerAll(Sub() DataAdmin2.Invoke(mo.Main, "RunThisApplication", "VALID"))
+        Dim oSelect As Form = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDT_selectDB_Validate")
+        Dim oNext As Button = CType(DataAdmin2.Member(DataAdmin2.Member(oSelect, "uc_DI5_NavigationBar1"), "btnNext"), Button)
+        AnswerAll(Sub() oNext.PerformClick())
+        Dim oIndicator As Form = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDT_ValidateIndicator")
+        Assert.Equal(oIndicator.Name, FormOnScreen(oIndicator))
+        AnswerAll(Sub() CType(DataAdmin2.Member(DataAdmin2.Member(oIndicator, "uc_DI5_NavigationBar1"), "btnBack"), Button).PerformClick())
+        Assert.Equal(oSelect.Name, FormOnScreen(oSelect))
+        AnswerAll(Sub() oNext.PerformClick())
+        Assert.Equal(oIndicator.Name, FormOnScreen(oIndicator))
+        mo.CloseTabs("VALID")
+    End Sub
 End Class
