@@ -92,6 +92,12 @@ Partial Public Class Queries
         End Select
     End Function
 
+    ''' <summary>The Icons table sTable, for the online database of server type iServerType, else for MS Access.</summary>
+    Public Function CreateIconsTbl(ByVal sTable As String, ByVal bOnline As Boolean, ByVal iServerType As Integer) As String
+        Return "CREATE TABLE " & sTable & " (Icon_NId " & AutoKey(bOnline, iServerType) & ", Icon_Type " & TextType(bOnline, iServerType, 10) & _
+               ", Icon_Dim_W INT, Icon_Dim_H INT, Element_Type " & TextType(bOnline, iServerType, 2) & ", Element_NId INT, Element_Icon " & BinaryType(bOnline, iServerType) & ")"
+    End Function
+
     ' Saving a template drops the values (and footnotes) that no longer match its elements.
 
     Public Function DT_GetDataNidForUnmatchedArea(ByVal sPrefix As String, ByVal sLanguage As String) As String

@@ -8,11 +8,12 @@ Public Class DataBase
     Implements IDisposable
 
     Private moConnection As DbConnection
-    Private meServerType As DBServerType
+    ''' <summary>The server type that the database was opened with.</summary>
+    Public ReadOnly Property ServerType As DBServerType
 
     Public Sub New(ByVal eServerType As DBServerType, ByVal sDataBase As String, ByVal sPassword As String, _
                    Optional ByVal sServer As String = "", Optional ByVal sUser As String = "")
-        meServerType = eServerType
+        ServerType = eServerType
         Dim sConnection As String = GetConnectionString(eServerType, sDataBase, sPassword, sServer, sUser)
         Select Case eServerType
             Case DBServerType.MsAccess
@@ -93,7 +94,7 @@ Public Class DataBase
     Public Function ExecuteDataset(ByVal sSql As String) As DataSet
         Dim oDataSet As New DataSet
         Dim oAdapter As DbDataAdapter
-        Select Case meServerType
+        Select Case ServerType
             Case DBServerType.MsAccess
                 oAdapter = New OleDbDataAdapter(sSql, CType(moConnection, OleDbConnection))
             Case DBServerType.MySql

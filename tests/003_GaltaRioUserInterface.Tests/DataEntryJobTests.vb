@@ -4,7 +4,7 @@ Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
 ''' <summary>
 ''' An online DevInfo database on this machine's MariaDB (the lib.Data.Tests table set, dataset
 ''' UT in English) with one indicator, area, time period and source, an administrator "admin"
-''' and a user "timer" who may change time periods only.
+''' and a user "timer" who may change time periods only; without the assistant tables, which step 1 makes.
 ''' </summary>
 Public Class DataEntryDb
     Inherits DataAdminDb
@@ -38,7 +38,8 @@ Public Class DataEntryDb
                 "INSERT INTO User (User_Name, User_PWD, isAdmin, isLoggedIn) VALUES ('admin', 'secret', 1, 0)",
                 "INSERT INTO User (User_Name, User_PWD, isAdmin, isLoggedIn) VALUES ('timer', 'clock', 0, 0)",
                 "INSERT INTO User_Access (User_NId, DB_Prefix, Access_To) VALUES (1, 'UT', 'A')",
-                "INSERT INTO User_Access (User_NId, DB_Prefix, Access_To) VALUES (2, 'UT', 'T')"}
+                "INSERT INTO User_Access (User_NId, DB_Prefix, Access_To) VALUES (2, 'UT', 'T')",
+                "DROP TABLE UT_Assistant_en", "DROP TABLE UT_Assistant_Topic_en"}
                 oDB.ExecuteNonQuery(sSql)
             Next
         End Using
@@ -89,12 +90,13 @@ Public Class DataEntryJobTests
         Application.DoEvents()
     End Sub
 
-    Private Function LogIn(ByVal sUser As String, ByVal sPassword As String) As Form
-        DataAdmin2.SetG("gbPiSP2", False)
+    ''' <summary>Step 1 online; its boxes are answered. Given oTexts, their texts are kept there and step 1 makes the PI SP2 tables.</summary>
+    Private Function LogIn(ByVal sUser As String, ByVal sPassword As String, Optional ByVal oTexts As List(Of String) = Nothing) As Form
+        DataAdmin2.SetG("gbPiSP2", oTexts IsNot Nothing)
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DE")
         Dim oSelect As Form = Loaded("frmDE_Select")
         PickOnline(oSelect, "tabDE", sUser, sPassword)
-        Dim oTimer As Timer = DataAdmin2.AnswerOK()
+        Dim oTimer As Timer = DataAdmin2.AnswerOK(oTexts)
         DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         oTimer.Stop()
         Application.DoEvents()
@@ -103,7 +105,15 @@ Public Class DataEntryJobTests
 
     <Fact>
     Public Sub J003_E1_E5_DataEntryOpensAnOnlineDatabaseForAUserAndGoesOnToTheIndicators()
-        LogIn("timer", "clock")
+        Dim oTexts As New List(Of String)
+        LogIn("timer", "clock", oTexts)
+        ' Only the first commit's SQL Server "backup log" fails on MySQL: the assistant, notes and icons tables are made.
+        Assert.Contains("Truncate_Only", Assert.Single(oTexts))
+        Using oDB As DI5_DB.DataBase = moDb.Open()
+            For Each sTable As String In {"UT_Assistant_en", "UT_Assistant_Topic_en", "UT_Assistant_eBook_en", "UT_Notes_en", "UT_Notes_Data", "UT_Icons"}
+                oDB.ExecuteScalar("SELECT COUNT(*) FROM " & sTable)
+            Next
+        End Using
         Dim oIndicator As Form = Loaded("frmDE_Indicator")
         Assert.NotNull(oIndicator)
         Assert.True(oIndicator.Visible)

@@ -41,11 +41,7 @@ Public Class clsIcons
         Try
             oDBConnection.ExecuteScalar("SELECT COUNT(*) FROM " & sTable)
         Catch ex As Exception
-            If bOnline Then
-                oDBConnection.ExecuteNonQuery("CREATE TABLE " & sTable & " (Icon_NId INT IDENTITY(1,1) PRIMARY KEY, Icon_Type VARCHAR(10), Icon_Dim_W INT, Icon_Dim_H INT, Element_Type VARCHAR(2), Element_NId INT, Element_Icon VARBINARY(MAX))")
-            Else
-                oDBConnection.ExecuteNonQuery("CREATE TABLE " & sTable & " (Icon_NId COUNTER PRIMARY KEY, Icon_Type TEXT(10), Icon_Dim_W INTEGER, Icon_Dim_H INTEGER, Element_Type TEXT(2), Element_NId INTEGER, Element_Icon LONGBINARY)")
-            End If
+            oDBConnection.ExecuteNonQuery(oDA_Queries.CreateIconsTbl(sTable, bOnline, oDBConnection.ServerType))
         End Try
     End Sub
 

@@ -133,9 +133,9 @@ Public Class clsAssistant
 
                     ' An error for any language stops the loop. Tables created before the error
                     ' remain.
-                    oDBConnection.ExecuteNonQuery(oDA_Queries.CreateAssistantEBookTbl(sAssistanteBookTblName, bOnline))
-                    oDBConnection.ExecuteNonQuery(oDA_Queries.CreateAssistantTbl(sAssistantTblName, bOnline))
-                    oDBConnection.ExecuteNonQuery(oDA_Queries.CreateAssistantTopicTbl(sAssistantTopicTblName, bOnline))
+                    oDBConnection.ExecuteNonQuery(oDA_Queries.CreateAssistantEBookTbl(sAssistanteBookTblName, bOnline, oDBConnection.ServerType))
+                    oDBConnection.ExecuteNonQuery(oDA_Queries.CreateAssistantTbl(sAssistantTblName, bOnline, oDBConnection.ServerType))
+                    oDBConnection.ExecuteNonQuery(oDA_Queries.CreateAssistantTopicTbl(sAssistantTopicTblName, bOnline, oDBConnection.ServerType))
                 Next
 
             Catch ex As Exception
@@ -186,13 +186,13 @@ Public Class clsNotes
             Try
                 ' Notes_Data and the profile table are created once, while Notes and
                 ' Classification are created for each language.
-                oDBConnection.ExecuteNonQuery(oDA_Queries.CreateNotesData(bOnline, sTablePreFix, sLng, -1))
-                oDBConnection.ExecuteNonQuery(oDA_Queries.CreateProfile(bOnline, sTablePreFix, sLng, -1))
+                oDBConnection.ExecuteNonQuery(oDA_Queries.CreateNotesData(bOnline, sTablePreFix, sLng, oDBConnection.ServerType))
+                oDBConnection.ExecuteNonQuery(oDA_Queries.CreateProfile(bOnline, sTablePreFix, sLng, oDBConnection.ServerType))
                 dvLng = oDBConnection.ExtractDataView(oDA_Queries.GetDefaultLanguages(sTablePreFix, False))
                 For Each drowvLng As DataRowView In dvLng
                     sCurLng = drowvLng.Item("Language_Code").ToString
-                    oDBConnection.ExecuteNonQuery(oDA_Queries.CreateNotes(bOnline, sTablePreFix, sCurLng, -1))
-                    oDBConnection.ExecuteNonQuery(oDA_Queries.CreateClassification(bOnline, sTablePreFix, sCurLng, -1))
+                    oDBConnection.ExecuteNonQuery(oDA_Queries.CreateNotes(bOnline, sTablePreFix, sCurLng, oDBConnection.ServerType))
+                    oDBConnection.ExecuteNonQuery(oDA_Queries.CreateClassification(bOnline, sTablePreFix, sCurLng, oDBConnection.ServerType))
                 Next
             Catch ex As Exception
                 ShowErrorMessage(ex)
