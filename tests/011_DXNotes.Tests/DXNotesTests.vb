@@ -180,12 +180,24 @@ Public Class DXNotesTests
         Assert.Equal(1, Count("UT_Notes_Classification_en", "Classification_Name = 'Household survey'"))
         Assert.Equal(1, Count("UT_Notes_Classification_en", "Classification_Name = 'Data quality'"))
         Assert.Equal(3, oStep.UltraGridInd.Rows.Count)
+        ' Next reloads them (the viewer's failed start is reported); back on step 3 the grid shows each in its row.
+        Using oAnswer As New DialogAnswer("OK")
+            AllControls(oStep).OfType(Of Button).First(Function(b) b.Text = "Next").PerformClick()
+            Assert.Contains("DI5UI.exe", oAnswer.Messages.Single)
+        End Using
+        FindAndDisplayThisAppForm("Frm_DX_Classifications")
+        Dim oGrid As DataGridView = oStep.UltraGridInd.Controls.OfType(Of DataGridView).First
+        Assert.Equal({"Survey", "Household survey", "Data quality", ""}, oGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(1).Value)).ToArray)
 
-        ' The same name again (in another case) is refused.
+        ' The same name again (in another case) is refused; Escape drops the refused row.
         Using oAnswer As New DialogAnswer("OK")
             TypeInAddRow(oStep.UltraGridInd, "SURVEY")
+            ' The main window active again with the grid's focus (as the message box closes) asks no more.
+            ViewerMessage(&H6, 1)
             Assert.Equal({"The entry already exists."}, oAnswer.Messages.ToArray)
         End Using
+        oGrid.PreProcessMessage(Message.Create(oGrid.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero))
+        Assert.Equal(3, oStep.UltraGridInd.Rows.Count)
         Assert.Equal(3, Count("UT_Notes_Classification_en"))
 
         ' Delete takes the comments of that type with it.

@@ -149,9 +149,9 @@ Friend Module TestSupport
         Return oTarget.GetType.GetMethod(sMethod, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(oTarget, oArgs)
     End Function
 
-    ''' <summary>Delivers a window message of the DevInfo viewer to the main window.</summary>
-    Public Sub ViewerMessage(ByVal iMsg As Integer)
-        Dim oMessage As Message = Message.Create(gFrmMain.Handle, iMsg, IntPtr.Zero, IntPtr.Zero)
+    ''' <summary>Delivers a window message of the DevInfo viewer (or of the window manager) to the main window.</summary>
+    Public Sub ViewerMessage(ByVal iMsg As Integer, Optional ByVal iWParam As Integer = 0)
+        Dim oMessage As Message = Message.Create(gFrmMain.Handle, iMsg, New IntPtr(iWParam), IntPtr.Zero)
         Dim oArgs() As Object = {oMessage}
         GetType(frmMain).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(gFrmMain, oArgs)
     End Sub

@@ -131,6 +131,13 @@ namespace Infragistics.Win.UltraWinGrid
         public void SetDataBinding(object source, string member)
         {
             if (Grid.IsCurrentCellInEditMode) Grid.CancelEdit();
+            // Mono's DataGridView keeps standing on its add row through a new binding and takes the last row of
+            // the data for it: the add row is left first, without the DataGridView adding it again.
+            if (Grid.CurrentCell != null && Grid.CurrentCell.OwningRow.IsNewRow)
+            {
+                holdingAdd = true;
+                try { TrySetCurrent(null); } finally { holdingAdd = false; }
+            }
             if (boundList != null) boundList.ListChanged -= OnListChanged;
             dataSource = source;
             dataMember = member ?? "";
@@ -501,9 +508,12 @@ namespace Infragistics.Win.UltraWinGrid
         internal void CancelRow(UltraGridRow row)
         {
             if (Grid.IsCurrentCellInEditMode) Grid.CancelEdit();
-            (row.ListObject as DataRowView)?.CancelEdit();
+            // An add row that is dropped takes Mono's DataGridView onto its add row, which it would add again.
+            if (addedRow == row) addedRow = null;
+            holdingAdd = true;
+            try { (row.ListObject as DataRowView)?.CancelEdit(); } finally { holdingAdd = false; }
             row.DataChanged = false;
-            Grid.InvalidateRow(row.Index);
+            if (row.Index >= 0) Grid.InvalidateRow(row.Index);
         }
 
         public void UpdateData()
@@ -667,6 +677,9 @@ namespace Infragistics.Win.UltraWinGrid
             Keys key = keyData & Keys.KeyCode;
             SpecialKeys pressed = ((keyData & Keys.Shift) != 0 ? SpecialKeys.Shift : 0) | ((keyData & Keys.Control) != 0 ? SpecialKeys.Ctrl : 0) | ((keyData & Keys.Alt) != 0 ? SpecialKeys.Alt : 0);
             var mapping = KeyActionMappings.Find(key, pressed, CurrentState);
+            // Escape out of edit mode undoes the active row's pending changes, as the real grid does: an add row is dropped.
+            if (mapping == null && keyData == Keys.Escape && !Grid.IsCurrentCellInEditMode && ActiveRow?.DataChanged == true)
+                mapping = new GridKeyActionMapping(Keys.Escape, UltraGridAction.UndoRow, 0, 0, 0, 0);
             if (mapping == null) return false;
             // The grid raises KeyDown first; a handler that handles the key stops the action.
             var args = new KeyEventArgs(keyData);
@@ -696,7 +709,9 @@ namespace Infragistics.Win.UltraWinGrid
             Grid.Click += (s, e) => OnClick(e);
             Grid.DoubleClick += (s, e) => OnDoubleClick(e);
             Grid.Enter += (s, e) => OnEnter(e);
-            Grid.Leave += (s, e) => { if (UpdateMode == UpdateMode.OnRowChangeOrLostFocus || UpdateMode == UpdateMode.OnCellChangeOrLostFocus) UpdateData(); };
+            // Mono also raises Leave when the window is activated again and the grid keeps the focus (after a
+            // message box that a refused commit showed): only a real loss of focus commits.
+            Grid.Leave += (s, e) => { if (!Grid.ContainsFocus && (UpdateMode == UpdateMode.OnRowChangeOrLostFocus || UpdateMode == UpdateMode.OnCellChangeOrLostFocus)) UpdateData(); };
             Grid.GotFocus += (s, e) => OnGotFocus(e);
 
             Grid.EditingControlShowing += (s, e) =>
