@@ -130,8 +130,9 @@ Public Class LanguageJobTests
     Public Sub J003_L3_ANewTranslationGoesToTheTargetLanguageChosenFromTheList()
         Try
             Dim oTo As Form = TargetStep()
-            Assert.Contains("French [fr]", CType(DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_HashTableName, Hashtable).Keys.Cast(Of String))
-            ' The target step's New button opens the dialog that adds a language to the list.
+            Assert.Contains("DI_French [fr]", CType(DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_HashTableName, Hashtable).Keys.Cast(Of String))
+            ' The target step's New button opens the dialog that adds a language to the list; Rename opens
+            ' it on the language clicked in the list, with its name and code.
             Dim sNew As String = Nothing
             DataAdmin2.OnDialog("FrmDL_NewLanguage", Sub(oNew)
                                                          sNew = oNew.Name
@@ -139,12 +140,19 @@ Public Class LanguageJobTests
                                                      End Sub)
             ClickToolBar(CType(DataAdmin2.Member(oTo, "DI5_ToolBar1"), DI5_ToolBar.DI5_ToolBar), DI5_ToolBar.clsButton.ButtonTypes.btnNewDS)
             Assert.Equal("FrmDL_NewLanguage", sNew)
-            DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_SetSelectedItems = "French [fr]"
+            DataAdmin2.Invoke(oTo, "DI5_SelectionList_ClickAVL", "DI_French [fr]")
+            DataAdmin2.OnDialog("FrmDL_NewLanguage", Sub(oNew)
+                                                         sNew = CType(DataAdmin2.Member(oNew, "txtBx_LngName"), TextBox).Text & " " & CType(DataAdmin2.Member(oNew, "txtBx_Code"), TextBox).Text
+                                                         oNew.Close()
+                                                     End Sub)
+            ClickToolBar(CType(DataAdmin2.Member(oTo, "DI5_ToolBar1"), DI5_ToolBar.DI5_ToolBar), DI5_ToolBar.clsButton.ButtonTypes.btnRekeyStart)
+            Assert.Equal("French fr", sNew)
+            DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_SetSelectedItems = "DI_French [fr]"
             DataAdmin2.Invoke(oTo, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-            Assert.Equal("French [fr]", DataAdmin2.G("gDL_trglng"))
+            Assert.Equal("DI_French [fr]", DataAdmin2.G("gDL_trglng"))
             Dim oTr As Form = Child("frmDL_TranslateLanguage")
             Dim oDt As DataTable = CType(DataAdmin2.Member(oTr, "moDL_UltraGrid").DataSource, DataTable)
-            Assert.Equal("TargetString_French [fr]", oDt.Columns(2).ColumnName)
+            Assert.Equal("TargetString_DI_French [fr]", oDt.Columns(2).ColumnName)
             oDt.Rows(0)(2) = "A propos"
             ' Save asks for the file, writes the language's header rows and every string, and closes the tab.
             Dim sShown As New List(Of String)
@@ -263,7 +271,7 @@ Public Class LanguageJobTests
 
     <Fact>
     Public Sub J003_L4_AValueTypedForAnElementGoesIntoItsInformationXmlAtItsPlaceAndOnToTheDatabaseCopyUpToJet()
-        DataAdmin2.SetG("gDL_trglng", "French [fr]")
+        DataAdmin2.SetG("gDL_trglng", "DI_French [fr]")
         Dim oEdit As New frmDL_InfoEdit(7, "I", 0, False)
         Assert.Contains("OleDbConnection", Assert.ThrowsAny(Of Exception)(Sub() DataAdmin2.Invoke(oEdit, "frmMDO_Edit_Load", oEdit, EventArgs.Empty)).ToString())
         Dim oXml As Xml.XmlDocument = CType(DataAdmin2.Member(oEdit, "moxmldoc"), Xml.XmlDocument)

@@ -204,7 +204,7 @@ Public Class ShellJobTests
         DataAdmin2.Invoke(mo.Main.ActiveMdiChild, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         DataAdmin2.Member(mo.Main.ActiveMdiChild, "DI5_SelectionList").diprop_SetSelectedItems = "DI_Shell [en].xml"
         DataAdmin2.Invoke(mo.Main.ActiveMdiChild, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-        DataAdmin2.Member(mo.Main.ActiveMdiChild, "DI5_SelectionList").diprop_SetSelectedItems = "French [fr]"
+        DataAdmin2.Member(mo.Main.ActiveMdiChild, "DI5_SelectionList").diprop_SetSelectedItems = "DI_French [fr]"
         DataAdmin2.Invoke(mo.Main.ActiveMdiChild, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         Assert.Equal("frmDL_TranslateLanguage", mo.Main.ActiveMdiChild.Name)
         Return CType(DataAdmin2.Member(mo.Main.ActiveMdiChild, "moDL_UltraGrid").DataSource, DataTable)
