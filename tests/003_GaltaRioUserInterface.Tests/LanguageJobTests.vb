@@ -116,6 +116,23 @@ Public Class LanguageJobTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Types the keys (vbCr for Return) into the grid, or into its cell's editor while a cell is edited, as
+    ''' the message loop hands them on: a key down that is not taken beforehand, then its character.
+    ''' </summary>
+    Private Shared Sub TypeKeys(ByVal oGrid As DataGridView, ByVal sKeys As String)
+        Dim oWndProc As MethodInfo = GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
+        For Each cKey As Char In sKeys
+            Dim oTarget As Control = If(oGrid.IsCurrentCellInEditMode, oGrid.EditingControl, oGrid)
+            For Each iMsg As Integer In {&H100, &H102}
+                Dim oKey As Message = Message.Create(oTarget.Handle, iMsg, New IntPtr(AscW(If(iMsg = &H100, Char.ToUpper(cKey), cKey))), IntPtr.Zero)
+                If oTarget.IsDisposed OrElse oTarget.PreProcessControlMessage(oKey) = PreProcessControlState.MessageProcessed Then Exit For
+                oWndProc.Invoke(oTarget, New Object() {oKey})
+            Next
+        Next
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>Language → New, interface strings, the English source: the step that chooses the target language.</summary>
     Private Function TargetStep() As Form
         DataAdmin2.Invoke(mo.Main, "lnkDL_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDL_New"), Nothing)
@@ -153,7 +170,11 @@ Public Class LanguageJobTests
             Dim oTr As Form = Child("frmDL_TranslateLanguage")
             Dim oDt As DataTable = CType(DataAdmin2.Member(oTr, "moDL_UltraGrid").DataSource, DataTable)
             Assert.Equal("TargetString_DI_French [fr]", oDt.Columns(2).ColumnName)
-            oDt.Rows(0)(2) = "A propos"
+            ' Translations typed into the grid's cells, each taken from its first letter.
+            Dim oGrid As DataGridView = CType(DataAdmin2.Member(oTr, "moDL_UltraGrid"), Control).Controls.OfType(Of DataGridView).First
+            oGrid.Focus()
+            oGrid.CurrentCell = oGrid.Rows(0).Cells(2)
+            TypeKeys(oGrid, "A propos" & vbCr & "Appliquer" & vbCr)
             ' Save asks for the file, writes the language's header rows and every string, and closes the tab.
             Dim sShown As New List(Of String)
             Dim oTimer As Timer = Answer(sShown, New Queue(Of String)({msWork & "/French [fr].xml"}))
@@ -162,7 +183,7 @@ Public Class LanguageJobTests
             Assert.Empty(sShown)
             Dim oXml As New Xml.XmlDocument
             oXml.Load(msWork & "/French [fr].xml")
-            Assert.Equal({"fr", "ltr", "1.0", "A propos", "#Apply"}, {"LANGUAGE_CODE", "PAGEDIRECTION", "FILE_VERSION", "ABOUT", "APPLY"}.Select(Function(k) oXml.SelectSingleNode("/root/Row[@key='" & k & "']/@value").Value).ToArray())
+            Assert.Equal({"fr", "ltr", "1.0", "A propos", "Appliquer"}, {"LANGUAGE_CODE", "PAGEDIRECTION", "FILE_VERSION", "ABOUT", "APPLY"}.Select(Function(k) oXml.SelectSingleNode("/root/Row[@key='" & k & "']/@value").Value).ToArray())
         Finally
             mo.CloseTabs("DL")
         End Try

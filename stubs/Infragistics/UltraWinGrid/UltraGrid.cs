@@ -21,7 +21,7 @@ namespace Infragistics.Win.UltraWinGrid
         private int lastRowIndex = -1;
         private bool binding, deleting, syncing, columnsDirty;
         private UltraGridRow leavingRow, committingRow, addedRow;
-        private bool addAnnounced;
+        private bool addAnnounced, valueSetInEdit;
         internal bool holdingAdd;
         private readonly System.Collections.Generic.List<string> unboundOrder = new System.Collections.Generic.List<string>();
         private readonly System.Collections.Generic.Dictionary<string, UltraGridColumn> retired =
@@ -447,7 +447,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             var gc = cell.GridCell;
             if (gc == null) return;
-            if (gc.IsInEditMode) Grid.CancelEdit();
+            if (gc.IsInEditMode) { Grid.CancelEdit(); valueSetInEdit = true; }
             object v = value ?? DBNull.Value;
             if (cell.Column.IsBound && cell.Row.ListObject is DataRowView drv)
             {
@@ -721,7 +721,14 @@ namespace Infragistics.Win.UltraWinGrid
                 ctl.Tag = "wired";
                 ctl.KeyDown += (o, k) => OnKeyDown(k);
                 ctl.KeyUp += (o, k) => OnKeyUp(k);
-                ctl.KeyPress += (o, k) => OnKeyPress(k);
+                ctl.KeyPress += (o, k) =>
+                {
+                    valueSetInEdit = false;
+                    OnKeyPress(k);
+                    // A handler that sets the cell's value as a key is typed (a first key that replaces the text) goes on
+                    // editing that value with the caret after it, as the real grid does; the key is taken.
+                    if (valueSetInEdit && !k.Handled && Grid.BeginEdit(false) && Grid.EditingControl is TextBoxBase box) { box.SelectionStart = box.TextLength; k.Handled = true; }
+                };
                 ctl.TextChanged += (o, k) =>
                 {
                     if (!Grid.IsCurrentCellInEditMode) return;
