@@ -27,11 +27,11 @@ Partial Class frmSDMXRegistryDetails
         Me.txtURL.Location = New System.Drawing.Point(105, 42)
         Me.txtURL.Size = New System.Drawing.Size(300, 20)
         Me.btnOK.Location = New System.Drawing.Point(249, 75)
-        Me.btnOK.Size = New System.Drawing.Size(75, 21)
+        Me.btnOK.Size = New System.Drawing.Size(75, 23)
         Me.btnOK.Text = "OK"
         Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btnCancel.Location = New System.Drawing.Point(330, 75)
-        Me.btnCancel.Size = New System.Drawing.Size(75, 21)
+        Me.btnCancel.Size = New System.Drawing.Size(75, 23)
         Me.btnCancel.Text = "Cancel"
         Me.AcceptButton = Me.btnOK
         Me.CancelButton = Me.btnCancel

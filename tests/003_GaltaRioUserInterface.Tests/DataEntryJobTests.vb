@@ -27,7 +27,7 @@ Public Class DataEntryDb
                 "INSERT INTO UT_Area_en (Area_Parent_NId, Area_ID, Area_Name, Area_Level, Area_Global) VALUES (1, 'IND', 'India', 2, 0)",
                 "INSERT INTO UT_TimePeriod (TimePeriod) VALUES ('2005')",
                 "INSERT INTO UT_Data (IUSNId, TimePeriod_NId, Area_NId, Source_NId, Data_Value) VALUES (1, 1, 2, 3, '61.0')",
-                "INSERT INTO UT_Area_en (Area_Parent_NId, Area_ID, Area_Name, Area_Level, Area_Global) VALUES (1, 'NPL', 'Nepal', 2, 0)",
+                "INSERT INTO UT_Area_en (Area_Parent_NId, Area_ID, Area_Name, Area_Level, Area_Global) VALUES (1, 'NPL', 'Nepal', 2, 1)",
                 "INSERT INTO UT_Data (IUSNId, TimePeriod_NId, Area_NId, Source_NId, Data_Value) VALUES (1, 1, 3, 3, '45.5')",
                 "INSERT INTO UT_FootNote_en (FootNote) VALUES ('Provisional')",
                 "UPDATE UT_Indicator_Classifications_en SET IC_Info = '<source><title>Household survey</title></source>' WHERE IC_NId = 3",
@@ -252,6 +252,7 @@ Public Class DataEntryJobTests
         Dim oTable As DataTable = CType(DataAdmin2.Member(oEntry, "mDT_Source"), DataTable)
         Dim oGrid As Object = DataAdmin2.Member(oEntry, "UltraGrid")
         Assert.Equal(2, oGrid.Rows.Count)
+        Assert.Equal(DataAdmin2.G("goGlobalColor"), oGrid.Rows(1).Cells(2).Appearance.ForeColor)
         ' The bar shows its buttons by their texts, none by a button type's name.
         Dim oBar As Control = CType(DataAdmin2.Member(oEntry, "DI5_ToolBar1"), Control).Controls(0)
         Assert.DoesNotContain(oBar.Controls.OfType(Of CheckBox)(), Function(c) [Enum].IsDefined(GetType(DI5_ToolBar.clsButton.ButtonTypes), c.Text))
@@ -291,9 +292,10 @@ Public Class DataEntryJobTests
         End Using
         Assert.Equal(iEstimated, CInt(oGrid.Rows(1).Cells(17).Value))
 
-        ' A new value for Nepal, then the toolbar's Save writes the grid to the database.
+        ' A new value for Nepal, committed as the next row is chosen; then the toolbar's Save writes the grid to the database.
         oGrid.ActiveRow = oGrid.Rows(0)
         oGrid.Rows(0).Cells(3).Value = "47.5"
+        oGrid.ActiveRow = oGrid.Rows(1)
         DataAdmin2.Invoke(oEntry, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.Save_button))
         Using oDB As DI5_DB.DataBase = moDb.Open()
             Dim oRows As DataTable = oDB.ExecuteDataset("SELECT Data_Value, FootNote_NId FROM UT_Data WHERE IUSNId = 1 AND TimePeriod_NId = 1 AND Source_NId = 3 ORDER BY Area_NId").Tables(0)

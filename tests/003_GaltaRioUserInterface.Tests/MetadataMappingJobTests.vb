@@ -150,6 +150,19 @@ Public Class MetadataMappingJobTests
         End Try
     End Sub
 
+    ' Whether a dark pixel of the caption is drawn inside the button's border.
+    Private Shared Function HasCaption(ByVal oButton As Button) As Boolean
+        Using oImage As New Drawing.Bitmap(oButton.Width, oButton.Height)
+            oButton.DrawToBitmap(oImage, New Drawing.Rectangle(0, 0, oButton.Width, oButton.Height))
+            For x As Integer = 4 To oButton.Width - 5
+                For y As Integer = 4 To oButton.Height - 5
+                    If oImage.GetPixel(x, y).GetBrightness() < 0.3 Then Return True
+                Next
+            Next
+        End Using
+        Return False
+    End Function
+
     <Fact>
     Public Sub J003_Q1_SdmxRegistryIsAddedListedAndUpdated()
         mo.SetPref("pi", "pisdmx", "True")
@@ -159,13 +172,17 @@ Public Class MetadataMappingJobTests
             ClickLink("lnkDT_Synchronize")
             Dim oMaster As Form = Child("frmSDMXRegistryMaster")
             Assert.NotNull(oMaster)
+            ' The dialog's buttons are high enough for their captions to be drawn.
+            Dim bCaptionsFit As Boolean = False
             DataAdmin2.OnDialog("frmSDMXRegistryDetails", Sub(oForm)
+                                                              bCaptionsFit = {"btnOK", "btnCancel"}.All(Function(s) HasCaption(CType(DataAdmin2.Member(oForm, s), Button)))
                                                               CType(DataAdmin2.Member(oForm, "txtName"), TextBox).Text = "Local registry"
                                                               CType(DataAdmin2.Member(oForm, "txtURL"), TextBox).Text = "http://127.0.0.1/registry"
                                                               CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
                                                           End Sub)
             DataAdmin2.Invoke(oMaster, "btnNew_Click", oMaster, EventArgs.Empty)
             Assert.Equal("http://127.0.0.1/registry", mo.Pref("sdmx_registry", "sr1.registry_url"))
+            Assert.True(bCaptionsFit)
             Dim oCombo As ComboBox = CType(DataAdmin2.Member(oMaster, "cmbOnlineDB"), ComboBox)
             Assert.Equal({"Local registry"}, oCombo.Items.Cast(Of String).ToArray())
             oCombo.SelectedIndex = 0

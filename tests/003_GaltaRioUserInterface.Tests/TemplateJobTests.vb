@@ -213,6 +213,7 @@ Public Class TemplateJobTests
         Dim oArgs() As Object = {oSheet, oTable, 1, "Duplicate Indicators"}
         oValid.GetType().GetMethod("fillXLSSheet", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oValid, oArgs)
         Assert.Equal("Duplicate Indicators", CStr(oSheet.Cells(1, 1).Value))
+        Assert.True(CBool(oSheet.Cells(1, 1).Font.Bold))
         Assert.Equal("INDICATOR_NAME", CStr(oSheet.Cells(2, 1).Value))
         Assert.Equal("B1", CStr(oSheet.Cells(3, 2).Value))
         Assert.Equal("Deaths", CStr(oSheet.Cells(4, 1).Value))

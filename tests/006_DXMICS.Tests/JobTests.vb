@@ -199,6 +199,7 @@ Public Class JobTests
             Assert.Equal("2005", oSheet.GetRow(10).GetCell(0).ToString)
             Assert.Equal("N01", oSheet.GetRow(10).GetCell(1).ToString)
             Assert.Equal("81.3", oSheet.GetRow(10).GetCell(3).ToString)
+            Assert.Equal(NPOI.SS.UserModel.CellType.Numeric, oSheet.GetRow(10).GetCell(3).CellType)
         End Using
     End Sub
 
