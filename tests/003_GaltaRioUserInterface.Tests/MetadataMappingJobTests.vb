@@ -175,7 +175,11 @@ Public Class MetadataMappingJobTests
             ' The dialog's buttons are high enough for their captions to be drawn.
             Dim bCaptionsFit As Boolean = False
             DataAdmin2.OnDialog("frmSDMXRegistryDetails", Sub(oForm)
-                                                              bCaptionsFit = {"btnOK", "btnCancel"}.All(Function(s) HasCaption(CType(DataAdmin2.Member(oForm, s), Button)))
+                                                              ' A fault here leaves bCaptionsFit false; the dialog is closed all the same, or the test would wait on it.
+                                                              Try
+                                                                  bCaptionsFit = {"btnOK", "btnCancel"}.All(Function(s) HasCaption(CType(DataAdmin2.Member(oForm, s), Button)))
+                                                              Catch
+                                                              End Try
                                                               CType(DataAdmin2.Member(oForm, "txtName"), TextBox).Text = "Local registry"
                                                               CType(DataAdmin2.Member(oForm, "txtURL"), TextBox).Text = "http://127.0.0.1/registry"
                                                               CType(DataAdmin2.Member(oForm, "btnOK"), Button).PerformClick()
