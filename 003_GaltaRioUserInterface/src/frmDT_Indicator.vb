@@ -456,7 +456,7 @@ Public Class frmDT_Indicator
                 .DisplayLayout.Bands(0).Columns(COL_NAME).Header.Caption = "      " & mIndicatorText 'translate
                 .DisplayLayout.Bands(0).Columns(COL_NAME).Header.Appearance.FontData.Bold = DefaultableBoolean.True
                 ' Names are capped at 255 characters.
-                .DisplayLayout.Bands(0).Columns(COL_NAME).MaxLength = 255
+                .DisplayLayout.Bands(0).Columns(COL_NAME).MaxLength = MAX_LENGTH_IND
 
                 If gbPiSP2 = True Then 'gbPISP2
                     .DisplayLayout.Bands(0).Columns("IMAGE").TabStop = False

@@ -412,7 +412,7 @@ Public Class frmDT_SG_Age
                 ' Width is 90% of the grid. For the designer width of 804 that gives 723.6, which
                 ' is stored as 724.
                 .DisplayLayout.Bands(0).Columns(1).Width = .Width * 90 / 100
-                .DisplayLayout.Bands(0).Columns(1).MaxLength = 60
+                .DisplayLayout.Bands(0).Columns(1).MaxLength = MAX_LENGTH_SG
                 .DisplayLayout.Bands(0).Columns(1).Header.Caption = "      " & msSGAgeText
                 .DisplayLayout.Bands(0).Columns(1).Header.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
 

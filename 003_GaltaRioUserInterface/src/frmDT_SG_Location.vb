@@ -382,7 +382,7 @@ Public Class frmDT_SG_Location
                 ' The name column takes 90% of the grid width. For example, an 804 px grid gives
                 ' 723.6, which CType rounds to 724.
                 .DisplayLayout.Bands(0).Columns(COL_NAME).Width = CType(.Width * 90 / 100, Integer)
-                .DisplayLayout.Bands(0).Columns(COL_NAME).MaxLength = 60
+                .DisplayLayout.Bands(0).Columns(COL_NAME).MaxLength = MAX_LENGTH_SG
 
                 .DisplayLayout.Bands(0).Columns(COL_NAME).Header.Caption = Space(6) & msSGLocationText
                 .DisplayLayout.Bands(0).Columns(COL_NAME).Header.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True

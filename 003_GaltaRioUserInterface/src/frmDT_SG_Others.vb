@@ -449,7 +449,7 @@ Partial Public Class frmDT_SG_Others
                 ' The name column takes 90% of the grid width. For example, 804 * 90 / 100 =
                 ' 723.6, which CType rounds to 724.
                 .DisplayLayout.Bands(0).Columns(COL_NAME).Width = CType(CType((.Width * 90) / 100, Double), Integer)
-                .DisplayLayout.Bands(0).Columns(COL_NAME).MaxLength = 60
+                .DisplayLayout.Bands(0).Columns(COL_NAME).MaxLength = MAX_LENGTH_SG
                 ' The header text is padded with six spaces.
                 .DisplayLayout.Bands(0).Columns(1).Header.Caption = "      " + msSGOtherText
                 .DisplayLayout.Bands(0).Columns(1).Header.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True

@@ -509,7 +509,7 @@ Partial Public Class frmDT_SG_Sex
                 .DisplayLayout.Bands(0).Columns(COL_Type).Hidden = True
 
                 ' Names longer than 60 characters cannot be typed into the grid.
-                .DisplayLayout.Bands(0).Columns(COL_NAME).MaxLength = 60
+                .DisplayLayout.Bands(0).Columns(COL_NAME).MaxLength = MAX_LENGTH_SG
                 .DisplayLayout.Bands(0).Columns(COL_NAME).Header.Caption = "      " & msSGSexText
                 .DisplayLayout.Bands(0).Columns(COL_NAME).Header.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
 

@@ -576,7 +576,7 @@ Public Class frmDT_Unit
                 ' 100 = 723.6, which CInt rounds to 724.
                 .Bands(0).Columns(COL_NAME).Header.Caption = "      " & mUnitText
                 .Bands(0).Columns(COL_NAME).Header.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
-                .Bands(0).Columns(COL_NAME).MaxLength = 128
+                .Bands(0).Columns(COL_NAME).MaxLength = MAX_LENGTH_UNIT
 
                 If gbPiSP2 Then
 
