@@ -841,9 +841,9 @@ Public Class frmDT_SG_Val
             Me.ultragridsubval.DisplayLayout.MaxColScrollRegions = 1
             Me.ultragridsubval.DisplayLayout.MaxRowScrollRegions = 1
 
-            ' Column 1 is the name column. It can be activated but not edited here; names come
+            ' The name column can be activated but not edited here; names come
             ' only from Apply or import.
-            Me.ultragridsubval.DisplayLayout.Bands(0).Columns(1).CellActivation = Activation.ActivateOnly
+            Me.ultragridsubval.DisplayLayout.Bands(0).Columns(COL_SUBVAL_NAME).CellActivation = Activation.ActivateOnly
             Me.ultragridsubval.DisplayLayout.Scrollbars = Scrollbars.Both
             Me.ultragridsubval.DisplayLayout.ScrollStyle = ScrollStyle.Deferred
 
@@ -1148,9 +1148,9 @@ Public Class frmDT_SG_Val
             For iCol = 0 To ultragridsubval.Rows.Count - 1
                 Try
 
-                    ' Cells(0) is the subgroup value NID. The first column of the first result
+                    ' The first column of the first result
                     ' row is read as the icon bytes.
-                    oEachCommand = New OleDb.OleDbDataAdapter(goDA_Queries.FetchAndUpdateIcons(4, "Icons", "", , , "S", CStr(ultragridsubval.Rows(iCol).Cells(0).Value)), goDT_DB.GetConnection())
+                    oEachCommand = New OleDb.OleDbDataAdapter(goDA_Queries.FetchAndUpdateIcons(4, "Icons", "", , , "S", CStr(ultragridsubval.Rows(iCol).Cells(COL_SUBVAL_NID).Value)), goDT_DB.GetConnection())
                     loRs = New DataSet
                     oEachCommand.Fill(loRs)
 
@@ -1220,7 +1220,7 @@ Public Class frmDT_SG_Val
                 Try
                     ' Works from selected rows only. Icons of rows deleted through selected
                     ' cells are removed in DeleteRowoption.
-                    goDT_DB.ExecuteNonQuery(goDA_Queries.FetchAndUpdateIcons(3, "Icons", "", 0, 0, "S", ultragridsubval.Selected.Rows(iCol).Cells(0).Value.ToString()))
+                    goDT_DB.ExecuteNonQuery(goDA_Queries.FetchAndUpdateIcons(3, "Icons", "", 0, 0, "S", ultragridsubval.Selected.Rows(iCol).Cells(COL_SUBVAL_NID).Value.ToString()))
                     ultragridsubval.Selected.Rows(iCol).Cells("IMAGE").Tag = Nothing
 
                 Catch ex As Exception
@@ -1259,7 +1259,7 @@ Public Class frmDT_SG_Val
                         ' Database rows are matched to grid rows by name text, the second
                         ' column. The NID used for the icon comes from the database row,
                         ' column 0.
-                        If loRs.Tables(DATA_SET_TBL_NAME).Rows(iRow).Item(1).ToString() = ultragridsubval.Rows(iUlRow).Cells(1).Text Then
+                        If loRs.Tables(DATA_SET_TBL_NAME).Rows(iRow).Item(1).ToString() = ultragridsubval.Rows(iUlRow).Cells(COL_SUBVAL_NAME).Text Then
                             ' A grid row without an image has its icon row removed below.
                             ' Clearing the cell button therefore deletes the stored icon on
                             ' the next save.

@@ -565,7 +565,7 @@ Public Class frmDT_IUS
             AfterFillReaddOnlyGrid(UltraGridIUS)
             Me.ResumeLayout()
 
-            UltraGridIUS.DisplayLayout.Bands(0).Columns(1).CellActivation = Activation.Disabled
+            UltraGridIUS.DisplayLayout.Bands(0).Columns(COL_IND_NAME).CellActivation = Activation.Disabled
         Catch ex As Exception
             ShowErrorMessage(ex)
 

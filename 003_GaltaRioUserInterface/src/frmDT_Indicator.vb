@@ -968,7 +968,7 @@ Public Class frmDT_Indicator
             For i As Integer = 0 To UltraGridInd.Selected.Rows.Count - 1
                 Try
 
-                    goDT_DB.ExecuteNonQuery(goDA_Queries.FetchAndUpdateIcons(3, "Icons", "", 0, 0, "I", UltraGridInd.Selected.Rows(i).Cells(0).Value.ToString))
+                    goDT_DB.ExecuteNonQuery(goDA_Queries.FetchAndUpdateIcons(3, "Icons", "", 0, 0, "I", UltraGridInd.Selected.Rows(i).Cells(COL_NID).Value.ToString))
                     UltraGridInd.Selected.Rows(i).Cells("IMAGE").Tag = Nothing
                 Catch ex As Exception
                 End Try
@@ -992,7 +992,7 @@ Public Class frmDT_Indicator
 
             For i As Integer = 0 To UltraGridInd.Rows.Count - 1
                 Try
-                    oDataAdapter = New System.Data.OleDb.OleDbDataAdapter(goDA_Queries.FetchAndUpdateIcons(4, "Icons", , , , "I", UltraGridInd.Rows(i).Cells(0).Value.ToString), goDT_DB.GetConnection)
+                    oDataAdapter = New System.Data.OleDb.OleDbDataAdapter(goDA_Queries.FetchAndUpdateIcons(4, "Icons", , , , "I", UltraGridInd.Rows(i).Cells(COL_NID).Value.ToString), goDT_DB.GetConnection)
                     oDataSet = New DataSet
                     oDataAdapter.Fill(oDataSet)
 
@@ -1069,7 +1069,7 @@ Public Class frmDT_Indicator
                     For i As Integer = 0 To UltraGridInd.Rows.Count - 1
                         ' Database rows and grid rows are matched by name; the NId written comes
                         ' from column 0 of the database row.
-                        If oDS_Icons.Tables(DATA_SET_TBL_NAME).Rows(j)(1).ToString = UltraGridInd.Rows(i).Cells(1).Text Then
+                        If oDS_Icons.Tables(DATA_SET_TBL_NAME).Rows(j)(1).ToString = UltraGridInd.Rows(i).Cells(COL_NAME).Text Then
                             If Not IsNothing(UltraGridInd.Rows(i).Cells("IMAGE").Appearance.Image) Then
                                 Dim imgData As Byte()
                                 Dim Stream As MemoryStream

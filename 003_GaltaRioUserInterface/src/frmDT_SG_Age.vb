@@ -236,7 +236,7 @@ Public Class frmDT_SG_Age
         With UltraGridAge.Rows(e.Row.Index)
             ' The name cell cannot be edited in the grid, so names change only through the input
             ' row above, where the duplicate checks run.
-            .Cells(1).Activation = Infragistics.Win.UltraWinGrid.Activation.Disabled
+            .Cells(COL_NAME).Activation = Infragistics.Win.UltraWinGrid.Activation.Disabled
         End With
     End Sub
     Private Sub UltraGridAge_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles UltraGridAge.KeyPress
@@ -298,7 +298,7 @@ Public Class frmDT_SG_Age
             Case 8      'Export
                 If UltraGridAge.Rows.Count > 0 Then
                     ' Export runs only when the first row has a name.
-                    If Not UltraGridAge.Rows(0).Cells(1).Text = "" Then
+                    If Not UltraGridAge.Rows(0).Cells(COL_NAME).Text = "" Then
                         Me.Cursor = Windows.Forms.Cursors.WaitCursor
                         ExportDataValues(UltraGridAge, ExportData.DI5ExportType.PDF, "Subgroup_Name-Subgroup_Global", True, Nothing, "", -1, "")
                         Me.Cursor = Windows.Forms.Cursors.Default
@@ -402,19 +402,18 @@ Public Class frmDT_SG_Age
 
             'Hide the NID column.
             With UltraGridAge
-                ' Column indexes follow the COL_ constants. Only the name column (1) stays
-                ' visible.
-                .DisplayLayout.Bands(0).Columns(0).Hidden = True
-                .DisplayLayout.Bands(0).Columns(1).Hidden = False
-                .DisplayLayout.Bands(0).Columns(4).Hidden = True
-                .DisplayLayout.Bands(0).Columns(3).Hidden = True
-                .DisplayLayout.Bands(0).Columns(2).Hidden = True
+                ' Only the name column stays visible.
+                .DisplayLayout.Bands(0).Columns(COL_NID).Hidden = True
+                .DisplayLayout.Bands(0).Columns(COL_NAME).Hidden = False
+                .DisplayLayout.Bands(0).Columns(COL_GID).Hidden = True
+                .DisplayLayout.Bands(0).Columns(COL_GLOBAL).Hidden = True
+                .DisplayLayout.Bands(0).Columns(COL_Type).Hidden = True
                 ' Width is 90% of the grid. For the designer width of 804 that gives 723.6, which
                 ' is stored as 724.
-                .DisplayLayout.Bands(0).Columns(1).Width = .Width * 90 / 100
-                .DisplayLayout.Bands(0).Columns(1).MaxLength = MAX_LENGTH_SG
-                .DisplayLayout.Bands(0).Columns(1).Header.Caption = "      " & msSGAgeText
-                .DisplayLayout.Bands(0).Columns(1).Header.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
+                .DisplayLayout.Bands(0).Columns(COL_NAME).Width = .Width * 90 / 100
+                .DisplayLayout.Bands(0).Columns(COL_NAME).MaxLength = MAX_LENGTH_SG
+                .DisplayLayout.Bands(0).Columns(COL_NAME).Header.Caption = "      " & msSGAgeText
+                .DisplayLayout.Bands(0).Columns(COL_NAME).Header.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
 
             End With
 
@@ -422,7 +421,7 @@ Public Class frmDT_SG_Age
             ' empty list.
             If UltraGridAge.Rows.Count > 0 Then
                 mobglobal = True
-                UltraGridAge.Rows(0).Cells(1).Activated = True
+                UltraGridAge.Rows(0).Cells(COL_NAME).Activated = True
                 CheckGlobalItemSelected(UltraGridAge)
             End If
             Call SetUltraGrid(UltraGridAge, False)
@@ -520,7 +519,7 @@ Public Class frmDT_SG_Age
                                 goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_SubGroup(DI5_DAQuery.Queries.QueryType.Update, _
                                                    sGlobalAge, msSelGID, mbGlobal, 3, "", ""))
 
-                                UltraGridAge.ActiveRow.Cells(1).Value = sGlobalAge
+                                UltraGridAge.ActiveRow.Cells(COL_NAME).Value = sGlobalAge
                             End If
                         Catch Exc As Exception
                             ShowErrorMessage(Exc)

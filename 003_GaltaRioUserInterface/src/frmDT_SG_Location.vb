@@ -187,9 +187,9 @@ Public Class frmDT_SG_Location
         ' asking.
         e.DisplayPromptMsg = False
         If mbShowConfMsg = True Then
-            If UltraGridLoc.Selected.Rows.Count > 0 AndAlso UltraGridLoc.Rows(0).Cells(1).Text <> "" AndAlso UltraGridLoc.Rows.Count <> 1 Then
+            If UltraGridLoc.Selected.Rows.Count > 0 AndAlso UltraGridLoc.Rows(0).Cells(COL_NAME).Text <> "" AndAlso UltraGridLoc.Rows.Count <> 1 Then
                 If BeforeDelete() = False Then e.Cancel = True : Exit Sub
-            ElseIf UltraGridLoc.Rows.Count > 0 AndAlso UltraGridLoc.Rows(0).Cells(1).Text <> "" AndAlso BeforeDelete() = False Then
+            ElseIf UltraGridLoc.Rows.Count > 0 AndAlso UltraGridLoc.Rows(0).Cells(COL_NAME).Text <> "" AndAlso BeforeDelete() = False Then
                 e.Cancel = True : Exit Sub
             End If
         End If
@@ -282,7 +282,7 @@ Public Class frmDT_SG_Location
                     If moDS_Loc.Tables(0).Rows.Count > 0 Then
                         ' Nothing is deleted when the only row left has an empty name. The flag is
                         ' reset afterwards so grid-initiated deletes ask again.
-                        If UltraGridLoc.Rows(0).Cells(1).Text <> "" OrElse UltraGridLoc.Rows.Count <> 1 Then
+                        If UltraGridLoc.Rows(0).Cells(COL_NAME).Text <> "" OrElse UltraGridLoc.Rows.Count <> 1 Then
                             ToolDelete()
                         End If
                     End If
@@ -292,7 +292,7 @@ Public Class frmDT_SG_Location
             Case DI5_ToolBar.clsButton.ButtonTypes.GA_BUTTON_COPY
             Case DI5_ToolBar.clsButton.ButtonTypes.Print_button
                 If UltraGridLoc.Rows.Count > 0 Then
-                    If UltraGridLoc.Rows(0).Cells(1).Text <> "" Then
+                    If UltraGridLoc.Rows(0).Cells(COL_NAME).Text <> "" Then
                         Me.Cursor = Cursors.WaitCursor
                         ExportData.ExportDataValues(UltraGridLoc, ExportData.DI5ExportType.PDF, "Subgroup_Name-Subgroup_Global", True, Nothing, "", ExportData.TranslationType.None, "")
                         Me.Cursor = Cursors.Default

@@ -95,11 +95,11 @@ Partial Public Class frmDT_SG_Others
         If gbDT_AppSaved = False Then
             UpdateFormRecords()
             If miLastUpdatedRow <> -1 AndAlso UltraGridOthers.Rows.Count > miLastUpdatedRow Then
-                UpdateSubgroupVals(Me.UltraGridOthers.Rows(miLastUpdatedRow).Cells(0).Text, msValueBeforeUpdation, "OTHERS")
+                UpdateSubgroupVals(Me.UltraGridOthers.Rows(miLastUpdatedRow).Cells(COL_NID).Text, msValueBeforeUpdation, "OTHERS")
                 Try
                     ' An empty NID in cell 0 means the row has no key in the grid yet, so the grid
                     ' is reloaded to pick up the stored row's values.
-                    If Me.UltraGridOthers.Rows(miLastUpdatedRow).Cells(0).Text.Length = 0 Then
+                    If Me.UltraGridOthers.Rows(miLastUpdatedRow).Cells(COL_NID).Text.Length = 0 Then
                         resetSubgroupGrid()
                     End If
                 Catch ex As Exception
@@ -164,12 +164,12 @@ Partial Public Class frmDT_SG_Others
 
             ' Together with the ElseIf, confirmation is asked only when the grid has rows and the
             ' first row's name is not empty; an empty first row is deleted without asking.
-            If UltraGridOthers.Selected.Rows.Count > 0 AndAlso UltraGridOthers.Rows(0).Cells(1).Text <> "" AndAlso UltraGridOthers.Rows.Count <> 1 Then
+            If UltraGridOthers.Selected.Rows.Count > 0 AndAlso UltraGridOthers.Rows(0).Cells(COL_NAME).Text <> "" AndAlso UltraGridOthers.Rows.Count <> 1 Then
                 If BeforeDelete() = False Then
                     e.Cancel = True
                     Exit Sub
                 End If
-            ElseIf UltraGridOthers.Rows.Count > 0 AndAlso UltraGridOthers.Rows(0).Cells(1).Text <> "" Then
+            ElseIf UltraGridOthers.Rows.Count > 0 AndAlso UltraGridOthers.Rows(0).Cells(COL_NAME).Text <> "" Then
                 If BeforeDelete() = False Then
                     e.Cancel = True
                     Exit Sub
@@ -337,7 +337,7 @@ Partial Public Class frmDT_SG_Others
                     ' Nothing happens when no row is selected or the table is empty. The only row
                     ' is also skipped when its name is empty.
                     If UltraGridOthers.Selected.Rows.Count > 0 AndAlso CType(moDS_other.Tables(0).Rows.Count, Integer) > 0 Then
-                        If UltraGridOthers.Rows(0).Cells(1).Text <> "" OrElse UltraGridOthers.Rows.Count <> 1 Then
+                        If UltraGridOthers.Rows(0).Cells(COL_NAME).Text <> "" OrElse UltraGridOthers.Rows.Count <> 1 Then
                             ToolDelete()
                         End If
                     End If
@@ -346,7 +346,7 @@ Partial Public Class frmDT_SG_Others
 
                 Case DI5_ToolBar.clsButton.ButtonTypes.Export_button
                     ' Export is skipped when the grid is empty or the first row has no name.
-                    If UltraGridOthers.Rows.Count > 0 AndAlso UltraGridOthers.Rows(0).Cells(1).Text <> "" Then
+                    If UltraGridOthers.Rows.Count > 0 AndAlso UltraGridOthers.Rows(0).Cells(COL_NAME).Text <> "" Then
                         Me.Cursor = Cursors.WaitCursor
                         ExportData.ExportDataValues(UltraGridOthers, ExportData.DI5ExportType.PDF, "Subgroup_Name-Subgroup_Global", True, Nothing, "", , "")
                         Me.Cursor = Cursors.Default
@@ -451,8 +451,8 @@ Partial Public Class frmDT_SG_Others
                 .DisplayLayout.Bands(0).Columns(COL_NAME).Width = CType(CType((.Width * 90) / 100, Double), Integer)
                 .DisplayLayout.Bands(0).Columns(COL_NAME).MaxLength = MAX_LENGTH_SG
                 ' The header text is padded with six spaces.
-                .DisplayLayout.Bands(0).Columns(1).Header.Caption = "      " + msSGOtherText
-                .DisplayLayout.Bands(0).Columns(1).Header.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
+                .DisplayLayout.Bands(0).Columns(COL_NAME).Header.Caption = "      " + msSGOtherText
+                .DisplayLayout.Bands(0).Columns(COL_NAME).Header.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
             End With
             If UltraGridOthers.Rows.Count > 0 Then
                 UltraGridOthers.Rows(0).Cells(COL_NAME).Activated = True

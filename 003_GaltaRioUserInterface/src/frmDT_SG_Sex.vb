@@ -282,9 +282,9 @@ Partial Public Class frmDT_SG_Sex
 
         ' Keep the text of the row before updation, if this is a new row
         If miLastUpdatedRow = -1 Then
-            ' Cells(1) is the COL_NAME column. This value is what UpdateSubgroupVals later
+            ' This value is what UpdateSubgroupVals later
             ' receives as the name before the edit.
-            msValueBeforeUpdation = e.Row.Cells(1).Text.ToString
+            msValueBeforeUpdation = e.Row.Cells(COL_NAME).Text.ToString
         End If
 
         SetGridGlobalItem(UltraGridSex, e.Row.Index, COL_GLOBAL, 1)
@@ -376,7 +376,7 @@ Partial Public Class frmDT_SG_Sex
         ElseIf iButtonLocation = 8 Then 'Export To PDF
             ' PDF export is skipped when the first row's name is empty. The general export below
             ' only checks that there are rows.
-            If Me.UltraGridSex.Rows.Count > 0 AndAlso Me.UltraGridSex.Rows(0).Cells(1).Text <> "" Then
+            If Me.UltraGridSex.Rows.Count > 0 AndAlso Me.UltraGridSex.Rows(0).Cells(COL_NAME).Text <> "" Then
                 Me.Cursor = Cursors.WaitCursor
                 ExportData.ExportDataValues(UltraGridSex, ExportData.DI5ExportType.PDF, "Subgroup_Name-Subgroup_Global", True, Nothing, "", ExportData.TranslationType.None, "")
                 Me.Cursor = Cursors.Default

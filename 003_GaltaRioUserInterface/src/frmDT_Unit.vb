@@ -205,7 +205,7 @@ Public Class frmDT_Unit
                     If .Selected.Rows.Count > 0 Then
                         If moDS_Unit.Tables(0).Rows.Count > 0 Then
                             ' Skipped when the grid holds only a single row with an empty name.
-                            If .Rows(0).Cells(1).Text <> "" OrElse .Rows.Count <> 1 Then
+                            If .Rows(0).Cells(COL_NAME).Text <> "" OrElse .Rows.Count <> 1 Then
                                 ToolDelete()
                             End If
                         End If
@@ -222,7 +222,7 @@ Public Class frmDT_Unit
 
                 Case DI5_ToolBar.clsButton.ButtonTypes.Import_button
                     If .Rows.Count > 0 Then
-                        If .Rows(0).Cells(1).Text <> "" Then
+                        If .Rows(0).Cells(COL_NAME).Text <> "" Then
                             Me.Cursor = Cursors.WaitCursor
                             ExportData.ExportDataValues(Me.UltraGridUnit, ExportData.DI5ExportType.PDF, "Unit_Name-Unit_Global", True, Nothing, "", ExportData.TranslationType.None, "")
                             Me.Cursor = Cursors.Default
@@ -364,7 +364,7 @@ Public Class frmDT_Unit
         ' False only while a delete confirmed through ToolDelete is running.
         If mbShowConfMsg Then
 
-            If UltraGridUnit.Selected.Rows.Count > 0 AndAlso UltraGridUnit.Rows(0).Cells(1).Text <> "" AndAlso UltraGridUnit.Rows.Count <> 1 Then
+            If UltraGridUnit.Selected.Rows.Count > 0 AndAlso UltraGridUnit.Rows(0).Cells(COL_NAME).Text <> "" AndAlso UltraGridUnit.Rows.Count <> 1 Then
                 If Not BeforeDelete() Then
                     e.Cancel = True
                     Exit Sub
@@ -373,7 +373,7 @@ Public Class frmDT_Unit
                 'If no contents in grid, don't delete, but no confirmation message is displayed.
                 'So set cancel to true. 
                 If UltraGridUnit.Rows.Count > 0 Then
-                    If UltraGridUnit.Rows(0).Cells(1).Text <> "" Then
+                    If UltraGridUnit.Rows(0).Cells(COL_NAME).Text <> "" Then
                         If Not BeforeDelete() Then
                             e.Cancel = True
                             Exit Sub
@@ -567,8 +567,8 @@ Public Class frmDT_Unit
                 .Bands(0).Columns(COL_NID).Hidden = True
 
                 .Bands(0).Columns(COL_NAME).Hidden = False
-                .Bands(0).Columns(3).Hidden = True
-                .Bands(0).Columns(2).Hidden = True
+                .Bands(0).Columns(COL_GID).Hidden = True
+                .Bands(0).Columns(COL_GLOBAL).Hidden = True
 
 
                 .Bands(0).Columns(COL_NAME).Width = CInt(UltraGridUnit.Width * 90 / 100)
@@ -715,7 +715,7 @@ Public Class frmDT_Unit
             For i = 0 To UltraGridUnit.Rows.Count - 1
                 Try
 
-                    imgDa = New System.Data.OleDb.OleDbDataAdapter(goDA_Queries.FetchAndUpdateIcons(4, "Icons", "", 0, 0, "U", CType(UltraGridUnit.Rows(i).Cells(0).Value, String)), goDT_DB.GetConnection)
+                    imgDa = New System.Data.OleDb.OleDbDataAdapter(goDA_Queries.FetchAndUpdateIcons(4, "Icons", "", 0, 0, "U", CType(UltraGridUnit.Rows(i).Cells(COL_NID).Value, String)), goDT_DB.GetConnection)
                     ds = New DataSet
                     ' fill the dataset (calling the adapter's Fill method with the dataset)
                     imgDa.Fill(ds)
@@ -808,7 +808,7 @@ Public Class frmDT_Unit
             For i = 0 To ds.Tables(DATA_SET_TBL_NAME).Rows.Count - 1
                 Try
                     For j = 0 To UltraGridUnit.Rows.Count - 1
-                        If ds.Tables(DATA_SET_TBL_NAME).Rows(i).Item(1).ToString = UltraGridUnit.Rows(j).Cells(1).Text Then
+                        If ds.Tables(DATA_SET_TBL_NAME).Rows(i).Item(1).ToString = UltraGridUnit.Rows(j).Cells(COL_NAME).Text Then
                             If Not UltraGridUnit.Rows(j).Cells("IMAGE").Appearance.Image Is Nothing Then
 
                                 Dim ms1 As System.IO.MemoryStream = New System.IO.MemoryStream()
@@ -936,7 +936,7 @@ Public Class frmDT_Unit
 
                 Try
 
-                    goDT_DB.ExecuteNonQuery(goDA_Queries.FetchAndUpdateIcons(3, "Icons", "", 0, 0, "U", UltraGridUnit.Selected.Rows(Ix).Cells(0).Value.ToString()))
+                    goDT_DB.ExecuteNonQuery(goDA_Queries.FetchAndUpdateIcons(3, "Icons", "", 0, 0, "U", UltraGridUnit.Selected.Rows(Ix).Cells(COL_NID).Value.ToString()))
                     UltraGridUnit.Selected.Rows(Ix).Cells("IMAGE").Tag = Nothing
 
                 Catch ex As Exception
