@@ -836,8 +836,7 @@ Partial Public Class frmDE_Indicator
         Dim enumClassification As AppGeneral.ClassificationType
         ' The classification is recovered from this tree's slot in m_TvwArray. A tree not
         ' stored there gives -1.
-        Dim FromInt As String = Array.IndexOf(m_TvwArray, sender).ToString
-        enumClassification = CType(CInt(FromInt), AppGeneral.ClassificationType)
+        enumClassification = CType(Array.IndexOf(m_TvwArray, sender), AppGeneral.ClassificationType)
         m_tvw = sender
         If IsNothing(p_ParentNode) Then
             Dim rootNode As New TreeNode
@@ -973,8 +972,7 @@ Partial Public Class frmDE_Indicator
         If mbCFSelected Then
             enumClassification = AppGeneral.ClassificationType.CF
         Else
-            Dim FromInt As String = Array.IndexOf(m_TvwArray, m_tvw).ToString
-            enumClassification = CType(CInt(FromInt), AppGeneral.ClassificationType)
+            enumClassification = CType(Array.IndexOf(m_TvwArray, m_tvw), AppGeneral.ClassificationType)
         End If
         For Each oRowView In ExecuteMethod("Indicator_GetAvailable", New Object() {sIC_NID, bSupressPaging, CInt(enumClassification)})
             If goUserSelection.ShowIUS Then

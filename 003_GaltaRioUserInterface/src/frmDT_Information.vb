@@ -397,8 +397,7 @@ Public Class frmDT_Information
         ' Navigate takes its optional arguments ByRef as Object, so they need variables. MyNull is
         ' 0 for the flags, and MyEmpty is "" for the target, post data and headers.
         Dim MyNull As Object = 0
-        Dim sURL As String = ""
-        Dim MyEmpty As Object = sURL
+        Dim MyEmpty As Object = ""
         Dim sParentId As String = String.Empty
         Dim iLayerNid As Integer
 

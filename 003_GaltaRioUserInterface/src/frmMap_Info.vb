@@ -91,8 +91,7 @@ Public Class frmMap_Info
 		Dim sMDType As String
 		Dim dt As System.Data.DataTable
 		Dim v As Object = 0
-		Dim sEmpty As String = ""
-		Dim e As Object = sEmpty
+		Dim e As Object = ""
 
 		Select Case meElementType
 			Case ElementType.Indicator
