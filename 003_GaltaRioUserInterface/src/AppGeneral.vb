@@ -1142,7 +1142,7 @@ Module AppGeneral
     ''' </summary>
     Public Function IsGridCellBlank(ByVal oUltraGrid As UltraGrid, ByVal iRow As Integer, ByVal iCol As Integer) As Boolean
         Dim bValue As String
-        bValue = oUltraGrid.Rows(iRow).Cells(iCol).Text.ToString()
+        bValue = oUltraGrid.Rows(iRow).Cells(iCol).Text
         If IsNothing(bValue) OrElse bValue = "" Then Return True Else Return Nothing
     End Function
 
@@ -1646,7 +1646,7 @@ Module AppGeneral
     ''' "Female") gives "Urban Female", and addValue("", "Female") gives "Female".
     ''' </summary>
     Private Function addValue(ByVal sOldValue As String, ByVal sConcatenateValue As String)
-        If sOldValue.ToString.Length = 0 Then
+        If sOldValue.Length = 0 Then
             sOldValue = sConcatenateValue
         Else
             sOldValue = sOldValue & " " & sConcatenateValue

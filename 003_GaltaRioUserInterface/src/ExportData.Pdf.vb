@@ -264,7 +264,7 @@ Partial Module ExportData
                                                     ' reads part 1, the next reads part 3, then part 5.
                                                     ' Entries must have enough parts for this, or the
                                                     ' lookup goes out of range.
-                                                    iTempColIndex = CInt(iTempColIndex) + 2
+                                                    iTempColIndex = iTempColIndex + 2
                                                 End If
 
                                                 ' A DBNull flag leaves bHighlight False. Otherwise

@@ -605,7 +605,7 @@ Public Class OnlineGallery
                     End If
                 End If
                 If sStr.Trim.Length > 0 Then
-                    arrKeyWords = Replace(Replace(sStr.ToString(), ":", " "), "-", " ").Split(" ")
+                    arrKeyWords = Replace(Replace(sStr, ":", " "), "-", " ").Split(" ")
                     arlKeyWords.AddRange(arrKeyWords)
                     arrKeyWords = Nothing
 

@@ -242,11 +242,11 @@ Partial Public Class frmDT_Import
               If Not (iIUSICID = -1) And Not (iICID_PARENT = -1) Then
                 ' Deleting before inserting keeps one link per pair when rows repeat. Every
                 ' level gets linked, not only the deepest.
-                sCommand = odaTemp.DB_DELETE_IUS_IC(CInt(iIUSICID), iICID_PARENT)
+                sCommand = odaTemp.DB_DELETE_IUS_IC(iIUSICID, iICID_PARENT)
 
                 oDbTemp.ExecuteScalar(sCommand)
                 'Link data in IUS_IC
-                oDbTemp.ExecuteScalar(odaTemp.DB_Insert_IUS_IC(CInt(iIUSICID), iICID_PARENT))
+                oDbTemp.ExecuteScalar(odaTemp.DB_Insert_IUS_IC(iIUSICID, iICID_PARENT))
               End If
             End If
           Next

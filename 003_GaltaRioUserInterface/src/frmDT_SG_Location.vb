@@ -173,7 +173,7 @@ Public Class frmDT_SG_Location
         ' row, the value is kept, and AfterRowUpdate passes it to UpdateSubgroupVals with the
         ' row's NID.
         If miLastUpdatedRow = -1 Then
-            msValueBeforeUpdation = e.Row.Cells(COL_NAME).Text.ToString
+            msValueBeforeUpdation = e.Row.Cells(COL_NAME).Text
         End If
         'Set Global Flag
         AppGeneral.SetGridGlobalItem(UltraGridLoc, e.Row.Index, COL_GLOBAL, 1)

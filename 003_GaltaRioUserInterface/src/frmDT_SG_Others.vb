@@ -184,7 +184,7 @@ Partial Public Class frmDT_SG_Others
         ' row re-initialized during the edit cannot overwrite the old name that AfterRowUpdate
         ' passes to UpdateSubgroupVals.
         If miLastUpdatedRow = -1 Then
-            msValueBeforeUpdation = e.Row.Cells(COL_NAME).Text.ToString
+            msValueBeforeUpdation = e.Row.Cells(COL_NAME).Text
         End If
         SetGridGlobalItem(UltraGridOthers, e.Row.Index, COL_GLOBAL, 1)
     End Sub

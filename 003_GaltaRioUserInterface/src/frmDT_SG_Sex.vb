@@ -284,7 +284,7 @@ Partial Public Class frmDT_SG_Sex
         If miLastUpdatedRow = -1 Then
             ' This value is what UpdateSubgroupVals later
             ' receives as the name before the edit.
-            msValueBeforeUpdation = e.Row.Cells(COL_NAME).Text.ToString
+            msValueBeforeUpdation = e.Row.Cells(COL_NAME).Text
         End If
 
         SetGridGlobalItem(UltraGridSex, e.Row.Index, COL_GLOBAL, 1)

@@ -1127,7 +1127,7 @@ Public Class frmEXP_Elements
 
                 Dim iList As ClassificationType
                 Dim iIndex As Integer = Array.IndexOf(m_TvwArray, CType(m_tvw, RTLTreeView))
-                iList = CType(CInt(iIndex.ToString), ClassificationType)
+                iList = CType(iIndex, ClassificationType)
 
                 oDV = ExecuteMethod_Exp("Indicator_GetAvailable", iClassID, bAddSubmissions, CInt(iList))
 

@@ -952,7 +952,7 @@ Public Class frmIMP_Process
         sUnitID = ""
         sSubGID = ""
         Try
-            If sGid.ToString.Length = 0 Then
+            If sGid.Length = 0 Then
                 retVal = True
                 Return retVal
             End If

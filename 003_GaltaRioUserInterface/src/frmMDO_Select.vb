@@ -132,7 +132,7 @@ Public Class frmMDO_Select
 
         ' Any error from setting the address is ignored, and the list stays as it was.
         Try
-            DI5_SelectionList.diprop_Address = CStr(cmbFilePath.Text)
+            DI5_SelectionList.diprop_Address = cmbFilePath.Text
         Catch ex As Exception
         End Try
 
@@ -146,7 +146,7 @@ Public Class frmMDO_Select
         AppGeneral2.GetMRU(GetMruKey(), cmbFilePath)
 
         Try
-            DI5_SelectionList.diprop_Address = CStr(cmbFilePath.Text)
+            DI5_SelectionList.diprop_Address = cmbFilePath.Text
         Catch ex As Exception
         End Try
 
@@ -177,7 +177,7 @@ Public Class frmMDO_Select
                 'mRU
                 AppGeneral2.SetMRU(GetMruKey(), .SelectedPath, cmbFilePath, True)
 
-                DI5_SelectionList.diprop_Address = CStr(cmbFilePath.Text)
+                DI5_SelectionList.diprop_Address = cmbFilePath.Text
             End If
         End With
     End Sub

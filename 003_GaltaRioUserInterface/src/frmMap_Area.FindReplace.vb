@@ -251,8 +251,8 @@ Partial Public Class frmMap_Area
               colIndex = 3
           End If
 
-          RowDimension(0) = CStr(mugc.Rows(rowNumber).Cells(0).Text)
-          RowDimension(1) = CStr(mugc.Rows(rowNumber).Cells(1).Text)
+          RowDimension(0) = mugc.Rows(rowNumber).Cells(0).Text
+          RowDimension(1) = mugc.Rows(rowNumber).Cells(1).Text
           ' The map file table is keyed on the first two cells; the area table below is keyed on
           ' the first cell alone.
           currentRow = mDataTable.Rows.Find(RowDimension)
@@ -262,7 +262,7 @@ Partial Public Class frmMap_Area
           Else
               colIndex = 0
           End If
-          RowDimension1(0) = CStr(mugc.Rows(rowNumber).Cells(0).Text)
+          RowDimension1(0) = mugc.Rows(rowNumber).Cells(0).Text
           currentRow = mDataTable.Rows.Find(RowDimension1)
       End If
 

@@ -109,7 +109,7 @@ Public Class frmOG_Publish
         Exit Sub
       End If
     End If
-    AppGeneral.FindAndDisplayThisAppForm("OG", CType(sFormName, String))
+    AppGeneral.FindAndDisplayThisAppForm("OG", sFormName)
   End Sub
 
   Private Sub EnableDisableToolBar()

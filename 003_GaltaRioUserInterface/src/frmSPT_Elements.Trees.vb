@@ -483,7 +483,7 @@ Partial Public Class frmSPT_Elements
 		' The classification is recovered from the tree's position in m_TvwArray, so sender
 		' must be a tree that CreateTreeView stored there.
 		Dim IAl As Integer = Array.IndexOf(m_TvwArray, sender)
-		p_Classification = CType(IAl.ToString, ClassificationType)
+		p_Classification = CType(IAl, ClassificationType)
 		m_tvw = sender
 		' should load data for relevant nodes only
 		'if it is node expansion which will be on mouse click on + key then 
