@@ -1141,9 +1141,9 @@ Module AppGeneral
     ''' Text that is not empty returns False.
     ''' </summary>
     Public Function IsGridCellBlank(ByVal oUltraGrid As UltraGrid, ByVal iRow As Integer, ByVal iCol As Integer) As Boolean
-        Dim bValue As String
-        bValue = oUltraGrid.Rows(iRow).Cells(iCol).Text
-        If IsNothing(bValue) OrElse bValue = "" Then Return True Else Return Nothing
+        Dim sValue As String
+        sValue = oUltraGrid.Rows(iRow).Cells(iCol).Text
+        If IsNothing(sValue) OrElse sValue = "" Then Return True Else Return Nothing
     End Function
 
 #End Region

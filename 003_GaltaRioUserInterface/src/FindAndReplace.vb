@@ -221,16 +221,16 @@ Public Class FindAndReplace
         For iRows = mifindTxtIndex To moDataGrid.Rows.Count - 1
             miRows = iRows
 
-            Dim iCellText As String
+            Dim sCellText As String
             Dim bMatched As Boolean 'true when match is found
             Dim txt1, txt2, txt3 As String
 
             If Not IsDBNull(moDataGrid.Rows(iRows).Cells(iCols).Text) Then
-                iCellText = moDataGrid.Rows(iRows).Cells(iCols).Text
+                sCellText = moDataGrid.Rows(iRows).Cells(iCols).Text
                 ' Case-insensitive matching upper-cases both the cell text and the search
                 ' text.
                 If matchCase = False Then
-                    iCellText = iCellText.ToUpper
+                    sCellText = sCellText.ToUpper
                     findTxt = findTxt.ToUpper
                 End If
 
@@ -238,7 +238,7 @@ Public Class FindAndReplace
                 If matchWholeWord = False Then
                     If matchWordOnly = False Then
 
-                        If iCellText.IndexOf(findTxt) > -1 Then
+                        If sCellText.IndexOf(findTxt) > -1 Then
 
                             moDataGrid.Rows(iRows).Cells(iCols).Selected = True
                             findCounter = findCounter + 1
@@ -274,19 +274,19 @@ Public Class FindAndReplace
 
                         'Selects the cell when its content ends with the string
                         'selected by the user
-                        If iCellText.Length >= txt3.Length Then
+                        If sCellText.Length >= txt3.Length Then
 
-                            If iCellText.Substring(iCellText.Length - txt3.Length) = txt3 Then
+                            If sCellText.Substring(sCellText.Length - txt3.Length) = txt3 Then
                                 bMatched = True
                             End If
                         End If
                         'Selects the cell when its content starts with the string
                         'selected by the user
-                        If iCellText.IndexOf(txt1) = 0 Or iCellText.IndexOf(txt2) > -1 Then
+                        If sCellText.IndexOf(txt1) = 0 Or sCellText.IndexOf(txt2) > -1 Then
                             bMatched = True
                         End If
 
-                        If iCellText.Length = findTxt.Length AndAlso iCellText.IndexOf(findTxt) > -1 Then
+                        If sCellText.Length = findTxt.Length AndAlso sCellText.IndexOf(findTxt) > -1 Then
                             bMatched = True
                         End If
 
@@ -315,7 +315,7 @@ Public Class FindAndReplace
                 Else
                     ' Whole-cell mode needs the entire cell text to equal the search text,
                     ' after optional upper-casing.
-                    If iCellText = findTxt Then
+                    If sCellText = findTxt Then
                         findCounter = findCounter + 1
                         moDataGrid.Rows(iRows).Cells(iCols).Selected = True
 

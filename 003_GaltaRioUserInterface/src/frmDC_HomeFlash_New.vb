@@ -683,7 +683,7 @@ Public Class frmDC_HomeFlash_New
     End Sub
 
     Private Sub removeGroup(ByVal num As Integer)
-        Dim bIsPresent As Object
+        Dim oPictureBx As Object
         Dim i, k As Integer
         Dim sGrp As String
 
@@ -721,8 +721,8 @@ Public Class frmDC_HomeFlash_New
         For k = 1 To 7
             ' The box is looked up by a name built from the group letter and slot number, such as
             ' "PictBx_c4". A renamed control would come back as Nothing here.
-            bIsPresent = findPictureBxName(sPicName & k)
-            AppGeneral.deleteFileAndClearImage((bIsPresent), msFlashImageFldr & sGrp & k & ".jpg")
+            oPictureBx = findPictureBxName(sPicName & k)
+            AppGeneral.deleteFileAndClearImage((oPictureBx), msFlashImageFldr & sGrp & k & ".jpg")
         Next
 
         'Get the PictureBxName of next row onwards
@@ -738,10 +738,10 @@ Public Class frmDC_HomeFlash_New
             ' shift.
             For k = 1 To 7
                 'Get the PictureBxName
-                bIsPresent = findPictureBxName("PictBx_" & ArrAlph(i) & k)
+                oPictureBx = findPictureBxName("PictBx_" & ArrAlph(i) & k)
 
                 'Clear PctureBx and Rename image file
-                clearPictureBxAndRenameFile((bIsPresent), msFlashImageFldr & ArrAlph(i) & k & ".jpg", msFlashImageFldr & ArrAlph(i - 1) & k & ".jpg")
+                clearPictureBxAndRenameFile((oPictureBx), msFlashImageFldr & ArrAlph(i) & k & ".jpg", msFlashImageFldr & ArrAlph(i - 1) & k & ".jpg")
             Next
         Next
 

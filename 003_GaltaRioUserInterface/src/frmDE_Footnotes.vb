@@ -90,14 +90,14 @@ Public Class frmDE_Footnotes
 
 #Region "Other User defined function"
 
-    Private Sub SelectValue(ByVal sValue As Integer)
+    Private Sub SelectValue(ByVal iValue As Integer)
         lstSel.Items.Clear()
-        If sValue <> -1 Then
+        If iValue <> -1 Then
 
             Dim mRow As DataRow()
             ' The default index of -99 passes the -1 check but matches no row. It then returns
             ' before SetCount, leaving the counts as bindgrid set them.
-            mRow = moDS_Ind.Tables(0).Select("Footnote_Nid = " & CStr(sValue) & "")
+            mRow = moDS_Ind.Tables(0).Select("Footnote_Nid = " & CStr(iValue) & "")
             If mRow.Length = 0 Then Return
             Dim Item As New ListViewItem
             ' DATA_SET_TBL_NAME doubles as the footnote text column name as well as the table

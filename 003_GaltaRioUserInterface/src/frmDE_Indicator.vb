@@ -922,15 +922,15 @@ Partial Public Class frmDE_Indicator
             Lassalle.XMLFlow.Serial.XMLToFlow(xtr, moAddFlow)
             sw.Close() : fs.Close()
 
-            Dim sIDCode As Integer
+            Dim iIDCode As Integer
             Dim sDescription As String
             Dim oAddFlowNode As Lassalle.Flow.Node
             For Each oRowView In ExecuteMethod("Indicator_GetTreeNodes", New Object() {AppGeneral.ClassificationType.CF, -1})
-                sIDCode = CInt(oRowView("IC_NID")) : sDescription = CStr(oRowView("IC_Name"))
+                iIDCode = CInt(oRowView("IC_NID")) : sDescription = CStr(oRowView("IC_Name"))
                 For Each oAddFlowNode In moAddFlow.Nodes
                     ' Every diagram node needs a numeric Url here, because CDbl on an empty
                     ' Url throws. The first node whose id matches gets the name.
-                    If CDbl(oAddFlowNode.Url) = sIDCode Then
+                    If CDbl(oAddFlowNode.Url) = iIDCode Then
                         oAddFlowNode.Text = sDescription : Exit For
                     End If
                 Next
@@ -941,27 +941,27 @@ Partial Public Class frmDE_Indicator
     Private Sub FillList(Optional ByVal bAvailable As Boolean = True, Optional ByVal p_PageNumber As Integer = 1)
         Dim enumClassification As AppGeneral.ClassificationType
         Dim oRowView As DataRowView
-        Dim sIC_NID As Integer
+        Dim iIC_NID As Integer
         Dim bSupressPaging As Boolean
 
         ' bAvailable True fills lstAvl for the chosen framework node or tree node, paged per
         ' gbSupressPaging. False sends every indicator (id -1, unpaged) to lstSel.
         If bAvailable Then
             If mbCFSelected Then
-                sIC_NID = miCFSelected
+                iIC_NID = miCFSelected
             Else
                 ' With no selected tree node there is nothing to list, and the method leaves
                 ' before touching the lists.
                 If IsNothing(m_tvw.SelectedNode) Then
                     Exit Sub
                 Else
-                    sIC_NID = CInt(m_tvw.SelectedNode.Tag)
+                    iIC_NID = CInt(m_tvw.SelectedNode.Tag)
                     lstAvl.SuspendLayout()
                 End If
             End If
             bSupressPaging = gbSupressPaging
         Else
-            sIC_NID = -1
+            iIC_NID = -1
             bSupressPaging = True
         End If
 
@@ -974,7 +974,7 @@ Partial Public Class frmDE_Indicator
         Else
             enumClassification = CType(Array.IndexOf(m_TvwArray, m_tvw), AppGeneral.ClassificationType)
         End If
-        For Each oRowView In ExecuteMethod("Indicator_GetAvailable", New Object() {sIC_NID, bSupressPaging, CInt(enumClassification)})
+        For Each oRowView In ExecuteMethod("Indicator_GetAvailable", New Object() {iIC_NID, bSupressPaging, CInt(enumClassification)})
             If goUserSelection.ShowIUS Then
                 ' The duplicate check in AddToList applies only to lstSel, so the available
                 ' list also shows rows that are already selected.

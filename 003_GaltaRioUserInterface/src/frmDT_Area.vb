@@ -57,8 +57,8 @@ Public Class frmDT_Area
     Private msSelAreaId As String = ""
     Private msSelMap As String = ""
     Private msSelBlock As String = ""
-    Private miSelGId As String = ""
-    Private mbSelGlobal As String = ""
+    Private msSelGId As String = ""
+    Private msSelGlobal As String = ""
     Private mbGettingClasIUS As Boolean = False
     Private msArea As String
     Private msAreaId As String
@@ -674,7 +674,7 @@ Public Class frmDT_Area
         If mePgOperation = PgOperation.ADD Or iSelNId = NEW_ITEM_NID Then
             iSelNId = CreateArea(PgOperation.ADD, NEW_ITEM_NID, iParentNId, sAreaId, sAreaName, GetGUID(), GetLevelNumber(), sAreaShpFile, "", bGlobal)
         Else
-            iSelNId = CreateArea(PgOperation.UPDATE, iSelNId, iParentNId, sAreaId, sAreaName, miSelGId, GetLevelNumber(), sAreaShpFile, msSelBlock, mbSelGlobal)
+            iSelNId = CreateArea(PgOperation.UPDATE, iSelNId, iParentNId, sAreaId, sAreaName, msSelGId, GetLevelNumber(), sAreaShpFile, msSelBlock, msSelGlobal)
         End If
 
         If iSelNId = -1 Then
@@ -1160,8 +1160,8 @@ Public Class frmDT_Area
         Dim drDataReader As OleDb.OleDbDataReader
         drDataReader = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.NId, False), CommandBehavior.Default)
         If drDataReader.Read Then
-            miSelGId = drDataReader.Item("Area_GId")
-            mbSelGlobal = drDataReader.Item("Area_Global")
+            msSelGId = drDataReader.Item("Area_GId")
+            msSelGlobal = drDataReader.Item("Area_Global")
             msSelMap = IIf(IsDBNull(drDataReader.Item("Area_Map")), "", drDataReader.Item("Area_Map"))
             msSelBlock = IIf(IsDBNull(drDataReader.Item("Area_Block")), "", drDataReader.Item("Area_Block"))
             msSelAreaId = drDataReader.Item("Area_ID")

@@ -48,8 +48,8 @@ Public Class frmDT_AreaBlocks
 	Private msSelAreaId As String = ""
 	Private msSelMap As String = ""
 	Private msSelBlock As String = ""
-	Private miSelGId As String = ""
-	Private mbSelGlobal As String = ""
+	Private msSelGId As String = ""
+	Private msSelGlobal As String = ""
 	Private mbBlockSelected As Boolean = False
 
 	Private moDI5Map As Map 'The DI Maping map control to show a particular area map
@@ -402,7 +402,7 @@ Public Class frmDT_AreaBlocks
 			'New area block record
 			iNewAreaNId = CreateArea(PgOperation.ADD, NEW_ITEM_NID, iParentNId, sAreaId, sAreaName, GetGUID(), miSelLevel, "", sAreaNIdCheckedList, bGlobal)
 		Else
-			iNewAreaNId = CreateArea(PgOperation.UPDATE, iNewAreaNId, iParentNId, sAreaId, sAreaName, miSelGId, miSelLevel, "", sAreaNIdCheckedList, mbSelGlobal)
+			iNewAreaNId = CreateArea(PgOperation.UPDATE, iNewAreaNId, iParentNId, sAreaId, sAreaName, msSelGId, miSelLevel, "", sAreaNIdCheckedList, msSelGlobal)
 
 		End If
 
@@ -949,8 +949,8 @@ Public Class frmDT_AreaBlocks
 
 		oDR = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.NId, False), CommandBehavior.Default)
 		If oDR.Read Then
-			miSelGId = oDR("Area_GId")
-			mbSelGlobal = oDR("Area_Global")
+			msSelGId = oDR("Area_GId")
+			msSelGlobal = oDR("Area_Global")
 			miSelLevel = oDR("Area_Level")
 			msSelMap = IIf(IsDBNull(oDR("Area_Map")), "", oDR("Area_Map"))
 			msSelBlock = IIf(IsDBNull(oDR("Area_Block")), "", oDR("Area_Block"))

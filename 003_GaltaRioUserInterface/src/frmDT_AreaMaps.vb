@@ -21,9 +21,9 @@ Public Class frmDT_AreaMaps
     Private msSelAreaId As String = ""
     Private msSelMap As String = ""
     Private msSelBlock As String = ""
-    Private miSelGId As String = ""
+    Private msSelGId As String = ""
     Private miSelAreaMapNId As Integer
-    Private mbSelGlobal As String = ""
+    Private msSelGlobal As String = ""
 
     Private msArea As String
     Private msAreaId As String

@@ -19,8 +19,8 @@ Public Class frmDT_AreaNames
     Private msSelAreaId As String = "" ' Holds the currently selected trv node's ID 
 
     Private msSelBlock As String = ""
-    Private miSelGId As String = ""
-    Private mbSelGlobal As String = ""
+    Private msSelGId As String = ""
+    Private msSelGlobal As String = ""
 
     Private msArea As String
     Private msAreaId As String
@@ -434,7 +434,7 @@ Public Class frmDT_AreaNames
 
         Else
             ' Update existing record
-            nAreaNId = CreateArea(frmDT_AreaNames.PgOperation.UPDATE, nAreaNId, nParentNId, sAreaId, sAreaName, miSelGId, GetLevelNumber(), "", msSelBlock, mbSelGlobal)
+            nAreaNId = CreateArea(frmDT_AreaNames.PgOperation.UPDATE, nAreaNId, nParentNId, sAreaId, sAreaName, msSelGId, GetLevelNumber(), "", msSelBlock, msSelGlobal)
         End If
 
         ' Operation was successful. 
@@ -852,8 +852,8 @@ Public Class frmDT_AreaNames
             If .Read Then
 
                 'Get Information
-                miSelGId = odtr("Area_GId")
-                mbSelGlobal = odtr("Area_Global")
+                msSelGId = odtr("Area_GId")
+                msSelGlobal = odtr("Area_Global")
                 msSelBlock = IIf(IsDBNull(odtr("Area_Block")), "", odtr("Area_Block"))
                 msSelAreaId = odtr("Area_ID")
 

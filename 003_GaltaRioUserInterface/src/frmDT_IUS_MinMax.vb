@@ -129,11 +129,11 @@ Public Class frmDT_IUS_MinMax
                 Me.Cursor = Cursors.Default
             Case 5
                 'My Information
-                Dim iInfoFormNID As String = ""
-                If UltraGridIUS.Rows.Count > 0 Then iInfoFormNID = UltraGridIUS.Rows(miLastIndex).Cells(COL_IND_NID).Text
-                If iInfoFormNID.Length > 0 Then
+                Dim sInfoFormNID As String = ""
+                If UltraGridIUS.Rows.Count > 0 Then sInfoFormNID = UltraGridIUS.Rows(miLastIndex).Cells(COL_IND_NID).Text
+                If sInfoFormNID.Length > 0 Then
                     frm_DTDbInfco = New frmDT_Information
-                    frm_DTDbInfco.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.Indicator, iInfoFormNID, -1, -1, -1, False)
+                    frm_DTDbInfco.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.Indicator, sInfoFormNID, -1, -1, -1, False)
                     If frm_DTDbInfco Is Nothing Then Exit Sub
                     frm_DTDbInfco.ShowDialog()
                     frm_DTDbInfco = Nothing

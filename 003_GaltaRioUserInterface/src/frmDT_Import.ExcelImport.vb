@@ -44,7 +44,7 @@ Partial Public Class frmDT_Import
     Dim sVal_Guid As String, sVal_Value As String
     Dim arr_RowData As Array
     Dim strParentRowGUID_1, strParentRowGUID_2, strParentRowGUID_3 As String
-    Dim bDi4XLS_ColPos As Integer
+    Dim iDi4XLS_ColPos As Integer
 
 
     Dim intStartRow As Integer = 1
@@ -159,11 +159,11 @@ Partial Public Class frmDT_Import
           iIUSICID = -1
 
           'Indicator Data
-          bDi4XLS_ColPos = intStartRow + 1
+          iDi4XLS_ColPos = intStartRow + 1
           ' A missing or unreadable cell is ignored and leaves the id at -1; the row still goes
           ' on to the classification columns.
           Try
-            sICText = oData(iCount, bDi4XLS_ColPos)
+            sICText = oData(iCount, iDi4XLS_ColPos)
             If (sICText IsNot Nothing AndAlso sICText.Trim.Length > 0) Then
               sICE_Guid = AppGeneral2.GetGUID
               i_Icid = Import_LookIn.CreateIndicator(sICText, sICE_Guid, " ", False, oDbTemp, odaTemp, 0, Nothing, Nothing)
@@ -178,8 +178,8 @@ Partial Public Class frmDT_Import
 
             'Unit Data
             Try
-              bDi4XLS_ColPos = bDi4XLS_ColPos + 1
-              sUN_NAME = oData(iCount, bDi4XLS_ColPos)
+              iDi4XLS_ColPos = iDi4XLS_ColPos + 1
+              sUN_NAME = oData(iCount, iDi4XLS_ColPos)
               If sUN_NAME IsNot Nothing AndAlso sUN_NAME.Trim.Length > 0 Then
                 sUN_Guid = AppGeneral2.GetGUID
                 i_Unid = Import_LookIn.CreateUnit(sUN_NAME, sUN_Guid, False, oDbTemp, odaTemp, 0, Nothing, Nothing)
@@ -189,8 +189,8 @@ Partial Public Class frmDT_Import
 
             'SG_Values
             Try
-              bDi4XLS_ColPos = bDi4XLS_ColPos + 1
-              sVal_Value = oData(iCount, bDi4XLS_ColPos)
+              iDi4XLS_ColPos = iDi4XLS_ColPos + 1
+              sVal_Value = oData(iCount, iDi4XLS_ColPos)
               If sVal_Value IsNot Nothing AndAlso sVal_Value.Trim.Length > 0 Then
                 sVal_Guid = AppGeneral2.GetGUID
                 i_Vals = Import_LookIn.CreateSG_Vals(sVal_Value, sVal_Guid, False, -1, -1, -1, -1, oDbTemp, odaTemp, 0, Nothing, Nothing)

@@ -66,9 +66,9 @@ Public Class frmDT_IndClassifications
 #Region " Variables "
     Private oToolTip As ToolTip
     ''' <summary>
-    ''' -1 means no node, or the header root. mbSelGlobal holds IC_Global as text.
+    ''' -1 means no node, or the header root. msSelGlobal holds IC_Global as text.
     ''' </summary>
-    Private miSelNodeId As Integer = -1, miSelGId As String = "", mbSelGlobal As String = ""
+    Private miSelNodeId As Integer = -1, msSelGId As String = "", msSelGlobal As String = ""
     Private mbGettingClasIUS As Boolean = False
     Private mbHandlingLVWClick As Boolean = False
     Private mbAfterSort As Boolean = False
@@ -1160,7 +1160,7 @@ Public Class frmDT_IndClassifications
 
         Else
             'Update/Copy the Classification
-            Dim iNewNid As Integer = CreateClassification(PgOperation.UPDATE, iCurNid, iParentNid, miSelGId, sICName, miSelClsf, sICInfo, mbSelGlobal)
+            Dim iNewNid As Integer = CreateClassification(PgOperation.UPDATE, iCurNid, iParentNid, msSelGId, sICName, miSelClsf, sICInfo, msSelGlobal)
             If iNewNid <> NEW_ITEM_NID Then trvClassification.SelectedNode.Text = sICName
         End If
         gbDT_AppSaved = False
@@ -1584,7 +1584,7 @@ Public Class frmDT_IndClassifications
     End Sub
 
     ''' <summary>
-    ''' Fills miSelGId and mbSelGlobal for a following UPDATE. If the row is missing, the previous
+    ''' Fills msSelGId and msSelGlobal for a following UPDATE. If the row is missing, the previous
     ''' values stay. No value is returned.
     ''' </summary>
     Private Function SetClasfInformation(ByVal iClassNId As Integer) As String
@@ -1592,8 +1592,8 @@ Public Class frmDT_IndClassifications
         oRsInfo = goDT_DB.ExecuteReader(goDA_Queries.Get_IC_Info_NId(iClassNId), CommandBehavior.Default)
 
         If oRsInfo.Read() Then
-            miSelGId = oRsInfo.Item("IC_GId")
-            mbSelGlobal = oRsInfo.Item("IC_Global")
+            msSelGId = oRsInfo.Item("IC_GId")
+            msSelGlobal = oRsInfo.Item("IC_Global")
         End If
         oRsInfo.Close()
     End Function

@@ -42,7 +42,7 @@ Public Class frmDT_Indicator
     Private Const COL_NAME As Integer = 1
     Private Const COL_GID As Integer = 2
     Private mbShowConfMsg As Boolean = True
-    Private miGridSelctedNID As String = ""
+    Private msGridSelectedNID As String = ""
     Private miRownum As Integer = -1
     Private imgTmp As Image
     Private Const COL_GLOBAL As Integer = 3
@@ -209,7 +209,7 @@ Public Class frmDT_Indicator
 
     Private Sub UltraGridInd_BeforeRowActivate(ByVal sender As System.Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles UltraGridInd.BeforeRowActivate
         ' Kept so the Help button can open the information sheet of the last activated row.
-        miGridSelctedNID = e.Row.Cells(COL_NID).Text
+        msGridSelectedNID = e.Row.Cells(COL_NID).Text
     End Sub
 
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar1.DI_ToolBar_Button_Clicked
@@ -282,8 +282,8 @@ Public Class frmDT_Indicator
                 If UltraGridInd.Rows.Count > 0 Then
                     frmInfo = New frmDT_Information
                     ' An empty NID becomes "0" so CInt below gets a number.
-                    If miGridSelctedNID.Length = 0 Then
-                        miGridSelctedNID = 0
+                    If msGridSelectedNID.Length = 0 Then
+                        msGridSelectedNID = 0
                     End If
                     If UltraGridInd.Selected.Rows.Count > 0 Then
                         frmInfo.DisplayText = UltraGridInd.Selected.Rows(0).Cells(COL_NAME).Value.ToString()
@@ -293,7 +293,7 @@ Public Class frmDT_Indicator
                         frmInfo = Nothing
                         Exit Sub
                     End If
-                    frmInfo.SetParams(Queries.InformationSheets.Indicator, CInt(miGridSelctedNID))
+                    frmInfo.SetParams(Queries.InformationSheets.Indicator, CInt(msGridSelectedNID))
 
                     If frmInfo Is Nothing Then Exit Sub
 

@@ -1051,7 +1051,7 @@ Public Class frmEXP_Elements
             sCFXML = IIf(IsDBNull(oDrv.Item("CF_FlowChart")) = True, "", oDrv.Item("CF_FlowChart").ToString)
         Next
         If sCFXML.Length > 0 Then
-            Dim sCFID As Integer
+            Dim iCFID As Integer
             Dim sCFText As String
             Dim moStream As FileStream = New FileStream(sTxtBox, FileMode.Create)
             Dim msWriter As StreamWriter = New StreamWriter(moStream)
@@ -1074,14 +1074,14 @@ Public Class frmEXP_Elements
             oDV = ExecuteMethod_Exp("Indicator_GetTreeNodes", ClassificationType.CF, -1)
 
             For Each oDrv In oDV
-                sCFID = CInt(oDrv.Item("IC_NID"))
+                iCFID = CInt(oDrv.Item("IC_NID"))
                 sCFText = CStr(oDrv.Item("IC_Name"))
                 '' take this value and update Moveflow's text label 
                 For Each oNode As Node In Me.moAddFlow.Nodes
                     ' Each node whose Url equals a row's IC_NID gets that row's current IC_Name.
                     ' Only the first matching node per row is renamed, and nodes without a
                     ' matching row keep their stored text.
-                    If CDbl(oNode.Url) = sCFID Then
+                    If CDbl(oNode.Url) = iCFID Then
                         oNode.Text = sCFText
                         Exit For
                     End If

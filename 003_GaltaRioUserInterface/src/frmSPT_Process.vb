@@ -661,7 +661,7 @@ Public Class frmSPT_Process
             dvIC_NID = Nothing
         End Try
     End Sub
-    Private Sub findIC_NID_FrmIndicatorClassifications(ByRef sIC_NId As String, Optional ByVal sFindSR_ICNID As Boolean = True)
+    Private Sub findIC_NID_FrmIndicatorClassifications(ByRef sIC_NId As String, Optional ByVal bFindSR_ICNID As Boolean = True)
         Dim dvIC_NID As System.Data.DataView
         Dim drIC_NID As System.Data.DataRowView
         Dim exp As Exception
@@ -672,7 +672,7 @@ Public Class frmSPT_Process
             End If
             ' The flag is passed straight to the query builder and selects which
             ' classification rows are read.
-            mSqlstring = moDA_SrcQueries.SPT_GetIC_NId_FrmIndicatorClassifications(sFindSR_ICNID)
+            mSqlstring = moDA_SrcQueries.SPT_GetIC_NId_FrmIndicatorClassifications(bFindSR_ICNID)
             dvIC_NID = goSPT_SrcDB.ExtractDataView(mSqlstring)
             For Each drIC_NID In dvIC_NID
                 If IsDBNull(drIC_NID(0)) = False Then
