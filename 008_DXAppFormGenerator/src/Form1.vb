@@ -1,5 +1,5 @@
 ''' <summary>
-''' The form that frmSelectIUS.4.vb imports (Imports DX_App_Form_Generator.Form1); none of its
+''' The form that FrmSelectIUS.Questions.vb imports (Imports DX_App_Form_Generator.Form1); none of its
 ''' members is called.
 ''' </summary>
 Public Class Form1
