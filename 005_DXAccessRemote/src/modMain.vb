@@ -21,7 +21,7 @@ Public Module modMain
     Public Const DA_APP_PREF_FILE As String = "pref.xml"
     Public Const DA_APP_SYS_FILE As String = "da.xml"
     ''' <summary>
-    ''' Kept under gsAppPath\bin; its "onlinedb" section holds the saved online connections.
+    ''' Kept under gsAppPath/bin; its "onlinedb" section holds the saved online connections.
     ''' </summary>
     Public Const DX_APP_PREF_File As String = "DX_Pref.xml"
 

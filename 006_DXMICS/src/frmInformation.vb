@@ -47,7 +47,7 @@ Public Class frmInformation
             ' A failed navigation is swallowed here so the form still opens with its label
             ' set, while other errors reach the outer handler.
             Try
-                ' The page is opened at mPath, a backslash, then mFileName, with 0 as the
+                ' The page is opened at mPath, a slash, then mFileName, with 0 as the
                 ' navigation flags and empty strings for frame, post data and headers.
                 axWbMetadata.Navigate(mPath & "/" & mFileName, nullObject, nullObjStr, nullObjStr, nullObjStr)
                 axWbMetadata.Tag = -1

@@ -178,7 +178,7 @@ Public Class frmSelectHTML
 
     ''' <summary>
     ''' Existence is checked only when the combined path differs from the stored name, so a name
-    ''' that passed once is not checked again. With no selection the name ends in "\", names no
+    ''' that passed once is not checked again. With no selection the name ends in "/", names no
     ''' file, and fails the check.
     ''' </summary>
     Private Function getHtmlFile() As Boolean

@@ -237,8 +237,8 @@ Public Class frmSelectTemplate
                     ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True)
                     Return False
                 Else
-                    ' The path is the folder plus the selected item, e.g. "C:\Data" and "a.mdb"
-                    ' give "C:\Data\a.mdb".
+                    ' The path is the folder plus the selected item, e.g. "/data" and "a.mdb"
+                    ' give "/data/a.mdb".
                     gsMainDatabaseFile = cmbFile.Text & "/" & ucDI5SelectionList.diprop_GetSelectedItems
                     Return True
                 End If

@@ -150,7 +150,7 @@ Public Class frmSelectHTML
 
         ' The existence check runs only when the folder plus selected item differs from the stored
         ' filename, so an unchanged choice returns True without touching the disk. An empty
-        ' selection yields a path ending in "\", which File.Exists rejects.
+        ' selection yields a path ending in "/", which File.Exists rejects.
         If AppGeneral.gsHTML_Filename <> AppGeneral.gsHTML_Filepath & "/" & ucDI5SelectionList.diprop_GetSelectedItems Then
 
 

@@ -147,8 +147,8 @@ Module AppGeneral
 #Region " Member Variables and Constants"
     ''' <summary>
     ''' Module fields initialise in declaration order, so each path must be declared after the ones
-    ''' it builds on. With the program in C:\App, gsTempFldrPath is C:\App\bin\temp\ and
-    ''' gsTempSpreadsheetFldr is C:\App\bin\temp\SPSS\.
+    ''' it builds on. With the program in /app, gsTempFldrPath is /app/bin/temp/ and
+    ''' gsTempSpreadsheetFldr is /app/bin/temp/SPSS/.
     ''' </summary>
     Public gsAppPath As String = System.Windows.Forms.Application.StartupPath
     Public gsTempFldrPath As String = gsAppPath & "/bin/temp/"

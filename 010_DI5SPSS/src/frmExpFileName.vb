@@ -18,8 +18,8 @@ Public Class frmExpFileName
     End Sub
   
     Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ' The path is the folder, a backslash and the typed name, taken as typed; folder "D" and
-        ' name "a.txt" give "D\a.txt".
+        ' The path is the folder, a slash and the typed name, taken as typed; folder "D" and
+        ' name "a.txt" give "D/a.txt".
         RaiseEvent evt_ExportFile(AppGeneral.gsDXSFldr & "/" + txtFilename.Text)
         Me.Close()
     End Sub

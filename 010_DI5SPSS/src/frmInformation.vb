@@ -8,7 +8,7 @@ Public Class frmInformation
 
 #Region "Variables"
     ''' <summary>
-    ''' Holds the folder only, with no trailing separator, because a backslash is inserted before
+    ''' Holds the folder only, with no trailing separator, because a slash is inserted before
     ''' the file name.
     ''' </summary>
     Private msPath As String = ""

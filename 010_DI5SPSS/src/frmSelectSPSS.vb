@@ -394,7 +394,7 @@ Public Class frmSelectSPSS
                 End If
             Else
 
-                ' An empty selection leaves lsFileName as the folder plus "\", so File.Exists
+                ' An empty selection leaves lsFileName as the folder plus "/", so File.Exists
                 ' fails and the user is asked for a file name.
                 If System.IO.File.Exists(lsFileName) = True And ucDI5SelectionList.diprop_GetSelectedItems.Length > 0 Then
 

@@ -149,7 +149,7 @@ Public Class frmSelectTemplate
             If Not cmbFile.Text = "" Then
                 ucDI5SelectionList.diprop_Address = cmbFile.Text
             End If
-            ' The combo text alone never equals folder & "\" & item, so the next
+            ' The combo text alone never equals folder & "/" & item, so the next
             ' SaveAndCheckFilename with the box unchecked counts as a change.
             AppGeneral.gsMainDatabaseFile = cmbFile.Text
         End If
@@ -256,8 +256,8 @@ Public Class frmSelectTemplate
 
     ''' <summary>
     ''' Branch order matters: the registry branches come first, so with the box checked the list
-    ''' selection is never looked at. The file path is folder &amp; "\" &amp; item, e.g. "C:\Data"
-    ''' and "a.mdb" give "C:\Data\a.mdb". Any path that reaches End Function returns False.
+    ''' selection is never looked at. The file path is folder &amp; "/" &amp; item, e.g. "/data"
+    ''' and "a.mdb" give "/data/a.mdb". Any path that reaches End Function returns False.
     ''' </summary>
     Private Function SaveAndCheckFilename(ByVal bShowMsg As Boolean) As Boolean
         'Concat folder path and database name.
