@@ -303,7 +303,7 @@ Public Module modMain
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".data_source", .ServerName)
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".data_prefix", .Prefix)
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".connection_name", .ConnectionName)
-            pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".data_type", (4).ToString)
+            pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".data_type", CInt(ServerType.Microsoft_SQL_Server).ToString)
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".uid", .UserName)
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".pwd", .password)
         End With

@@ -226,8 +226,8 @@ Module AppGeneral
     Public RTL As Boolean = False
 
     'Form index mapping
-    Public sSPSFormsArray(3, 1) As String
-    Public oFormsArray(3) As Form
+    Public sSPSFormsArray(iTotalForms, 1) As String
+    Public oFormsArray(iTotalForms) As Form
     Public iCurrentFormIndex As Integer = 0
 
 #End Region
@@ -245,8 +245,8 @@ Module AppGeneral
 
 
 			Dim p As System.Diagnostics.Process() = System.Diagnostics.Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess.ProcessName)
-			ShowWindowAsync(p(0).MainWindowHandle, 2)    ' minimizes the window
-			ShowWindowAsync(p(0).MainWindowHandle, 9)   ' restores the window
+			ShowWindowAsync(p(0).MainWindowHandle, ShowWindowConstants.SW_SHOWMINIMIZED)    ' minimizes the window
+			ShowWindowAsync(p(0).MainWindowHandle, ShowWindowConstants.SW_RESTORE)   ' restores the window
 			System.Windows.Forms.Application.ExitThread()
 			System.Windows.Forms.Application.Exit()
 		Else

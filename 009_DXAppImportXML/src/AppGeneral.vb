@@ -51,9 +51,9 @@ Module AppGeneral
     Public gbXMLFileCollectionChanged As Boolean = True
     Public gbFileorDBChanged As Boolean = True
     'This Array holds the Form Key and Form names that gets loaded in the Appliaction
-    Public sFormNameArray(4, 1) As String
+    Public sFormNameArray(Total_Forms, 1) As String
     'Array of Forms to display in the application
-    Public oFrmArray(4) As Form
+    Public oFrmArray(Total_Forms) As Form
     'Variable indicates the current form index among the set of forms in the Import XML, Template or DevInfo MDB.
     Private iCurrentFormIndex As Integer = 0
     Public gMappedAreas As SortedList
@@ -164,7 +164,7 @@ Module AppGeneral
         For iLoop = 0 To UBound(oFrmArray)
             oFrmArray(iLoop).MdiParent = gFrmMain
             oFrmArray(iLoop).Dock = DockStyle.Fill
-            oFrmArray(iLoop).FormBorderStyle = 0
+            oFrmArray(iLoop).FormBorderStyle = FormBorderStyle.None
         Next
     End Sub
     ''' <summary>
