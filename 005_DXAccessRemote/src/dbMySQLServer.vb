@@ -1051,11 +1051,10 @@ Public Class dbMySQLServer
     End Function
 
     Private Function ManagePacketSize(ByVal sQuery As String, ByVal iLen As Integer) As Integer
-        Dim sQ As String = sQuery.ToString.Substring(0, iLen - 1)
+        Dim sQ As String = sQuery.Substring(0, iLen - 1)
         ' Returns the index of the last ",(" before iLen, which is the boundary between two
         ' rows, or -1 if there is none.
-        Dim blobLength As Integer = sQ.LastIndexOf(",(")
-        Return blobLength
+        Return sQ.LastIndexOf(",(")
     End Function
     Private Sub FireInsert(ByVal sQuery As String, ByVal lRecords As Long)
         Dim oCommand As New MySqlCommand(sQuery, moConnection)

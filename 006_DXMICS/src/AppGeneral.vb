@@ -504,10 +504,7 @@ Module AppGeneral
 	''' Exact match on the subgroup GId, with single quotes doubled.
 	''' </summary>
 	Public Function getSubgroupSqlString(ByVal sTablePrefix As String, ByVal sLngCode As String, ByVal sGid As String) As String
-		Dim ssqlString As String
-
-		ssqlString = "Select Subgroup_Nid From " & sTablePrefix & "Subgroup" & sLngCode & " Where  subgroup_gid  ='" & RemoveQuotes(If(sGid, "")) & "'"
-		Return ssqlString
+		Return "Select Subgroup_Nid From " & sTablePrefix & "Subgroup" & sLngCode & " Where  subgroup_gid  ='" & RemoveQuotes(If(sGid, "")) & "'"
 	End Function
 	''' <summary>
 	''' Finds subgroup values whose sex, location, age and others ids all equal the ones given. A

@@ -1210,8 +1210,7 @@ Module [Global]
     ''' O''Brien.
     ''' </summary>
     Public Function removeQuotes(ByVal sItem As String) As String
-        Dim sRetvalue As String = sItem.Replace("'", "''")
-        Return sRetvalue
+        Return sItem.Replace("'", "''")
     End Function
 #End Region
 #Region "Database objects handling section"

@@ -500,8 +500,7 @@ Module AppGeneral
     ' Description   : Returns Unique GUID
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     Public Function getGUID() As String
-        Dim sGuid As String = System.Guid.NewGuid.ToString
-        Return sGuid
+        Return System.Guid.NewGuid.ToString
     End Function
 #End Region
 #Region "remove Quotes"

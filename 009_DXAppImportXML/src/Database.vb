@@ -136,10 +136,8 @@ Public Class Database
     End Function
 
     Public Function getConnection() As OdbcConnection
-        Dim cn As OdbcConnection
         ' This hands out the shared connection itself, so closing it affects this instance.
-        cn = mCnn
-        Return cn
+        Return mCnn
     End Function
 
     Private Overloads Sub prepareCommand(ByVal command As OdbcCommand, _

@@ -650,12 +650,9 @@ Module AppGeneral
 
 
     Function GetSubgroupSqlString(ByVal sTablePrefix As String, ByVal sLngCode As String, ByVal sGid As String) As String
-        Dim sSql As String = ""
-
         ' Returns the NId of subgroups whose GID equals sGid. Quotes are doubled here, so callers
         ' pass raw text.
-        sSql = "Select Subgroup_Nid From " & sTablePrefix & "Subgroup" & sLngCode & " Where  subgroup_gid  ='" & RemoveQuotes(sGid) & "'"
-        Return sSql
+        Return "Select Subgroup_Nid From " & sTablePrefix & "Subgroup" & sLngCode & " Where  subgroup_gid  ='" & RemoveQuotes(sGid) & "'"
 
 
     End Function
