@@ -565,7 +565,7 @@ Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
 #Region "searchText"
     Private Sub txtSearchIndicator_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearch.KeyDown
         If e.KeyCode = Keys.Enter Then
-            displayValue_Search(txtSearch.Text.ToString())
+            displayValue_Search(txtSearch.Text)
         End If
     End Sub
     ''' <summary>

@@ -528,7 +528,7 @@ Partial Public Class FrmSelectIUS
 
             Select Case CmbType.SelectedValue.ToString.ToUpper
                 Case "TBN", "TB"
-                    sDefaultVal = txtDefaultValue.Text.ToString
+                    sDefaultVal = txtDefaultValue.Text
                 Case "CH", "CB", "RB", "SRB", "SCB"
                     If mdtbGridTable.Select("Default_Value=True").Length > 0 Then
                         ' The default of an option question is the Stringtbl ID of the first grid
@@ -544,7 +544,7 @@ Partial Public Class FrmSelectIUS
 
             ' Raised once per successful apply. The caller receives the whole definition,
             ' including the edited key, or an empty key for a new question.
-            RaiseEvent PassValues(CmbIndicator.Text, _IndID, CmbUnit.Text, _unitID, _subID, _colType, cmbHeader.Text, TxtText.Text, CmbType.SelectedValue, mbMultiTypeQuestion, cmbHeader.SelectedValue, txtQuestionNumber.Text, strStringID, msSeletedKey, sParseFormulaReturn, chkRequired.Checked, txtMaximum.Text.ToString, txtMinimum.Text.ToString, sDefaultVal.ToString, "-1")
+            RaiseEvent PassValues(CmbIndicator.Text, _IndID, CmbUnit.Text, _unitID, _subID, _colType, cmbHeader.Text, TxtText.Text, CmbType.SelectedValue, mbMultiTypeQuestion, cmbHeader.SelectedValue, txtQuestionNumber.Text, strStringID, msSeletedKey, sParseFormulaReturn, chkRequired.Checked, txtMaximum.Text, txtMinimum.Text, sDefaultVal, "-1")
             refreshForm()
         Catch ex As Exception
             [Global].showErrorMessage(ex)

@@ -275,7 +275,7 @@ Partial Public Class FrmSelectIUS
             End If
             ' The range is filled only when both boxes are empty, so values the user typed are not
             ' overwritten.
-            If txtMaximum.Text.ToString.Length = 0 And txtMinimum.Text.ToString.Length = 0 Then
+            If txtMaximum.Text.Length = 0 And txtMinimum.Text.Length = 0 Then
                 Dim nIndicator As Integer = CmbIndicator.SelectedValue
                 Dim nunit As Integer = CmbUnit.SelectedValue
                 Dim nsubgroup As Integer = CmbSub.SelectedValue
@@ -309,7 +309,7 @@ Partial Public Class FrmSelectIUS
         Dim dMin As Double
         Dim dMax As Double
         ' The range is checked only when both ends are given. Equal bounds are rejected.
-        If txtMaximum.Text.ToString.Length > 0 And txtMinimum.Text.ToString.Length > 0 Then
+        If txtMaximum.Text.Length > 0 And txtMinimum.Text.Length > 0 Then
             dMax = txtMaximum.Text
             dMin = txtMinimum.Text
             If dMin >= dMax Then
@@ -331,7 +331,7 @@ Partial Public Class FrmSelectIUS
         '' single decimal and numbers check
         If CmbType.SelectedValue.ToString.ToUpper = "TBN" Then
             ' For TBN a single decimal point is allowed. Other types are not filtered.
-            If (e.KeyChar = "." And CType(txtDefaultValue.Text.ToString, String).IndexOf(".") = -1) Then
+            If (e.KeyChar = "." And txtDefaultValue.Text.IndexOf(".") = -1) Then
                 Return
             ElseIf ((e.KeyChar >= "0" And e.KeyChar <= "9") Or Asc(e.KeyChar) = 8) Then
                 'do nothing

@@ -346,7 +346,7 @@ Public Class pdaAnswerTypePanel
             Select Case CmbType.SelectedValue.ToString.ToUpper
                 Case "TBN", "TB"
                     'Single Choice Question with normal text values
-                    sDefaultValue = myPdaOthersPanel.txtDefaultValue.Text.ToString
+                    sDefaultValue = myPdaOthersPanel.txtDefaultValue.Text
                 Case "CH", "CB", "RB", "SRB", "SCB"
                     Dim strwhere() As DataRow
                     ' The default is the Stringtbl ID of the first grid row marked Default_Value,
@@ -362,7 +362,7 @@ Public Class pdaAnswerTypePanel
             End Select
             ' The handler gets the comma list of Stringtbl IDs as str_ID, the question key as
             ' QNumber and the formula text as sDataValue.
-            RaiseEvent PassValues(CmbIndicator.Text, indicatorGid, CmbUnit.Text, unitGid, subgroupText, subgroupGid, CmbType.SelectedValue, mbMultiTypeQuestion, str_DataValue, msSeletedKey, strFormula, myPdaOthersPanel.txtMaximum.Text.ToString, myPdaOthersPanel.txtMinimum.Text.ToString, sDefaultValue.ToString)
+            RaiseEvent PassValues(CmbIndicator.Text, indicatorGid, CmbUnit.Text, unitGid, subgroupText, subgroupGid, CmbType.SelectedValue, mbMultiTypeQuestion, str_DataValue, msSeletedKey, strFormula, myPdaOthersPanel.txtMaximum.Text, myPdaOthersPanel.txtMinimum.Text, sDefaultValue)
             ' Apply keeps the panel open, so the choices are reset for the next question.
             refreshForm()
         Catch ex As Exception

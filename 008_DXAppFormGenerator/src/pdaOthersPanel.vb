@@ -283,7 +283,7 @@ Partial Public Class pdaOthersPanel
 
     Public Function IsValidRange() As Boolean
 
-        If txtMaximum.Text.ToString.Length > 0 And txtMinimum.Text.ToString.Length > 0 Then
+        If txtMaximum.Text.Length > 0 And txtMinimum.Text.Length > 0 Then
             Dim maxValue As Double = CDbl(txtMaximum.Text)
             Dim minValue As Double = CDbl(txtMinimum.Text)
 
@@ -334,7 +334,7 @@ Partial Public Class pdaOthersPanel
 
             ' The first decimal point is accepted. A second one falls through to the digit check
             ' and is rejected. Non-TBN questions accept any key.
-            If e.KeyChar = "." And Me.txtDefaultValue.Text.ToString.IndexOf(".") = -1 Then
+            If e.KeyChar = "." And Me.txtDefaultValue.Text.IndexOf(".") = -1 Then
                 'only one decimal point should appear here.
             ElseIf Not (e.KeyChar >= "0" And e.KeyChar <= "9" Or Asc(e.KeyChar) = 8) Then
                 'only digit for other cases

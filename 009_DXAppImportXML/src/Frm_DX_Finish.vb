@@ -529,7 +529,7 @@ Public Class Frm_DX_Finish
 
         sTimePeriod_NId = Nothing
         sTimePeriod_NId = AppGeneral.GetTimeperiodNID(dtbData, sKey)
-        If sTimePeriod_NId.ToString.Trim.Length = 0 Then
+        If sTimePeriod_NId.Trim.Length = 0 Then
             sTimePeriod_NId = sDefaultTimePeriod_NId
         End If
 
@@ -999,7 +999,7 @@ Public Class Frm_DX_Finish
             'get default timeperiod nid
             sTimePeriod_NId = Nothing
             sTimePeriod_NId = AppGeneral.GetTimeperiodNID(dtbData, sKey)
-            If sTimePeriod_NId.ToString.Trim.Length = 0 Then
+            If sTimePeriod_NId.Trim.Length = 0 Then
                 sTimePeriod_NId = sDefaultTimePeriod_NId
             End If
 

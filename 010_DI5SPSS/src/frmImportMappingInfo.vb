@@ -660,7 +660,7 @@ Public Class frmImportMappingInfo
 #Region "Keydown event of Search text box"
     Private Sub txtSearchIndicator_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearch.KeyDown
         If e.KeyCode = Keys.Enter Then
-            DisplayValueSearch(txtSearch.Text.ToString)
+            DisplayValueSearch(txtSearch.Text)
         End If
 
     End Sub

@@ -354,7 +354,7 @@ Partial Public Class frmMapping
                 drCurrent = mdtbSPOTable(iTableindex).NewRow
                 For iCols = 0 To mdtbCols(iTableindex).Columns.Count - 1
                     Try
-                        drCurrent(iCols + iClmnSpace) = CType(mdtbCols(iTableindex).Rows(iRows).Item(iCols).ToString, String)
+                        drCurrent(iCols + iClmnSpace) = mdtbCols(iTableindex).Rows(iRows).Item(iCols).ToString
                     Catch ex As Exception
                         ShowErrorMessage(ex)
                     End Try
@@ -389,7 +389,7 @@ Partial Public Class frmMapping
                         If INVALID_VALUE = mdtbValue(iTableindex).Rows(iRows).Item(iCols).ToString() Then
                             mdtbSPOTable(iTableindex).Rows(iRows + iRowSpace).Item(iCols + iClmnSpace) = "."
                         Else
-                            mdtbSPOTable(iTableindex).Rows(iRows + iRowSpace).Item(iCols + iClmnSpace) = CType(mdtbValue(iTableindex).Rows(iRows).Item(iCols).ToString, String)
+                            mdtbSPOTable(iTableindex).Rows(iRows + iRowSpace).Item(iCols + iClmnSpace) = mdtbValue(iTableindex).Rows(iRows).Item(iCols).ToString
                         End If
 
                         mdtbSPOTable(iTableindex).AcceptChanges()

@@ -501,7 +501,7 @@ Public Class frmSelectSPSS
                 iLoop += 1
             Else
                 lSelList = New DI5_SelectionList.DI5_SelectionList
-                If lsMissingFile.ToString.Length > 0 Then
+                If lsMissingFile.Length > 0 Then
                     lsMissingFile &= " , "
                 End If
 
@@ -550,14 +550,14 @@ Public Class frmSelectSPSS
                 msMissingSavFile = ""
                 ''''Looking if SAV file is present in SAV file path or not
                 If ChangeSavPath(cmbFile.Text & "/" & lsFileName) = True Then
-                    If lsMissingFile.ToString.Length > 0 Then
+                    If lsMissingFile.Length > 0 Then
                         lsMissingFile &= " , "
                     End If
                     lsMissingFile &= lsFileName
                     'code added for removing dxs key from dxshashtable if sav file not found
                     removeFrmHashtable(lsFileName)
 
-                    If msMissingSavFile.ToString.Length > 0 Then
+                    If msMissingSavFile.Length > 0 Then
                         WriteMissingValues(cmbFile.Text & "/" & lsFileName & vbTab & " - " & msMissingSavFile)
                     Else
                         WriteMissingValues(cmbFile.Text & "/" & lsFileName)
