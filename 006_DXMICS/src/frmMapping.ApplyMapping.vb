@@ -106,7 +106,7 @@ Partial Public Class frmMapping
     ' Updates the cell values 
     ' Apply Mapping updates the List view elements to Mapped Elements DT for those columns whose data is changed 
 
-    Private Sub moFrmImportMapping_ApplyMapping1(ByVal sText As String, ByVal sElementType As String) Handles moFrmImportMapping.ApplyMapping
+    Private Sub moFrmImportMapping_ApplyMapping(ByVal sText As String, ByVal sElementType As String) Handles moFrmImportMapping.ApplyMapping
         ' The text comes from the element list. The active cell of the left grid gives the
         ' position written in the mapped, bind and type tables, so all three must have the same
         ' shape.

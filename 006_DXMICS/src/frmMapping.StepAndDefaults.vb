@@ -182,7 +182,7 @@ Partial Public Class frmMapping
 
     End Sub
 
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabMapping.SelectedIndexChanged
+    Private Sub tabMapping_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabMapping.SelectedIndexChanged
         ' The toolbar buttons depend on whether the view tab is active.
         If tabMapping.SelectedTab Is tpSPO Then
             loadToolBarButtons(True) 'sets sewing machine on or off as only in case of saving mapped value show sewing machine
@@ -197,16 +197,16 @@ Partial Public Class frmMapping
         e.Handled = True 'donot allow to write anything in the time field
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSource.Click
+    Private Sub btnSource_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSource.Click
         frmsource = New frmAddSource
         frmsource.ShowDialog()
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTime.Click
+    Private Sub btnTime_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTime.Click
         frmTime = New frmAddTime
         frmTime.ShowDialog()
     End Sub
-    Private Sub Bopen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnArea.Click
+    Private Sub btnArea_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnArea.Click
         frmArea = New frmArea
         frmArea.TablePrefix = msTablePrefix
         frmArea.LanguageCode = msLngCode

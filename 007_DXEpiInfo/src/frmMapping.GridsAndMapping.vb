@@ -414,7 +414,7 @@ Partial Public Class frmMapping
             Next
         End If
     End Sub
-    Private Sub moFrmImportMapping_ApplyMapping1(ByVal sText As String, ByVal sElementType As String) Handles moFrmImportMapping.ApplyMapping
+    Private Sub moFrmImportMapping_ApplyMapping(ByVal sText As String, ByVal sElementType As String) Handles moFrmImportMapping.ApplyMapping
         ' Empty text leaves every table and grid unchanged.
         If sText.Length() = 0 Then Exit Sub
         Dim iRowNum As Integer, iColNum As Integer

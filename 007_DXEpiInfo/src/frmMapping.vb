@@ -169,7 +169,7 @@ Partial Public Class frmMapping
         End If
     End Sub
 
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabMapping.SelectedIndexChanged
+    Private Sub tabMapping_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabMapping.SelectedIndexChanged
         With tabMapping
             ' The toolbar buttons differ when the tpSPO tab is selected.
             If .SelectedTab Is tpSPO Then
@@ -185,21 +185,21 @@ Partial Public Class frmMapping
         e.Handled = True
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSource.Click
+    Private Sub btnSource_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSource.Click
         'Add Source
         frmsource = New frmAddSource
 
         frmsource.ShowDialog()
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTime.Click
+    Private Sub btnTime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTime.Click
         'Add Time
         frmTime = New frmAddTime
         frmTime.ShowDialog()
 
     End Sub
 
-    Private Sub Bopen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnArea.Click
+    Private Sub btnArea_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnArea.Click
         'Select Area
         Me.frmArea = New frmArea()
         Me.frmArea.TablePrefix = msTablePrefix

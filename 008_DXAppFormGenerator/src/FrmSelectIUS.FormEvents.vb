@@ -41,11 +41,11 @@ Partial Public Class FrmSelectIUS
     ''' <summary>
     ''' User preferences are reapplied each time the form is activated.
     ''' </summary>
-    Private Sub frmOpen_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub FrmSelectIUS_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Call applyUserPrefrences()
     End Sub
     'OnLoad
-    Private Sub frmOpen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmSelectIUS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Dim QuestionsTable() As DataRow
             Dim sFormula As String = ""

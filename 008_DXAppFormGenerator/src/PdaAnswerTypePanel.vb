@@ -76,7 +76,7 @@ Public Class pdaAnswerTypePanel
         End Set
     End Property
 
-    Private Sub frmOpen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub pdaAnswerTypePanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             Dim sSQL As String = ""
             Dim bSubgroupTableEmpty As Boolean = False

@@ -24,7 +24,7 @@ Public Class frmMultipleQuestions
 
 #End Region
 
-    Private Sub frmOpen_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmMultipleQuestions_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         applyUserPrefrences()
         Call fillNavigationCombo(uc_DI5_NavigationBar1)
         Try

@@ -194,8 +194,8 @@ Public Class frmImportMappingInfo
     End Sub
 #End Region
 
-#Region "Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click"
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClearAll.Click
+#Region "Private Sub btnClearAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearAll.Click"
+    Private Sub btnClearAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClearAll.Click
         ClearValues()
     End Sub
 #End Region

@@ -94,7 +94,7 @@ Public Class frmInformation
     ''' </summary>
     ''' <param name="sender">Control for which the event got fired</param>
     ''' <param name="e">Argument automatically passed by the system</param>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
+    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
             rtbInfo.SaveFile(msPath & "/" & msFileName, RichTextBoxStreamType.PlainText)
             rtbInfo.Dispose()

@@ -214,7 +214,7 @@ Partial Public Class frmMapping
         End Try
 
     End Function
-    Private Sub moFrmImportMapping_ApplyMapping1(ByVal sText As String, ByVal sElementType As String) Handles mofrmImportMapping.ApplyMapping
+    Private Sub moFrmImportMapping_ApplyMapping(ByVal sText As String, ByVal sElementType As String) Handles mofrmImportMapping.ApplyMapping
         Dim liColIndex As Int32
         Dim liRowIndex As Int32
         Dim dt As DataTable

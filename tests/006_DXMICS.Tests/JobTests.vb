@@ -79,7 +79,7 @@ Public Class JobTests
         frm.ucUGridCol1.ActiveCell = frm.ucUGridCol1.Rows(0).Cells(2)
         SetField(frm, "msInvokedBY", "COLS")
 
-        Call_(frm, "moFrmImportMapping_ApplyMapping1", "Polio immunization || POLIO", "INDICATOR")
+        Call_(frm, "moFrmImportMapping_ApplyMapping", "Polio immunization || POLIO", "INDICATOR")
 
         Assert.Equal("Polio immunization || POLIO", CType(Field(frm, "moMappedDT_Cols"), DataTable())(0).Rows(0)(2))
         Assert.Equal("INDICATOR", CType(Field(frm, "moMapTypeDT_Cols"), DataTable())(0).Rows(0)(2))
@@ -88,14 +88,14 @@ Public Class JobTests
     <Fact>
     Public Sub J006_6_TableDefaults_AreKeptPerTable()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "mics.htm"))
-        WithModals(Sub() Call_(frm, "Button2_Click", frm.btnTime, EventArgs.Empty),
+        WithModals(Sub() Call_(frm, "btnTime_Click", frm.btnTime, EventArgs.Empty),
                    Sub(f)
                        Dim oTime As frmAddTime = CType(f, frmAddTime)
                        oTime.cmbFormat.SelectedIndex = oTime.cmbFormat.FindStringExact("yyyy.mm")
                        oTime.mskEdBox.Text = "2005.06"
                        oTime.btnOk.PerformClick()
                    End Sub)
-        WithModals(Sub() Call_(frm, "Button1_Click", frm.btnSource, EventArgs.Empty),
+        WithModals(Sub() Call_(frm, "btnSource_Click", frm.btnSource, EventArgs.Empty),
                    Sub(f)
                        Dim oSource As frmAddSource = CType(f, frmAddSource)
                        oSource.cmbISOCode.Text = "unicef"
@@ -136,7 +136,7 @@ Public Class JobTests
         AppGeneral.gsSpreadsheetFldrpath = sDir
         frm.ucUGridCol1.ActiveCell = frm.ucUGridCol1.Rows(0).Cells(0)
         SetField(frm, "msInvokedBY", "COLS")
-        Call_(frm, "moFrmImportMapping_ApplyMapping1", "Measles immunization || MEASLES", "INDICATOR")
+        Call_(frm, "moFrmImportMapping_ApplyMapping", "Measles immunization || MEASLES", "INDICATOR")
         WithModals(Sub() Call_(frm, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 10))
         Dim sDxc As String = Path.Combine(sDir, "DX App CSPRO mics.dxc")
 
@@ -157,7 +157,7 @@ Public Class JobTests
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "mics.htm"))
         frm.ucUGridCol1.ActiveCell = frm.ucUGridCol1.Rows(0).Cells(0)
         SetField(frm, "msInvokedBY", "COLS")
-        Call_(frm, "moFrmImportMapping_ApplyMapping1", "Measles immunization || MEASLES", "INDICATOR")
+        Call_(frm, "moFrmImportMapping_ApplyMapping", "Measles immunization || MEASLES", "INDICATOR")
         Dim oShown As DataTable = Nothing
         Dim sValue As String = ""
         WithModals(Sub() Call_(frm, "showMappedInfo", 0, 0),
@@ -178,12 +178,12 @@ Public Class JobTests
         For i As Integer = 0 To 3
             frm.ucUGridCol1.ActiveCell = frm.ucUGridCol1.Rows(0).Cells(i)
             SetField(frm, "msInvokedBY", "COLS")
-            Call_(frm, "moFrmImportMapping_ApplyMapping1", If(i < 2, "Measles immunization || MEASLES", "Polio immunization || POLIO"), "INDICATOR")
+            Call_(frm, "moFrmImportMapping_ApplyMapping", If(i < 2, "Measles immunization || MEASLES", "Polio immunization || POLIO"), "INDICATOR")
         Next
         For i As Integer = 0 To 1
             frm.ucUGridRow1.ActiveCell = frm.ucUGridRow1.Rows(i).Cells(0)
             SetField(frm, "msInvokedBY", "ROWS")
-            Call_(frm, "moFrmImportMapping_ApplyMapping1", If(i = 0, "North || N01", "South || S01"), "AREA")
+            Call_(frm, "moFrmImportMapping_ApplyMapping", If(i = 0, "North || N01", "South || S01"), "AREA")
         Next
         Call_(frm, "frmTime_AddTime", "2005")
         frm.nudDecimal.Value = 1

@@ -210,7 +210,7 @@ Public Class JobTests
         AddQuestion("Girls", "TBN")
         [Global].gbReloadDataset = False
         Dim frm As frmMultipleQuestions = CType([Global].oFormsArray(5), frmMultipleQuestions)
-        Call_(frm, "frmOpen_Activated", frm, EventArgs.Empty)
+        Call_(frm, "frmMultipleQuestions_Activated", frm, EventArgs.Empty)
         ClickToolBar(frm.DI5_ToolBar1, 1)
         frm.TreeView1.SelectedNode = frm.TreeView1.Nodes(0).Nodes(0)
         For Each item As ListViewItem In frm.lvwQuestions.Items

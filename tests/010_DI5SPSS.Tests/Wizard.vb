@@ -153,6 +153,6 @@ Friend Module Wizard
     Friend Sub Map(ByVal frm As frmMapping, ByVal sBy As String, ByVal iIndex As Integer, ByVal sText As String, ByVal sType As String)
         SetField(frm, "msInvokedBY", sBy)
         SetField(frm, If(sBy = "COLS", "miLastSelectedHeader", "milastSelectedRowSelector"), iIndex)
-        Call_(frm, "moFrmImportMapping_ApplyMapping1", sText, sType)
+        Call_(frm, "moFrmImportMapping_ApplyMapping", sText, sType)
     End Sub
 End Module
