@@ -37,9 +37,9 @@ Public Class clsExcel
         Dim Y As Integer
     End Structure
     Private Structure rect
-        Dim Left_Renamed As Integer
+        Dim Left As Integer
         Dim Top As Integer
-        Dim Right_Renamed As Integer
+        Dim Right As Integer
         Dim Bottom As Integer
     End Structure
     Private mExcelApp As Excel.Application
@@ -78,7 +78,7 @@ Public Class clsExcel
         ' borders, so a 400-pixel frame with a 4-pixel border gives left -4 and width 408.
         lngLeft = -GetSystemMetrics(SM_CXFRAME)
         lngTop = -GetSystemMetrics(SM_CYFRAME)
-        lngWidth = (udtWindow.Right_Renamed - udtWindow.Left_Renamed) - (lngLeft * 2)
+        lngWidth = (udtWindow.Right - udtWindow.Left) - (lngLeft * 2)
         lngHeight = (udtWindow.Bottom - udtWindow.Top) - (lngTop * 2)
 
         If Not blnShowCaption Then
@@ -176,7 +176,7 @@ Public Class clsExcel
         ' The window is made top-level again before it is moved back to its recorded screen
         ' rectangle.
         SetParent(mxlHwnd, 0)           'Reset parent
-        MoveWindow(mxlHwnd, mxlOriginalRect.Left_Renamed, mxlOriginalRect.Top, (mxlOriginalRect.Right_Renamed - mxlOriginalRect.Left_Renamed), (mxlOriginalRect.Bottom - mxlOriginalRect.Top), True)
+        MoveWindow(mxlHwnd, mxlOriginalRect.Left, mxlOriginalRect.Top, (mxlOriginalRect.Right - mxlOriginalRect.Left), (mxlOriginalRect.Bottom - mxlOriginalRect.Top), True)
 
         'Excel just won't shut down.
         mExcelApp.DisplayAlerts = False

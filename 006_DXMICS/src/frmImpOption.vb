@@ -41,11 +41,11 @@ Public Class frmImpOption
 		xmlDocument = AppGeneral.GetLanguageFile()
 
 		' Set visible text of objects.
-		Dim toolTip_Renamed As New ToolTip()
+		Dim toolTip As New ToolTip()
 		Text = AppGeneral.GetLngStringValue(xmlDocument, "IMPORT")
 
-		toolTip_Renamed.SetToolTip(btnApply, AppGeneral.GetLngStringValue(xmlDocument, "OK"))
-		toolTip_Renamed.SetToolTip(btnCancel, AppGeneral.GetLngStringValue(xmlDocument, "CANCEL"))
+		toolTip.SetToolTip(btnApply, AppGeneral.GetLngStringValue(xmlDocument, "OK"))
+		toolTip.SetToolTip(btnCancel, AppGeneral.GetLngStringValue(xmlDocument, "CANCEL"))
 
 		chkDefault.Text = AppGeneral.GetLngStringValue(xmlDocument, "DEFAULT")
 		chkRows.Text = AppGeneral.GetLngStringValue(xmlDocument, "DX_MAPPED_ROWS_HEADER")

@@ -20,9 +20,9 @@ Public Class clsExcel
     ''' top, right, bottom.
     ''' </summary>
     Private Structure rect
-        Dim Left_Renamed As Integer
+        Dim Left As Integer
         Dim Top As Integer
-        Dim Right_Renamed As Integer
+        Dim Right As Integer
         Dim Bottom As Integer
     End Structure
     Private Structure POINTAPI
@@ -78,7 +78,7 @@ Public Class clsExcel
         YOffset = -GetSystemMetrics(SM_CYFRAME)
         ' Example: a host of 800x600 with frame 4 and caption 19 gives x -4, y -4, width 808
         ' and height 608 before the caption and status bar steps.
-        NewWidth = xlRec.Right_Renamed - xlRec.Left_Renamed - (XOffset * 2)
+        NewWidth = xlRec.Right - xlRec.Left - (XOffset * 2)
         NewHieght = xlRec.Bottom - xlRec.Top - (YOffset * 2)
         If Not blnShowCaption Then
             ' Hiding the caption moves the top up by its height and adds that height. In the
@@ -222,7 +222,7 @@ TryAgain:
         xlCS.Controls("&New...").Enabled = True
 
         Call SetParent(mxlHwnd, 0)
-        MoveWindow(mxlHwnd, mxlOriginalRect.Left_Renamed, mxlOriginalRect.Top, mxlOriginalRect.Right_Renamed - mxlOriginalRect.Left_Renamed, mxlOriginalRect.Bottom - mxlOriginalRect.Top, True)
+        MoveWindow(mxlHwnd, mxlOriginalRect.Left, mxlOriginalRect.Top, mxlOriginalRect.Right - mxlOriginalRect.Left, mxlOriginalRect.Bottom - mxlOriginalRect.Top, True)
 
         mExcelApp.DisplayAlerts = False
         mExcelApp.Quit()

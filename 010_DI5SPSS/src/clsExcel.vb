@@ -11,9 +11,9 @@ Public Class clsExcel
     ''' Field order must match the Win32 RECT layout because GetWindowRect fills it by reference.
     ''' </summary>
     Private Structure rect
-        Dim Left_Renamed As Integer
+        Dim Left As Integer
         Dim Top As Integer
-        Dim Right_Renamed As Integer
+        Dim Right As Integer
         Dim Bottom As Integer
     End Structure
 
@@ -82,7 +82,7 @@ Private Declare Function GetDesktopWindow Lib "user32.dll" () As Integer
         BorderWidth = -GetSystemMetrics(SM_CXFRAME)
         Ybw = -GetSystemMetrics(SM_CYFRAME)
 
-        intClientWidth = rcWin.Right_Renamed - rcWin.Left_Renamed - (BorderWidth * 2)
+        intClientWidth = rcWin.Right - rcWin.Left - (BorderWidth * 2)
         intClientHeight = ((rcWin.Bottom - rcWin.Top) - (Ybw * 2))
         ' Without a caption, the window moves up by the caption height and grows by the same
         ' amount, so the caption is clipped.
@@ -199,7 +199,7 @@ XlAppErr:
         End With
         ' Returns the window to top level so the saved screen rect applies again.
         c = SetParent(mxlHwnd, 0)
-        c = MoveWindow(mxlHwnd, mxlOriginalRect.Left_Renamed, mxlOriginalRect.Top, mxlOriginalRect.Right_Renamed - mxlOriginalRect.Left_Renamed, mxlOriginalRect.Bottom - mxlOriginalRect.Top, -1)
+        c = MoveWindow(mxlHwnd, mxlOriginalRect.Left, mxlOriginalRect.Top, mxlOriginalRect.Right - mxlOriginalRect.Left, mxlOriginalRect.Bottom - mxlOriginalRect.Top, -1)
 
         mExcelApp.DisplayAlerts = False
         mExcelApp.Quit()
