@@ -21,7 +21,7 @@ Public Module modMain
     Public Const DA_APP_PREF_FILE As String = "pref.xml"
     Public Const DA_APP_SYS_FILE As String = "da.xml"
     ''' <summary>
-    ''' Kept under gsAppPath\bin; its "onlinedb" section holds the saved online connections.
+    ''' Kept under gsAppPath/bin; its "onlinedb" section holds the saved online connections.
     ''' </summary>
     Public Const DX_APP_PREF_File As String = "DX_Pref.xml"
 
@@ -303,7 +303,7 @@ Public Module modMain
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".data_source", .ServerName)
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".data_prefix", .Prefix)
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".connection_name", .ConnectionName)
-            pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".data_type", (4).ToString)
+            pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".data_type", CInt(ServerType.Microsoft_SQL_Server).ToString)
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".uid", .UserName)
             pDIPref.SetIniValue("onlinedb", "db" & iCount.ToString & ".pwd", .password)
         End With

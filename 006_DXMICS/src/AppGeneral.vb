@@ -226,8 +226,8 @@ Module AppGeneral
     Public RTL As Boolean = False
 
     'Form index mapping
-    Public sSPSFormsArray(3, 1) As String
-    Public oFormsArray(3) As Form
+    Public sSPSFormsArray(iTotalForms, 1) As String
+    Public oFormsArray(iTotalForms) As Form
     Public iCurrentFormIndex As Integer = 0
 
 #End Region
@@ -245,8 +245,8 @@ Module AppGeneral
 
 
 			Dim p As System.Diagnostics.Process() = System.Diagnostics.Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess.ProcessName)
-			ShowWindowAsync(p(0).MainWindowHandle, 2)    ' minimizes the window
-			ShowWindowAsync(p(0).MainWindowHandle, 9)   ' restores the window
+			ShowWindowAsync(p(0).MainWindowHandle, ShowWindowConstants.SW_SHOWMINIMIZED)    ' minimizes the window
+			ShowWindowAsync(p(0).MainWindowHandle, ShowWindowConstants.SW_RESTORE)   ' restores the window
 			System.Windows.Forms.Application.ExitThread()
 			System.Windows.Forms.Application.Exit()
 		Else
@@ -504,10 +504,7 @@ Module AppGeneral
 	''' Exact match on the subgroup GId, with single quotes doubled.
 	''' </summary>
 	Public Function getSubgroupSqlString(ByVal sTablePrefix As String, ByVal sLngCode As String, ByVal sGid As String) As String
-		Dim ssqlString As String
-
-		ssqlString = "Select Subgroup_Nid From " & sTablePrefix & "Subgroup" & sLngCode & " Where  subgroup_gid  ='" & RemoveQuotes(If(sGid, "")) & "'"
-		Return ssqlString
+		Return "Select Subgroup_Nid From " & sTablePrefix & "Subgroup" & sLngCode & " Where  subgroup_gid  ='" & RemoveQuotes(If(sGid, "")) & "'"
 	End Function
 	''' <summary>
 	''' Finds subgroup values whose sex, location, age and others ids all equal the ones given. A

@@ -147,8 +147,8 @@ Module AppGeneral
 #Region " Member Variables and Constants"
     ''' <summary>
     ''' Module fields initialise in declaration order, so each path must be declared after the ones
-    ''' it builds on. With the program in C:\App, gsTempFldrPath is C:\App\bin\temp\ and
-    ''' gsTempSpreadsheetFldr is C:\App\bin\temp\SPSS\.
+    ''' it builds on. With the program in /app, gsTempFldrPath is /app/bin/temp/ and
+    ''' gsTempSpreadsheetFldr is /app/bin/temp/SPSS/.
     ''' </summary>
     Public gsAppPath As String = System.Windows.Forms.Application.StartupPath
     Public gsTempFldrPath As String = gsAppPath & "/bin/temp/"
@@ -650,12 +650,9 @@ Module AppGeneral
 
 
     Function GetSubgroupSqlString(ByVal sTablePrefix As String, ByVal sLngCode As String, ByVal sGid As String) As String
-        Dim sSql As String = ""
-
         ' Returns the NId of subgroups whose GID equals sGid. Quotes are doubled here, so callers
         ' pass raw text.
-        sSql = "Select Subgroup_Nid From " & sTablePrefix & "Subgroup" & sLngCode & " Where  subgroup_gid  ='" & RemoveQuotes(sGid) & "'"
-        Return sSql
+        Return "Select Subgroup_Nid From " & sTablePrefix & "Subgroup" & sLngCode & " Where  subgroup_gid  ='" & RemoveQuotes(sGid) & "'"
 
 
     End Function

@@ -194,8 +194,8 @@ Public Class frmImportMappingInfo
     End Sub
 #End Region
 
-#Region "Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click"
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClearAll.Click
+#Region "Private Sub btnClearAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearAll.Click"
+    Private Sub btnClearAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClearAll.Click
         ClearValues()
     End Sub
 #End Region
@@ -660,7 +660,7 @@ Public Class frmImportMappingInfo
 #Region "Keydown event of Search text box"
     Private Sub txtSearchIndicator_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearch.KeyDown
         If e.KeyCode = Keys.Enter Then
-            DisplayValueSearch(txtSearch.Text.ToString)
+            DisplayValueSearch(txtSearch.Text)
         End If
 
     End Sub
