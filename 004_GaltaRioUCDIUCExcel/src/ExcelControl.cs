@@ -218,9 +218,9 @@ namespace GaltaRio.UC.DI_UCExcel
                     PasteCells(false);
                 }
             }
-            // Key codes 112 to 135 are F1 to F24. They are swallowed on every sheet, not just the
-            // events sheet, so the view never acts on a function key.
-            if ((int)(e.KeyCode) >= 112 && (int)(e.KeyCode) <= 135)
+            // F1 to F24 are swallowed on every sheet, not just the events sheet, so the view never
+            // acts on a function key.
+            if (e.KeyCode >= Keys.F1 && e.KeyCode <= Keys.F24)
             {
                 e.Handled = true;
             }
