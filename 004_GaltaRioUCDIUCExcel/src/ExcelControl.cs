@@ -183,8 +183,7 @@ namespace GaltaRio.UC.DI_UCExcel
             Workbook.GetLock();
             try
             {
-                SpreadsheetGear.IWorkbook ExcelWorkbook = SpreadsheetGear.Factory.GetWorkbook(excelFileName);
-                Workbook.ActiveWorkbook = ExcelWorkbook;
+                Workbook.ActiveWorkbook = SpreadsheetGear.Factory.GetWorkbook(excelFileName);
             }
             finally
             {
@@ -434,10 +433,9 @@ namespace GaltaRio.UC.DI_UCExcel
         {
             try
             {
-                XmlDocument XMLDoc = new XmlDocument();
                 // GetLanguageFile returns an empty document when loading fails, so every lookup
                 // misses and each menu item ends up blank instead of keeping its designer text.
-                XMLDoc = GetLanguageFile(xmlLanguageFile);
+                XmlDocument XMLDoc = GetLanguageFile(xmlLanguageFile);
 
                 mnuOpen.Text = GetLngStringValue(XMLDoc, "OPEN_LINK");
                 mnuCopy.Text = GetLngStringValue(XMLDoc, "COPY_LINK");
