@@ -66,7 +66,9 @@ Public Class DI5_ToolBar
     Private Shared ReadOnly msMapTexts() As String = {"Pointer", "Full extent", "Zoom in (rectangle)", "Zoom in", _
         "Zoom out", "Pan", "Identify", "Select", "Clear selection", "Zoom to selection", "Labels"}
     ' Map tools that stay pressed: pointer, the zooms, pan, identify, select and labels.
-    Private Shared ReadOnly miMapCheckable() As Integer = {1, 3, 4, 5, 6, 7, 8, 11}
+    Private Shared ReadOnly miMapCheckable() As Integer = {clsButton.ButtonTypes.dibtn_PointerMode, clsButton.ButtonTypes.dibtn_ZoomInbyRect, _
+        clsButton.ButtonTypes.dibtn_ZoomIn, clsButton.ButtonTypes.dibtn_ZoomOut, clsButton.ButtonTypes.dibtn_Pan, _
+        clsButton.ButtonTypes.dibtn_Identify, clsButton.ButtonTypes.dibtn_SelectToHighlight, clsButton.ButtonTypes.dibtn_Labels}
 
     Private moButtons As New SortedDictionary(Of Integer, clsButton)
     Private meBarType As ToolBarType = ToolBarType.DI5
