@@ -109,14 +109,14 @@ Public Class Map
 
     Private Shared Function IsPolygon(ByVal oArea As MapArea) As Boolean
         Select Case oArea.Shape.ShapeType
-            Case 5, 15, 25 : Return True
+            Case ShapeType.Polygon, 15, 25 : Return True
         End Select
         Return False
     End Function
 
     Private Shared Function IsLine(ByVal oArea As MapArea) As Boolean
         Select Case oArea.Shape.ShapeType
-            Case 3, 13, 23 : Return True
+            Case ShapeType.Polyline, ShapeType.Polyline3D, ShapeType.PolylineM : Return True
         End Select
         Return False
     End Function

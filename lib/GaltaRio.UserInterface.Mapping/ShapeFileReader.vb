@@ -86,7 +86,7 @@ Public Class ShapeFileReader
         oRec.ShapeType = BitConverter.ToInt32(c, 0)
         Select Case oRec.ShapeType
             Case 0
-            Case 1, 11, 21
+            Case ShapeType.Point, ShapeType.Point3D, ShapeType.PointM
                 oRec.Parts.Add(New Double() {BitConverter.ToDouble(c, 4), BitConverter.ToDouble(c, 12)})
             Case 8, 18, 28
                 Dim iPoints As Integer = BitConverter.ToInt32(c, 36)
