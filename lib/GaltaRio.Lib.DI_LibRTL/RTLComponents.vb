@@ -59,9 +59,8 @@ Public Class RTLForm
         Get
 
             ' creates a CreateParams for adjusting form or control style
-            Dim cp As New CreateParams()
             ' default style is LTR for window creation
-            cp = MyBase.CreateParams
+            Dim cp As CreateParams = MyBase.CreateParams
 
             ' controls are added to the RTL instance
             ' but reside in another object
@@ -141,10 +140,9 @@ Public Class RTLTabControl
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
             ' used for adjusting form or control style
-            Dim cp As New CreateParams()
             '//defines how the tabcontrol is going to behave
             ' default style is LTR for window creation
-            cp = MyBase.CreateParams
+            Dim cp As CreateParams = MyBase.CreateParams
             '//calls the get part of the CreateParams program
             If Mirrored And Not Me.DesignMode Then
                 ' adding layout right-to-left and not left-to-right
@@ -187,8 +185,7 @@ Public Class RTLToolBar
     ''' </summary>
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
-            Dim cp As New CreateParams()   '  used for adjusting form or control style
-            cp = MyBase.CreateParams   '  default style is LTR for window creation
+            Dim cp As CreateParams = MyBase.CreateParams   '  default style is LTR for window creation
             If Mirrored Then                    '  controls are added to the RTL instance but reside elsewhere
                 cp.ExStyle = cp.ExStyle Or WS_EX_LAYOUTRTL   '  changing the style flags register by adding RIGHTTOLEFTLAYOUT
             End If
@@ -236,9 +233,8 @@ Public Class RTLPanel
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
             ' used for adjusting form or control style
-            Dim cp As New CreateParams()
             ' default style is LTR for window creation
-            cp = MyBase.CreateParams
+            Dim cp As CreateParams = MyBase.CreateParams
             ' controls are added to the RTL instance
             ' but reside elsewhere
             If Mirrored And Not Me.DesignMode Then
@@ -292,9 +288,8 @@ Public Class RTLStatusBar
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
             ' used for adjusting form or control style
-            Dim cp As New CreateParams()
             ' default style is LTR for window creation
-            cp = MyBase.CreateParams
+            Dim cp As CreateParams = MyBase.CreateParams
             ' controls are added to the RTL instance
             ' but reside elsewhere
             If Mirrored And Not Me.DesignMode Then
@@ -348,8 +343,7 @@ Public Class RTLTabPage
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
             ' used for adjusting form or control style
-            Dim cp As New CreateParams()
-            cp = MyBase.CreateParams
+            Dim cp As CreateParams = MyBase.CreateParams
 
             ' controls are added to the RTL instance but reside elsewhere
             If Mirrored And Not Me.DesignMode Then
@@ -397,8 +391,7 @@ Public Class RTLTreeView
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
             '  used for adjusting form or control style
-            Dim cp As New CreateParams()
-            cp = MyBase.CreateParams
+            Dim cp As CreateParams = MyBase.CreateParams
             ' default style is LTR for window creation
             If Mirrored Then
                 ' controls are added to the RTL instance
@@ -509,8 +502,7 @@ Public Class RTLListView
     ''' </summary>
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
-            Dim cp As New CreateParams  '  used for adjusting form or control style
-            cp = MyBase.CreateParams   '  default style is LTR for window creation
+            Dim cp As CreateParams = MyBase.CreateParams   '  default style is LTR for window creation
             If Mirrored Then  '  adds RIGHTTOLEFTLAYOUT to any control when placed into the constructor
                 cp.ExStyle = cp.ExStyle Or WS_EX_LAYOUTRTL  '  changing the style flags register by adding RIGHTTOLEFTLAYOUT
             End If
