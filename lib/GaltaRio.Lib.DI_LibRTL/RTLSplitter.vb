@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 ''' <summary>
-''' Splitter that mirrors itself; moved from part 002's RTLSplitter. The style is set even in
+''' Splitter that mirrors itself, as part 002's RTLSplitter does. The style is set even in
 ''' design mode and without NOINHERITLAYOUT, so child windows can take on the mirroring.
 ''' </summary>
 Public Class RTLSplitter
