@@ -25,7 +25,7 @@ Public Class FTPClient
     Private Function Request(ByVal sFile As String, ByVal sMethod As String) As FtpWebRequest
         Dim sPath As String = RemotePath.Trim("/"c)
         Dim sUri As String = "ftp://" & RemoteHost & ":" & RemotePort & "/" & sPath
-        If sFile.Length > 0 Then sUri &= IIf(sPath.Length > 0, "/", "").ToString & sFile
+        If sFile.Length > 0 Then sUri &= If(sPath.Length > 0, "/", "") & sFile
         Dim oRequest As FtpWebRequest = CType(WebRequest.Create(sUri), FtpWebRequest)
         oRequest.Credentials = New NetworkCredential(UserName, Password)
         oRequest.Method = sMethod

@@ -296,7 +296,7 @@ Public Class uctNotes1
 
     ''' <summary>Runs SQL whose values are the parameters @p0, @p1 ... in order.</summary>
     Private Function NewCommand(ByVal sSql As String, ByVal oValues() As Object) As DbCommand
-        Dim oCommand As DbCommand = CType(moDB.GetConnection, DbConnection).CreateCommand()
+        Dim oCommand As DbCommand = moDB.GetConnection.CreateCommand()
         oCommand.CommandText = sSql
         For i As Integer = 0 To oValues.Length - 1
             Dim oParameter As DbParameter = oCommand.CreateParameter()
