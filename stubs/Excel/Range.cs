@@ -398,7 +398,7 @@ namespace Microsoft.Office.Interop.Excel
                     ICellStyle style = styles[order[i]][c];
                     ICell cell = GetCell(r, C1 + c, value != null || style != null);
                     if (cell == null) continue;
-                    SetCell(cell, value is double ? (object)(double)value : value);
+                    SetCell(cell, value);
                     if (style != null) cell.CellStyle = style;
                 }
             }

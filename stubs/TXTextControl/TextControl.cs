@@ -227,8 +227,8 @@ namespace TXTextControl
 
         public HorizontalAlignment Alignment
         {
-            get { return (HorizontalAlignment)(int)moText.SelectionAlignment; }
-            set { moText.SelectionAlignment = (System.Windows.Forms.HorizontalAlignment)(int)value; }
+            get { return (HorizontalAlignment)moText.SelectionAlignment; }
+            set { moText.SelectionAlignment = (System.Windows.Forms.HorizontalAlignment)value; }
         }
 
         /// <summary>Line spacing in percent of single spacing. It is kept; the RichTextBox shows single spacing.</summary>
