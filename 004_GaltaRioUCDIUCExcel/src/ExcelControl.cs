@@ -183,8 +183,7 @@ namespace GaltaRio.UC.DI_UCExcel
             Workbook.GetLock();
             try
             {
-                SpreadsheetGear.IWorkbook ExcelWorkbook = SpreadsheetGear.Factory.GetWorkbook(excelFileName);
-                Workbook.ActiveWorkbook = ExcelWorkbook;
+                Workbook.ActiveWorkbook = SpreadsheetGear.Factory.GetWorkbook(excelFileName);
             }
             finally
             {
@@ -218,9 +217,9 @@ namespace GaltaRio.UC.DI_UCExcel
                     PasteCells(false);
                 }
             }
-            // Key codes 112 to 135 are F1 to F24. They are swallowed on every sheet, not just the
-            // events sheet, so the view never acts on a function key.
-            if ((int)(e.KeyCode) >= 112 && (int)(e.KeyCode) <= 135)
+            // F1 to F24 are swallowed on every sheet, not just the events sheet, so the view never
+            // acts on a function key.
+            if (e.KeyCode >= Keys.F1 && e.KeyCode <= Keys.F24)
             {
                 e.Handled = true;
             }
@@ -434,10 +433,9 @@ namespace GaltaRio.UC.DI_UCExcel
         {
             try
             {
-                XmlDocument XMLDoc = new XmlDocument();
                 // GetLanguageFile returns an empty document when loading fails, so every lookup
                 // misses and each menu item ends up blank instead of keeping its designer text.
-                XMLDoc = GetLanguageFile(xmlLanguageFile);
+                XmlDocument XMLDoc = GetLanguageFile(xmlLanguageFile);
 
                 mnuOpen.Text = GetLngStringValue(XMLDoc, "OPEN_LINK");
                 mnuCopy.Text = GetLngStringValue(XMLDoc, "COPY_LINK");
