@@ -50,7 +50,7 @@ Public Class frmDefault
         e.Handled = True
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSource.Click
+    Private Sub btnSource_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSource.Click
         frmsource = New frmAddSource
         frmsource.ShowDialog()
     End Sub
@@ -60,7 +60,7 @@ Public Class frmDefault
         cmbSource.Text = sValue
     End Sub
 
-    Private Sub Bopen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnArea.Click
+    Private Sub btnArea_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnArea.Click
 
         frmArea = New frmArea()
         frmArea.TablePrefix = msTablePrefix
@@ -77,7 +77,7 @@ Public Class frmDefault
         txtTime.Text = sTime
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTime.Click
+    Private Sub btnTime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTime.Click
         frmTime = New frmAddTime()
         frmTime.ShowDialog()
     End Sub

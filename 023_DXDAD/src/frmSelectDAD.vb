@@ -22,7 +22,7 @@ Public Class frmSelectDAD
 
 #Region "Form Events"
 
-    Private Sub Frm_SelectSPSS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSelectDAD_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Finish stays off because its handler does nothing here.
         ucDI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
         ucDI5_SelectionList.diprop_Extension = ".htm"
@@ -32,7 +32,7 @@ Public Class frmSelectDAD
         End If
     End Sub
 
-    Private Sub Frm_SelectSPSS_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmSelectDAD_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' Preferences are skipped only when a file is chosen and gbSpssFilechanged is True.
         ' Otherwise the toolbar, list and navigation combo are rebuilt on each activation.
         If gsDADFileName = "" Or Not gbSpssFilechanged Then
@@ -115,7 +115,7 @@ Public Class frmSelectDAD
             ucDI5_SelectionList.diprop_Address = ""
         End If
     End Sub
-    Private Sub cmdBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
+    Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         With folderBrwDialog1
             If IO.Directory.Exists(gsDADDataFldrpath) Then
                 .SelectedPath = gsDADDataFldrpath

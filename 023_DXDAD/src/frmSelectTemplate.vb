@@ -23,7 +23,7 @@ Public Class frmSelectTemplate
     Private bUseReg As Boolean = False
     Private msExtenstion As String
 
-    Private Sub Frm_SelectSPSS_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmSelectTemplate_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ucDI5_NavigationBar1.diprop_SelectedItem = Me.Name
 
         ' Load has already applied preferences. On reactivation they are refreshed only when
@@ -148,7 +148,7 @@ Public Class frmSelectTemplate
         End If
     End Sub
     'Used to select a path not defined in the dropdown
-    Private Sub cmd_DB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDBBrowse.Click
+    Private Sub btnDBBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDBBrowse.Click
         Dim sDBPath As System.Windows.Forms.FolderBrowserDialog
         sDBPath = folderBrwDialog1
         ' Browsing starts at gsDataFldrpath when it is set.

@@ -68,14 +68,14 @@ Partial Public Class JobTests
     Public Sub J023_4_Options_TimeAndSourceComeFromTheirDialogs()
         Start()
         Dim frm As frmDefault = CType(oFormsArray(2), frmDefault)
-        WithModals(Sub() Call_(frm, "Button2_Click", frm, EventArgs.Empty),
+        WithModals(Sub() Call_(frm, "btnTime_Click", frm, EventArgs.Empty),
                    Sub(f)
                        Dim t As frmAddTime = CType(f, frmAddTime)
                        t.cmbFormat.SelectedItem = "yyyy-yyyy"
                        t.axMaskEdBox1.Text = "20072008"
                        t.btnOk.PerformClick()
                    End Sub)
-        WithModals(Sub() Call_(frm, "Button1_Click", frm, EventArgs.Empty),
+        WithModals(Sub() Call_(frm, "btnSource_Click", frm, EventArgs.Empty),
                    Sub(f)
                        Dim s As frmAddSource = CType(f, frmAddSource)
                        s.cmbISOCode.Text = "dad"

@@ -24,7 +24,7 @@ Partial Public Class JobTests
         Dim sAsked As String = ""
         Dim bStillOpen As Boolean
         ' The OK click is posted, so the warning it opens comes to the next tick of WithModals.
-        WithModals(Sub() Call_(frm, "Button2_Click", frm, EventArgs.Empty),
+        WithModals(Sub() Call_(frm, "btnTime_Click", frm, EventArgs.Empty),
                    Sub(f)
                        If TypeOf f Is frmAddTime Then
                            Dim t As frmAddTime = CType(f, frmAddTime)
