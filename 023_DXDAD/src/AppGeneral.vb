@@ -330,9 +330,7 @@ Module AppGeneral
                     Return getTable(getSqlString_Elements(sTablePrefix, sLngCode, meElementType, sSearchString), sConstring)
             End Select
         Else
-            Dim sqlString As String
-            sqlString = getSubgroupSqlString(sTablePrefix, sLngCode, sGID)
-            Return getTable(sqlString, sConstring)
+            Return getTable(getSubgroupSqlString(sTablePrefix, sLngCode, sGID), sConstring)
         End If
     End Function
 
@@ -441,9 +439,7 @@ Module AppGeneral
     'returns: function with the built and verifed sql string
     '***********************************************************************************
     Function getSubgroupSqlString(ByVal sTablePrefix As String, ByVal sLngCode As String, ByVal sGid As String) As String
-        Dim sqlString As String
-        sqlString = "Select Subgroup_Nid From " + sTablePrefix + "Subgroup" & sLngCode & " Where  subgroup_gid  ='" & Replace(sGid, "'", "''") & "'"
-        Return sqlString
+        Return "Select Subgroup_Nid From " + sTablePrefix + "Subgroup" & sLngCode & " Where  subgroup_gid  ='" & Replace(sGid, "'", "''") & "'"
     End Function
 
     '**************************************************************************
@@ -538,8 +534,7 @@ Module AppGeneral
     End Sub
 
     Public Function RemoveQuotes(ByVal sItem As String) As String
-        Dim foo As String = sItem.Replace("'", "''")
-        Return foo
+        Return sItem.Replace("'", "''")
     End Function
 
 #End Region

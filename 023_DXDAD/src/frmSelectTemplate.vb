@@ -149,19 +149,17 @@ Public Class frmSelectTemplate
     End Sub
     'Used to select a path not defined in the dropdown
     Private Sub btnDBBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDBBrowse.Click
-        Dim sDBPath As System.Windows.Forms.FolderBrowserDialog
-        sDBPath = folderBrwDialog1
         ' Browsing starts at gsDataFldrpath when it is set.
         If gsDataFldrpath.Length > 0 Then 'use the value in the registry
-            sDBPath.SelectedPath = gsDataFldrpath
+            folderBrwDialog1.SelectedPath = gsDataFldrpath
         End If
 
-        If sDBPath.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+        If folderBrwDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             If gsDAAppPath.Length > 0 Then
-                SetMRU(Me.GetMruKey, sDBPath.SelectedPath, Me.cmbFile, True, False)
+                SetMRU(Me.GetMruKey, folderBrwDialog1.SelectedPath, Me.cmbFile, True, False)
             Else
-                cmbFile.Items.Add(sDBPath.SelectedPath)
-                cmbFile.Text = sDBPath.SelectedPath
+                cmbFile.Items.Add(folderBrwDialog1.SelectedPath)
+                cmbFile.Text = folderBrwDialog1.SelectedPath
             End If
 
             If Me.cmbFile.Text <> "" Then
@@ -169,7 +167,6 @@ Public Class frmSelectTemplate
             End If
 
         End If
-        sDBPath = Nothing
     End Sub
 
     ''' <summary>
