@@ -25,7 +25,7 @@ Public Class frmDefault
     Private msLngCode As String
     Private moDT_Unit As DataTable
     Private moDT_Source As DataTable
-    Dim msTempDBPath As String = gsTempFldrpath & "DAD_Temp.mdb"
+    Dim msTempDBPath As String = gsTempFldrpath & TEMP_DB_FILE
 
     Private Sub frmDefault_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         'If main database has changed BY MENU then REFILL or else use same values
@@ -258,7 +258,7 @@ Public Class frmDefault
             If File.Exists(msTempDBPath) Then
                 File.Delete(msTempDBPath)
             End If
-            File.Copy(gsDAAppPath & "/" & gsTemplateFldrpath & "/New Template.tpl", msTempDBPath)
+            File.Copy(gsDAAppPath & "/" & gsTemplateFldrpath & "/" & DA_APP_TPL_FILE, msTempDBPath)
 
             oCnn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source =" & msTempDBPath & ";Jet OLEDB:Database Password=YOUR_DB_PASSWORD;")
             oCmd = New OleDbCommand
