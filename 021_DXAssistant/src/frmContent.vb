@@ -89,7 +89,7 @@ Public Class frmContent
         FormatTextControl(ucDI5Assistant)
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmContent_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ucDI5Assistant.prp_ShowButtonBar = True
         ucDI5Assistant.prp_ShowRulerBar = True
         ucDI5Assistant.prp_ShowStatusBar = True

@@ -28,7 +28,7 @@ Public Class frmImport
 
 #Region "Forms Events"
 
-    Private Sub frmDE_LookIn_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmImport_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.cmdApply.Enabled = False
         ' Apply is re-evaluated each time the form regains focus.
         If Not IsNothing(lstImportIUS) AndAlso lstImportIUS.CheckedItems.Count > 0 Then Me.cmdApply.Enabled = True
@@ -46,7 +46,7 @@ Public Class frmImport
         End If
     End Sub
 
-    Private Sub frm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmImport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Call Me.ApplyUserPreferences()
         Call SetListView()

@@ -203,7 +203,7 @@ Partial Public Class frmSelectDBOnline
         xmlLanguage = Nothing
 
     End Sub
-    Private Sub Form_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles btnTest.KeyUp
+    Private Sub btnTest_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles btnTest.KeyUp
 
         'handle escape
         If e.KeyCode = Keys.Escape Then Me.Close()

@@ -38,13 +38,13 @@ Public Class frmSelectDatabase
     ''' This runs on every activation, so preferences and language text are re-applied each time the
     ''' form comes back into focus.
     ''' </summary>
-    Private Sub frmDE_Select_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmSelectDatabase_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         goFrmMain.ResetMDIForm()
         ApplyUserPreferences()
         ApplyLanguageSettings()
     End Sub
 
-    Private Sub frmDT_Indicator_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSelectDatabase_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedSingle
         DisableAllToolBarButtons(ucDI5ToolBar)
         DI5_SelectionList.diprop_Extension = ".mdb"

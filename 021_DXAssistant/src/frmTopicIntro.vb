@@ -11,7 +11,7 @@ Public Class frmTopicIntro
 
     End Sub
 
-    Private Sub Frm_SelectTemplate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Frm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Me.WindowState = FormWindowState.Normal
         Me.ucDI5NavigationBar.diprop_EnableButton(4) = True

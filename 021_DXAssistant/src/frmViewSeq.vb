@@ -123,7 +123,7 @@ Public Class frmViewSeq
 
     End Sub
 
-    Private Sub frmIndicator_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmViewSeq_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
     End Sub
 

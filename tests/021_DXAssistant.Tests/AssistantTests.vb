@@ -18,7 +18,7 @@ Public Class AssistantTests
         File.WriteAllText(sRoot & "/data/sample.mdb", "not a Jet file")
         Dim frm As frmSelectDatabase = CType(goFormsArray(0), frmSelectDatabase)
         ' The step opens on the offline tab.
-        CallPrivate(frm, "frmDT_Indicator_Load", Nothing, EventArgs.Empty)
+        CallPrivate(frm, "frmSelectDatabase_Load", Nothing, EventArgs.Empty)
         ' The folder picked with the browse button goes to the top of the recent folders.
         SetMRU(MRU_KEY.DADEDBPATH, sRoot & "/data", frm.cmbFilePath, True, False)
         frm.DI5_SelectionList.diprop_Address = sRoot & "/data"
@@ -67,7 +67,7 @@ Public Class AssistantTests
         MakeAssistantDatabase()
         ResetProgram()
         Dim frmStep As frmSelectDatabase = CType(goFormsArray(0), frmSelectDatabase)
-        CallPrivate(frmStep, "frmDT_Indicator_Load", Nothing, EventArgs.Empty)
+        CallPrivate(frmStep, "frmSelectDatabase_Load", Nothing, EventArgs.Empty)
         Using oDriver As New UiDriver("OK", GetType(frmSelectDBOnline), Sub(f) FillConnection(CType(f, frmSelectDBOnline)))
             CallPrivate(frmStep, "btnNew_Click", Nothing, EventArgs.Empty)
             Assert.Empty(oDriver.Messages)

@@ -103,7 +103,7 @@ Friend Module TestSupport
     ''' <summary>Step 4 loaded (its sections listed), with sText typed over section sType and saved with toolbar button 3.</summary>
     Public Function WriteSection(ByVal sType As String, ByVal sText As String) As frmContent
         Dim frm As frmContent = CType(goFormsArray(4), frmContent)
-        If frm.cmbSection.DataSource Is Nothing Then CallPrivate(frm, "Form1_Load", Nothing, EventArgs.Empty)
+        If frm.cmbSection.DataSource Is Nothing Then CallPrivate(frm, "frmContent_Load", Nothing, EventArgs.Empty)
         frm.cmbSection.SelectedValue = sType
         frm.ucDI5Assistant.txtCtrl.Selection.Text = sText
         Using New UiDriver("OK")
