@@ -499,8 +499,7 @@ Module AppGeneral
 
         ' Single quotes are doubled for use inside SQL string literals, for example "it's" becomes
         ' "it''s".
-        Dim sTempItem As String = sItem.Replace("'", "''")
-        Return sTempItem
+        Return sItem.Replace("'", "''")
 
     End Function
 

@@ -359,7 +359,7 @@ Public Class frmSelectDatabase
             ' value. For example, SelectedOnlineConn = "2" reads "db2.name", "db2.uid" and so on.
             gsConnectionName = oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".name")
             gsDBSource = oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".data_source")
-            gsOnlineDataPrefix = CType(SelectedOnlineDbTag, String)
+            gsOnlineDataPrefix = SelectedOnlineDbTag
             dbPath = sDBName
             gsServerType = CInt(oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".data_type"))
             gsUserName = oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".uid")
