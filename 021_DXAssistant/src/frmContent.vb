@@ -508,14 +508,14 @@ Public Class frmContent
 
         Me.Cursor = Cursors.WaitCursor
 
-        Dim sTopicNid As Integer 'to get topic nid at the time of saving content
+        Dim iTopicNid As Integer 'to get topic nid at the time of saving content
 
         Dim bCanSend As Boolean = True 'for overwrite situation
         Dim sSql As String = ""
         Dim str As String = ""
 
         Try
-            sTopicNid = GetTopicNid(sTopicName)
+            iTopicNid = GetTopicNid(sTopicName)
         Catch ex As Exception
             ShowErrorMessage(ex)
         End Try
@@ -536,7 +536,7 @@ Public Class frmContent
             If bCanSend = True Then
                 'make an updation
                 str = gsTblPrefix & "Assistant" & gsDBLngCode
-                sSql = goDE_Queries.UpdateAssistantContent(str, sText, sTopicNid, sType)
+                sSql = goDE_Queries.UpdateAssistantContent(str, sText, iTopicNid, sType)
 
                 Try
                     goDE_DB.ExecuteNonQuery(sSql)
@@ -555,7 +555,7 @@ Public Class frmContent
                 dv = goDE_DB.ExtractDataView(goDE_Queries.GetDefaultLanguages(gsTblPrefix, False))
                 For Each drv As DataRowView In dv
                     str = gsTblPrefix & "Assistant_" & drv("Language_Code").ToString
-                    sSql = goDE_Queries.CreateNewAssistantInfo(str, sTopicNid, sType, sText, GetLastAssistantOrder())
+                    sSql = goDE_Queries.CreateNewAssistantInfo(str, iTopicNid, sType, sText, GetLastAssistantOrder())
                     goDE_DB.ExecuteNonQuery(sSql)
                     gbMainDBChanged = True
                 Next
