@@ -72,7 +72,7 @@ Public Class frmIMP_AreaMatch
     ''' This handles Activated, so captions and the Apply button's state are reapplied each time the
     ''' form comes to the front.
     ''' </summary>
-    Private Sub frmMDU_Selection_Load(ByVal sender As Object, _
+    Private Sub frmIMP_AreaMatch_Activated(ByVal sender As Object, _
                                 ByVal e As System.EventArgs) Handles MyBase.Activated
         ApplyUserPreferences()
     End Sub
@@ -81,7 +81,7 @@ Public Class frmIMP_AreaMatch
     ''' This handles Load, so the lists are built and the automatic links written once per form
     ''' instance.
     ''' </summary>
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmIMP_AreaMatch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Refresh()
         Me.Cursor = Cursors.WaitCursor
         disableAllToolBarButtons(DI5_ToolBar1)

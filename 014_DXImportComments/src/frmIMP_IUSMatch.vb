@@ -256,7 +256,7 @@ Public Class frmIMP_IUSMatch
     ''' Runs on every activation, so the lists are reloaded from the database each time the step is
     ''' shown.
     ''' </summary>
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmIMP_IUSMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         Me.Refresh()
 

@@ -36,12 +36,12 @@ Public Class frmIMP_IndMatch
         End If
     End Sub
 
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmIMP_IndMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' Runs on every activation, so the language texts, the Apply button state and a new
         ' ToolTip are applied each time the form comes forward.
         ApplyUserPreferences()
     End Sub
-    Private Sub frmMDU_Selection_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmIMP_IndMatch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         AppGeneral.disableAllToolBarButtons(DI5_ToolBar1)
         FillCombo()
@@ -64,7 +64,7 @@ Public Class frmIMP_IndMatch
         ' selection or Cancel.
         Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
-    Private Sub BtnApply_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnApply.Click
+    Private Sub BtnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnApply.Click
         If Me.cmbAvalablelist.Text.Length = 0 Then
             Exit Sub
         End If

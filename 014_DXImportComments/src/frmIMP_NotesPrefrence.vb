@@ -29,7 +29,7 @@ Public Class frmIMP_NotesPrefrence
         Subgroup_val = 3
     End Enum
 
-    Private Sub frmIMP_NotesPrefrence_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmIMP_NotesPrefrence_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ApplyUserPreferences()
         Try
             disableAllToolBarButtons(DI5_ToolBar1)

@@ -49,7 +49,7 @@ Public Class frmIMP_Process
     ''' This runs every time the form is activated, so captions, toolbar and file list are rebuilt
     ''' each time the wizard returns to this step.
     ''' </summary>
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmIMP_Process_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         Call ApplyUserPreferences()
 

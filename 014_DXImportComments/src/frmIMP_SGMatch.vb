@@ -49,14 +49,14 @@ Public Class frmIMP_SGMatch
 
 #Region "User Events"
     ' Form Activated Event
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmIMP_SGMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Activated fires each time the form becomes active, so preferences are applied again,
         ' including a new ToolTip every time.
         ApplyUserPreferences()
     End Sub
 
     ' Form Load Event
-    Private Sub frmMDU_Selection_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmIMP_SGMatch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Me.Refresh()
         'Disable Tool bar buttons

@@ -52,7 +52,7 @@ Public Class frmIMP_UnitMatch
 		mMsgDoc = Nothing
 	End Sub
 
-	Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+	Private Sub frmIMP_UnitMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 		ApplyUserPreferences()
 	End Sub
 
@@ -63,7 +63,7 @@ Public Class frmIMP_UnitMatch
 	''' It stays at its previous value when the combo is empty.
 	''' </summary>
 	Dim mbGidAvailable As Boolean = True
-	Private Sub frmMDU_Selection_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub frmIMP_UnitMatch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Me.Refresh()
 		disableAllToolBarButtons(DI5_ToolBar1)
 		FillCombo()

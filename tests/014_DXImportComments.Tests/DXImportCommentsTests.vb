@@ -130,7 +130,7 @@ Public Class DXImportCommentsTests
 
     <Fact>
     Public Sub J014_3_MatchIndicator_UpToJet()
-        ApplyMatch(2, "BtnApply_Click_1", "Literacy", "Literacy rate")
+        ApplyMatch(2, "BtnApply_Click", "Literacy", "Literacy rate")
         Assert.Equal(1, clsImpMapping.mdtbMappedIND.Rows.Count)
     End Sub
 
