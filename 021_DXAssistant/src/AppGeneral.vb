@@ -306,9 +306,9 @@ Module AppGeneral
             Dim arrPr As Process() = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
             ' The other instance's window is minimised and then restored, which brings it back to
             ' the front before this process quits.
-            ShowWindowAsync(arrPr(0).MainWindowHandle, 2)
+            ShowWindowAsync(arrPr(0).MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
 
-            ShowWindowAsync(arrPr(0).MainWindowHandle, CInt(geShowWindowConstants.SW_RESTORE))
+            ShowWindowAsync(arrPr(0).MainWindowHandle, geShowWindowConstants.SW_RESTORE)
             Application.ExitThread()
             Application.Exit()
             Exit Sub

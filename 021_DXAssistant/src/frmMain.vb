@@ -69,7 +69,7 @@ Partial Public Class frmMain
             If Not goDI5UIProc.HasExited Then
 
                 If Me.WindowState() = FormWindowState.Minimized Then
-                    Win32Functions.ShowWindow(goDI5UIProc.MainWindowHandle, 2)
+                    Win32Functions.ShowWindow(goDI5UIProc.MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
                     mbMinimized = True
                 Else
                     ' Acts only on the change from minimised; ordinary resizes are handled in
@@ -78,7 +78,7 @@ Partial Public Class frmMain
                         mbMinimized = False
 
                         ' Un-minimize Dimensions
-                        ShowWindowAsync(goDI5UIProc.MainWindowHandle, 1)
+                        ShowWindowAsync(goDI5UIProc.MainWindowHandle, geShowWindowConstants.SW_SHOWNORMAL)
 
                         ' The assistant docks right first, then ResizeEnd sizes the other window
                         ' to fill the space left.
