@@ -102,17 +102,17 @@ Partial Public Class frmMain
         If Not IsNothing(AppGeneral.goDI5UIProc) Then
             If (AppGeneral.goDI5UIProc.HasExited = False) Then
                 If (Me.WindowState = FormWindowState.Minimized) Then
-                    ' ShowWindow 2 (SW_SHOWMINIMIZED) minimizes the partner window along with this
+                    ' SW_SHOWMINIMIZED minimizes the partner window along with this
                     ' one. mbMinimized records this, so the restore below runs once, not on every
                     ' resize.
-                    Win32Functions.ShowWindow(goDI5UIProc.MainWindowHandle, 2)
+                    Win32Functions.ShowWindow(goDI5UIProc.MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
                     mbMinimized = True
                 Else
                     If (mbMinimized = True) Then
                         mbMinimized = False
-                        ' ShowWindow 1 (SW_SHOWNORMAL) brings the partner back. SetToRight then
+                        ' SW_SHOWNORMAL brings the partner back. SetToRight then
                         ' places this form, and ResizeEnd fits the partner above it.
-                        Win32Functions.ShowWindow(goDI5UIProc.MainWindowHandle, 1)
+                        Win32Functions.ShowWindow(goDI5UIProc.MainWindowHandle, geShowWindowConstants.SW_SHOWNORMAL)
                         SetToRight()
                         ' ResizeDIUI runs only through ResizeEnd. Calling the handler here fits
                         ' the partner window after SetToRight.
