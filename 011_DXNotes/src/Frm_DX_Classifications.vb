@@ -61,7 +61,7 @@ Public Class Frm_DX_Classifications
         ' Any toolbar click, even on a button with no action here, marks the application as
         ' unsaved.
         Select Case iButtonLocation
-            Case 1 'Add 
+            Case DI5_TLB_POS_NEW 'Add 
                 With UltraGridInd
                     If .Selected.Rows.Count > 0 Then
                         .Selected.Rows(0).Activated = False
@@ -78,7 +78,7 @@ Public Class Frm_DX_Classifications
                     .PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.ExitEditMode)
                     .PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.BelowCell)
                 End With
-            Case 2
+            Case DI5_TLB_POS_EDIT
                 With UltraGridInd
                     Dim iRowId As Integer
                     If .Selected.Rows.Count > 0 Then
@@ -100,22 +100,22 @@ Public Class Frm_DX_Classifications
                     .PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.AboveCell)
                     .PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.BelowCell)
                 End With
-            Case 3
+            Case DI5_TLB_POS_SAVE
                 UpdateDatabase()
-            Case 4
+            Case DI5_TLB_POS_DELETE
                 DeleteRecord()
-            Case 5
-            Case 6
-            Case 7
-            Case 8
-            Case 9
+            Case DI5_TLB_POS_INFO
+            Case DI5_TLB_POS_SORT
+            Case DI5_TLB_POS_DOCK
+            Case DI5_TLB_POS_PRINT
+            Case DI5_TLB_POS_IMPORT
                 Dim ofrm As New Frm_DX_Import
                 ofrm.di_prp_Paranet = "T"
                 ofrm.ShowDialog()
                 Me.Refresh()
                 ofrm.Dispose()
-            Case 10
-            Case 11
+            Case DI5_TLB_POS_EXPORT
+            Case DI5_TLB_POS_SEARCH
             Case Else
         End Select
     End Sub

@@ -620,17 +620,17 @@ Public Class Frm_DX_Profiles
         ' The other positions do nothing.
         Select Case iButtonLocation
 
-            Case 1
+            Case DI5_TLB_POS_NEW
                 NewRecord()
 
 
-            Case 2
+            Case DI5_TLB_POS_EDIT
                 editrecord()
 
-            Case 3
+            Case DI5_TLB_POS_SAVE
                 UpdateDatabase()
 
-            Case 4
+            Case DI5_TLB_POS_DELETE
                 If DeleteRecord() Then
 
                     ' Reload only after a successful delete, so the list drops the removed profile
@@ -638,26 +638,26 @@ Public Class Frm_DX_Profiles
                     FillRecord()
                 End If
 
-            Case 5
+            Case DI5_TLB_POS_INFO
 
-            Case 6
-
-
-            Case 7
+            Case DI5_TLB_POS_SORT
 
 
-            Case 8
+            Case DI5_TLB_POS_DOCK
 
 
-            Case 9
+            Case DI5_TLB_POS_PRINT
+
+
+            Case DI5_TLB_POS_IMPORT
                 frmDXImport = New Frm_DX_Import
                 frmDXImport.di_prp_Paranet = "P"
                 frmDXImport.ShowDialog()
                 Me.Refresh()
                 frmDXImport.Dispose()
-            Case 10
+            Case DI5_TLB_POS_EXPORT
 
-            Case 11
+            Case DI5_TLB_POS_SEARCH
 
         End Select
 
