@@ -22,7 +22,7 @@ Partial Class Frm_DX_Profiles
     Friend WithEvents lblOrgType As System.Windows.Forms.Label
     Friend WithEvents lblOrg As System.Windows.Forms.Label
     Friend WithEvents lblName As System.Windows.Forms.Label
-    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbProfile As System.Windows.Forms.ComboBox
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents btnSave As System.Windows.Forms.Button
 
@@ -48,7 +48,7 @@ Partial Class Frm_DX_Profiles
         Me.pnlMain = New RTLPanel
         Me.btnCancel = New System.Windows.Forms.Button
         Me.btnSave = New System.Windows.Forms.Button
-        Me.ComboBox1 = New System.Windows.Forms.ComboBox
+        Me.cmbProfile = New System.Windows.Forms.ComboBox
         Me.txtEMail = New System.Windows.Forms.TextBox
         Me.txtOrg = New System.Windows.Forms.TextBox
         Me.txtCountry = New System.Windows.Forms.TextBox
@@ -131,7 +131,7 @@ Partial Class Frm_DX_Profiles
         '
         Me.pnlMain.Controls.Add(Me.btnCancel)
         Me.pnlMain.Controls.Add(Me.btnSave)
-        Me.pnlMain.Controls.Add(Me.ComboBox1)
+        Me.pnlMain.Controls.Add(Me.cmbProfile)
         Me.pnlMain.Controls.Add(Me.txtEMail)
         Me.pnlMain.Controls.Add(Me.txtOrg)
         Me.pnlMain.Controls.Add(Me.txtCountry)
@@ -167,15 +167,15 @@ Partial Class Frm_DX_Profiles
         Me.btnSave.Text = "Save"
         Me.btnSave.UseVisualStyleBackColor = True
         '
-        'ComboBox1
+        'cmbProfile
         '
-        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Location = New System.Drawing.Point(35, 69)
-        Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(308, 24)
-        Me.ComboBox1.TabIndex = 1
+        Me.cmbProfile.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbProfile.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmbProfile.FormattingEnabled = True
+        Me.cmbProfile.Location = New System.Drawing.Point(35, 69)
+        Me.cmbProfile.Name = "cmbProfile"
+        Me.cmbProfile.Size = New System.Drawing.Size(308, 24)
+        Me.cmbProfile.TabIndex = 1
         '
         'txtEMail
         '

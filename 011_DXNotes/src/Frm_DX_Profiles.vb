@@ -156,7 +156,7 @@ Public Class Frm_DX_Profiles
         Try
             ' Delete acts only in selection mode with a profile chosen. Otherwise, and when the
             ' user answers No, the function ends and returns False.
-            If (ComboBox1.Visible) And ComboBox1.SelectedValue <> Nothing Then
+            If (cmbProfile.Visible) And cmbProfile.SelectedValue <> Nothing Then
                 If showMsg(geMessageStrings.CONFIRM_TO_DELETE, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                 Else
                     Exit Function
@@ -167,11 +167,11 @@ Public Class Frm_DX_Profiles
 
             Dim sSQL As String = ""
             Dim ssql_Profile As String
-            ssql_Profile = CType(ComboBox1.SelectedValue, String)
+            ssql_Profile = CType(cmbProfile.SelectedValue, String)
             Dim iReturnValue As Integer
-            If ComboBox1.Visible Then
+            If cmbProfile.Visible Then
 
-                sSQL = "delete from " & gsTblPrefix & "Notes_Profile where Profile_NId= " & ComboBox1.SelectedValue
+                sSQL = "delete from " & gsTblPrefix & "Notes_Profile where Profile_NId= " & cmbProfile.SelectedValue
                 iReturnValue = goDE_DB.ExecuteNonQuery(sSQL)
 
                 ' Notes are removed only when exactly one profile row was deleted. With 0 rows,
@@ -183,7 +183,7 @@ Public Class Frm_DX_Profiles
                     Dim iloop, jloop As Integer
                     ' Note ids are collected only from the table for the current application
                     ' language, but they are deleted from every language table below.
-                    sSQL = "select Notes_NId from " & gsTblPrefix & "Notes_" & gsAppLngCode & " where Profile_NId = " & ComboBox1.SelectedValue
+                    sSQL = "select Notes_NId from " & gsTblPrefix & "Notes_" & gsAppLngCode & " where Profile_NId = " & cmbProfile.SelectedValue
                     dstemp = goDE_DB.ExecuteDataset(sSQL)
                     If Not IsNothing(dstemp) Then
                         If dstemp.Tables.Count > 0 Then
@@ -291,7 +291,7 @@ Public Class Frm_DX_Profiles
                     Dim oRows() As DataRow
                     ' When editing, the profile's own row is excluded so that keeping its current
                     ' e-mail is allowed.
-                    oRows = dtbProfile.Select("Profile_EMail ='" & AppGeneral.RemoveQuotes(txtEMail.Text) & "'" & " AND Profile_NId <>" & ComboBox1.SelectedValue)
+                    oRows = dtbProfile.Select("Profile_EMail ='" & AppGeneral.RemoveQuotes(txtEMail.Text) & "'" & " AND Profile_NId <>" & cmbProfile.SelectedValue)
                     If oRows.Length > 0 Then
                         showMsg(geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         txtEMail.Focus()
@@ -299,12 +299,12 @@ Public Class Frm_DX_Profiles
                         Exit Function
                     End If
                     Dim iReturnValue As Integer
-                    sSQL = "update " & gsTblPrefix & "Notes_Profile" & " set Profile_Name = '" & AppGeneral.RemoveQuotes(txtName.Text) & "',Profile_EMail = '" & AppGeneral.RemoveQuotes(txtEMail.Text) & "',Profile_Country = '" & AppGeneral.RemoveQuotes(txtCountry.Text) & "',Profile_Org ='" & AppGeneral.RemoveQuotes(txtOrg.Text) & "',Profile_Org_type = '" & AppGeneral.RemoveQuotes(txtOrgType.Text) & "' where Profile_NId=" & ComboBox1.SelectedValue
+                    sSQL = "update " & gsTblPrefix & "Notes_Profile" & " set Profile_Name = '" & AppGeneral.RemoveQuotes(txtName.Text) & "',Profile_EMail = '" & AppGeneral.RemoveQuotes(txtEMail.Text) & "',Profile_Country = '" & AppGeneral.RemoveQuotes(txtCountry.Text) & "',Profile_Org ='" & AppGeneral.RemoveQuotes(txtOrg.Text) & "',Profile_Org_type = '" & AppGeneral.RemoveQuotes(txtOrgType.Text) & "' where Profile_NId=" & cmbProfile.SelectedValue
                     iReturnValue = goDE_DB.ExecuteNonQuery(sSQL)
                     If iReturnValue = 1 Then
                         ' An edit keeps the key of the profile being edited, so the same entry is
                         ' selected after the reload.
-                        miID = ComboBox1.SelectedValue
+                        miID = cmbProfile.SelectedValue
                         Return True
                     Else
                         Return False
@@ -329,11 +329,11 @@ Public Class Frm_DX_Profiles
 
         ' From selection mode the detail boxes already hold the selected profile, so only the name
         ' is copied.
-        If ComboBox1.Visible = True Then
+        If cmbProfile.Visible = True Then
 
-            ComboBox1.Visible = False
+            cmbProfile.Visible = False
             txtName.Visible = True
-            txtName.Text = ComboBox1.Text
+            txtName.Text = cmbProfile.Text
             txtCountry.Enabled = True
             txtEMail.Enabled = True
             txtOrg.Enabled = True
@@ -343,18 +343,18 @@ Public Class Frm_DX_Profiles
 
             ' Coming from new or edit mode, the boxes are refilled from the selected row, which
             ' drops anything typed there.
-            ComboBox1.Visible = False
+            cmbProfile.Visible = False
             txtName.Visible = True
-            txtName.Text = ComboBox1.Text
+            txtName.Text = cmbProfile.Text
             txtCountry.Enabled = True
             txtEMail.Enabled = True
             txtOrg.Enabled = True
             txtOrgType.Enabled = True
-            If ComboBox1.SelectedIndex <> -1 Then
-                txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
-                txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
-                txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
-                txtCountry.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Country").ToString()
+            If cmbProfile.SelectedIndex <> -1 Then
+                txtEMail.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_EMail").ToString()
+                txtOrg.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org").ToString()
+                txtOrgType.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org_Type").ToString()
+                txtCountry.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Country").ToString()
 
             End If
         End If
@@ -370,7 +370,7 @@ Public Class Frm_DX_Profiles
         txtOrg.Text = ""
         txtOrgType.Text = ""
         txtName.Visible = True
-        ComboBox1.Visible = False
+        cmbProfile.Visible = False
         txtCountry.Enabled = True
         txtEMail.Enabled = True
         txtOrg.Enabled = True
@@ -387,10 +387,10 @@ Public Class Frm_DX_Profiles
             dsProfile = Nothing
             ' With no profiles at all, the form opens straight into new-profile entry.
             If dtbProfile.Rows.Count > 0 Then
-                ComboBox1.DataSource = dtbProfile
+                cmbProfile.DataSource = dtbProfile
 
-                ComboBox1.DisplayMember = "Profile_Name"
-                ComboBox1.ValueMember = "Profile_NId"
+                cmbProfile.DisplayMember = "Profile_Name"
+                cmbProfile.ValueMember = "Profile_NId"
                 Dim sDevInfoDataAdminPath As String
                 sDevInfoDataAdminPath = UtilityComp.DevInfo.GetDevInfoDataAdminPath
                 Dim sDevInfoExchangeFolder As String
@@ -418,44 +418,44 @@ Public Class Frm_DX_Profiles
                             sMRU_String = AppGeneral.findMRUString(MRU_KEY.MRU_NOTES_DATA)
 
                             ' The last profile is stored by name, not by id. If two profiles share
-                            ' a name, setting ComboBox1.Text selects the first match.
+                            ' a name, setting cmbProfile.Text selects the first match.
                             If .GetIniValue(sMRU_String, "lastprofile").Length > 0 Then
                                 Try
                                     Dim Row As DataRow() = dtbProfile.Select("Profile_Name ='" & .GetIniValue(sMRU_String, "lastprofile") & "'")
                                     If Row.Length > 0 Then
-                                        ComboBox1.Text = .GetIniValue(sMRU_String, "lastprofile")
-                                        txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
-                                        txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
-                                        txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
-                                        txtCountry.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Country").ToString()
+                                        cmbProfile.Text = .GetIniValue(sMRU_String, "lastprofile")
+                                        txtEMail.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_EMail").ToString()
+                                        txtOrg.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org").ToString()
+                                        txtOrgType.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org_Type").ToString()
+                                        txtCountry.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Country").ToString()
                                         txtName.Visible = False
-                                        ComboBox1.Visible = True
+                                        cmbProfile.Visible = True
                                         txtCountry.Enabled = False
                                         txtEMail.Enabled = False
                                         txtOrg.Enabled = False
                                         txtOrgType.Enabled = False
                                     Else
                                         ' Default selection is the first row of the loaded table.
-                                        ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
-                                        txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
-                                        txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
-                                        txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
-                                        txtCountry.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Country").ToString()
+                                        cmbProfile.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
+                                        txtEMail.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_EMail").ToString()
+                                        txtOrg.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org").ToString()
+                                        txtOrgType.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org_Type").ToString()
+                                        txtCountry.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Country").ToString()
                                         txtName.Visible = False
-                                        ComboBox1.Visible = True
+                                        cmbProfile.Visible = True
                                         txtCountry.Enabled = False
                                         txtEMail.Enabled = False
                                         txtOrg.Enabled = False
                                         txtOrgType.Enabled = False
                                     End If
                                 Catch ex As Exception
-                                    ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
-                                    txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
-                                    txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
-                                    txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
-                                    txtCountry.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Country").ToString()
+                                    cmbProfile.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
+                                    txtEMail.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_EMail").ToString()
+                                    txtOrg.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org").ToString()
+                                    txtOrgType.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org_Type").ToString()
+                                    txtCountry.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Country").ToString()
                                     txtName.Visible = False
-                                    ComboBox1.Visible = True
+                                    cmbProfile.Visible = True
                                     txtCountry.Enabled = False
                                     txtEMail.Enabled = False
                                     txtOrg.Enabled = False
@@ -465,13 +465,13 @@ Public Class Frm_DX_Profiles
 
                             Else
 
-                                ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
-                                txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
-                                txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
-                                txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
-                                txtCountry.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Country").ToString()
+                                cmbProfile.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
+                                txtEMail.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_EMail").ToString()
+                                txtOrg.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org").ToString()
+                                txtOrgType.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org_Type").ToString()
+                                txtCountry.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Country").ToString()
                                 txtName.Visible = False
-                                ComboBox1.Visible = True
+                                cmbProfile.Visible = True
                                 txtCountry.Enabled = False
                                 txtEMail.Enabled = False
                                 txtOrg.Enabled = False
@@ -486,13 +486,13 @@ Public Class Frm_DX_Profiles
                     oIni = Nothing
                 Else
 
-                    ComboBox1.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
-                    txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
-                    txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
-                    txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
-                    txtCountry.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Country").ToString()
+                    cmbProfile.SelectedValue = dtbProfile.Rows(0).Item("Profile_NId")
+                    txtEMail.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_EMail").ToString()
+                    txtOrg.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org").ToString()
+                    txtOrgType.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org_Type").ToString()
+                    txtCountry.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Country").ToString()
                     txtName.Visible = False
-                    ComboBox1.Visible = True
+                    cmbProfile.Visible = True
                     txtCountry.Enabled = False
                     txtEMail.Enabled = False
                     txtOrg.Enabled = False
@@ -519,14 +519,14 @@ Public Class Frm_DX_Profiles
         Try
             ' In new or edit mode, Next saves first. If the save fails, the chosen profile is
             ' cleared and the user stays on this step.
-            If ComboBox1.Visible = False Then
+            If cmbProfile.Visible = False Then
                 If SaveRecord_UpdateCombo() = False Then
                     gsProfileNId = ""
                     Exit Sub
                 End If
             End If
-            If ComboBox1.SelectedValue <> Nothing Then
-                gsProfileNId = ComboBox1.SelectedValue.ToString
+            If cmbProfile.SelectedValue <> Nothing Then
+                gsProfileNId = cmbProfile.SelectedValue.ToString
                 Dim sDevInfoDataAdminPath As String
                 sDevInfoDataAdminPath = UtilityComp.DevInfo.GetDevInfoDataAdminPath
                 Dim sDevInfoExchangeFolder As String
@@ -552,7 +552,7 @@ Public Class Frm_DX_Profiles
                         Try
                             ' Stores the displayed name, which FillRecord later matches against
                             ' Profile_Name.
-                            .SetIniValue(sMRU_String, "lastprofile", ComboBox1.Text)
+                            .SetIniValue(sMRU_String, "lastprofile", cmbProfile.Text)
                             .OutputFilename = sPrefFile
                             .Save()
                         Catch ex As Exception
@@ -596,9 +596,9 @@ Public Class Frm_DX_Profiles
         Try
             ' Switching steps from the list only records the profile in selection mode. Input
             ' typed in new or edit mode is not saved.
-            If ComboBox1.Visible Then
-                If ComboBox1.SelectedValue <> Nothing Then
-                    gsProfileNId = ComboBox1.SelectedValue.ToString
+            If cmbProfile.Visible Then
+                If cmbProfile.SelectedValue <> Nothing Then
+                    gsProfileNId = cmbProfile.SelectedValue.ToString
                 End If
             End If
         Catch ex As Exception
@@ -668,12 +668,12 @@ Public Class Frm_DX_Profiles
     ''' holds because the combo is bound straight to the table. While the binding is being set up
     ''' the index can be -1, and the exception that throws is swallowed here.
     ''' </summary>
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+    Private Sub cmbProfile_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbProfile.SelectedIndexChanged
         Try
-            txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
-            txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
-            txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
-            txtCountry.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Country").ToString()
+            txtEMail.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_EMail").ToString()
+            txtOrg.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org").ToString()
+            txtOrgType.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org_Type").ToString()
+            txtCountry.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Country").ToString()
         Catch ex As Exception
 
         End Try
@@ -685,7 +685,7 @@ Public Class Frm_DX_Profiles
         Me.Refresh()
     End Sub
 
-    Private Sub btnSave_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
+    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         SaveRecord_UpdateCombo()
 
     End Sub
@@ -706,15 +706,15 @@ Public Class Frm_DX_Profiles
             ' FillRecord rebinds the combo and picks a default profile, so the saved one must be
             ' selected again afterwards.
             FillRecord()
-            ComboBox1.SelectedValue = miID
-            txtEMail.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_EMail").ToString()
-            txtOrg.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org").ToString()
-            txtOrgType.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Org_Type").ToString()
-            txtCountry.Text = dtbProfile.Rows(ComboBox1.SelectedIndex).Item("Profile_Country").ToString()
+            cmbProfile.SelectedValue = miID
+            txtEMail.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_EMail").ToString()
+            txtOrg.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org").ToString()
+            txtOrgType.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Org_Type").ToString()
+            txtCountry.Text = dtbProfile.Rows(cmbProfile.SelectedIndex).Item("Profile_Country").ToString()
             ' Clears the hidden name box so an old value is not picked up by a later edit.
             txtName.Text = ""
             txtName.Visible = False
-            ComboBox1.Visible = True
+            cmbProfile.Visible = True
             txtCountry.Enabled = False
             txtEMail.Enabled = False
             txtOrg.Enabled = False

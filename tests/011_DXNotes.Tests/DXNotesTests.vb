@@ -91,7 +91,7 @@ Public Class DXNotesTests
         Assert.Equal("E-mail", oStep.lblEMail.Text)
         oStep.btnSave.PerformClick()
         Assert.Equal(1, Count("UT_Notes_Profile", "Profile_Name = 'Asha Rao' AND Profile_Org = 'NSO'"))
-        Assert.Equal("Asha Rao", oStep.ComboBox1.Text)
+        Assert.Equal("Asha Rao", oStep.cmbProfile.Text)
 
         CallPrivate(oStep, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 2)
         oStep.txtOrg.Text = "Statistics Office"
