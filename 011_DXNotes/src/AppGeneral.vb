@@ -1915,10 +1915,10 @@ Module AppGeneral
         '  PARAMETERS: oControl
         '--------------------------------------------------------------------
 
-        Dim gsCtrlname As String = oControl.Name
+        Dim sCtrlName As String = oControl.Name
         Dim bFound As Boolean
 
-        Select Case gsCtrlname.ToLower
+        Select Case sCtrlName.ToLower
             Case "cmblanguages", "cmbfontname", "cmbsound"
                 'case the control is a combobox, don't change the font
                 bFound = True
@@ -1933,26 +1933,26 @@ Module AppGeneral
         '  PARAMETERS: oControl
         '--------------------------------------------------------------------
 
-        Dim gsCtrl As Integer
+        Dim iCtrl As Integer
         With oControl
-            For gsCtrl = 0 To .Controls.Count - 1
-                If Not TypeOf (.Controls(gsCtrl)) Is System.Windows.Forms.Button Then
-                    If Not SpecialControl(.Controls(gsCtrl)) Then
+            For iCtrl = 0 To .Controls.Count - 1
+                If Not TypeOf (.Controls(iCtrl)) Is System.Windows.Forms.Button Then
+                    If Not SpecialControl(.Controls(iCtrl)) Then
                         'case the control is not a combobox
 
-                        .Controls(gsCtrl).Font = New Font(gsAppFontName _
+                        .Controls(iCtrl).Font = New Font(gsAppFontName _
                         , giAppFontSize, CType(giAppFontStyle, FontStyle))
                     Else
                         'case the control is a combobox, don't change the font
-                        .Controls(gsCtrl).Font = New Font(.Controls(gsCtrl).Font.Name, giAppFontSize, CType(giAppFontStyle, FontStyle))
+                        .Controls(iCtrl).Font = New Font(.Controls(iCtrl).Font.Name, giAppFontSize, CType(giAppFontStyle, FontStyle))
                     End If
                 Else
                     ' Every Button gets a fixed 75 by 21 size and the button font from da.xml,
                     ' whatever its design size.
-                    .Controls(gsCtrl).Size = New System.Drawing.Size(75, 21)
-                    .Controls(gsCtrl).Font = New Font(gsButtonFont, giButtonFontSize, CType(giButtonFontStyle, FontStyle))
+                    .Controls(iCtrl).Size = New System.Drawing.Size(75, 21)
+                    .Controls(iCtrl).Font = New Font(gsButtonFont, giButtonFontSize, CType(giButtonFontStyle, FontStyle))
                 End If
-                If .Controls(gsCtrl).Controls.Count > 0 Then ApplyFontChild(.Controls(gsCtrl))
+                If .Controls(iCtrl).Controls.Count > 0 Then ApplyFontChild(.Controls(iCtrl))
             Next
         End With
     End Sub
@@ -1961,33 +1961,33 @@ Module AppGeneral
     ''' A control named pnlrtf is skipped together with its children. ApplyFontChild has no such
     ''' check, so a deeper control with that name is still restyled.
     ''' </summary>
-    Public Sub ApplyFont(ByVal sFrmName As System.Windows.Forms.Form)
+    Public Sub ApplyFont(ByVal oForm As System.Windows.Forms.Form)
         '--------------------------------------------------------------------
         ' PURPOSE: Apply the application font to the form's controls
-        '  PARAMETERS: sFrmName
+        '  PARAMETERS: oForm
         '--------------------------------------------------------------------
 
-        Dim gsCtrl As Integer
-        With sFrmName
-            For gsCtrl = 0 To .Controls.Count - 1
-                If .Controls(gsCtrl).Name.ToLower <> "pnlrtf" Then 'chk the name not so important . this is for the format toolbar'
-                    If Not TypeOf (.Controls(gsCtrl)) Is System.Windows.Forms.Button Then
-                        If Not SpecialControl(.Controls(gsCtrl)) Then
+        Dim iCtrl As Integer
+        With oForm
+            For iCtrl = 0 To .Controls.Count - 1
+                If .Controls(iCtrl).Name.ToLower <> "pnlrtf" Then 'chk the name not so important . this is for the format toolbar'
+                    If Not TypeOf (.Controls(iCtrl)) Is System.Windows.Forms.Button Then
+                        If Not SpecialControl(.Controls(iCtrl)) Then
                             'case the control is not a combobox
-                            .Controls(gsCtrl).Font = New Font(gsAppFontName _
+                            .Controls(iCtrl).Font = New Font(gsAppFontName _
                             , giAppFontSize, CType(giAppFontStyle, FontStyle))
                         Else
                             'case the control is a combobox, don't change the font
-                            .Controls(gsCtrl).Font = New Font(.Controls(gsCtrl).Font.Name, giAppFontSize, CType(giAppFontStyle, FontStyle))
+                            .Controls(iCtrl).Font = New Font(.Controls(iCtrl).Font.Name, giAppFontSize, CType(giAppFontStyle, FontStyle))
                         End If
                     Else
-                        .Controls(gsCtrl).Size = New System.Drawing.Size(75, 21)
-                        .Controls(gsCtrl).Font = New Font(gsButtonFont, giButtonFontSize, CType(giButtonFontStyle, FontStyle))
+                        .Controls(iCtrl).Size = New System.Drawing.Size(75, 21)
+                        .Controls(iCtrl).Font = New Font(gsButtonFont, giButtonFontSize, CType(giButtonFontStyle, FontStyle))
                     End If
-                    If .Controls(gsCtrl).Controls.Count > 0 Then ApplyFontChild(.Controls(gsCtrl))
+                    If .Controls(iCtrl).Controls.Count > 0 Then ApplyFontChild(.Controls(iCtrl))
                 End If
 
-            Next gsCtrl
+            Next iCtrl
         End With
     End Sub
 
