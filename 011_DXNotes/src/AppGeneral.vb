@@ -525,11 +525,7 @@ Module AppGeneral
         ' PARAMETERS: sItem
         '--------------------------------------------------------------------
 
-        Dim sDummy As String
-
-        sDummy = sItem.Replace("'", "''")
-
-        Return sDummy
+        Return sItem.Replace("'", "''")
 
     End Function
 
