@@ -170,7 +170,7 @@ Public Class FrmDBCon_Subgroup
         FindAndDisplayThisAppForm(sFormName, Me)
     End Sub
 
-    Private Sub lstVew_Subgroup_Used_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstSubgroupUsed.ColumnClick
+    Private Sub lstSubgroupUsed_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstSubgroupUsed.ColumnClick
         If lstSubgroupUsed.Sorting = SortOrder.Descending Then
             lstSubgroupUsed.Sorting = SortOrder.Ascending
         Else
@@ -197,7 +197,7 @@ Public Class FrmDBCon_Subgroup
 
 #Region " Split Sub group"
 
-    Private Sub cmbLngName_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbLngName.SelectedValueChanged
+    Private Sub cmbLngName_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbLngName.SelectedValueChanged
         If cmbLngName Is Nothing Then Exit Sub
         If cmbLngName.Items.Count = 0 Then Exit Sub
         If cmbLngName.SelectedIndex = -1 Then Exit Sub
@@ -257,7 +257,7 @@ Public Class FrmDBCon_Subgroup
         SplitSubPop()
     End Sub
 
-    Private Sub cmdOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click, lstImportIUS.DoubleClick
+    Private Sub btnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click, lstImportIUS.DoubleClick
         If TabControl1.SelectedTab Is tbImport Then
             Call mapSubgroup()
         Else

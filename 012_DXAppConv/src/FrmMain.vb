@@ -46,7 +46,7 @@ Public Class FrmMain
     ''' <summary>
     ''' Handles Closed, so ClearObjects also runs when the window is closed without using Exit.
     ''' </summary>
-    Private Sub frm_Main_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+    Private Sub frm_Main_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
         ClearObjects(False)
     End Sub
 

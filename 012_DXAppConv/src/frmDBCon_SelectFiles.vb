@@ -25,12 +25,12 @@ Public Class FrmDBCon_SelectFiles
     End Sub
 
 
-    Private Sub txt_MapFile_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMapFile.KeyPress
+    Private Sub txtMapFile_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMapFile.KeyPress
         ' Typed characters are discarded, so the folder normally comes from the browse dialog.
         e.Handled = True
     End Sub
 
-    Private Sub txtmapFile_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMapFile.TextChanged
+    Private Sub txtMapFile_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMapFile.TextChanged
         If txtMapFile.Text = "" Then
             lstVew.Items.Clear()
         Else
@@ -39,7 +39,7 @@ Public Class FrmDBCon_SelectFiles
     End Sub
 
 
-    Private Sub cmdMap_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnMap.Click
+    Private Sub btnMap_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnMap.Click
 
         With gofrmMain.dlgFld1
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -187,12 +187,12 @@ Public Class FrmDBCon_SelectFiles
         End If
     End Sub
 
-    Private Sub m_DBTranform_InitProgresbar(ByVal Max As Integer) Handles moDBTranform.InitProgresbar
+    Private Sub moDBTranform_InitProgresbar(ByVal Max As Integer) Handles moDBTranform.InitProgresbar
 
         SetProgressbar(0, Max)
 
     End Sub
-    Private Sub m_DBTranform_State(ByVal value As Integer) Handles moDBTranform.State
+    Private Sub moDBTranform_State(ByVal value As Integer) Handles moDBTranform.State
 
         Select Case value
             Case 0
@@ -204,7 +204,7 @@ Public Class FrmDBCon_SelectFiles
 
         End Select
     End Sub
-    Private Sub m_DBTranform_Progress1(ByVal MainText As String, ByVal CurrentText As String, ByVal MainNumber As Integer, ByVal SecondNumber As Integer) Handles moDBTranform.Progress
+    Private Sub moDBTranform_Progress(ByVal MainText As String, ByVal CurrentText As String, ByVal MainNumber As Integer, ByVal SecondNumber As Integer) Handles moDBTranform.Progress
 
         Try
             ' A value outside the bar's range throws, and that error is ignored here.
@@ -214,7 +214,7 @@ Public Class FrmDBCon_SelectFiles
         End Try
 
     End Sub
-    Private Sub m_DBTranform_Abort() Handles moDBTranform.Abort
+    Private Sub moDBTranform_Abort() Handles moDBTranform.Abort
 
     End Sub
 

@@ -75,7 +75,7 @@ Public Class DXAppConvTests
         Dim frm As FrmDBCon_SelectFiles = CType(goFormsArray(1), FrmDBCon_SelectFiles)
         gofrmMain.dlgFld1.SelectedPath = sMaps
         Using New UiDriver("OK", PressOK())
-            CallPrivate(frm, "cmdMap_Click", Nothing, EventArgs.Empty)
+            CallPrivate(frm, "btnMap_Click", Nothing, EventArgs.Empty)
         End Using
         Assert.Equal(sMaps, frm.txtMapFile.Text)
         Assert.Equal(sMaps, g_MapFolder)
@@ -120,7 +120,7 @@ Public Class DXAppConvTests
         frm.cmbLocation.Text = "Urban"
         frm.cmbAge.Text = "15-49"
         Using oDriver As New UiDriver("OK")
-            CallPrivate(frm, "cmdOk_Click", Nothing, EventArgs.Empty)
+            CallPrivate(frm, "btnOk_Click", Nothing, EventArgs.Empty)
             ' Sex and location each look for, add and read back their subgroup in Access; the age,
             ' which is no part of the value, is not split off.
             Assert.Equal(6, oDriver.Messages.Count)
