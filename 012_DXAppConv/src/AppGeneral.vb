@@ -661,10 +661,8 @@ Module AppGeneral
     ''' <returns>string containing ''</returns>
     ''' <remarks></remarks>
     Public Function RemoveQuotes(ByVal sItem As String) As String
-        Dim sItem1 As String
         ' Quotes are doubled for SQL string literals, e.g. it's becomes it''s.
-        sItem1 = sItem.Replace("'", "''")
-        Return sItem1
+        Return sItem.Replace("'", "''")
     End Function
 #End Region
 
