@@ -83,10 +83,10 @@ Public Class FrmDBCon_Subgroup
     End Sub
 
     Private Sub btnRemove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRemove.Click, lstSubgroupUsed.DoubleClick
-        Dim Str1 As String
-        Dim Str2 As String
-        Dim Str3 As String
-        Dim Str4 As String
+        Dim strOthers As String
+        Dim strLocation As String
+        Dim strAge As String
+        Dim strSex As String
         If lstSubgroupUsed.SelectedItems.Count > 0 Then
             Dim strSelTxt As String = lstSubgroupUsed.SelectedItems(0).Text
             Dim strSubgroupNIDs() As String
@@ -101,26 +101,26 @@ Public Class FrmDBCon_Subgroup
 
                 goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
                 objDs = goDBCSrcDB.ExtractDataView(strSql)
-                Str3 = objDs.Item(0).Item("Subgroup_val_age").ToString
-                Str4 = objDs.Item(0).Item("Subgroup_val_sex").ToString
-                Str2 = objDs.Item(0).Item("Subgroup_val_location").ToString
-                Str1 = objDs.Item(0).Item("Subgroup_val_others").ToString
+                strAge = objDs.Item(0).Item("Subgroup_val_age").ToString
+                strSex = objDs.Item(0).Item("Subgroup_val_sex").ToString
+                strLocation = objDs.Item(0).Item("Subgroup_val_location").ToString
+                strOthers = objDs.Item(0).Item("Subgroup_val_others").ToString
             Catch ex As Exception
             Finally
                 goDBCSrcDB.Dispose()
             End Try
 
-            If Val(Str4) > 0 Then  ' Check for sex 
-                RemoveFrmSubgroup(Str4, 1)
+            If Val(strSex) > 0 Then  ' Check for sex 
+                RemoveFrmSubgroup(strSex, 1)
             End If
-            If Val(Str2) > 0 Then  ' Check for Location
-                RemoveFrmSubgroup(Str2, 2)
+            If Val(strLocation) > 0 Then  ' Check for Location
+                RemoveFrmSubgroup(strLocation, 2)
             End If
-            If Val(Str3) > 0 Then  'Check for Age
-                RemoveFrmSubgroup(Str3, 3)
+            If Val(strAge) > 0 Then  'Check for Age
+                RemoveFrmSubgroup(strAge, 3)
             End If
-            If Val(Str1) > 0 Then  'Check for Others
-                RemoveFrmSubgroup(Str1, 4)
+            If Val(strOthers) > 0 Then  'Check for Others
+                RemoveFrmSubgroup(strOthers, 4)
             End If
 
             strSql = " UPDATE " & msTablePrefix & "Subgroup_Vals_" & msSelectedLngCode _
@@ -504,18 +504,18 @@ Public Class FrmDBCon_Subgroup
     Private Function IsAlreadyExists_SubgroupName(ByVal SubgroupName As String) As Boolean
         If SubgroupName Is Nothing Then Return False
 
-        Dim bCount As Integer
+        Dim iCount As Integer
         msSqlString = "SELECT count(*) as SubgroupNameCount from " & msTablePrefix & "Subgroup_" & msSelectedLngCode _
                        & " WHERE Subgroup_Name='" & SubgroupName & "'"
         Try
             goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
-            bCount = Convert.ToInt32(goDBCSrcDB.ExecuteScalar(msSqlString))
+            iCount = Convert.ToInt32(goDBCSrcDB.ExecuteScalar(msSqlString))
         Catch ex As Exception
             ShowErrorMessage(ex)
         Finally
             goDBCSrcDB.Dispose()
         End Try
-        If bCount = 1 Then
+        If iCount = 1 Then
             Return True
         Else
             Return False
@@ -526,16 +526,16 @@ Public Class FrmDBCon_Subgroup
     Private Function GetNID(ByVal SubgroupName As String) As Integer
         msSqlString = "Select Subgroup_NId from " & msTablePrefix & "Subgroup_" & msSelectedLngCode
         msSqlString = msSqlString & " Where Subgroup_Name='" & SubgroupName & "'"
-        Dim iNID As String = "-1"
+        Dim sNID As String = "-1"
         Try
             goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
-            iNID = goDBCSrcDB.ExecuteScalar(msSqlString).ToString
+            sNID = goDBCSrcDB.ExecuteScalar(msSqlString).ToString
         Catch ex As Exception
             ShowErrorMessage(ex)
         Finally
             goDBCSrcDB.Dispose()
         End Try
-        Return CInt(iNID)
+        Return CInt(sNID)
     End Function
 
     Private Function IsExistSubgroupINSubpopVal(ByVal selTxt As String) As Boolean
