@@ -1178,8 +1178,8 @@ Partial Friend Class DBTranform
         WriteToLog("Reading classification Information: Start")
         Dim ICCommand As OleDbCommand
         Dim [Global] As Boolean
-        Dim SubgrCountry As String
-        Dim SubgrState As String
+        Dim LastLabel1GId As String
+        Dim LastLabel2GId As String
         Dim Command As OleDbCommand
         Dim sLanguage As String
         Dim Current As Integer
@@ -1303,12 +1303,12 @@ Partial Friend Class DBTranform
         Parent = 0
         Grandparent = 0
         For Each sLanguage In m_Languages
-            SubgrCountry = ""
-            SubgrState = ""
+            LastLabel1GId = ""
+            LastLabel2GId = ""
             Command = New OleDbCommand("SELECT A.SectorLabel1GId, A.SectorLabel1, B.SectorLabel2GId, B.SectorLabel2 FROM SectorLabel1_" & sLanguage & " A , SectorLabel2_" & sLanguage & " B , Sector C WHERE A.SectorLabel1GID = C.SectorLabel1GID AND  B.SectorLabel2GID=C.SectorLabel2GID  ORDER BY A.SectorLabel1GId,B.SectorLabel2GId", m_objSource)
             Reader = Command.ExecuteReader
             While Reader.Read
-                If SubgrCountry <> Reader.Item("SectorLabel1GId").ToString Then
+                If LastLabel1GId <> Reader.Item("SectorLabel1GId").ToString Then
                     [Global] = False
                     If Left(Reader.Item("SectorLabel1GId").ToString, 1) = "-" Then
                         [Global] = True
@@ -1318,7 +1318,7 @@ Partial Friend Class DBTranform
                         ICCommand.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
-                    SubgrCountry = Reader.Item("SectorLabel1GId").ToString
+                    LastLabel1GId = Reader.Item("SectorLabel1GId").ToString
                     ICCommand.CommandText = "SELECT @@identity"
                     Parent = CInt(ICCommand.ExecuteScalar)
                 End If
@@ -1343,7 +1343,7 @@ Partial Friend Class DBTranform
             Command = New OleDbCommand("SELECT A.InstitutionLabel1GId, A.InstitutionLabel1, B.InstitutionLabel2GId, B.InstitutionLabel2 FROM InstitutionLabel1_" & sLanguage & " A , InstitutionLabel2_" & sLanguage & " B , Institution C WHERE A.InstitutionLabel1GID = C.InstitutionLabel1GID AND  B.InstitutionLabel2GID=C.InstitutionLabel2GID  ORDER BY A.InstitutionLabel1GId,B.InstitutionLabel2GId", m_objSource)
             Reader = Command.ExecuteReader
             While Reader.Read
-                If SubgrCountry <> Reader.Item("InstitutionLabel1GId").ToString Then
+                If LastLabel1GId <> Reader.Item("InstitutionLabel1GId").ToString Then
                     [Global] = False
                     If Left(Reader.Item("InstitutionLabel1GId").ToString, 1) = "-" Then
                         [Global] = True
@@ -1353,7 +1353,7 @@ Partial Friend Class DBTranform
                         ICCommand.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
-                    SubgrCountry = Reader.Item("InstitutionLabel1GId").ToString
+                    LastLabel1GId = Reader.Item("InstitutionLabel1GId").ToString
                     ICCommand.CommandText = "SELECT @@identity"
                     Parent = CInt(ICCommand.ExecuteScalar)
                 End If
@@ -1375,12 +1375,12 @@ Partial Friend Class DBTranform
         Parent = 0
         Grandparent = 0
         For Each sLanguage In m_Languages
-            SubgrCountry = ""
-            SubgrState = ""
+            LastLabel1GId = ""
+            LastLabel2GId = ""
             Command = New OleDbCommand("SELECT A.GoalLabel1GId, A.GoalLabel1, B.GoalLabel2GId, B.GoalLabel2, C.GoalLabel3GId, C.GoalLabel3 FROM GoalLabel1_" & sLanguage & " A , GoalLabel2_" & sLanguage & " B , GoalLabel3_" & sLanguage & " C,Goal D WHERE A.GoalLabel1GID = D.GoalLabel1GID AND  B.GoalLabel2GID=D.GoalLabel2GID AND  C.GoalLabel3GID=D.GoalLabel3GID ORDER BY A.GoalLabel1GId,B.GoalLabel2GId,C.GoalLabel3GId;", m_objSource)
             Reader = Command.ExecuteReader
             While Reader.Read
-                If SubgrCountry <> Reader.Item("GoalLabel1GId").ToString Then
+                If LastLabel1GId <> Reader.Item("GoalLabel1GId").ToString Then
                     [Global] = False
                     If Left(Reader.Item("GoalLabel1GId").ToString, 1) = "-" Then
                         [Global] = True
@@ -1390,11 +1390,11 @@ Partial Friend Class DBTranform
                         ICCommand.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
-                    SubgrCountry = Reader.Item("GoalLabel1GId").ToString
+                    LastLabel1GId = Reader.Item("GoalLabel1GId").ToString
                     ICCommand.CommandText = "SELECT @@identity"
                     Parent = CInt(ICCommand.ExecuteScalar)
                 End If
-                If SubgrState <> Reader.Item("GoalLabel2GId").ToString Then
+                If LastLabel2GId <> Reader.Item("GoalLabel2GId").ToString Then
                     [Global] = False
                     If Left(Reader.Item("GoalLabel2GId").ToString, 1) = "-" Then
                         [Global] = True
@@ -1404,7 +1404,7 @@ Partial Friend Class DBTranform
                         ICCommand.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
-                    SubgrState = Reader.Item("GoalLabel2GId").ToString
+                    LastLabel2GId = Reader.Item("GoalLabel2GId").ToString
                     ICCommand.CommandText = "SELECT @@identity"
                     Grandparent = CInt(ICCommand.ExecuteScalar)
                 End If
@@ -1425,12 +1425,12 @@ Partial Friend Class DBTranform
         Parent = 0
         Grandparent = 0
         For Each sLanguage In m_Languages
-            SubgrCountry = ""
-            SubgrState = ""
+            LastLabel1GId = ""
+            LastLabel2GId = ""
             Command = New OleDbCommand("SELECT A.ConventionLabel1GId, A.ConventionLabel1, B.ConventionLabel2GId, B.ConventionLabel2, C.ConventionLabel3GId, C.ConventionLabel3 FROM ConventionLabel1_" & sLanguage & " A , ConventionLabel2_" & sLanguage & " B , ConventionLabel3_" & sLanguage & " C,Convention D WHERE A.ConventionLabel1GID = D.ConventionLabel1GID AND  B.ConventionLabel2GID=D.ConventionLabel2GID AND  C.ConventionLabel3GID=D.ConventionLabel3GID ORDER BY A.ConventionLabel1GId,B.ConventionLabel2GId,C.ConventionLabel3GId;", m_objSource)
             Reader = Command.ExecuteReader
             While Reader.Read
-                If SubgrCountry <> Reader.Item("ConventionLabel1GId").ToString Then
+                If LastLabel1GId <> Reader.Item("ConventionLabel1GId").ToString Then
                     [Global] = False
                     If Left(Reader.Item("ConventionLabel1GId").ToString, 1) = "-" Then
                         [Global] = True
@@ -1440,11 +1440,11 @@ Partial Friend Class DBTranform
                         ICCommand.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
-                    SubgrCountry = Reader.Item("ConventionLabel1GId").ToString
+                    LastLabel1GId = Reader.Item("ConventionLabel1GId").ToString
                     ICCommand.CommandText = "SELECT @@identity"
                     Parent = CInt(ICCommand.ExecuteScalar)
                 End If
-                If SubgrState <> Reader.Item("ConventionLabel2GId").ToString Then
+                If LastLabel2GId <> Reader.Item("ConventionLabel2GId").ToString Then
                     [Global] = False
                     If Left(Reader.Item("ConventionLabel2GId").ToString, 1) = "-" Then
                         [Global] = True
@@ -1454,7 +1454,7 @@ Partial Friend Class DBTranform
                         ICCommand.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
-                    SubgrState = Reader.Item("ConventionLabel2GId").ToString
+                    LastLabel2GId = Reader.Item("ConventionLabel2GId").ToString
                     ICCommand.CommandText = "SELECT @@identity"
                     Grandparent = CInt(ICCommand.ExecuteScalar)
                 End If
