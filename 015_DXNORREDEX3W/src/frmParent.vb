@@ -67,11 +67,11 @@ Public Class frmParent
 		goStatusBar.Panels(2).Text = goStatusBar.Panels(2).Text & IIf(DateTime.Now.Minute.ToString.Length = 1, "0" & DateTime.Now.Minute.ToString, DateTime.Now.Minute.ToString).ToString
 	End Sub
 
-	Private Sub miExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
+	Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
 		ClearObjects(True)
 	End Sub
 
-	Private Sub miAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
+	Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
 		Dim oAbout As New frmAbout
 
 		oAbout.ShowDialog()

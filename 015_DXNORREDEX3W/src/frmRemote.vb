@@ -202,7 +202,7 @@ Public Class frmRemote
 	''' <summary>
 	''' This handles only btnTest.KeyUp, so Escape closes the form only while Test has focus.
 	''' </summary>
-	Private Sub Form_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles btnTest.KeyUp
+	Private Sub btnTest_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles btnTest.KeyUp
 
 		Select Case e.KeyCode
 			Case Keys.Escape
@@ -211,7 +211,7 @@ Public Class frmRemote
 		End Select
 	End Sub
 
-	Private Sub frmSelectDBOnline_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub frmRemote_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		ApplyLanguageSettings()
 
 		cmbServerType.Items.Clear()

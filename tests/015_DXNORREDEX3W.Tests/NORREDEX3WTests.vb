@@ -124,7 +124,7 @@ Public Class NORREDEX3WTests
                                                        sStamp = CType(f, frmAbout).lblAppCompileTimeDate.Text
                                                        f.Close()
                                                    End Sub)
-            CallPrivate(goFrmMain, "miAbout_Click", Nothing, EventArgs.Empty)
+            CallPrivate(goFrmMain, "mnuAbout_Click", Nothing, EventArgs.Empty)
         End Using
         Assert.StartsWith("DX NORREDEX 3W - ", sStamp)
     End Sub
