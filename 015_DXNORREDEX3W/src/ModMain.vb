@@ -317,10 +317,8 @@ Module ModMain
     ''' "Cote d''Ivoire". Nothing becomes an empty string.
     ''' </summary>
     Friend Function RemoveQuotes(ByVal sValue As String) As String
-        Dim sNewValue As String
         If IsNothing(sValue) Then sValue = ""
-        sNewValue = Replace(sValue, "'", "''")
-        Return sNewValue
+        Return Replace(sValue, "'", "''")
     End Function
 
 #End Region
