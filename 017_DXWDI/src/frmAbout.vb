@@ -30,7 +30,7 @@ Public Class frmAbout
 		Me.Close()
 	End Sub
 
-	Private Sub butSysInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSysInfo.Click
+	Private Sub btnSysInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSysInfo.Click
 		ShowSysInfo()
 	End Sub
 

@@ -2,7 +2,7 @@ Public Class frmAreaMapping
     Dim msDBFilename As String = ""
 
 #Region "Form_Activated Event"
-    Private Sub DI5_frmMapping_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmAreaMapping_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.FormBorderStyle = FormBorderStyle.None
         ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GOTO_BUTTON) = False
         ' Activated fires every time the form regains focus, so the lists are only rebuilt while
@@ -22,12 +22,12 @@ Public Class frmAreaMapping
 #End Region
 
 #Region "Form  Resize Event"
-    Private Sub frmMapping_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmAreaMapping_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Call ResetControls()
     End Sub
 #End Region
 
-    Private Sub DI5_frmMapping_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmAreaMapping_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
     End Sub
 
 #Region "Event Handles for User Control here"

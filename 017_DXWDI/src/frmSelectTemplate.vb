@@ -5,7 +5,7 @@ Public Class frmSelectTemplate
 #End Region
 
 #Region "Form's Events"
-    Private Sub Frm_SelectSPSS_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmSelectTemplate_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         ucDI5NavigationBar.diprop_SelectedItem = Me.Name
         ' Activated fires each time this step is shown. Preferences are reapplied only after the
         ' main database has changed.
@@ -13,7 +13,7 @@ Public Class frmSelectTemplate
             ApplyUserPreferences()
         End If
     End Sub
-    Private Sub Frm_SelectTemplate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmSelectTemplate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ApplyUserPreferences()
         ' Finish stays disabled on this step.
         ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
@@ -90,7 +90,7 @@ Public Class frmSelectTemplate
             End If
         End If
     End Sub
-    Private Sub cmd_DB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDB.Click
+    Private Sub btnDB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDB.Click
         With dlgfld
             If gsDataFldrpath.Length > 0 Then
                 .SelectedPath = gsDataFldrpath

@@ -78,7 +78,7 @@ Public Class frmSelectWDI
         End If
     End Sub
 
-    Private Sub butBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
+    Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         With goDlgfld
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 SetMRU(MRU_KEY.MRU_WDI, .SelectedPath, cmbFile, True, True)

@@ -8,7 +8,7 @@ Partial Class frmSeriesMapping
     Private msDBFilename As String = ""
 
 
-    Private Sub frmMapping_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmSeriesMapping_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
 
 
         Me.FormBorderStyle = FormBorderStyle.None
@@ -57,12 +57,12 @@ Partial Class frmSeriesMapping
 
     End Sub
 
-    Private Sub frmMapping_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmSeriesMapping_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ResetControls()
 
     End Sub
 
-    Private Sub DI5_frmMapping_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSeriesMapping_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         txtPath.Text = gsWDI_XMLFldrpath & "/WDI_Mapping.xml"
@@ -109,7 +109,7 @@ Partial Class frmSeriesMapping
             gsWDI_XMLFldrpath = Dialog1.SelectedPath
             ' The handler is called directly so the new folder takes effect right away, without
             ' waiting for the next activation.
-            frmMapping_Activated(Me, Nothing)
+            frmSeriesMapping_Activated(Me, Nothing)
         End If
         Dialog1 = Nothing
     End Sub
