@@ -447,10 +447,7 @@ Friend Module AppGeneral
     ''' becomes "it''s".
     ''' </summary>
     Public Function RemoveQuotes(ByVal sItem As String) As String
-
-        Dim sRemQuote As String = sItem.Replace("'", "''")
-
-        Return sRemQuote
+        Return sItem.Replace("'", "''")
     End Function
 
     Public Sub LoadPrefrences()

@@ -1049,9 +1049,7 @@ Partial Public Class clsMapping
     End Function
 
     Public Shared Function GetGUID() As String
-        Dim sNewGuid As String
-        sNewGuid = System.Guid.NewGuid.ToString
-        Return sNewGuid
+        Return System.Guid.NewGuid.ToString
     End Function
 
 
