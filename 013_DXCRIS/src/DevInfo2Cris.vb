@@ -53,10 +53,9 @@ Class DevInfo2Cris
     ''' </summary>
     Private Function GetTimeRange(ByRef sDate As String) As String
         Dim sDates() As String
-        Dim sLen As Integer = sDate.Length
         Dim sB As String = ""
 
-        Select Case sLen
+        Select Case sDate.Length
             Case 9 'YYYY-YYYY
                 sDates = Split(sDate, "-")
                 sB = "startDate=" & Chr(34) & sDates(0) & "-01-01" & Chr(34) & " endDate=" & Chr(34) & sDates(1) & "-01-01" & Chr(34)
