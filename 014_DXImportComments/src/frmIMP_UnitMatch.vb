@@ -52,7 +52,7 @@ Public Class frmIMP_UnitMatch
 		mMsgDoc = Nothing
 	End Sub
 
-	Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+	Private Sub frmIMP_UnitMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 		ApplyUserPreferences()
 	End Sub
 
@@ -63,7 +63,7 @@ Public Class frmIMP_UnitMatch
 	''' It stays at its previous value when the combo is empty.
 	''' </summary>
 	Dim mbGidAvailable As Boolean = True
-	Private Sub frmMDU_Selection_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub frmIMP_UnitMatch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Me.Refresh()
 		disableAllToolBarButtons(DI5_ToolBar1)
 		FillCombo()
@@ -256,7 +256,7 @@ Public Class frmIMP_UnitMatch
 							goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_UpadateIUS("UNIT", CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), RemoveQuotes(sAvailUnmatchedDesignation)))
 							goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_Update_MAP_IUS())
 						Else
-							goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("UNIT", RemoveQuotes(CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(CStr(sAvailUnmatchedDesignation)), mbGidAvailable))
+							goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("UNIT", RemoveQuotes(CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(sAvailUnmatchedDesignation), mbGidAvailable))
 							goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.LinkIndicator("UNIT", RemoveQuotes(cmbAvalablelist.Text), CInt(AvailIMUS_UNID), False))
 							goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(cmbAvalablelist.Text), CInt(AvailIMUS_UNID), 1, True, False))
 							goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(cmbAvalablelist.Text), CInt(AvailIMUS_UNID), 1, True, True))

@@ -38,13 +38,13 @@ Public Class frmSelectDatabase
     ''' This runs on every activation, so preferences and language text are re-applied each time the
     ''' form comes back into focus.
     ''' </summary>
-    Private Sub frmDE_Select_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmSelectDatabase_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         goFrmMain.ResetMDIForm()
         ApplyUserPreferences()
         ApplyLanguageSettings()
     End Sub
 
-    Private Sub frmDT_Indicator_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSelectDatabase_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedSingle
         DisableAllToolBarButtons(ucDI5ToolBar)
         DI5_SelectionList.diprop_Extension = ".mdb"
@@ -359,7 +359,7 @@ Public Class frmSelectDatabase
             ' value. For example, SelectedOnlineConn = "2" reads "db2.name", "db2.uid" and so on.
             gsConnectionName = oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".name")
             gsDBSource = oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".data_source")
-            gsOnlineDataPrefix = CType(SelectedOnlineDbTag, String)
+            gsOnlineDataPrefix = SelectedOnlineDbTag
             dbPath = sDBName
             gsServerType = CInt(oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".data_type"))
             gsUserName = oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".uid")

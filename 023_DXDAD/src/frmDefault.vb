@@ -25,7 +25,7 @@ Public Class frmDefault
     Private msLngCode As String
     Private moDT_Unit As DataTable
     Private moDT_Source As DataTable
-    Dim msTempDBPath As String = gsTempFldrpath & "DAD_Temp.mdb"
+    Dim msTempDBPath As String = gsTempFldrpath & TEMP_DB_FILE
 
     Private Sub frmDefault_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         'If main database has changed BY MENU then REFILL or else use same values
@@ -50,7 +50,7 @@ Public Class frmDefault
         e.Handled = True
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSource.Click
+    Private Sub btnSource_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSource.Click
         frmsource = New frmAddSource
         frmsource.ShowDialog()
     End Sub
@@ -60,7 +60,7 @@ Public Class frmDefault
         cmbSource.Text = sValue
     End Sub
 
-    Private Sub Bopen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnArea.Click
+    Private Sub btnArea_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnArea.Click
 
         frmArea = New frmArea()
         frmArea.TablePrefix = msTablePrefix
@@ -77,7 +77,7 @@ Public Class frmDefault
         txtTime.Text = sTime
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTime.Click
+    Private Sub btnTime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTime.Click
         frmTime = New frmAddTime()
         frmTime.ShowDialog()
     End Sub
@@ -258,7 +258,7 @@ Public Class frmDefault
             If File.Exists(msTempDBPath) Then
                 File.Delete(msTempDBPath)
             End If
-            File.Copy(gsDAAppPath & "/" & gsTemplateFldrpath & "/New Template.tpl", msTempDBPath)
+            File.Copy(gsDAAppPath & "/" & gsTemplateFldrpath & "/" & DA_APP_TPL_FILE, msTempDBPath)
 
             oCnn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source =" & msTempDBPath & ";Jet OLEDB:Database Password=YOUR_DB_PASSWORD;")
             oCmd = New OleDbCommand
