@@ -960,7 +960,7 @@ namespace MetaDataEditor
                                                     System.Xml.XmlNodeList objNode2 = objNode1.SelectNodes(sText[j], this.Manager);
                                                     objNode1 = objNode2[Convert.ToInt32(sPos[j]) - 1];
                                                 }
-                                                objNode1.Attributes.GetNamedItem(sText[sText.Length - 1]).Value = SetCharacterEntities(rtbDataValue[nCounter].Text);
+                                                objNode1.Attributes.GetNamedItem(sText[sText.Length - 1]).Value = rtbDataValue[nCounter].Text;
                                                 nCounter += 1;
                                             }
                                         }
