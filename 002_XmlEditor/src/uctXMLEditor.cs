@@ -434,9 +434,9 @@ namespace XML_Editor
         {
             try
             {
-                // When the selection is the tree's top node, the document element itself is edited
+                // When the selection is the tree's root node, the document element itself is edited
                 // and no path is built.
-                if (tvwXmlTree.SelectedNode != tvwXmlTree.TopNode)
+                if (tvwXmlTree.SelectedNode != tvwXmlTree.Nodes[0])
                 {
                     // The arrays cap the selected node's depth below the root at 50 levels.
                     int[] nodeNum = new int[50];
@@ -822,10 +822,10 @@ namespace XML_Editor
                                                 s2 = xn.ChildNodes[i].ChildNodes[k].ChildNodes[0].Name;
                                             }
 
-                                            // The prefix registered above lets SelectNodes match
-                                            // prefixed names. The result only decides whether the
-                                            // name repeats under this child.
-                                            XmlNodeList xnList = xn.ChildNodes[i].SelectNodes(xn.ChildNodes[i].ChildNodes[k].Name, xnManager);
+                                            // SelectNodes matches on the qualified name, so prefixed
+                                            // and default-namespace names both match. The result only
+                                            // decides whether the name repeats under this child.
+                                            XmlNodeList xnList = xn.ChildNodes[i].SelectNodes("*[name()='" + xn.ChildNodes[i].ChildNodes[k].Name + "']", xnManager);
 
                                             if (xnList != null)
                                             {
@@ -937,7 +937,7 @@ namespace XML_Editor
 
                             dgXmlData.Rows.Add(1);
                             iRow++;
-                            dgXmlData.Rows[iRow].Cells[dgXmlData.Columns["Text"].Index].Value = xn.ChildNodes[0].Value;
+                            dgXmlData.Rows[iRow].Cells[dgXmlData.Columns["Text"].Index].Value = "";
                         }
                     }
                 }
@@ -1068,10 +1068,9 @@ namespace XML_Editor
                                         }
                                     }
 
-                                    // Assigning InnerXml parses the cell as markup. Typing "<b/>"
-                                    // creates a child element, and a bare "&" makes the assignment
-                                    // throw, which skips the rest of the walk.
-                                    xn.ChildNodes[i].InnerXml = dgXmlData.Rows[iRow].Cells[dgXmlData.Columns["Text"].Index].Value.ToString();
+                                    // The cell is escaped before it is assigned to InnerXml, so it
+                                    // is stored as plain text.
+                                    xn.ChildNodes[i].InnerXml = System.Security.SecurityElement.Escape(dgXmlData.Rows[iRow].Cells[dgXmlData.Columns["Text"].Index].Value.ToString());
 
                                     topLevel = i;
                                 }
@@ -1107,7 +1106,7 @@ namespace XML_Editor
                                                 s2 = xn.ChildNodes[i].ChildNodes[k].ChildNodes[0].Name;
                                             }
 
-                                            XmlNodeList xnList = xn.ChildNodes[i].SelectNodes(xn.ChildNodes[i].ChildNodes[k].Name, xnManager);
+                                            XmlNodeList xnList = xn.ChildNodes[i].SelectNodes("*[name()='" + xn.ChildNodes[i].ChildNodes[k].Name + "']", xnManager);
 
                                             if (xnList != null)
                                             {
@@ -1123,7 +1122,7 @@ namespace XML_Editor
                                                             }
                                                         }
 
-                                                        xn.ChildNodes[i].ChildNodes[k].ChildNodes[0].Value = dgXmlData.Rows[iRow].Cells[dgXmlData.Columns[xn.ChildNodes[i].ChildNodes[k].Name + k.ToString()].Index].Value.ToString();
+                                                        SetFirstChildValue(xn.ChildNodes[i].ChildNodes[k], dgXmlData.Rows[iRow].Cells[dgXmlData.Columns[xn.ChildNodes[i].ChildNodes[k].Name + k.ToString()].Index].Value.ToString());
 
                                                         topLevel = i;
                                                     }
@@ -1140,7 +1139,7 @@ namespace XML_Editor
                                                             }
                                                         }
 
-                                                        xn.ChildNodes[i].ChildNodes[k].ChildNodes[0].Value = dgXmlData.Rows[iRow].Cells[dgXmlData.Columns[xn.ChildNodes[i].ChildNodes[k].Name].Index].Value.ToString();
+                                                        SetFirstChildValue(xn.ChildNodes[i].ChildNodes[k], dgXmlData.Rows[iRow].Cells[dgXmlData.Columns[xn.ChildNodes[i].ChildNodes[k].Name].Index].Value.ToString());
 
                                                         topLevel = i;
 
@@ -1159,7 +1158,7 @@ namespace XML_Editor
                         if (xn.ChildNodes.Count == 0)
                         {
                             iRow++;
-                            xn.ChildNodes[0].Value = dgXmlData.Rows[iRow].Cells[dgXmlData.Columns["Text"].Index].Value.ToString();
+                            SetFirstChildValue(xn, dgXmlData.Rows[iRow].Cells[dgXmlData.Columns["Text"].Index].Value.ToString());
 
                         }
                     }
@@ -1195,9 +1194,10 @@ namespace XML_Editor
                         for (int k = 0; k < dgXmlData.Rows[count - 1].Cells.Count; k++)
                         {
                             // Must use the same filter LoadDataForm used when it created the text
-                            // boxes (non-null cells, Tag Name excluded), so that iLabelNum matches
-                            // text box to column.
-                            if (dgXmlData.Rows[count - 1].Cells[k].Value != null
+                            // boxes (non-null cells or any cell of a Text-only grid, Tag Name
+                            // excluded), so that iLabelNum matches text box to column.
+                            if ((dgXmlData.Rows[count - 1].Cells[k].Value != null
+                                || (dgXmlData.Columns.Count == 1 && dgXmlData.Columns[0].Name == "Text"))
                                 && dgXmlData.Columns[k].Name != "TagName")
                             {
                                 // The label's Tag holds the column name, so each text box is
@@ -1232,12 +1232,13 @@ namespace XML_Editor
         {
             try
             {
-                if (tvwXmlTree.SelectedNode != tvwXmlTree.TopNode)
+                if (tvwXmlTree.SelectedNode != tvwXmlTree.Nodes[0])
                 {
                     tvwXmlTree.SelectedNode.Collapse();
                     // Clearing first is required: AddNode reads back inTreeNode.Nodes[i], which is
                     // the node it just added only if the collection started empty.
                     tvwXmlTree.SelectedNode.Nodes.Clear();
+                    tvwXmlTree.SelectedNode.Text = xn.Name;
                     AddNode(xn, tvwXmlTree.SelectedNode);
                 }
 
@@ -1712,15 +1713,32 @@ namespace XML_Editor
         /// </summary>
         private void tvwXmlTree_BeforeSelect(object sender, TreeViewCancelEventArgs e)
         {
-            if (tabData.SelectedIndex == 0) //Data
+            // A node selected again after the save below rebuilt its branch was saved already.
+            bool isReselect = e.Node == tSelectedNode;
+            tSelectedNode = null;
+            TreeNode parentNode = tvwXmlTree.SelectedNode;
+            int[] indexPath = GetIndexPath(e.Node, parentNode);
+
+            if (!isReselect && tabData.SelectedIndex == 0) //Data
             {
                 if (tabControl1.SelectedIndex == 0)
                 { SaveDataForm(); }
                 else if (tabControl1.SelectedIndex == 1)
                 { SaveDataGrid(); }
             }
-            else if (tabData.SelectedIndex == 1) //Attributes
+            else if (!isReselect && tabData.SelectedIndex == 1) //Attributes
             { SaveAttributes(); }
+
+            // The save rebuilds the selected node's children, so a node taken from them is
+            // selected through its rebuilt copy.
+            if (!isReselect && e.Node != null && e.Node.TreeView == null)
+            {
+                e.Cancel = true;
+                TreeNode target = GetNodeAtPath(parentNode, indexPath);
+                tSelectedNode = target;
+                if (target != null)
+                    BeginInvoke(new MethodInvoker(delegate { tvwXmlTree.SelectedNode = target; }));
+            }
             // IsEntered is cleared while the source is reloaded, so the TextChanged handler does
             // not collapse the tree; it is then restored.
             bool boolTextChange = IsEntered;
@@ -1729,6 +1747,38 @@ namespace XML_Editor
             LoadSource();
 
             IsEntered = boolTextChange;
+        }
+
+        private static int[] GetIndexPath(TreeNode node, TreeNode ancestor)
+        {
+            System.Collections.Generic.List<int> path = new System.Collections.Generic.List<int>();
+            for (TreeNode t = node; t != null && t != ancestor; t = t.Parent)
+                path.Insert(0, t.Index);
+            return path.ToArray();
+        }
+
+        private static TreeNode GetNodeAtPath(TreeNode root, int[] path)
+        {
+            TreeNode node = root;
+            foreach (int i in path)
+            {
+                if (node == null || i >= node.Nodes.Count)
+                    return null;
+                node = node.Nodes[i];
+            }
+            return node;
+        }
+
+        /// <summary>
+        /// Writes the value into the node's first child, or as escaped text of the node itself
+        /// when it has no children.
+        /// </summary>
+        private static void SetFirstChildValue(XmlNode node, string value)
+        {
+            if (node.ChildNodes.Count > 0)
+                node.ChildNodes[0].Value = value;
+            else
+                node.InnerXml = System.Security.SecurityElement.Escape(value);
         }
 
         /// <summary>
