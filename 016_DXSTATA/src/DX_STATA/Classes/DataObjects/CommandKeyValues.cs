@@ -335,7 +335,7 @@ namespace DX_STATA.Classes.DataObjects
         
         [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
         [global::System.Configuration.UserScopedSettingAttribute()]
-        [global::System.Configuration.DefaultSettingValueAttribute("DELETE FROM [UT_Indicator_Classifications_en] AS IC WHERE IC.IC_Name=\'@1\' , " +
+        [global::System.Configuration.DefaultSettingValueAttribute("DELETE FROM [UT_Indicator_Classifications_en] AS IC WHERE IC.IC_Name=\'@1\' AND " +
             "\r\n\r\nIC.IC_Type=\'@2\' ;\r\n")]
         public string IndicatorClassificationDelete {
             get {
