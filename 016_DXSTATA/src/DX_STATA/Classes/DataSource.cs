@@ -240,7 +240,7 @@ namespace DX_STATA.Classes
                     // lookups loaded in proceessRowValues can already see them.
                     processDefaultRecords();
                     processDefaultValues();
-                    proceessRowValues();
+                    if (!proceessRowValues()) { return false; }
                 }
                 isProcessed = true;
             }
@@ -471,7 +471,7 @@ namespace DX_STATA.Classes
         /// <summary>
         /// Writes one data value. It needs all six of area, indicator, unit, subgroup value,
         /// timeperiod and source to be non-empty; otherwise the value is silently skipped. Lookup
-        /// failures are also swallowed.
+        /// failures are passed on to the caller.
         /// </summary>
         private void ProcessDataValue(Mapping elementMap, string DataValue)
         {
@@ -533,7 +533,7 @@ namespace DX_STATA.Classes
                     ProcessRecords("DataInsert", recordSet);
                 }
             }
-            catch (Exception ex) { }
+            catch (Exception ex) { throw; }
         }
         /// <summary>
         /// Replaces only the indicator, unit and subgroup value fields that equal "[Default]". The
@@ -686,7 +686,7 @@ namespace DX_STATA.Classes
                     }
                 }                
             }
-            catch (Exception ex) { }
+            catch (Exception ex) { throw; }
         }
 
         /// <summary>
