@@ -74,9 +74,9 @@ namespace DX_STATA.Classes
                     if (metadata.Tables[TABLENAME_LBLNAME].Columns.Contains("lblname_Text"))
                     {
                         // Only variables with a non-blank label-set name are recorded, keyed by
-                        // that name and pointing to the variable name.
+                        // the variable name and pointing to that label-set name.
                         if (metadata.Tables[TABLENAME_LBLNAME].Rows[i]["lblname_Text"].ToString().Trim().Length > 0)
-                            VarNameVarLabel.Add(metadata.Tables[TABLENAME_LBLNAME].Rows[i]["lblname_Text"].ToString(), metadata.Tables[TABLENAME_LBLNAME].Rows[i][COLNAME_VARNAME].ToString());
+                            VarNameVarLabel.Add(metadata.Tables[TABLENAME_LBLNAME].Rows[i][COLNAME_VARNAME].ToString(), metadata.Tables[TABLENAME_LBLNAME].Rows[i]["lblname_Text"].ToString());
                     }
                 }
                 #endregion Build the data table with the column name as mapped with the variable label
@@ -96,14 +96,14 @@ namespace DX_STATA.Classes
                     //Map value labels
                     if (ValLabDict.Count > 0)
                     {
-                        foreach (string vallabelname in ValLabDict.Keys)
+                        foreach (string varname in VarNameVarLabel.Keys)
                         {
                             try
                             {
                                 // Replaces a raw value with its label when the set applies to a
                                 // column and the value has a label. Missing keys throw and are
                                 // ignored, leaving the raw value.
-                                newRow[data.Columns[VarNameVarLabel[vallabelname]].Ordinal] = ValLabDict[vallabelname][newRow[data.Columns[VarNameVarLabel[vallabelname]].Ordinal].ToString()];
+                                newRow[data.Columns[varname].Ordinal] = ValLabDict[VarNameVarLabel[varname]][newRow[data.Columns[varname].Ordinal].ToString()];
                             }
                             catch (Exception) { }
 
@@ -118,6 +118,7 @@ namespace DX_STATA.Classes
                 // Column names become variable labels last, because the value-label step finds
                 // columns by their original names. A failed rename, such as a duplicate label,
                 // keeps the variable name.
+                if (metadata.Tables.Contains("vlabel"))
                 foreach (DataRow drow in metadata.Tables["vlabel"].Rows)
                 {
                     try { data.Columns[drow[COLNAME_VARNAME].ToString()].ColumnName = drow["vlabel_Text"].ToString(); } catch (Exception) { }
