@@ -376,10 +376,10 @@ namespace DX_STATA.Forms
 
                         }
 
-                        // The date string is assembled as month.day.year, so Convert.ToDateTime
-                        // reads it through the current culture's date pattern.
+                        // The date is built from its year, month and day parts, so the current
+                        // culture's date pattern plays no part.
                         string strstrYear = strSrt.Substring(0, strSrt.IndexOf("."));
-                        DateTime startDate = Convert.ToDateTime(strMonth + "." + strDay + "." + strstrYear);
+                        DateTime startDate = new DateTime(Convert.ToInt32(strstrYear), Convert.ToInt32(strMonth), Convert.ToInt32(strDay));
 
 
                         strMonth = endSrt.Substring(endSrt.IndexOf(".") + 1, 2);
@@ -416,7 +416,7 @@ namespace DX_STATA.Forms
 
                         }
                         string endYear = endSrt.Substring(0, endSrt.IndexOf("."));
-                        DateTime endDate = Convert.ToDateTime(strMonth + "." + strDay + "." + endYear);
+                        DateTime endDate = new DateTime(Convert.ToInt32(endYear), Convert.ToInt32(strMonth), Convert.ToInt32(strDay));
                         if (startDate > endDate)
                         {
                             return false;
