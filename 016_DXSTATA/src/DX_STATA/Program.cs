@@ -71,9 +71,11 @@ namespace DX_STATA
                     Utility.goFrmMain = new frmMain();
                     Utility.LoadForms();
                 }
-                catch (Exception)
+                catch (Exception ex)
                 {
                     Utility.gsDAAppPath = "";
+                    MessageBox.Show(ex.Message);
+                    return;
                 }
                 // Creating bin here also creates the temp folder in the same step.
                 if (!System.IO.Directory.Exists(Utility.gsAppPath + "/bin"))
