@@ -150,9 +150,11 @@ namespace DataObjects
             using (DbConnection conn = CreateConnection())
             {
                 PrepareCommand(sqlCmd, conn);
-                // DoExecuteReader returns null when execution fails. FieldCount then throws a
-                // NullReferenceException here, not a provider error.
+                // DoExecuteReader returns null when execution fails. An InvalidOperationException
+                // is then thrown here, not a NullReferenceException.
                 reader = DoExecuteReader(sqlCmd, CommandBehavior.Default);
+                if (reader == null)
+                    throw new InvalidOperationException("The query could not be executed.");
                 dc = new DataContainer();
                 DataColumn dcRTC;
 
