@@ -76,8 +76,8 @@ namespace DataObjects
             return CreateCommandByCommandType(CommandType.Text, query);
         }
         /// <summary>
-        /// Failures, including null arguments and a failed Open, are logged and swallowed, so
-        /// callers go on to execute against a closed connection.
+        /// Failures, including null arguments and a failed Open, are logged and then rethrown to
+        /// the caller.
         /// </summary>
         private static void PrepareCommand(DbCommand command, DbConnection connection)
         {
@@ -96,14 +96,14 @@ namespace DataObjects
             catch (Exception ex)
             {
                 ExceptionHandler.ExceptionFacade.LogException(ex);
+                throw;
             }
         }
 
         private object DoExecuteScalar(DbCommand command)
         {
-            // If ExecuteScalar throws, the caller gets this placeholder object rather than null,
-            // so it cannot be told apart from a real value by a null check.
-            object value = (object)new object();
+            // If ExecuteScalar throws, the caller gets null.
+            object value = null;
             try
             {
                 value = command.ExecuteScalar();
@@ -183,12 +183,11 @@ namespace DataObjects
             IDataReader reader;
             DbCommand dBCommand = null;
             dBCommand = GetSqlStringCommand(sqlQuery);
-            // Disposing the connection at the end of this block closes the reader before the
-            // caller receives it.
-            using (DbConnection connection = CreateConnection())
+            // The connection stays open for the caller and is closed when the reader is closed.
+            DbConnection connection = CreateConnection();
             {
                 PrepareCommand(dBCommand, connection);
-                reader = DoExecuteReader(dBCommand, CommandBehavior.Default);
+                reader = DoExecuteReader(dBCommand, CommandBehavior.CloseConnection);
             }
             return reader;
         }
