@@ -148,7 +148,8 @@ namespace DX_Import_Free_Format_XLS.Forms
         {
             ExcelControl1.CellSelectionChanged += new ExcelControl_CellSelectionChanged(CellSelectionChanged);
             LinkingWindowForm = new LinkingWindow();
-           
+            LinkingWindowForm.MappedValues += new MappingDelegate(MappedValues);
+            LinkingWindowForm.FormCloseEvent += new FormCloseDelegate(LinkingForm_FormCloseEvent);
         }
 
         /// <summary>
@@ -362,8 +363,6 @@ namespace DX_Import_Free_Format_XLS.Forms
         {
             if (!IsLinkingWindowOpened)
             {
-                LinkingWindowForm.MappedValues += new MappingDelegate(MappedValues);
-                LinkingWindowForm.FormCloseEvent += new FormCloseDelegate(LinkingForm_FormCloseEvent);
                 CellAddress = address;
                 LinkingWindowForm.DefaultCellMap = ExcelDataSource.DefaultCellMap;
                 LinkingWindowForm.TimeperiodCollection = ExcelDataSource.TimePeriods;
@@ -449,7 +448,7 @@ namespace DX_Import_Free_Format_XLS.Forms
         {
             frmPasteSpecial frm = new frmPasteSpecial();
             frm.PasteSpecialEvent += new PasteSpecialDelegate(PasteSpecialEvent);
-            DICellMapping CurrentCellMap = ExcelDataSource.GetMappingInfo(SourceCellAddress);
+            DICellMapping CurrentCellMap = GetLinkingInfo(SourceCellAddress);
             frm.Time = CurrentCellMap.CellMap.Timeperiod;
             frm.Indicator = CurrentCellMap.CellMap.IndicatorName;
             frm.Unit = CurrentCellMap.CellMap.UnitName;
