@@ -271,16 +271,16 @@ namespace DX_Import_Free_Format_XLS.Forms
         private void Bopen_Click(object sender, System.EventArgs e)
         {
 
-            // The OK check applies only to the template branch; with Database checked, the MRU is
-            // written from SelectedPath even after Cancel.
-            if (folderBrowserDialog.ShowDialog() == DialogResult.OK && Rdtemplate.Checked)
+            // The MRU is written from SelectedPath only when the folder browser returns OK.
+            bool folderChosen = folderBrowserDialog.ShowDialog() == DialogResult.OK;
+            if (folderChosen && Rdtemplate.Checked)
             {
                 this.DI5_SelectionList1.diprop_Extension = ".tpl";
 
                     DX_Import_Free_Format_XLS.Common.MRU.SetMRU(DX_Import_Free_Format_XLS.Common.Utility.MRU_KEY.MRU_TEMPLATES, folderBrowserDialog.SelectedPath, ref cmbFile);
                
             }
-            else if (RdDatabase.Checked)
+            else if (folderChosen && RdDatabase.Checked)
             {
                 this.DI5_SelectionList1.diprop_Extension = ".mdb";
 
@@ -378,9 +378,15 @@ namespace DX_Import_Free_Format_XLS.Forms
                 {
                     if (DX_Import_Free_Format_XLS.Common.Utility.CheckTemproryFolder())
                     {
-                        // A database overwrites any existing temp copy, and a copy error is not
-                        // caught here.
-                        File.Copy(DX_Import_Free_Format_XLS.Common.Utility.SourceDataBaseName, DX_Import_Free_Format_XLS.Common.Utility.TargetDataBasePath, true);
+                        // A database overwrites any existing temp copy; a copy error is shown.
+                        try
+                        {
+                            File.Copy(DX_Import_Free_Format_XLS.Common.Utility.SourceDataBaseName, DX_Import_Free_Format_XLS.Common.Utility.TargetDataBasePath, true);
+                        }
+                        catch (Exception ex)
+                        {
+                            MessageBox.Show(ex.Message);
+                        }
                     }
                 }
                 else
