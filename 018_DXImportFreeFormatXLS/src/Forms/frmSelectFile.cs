@@ -134,9 +134,8 @@ namespace DX_Import_Free_Format_XLS.Forms
                 this.DI5_SelectionList.diprop_Extension = ".xls";
                 this.DI5_SelectionList.diprop_MultiSelect = true;
                 this.DI5_SelectionList.diprop_ClearListOnAddressChange = false;
-                // onlyGetValue is false, so each activation stores the preference file path in the
-                // free-format MRU list.
-                showFiles(DX_Import_Free_Format_XLS.Common.Utility.Applicationpath + @"\DX_Pref.xml", true, false);
+                // onlyGetValue is true, so each activation only reads the free-format MRU list.
+                showFiles(DX_Import_Free_Format_XLS.Common.Utility.Applicationpath + @"\DX_Pref.xml", false, true);
                 XmlDocument oDoc = DX_Import_Free_Format_XLS.Common.Utility.GetLanguageFile();
                 DX_Import_Free_Format_XLS.Common.Utility.SetSelectionList(ref oDoc, this.DI5_SelectionList);
                 ToolTip aToolTip = new ToolTip();
