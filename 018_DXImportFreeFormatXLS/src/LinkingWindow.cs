@@ -217,6 +217,7 @@ namespace DX_Import_Free_Format_XLS
             ckboxUnit.Checked = false;
 
             DefaultAreaIDMatched = false;
+            DefaultAreaNameMatched = false;
 
             if (!string.IsNullOrEmpty(_DefaultCellMap.AreaID) 
                 & _DefaultCellMap.AreaID == _CurrentCellMapping.CellMap.AreaID)
