@@ -41,9 +41,9 @@ namespace DX_Import_Free_Format_XLS
                 return;
             }
 
-            // Indexes 0 to 2 are read without a length check, so the launcher must always pass all
-            // three values, even empty ones; an empty value keeps the current setting.
-            if (arg1.ToString().Length > 0)
+            // Indexes 0 to 2 are read only when the launcher passed all three values, even empty
+            // ones; an empty value keeps the current setting.
+            if (arg1 != null && arg1.Length >= 3)
             {
                 if ((arg1[0]).Length > 0)
                 {
