@@ -427,7 +427,7 @@ namespace SdmxApi
             CodeFilter filter = new CodeFilter(codeValue);
             predicate = filter.FilterByCodeValue;
             List<Code> codeResult = Codes.FindAll(predicate);
-            return codeResult[0];
+            return codeResult.Count > 0 ? codeResult[0] : null;
         }
 
 

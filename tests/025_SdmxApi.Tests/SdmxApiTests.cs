@@ -61,7 +61,7 @@ namespace SdmxApi.Tests
             Assert.True(back.Read(file));
             Assert.Equal("CL_AREA", back.UniqueID);
             Assert.Equal("Nepal", back.GetCode("NPL").Description);
-            Assert.Throws<System.ArgumentOutOfRangeException>(() => back.GetCode("XXX"));
+            Assert.Null(back.GetCode("XXX"));
         }
 
         [Fact] // J025.3
