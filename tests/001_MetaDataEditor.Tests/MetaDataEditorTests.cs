@@ -40,7 +40,7 @@ namespace MetaDataEditor.Tests
         }
 
         // As 003's frmMDO_Edit does: the editor on a form, then the files and the mask.
-        uctMetaDataEditor Open(string language)
+        uctMetaDataEditor Open(string language, string xml = Xml, string mask = Mask)
         {
             uctMetaDataEditor ed = new uctMetaDataEditor();
             ed.Dock = DockStyle.Fill;
@@ -49,9 +49,9 @@ namespace MetaDataEditor.Tests
             host.Controls.Add(ed);
             host.Show();
             ed.di_prp_Language = language;
-            ed.di_prp_XMLFile = Write("md.xml", Xml);
+            ed.di_prp_XMLFile = Write("md.xml", xml);
             ed.di_prp_XSLTFile = Write("md.xsl", Xslt);
-            ed.di_prp_Mask = Write("IndMask.xml", Mask);
+            ed.di_prp_Mask = Write("IndMask.xml", mask);
             return ed;
         }
 
@@ -183,6 +183,16 @@ namespace MetaDataEditor.Tests
             doc.Load(ed.di_prp_XMLFile);
             Assert.Equal("Two & <three>", doc.SelectNodes("/Indicator/Para")[1].InnerText);
             Assert.Equal("Two & <three>", Fields(ed)[2].Text);
+
+            // A repeated attribute keeps the typed text through two saves.
+            ed = Open("en", "<Indicator><Para lang=\"a\">One</Para></Indicator>",
+                "<Mask><Field><Caption lang=\"en\">Language</Caption><Path>Indicator/Para/lang</Path><Position>1/n/1</Position><Type>Attribute</Type></Field></Mask>");
+            Fields(ed)[0].Text = "a & b";
+            ed.di_met_Save();
+            ed.di_met_Save();
+
+            doc.Load(ed.di_prp_XMLFile);
+            Assert.Equal("a & b", doc.SelectSingleNode("/Indicator/Para/@lang").Value);
         }
 
         [Fact] // J001.8
