@@ -1,4 +1,5 @@
 using System.IO;
+using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
 using System.Xml;
@@ -93,6 +94,56 @@ namespace XmlEditor.Tests
             Assert.Equal("Gamma", saved.SelectSingleNode("/catalog/book[2]/title").InnerText);
         }
 
+        [Fact]
+        public void RepeatedNamesInADefaultNamespaceKeepTheirOwnValues()
+        {
+            string file = TempXml("<list xmlns=\"urn:list\"><person><phone>111</phone><phone>222</phone></person></list>");
+            uctXMLEditor ed = Open(file);
+            Select(ed, Get<TreeView>(ed, "tvwXmlTree").Nodes[0]);
+            ed.di_met_Save();
+
+            XmlDocument saved = new XmlDocument();
+            saved.Load(file);
+            Assert.Equal("111", saved.DocumentElement.FirstChild.ChildNodes[0].InnerText);
+            Assert.Equal("222", saved.DocumentElement.FirstChild.ChildNodes[1].InnerText);
+        }
+
+        [Fact]
+        public void TextWithAnAmpersandForAnEmptyChildIsStoredAsText()
+        {
+            string file = TempXml("<catalog><note /><title>Alpha</title></catalog>");
+            uctXMLEditor ed = Open(file);
+            Select(ed, Get<TreeView>(ed, "tvwXmlTree").Nodes[0]);
+            DataGridView grid = Get<DataGridView>(ed, "dgXmlData");
+            Get<TabControl>(ed, "tabControl1").SelectedIndex = 1;
+
+            grid.Rows[0].Cells["Text"].Value = "Tom & Jerry";
+            grid.Rows[1].Cells["Text"].Value = "Beta";
+            ed.di_met_Save();
+
+            XmlDocument saved = new XmlDocument();
+            saved.Load(file);
+            Assert.Equal("Tom & Jerry", saved.SelectSingleNode("/catalog/note").InnerText);
+            Assert.Equal("Beta", saved.SelectSingleNode("/catalog/title").InnerText);
+        }
+
+        [Fact]
+        public void ValueTypedForAnEmptyGrandchildIsSaved()
+        {
+            string file = TempXml("<catalog><book><title /><year>2001</year></book></catalog>");
+            uctXMLEditor ed = Open(file);
+            Select(ed, Get<TreeView>(ed, "tvwXmlTree").Nodes[0]);
+            DataGridView grid = Get<DataGridView>(ed, "dgXmlData");
+            Get<TabControl>(ed, "tabControl1").SelectedIndex = 1;
+
+            grid.Rows[0].Cells["title"].Value = "Alpha";
+            ed.di_met_Save();
+
+            XmlDocument saved = new XmlDocument();
+            saved.Load(file);
+            Assert.Equal("Alpha", saved.SelectSingleNode("/catalog/book/title").InnerText);
+        }
+
         [Fact] // J002.4
         public void FormRecordIsSavedWhenMovingToTheNext()
         {
@@ -110,6 +161,51 @@ namespace XmlEditor.Tests
             XmlDocument saved = new XmlDocument();
             saved.Load(file);
             Assert.Equal("Omega", saved.SelectSingleNode("/catalog/book[1]/title").InnerText);
+        }
+
+        [Fact]
+        public void TextTypedForAnEmptyElementIsSaved()
+        {
+            string file = TempXml("<catalog><note /></catalog>");
+            uctXMLEditor ed = Open(file);
+            Select(ed, Get<TreeView>(ed, "tvwXmlTree").Nodes[0].Nodes[0]);
+            Panel pnlData = Get<Panel>(ed, "pnlData");
+
+            pnlData.Controls["txtDataValue0"].Text = "Hello";
+            ed.di_met_Save();
+
+            XmlDocument saved = new XmlDocument();
+            saved.Load(file);
+            Assert.Equal("Hello", saved.SelectSingleNode("/catalog/note").InnerText);
+        }
+
+        [Fact]
+        public void ChildOfTheSelectedElementCanBeSelected()
+        {
+            uctXMLEditor ed = Open(TempXml(Books));
+            TreeView tv = Get<TreeView>(ed, "tvwXmlTree");
+            Select(ed, tv.Nodes[0].Nodes[1]);
+
+            tv.SelectedNode = tv.Nodes[0].Nodes[1].Nodes[0];
+            Application.DoEvents();
+
+            Assert.Same(tv.Nodes[0].Nodes[1].Nodes[0], tv.SelectedNode);
+            Assert.Equal("Beta", Get<Panel>(ed, "pnlData").Controls["txtDataValue0"].Text);
+        }
+
+        [Fact]
+        public void FirstVisibleNodeOfAScrolledTreeIsEditedItself()
+        {
+            string file = TempXml("<catalog>" + string.Concat(Enumerable.Range(1, 60).Select(i => "<book><title>T" + i + "</title></book>")) + "</catalog>");
+            uctXMLEditor ed = Open(file);
+            TreeView tv = Get<TreeView>(ed, "tvwXmlTree");
+            tv.Nodes[0].Expand();
+            tv.TopNode = tv.Nodes[0].Nodes[30];
+            Assert.Same(tv.Nodes[0].Nodes[30], tv.TopNode);
+
+            tv.SelectedNode = tv.Nodes[0].Nodes[30];
+
+            Assert.Equal("T31", Get<Panel>(ed, "pnlData").Controls["txtDataValue0"].Text);
         }
 
         [Fact] // J002.5
