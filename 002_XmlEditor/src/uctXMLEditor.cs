@@ -349,8 +349,7 @@ namespace XML_Editor
                 tvwXmlTree.ImageList = myImageList;
                 tvwXmlTree.Nodes.Add(new TreeNode(dom.DocumentElement.Name));
 
-                TreeNode tn = new TreeNode();
-                tn = tvwXmlTree.Nodes[0];
+                TreeNode tn = tvwXmlTree.Nodes[0];
 
                 AddNode(dom.DocumentElement, tn);
             }
@@ -388,19 +387,16 @@ namespace XML_Editor
                         // with none the CDATA image, and one with more the complex-element image.
                         if (xnTemp.ChildNodes.Count == 1)
                         {
-                            tTemp.ImageIndex = -1;
                             tTemp.ImageIndex = 1;
                             tTemp.SelectedImageIndex = 1;
                         }
                         else if (xnTemp.ChildNodes.Count == 0)
                         {
-                            tTemp.ImageIndex = -1;
                             tTemp.ImageIndex = 2;
                             tTemp.SelectedImageIndex = 2;
                         }
                         else
                         {
-                            tTemp.ImageIndex = -1;
                             tTemp.ImageIndex = 0;
                             tTemp.SelectedImageIndex = 0;
                         }
@@ -474,12 +470,10 @@ namespace XML_Editor
                     xn = dom.DocumentElement.ChildNodes[nodeNum[iLevel - 1]];
                     rtbxn = rtbdom.DocumentElement.ChildNodes[nodeNum[iLevel - 1]];
 
-                    int iCounter = 0;
                     for (int i = iLevel - 1; i > 0; i--)
                     {
                         xn = xn.ChildNodes[nodeNum[i - 1]];
                         rtbxn = rtbxn.ChildNodes[nodeNum[i - 1]];
-                        iCounter++;
                     }
 
                 }
@@ -662,8 +656,6 @@ namespace XML_Editor
 
             XmlNamespaceManager xnManager = new XmlNamespaceManager(dom.NameTable);
 
-            xnManager = new XmlNamespaceManager(dom.NameTable);
-
             int iColon;
             string tag;
 
@@ -673,7 +665,7 @@ namespace XML_Editor
             {
                 iColon = dom.DocumentElement.Name.IndexOf(':');
                 tag = dom.DocumentElement.Name.Substring(0, iColon);
-                xnManager.AddNamespace(tag, dom.DocumentElement.Attributes.GetNamedItem("xmlns:" + tag).Value.ToString());
+                xnManager.AddNamespace(tag, dom.DocumentElement.Attributes.GetNamedItem("xmlns:" + tag).Value);
             }
             else
             {
@@ -1009,8 +1001,6 @@ namespace XML_Editor
         {
             XmlNamespaceManager xnManager = new XmlNamespaceManager(dom.NameTable);
 
-            xnManager = new XmlNamespaceManager(dom.NameTable);
-
             int iColon;
             string tag;
 
@@ -1018,7 +1008,7 @@ namespace XML_Editor
             {
                 iColon = dom.DocumentElement.Name.IndexOf(':');
                 tag = dom.DocumentElement.Name.Substring(0, iColon);
-                xnManager.AddNamespace(tag, dom.DocumentElement.Attributes.GetNamedItem("xmlns:" + tag).Value.ToString());
+                xnManager.AddNamespace(tag, dom.DocumentElement.Attributes.GetNamedItem("xmlns:" + tag).Value);
             }
             else
             {
@@ -1407,8 +1397,6 @@ namespace XML_Editor
                     // gives nodeLoc 2.
                     if (tvwXmlTree.SelectedNode.Text.StartsWith("<") && tvwXmlTree.SelectedNode.Text.EndsWith("/>"))
                     {
-                        string ss = tvwXmlTree.SelectedNode.Text;
-                        string[] s1 = ss.Split(' ');
                         if (treeNode == tvwXmlTree.SelectedNode.Parent)
                         {
                             for (int i = 0; i < treeNode.Nodes.Count; i++)
