@@ -75,8 +75,7 @@ namespace Xml_Editor
         {
             get
             {
-                CreateParams _Params = new CreateParams();
-                _Params = base.CreateParams;
+                CreateParams _Params = base.CreateParams;
                 
                 if(this.Mirrored)
                 {

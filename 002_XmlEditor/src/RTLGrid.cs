@@ -39,10 +39,9 @@ namespace Xml_Editor
 		{
 			get
 			{
-				System.Windows.Forms.CreateParams cp = new System.Windows.Forms.CreateParams();
 				// The base parameters are returned unchanged, so Mirrored is only stored here and
 				// never changes the grid's layout.
-				cp = base.CreateParams;
+				System.Windows.Forms.CreateParams cp = base.CreateParams;
 				return cp;
 			}
 		}

@@ -38,8 +38,7 @@ namespace Xml_Editor
 		{
 			get
 			{
-				CreateParams cp = new CreateParams();
-				cp = base.CreateParams;
+				CreateParams cp = base.CreateParams;
 				// The flags are read only when the handle is created, so a handle created before
 				// Mirrored is set stays left-to-right.
 				if(this.Mirrored)

@@ -37,8 +37,7 @@ namespace Xml_Editor
 		{
 			get
 			{
-				CreateParams cp = new CreateParams();
-				cp = base.CreateParams;
+				CreateParams cp = base.CreateParams;
 				if(this.Mirrored)
 				{
 					// Unlike the panel, the flag is also set in design mode, and without

@@ -39,8 +39,7 @@ namespace Xml_Editor
 		{
 			get
 			{
-				System.Windows.Forms.CreateParams cp = new System.Windows.Forms.CreateParams();
-				cp = base.CreateParams;
+				System.Windows.Forms.CreateParams cp = base.CreateParams;
 				if(this.Mirrored)
 				{
 					if(!this.DesignMode)

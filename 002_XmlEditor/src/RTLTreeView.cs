@@ -38,8 +38,7 @@ namespace Xml_Editor
 		{
 			get
 			{
-				System.Windows.Forms.CreateParams _cp = new System.Windows.Forms.CreateParams();
-				_cp = base.CreateParams;
+				System.Windows.Forms.CreateParams _cp = base.CreateParams;
 				if(Mirrored)
 				{
 					// The flag is set in design mode too, and without WS_EX_NOINHERITLAYOUT, so
