@@ -46,7 +46,7 @@ namespace XML_Editor
         /// form record position.
         /// </summary>
         private static int interrupt = 0;
-        private static int count = 1;
+        private static int recordNumber = 1;
 
         // Righ to Left
         private RightToLeft RTL;
@@ -484,7 +484,7 @@ namespace XML_Editor
                 }
 
                 // Every newly selected element starts form navigation on its first record.
-                count = 1;
+                recordNumber = 1;
 
 
                 // Order matters: the grid has to be filled and pruned by GetTotal before
@@ -543,14 +543,14 @@ namespace XML_Editor
 
                     // The last-record case is tested first, so with a single record Previous and
                     // First stay enabled; the panel is hidden in that case anyway.
-                    if (count == total)
+                    if (recordNumber == total)
                     {
                         btnNext.Enabled = false;
                         btnLast.Enabled = false;
                         btnPrevious.Enabled = true;
                         btnFirst.Enabled = true;
                     }
-                    else if (count == 1)
+                    else if (recordNumber == 1)
                     {
                         btnPrevious.Enabled = false;
                         btnFirst.Enabled = false;
@@ -569,7 +569,7 @@ namespace XML_Editor
 
                     if (dgXmlData.Rows.Count > 0)
                     {
-                        for (int k = 0; k < dgXmlData.Rows[count - 1].Cells.Count; k++)
+                        for (int k = 0; k < dgXmlData.Rows[recordNumber - 1].Cells.Count; k++)
                         {
                             if (dgXmlData.Columns[k].Name != "TagName")
                             {
@@ -592,8 +592,8 @@ namespace XML_Editor
                                     txtDataValue[iLabelNum].Size = new System.Drawing.Size(500, 20);
                                     txtDataValue[iLabelNum].TabIndex = 1;
 
-                                    if (dgXmlData.Rows[count - 1].Cells[k].Value != null)
-                                        txtDataValue[iLabelNum].Text = dgXmlData.Rows[count - 1].Cells[k].Value.ToString();
+                                    if (dgXmlData.Rows[recordNumber - 1].Cells[k].Value != null)
+                                        txtDataValue[iLabelNum].Text = dgXmlData.Rows[recordNumber - 1].Cells[k].Value.ToString();
                                     else
                                         txtDataValue[iLabelNum].Text = "";
 
@@ -602,9 +602,9 @@ namespace XML_Editor
 
                                     iLabelNum++;
                                 }
-                                else if (dgXmlData.Rows[count - 1].Cells[k].Value != null || dgXmlData.Rows[count - 1].Cells[dgXmlData.Columns["TagName"].Index].Value != null)
+                                else if (dgXmlData.Rows[recordNumber - 1].Cells[k].Value != null || dgXmlData.Rows[recordNumber - 1].Cells[dgXmlData.Columns["TagName"].Index].Value != null)
                                 {
-                                    if (dgXmlData.Rows[count - 1].Cells[k].Value != null)
+                                    if (dgXmlData.Rows[recordNumber - 1].Cells[k].Value != null)
                                     {
                                         lblDataName[iLabelNum] = new Label();
                                         lblDataName[iLabelNum].AutoSize = true;
@@ -621,10 +621,10 @@ namespace XML_Editor
                                         txtDataValue[iLabelNum].Size = new System.Drawing.Size(500, 20);
                                         txtDataValue[iLabelNum].TabIndex = 1;
 
-                                        if (dgXmlData.Rows[count - 1].Cells[k].Value == null)
+                                        if (dgXmlData.Rows[recordNumber - 1].Cells[k].Value == null)
                                             txtDataValue[iLabelNum].Text = "";
                                         else
-                                            txtDataValue[iLabelNum].Text = dgXmlData.Rows[count - 1].Cells[k].Value.ToString();
+                                            txtDataValue[iLabelNum].Text = dgXmlData.Rows[recordNumber - 1].Cells[k].Value.ToString();
 
 
                                         tabForm.Controls["pnlData"].Controls.Add(lblDataName[iLabelNum]);
@@ -955,8 +955,8 @@ namespace XML_Editor
 
         private void GetTotal()
         {
-            // total is the number of form records, and count is a 1-based index into them. Rows
-            // with no value in either Text or Tag Name are removed here, so the grid itself
+            // total is the number of form records, and recordNumber is a 1-based index into them.
+            // Rows with no value in either Text or Tag Name are removed here, so the grid itself
             // shrinks.
             total = dgXmlData.Rows.Count;
 
@@ -1181,19 +1181,19 @@ namespace XML_Editor
 
                     if (dgXmlData.Rows.Count > 0)
                     {
-                        for (int k = 0; k < dgXmlData.Rows[count - 1].Cells.Count; k++)
+                        for (int k = 0; k < dgXmlData.Rows[recordNumber - 1].Cells.Count; k++)
                         {
                             // Must use the same filter LoadDataForm used when it created the text
                             // boxes (non-null cells or any cell of a Text-only grid, Tag Name
                             // excluded), so that iLabelNum matches text box to column.
-                            if ((dgXmlData.Rows[count - 1].Cells[k].Value != null
+                            if ((dgXmlData.Rows[recordNumber - 1].Cells[k].Value != null
                                 || (dgXmlData.Columns.Count == 1 && dgXmlData.Columns[0].Name == "Text"))
                                 && dgXmlData.Columns[k].Name != "TagName")
                             {
                                 // The label's Tag holds the column name, so each text box is
                                 // written back to its own column even when the visible header
                                 // repeats.
-                                dgXmlData.Rows[count - 1].Cells[dgXmlData.Columns[lblDataName[iLabelNum].Tag.ToString()].Index].Value = txtDataValue[iLabelNum].Text;
+                                dgXmlData.Rows[recordNumber - 1].Cells[dgXmlData.Columns[lblDataName[iLabelNum].Tag.ToString()].Index].Value = txtDataValue[iLabelNum].Text;
                                 iLabelNum++;
                             }
                         }
@@ -1805,19 +1805,19 @@ namespace XML_Editor
 
         private void btnFirst_Click_1(object sender, EventArgs e)
         {
-            // The current record is saved before count moves; otherwise edits in the form would be
-            // lost on navigation.
+            // The current record is saved before recordNumber moves; otherwise edits in the form
+            // would be lost on navigation.
             SaveDataForm();
-            count = 1;
+            recordNumber = 1;
             LoadDataForm();
         }
 
         private void btnNext_Click(object sender, EventArgs e)
         {
-            if (count < total)
+            if (recordNumber < total)
             {
                 SaveDataForm();
-                count++;
+                recordNumber++;
                 LoadDataForm();
             }
         }
@@ -1825,9 +1825,9 @@ namespace XML_Editor
         private void btnPrevious_Click(object sender, EventArgs e)
         {
             SaveDataForm();
-            if (count > 1)
+            if (recordNumber > 1)
             {
-                count--;
+                recordNumber--;
             }
             LoadDataForm();
         }
@@ -1835,7 +1835,7 @@ namespace XML_Editor
         private void btnLast_Click(object sender, EventArgs e)
         {
             SaveDataForm();
-            count = total;
+            recordNumber = total;
             LoadDataForm();
         }
 
