@@ -1401,14 +1401,14 @@ namespace XML_Editor
                         {
                             for (int i = 0; i < treeNode.Nodes.Count; i++)
                             {
-                                string treeNodess = treeNode.Nodes[i].Text;
-                                string[] treeNodes = treeNodess.Split(' ');
+                                string siblingText = treeNode.Nodes[i].Text;
+                                string[] siblingWords = siblingText.Split(' ');
 
-                                string selTreeNode = tvwXmlTree.SelectedNode.Text;
-                                string[] selNodes = selTreeNode.Split(' ');
-                                if (treeNodes.Length > 0 && selNodes.Length > 0)
+                                string selectedText = tvwXmlTree.SelectedNode.Text;
+                                string[] selectedWords = selectedText.Split(' ');
+                                if (siblingWords.Length > 0 && selectedWords.Length > 0)
                                 {
-                                    if (treeNodes[0] == selNodes[0] && interrupt != -1)
+                                    if (siblingWords[0] == selectedWords[0] && interrupt != -1)
                                     {
                                         nodeLoc++;
                                     }
