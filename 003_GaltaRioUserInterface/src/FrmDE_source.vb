@@ -672,11 +672,11 @@ Public Class FrmDE_source
             ' tag is the parent's NId. -1 means the top node, and any other value is searched only
             ' among the top node's direct children.
             If tag = -1 Then
-                trn = m_tvw.TopNode
+                trn = If(m_tvw.Nodes.Count > 0, m_tvw.Nodes(0), Nothing)
             Else
-                For ctr = 0 To m_tvw.TopNode.GetNodeCount(False) - 1
-                    If m_tvw.TopNode.Nodes(ctr).Tag = tag Then
-                        trn = m_tvw.TopNode.Nodes(ctr)
+                For ctr = 0 To m_tvw.Nodes(0).GetNodeCount(False) - 1
+                    If m_tvw.Nodes(0).Nodes(ctr).Tag = tag Then
+                        trn = m_tvw.Nodes(0).Nodes(ctr)
                         Exit For
                     End If
                 Next ctr
@@ -1404,7 +1404,7 @@ Public Class FrmDE_source
     ''' </summary>
     Private Sub frm_addSource_Update_Node_Text(ByVal NodeId As Integer, ByVal NodeText As String) Handles frm_addSource.Update_Node_Text
         Dim child As New TreeNode
-        child = m_tvw.TopNode
+        child = m_tvw.Nodes(0)
         Dim ctr As Integer
         For ctr = 0 To child.GetNodeCount(False) - 1
             If child.Nodes(ctr).Tag = NodeId Then
