@@ -96,6 +96,24 @@ namespace DX_Import_Free_Format_XLS.Tests
         }
 
         [Fact]
+        public void J018_1_ComingBackToTheStepKeepsAllFourRecentFolders()
+        {
+            ComboBox recent = new ComboBox();
+            for (int i = 1; i <= 4; i++)
+            {
+                string folder = Path.Combine(Root, "folder" + i);
+                Directory.CreateDirectory(folder);
+                MRU.SetMRU(Utility.MRU_KEY.MRU_DX_FREE_FORMAT, folder, ref recent, false, true);
+            }
+            frmSelectFile step = Step<frmSelectFile>();
+            Call(step, "OnActivated", EventArgs.Empty);
+            Call(step, "OnActivated", EventArgs.Empty);
+
+            Assert.Equal(4, step.cmbFile.Items.Count);
+            Assert.Equal(Path.Combine(Root, "folder4"), step.cmbFile.Text);
+        }
+
+        [Fact]
         public void J018_2_ThePickedDatabaseIsCopiedToTheTempFolder()
         {
             string databases = Path.Combine(Root, "databases");
