@@ -79,5 +79,24 @@ namespace DX_Import_Free_Format_XLS.Tests
             Assert.Equal("", defaults.Timeperiod);
             Assert.Equal("WHO_Survey_2005", defaults.Source);
         }
+
+        [Fact]
+        public void ADefaultAreaSetByAnotherCellStaysWhenThisCellHasItsOwnArea()
+        {
+            LinkingWindow window = new LinkingWindow();
+            Mapping defaults = Link("2005", MappingType.Value, "WHO_Survey_2005", MappingType.Multiple);
+            DICellMapping cell = new DICellMapping("$B$3", "");
+            cell.CellMap = new Mapping("Population", "IND-1", "Number", "UNIT-1", "Total", "SG-1", "Nepal", "NPL", "2005", "WHO_Survey_2005");
+            window.MappedValues += (d, c) => { };
+            window.DefaultCellMap = defaults;
+            window.CurrentCellMapping = cell;
+            window.Show();
+
+            Assert.False(((CheckBox)Member(window, "ckboxArea")).Checked);
+            Click((Button)Member(window, "btnOK"));
+
+            Assert.Equal("India", defaults.Area);
+            Assert.Equal("IND", defaults.AreaID);
+        }
     }
 }
