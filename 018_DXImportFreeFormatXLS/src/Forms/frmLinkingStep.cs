@@ -103,7 +103,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             this.Text = "Form3";
             this.Load += new EventHandler(frmLinkingStep_Load);
             this.DAFormCancelClicked += new WizForm.DAFormCancelClickedEventHandler(frmLinkingStep_DAFormCancelClicked);
-            this.Activated += new EventHandler(Form3_Activated);
+            this.Activated += new EventHandler(frmLinkingStep_Activated);
             this.DAFormSaveButtonClicked += new WizForm.DAFormSaveButtonClickedEventHandler(frmLinkingStep_DAFormSaveButtonClicked);
             this.DAFormFinishClicked += new WizForm.DAFormFinishClickedEventHandler(frmLinkingStep_DAFormFinishClicked);
             this.DAFormNextClicked += new WizForm.DAFormNextClickedEventHandler(frmLinkingStep_DAFormNextClicked);
@@ -124,7 +124,7 @@ namespace DX_Import_Free_Format_XLS.Forms
         /// The file list is rebuilt on every activation. Selecting index 0 triggers a reload of the
         /// first file.
         /// </summary>
-        private void Form3_Activated(object sender, EventArgs e)
+        private void frmLinkingStep_Activated(object sender, EventArgs e)
         {
             FillCombo();
             if (cmbFile.Items.Count > 0)
