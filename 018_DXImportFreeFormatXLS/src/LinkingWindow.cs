@@ -438,10 +438,10 @@ namespace DX_Import_Free_Format_XLS
         {
 
             CurrentCellMapping.CellMap.Source = txtSource.Text;
-            CurrentCellMapping.CellMap.SourceType = (MappingType)SourceType;
+            CurrentCellMapping.CellMap.SourceType = SourceType;
 
             CurrentCellMapping.CellMap.Timeperiod = txtTime.Text;
-            CurrentCellMapping.CellMap.TimeperiodType = (MappingType)TimeperiodType;
+            CurrentCellMapping.CellMap.TimeperiodType = TimeperiodType;
 
             CurrentCellMapping.CellMap.Area = this.txtAreaName.Text;
             CurrentCellMapping.CellMap.AreaID = this.txtAreaID.Text;
@@ -622,7 +622,7 @@ namespace DX_Import_Free_Format_XLS
             source = txtSource.Text;
             
             // if type is multiple, then pass values to source form.
-            if ((int)SourceType == (int)MappingType.Multiple)
+            if (SourceType == MappingType.Multiple)
             {
                 // The text needs at least two underscores. Otherwise IndexOf returns -1 and
                 // Substring throws. Example: "ABC_Survey_X" gives Publisher "ABC", Title "Survey",
