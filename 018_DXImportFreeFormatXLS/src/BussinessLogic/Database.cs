@@ -712,26 +712,26 @@ namespace DX_Import_Free_Format_XLS.BussinessLogic
                 // subgroup, 3 time, 4 area, 5 source. Column3 holds the name or value and Column4
                 // holds the GID, area ID or reference type. Reordering these rows silently assigns
                 // the wrong defaults.
-                DataRow row = DILinkDatatable.Rows[0];
+                DataRow row = DILinkDatatable.Rows[DILinkDefaultValuesRows.IndicatorRow];
                 this.GetDefaultIndicatorValue(row["Column4"].ToString(), row["Column3"].ToString(), defaultCellMap);
 
-                row = DILinkDatatable.Rows[1];
+                row = DILinkDatatable.Rows[DILinkDefaultValuesRows.UnitRow];
                 this.GetDefaultUnitValue(row["Column4"].ToString(), row["Column3"].ToString(), defaultCellMap);
 
-                row = DILinkDatatable.Rows[2];
+                row = DILinkDatatable.Rows[DILinkDefaultValuesRows.SubgroupValRow];
                 this.GetDefaultSubgorupValValue(row["Column4"].ToString(), row["Column3"].ToString(), defaultCellMap);
 
-                row = DILinkDatatable.Rows[4];
+                row = DILinkDatatable.Rows[DILinkDefaultValuesRows.AreaRow];
                 this.GetDefaultAreaValue(row["Column4"].ToString(), row["Column3"].ToString(), defaultCellMap);
 
                 // Time comes as an extra row. No value therefore the value and reference type of the time comes as extra columns 
-                row = DILinkDatatable.Rows[3];
+                row = DILinkDatatable.Rows[DILinkDefaultValuesRows.TimeRow];
                 defaultCellMap.Timeperiod = row["Column3"].ToString();
                 // Column4 must parse as an integer; a blank or non-numeric cell throws here and
                 // aborts reading the remaining defaults.
                 defaultCellMap.TimeperiodType = (MappingType)Convert.ToInt32(row["Column4"].ToString());
 
-                row = DILinkDatatable.Rows[5];
+                row = DILinkDatatable.Rows[DILinkDefaultValuesRows.SourceRow];
                 defaultCellMap.Source = row["Column3"].ToString();
                 defaultCellMap.SourceType = (MappingType)Convert.ToInt32(row["Column4"].ToString());
             }

@@ -263,18 +263,18 @@ namespace DX_Import_Free_Format_XLS.Forms
         {
             if (DILinkingInfoDataTable.Columns.Contains("Column3") && DILinkingInfoDataTable.Columns.Contains("Column4"))
             {
-                ExcelDataSource.DefaultCellMap.IndicatorName = DILinkingInfoDataTable.Rows[0]["Column3"].ToString();
-                ExcelDataSource.DefaultCellMap.IndicatorGID = DILinkingInfoDataTable.Rows[0]["Column4"].ToString();
-                ExcelDataSource.DefaultCellMap.UnitName = DILinkingInfoDataTable.Rows[1]["Column3"].ToString();
-                ExcelDataSource.DefaultCellMap.UnitGID = DILinkingInfoDataTable.Rows[1]["Column4"].ToString();
-                ExcelDataSource.DefaultCellMap.Area = DILinkingInfoDataTable.Rows[4]["Column3"].ToString();
-                ExcelDataSource.DefaultCellMap.AreaID = DILinkingInfoDataTable.Rows[4]["Column4"].ToString();
-                ExcelDataSource.DefaultCellMap.SubgroupVal = DILinkingInfoDataTable.Rows[2]["Column3"].ToString();
-                ExcelDataSource.DefaultCellMap.SubgroupValGID = DILinkingInfoDataTable.Rows[2]["Column4"].ToString();
-                ExcelDataSource.DefaultCellMap.Timeperiod = DILinkingInfoDataTable.Rows[3]["Column3"].ToString();
-                ExcelDataSource.DefaultCellMap.TimeperiodType = (MappingType)Convert.ToInt32(DILinkingInfoDataTable.Rows[3]["Column4"].ToString());
-                ExcelDataSource.DefaultCellMap.Source = DILinkingInfoDataTable.Rows[5]["Column3"].ToString();
-                ExcelDataSource.DefaultCellMap.SourceType = (MappingType)Convert.ToInt32(DILinkingInfoDataTable.Rows[5]["Column4"].ToString());
+                ExcelDataSource.DefaultCellMap.IndicatorName = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.IndicatorRow]["Column3"].ToString();
+                ExcelDataSource.DefaultCellMap.IndicatorGID = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.IndicatorRow]["Column4"].ToString();
+                ExcelDataSource.DefaultCellMap.UnitName = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.UnitRow]["Column3"].ToString();
+                ExcelDataSource.DefaultCellMap.UnitGID = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.UnitRow]["Column4"].ToString();
+                ExcelDataSource.DefaultCellMap.Area = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.AreaRow]["Column3"].ToString();
+                ExcelDataSource.DefaultCellMap.AreaID = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.AreaRow]["Column4"].ToString();
+                ExcelDataSource.DefaultCellMap.SubgroupVal = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.SubgroupValRow]["Column3"].ToString();
+                ExcelDataSource.DefaultCellMap.SubgroupValGID = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.SubgroupValRow]["Column4"].ToString();
+                ExcelDataSource.DefaultCellMap.Timeperiod = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.TimeRow]["Column3"].ToString();
+                ExcelDataSource.DefaultCellMap.TimeperiodType = (MappingType)Convert.ToInt32(DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.TimeRow]["Column4"].ToString());
+                ExcelDataSource.DefaultCellMap.Source = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.SourceRow]["Column3"].ToString();
+                ExcelDataSource.DefaultCellMap.SourceType = (MappingType)Convert.ToInt32(DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.SourceRow]["Column4"].ToString());
             }
         }
 
