@@ -59,8 +59,7 @@ namespace DX_Import_Free_Format_XLS.BussinessLogic
 
         private string CreateConnectionString(string fileName)
         {
-            string connectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + fileName + ";Persist Security Info=True;Jet OLEDB:Database Password=<database-password>";
-            return connectionString;
+            return "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + fileName + ";Persist Security Info=True;Jet OLEDB:Database Password=<database-password>";
         }
 
         /// <summary>
@@ -165,10 +164,8 @@ namespace DX_Import_Free_Format_XLS.BussinessLogic
 
         private DataTable GetAllLanguages()
         {
-            DataTable resultsTable;
             string query = SqlQueries.DxXLSGetLangauges();
-            resultsTable = DataFacade.ExecuteDataTable(ConnectionString, query, DatabaseType.Access);
-            return resultsTable;
+            return DataFacade.ExecuteDataTable(ConnectionString, query, DatabaseType.Access);
         }
 
         private void DeleteDataTable()

@@ -339,8 +339,7 @@ namespace DX_Import_Free_Format_XLS.Forms
         }
         private DataColumn CreateTextColumn(string columnName)
         {
-            DataColumn dColumn = new DataColumn(columnName);
-            return dColumn;
+            return new DataColumn(columnName);
         }
         private Object[] CreateRow(string RowName)
         {
@@ -348,8 +347,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             // two empty text cells, the "..." text of the picker button, then the five scope
             // flags. The upper-cased name is the language-file key, e.g. "Subgroup" looks up
             // "SUBGROUP".
-            Object[] objRow = new Object[] { false,Utility.GetLngStringValue(XmlLanguageFile,RowName.ToUpper()), "", "", "...", false, false, false, false, false };
-            return objRow;
+            return new Object[] { false,Utility.GetLngStringValue(XmlLanguageFile,RowName.ToUpper()), "", "", "...", false, false, false, false, false };
         }
         private void SetUltraGridLayout()
         {
