@@ -103,9 +103,9 @@ namespace DataObjects
         public int ExecuteSqlQuery(string sqlQuery)
         {
             int retVal = -1;
-            // The connection is disposed when the using block ends. Errors in Open or
-            // ExecuteNonQuery are only logged, so -1 means either failure or a statement that
-            // reports no row count.
+            // The connection is disposed when the using block ends. A failed Open is thrown;
+            // errors in ExecuteNonQuery are only logged, so -1 means either failure or a statement
+            // that reports no row count.
             DbCommand sqlCmd = GetSqlStringCommand(sqlQuery);
             using (DbConnection conn = CreateConnection())
             {
@@ -185,8 +185,8 @@ namespace DataObjects
         }
 
         /// <summary>
-        /// Failures, including the null-argument checks, are logged, not rethrown. The caller goes
-        /// on with an unopened connection, and the later execute fails and is logged as well.
+        /// Failures, including the null-argument checks and a failed Open, are logged and then
+        /// rethrown to the caller.
         /// </summary>
         private static void PrepareCommand(DbCommand command, DbConnection connection)
         {
@@ -204,6 +204,7 @@ namespace DataObjects
             catch (Exception objX)
             {
                 ExceptionFacade.LogException(objX);
+                throw;
             }
         }
         #endregion
