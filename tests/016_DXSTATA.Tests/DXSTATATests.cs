@@ -137,7 +137,8 @@ namespace DX_STATA.Tests
         public void J016_6_FinishCopiesTheTemplateAndRunsTheImportIntoIt()
         {
             // The template is an Access database, which can't be made here: a stand-in file lets the
-            // copies run; the inserts stop at the Access provider, which Mono lacks.
+            // copy run; the inserts stop at the Access provider, which Mono lacks, so the failed
+            // import is shown and the chosen file is not written.
             Directory.CreateDirectory(Path.GetDirectoryName(Utility.gsDefaultDbFileName));
             File.WriteAllText(Utility.gsDefaultDbFileName, "template");
             string sTarget = Path.Combine(Root, "literacy.mdb");
@@ -148,15 +149,15 @@ namespace DX_STATA.Tests
             Step2.btnAdd.PerformClick();
             Step2.txtIndicator.Text = "Literacy rate";
 
-            using (DialogAnswer oAnswer = new DialogAnswer("No").On("DialogForm", oForm => SaveAs(sTarget)))
+            using (DialogAnswer oAnswer = new DialogAnswer("OK").On("DialogForm", oForm => SaveAs(sTarget)))
             {
                 ClickButton(Step2.ucDI5NavigationBar, "Finish");
 
                 Assert.Equal("template", File.ReadAllText(Utility.gsTempFldrPath + "tempDX STATA.mdb"));
-                Assert.Equal("template", File.ReadAllText(sTarget));
+                Assert.False(File.Exists(sTarget));
                 // One column mapping and three rows: (1 + 1) + (0 + 2) * 3 progress steps.
                 Assert.Equal(8, Utility.goStatusBar.mProgressBar.Maximum);
-                Assert.Equal(new[] { "Do you want to exit?" }, oAnswer.Messages);
+                Assert.Contains("The data could not be imported.", oAnswer.Messages.Single());
             }
         }
 

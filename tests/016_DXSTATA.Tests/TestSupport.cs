@@ -177,7 +177,17 @@ namespace DX_STATA.Tests
                 {
                     moHandled.Add(oForm);
                     Messages.Add(TestSupport.AllControls(oForm).OfType<TextBox>().First().Text);
-                    ((Button)oForm.Controls.Find("btn" + msButton, true)[0]).PerformClick();
+                    // A box without that button is closed, so that an unexpected question fails the test
+                    // instead of waiting for an answer.
+                    Control[] oButtons = oForm.Controls.Find("btn" + msButton, true);
+                    if (oButtons.Length > 0)
+                    {
+                        ((Button)oButtons[0]).PerformClick();
+                    }
+                    else
+                    {
+                        oForm.Close();
+                    }
                 }
                 else if (moHandlers.ContainsKey(oForm.GetType().Name))
                 {

@@ -233,7 +233,7 @@ namespace DX_STATA.Forms
             try
             {
                 // Processing writes into a temp copy of the template. The user's chosen file is
-                // written only after ProcessData returns, so a failure leaves it untouched.
+                // written only after ProcessData succeeds, so a failure leaves it untouched.
                 string destinationFileName = Utility.gsTempFldrPath + "temp" + Utility.APP_NAME + ".mdb";
                 string strFileName = string.Empty;
                 int AreaLevel = 1;
@@ -271,7 +271,10 @@ namespace DX_STATA.Forms
                     // The progress maximum must be set before ProcessData starts raising
                     // incrementProgressBar events.
                     setupProgressBar();
-                    dataSource.ProcessData(sourceDataTable, mapMapping, destinationFileName);
+                    if (!dataSource.ProcessData(sourceDataTable, mapMapping, destinationFileName))
+                    {
+                        throw new InvalidOperationException("The data could not be imported.");
+                    }
 
                     // The copy overwrites the user's file if it already exists.
                     File.Copy(destinationFileName, strFileName, true);
