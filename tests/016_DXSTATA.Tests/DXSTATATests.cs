@@ -59,6 +59,27 @@ namespace DX_STATA.Tests
         }
 
         [Fact]
+        public void TwoVariablesSharingAValueLabelSetBothGetItsLabels()
+        {
+            GoToMapping("regions.xml");
+
+            DataTable oSource = (DataTable)Step2.dgSource.DataSource;
+            Assert.Equal(new[] { "Region name", "Region of birth", "Literacy rate" }, oSource.Columns.Cast<DataColumn>().Select(c => c.ColumnName));
+            Assert.Equal(new[] { "North", "South" }, oSource.Rows.Cast<DataRow>().Select(r => r[0].ToString()));
+            Assert.Equal(new[] { "South", "North" }, oSource.Rows.Cast<DataRow>().Select(r => r[1].ToString()));
+        }
+
+        [Fact]
+        public void AFileWithoutVariableLabelsKeepsTheVariableNames()
+        {
+            GoToMapping("unlabelled.xml");
+
+            DataTable oSource = (DataTable)Step2.dgSource.DataSource;
+            Assert.Equal(new[] { "region", "rate" }, oSource.Columns.Cast<DataColumn>().Select(c => c.ColumnName));
+            Assert.Equal(new[] { "North", "South" }, oSource.Rows.Cast<DataRow>().Select(r => r[0].ToString()));
+        }
+
+        [Fact]
         public void J016_3_AColumnIsMappedToAnAreaLevelAndUnmapped()
         {
             GoToMapping("literacy.xml");
