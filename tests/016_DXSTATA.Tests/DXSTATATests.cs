@@ -1,7 +1,9 @@
 using System;
 using System.Data;
+using System.Globalization;
 using System.IO;
 using System.Linq;
+using System.Threading;
 using System.Windows.Forms;
 using DX_STATA.Classes;
 using DX_STATA.Forms;
@@ -242,6 +244,32 @@ namespace DX_STATA.Tests
                 Assert.Equal(new[] { "The value is not valid." }, oAnswer.Messages);
             }
             Assert.Equal("", Step2.txtTime.Text);
+        }
+
+        [Fact]
+        public void TheTimeDialogTakesADayRangeUnderADayFirstCulture()
+        {
+            GoToMapping("literacy.xml");
+            Step2.tab.SelectedTab = Step2.tbtable;
+            CultureInfo oCulture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("en-GB");
+            try
+            {
+                using (new DialogAnswer("OK").On("frmAddTime", oForm =>
+                {
+                    Ctl<ComboBox>(oForm, "cmbFormat").SelectedItem = "yyyy.mm.dd-yyyy.mm.dd";
+                    Ctl<AxMSMask.AxMaskEdBox>(oForm, "axMaskEdBox").Text = "2004011320041225";
+                    Ctl<Button>(oForm, "btnOk").PerformClick();
+                }))
+                {
+                    Step2.btnTime.PerformClick();
+                }
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = oCulture;
+            }
+            Assert.Equal("2004.01.13-2004.12.25", Step2.txtTime.Text);
         }
 
         [Fact]
