@@ -53,9 +53,9 @@ namespace DX_STATA.Classes
                         string valuelabelname = drow[COLNAME_NAME].ToString();
                         //-
                         Dictionary<string, string> valuelabellist = new Dictionary<string, string>();
-                        foreach (DataRow ricdrow in drow.GetChildRows(TABLENAME_VALLAB_LABEL))
+                        foreach (DataRow labelRow in drow.GetChildRows(TABLENAME_VALLAB_LABEL))
                         {
-                            valuelabellist.Add(ricdrow[COLNAME_VAlUE].ToString(), ricdrow["label_Text"].ToString());
+                            valuelabellist.Add(labelRow[COLNAME_VAlUE].ToString(), labelRow["label_Text"].ToString());
                         }
                         ValLabDict.Add(valuelabelname, valuelabellist);
                     }
@@ -63,7 +63,7 @@ namespace DX_STATA.Classes
                 #endregion Setup Value label dictionaries
 
                 #region Build the data table with the column name as mapped with the variable label
-                Dictionary<string, string> VarNameVarLabel = new Dictionary<string, string>();
+                Dictionary<string, string> VarNameValLabName = new Dictionary<string, string>();
                 // One column is created per lblname row, in row order; that order must match the
                 // order of each observation's values.
                 for (int i = 0; i < metadata.Tables[TABLENAME_LBLNAME].Rows.Count; i++)
@@ -76,7 +76,7 @@ namespace DX_STATA.Classes
                         // Only variables with a non-blank label-set name are recorded, keyed by
                         // the variable name and pointing to that label-set name.
                         if (metadata.Tables[TABLENAME_LBLNAME].Rows[i]["lblname_Text"].ToString().Trim().Length > 0)
-                            VarNameVarLabel.Add(metadata.Tables[TABLENAME_LBLNAME].Rows[i][COLNAME_VARNAME].ToString(), metadata.Tables[TABLENAME_LBLNAME].Rows[i]["lblname_Text"].ToString());
+                            VarNameValLabName.Add(metadata.Tables[TABLENAME_LBLNAME].Rows[i][COLNAME_VARNAME].ToString(), metadata.Tables[TABLENAME_LBLNAME].Rows[i]["lblname_Text"].ToString());
                     }
                 }
                 #endregion Build the data table with the column name as mapped with the variable label
@@ -85,25 +85,25 @@ namespace DX_STATA.Classes
                 foreach (DataRow drow in metadata.Tables[TABLENAME_O].Rows)
                 {
                     newRow = data.NewRow();
-                    DataRow[] ralaka = drow.GetChildRows("o_v");
+                    DataRow[] valueRows = drow.GetChildRows("o_v");
                     for (int i = 0; i < data.Columns.Count; i++)
                     {
                         // Values are assigned by position, so every observation needs at least as
                         // many children as there are columns.
-                        newRow[i] = ralaka[i]["v_Text"].ToString();
+                        newRow[i] = valueRows[i]["v_Text"].ToString();
                     }
 
                     //Map value labels
                     if (ValLabDict.Count > 0)
                     {
-                        foreach (string varname in VarNameVarLabel.Keys)
+                        foreach (string varname in VarNameValLabName.Keys)
                         {
                             try
                             {
                                 // Replaces a raw value with its label when the set applies to a
                                 // column and the value has a label. Missing keys throw and are
                                 // ignored, leaving the raw value.
-                                newRow[data.Columns[varname].Ordinal] = ValLabDict[VarNameVarLabel[varname]][newRow[data.Columns[varname].Ordinal].ToString()];
+                                newRow[data.Columns[varname].Ordinal] = ValLabDict[VarNameValLabName[varname]][newRow[data.Columns[varname].Ordinal].ToString()];
                             }
                             catch (Exception) { }
 
