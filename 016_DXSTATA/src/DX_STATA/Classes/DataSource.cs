@@ -24,7 +24,7 @@ namespace DX_STATA.Classes
         private int progressbarValue = 0;
         private int _maxAreaLevel;
         private Mapping _defaultElementMap;
-        private dataSourceEventHandler d;
+        private dataSourceEventHandler progressHandler;
         private Dictionary<string, Dictionary<string, string>> lookupTables = new Dictionary<string,Dictionary<string, string>>();
         private string _subgroupValColumnName;
         private string _subgroupAgeColumnName;
@@ -62,8 +62,8 @@ namespace DX_STATA.Classes
         /// </summary>
         public event dataSourceEventHandler incrementProgressBar
         {
-            add { d += new dataSourceEventHandler(value); }
-            remove { d -= new dataSourceEventHandler(value); }
+            add { progressHandler += new dataSourceEventHandler(value); }
+            remove { progressHandler -= new dataSourceEventHandler(value); }
         }
         /// <summary>
         /// Returns the total number of progress ticks. That is one per column mapping plus one, and
@@ -220,21 +220,21 @@ namespace DX_STATA.Classes
             {
                 if (ValidateMappings())
                 {
-                    // d is called without a null check, so an incrementProgressBar handler must be
-                    // attached before processing. If none is attached, the call throws and
-                    // ProcessData returns false before anything is written.
-                    d(progressbarValue);
+                    // progressHandler is called without a null check, so an incrementProgressBar
+                    // handler must be attached before processing. If none is attached, the call
+                    // throws and ProcessData returns false before anything is written.
+                    progressHandler(progressbarValue);
                     
                     // Order matters. processColumnValues fills AreaMapping, MaxAreaLevel and the
                     // subgroup column names that processArea and processSubgroup read next.
                     processColumnValues();
                     processArea();
                     progressbarValue++;
-                    d(progressbarValue);
+                    progressHandler(progressbarValue);
 
                     processSubgroup();
                     progressbarValue++;
-                    d(progressbarValue);
+                    progressHandler(progressbarValue);
 
                     // Default records and default values are written before row values, so the
                     // lookups loaded in proceessRowValues can already see them.
@@ -309,7 +309,7 @@ namespace DX_STATA.Classes
                             // MaxProgressbarValue.
                             ProcessDataValue(elementMap, row[deMap.DataColumnName].ToString());
                             progressbarValue++;
-                            d(progressbarValue);
+                            progressHandler(progressbarValue);
                         }
                     }
                 }
@@ -1000,7 +1000,7 @@ namespace DX_STATA.Classes
                     default: break;
                 }
                 progressbarValue++;
-                d(progressbarValue);
+                progressHandler(progressbarValue);
             }
         }
         /// <summary>
