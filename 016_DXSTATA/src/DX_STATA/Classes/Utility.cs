@@ -39,7 +39,7 @@ namespace DX_STATA.Classes
         public static string gsDataFldrpath = string.Empty;
         public static string gsDefaultIndicator = string.Empty;
         public static string gsDefaultUnit = string.Empty;
-        public static string gsDefaultvoidgroup = string.Empty;
+        public static string gsDefaultSubgroup = string.Empty;
         public static string gsDefaultArea = string.Empty;
         public static string gsDefaultTime = string.Empty;
         public static string gsDefaultSource = string.Empty;        
