@@ -317,8 +317,8 @@ namespace DX_STATA.Forms
                             return false;
                         }
 
-                        string strstrYear = strSrt.Substring(0, endSrt.IndexOf("."));
-                        DateTime startDate = Convert.ToDateTime(strMonth + "." + 1 + "." + strstrYear);
+                        string startYear = strSrt.Substring(0, endSrt.IndexOf("."));
+                        DateTime startDate = Convert.ToDateTime(strMonth + "." + 1 + "." + startYear);
 
 
                         strMonth = endSrt.Substring(sComp.IndexOf(".") + 1);
@@ -378,8 +378,8 @@ namespace DX_STATA.Forms
 
                         // The date is built from its year, month and day parts, so the current
                         // culture's date pattern plays no part.
-                        string strstrYear = strSrt.Substring(0, strSrt.IndexOf("."));
-                        DateTime startDate = new DateTime(Convert.ToInt32(strstrYear), Convert.ToInt32(strMonth), Convert.ToInt32(strDay));
+                        string startYear = strSrt.Substring(0, strSrt.IndexOf("."));
+                        DateTime startDate = new DateTime(Convert.ToInt32(startYear), Convert.ToInt32(strMonth), Convert.ToInt32(strDay));
 
 
                         strMonth = endSrt.Substring(endSrt.IndexOf(".") + 1, 2);
