@@ -46,7 +46,7 @@ namespace XML_Editor
         /// form record position.
         /// </summary>
         private static int interrupt = 0;
-        private static int count = 1;
+        private static int recordNumber = 1;
 
         // Righ to Left
         private RightToLeft RTL;
@@ -349,8 +349,7 @@ namespace XML_Editor
                 tvwXmlTree.ImageList = myImageList;
                 tvwXmlTree.Nodes.Add(new TreeNode(dom.DocumentElement.Name));
 
-                TreeNode tn = new TreeNode();
-                tn = tvwXmlTree.Nodes[0];
+                TreeNode tn = tvwXmlTree.Nodes[0];
 
                 AddNode(dom.DocumentElement, tn);
             }
@@ -388,19 +387,16 @@ namespace XML_Editor
                         // with none the CDATA image, and one with more the complex-element image.
                         if (xnTemp.ChildNodes.Count == 1)
                         {
-                            tTemp.ImageIndex = -1;
                             tTemp.ImageIndex = 1;
                             tTemp.SelectedImageIndex = 1;
                         }
                         else if (xnTemp.ChildNodes.Count == 0)
                         {
-                            tTemp.ImageIndex = -1;
                             tTemp.ImageIndex = 2;
                             tTemp.SelectedImageIndex = 2;
                         }
                         else
                         {
-                            tTemp.ImageIndex = -1;
                             tTemp.ImageIndex = 0;
                             tTemp.SelectedImageIndex = 0;
                         }
@@ -434,9 +430,9 @@ namespace XML_Editor
         {
             try
             {
-                // When the selection is the tree's top node, the document element itself is edited
+                // When the selection is the tree's root node, the document element itself is edited
                 // and no path is built.
-                if (tvwXmlTree.SelectedNode != tvwXmlTree.TopNode)
+                if (tvwXmlTree.SelectedNode != tvwXmlTree.Nodes[0])
                 {
                     // The arrays cap the selected node's depth below the root at 50 levels.
                     int[] nodeNum = new int[50];
@@ -474,12 +470,10 @@ namespace XML_Editor
                     xn = dom.DocumentElement.ChildNodes[nodeNum[iLevel - 1]];
                     rtbxn = rtbdom.DocumentElement.ChildNodes[nodeNum[iLevel - 1]];
 
-                    int iCounter = 0;
                     for (int i = iLevel - 1; i > 0; i--)
                     {
                         xn = xn.ChildNodes[nodeNum[i - 1]];
                         rtbxn = rtbxn.ChildNodes[nodeNum[i - 1]];
-                        iCounter++;
                     }
 
                 }
@@ -490,7 +484,7 @@ namespace XML_Editor
                 }
 
                 // Every newly selected element starts form navigation on its first record.
-                count = 1;
+                recordNumber = 1;
 
 
                 // Order matters: the grid has to be filled and pruned by GetTotal before
@@ -549,14 +543,14 @@ namespace XML_Editor
 
                     // The last-record case is tested first, so with a single record Previous and
                     // First stay enabled; the panel is hidden in that case anyway.
-                    if (count == total)
+                    if (recordNumber == total)
                     {
                         btnNext.Enabled = false;
                         btnLast.Enabled = false;
                         btnPrevious.Enabled = true;
                         btnFirst.Enabled = true;
                     }
-                    else if (count == 1)
+                    else if (recordNumber == 1)
                     {
                         btnPrevious.Enabled = false;
                         btnFirst.Enabled = false;
@@ -575,7 +569,7 @@ namespace XML_Editor
 
                     if (dgXmlData.Rows.Count > 0)
                     {
-                        for (int k = 0; k < dgXmlData.Rows[count - 1].Cells.Count; k++)
+                        for (int k = 0; k < dgXmlData.Rows[recordNumber - 1].Cells.Count; k++)
                         {
                             if (dgXmlData.Columns[k].Name != "TagName")
                             {
@@ -598,8 +592,8 @@ namespace XML_Editor
                                     txtDataValue[iLabelNum].Size = new System.Drawing.Size(500, 20);
                                     txtDataValue[iLabelNum].TabIndex = 1;
 
-                                    if (dgXmlData.Rows[count - 1].Cells[k].Value != null)
-                                        txtDataValue[iLabelNum].Text = dgXmlData.Rows[count - 1].Cells[k].Value.ToString();
+                                    if (dgXmlData.Rows[recordNumber - 1].Cells[k].Value != null)
+                                        txtDataValue[iLabelNum].Text = dgXmlData.Rows[recordNumber - 1].Cells[k].Value.ToString();
                                     else
                                         txtDataValue[iLabelNum].Text = "";
 
@@ -608,9 +602,9 @@ namespace XML_Editor
 
                                     iLabelNum++;
                                 }
-                                else if (dgXmlData.Rows[count - 1].Cells[k].Value != null || dgXmlData.Rows[count - 1].Cells[dgXmlData.Columns["TagName"].Index].Value != null)
+                                else if (dgXmlData.Rows[recordNumber - 1].Cells[k].Value != null || dgXmlData.Rows[recordNumber - 1].Cells[dgXmlData.Columns["TagName"].Index].Value != null)
                                 {
-                                    if (dgXmlData.Rows[count - 1].Cells[k].Value != null)
+                                    if (dgXmlData.Rows[recordNumber - 1].Cells[k].Value != null)
                                     {
                                         lblDataName[iLabelNum] = new Label();
                                         lblDataName[iLabelNum].AutoSize = true;
@@ -627,10 +621,10 @@ namespace XML_Editor
                                         txtDataValue[iLabelNum].Size = new System.Drawing.Size(500, 20);
                                         txtDataValue[iLabelNum].TabIndex = 1;
 
-                                        if (dgXmlData.Rows[count - 1].Cells[k].Value == null)
+                                        if (dgXmlData.Rows[recordNumber - 1].Cells[k].Value == null)
                                             txtDataValue[iLabelNum].Text = "";
                                         else
-                                            txtDataValue[iLabelNum].Text = dgXmlData.Rows[count - 1].Cells[k].Value.ToString();
+                                            txtDataValue[iLabelNum].Text = dgXmlData.Rows[recordNumber - 1].Cells[k].Value.ToString();
 
 
                                         tabForm.Controls["pnlData"].Controls.Add(lblDataName[iLabelNum]);
@@ -662,8 +656,6 @@ namespace XML_Editor
 
             XmlNamespaceManager xnManager = new XmlNamespaceManager(dom.NameTable);
 
-            xnManager = new XmlNamespaceManager(dom.NameTable);
-
             int iColon;
             string tag;
 
@@ -673,7 +665,7 @@ namespace XML_Editor
             {
                 iColon = dom.DocumentElement.Name.IndexOf(':');
                 tag = dom.DocumentElement.Name.Substring(0, iColon);
-                xnManager.AddNamespace(tag, dom.DocumentElement.Attributes.GetNamedItem("xmlns:" + tag).Value.ToString());
+                xnManager.AddNamespace(tag, dom.DocumentElement.Attributes.GetNamedItem("xmlns:" + tag).Value);
             }
             else
             {
@@ -822,10 +814,10 @@ namespace XML_Editor
                                                 s2 = xn.ChildNodes[i].ChildNodes[k].ChildNodes[0].Name;
                                             }
 
-                                            // The prefix registered above lets SelectNodes match
-                                            // prefixed names. The result only decides whether the
-                                            // name repeats under this child.
-                                            XmlNodeList xnList = xn.ChildNodes[i].SelectNodes(xn.ChildNodes[i].ChildNodes[k].Name, xnManager);
+                                            // SelectNodes matches on the qualified name, so prefixed
+                                            // and default-namespace names both match. The result only
+                                            // decides whether the name repeats under this child.
+                                            XmlNodeList xnList = xn.ChildNodes[i].SelectNodes("*[name()='" + xn.ChildNodes[i].ChildNodes[k].Name + "']", xnManager);
 
                                             if (xnList != null)
                                             {
@@ -937,7 +929,7 @@ namespace XML_Editor
 
                             dgXmlData.Rows.Add(1);
                             iRow++;
-                            dgXmlData.Rows[iRow].Cells[dgXmlData.Columns["Text"].Index].Value = xn.ChildNodes[0].Value;
+                            dgXmlData.Rows[iRow].Cells[dgXmlData.Columns["Text"].Index].Value = "";
                         }
                     }
                 }
@@ -963,8 +955,8 @@ namespace XML_Editor
 
         private void GetTotal()
         {
-            // total is the number of form records, and count is a 1-based index into them. Rows
-            // with no value in either Text or Tag Name are removed here, so the grid itself
+            // total is the number of form records, and recordNumber is a 1-based index into them.
+            // Rows with no value in either Text or Tag Name are removed here, so the grid itself
             // shrinks.
             total = dgXmlData.Rows.Count;
 
@@ -1009,8 +1001,6 @@ namespace XML_Editor
         {
             XmlNamespaceManager xnManager = new XmlNamespaceManager(dom.NameTable);
 
-            xnManager = new XmlNamespaceManager(dom.NameTable);
-
             int iColon;
             string tag;
 
@@ -1018,7 +1008,7 @@ namespace XML_Editor
             {
                 iColon = dom.DocumentElement.Name.IndexOf(':');
                 tag = dom.DocumentElement.Name.Substring(0, iColon);
-                xnManager.AddNamespace(tag, dom.DocumentElement.Attributes.GetNamedItem("xmlns:" + tag).Value.ToString());
+                xnManager.AddNamespace(tag, dom.DocumentElement.Attributes.GetNamedItem("xmlns:" + tag).Value);
             }
             else
             {
@@ -1068,10 +1058,9 @@ namespace XML_Editor
                                         }
                                     }
 
-                                    // Assigning InnerXml parses the cell as markup. Typing "<b/>"
-                                    // creates a child element, and a bare "&" makes the assignment
-                                    // throw, which skips the rest of the walk.
-                                    xn.ChildNodes[i].InnerXml = dgXmlData.Rows[iRow].Cells[dgXmlData.Columns["Text"].Index].Value.ToString();
+                                    // The cell is escaped before it is assigned to InnerXml, so it
+                                    // is stored as plain text.
+                                    xn.ChildNodes[i].InnerXml = System.Security.SecurityElement.Escape(dgXmlData.Rows[iRow].Cells[dgXmlData.Columns["Text"].Index].Value.ToString());
 
                                     topLevel = i;
                                 }
@@ -1107,7 +1096,7 @@ namespace XML_Editor
                                                 s2 = xn.ChildNodes[i].ChildNodes[k].ChildNodes[0].Name;
                                             }
 
-                                            XmlNodeList xnList = xn.ChildNodes[i].SelectNodes(xn.ChildNodes[i].ChildNodes[k].Name, xnManager);
+                                            XmlNodeList xnList = xn.ChildNodes[i].SelectNodes("*[name()='" + xn.ChildNodes[i].ChildNodes[k].Name + "']", xnManager);
 
                                             if (xnList != null)
                                             {
@@ -1123,7 +1112,7 @@ namespace XML_Editor
                                                             }
                                                         }
 
-                                                        xn.ChildNodes[i].ChildNodes[k].ChildNodes[0].Value = dgXmlData.Rows[iRow].Cells[dgXmlData.Columns[xn.ChildNodes[i].ChildNodes[k].Name + k.ToString()].Index].Value.ToString();
+                                                        SetFirstChildValue(xn.ChildNodes[i].ChildNodes[k], dgXmlData.Rows[iRow].Cells[dgXmlData.Columns[xn.ChildNodes[i].ChildNodes[k].Name + k.ToString()].Index].Value.ToString());
 
                                                         topLevel = i;
                                                     }
@@ -1140,7 +1129,7 @@ namespace XML_Editor
                                                             }
                                                         }
 
-                                                        xn.ChildNodes[i].ChildNodes[k].ChildNodes[0].Value = dgXmlData.Rows[iRow].Cells[dgXmlData.Columns[xn.ChildNodes[i].ChildNodes[k].Name].Index].Value.ToString();
+                                                        SetFirstChildValue(xn.ChildNodes[i].ChildNodes[k], dgXmlData.Rows[iRow].Cells[dgXmlData.Columns[xn.ChildNodes[i].ChildNodes[k].Name].Index].Value.ToString());
 
                                                         topLevel = i;
 
@@ -1159,7 +1148,7 @@ namespace XML_Editor
                         if (xn.ChildNodes.Count == 0)
                         {
                             iRow++;
-                            xn.ChildNodes[0].Value = dgXmlData.Rows[iRow].Cells[dgXmlData.Columns["Text"].Index].Value.ToString();
+                            SetFirstChildValue(xn, dgXmlData.Rows[iRow].Cells[dgXmlData.Columns["Text"].Index].Value.ToString());
 
                         }
                     }
@@ -1192,18 +1181,19 @@ namespace XML_Editor
 
                     if (dgXmlData.Rows.Count > 0)
                     {
-                        for (int k = 0; k < dgXmlData.Rows[count - 1].Cells.Count; k++)
+                        for (int k = 0; k < dgXmlData.Rows[recordNumber - 1].Cells.Count; k++)
                         {
                             // Must use the same filter LoadDataForm used when it created the text
-                            // boxes (non-null cells, Tag Name excluded), so that iLabelNum matches
-                            // text box to column.
-                            if (dgXmlData.Rows[count - 1].Cells[k].Value != null
+                            // boxes (non-null cells or any cell of a Text-only grid, Tag Name
+                            // excluded), so that iLabelNum matches text box to column.
+                            if ((dgXmlData.Rows[recordNumber - 1].Cells[k].Value != null
+                                || (dgXmlData.Columns.Count == 1 && dgXmlData.Columns[0].Name == "Text"))
                                 && dgXmlData.Columns[k].Name != "TagName")
                             {
                                 // The label's Tag holds the column name, so each text box is
                                 // written back to its own column even when the visible header
                                 // repeats.
-                                dgXmlData.Rows[count - 1].Cells[dgXmlData.Columns[lblDataName[iLabelNum].Tag.ToString()].Index].Value = txtDataValue[iLabelNum].Text;
+                                dgXmlData.Rows[recordNumber - 1].Cells[dgXmlData.Columns[lblDataName[iLabelNum].Tag.ToString()].Index].Value = txtDataValue[iLabelNum].Text;
                                 iLabelNum++;
                             }
                         }
@@ -1232,12 +1222,13 @@ namespace XML_Editor
         {
             try
             {
-                if (tvwXmlTree.SelectedNode != tvwXmlTree.TopNode)
+                if (tvwXmlTree.SelectedNode != tvwXmlTree.Nodes[0])
                 {
                     tvwXmlTree.SelectedNode.Collapse();
                     // Clearing first is required: AddNode reads back inTreeNode.Nodes[i], which is
                     // the node it just added only if the collection started empty.
                     tvwXmlTree.SelectedNode.Nodes.Clear();
+                    tvwXmlTree.SelectedNode.Text = xn.Name;
                     AddNode(xn, tvwXmlTree.SelectedNode);
                 }
 
@@ -1406,20 +1397,18 @@ namespace XML_Editor
                     // gives nodeLoc 2.
                     if (tvwXmlTree.SelectedNode.Text.StartsWith("<") && tvwXmlTree.SelectedNode.Text.EndsWith("/>"))
                     {
-                        string ss = tvwXmlTree.SelectedNode.Text;
-                        string[] s1 = ss.Split(' ');
                         if (treeNode == tvwXmlTree.SelectedNode.Parent)
                         {
                             for (int i = 0; i < treeNode.Nodes.Count; i++)
                             {
-                                string treeNodess = treeNode.Nodes[i].Text;
-                                string[] treeNodes = treeNodess.Split(' ');
+                                string siblingText = treeNode.Nodes[i].Text;
+                                string[] siblingWords = siblingText.Split(' ');
 
-                                string selTreeNode = tvwXmlTree.SelectedNode.Text;
-                                string[] selNodes = selTreeNode.Split(' ');
-                                if (treeNodes.Length > 0 && selNodes.Length > 0)
+                                string selectedText = tvwXmlTree.SelectedNode.Text;
+                                string[] selectedWords = selectedText.Split(' ');
+                                if (siblingWords.Length > 0 && selectedWords.Length > 0)
                                 {
-                                    if (treeNodes[0] == selNodes[0] && interrupt != -1)
+                                    if (siblingWords[0] == selectedWords[0] && interrupt != -1)
                                     {
                                         nodeLoc++;
                                     }
@@ -1712,15 +1701,32 @@ namespace XML_Editor
         /// </summary>
         private void tvwXmlTree_BeforeSelect(object sender, TreeViewCancelEventArgs e)
         {
-            if (tabData.SelectedIndex == 0) //Data
+            // A node selected again after the save below rebuilt its branch was saved already.
+            bool isReselect = e.Node == tSelectedNode;
+            tSelectedNode = null;
+            TreeNode parentNode = tvwXmlTree.SelectedNode;
+            int[] indexPath = GetIndexPath(e.Node, parentNode);
+
+            if (!isReselect && tabData.SelectedIndex == 0) //Data
             {
                 if (tabControl1.SelectedIndex == 0)
                 { SaveDataForm(); }
                 else if (tabControl1.SelectedIndex == 1)
                 { SaveDataGrid(); }
             }
-            else if (tabData.SelectedIndex == 1) //Attributes
+            else if (!isReselect && tabData.SelectedIndex == 1) //Attributes
             { SaveAttributes(); }
+
+            // The save rebuilds the selected node's children, so a node taken from them is
+            // selected through its rebuilt copy.
+            if (!isReselect && e.Node != null && e.Node.TreeView == null)
+            {
+                e.Cancel = true;
+                TreeNode target = GetNodeAtPath(parentNode, indexPath);
+                tSelectedNode = target;
+                if (target != null)
+                    BeginInvoke(new MethodInvoker(delegate { tvwXmlTree.SelectedNode = target; }));
+            }
             // IsEntered is cleared while the source is reloaded, so the TextChanged handler does
             // not collapse the tree; it is then restored.
             bool boolTextChange = IsEntered;
@@ -1729,6 +1735,38 @@ namespace XML_Editor
             LoadSource();
 
             IsEntered = boolTextChange;
+        }
+
+        private static int[] GetIndexPath(TreeNode node, TreeNode ancestor)
+        {
+            System.Collections.Generic.List<int> path = new System.Collections.Generic.List<int>();
+            for (TreeNode t = node; t != null && t != ancestor; t = t.Parent)
+                path.Insert(0, t.Index);
+            return path.ToArray();
+        }
+
+        private static TreeNode GetNodeAtPath(TreeNode root, int[] path)
+        {
+            TreeNode node = root;
+            foreach (int i in path)
+            {
+                if (node == null || i >= node.Nodes.Count)
+                    return null;
+                node = node.Nodes[i];
+            }
+            return node;
+        }
+
+        /// <summary>
+        /// Writes the value into the node's first child, or as escaped text of the node itself
+        /// when it has no children.
+        /// </summary>
+        private static void SetFirstChildValue(XmlNode node, string value)
+        {
+            if (node.ChildNodes.Count > 0)
+                node.ChildNodes[0].Value = value;
+            else
+                node.InnerXml = System.Security.SecurityElement.Escape(value);
         }
 
         /// <summary>
@@ -1767,19 +1805,19 @@ namespace XML_Editor
 
         private void btnFirst_Click_1(object sender, EventArgs e)
         {
-            // The current record is saved before count moves; otherwise edits in the form would be
-            // lost on navigation.
+            // The current record is saved before recordNumber moves; otherwise edits in the form
+            // would be lost on navigation.
             SaveDataForm();
-            count = 1;
+            recordNumber = 1;
             LoadDataForm();
         }
 
         private void btnNext_Click(object sender, EventArgs e)
         {
-            if (count < total)
+            if (recordNumber < total)
             {
                 SaveDataForm();
-                count++;
+                recordNumber++;
                 LoadDataForm();
             }
         }
@@ -1787,9 +1825,9 @@ namespace XML_Editor
         private void btnPrevious_Click(object sender, EventArgs e)
         {
             SaveDataForm();
-            if (count > 1)
+            if (recordNumber > 1)
             {
-                count--;
+                recordNumber--;
             }
             LoadDataForm();
         }
@@ -1797,7 +1835,7 @@ namespace XML_Editor
         private void btnLast_Click(object sender, EventArgs e)
         {
             SaveDataForm();
-            count = total;
+            recordNumber = total;
             LoadDataForm();
         }
 

@@ -1,7 +1,9 @@
 using System;
 using System.Data;
+using System.Globalization;
 using System.IO;
 using System.Linq;
+using System.Threading;
 using System.Windows.Forms;
 using DX_STATA.Classes;
 using DX_STATA.Forms;
@@ -56,6 +58,27 @@ namespace DX_STATA.Tests
             Assert.Equal(new[] { "North", "South", "9" }, oSource.Rows.Cast<DataRow>().Select(r => r[0].ToString()));
             Assert.Equal(3, Step2.dgSource.Rows.Count);
             Assert.Equal(new[] { "Region name", "Year", "Literacy rate" }, (string[])Ctl<ComboBox>(Step2, "cmbColumnHeaders").DataSource);
+        }
+
+        [Fact]
+        public void TwoVariablesSharingAValueLabelSetBothGetItsLabels()
+        {
+            GoToMapping("regions.xml");
+
+            DataTable oSource = (DataTable)Step2.dgSource.DataSource;
+            Assert.Equal(new[] { "Region name", "Region of birth", "Literacy rate" }, oSource.Columns.Cast<DataColumn>().Select(c => c.ColumnName));
+            Assert.Equal(new[] { "North", "South" }, oSource.Rows.Cast<DataRow>().Select(r => r[0].ToString()));
+            Assert.Equal(new[] { "South", "North" }, oSource.Rows.Cast<DataRow>().Select(r => r[1].ToString()));
+        }
+
+        [Fact]
+        public void AFileWithoutVariableLabelsKeepsTheVariableNames()
+        {
+            GoToMapping("unlabelled.xml");
+
+            DataTable oSource = (DataTable)Step2.dgSource.DataSource;
+            Assert.Equal(new[] { "region", "rate" }, oSource.Columns.Cast<DataColumn>().Select(c => c.ColumnName));
+            Assert.Equal(new[] { "North", "South" }, oSource.Rows.Cast<DataRow>().Select(r => r[0].ToString()));
         }
 
         [Fact]
@@ -137,7 +160,8 @@ namespace DX_STATA.Tests
         public void J016_6_FinishCopiesTheTemplateAndRunsTheImportIntoIt()
         {
             // The template is an Access database, which can't be made here: a stand-in file lets the
-            // copies run; the inserts stop at the Access provider, which Mono lacks.
+            // copy run; the inserts stop at the Access provider, which Mono lacks, so the failed
+            // import is shown and the chosen file is not written.
             Directory.CreateDirectory(Path.GetDirectoryName(Utility.gsDefaultDbFileName));
             File.WriteAllText(Utility.gsDefaultDbFileName, "template");
             string sTarget = Path.Combine(Root, "literacy.mdb");
@@ -148,15 +172,15 @@ namespace DX_STATA.Tests
             Step2.btnAdd.PerformClick();
             Step2.txtIndicator.Text = "Literacy rate";
 
-            using (DialogAnswer oAnswer = new DialogAnswer("No").On("DialogForm", oForm => SaveAs(sTarget)))
+            using (DialogAnswer oAnswer = new DialogAnswer("OK").On("DialogForm", oForm => SaveAs(sTarget)))
             {
                 ClickButton(Step2.ucDI5NavigationBar, "Finish");
 
                 Assert.Equal("template", File.ReadAllText(Utility.gsTempFldrPath + "tempDX STATA.mdb"));
-                Assert.Equal("template", File.ReadAllText(sTarget));
+                Assert.False(File.Exists(sTarget));
                 // One column mapping and three rows: (1 + 1) + (0 + 2) * 3 progress steps.
                 Assert.Equal(8, Utility.goStatusBar.mProgressBar.Maximum);
-                Assert.Equal(new[] { "Do you want to exit?" }, oAnswer.Messages);
+                Assert.Contains("The data could not be imported.", oAnswer.Messages.Single());
             }
         }
 
@@ -220,6 +244,32 @@ namespace DX_STATA.Tests
                 Assert.Equal(new[] { "The value is not valid." }, oAnswer.Messages);
             }
             Assert.Equal("", Step2.txtTime.Text);
+        }
+
+        [Fact]
+        public void TheTimeDialogTakesADayRangeUnderADayFirstCulture()
+        {
+            GoToMapping("literacy.xml");
+            Step2.tab.SelectedTab = Step2.tbtable;
+            CultureInfo oCulture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("en-GB");
+            try
+            {
+                using (new DialogAnswer("OK").On("frmAddTime", oForm =>
+                {
+                    Ctl<ComboBox>(oForm, "cmbFormat").SelectedItem = "yyyy.mm.dd-yyyy.mm.dd";
+                    Ctl<AxMSMask.AxMaskEdBox>(oForm, "axMaskEdBox").Text = "2004011320041225";
+                    Ctl<Button>(oForm, "btnOk").PerformClick();
+                }))
+                {
+                    Step2.btnTime.PerformClick();
+                }
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = oCulture;
+            }
+            Assert.Equal("2004.01.13-2004.12.25", Step2.txtTime.Text);
         }
 
         [Fact]

@@ -103,7 +103,7 @@ namespace DX_Import_Free_Format_XLS.Forms
             this.Text = "Form3";
             this.Load += new EventHandler(frmLinkingStep_Load);
             this.DAFormCancelClicked += new WizForm.DAFormCancelClickedEventHandler(frmLinkingStep_DAFormCancelClicked);
-            this.Activated += new EventHandler(Form3_Activated);
+            this.Activated += new EventHandler(frmLinkingStep_Activated);
             this.DAFormSaveButtonClicked += new WizForm.DAFormSaveButtonClickedEventHandler(frmLinkingStep_DAFormSaveButtonClicked);
             this.DAFormFinishClicked += new WizForm.DAFormFinishClickedEventHandler(frmLinkingStep_DAFormFinishClicked);
             this.DAFormNextClicked += new WizForm.DAFormNextClickedEventHandler(frmLinkingStep_DAFormNextClicked);
@@ -124,7 +124,7 @@ namespace DX_Import_Free_Format_XLS.Forms
         /// The file list is rebuilt on every activation. Selecting index 0 triggers a reload of the
         /// first file.
         /// </summary>
-        private void Form3_Activated(object sender, EventArgs e)
+        private void frmLinkingStep_Activated(object sender, EventArgs e)
         {
             FillCombo();
             if (cmbFile.Items.Count > 0)
@@ -148,7 +148,8 @@ namespace DX_Import_Free_Format_XLS.Forms
         {
             ExcelControl1.CellSelectionChanged += new ExcelControl_CellSelectionChanged(CellSelectionChanged);
             LinkingWindowForm = new LinkingWindow();
-           
+            LinkingWindowForm.MappedValues += new MappingDelegate(MappedValues);
+            LinkingWindowForm.FormCloseEvent += new FormCloseDelegate(LinkingForm_FormCloseEvent);
         }
 
         /// <summary>
@@ -262,18 +263,18 @@ namespace DX_Import_Free_Format_XLS.Forms
         {
             if (DILinkingInfoDataTable.Columns.Contains("Column3") && DILinkingInfoDataTable.Columns.Contains("Column4"))
             {
-                ExcelDataSource.DefaultCellMap.IndicatorName = DILinkingInfoDataTable.Rows[0]["Column3"].ToString();
-                ExcelDataSource.DefaultCellMap.IndicatorGID = DILinkingInfoDataTable.Rows[0]["Column4"].ToString();
-                ExcelDataSource.DefaultCellMap.UnitName = DILinkingInfoDataTable.Rows[1]["Column3"].ToString();
-                ExcelDataSource.DefaultCellMap.UnitGID = DILinkingInfoDataTable.Rows[1]["Column4"].ToString();
-                ExcelDataSource.DefaultCellMap.Area = DILinkingInfoDataTable.Rows[4]["Column3"].ToString();
-                ExcelDataSource.DefaultCellMap.AreaID = DILinkingInfoDataTable.Rows[4]["Column4"].ToString();
-                ExcelDataSource.DefaultCellMap.SubgroupVal = DILinkingInfoDataTable.Rows[2]["Column3"].ToString();
-                ExcelDataSource.DefaultCellMap.SubgroupValGID = DILinkingInfoDataTable.Rows[2]["Column4"].ToString();
-                ExcelDataSource.DefaultCellMap.Timeperiod = DILinkingInfoDataTable.Rows[3]["Column3"].ToString();
-                ExcelDataSource.DefaultCellMap.TimeperiodType = (MappingType)Convert.ToInt32(DILinkingInfoDataTable.Rows[3]["Column4"].ToString());
-                ExcelDataSource.DefaultCellMap.Source = DILinkingInfoDataTable.Rows[5]["Column3"].ToString();
-                ExcelDataSource.DefaultCellMap.SourceType = (MappingType)Convert.ToInt32(DILinkingInfoDataTable.Rows[5]["Column4"].ToString());
+                ExcelDataSource.DefaultCellMap.IndicatorName = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.IndicatorRow]["Column3"].ToString();
+                ExcelDataSource.DefaultCellMap.IndicatorGID = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.IndicatorRow]["Column4"].ToString();
+                ExcelDataSource.DefaultCellMap.UnitName = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.UnitRow]["Column3"].ToString();
+                ExcelDataSource.DefaultCellMap.UnitGID = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.UnitRow]["Column4"].ToString();
+                ExcelDataSource.DefaultCellMap.Area = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.AreaRow]["Column3"].ToString();
+                ExcelDataSource.DefaultCellMap.AreaID = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.AreaRow]["Column4"].ToString();
+                ExcelDataSource.DefaultCellMap.SubgroupVal = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.SubgroupValRow]["Column3"].ToString();
+                ExcelDataSource.DefaultCellMap.SubgroupValGID = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.SubgroupValRow]["Column4"].ToString();
+                ExcelDataSource.DefaultCellMap.Timeperiod = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.TimeRow]["Column3"].ToString();
+                ExcelDataSource.DefaultCellMap.TimeperiodType = (MappingType)Convert.ToInt32(DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.TimeRow]["Column4"].ToString());
+                ExcelDataSource.DefaultCellMap.Source = DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.SourceRow]["Column3"].ToString();
+                ExcelDataSource.DefaultCellMap.SourceType = (MappingType)Convert.ToInt32(DILinkingInfoDataTable.Rows[DILinkDefaultValuesRows.SourceRow]["Column4"].ToString());
             }
         }
 
@@ -362,8 +363,6 @@ namespace DX_Import_Free_Format_XLS.Forms
         {
             if (!IsLinkingWindowOpened)
             {
-                LinkingWindowForm.MappedValues += new MappingDelegate(MappedValues);
-                LinkingWindowForm.FormCloseEvent += new FormCloseDelegate(LinkingForm_FormCloseEvent);
                 CellAddress = address;
                 LinkingWindowForm.DefaultCellMap = ExcelDataSource.DefaultCellMap;
                 LinkingWindowForm.TimeperiodCollection = ExcelDataSource.TimePeriods;
@@ -449,7 +448,7 @@ namespace DX_Import_Free_Format_XLS.Forms
         {
             frmPasteSpecial frm = new frmPasteSpecial();
             frm.PasteSpecialEvent += new PasteSpecialDelegate(PasteSpecialEvent);
-            DICellMapping CurrentCellMap = ExcelDataSource.GetMappingInfo(SourceCellAddress);
+            DICellMapping CurrentCellMap = GetLinkingInfo(SourceCellAddress);
             frm.Time = CurrentCellMap.CellMap.Timeperiod;
             frm.Indicator = CurrentCellMap.CellMap.IndicatorName;
             frm.Unit = CurrentCellMap.CellMap.UnitName;
