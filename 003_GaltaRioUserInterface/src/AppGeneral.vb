@@ -2400,6 +2400,12 @@ Module AppGeneral
 
     ''' <summary>Shows a loaded form by name (switching tabs), hiding the other modules' forms.</summary>
     Public Sub ShowThisChildForm(ByVal sFrmName As String)
+        ' A module closed from a worker thread (Update Registry's download) selects the next tab there;
+        ' the step is shown on the main window's thread, where Mono waits for its window to be mapped.
+        If gfrmMain.InvokeRequired Then
+            gfrmMain.Invoke(New Action(Of String)(AddressOf ShowThisChildForm), sFrmName)
+            Exit Sub
+        End If
         Dim oForm As Form = IsFormLoaded(sFrmName)
         Dim oChild As Form
         If oForm Is Nothing Then Exit Sub
