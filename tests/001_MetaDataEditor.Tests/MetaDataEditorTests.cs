@@ -67,7 +67,7 @@ namespace MetaDataEditor.Tests
             return doc.SelectSingleNode(xpath).InnerText;
         }
 
-        [Fact] // J001.1
+        [Fact]
         public void MaskBuildsOneCaptionedFieldPerEntryFilledFromTheXml()
         {
             uctMetaDataEditor ed = Open("fr");
@@ -81,7 +81,7 @@ namespace MetaDataEditor.Tests
             Assert.Null(Fields(ed)[3]);
         }
 
-        [Fact] // J001.2
+        [Fact]
         public void SourceTabShowsTheXmlWithTheFormEditsInThe002Editor()
         {
             uctMetaDataEditor ed = Open("en");
@@ -93,7 +93,7 @@ namespace MetaDataEditor.Tests
             Assert.Contains("<Name>Deaths</Name>", Get<RichTextBox>(source, "rtbSource").Text);
         }
 
-        [Fact] // J001.3
+        [Fact]
         public void XsltIsEditedAndWrittenBackOnTabChangeAndToTheBrowsedFile()
         {
             uctMetaDataEditor ed = Open("en");
@@ -113,7 +113,7 @@ namespace MetaDataEditor.Tests
             Assert.Contains("Indicator/Para", File.ReadAllText(other));
         }
 
-        [Fact] // J001.4
+        [Fact]
         public void PreviewWritesTheTransformPageBesideTheXml()
         {
             uctMetaDataEditor ed = Open("en");
@@ -125,7 +125,7 @@ namespace MetaDataEditor.Tests
             Assert.Contains("document.write(xml.transformNode(xsl))", page);
         }
 
-        [Fact] // J001.5 (the blob goes into MS Access, which is not here: the insert fails and nothing is changed)
+        [Fact] // The blob goes into MS Access, which is not here: the insert fails and nothing is changed
         public void ImageThatCannotBeStoredLeavesTheFieldAndTheNidsAsTheyWere()
         {
             uctMetaDataEditor ed = Open("en");
@@ -140,7 +140,7 @@ namespace MetaDataEditor.Tests
             Assert.False(File.Exists(Path.Combine(folder, "0.gif")));
         }
 
-        [Fact] // J001.6
+        [Fact]
         public void PlusIconOpensTheLargeEditorAndItsTextComesBackToTheField()
         {
             uctMetaDataEditor ed = Open("en");
@@ -171,7 +171,7 @@ namespace MetaDataEditor.Tests
             Assert.Equal("Births and deaths", Fields(ed)[0].Text);
         }
 
-        [Fact] // J001.7
+        [Fact]
         public void SaveWritesTheFormValuesIntoTheXmlEscaped()
         {
             uctMetaDataEditor ed = Open("en");
@@ -195,7 +195,7 @@ namespace MetaDataEditor.Tests
             Assert.Equal("a & b", doc.SelectSingleNode("/Indicator/Para/@lang").Value);
         }
 
-        [Fact] // J001.8
+        [Fact]
         public void CaptionsNameTheTabsAndReachThe002EditorAndRtlMirrors()
         {
             uctMetaDataEditor ed = Open("en");
@@ -217,7 +217,7 @@ namespace MetaDataEditor.Tests
             Assert.Equal(RightToLeft.Yes, Get<TabControl>(source, "tabData").RightToLeft);
         }
 
-        [Fact] // J001.9 (MS Access is not here: with no Access connection the insert reports failure)
+        [Fact] // MS Access is not here: with no Access connection the insert reports failure
         public void InsertImageReturnsZeroWhenTheBlobCannotBeStored()
         {
             Directory.CreateDirectory(folder);

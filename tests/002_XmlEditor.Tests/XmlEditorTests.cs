@@ -45,7 +45,7 @@ namespace XmlEditor.Tests
             tv.SelectedNode = node;
         }
 
-        [Fact] // J002.1
+        [Fact]
         public void FileIsShownAsTreeAndReadOnlySource()
         {
             string file = TempXml(Books);
@@ -63,7 +63,7 @@ namespace XmlEditor.Tests
             Assert.True(src.ReadOnly);
         }
 
-        [Fact] // J002.2
+        [Fact]
         public void SelectedNodeIsHighlightedInSource()
         {
             uctXMLEditor ed = Open(TempXml(Books));
@@ -75,7 +75,7 @@ namespace XmlEditor.Tests
             Assert.Equal(Books.IndexOf("<book id=\"b2\""), src.SelectionStart);
         }
 
-        [Fact] // J002.3
+        [Fact]
         public void GridEditOfRepeatedChildrenIsSavedToFile()
         {
             string file = TempXml(Books);
@@ -144,7 +144,7 @@ namespace XmlEditor.Tests
             Assert.Equal("Alpha", saved.SelectSingleNode("/catalog/book/title").InnerText);
         }
 
-        [Fact] // J002.4
+        [Fact]
         public void FormRecordIsSavedWhenMovingToTheNext()
         {
             string file = TempXml(Books);
@@ -208,7 +208,7 @@ namespace XmlEditor.Tests
             Assert.Equal("T31", Get<Panel>(ed, "pnlData").Controls["txtDataValue0"].Text);
         }
 
-        [Fact] // J002.5
+        [Fact]
         public void AttributeEditIsSavedToFile()
         {
             string file = TempXml(Books);
@@ -226,7 +226,7 @@ namespace XmlEditor.Tests
             Assert.Equal("b9", saved.SelectSingleNode("/catalog/book[2]/@id").Value);
         }
 
-        [Fact] // J002.6
+        [Fact]
         public void ClearAllEmptiesTheViewsAndSaveThenWritesNothing()
         {
             string file = TempXml(Books);
@@ -243,7 +243,7 @@ namespace XmlEditor.Tests
             Assert.Equal(Books, File.ReadAllText(file));
         }
 
-        [Fact] // J002.7
+        [Fact]
         public void CaptionsNameTheTabsAndRtlMirrorsThem()
         {
             uctXMLEditor ed = new uctXMLEditor();
@@ -265,7 +265,7 @@ namespace XmlEditor.Tests
             Assert.Equal(RightToLeft.Yes, tabControl1.RightToLeft);
         }
 
-        [Fact] // J002.8
+        [Fact]
         public void MirroredControlsAskForRightToLeftLayout()
         {
             const int WS_EX_LAYOUTRTL = 0x00400000;

@@ -43,7 +43,7 @@ Public Class CustomizationGalleryJobTests
     End Function
 
     <Fact>
-    Public Sub J003_C1_NewCustomizationWritesTheProductNameToDI5UI()
+    Public Sub NewCustomizationWritesTheProductNameToDI5UI()
         NewCustomization()
         Dim oForm As Form = Child("frmDC_ProductInfo")
         Assert.NotNull(oForm)
@@ -54,7 +54,7 @@ Public Class CustomizationGalleryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_C1_OpenTakesBackASavedCustomizationWithItsFolders()
+    Public Sub OpenTakesBackASavedCustomizationWithItsFolders()
         NewCustomization()
         CType(DataAdmin2.Member(Child("frmDC_ProductInfo"), "txtProductName"), TextBox).Text = "Opened"
         Assert.True(CBool(DataAdmin2.Run("AppGeneral", "DC_SaveValues")))
@@ -71,7 +71,7 @@ Public Class CustomizationGalleryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_C2_HomePageLinkSettingGoesToDI5UI()
+    Public Sub HomePageLinkSettingGoesToDI5UI()
         NewCustomization()
         Dim oForm As Form = ShowStep("frmDC_HomePage")
         Dim oCheck As CheckBox = CType(DataAdmin2.Member(oForm, "chkBx_ImgLink"), CheckBox)
@@ -81,7 +81,7 @@ Public Class CustomizationGalleryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_C3_IndicatorStepSavesItsTreesToPref()
+    Public Sub IndicatorStepSavesItsTreesToPref()
         NewCustomization()
         Dim oForm As Form = ShowStep("frmDC_Indicator")
         CType(DataAdmin2.Member(oForm, "chkShowIUS"), CheckBox).Checked = True
@@ -90,7 +90,7 @@ Public Class CustomizationGalleryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_C4_PreviewTakesTheHomePageColourOfTheCustomization()
+    Public Sub PreviewTakesTheHomePageColourOfTheCustomization()
         NewCustomization()
         DataAdmin2.Run("AppGeneral", "updateDI5UIFile", "general", "home_page_bg_color", "#FF0000")
         Dim oForm As Form = ShowStep("frmDC_Preview")
@@ -99,7 +99,7 @@ Public Class CustomizationGalleryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_C5_SaveAsWritesTheCustomizationFolder()
+    Public Sub SaveAsWritesTheCustomizationFolder()
         NewCustomization()
         CType(DataAdmin2.Member(Child("frmDC_ProductInfo"), "txtProductName"), TextBox).Text = "Saved"
         Assert.True(CBool(DataAdmin2.Run("AppGeneral", "DC_SaveValues")))
@@ -109,7 +109,7 @@ Public Class CustomizationGalleryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_G1_StandardGalleryWritesIndexAndMhtFiles()
+    Public Sub StandardGalleryWritesIndexAndMhtFiles()
         DataAdmin2.Invoke(mo.Main, "lnkDG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDG_New"), Nothing)
         Application.DoEvents()
         Dim oForm As Form = Child("frmDG_NewGallery")
@@ -135,7 +135,7 @@ Public Class CustomizationGalleryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_G2_OnlineGalleryTakesTheChosenWorkbooksThroughItsKeywordStep()
+    Public Sub OnlineGalleryTakesTheChosenWorkbooksThroughItsKeywordStep()
         DataAdmin2.Invoke(mo.Main, "lnlOG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnlOG_New"), Nothing)
         Application.DoEvents()
         Dim oSelect As Form = Child("frmOG_Select")
@@ -160,7 +160,7 @@ Public Class CustomizationGalleryJobTests
         Assert.Same(Child("frmOG_Destination"), mo.Main.ActiveMdiChild)
     End Sub
     <Fact>
-    Public Sub J003_G2_PublishCopiesEachWorkbookIntoTheGalleryAndShowsAKeywordFailure()
+    Public Sub PublishCopiesEachWorkbookIntoTheGalleryAndShowsAKeywordFailure()
         DataAdmin2.Invoke(mo.Main, "lnlOG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnlOG_New"), Nothing)
         Application.DoEvents()
         Dim sFile As String = mo.AppDir & "/ogpub/Rainfall - Table.xls"

@@ -104,7 +104,7 @@ Public Class DataEntryJobTests
     End Function
 
     <Fact>
-    Public Sub J003_E1_E5_DataEntryOpensAnOnlineDatabaseForAUserAndGoesOnToTheIndicators()
+    Public Sub DataEntryOpensAnOnlineDatabaseForAUserAndGoesOnToTheIndicators()
         Dim oTexts As New List(Of String)
         LogIn("timer", "clock", oTexts)
         ' Only the first commit's SQL Server "backup log" fails on MySQL: the assistant, notes and icons tables are made.
@@ -124,7 +124,7 @@ Public Class DataEntryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_U1_UsersManageListsTheDatasetsUsersAndAddsOneWithItsAccess()
+    Public Sub UsersManageListsTheDatasetsUsersAndAddsOneWithItsAccess()
         DataAdmin2.SetG("gbPiSP2", False)
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DU")
         Dim oSelect As Form = Loaded("frmDE_UM_Select")
@@ -149,7 +149,7 @@ Public Class DataEntryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_6_SaveAsCopiesTheWorkingCopyToTheNewFileBeforeReopeningItWithJet()
+    Public Sub SaveAsCopiesTheWorkingCopyToTheNewFileBeforeReopeningItWithJet()
         Dim sWork As String = Path.Combine(mo.AppDir, "DE_Temp0.tpl")
         Dim sSaveAs As String = Path.Combine(mo.AppDir, "Saved.mdb")
         File.WriteAllText(sWork, "working copy")
@@ -196,7 +196,7 @@ Public Class DataEntryJobTests
     End Function
 
     <Fact>
-    Public Sub J003_E2_IndicatorsTimeAreasAndSourcesArePickedWithAutoSelectByTheirDataAndASourceAndATimePeriodAreAdded()
+    Public Sub IndicatorsTimeAreasAndSourcesArePickedWithAutoSelectByTheirDataAndASourceAndATimePeriodAreAdded()
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         Dim oSource As Form = PickElements(True)
         Dim oSel As Object = DataAdmin2.T("DE_Module").GetField("goUserSelection").GetValue(Nothing)
@@ -245,7 +245,7 @@ Public Class DataEntryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_E3_TheGridOfTheSelectionsTakesDecimalsASortAndFootnotesAndIsSaved()
+    Public Sub TheGridOfTheSelectionsTakesDecimalsASortAndFootnotesAndIsSaved()
         DataAdmin2.T("DE_Module").GetField("gsDataViewCols").SetValue(Nothing, "timeperiod,area_id,area_name,indicator_name,data_value,unit_name,subgroup_val,source_name")
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         Dim oEntry As Form = NextStep(PickElements(), "FrmDE_DataEntry")
@@ -323,7 +323,7 @@ Public Class DataEntryJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_E4_TheInformationSheetsOfASelectedSourceAndAreaShowTheirNamesAndTheSourcesMetadataThroughItsStyleSheet()
+    Public Sub TheInformationSheetsOfASelectedSourceAndAreaShowTheirNamesAndTheSourcesMetadataThroughItsStyleSheet()
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         Dim oSource As Form = PickElements()
         Dim oSel As ListView = CType(DataAdmin2.Member(oSource, "lstSel"), ListView)

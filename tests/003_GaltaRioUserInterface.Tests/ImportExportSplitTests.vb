@@ -94,7 +94,7 @@ Public Class ImportExportSplitTests
     End Function
 
     <Fact>
-    Public Sub J003_I1_ImportTakesTheChosenSpreadsheetsAndOpensACopyOfTheTargetUpToJet()
+    Public Sub ImportTakesTheChosenSpreadsheetsAndOpensACopyOfTheTargetUpToJet()
         Dim sFolder As String = mo.AppDir & "/ImportSource"
         Directory.CreateDirectory(sFolder)
         File.WriteAllText(sFolder & "/Data_Literacy.xls", "")
@@ -136,7 +136,7 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
-    Public Sub J003_I1_SavedPairingsAreWrittenToTheMappingFileAndReadBack()
+    Public Sub SavedPairingsAreWrittenToTheMappingFileAndReadBack()
         Dim sFile As String = mo.AppDir & "/ImpMapping.xml"
         clsImpMapping.CheckAndCreateImpMappedFile(sFile)
         clsImpMapping.InsertRecordInINDMapping("Literacy rate", "IND1", "SRC9", "Literacy")
@@ -152,7 +152,7 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
-    Public Sub J003_I1_TheTemplateImportDialogHandsBackTheChosenMetadataFile()
+    Public Sub TheTemplateImportDialogHandsBackTheChosenMetadataFile()
         Dim sFolder As String = Path.Combine(mo.AppDir, "Metadata" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(sFolder)
         File.WriteAllText(sFolder & "/Literacy.xml", "<Metadata />")
@@ -168,7 +168,7 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
-    Public Sub J003_X1_ExportWritesTheSelectedDataAndTheAreaListToWorkbooks()
+    Public Sub ExportWritesTheSelectedDataAndTheAreaListToWorkbooks()
         OpenExportDatabase("1", "1,2")
         Assert.NotNull(Shown("frmEXP_SelectDB"))
         DataAdmin2.Invoke(Shown("frmEXP_SelectDB"), "uc_DI5_NavigationBar1_DINav_FormSelection_Changed", "frmEXP_Options")
@@ -183,7 +183,7 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
-    Public Sub J003_X1_BlankSheetsHoldEachSelectedAreaInTheOrderChosenAtTheSortStep()
+    Public Sub BlankSheetsHoldEachSelectedAreaInTheOrderChosenAtTheSortStep()
         OpenExportDatabase("1", "1,2")
         DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "EXP", "frmEXP_Sort")
         Dim oSort As Form = Shown("frmEXP_Sort")
@@ -202,7 +202,7 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
-    Public Sub J003_X1_AUnitPickedAtTheElementsStepNarrowsTheExportToIt()
+    Public Sub AUnitPickedAtTheElementsStepNarrowsTheExportToIt()
         Using oConnection As DI5_DB.DataBase = moDb.Open()
             oConnection.ExecuteNonQuery("INSERT INTO UT_Unit_en (Unit_NId, Unit_Name, Unit_GId, Unit_Global) VALUES (2, 'Number', 'NUMBER', 0)")
             oConnection.ExecuteNonQuery("INSERT INTO UT_Indicator_Unit_Subgroup (IUSNId, Indicator_NId, Unit_NId, Subgroup_Val_NId) VALUES (2, 1, 2, 1)")
@@ -231,7 +231,7 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
-    Public Sub J003_X1_AGridIsWrittenToAWorkbookInTheFormatChosenInTheExportOptions()
+    Public Sub AGridIsWrittenToAWorkbookInTheFormatChosenInTheExportOptions()
         Dim oOptions As New frmExportOptions
         DataAdmin2.OnDialog("frmExportOptions", Sub(oForm)
                                                     CType(DataAdmin2.Member(oForm, "radXLS"), RadioButton).Checked = True
@@ -263,7 +263,7 @@ Public Class ImportExportSplitTests
     End Function
 
     <Fact>
-    Public Sub J003_X2_KeyFamiliesAreWrittenAsSdmxWithTheirCodeTypes()
+    Public Sub KeyFamiliesAreWrittenAsSdmxWithTheirCodeTypes()
         Dim oTable As New DataTable
         For Each sColumn As String In New String() {"Indicator_NId", "Indicator_Name", "Unit_NId", "Unit_Name", "Subgroup_Val_NId", "Subgroup_Val"}
             oTable.Columns.Add(sColumn)
@@ -282,7 +282,7 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
-    Public Sub J003_P1_SplitCopiesTheDatabaseForTheChosenIndicatorAndRunsUpToTheJetCall()
+    Public Sub SplitCopiesTheDatabaseForTheChosenIndicatorAndRunsUpToTheJetCall()
         Dim sFolder As String = Path.Combine(mo.AppDir, "Split" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(sFolder & "/Out")
         File.WriteAllText(sFolder & "/Health.mdb", "")

@@ -73,7 +73,7 @@ Public Class LanguageJobTests
     End Function
 
     <Fact>
-    Public Sub J003_L1_ChoosingTheFileAndTheSourceLanguageShowsBothSideBySide()
+    Public Sub ChoosingTheFileAndTheSourceLanguageShowsBothSideBySide()
         Try
             Dim oTr As Form = OpenXmlTranslation()
             Assert.NotNull(oTr)
@@ -88,7 +88,7 @@ Public Class LanguageJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_L2_ATranslatedStringIsSavedIntoTheInterfaceLanguageFile()
+    Public Sub ATranslatedStringIsSavedIntoTheInterfaceLanguageFile()
         Try
             Dim oTr As Form = OpenXmlTranslation()
             CType(DataAdmin2.Member(oTr, "moDL_UltraGrid").DataSource, DataTable).Rows(0)(2) = "A propos"
@@ -103,7 +103,7 @@ Public Class LanguageJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_L6_ReplaceAllChangesEveryTranslatedStringThatHoldsTheText()
+    Public Sub ReplaceAllChangesEveryTranslatedStringThatHoldsTheText()
         Try
             Dim oTr As Form = OpenXmlTranslation()
             DataAdmin2.Invoke(oTr, "mFrmFindAndReplace_findValue", "Area", FrmDL_FindAndReplace.SearchColumn.TranslatedColumn, True, True, False, False, True, "Zone")
@@ -144,7 +144,7 @@ Public Class LanguageJobTests
     End Function
 
     <Fact>
-    Public Sub J003_L3_ANewTranslationGoesToTheTargetLanguageChosenFromTheList()
+    Public Sub ANewTranslationGoesToTheTargetLanguageChosenFromTheList()
         Try
             Dim oTo As Form = TargetStep()
             Assert.Contains("DI_French [fr]", CType(DataAdmin2.Member(oTo, "DI5_SelectionList").diprop_HashTableName, Hashtable).Keys.Cast(Of String))
@@ -190,7 +190,7 @@ Public Class LanguageJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_L3_ANewLanguageAddedOnTheTargetStepJoinsTheListWithItsPageDirection()
+    Public Sub ANewLanguageAddedOnTheTargetStepJoinsTheListWithItsPageDirection()
         Dim sList As String = mo.AppDir & "/Templates/Destination_Language.xml"
         Dim sOld As String = File.ReadAllText(sList)
         Try
@@ -217,7 +217,7 @@ Public Class LanguageJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_L1_L2_ATranslationGoesOutToAWorkbookAndComesBackFromItIntoTheLanguageFile()
+    Public Sub ATranslationGoesOutToAWorkbookAndComesBackFromItIntoTheLanguageFile()
         Dim sBook As String = msWork & "/French.xls"
         Try
             Dim oTr As Form = OpenXmlTranslation()
@@ -245,7 +245,7 @@ Public Class LanguageJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_L1_ATemplateToTranslateIsCopiedForTheStepsThatReadItsLanguages()
+    Public Sub ATemplateToTranslateIsCopiedForTheStepsThatReadItsLanguages()
         Try
             File.WriteAllBytes(msWork & "/World.tpl", New Byte() {0, 1, 0, 0})
             DataAdmin2.Invoke(mo.Main, "lnkDL_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnkDL_Open"), Nothing)
@@ -291,7 +291,7 @@ Public Class LanguageJobTests
     End Function
 
     <Fact>
-    Public Sub J003_L4_AValueTypedForAnElementGoesIntoItsInformationXmlAtItsPlaceAndOnToTheDatabaseCopyUpToJet()
+    Public Sub AValueTypedForAnElementGoesIntoItsInformationXmlAtItsPlaceAndOnToTheDatabaseCopyUpToJet()
         DataAdmin2.SetG("gDL_trglng", "DI_French [fr]")
         Dim oEdit As New frmDL_InfoEdit(7, "I", 0, False)
         Assert.Contains("OleDbConnection", Assert.ThrowsAny(Of Exception)(Sub() DataAdmin2.Invoke(oEdit, "frmMDO_Edit_Load", oEdit, EventArgs.Empty)).ToString())
@@ -310,7 +310,7 @@ Public Class LanguageJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_L5_ATopicsCellButtonOpensItsIntroductionInTwoEditorsAndReadsTheDatabaseCopyUpToJet()
+    Public Sub ATopicsCellButtonOpensItsIntroductionInTwoEditorsAndReadsTheDatabaseCopyUpToJet()
         Dim sShown As New List(Of String)
         Try
             Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = DatabaseTableGrid("Assistant_Topic")

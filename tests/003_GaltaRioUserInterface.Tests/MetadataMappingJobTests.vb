@@ -54,7 +54,7 @@ Public Class MetadataMappingJobTests
     End Function
 
     <Fact>
-    Public Sub J003_M1_MetadataOpensTheTemplateUpToJetAndTheEditorBuildsItsFormFromTheShippedMask()
+    Public Sub MetadataOpensTheTemplateUpToJetAndTheEditorBuildsItsFormFromTheShippedMask()
         ClickLink("lnkMDU_Open")
         Dim oSelect As Form = Child("frmMDO_Select")
         Assert.NotNull(oSelect)
@@ -104,7 +104,7 @@ Public Class MetadataMappingJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_A1_AreaMapsReadAndDrawTheShapeFileAndSelectAllItsAreas()
+    Public Sub AreaMapsReadAndDrawTheShapeFileAndSelectAllItsAreas()
         Dim oArea As Form = MapStep("lnkMAP_AREA")
         Try
             Assert.NotNull(oArea)
@@ -124,7 +124,7 @@ Public Class MetadataMappingJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_A2_FeatureMapsLoadTheShapesWithoutSelectingAreas()
+    Public Sub FeatureMapsLoadTheShapesWithoutSelectingAreas()
         Dim oArea As Form = MapStep("lnkMAP_Features")
         Try
             Assert.Equal("Step 2 - Features", CType(DataAdmin2.G("garrMAPForms"), String(,))(1, 1))
@@ -137,7 +137,7 @@ Public Class MetadataMappingJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_A3_BlocksAskForABlockNameInsteadOfAShapeFile()
+    Public Sub BlocksAskForABlockNameInsteadOfAShapeFile()
         Dim oArea As Form = MapStep("lnkMAP_Blocks")
         Try
             ' The block fields replace the shape file once the template's areas are read (Jet); the
@@ -164,7 +164,7 @@ Public Class MetadataMappingJobTests
     End Function
 
     <Fact>
-    Public Sub J003_Q1_SdmxRegistryIsAddedListedAndUpdated()
+    Public Sub SdmxRegistryIsAddedListedAndUpdated()
         mo.SetPref("pi", "pisdmx", "True")
         DataAdmin2.Run("AppGeneral", "LoadPrefrences")
         Dim oDone As Timer = Nothing
@@ -216,7 +216,7 @@ Public Class MetadataMappingJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_Q1_DeleteDropsTheChosenRegistryAndNumbersTheNextOneDown()
+    Public Sub DeleteDropsTheChosenRegistryAndNumbersTheNextOneDown()
         Dim sPref As String = File.ReadAllText(mo.AppDir & "/pref.xml")
         mo.SetPref("pi", "pisdmx", "True")
         mo.SetPref("sdmx_registry", "sr1.registry_name", "Alpha", "sr1.registry_url", "http://127.0.0.1/a", "sr2.registry_name", "Beta", "sr2.registry_url", "http://127.0.0.1/b")

@@ -133,7 +133,7 @@ Public Class ReportJobTests
     End Function
 
     <Fact>
-    Public Sub J003_R1_SummaryReportRunsUpToTheJetCall()
+    Public Sub SummaryReportRunsUpToTheJetCall()
         Dim oTexts As New List(Of String)
         Dim oTimer As Threading.Timer = AnswerDialogs(oTexts)
         Dim oForm As Form = Step1("lnkDBSummaryReport_LinkClicked", "frmDSR_DataSummaryReport")
@@ -145,7 +145,7 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_R2_RangeCheckReportListsTheValuesOutsideTheirRangeInAnExcelFile()
+    Public Sub RangeCheckReportListsTheValuesOutsideTheirRangeInAnExcelFile()
         moDb.Made().Dispose()
         Dim sXls As String = Path.Combine(mo.AppDir, "RangeCheck.xls")
         Dim oTexts As New List(Of String)
@@ -171,7 +171,7 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_R3_ComparisonCopiesTheTargetAndRunsUpToTheJetCall()
+    Public Sub ComparisonCopiesTheTargetAndRunsUpToTheJetCall()
         Dim oTexts As New List(Of String)
         Dim oTimer As Threading.Timer = AnswerDialogs(oTexts)
         Dim oRef As Form = Step1("lnkDCR_LinkClicked", "frmDCR_ReferenceDB")
@@ -187,7 +187,7 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_S1_RecommendedSourcesCopyTheDatabaseAndRunUpToTheJetCall()
+    Public Sub RecommendedSourcesCopyTheDatabaseAndRunUpToTheJetCall()
         Dim oTexts As New List(Of String)
         Dim oTimer As Threading.Timer = AnswerDialogs(oTexts)
         Dim oForm As Form = Step1("lnkREC_SRC_LinkClicked", "frmREC_SRC_SelectDB")
@@ -199,7 +199,7 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_S2_SpellCheckOfTheTablesWritesTheChosenWordBack()
+    Public Sub SpellCheckOfTheTablesWritesTheChosenWordBack()
         Dim oTexts As New List(Of String)
         Dim oTimer As Threading.Timer = AnswerDialogs(oTexts)
         Step1("LnkSPL_LinkClicked", "frmSPL_SelectDatabase")

@@ -26,7 +26,7 @@ Public Class ShellJobTests
     End Function
 
     <Fact>
-    Public Sub J003_1_StartShowsTheMainWindowWithItsTaskBoxesAndTheHomePage()
+    Public Sub StartShowsTheMainWindowWithItsTaskBoxesAndTheHomePage()
         Assert.Equal("GaltaRio 5.0 Data Admin", mo.Main.Text)
         Assert.Equal("File", CType(DataAdmin2.Member(mo.Main, "mnuFile"), MenuItem).Text)
         Assert.Equal(11, TaskBoxes().Count)
@@ -38,7 +38,7 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_1_ModuleSwitchesOfPrefHideTheirTaskBoxes()
+    Public Sub ModuleSwitchesOfPrefHideTheirTaskBoxes()
         mo.SetPref("module", "mod_avl", "10111111110")
         Try
             DataAdmin2.Run("AppGeneral", "LoadPrefrences")
@@ -54,7 +54,7 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_2_DailyUpdateCheckRecordsTodayWhenAutoUpdateIsOn()
+    Public Sub DailyUpdateCheckRecordsTodayWhenAutoUpdateIsOn()
         mo.SetPref("pi", "piau", "True", "pilaudt", "")
         Try
             DataAdmin2.Run("AppGeneral2", "CheckUpdateCall")
@@ -65,7 +65,7 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_3_AModuleRunsInOneTabAndItsFormComesBackWhenTheTabIsSelected()
+    Public Sub AModuleRunsInOneTabAndItsFormComesBackWhenTheTabIsSelected()
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DSR")
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DSR")
         Dim oTab As TabPage = TabFor("DSR")
@@ -84,7 +84,7 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_7_TheDataExchangeBoxListsTheExchangeToolsAndStartsOneWithTheAdminFolder()
+    Public Sub TheDataExchangeBoxListsTheExchangeToolsAndStartsOneWithTheAdminFolder()
         Dim oBox As Control = CType(DataAdmin2.Member(mo.Main, "xpTB_DEX"), Control)
         Assert.Contains(oBox.Controls.Cast(Of Control)(), Function(c) TypeOf c Is LinkLabel AndAlso c.Name = "Tool.exe")
 
@@ -116,7 +116,7 @@ Public Class ShellJobTests
     End Function
 
     <Fact>
-    Public Sub J003_8_ClosingATabClosesItsModuleForms()
+    Public Sub ClosingATabClosesItsModuleForms()
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DRC")
         Dim oTab As TabPage = TabFor("DRC")
         DataAdmin2.Invoke(mo.Main, "RemoveTabPage", oTab)
@@ -127,7 +127,7 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_9_PropertiesAreWrittenToPrefAndReadBack()
+    Public Sub PropertiesAreWrittenToPrefAndReadBack()
         Dim bWanted As Boolean = Not CBool(DataAdmin2.G("gbBigToolBar"))
         WithDialogs(Sub(oProps)
                         CType(DataAdmin2.Member(oProps, "chkBigToolBar"), CheckBox).Checked = bWanted
@@ -144,7 +144,7 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_10_AboutShowsTheProductNameAndVersion()
+    Public Sub AboutShowsTheProductNameAndVersion()
         Dim sTexts() As String = Nothing
         WithDialogs(Sub(oAbout)
                         sTexts = {oAbout.GetType().Name, CType(DataAdmin2.Member(oAbout, "lblAppName"), Label).Text, CType(DataAdmin2.Member(oAbout, "lblAppVersion"), Label).Text, CType(DataAdmin2.Member(oAbout, "txtDisclaimer"), Control).Text}
@@ -157,7 +157,7 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_11_HelpContentsStartsTheHelpFileOfTheLanguageOrElseTheEnglishOne()
+    Public Sub HelpContentsStartsTheHelpFileOfTheLanguageOrElseTheEnglishOne()
         ' The system starts the help file; here it is a script that records the path it was started as.
         Dim sHelp As String = DataAdmin2.G("gsFldrContent").ToString & "Help/"
         Dim sOut As String = mo.AppDir & "/help.txt"
@@ -180,7 +180,7 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_12_SupportHandsTheMailtoLinkToTheSystem()
+    Public Sub SupportHandsTheMailtoLinkToTheSystem()
         ' The system looks the link up as a program on PATH first; one named after it records its start.
         Dim sBin As String = mo.AppDir & "/mailbin"
         Dim sOut As String = mo.AppDir & "/mail.txt"
@@ -244,7 +244,7 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_13_SpellingChangesTheMisspeltWordInTheOpenGrid()
+    Public Sub SpellingChangesTheMisspeltWordInTheOpenGrid()
         ' An error left to the message loop makes Mono close the main window: Mono's RichTextBox
         ' threw one as the spelling dialog opened on text with spaces in a font that it had laid out
         ' before (here by the first cell's dialog).
@@ -274,7 +274,7 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_14_FindAndReplaceAllChangesTheTranslatedColumnOfTheOpenGrid()
+    Public Sub FindAndReplaceAllChangesTheTranslatedColumnOfTheOpenGrid()
         Try
             Dim oDt As DataTable = OpenTranslationGrid()
             Dim sLabels() As String = Nothing
@@ -296,7 +296,7 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_15_ContextCommandsSelectAndUnselectTheListItems()
+    Public Sub ContextCommandsSelectAndUnselectTheListItems()
         Dim oMenu As ContextMenu = CType(DataAdmin2.Member(mo.Main, "mnuCTX"), ContextMenu)
         Dim oList As New ListView With {.CheckBoxes = True}
         oList.Items.AddRange(New ListViewItem() {New ListViewItem("a"), New ListViewItem("b"), New ListViewItem("c")})
@@ -328,7 +328,7 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_8_ExitAsksFirstAndThenClosesEveryTab()
+    Public Sub ExitAsksFirstAndThenClosesEveryTab()
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DSR")
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DRC")
         Dim oClosing As New System.ComponentModel.CancelEventArgs

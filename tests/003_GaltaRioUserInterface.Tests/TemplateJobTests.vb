@@ -1,7 +1,7 @@
 Imports DataAdmin2 = GaltaRioUserInterface.Tests.DataAdmin
 
 ''' <summary>
-''' One test per job of the Template module (J003.4, J003.5, J003.T1-T10), opened from the main
+''' One test per job of the Template module, opened from the main
 ''' window as its Template and Tools links do. Templates are Access files and Jet is not here: the
 ''' database steps run up to the Jet call, and message boxes that follow are answered.
 ''' </summary>
@@ -53,7 +53,7 @@ Public Class TemplateJobTests
     End Function
 
     <Fact>
-    Public Sub J003_4_NewTemplateIsCopiedToAWorkingFileWhichIsOpenedThroughJet()
+    Public Sub NewTemplateIsCopiedToAWorkingFileWhichIsOpenedThroughJet()
         Dim sTemplates As String = mo.AppDir & "/Templates"
         Directory.CreateDirectory(sTemplates)
         File.WriteAllText(sTemplates & "/New Template.tpl", "template")
@@ -75,7 +75,7 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_5_SaveAsCopiesTheWorkingTemplateAndMakesTheCopyTheOpenFile()
+    Public Sub SaveAsCopiesTheWorkingTemplateAndMakesTheCopyTheOpenFile()
         Dim sWork As String = mo.AppDir & "/work.tpl"
         File.WriteAllText(sWork, "work")
         Dim sDest As String = mo.AppDir & "/saved.tpl"
@@ -91,7 +91,7 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_T1_TemplateOpensOnTheIndicatorsStepAndNextGoesToUnits()
+    Public Sub TemplateOpensOnTheIndicatorsStepAndNextGoesToUnits()
         Dim oInd As Form = OpenStep("frmDT_Indicator")
         Assert.Equal("frmDT_Indicator", DataAdmin2.G("gsDT_LastActiveForm"))
         Assert.Equal("frmDT_Unit", DataAdmin2.Run("AppGeneral", "GetNavigationForm", DataAdmin2.G("garrDTForms"), oInd.Name, "NEXT"))
@@ -99,13 +99,13 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_T2_UnitsStepShowsItsGrid()
+    Public Sub UnitsStepShowsItsGrid()
         Dim oUnit As Form = OpenStep("frmDT_Unit")
         Assert.True(Ctl(oUnit, "UltraGridUnit").Visible)
     End Sub
 
     <Fact>
-    Public Sub J003_T3_SubgroupStepsFollowEachOther()
+    Public Sub SubgroupStepsFollowEachOther()
         Dim oSex As Form = OpenStep("frmDT_SG_Sex")
         NextSavesThroughJet(oSex)
         OpenStep("frmDT_SG_Others")
@@ -113,7 +113,7 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_T4_IUSStepListsUnitsAndSubgroupsAndMinMaxFollows()
+    Public Sub IUSStepListsUnitsAndSubgroupsAndMinMaxFollows()
         Dim oIUS As Form = OpenStep("frmDT_IUS")
         Assert.Equal("Step 8 - Indicator Unit Subgroup", CStr(CObj(Ctl(oIUS, "uc_DI5_CaptionBar")).diprop_CaptionLeft))
         NextSavesThroughJet(oIUS)
@@ -121,7 +121,7 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_T5_ClassificationShapeButtonsMarkOnlyTheChosenShape()
+    Public Sub ClassificationShapeButtonsMarkOnlyTheChosenShape()
         Dim oIC As Form = OpenStep("frmDT_IndClassifications")
         Dim oCircle As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton = Ctl(oIC, "shpCircle")
         Dim oRect As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton = Ctl(oIC, "shpRect")
@@ -133,14 +133,14 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_T6_AreaStepsOpenInTheirOrder()
+    Public Sub AreaStepsOpenInTheirOrder()
         For Each sForm As String In New String() {"frmDT_AreaNames", "frmDT_AreaMaps", "frmDT_AreaLevels", "frmDT_AreaMapLayers", "frmDT_Area", "frmDT_AreaFeatures", "frmDT_AreaBlocks"}
             OpenStep(sForm)
         Next
     End Sub
 
     <Fact>
-    Public Sub J003_T7_InformationSheetOpensForAnIndicator()
+    Public Sub InformationSheetOpensForAnIndicator()
         Dim oInfo As New GaltaRio.UserInterface.frmDT_Information
         oInfo.SetParams(GaltaRio.UserInterface.Queries.InformationSheets.Indicator, 1, -1, -1, -1, False)
         AnswerAll(Sub() oInfo.Show())
@@ -149,7 +149,7 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_T8_ImportOffersTheSpreadsheetButtonOnlyToIndicatorsAndMetadata()
+    Public Sub ImportOffersTheSpreadsheetButtonOnlyToIndicatorsAndMetadata()
         Dim oImport As Form = CType(DataAdmin2.G("gfrmDTImport"), Form)
         CObj(oImport).SetCallingForm = "frmDT_Indicator"
         AnswerAll(Sub() oImport.Show())
@@ -161,7 +161,7 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_T9_UpdateRegistryDownloadsTheRegistryFileByFtp()
+    Public Sub UpdateRegistryDownloadsTheRegistryFileByFtp()
         Dim sRoot As String = mo.AppDir & "/ftproot"
         Directory.CreateDirectory(sRoot & "/reg")
         File.WriteAllText(sRoot & "/reg/registry.mdb", "registry rows")
@@ -199,7 +199,7 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_T10_ValidationResultsAreWrittenToTheSheetUnderTheirTitle()
+    Public Sub ValidationResultsAreWrittenToTheSheetUnderTheirTitle()
         Dim oValid As Form = Nothing
         AnswerAll(Sub() DataAdmin2.Invoke(mo.Main, "RunThisApplication", "VALID"))
         oValid = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDT_selectDB_Validate")
@@ -221,7 +221,7 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
-    Public Sub J003_T10_ValidateNextAndGotoOpenTheIndicatorAndLanguageSteps()
+    Public Sub ValidateNextAndGotoOpenTheIndicatorAndLanguageSteps()
         AnswerAll(Sub() DataAdmin2.Invoke(mo.Main, "RunThisApplication", "VALID"))
         Dim oSelect As Form = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDT_selectDB_Validate")
         Dim oNavigation As Object = DataAdmin2.Member(oSelect, "uc_DI5_NavigationBar1")
@@ -258,8 +258,8 @@ Public Class TemplateJobTests
     End Function
 
     <Fact>
-    Public Sub J003_T10_BackAndNextShowTheirStepInFrontOnTheScreen()
-        mo.CloseTabs("VALID")
+    Public Sub BackAndNextShowTheirStepInFrontOnTheScreen()
+        AnswerAll(Sub() mo.CloseTabs("VALID"))
         AnswerAll(Sub() DataAdmin2.Invoke(mo.Main, "RunThisApplication", "VALID"))
         Dim oSelect As Form = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDT_selectDB_Validate")
         Dim oNext As Button = CType(DataAdmin2.Member(DataAdmin2.Member(oSelect, "uc_DI5_NavigationBar1"), "btnNext"), Button)
@@ -270,6 +270,6 @@ Public Class TemplateJobTests
         Assert.Equal(oSelect.Name, FormOnScreen(oSelect))
         AnswerAll(Sub() oNext.PerformClick())
         Assert.Equal(oIndicator.Name, FormOnScreen(oIndicator))
-        mo.CloseTabs("VALID")
+        AnswerAll(Sub() mo.CloseTabs("VALID"))
     End Sub
 End Class

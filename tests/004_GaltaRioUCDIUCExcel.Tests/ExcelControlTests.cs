@@ -67,7 +67,7 @@ namespace GaltaRio.UC.DI_UCExcel.Tests
         }
 
         [Fact]
-        public void J004_1_ShowsTheWorkbookAndKeepsTheEventsSheetReadOnly()
+        public void ShowsTheWorkbookAndKeepsTheEventsSheetReadOnly()
         {
             Control.ActivateSheet = 1;
             Assert.Equal("Notes", View.ActiveSheet.Name);
@@ -83,7 +83,7 @@ namespace GaltaRio.UC.DI_UCExcel.Tests
         }
 
         [Fact]
-        public void J004_2_ReportsTheSelectedCellAndItsDoubleClick()
+        public void ReportsTheSelectedCellAndItsDoubleClick()
         {
             List<string> seen = new List<string>();
             Control.CellSelectionChanged += a => seen.Add("select " + a);
@@ -98,7 +98,7 @@ namespace GaltaRio.UC.DI_UCExcel.Tests
         }
 
         [Fact]
-        public void J004_3_CopyThenPasteHandsOnSourceAndTargets()
+        public void CopyThenPasteHandsOnSourceAndTargets()
         {
             string pasted = null, special = null;
             Control.CopyNPasteEvent += (s, t) => pasted = s + ">" + string.Join(",", t);
@@ -118,7 +118,7 @@ namespace GaltaRio.UC.DI_UCExcel.Tests
         }
 
         [Fact]
-        public void J004_4_ClearLinkInfoHandsOnTheSelectedCells()
+        public void ClearLinkInfoHandsOnTheSelectedCells()
         {
             string[] cleared = null;
             Control.ClearAllLinkInfo += c => cleared = c;
@@ -128,7 +128,7 @@ namespace GaltaRio.UC.DI_UCExcel.Tests
         }
 
         [Fact]
-        public void J004_5_FindAndReplaceHandsOnSelectionAndCurrentCell()
+        public void FindAndReplaceHandsOnSelectionAndCurrentCell()
         {
             string asked = null;
             Control.FindAndReplace += (cells, address, row, column) => asked = string.Join(",", cells) + "|" + address + "|" + row + "|" + column;
@@ -138,7 +138,7 @@ namespace GaltaRio.UC.DI_UCExcel.Tests
         }
 
         [Fact]
-        public void J004_6_MenuTextsComeFromTheLanguageFile()
+        public void MenuTextsComeFromTheLanguageFile()
         {
             string language = Path.Combine(Folder, "lng.xml");
             File.WriteAllText(language, "<?xml version=\"1.0\"?><!DOCTYPE language [<!ELEMENT language ANY><!ELEMENT lng EMPTY><!ATTLIST lng id ID #REQUIRED value CDATA #REQUIRED>]>" +
@@ -150,7 +150,7 @@ namespace GaltaRio.UC.DI_UCExcel.Tests
         }
 
         [Fact]
-        public void J004_7_CellsAndSheetsAreWrittenAndSaved()
+        public void CellsAndSheetsAreWrittenAndSaved()
         {
             DataTable links = new DataTable();
             links.Columns.Add("");
@@ -179,7 +179,7 @@ namespace GaltaRio.UC.DI_UCExcel.Tests
         }
 
         [Fact]
-        public void J004_8_TheContextMenuCanBeReplacedAndComesBackOnTheEventsSheet()
+        public void TheContextMenuCanBeReplacedAndComesBackOnTheEventsSheet()
         {
             ContextMenu own = new ContextMenu();
             Control.ExcelContextMenu = own;

@@ -4,7 +4,7 @@ Imports DI5_INIFile
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' One test per job of the data-transfer wizard (J005.1-J005.8), run through the program's own
+''' One test per job of the data-transfer wizard, run through the program's own
 ''' forms and backends. The MySQL side runs against MariaDB on this machine; MS Access (Jet) and
 ''' SQL Server are not here, so their calls are not reached.
 ''' </summary>
@@ -15,7 +15,7 @@ Public Class DXAccessRemoteTests
     End Sub
 
     <Fact>
-    Public Sub J005_1_TransferOption_SwitchesSourceAndDestination()
+    Public Sub TransferOption_SwitchesSourceAndDestination()
         Dim oStep As New frmOption
         oStep.InitUI()
         Assert.True(oStep.optUpload.Checked)
@@ -30,7 +30,7 @@ Public Class DXAccessRemoteTests
     End Sub
 
     <Fact>
-    Public Sub J005_2_Source_SavedMySqlConnection_ListsDatasetsAndTakesItsPrefix()
+    Public Sub Source_SavedMySqlConnection_ListsDatasetsAndTakesItsPrefix()
         MakeSourceDataset()
         SaveMySqlConnection(1, "Local MariaDB", SOURCE_DB)
         ' Picking a saved MySQL connection in step 2 makes the source MySQL and reads the entry.
@@ -50,7 +50,7 @@ Public Class DXAccessRemoteTests
     End Sub
 
     <Fact>
-    Public Sub J005_2_Source_AccessFolder_IsRememberedAndItsFilesListed()
+    Public Sub Source_AccessFolder_IsRememberedAndItsFilesListed()
         Dim sFolder As String = Path.Combine(gsAppPath, "data")
         Directory.CreateDirectory(sFolder)
         File.WriteAllText(Path.Combine(sFolder, "survey.mdb"), "")
@@ -67,7 +67,7 @@ Public Class DXAccessRemoteTests
     End Sub
 
     <Fact>
-    Public Sub J005_3_RemoteServer_SavesConnectionAndRefusesItsNameTwice()
+    Public Sub RemoteServer_SavesConnectionAndRefusesItsNameTwice()
         ' What Save does once the connection test passes.
         goApplication.Destination.SetConnection("Office server", "di_data", "dbhost", "sa", "secret", 0)
         StoreDBInfo(goApplication.Destination)
@@ -91,7 +91,7 @@ Public Class DXAccessRemoteTests
     End Sub
 
     <Fact>
-    Public Sub J005_4_Destination_MySqlDatasetAndBulkCount()
+    Public Sub Destination_MySqlDatasetAndBulkCount()
         MakeSourceDataset()
         SaveMySqlConnection(1, "Local MariaDB", SOURCE_DB)
         ' Picking a saved MySQL connection in step 3 makes the destination MySQL.
@@ -125,7 +125,7 @@ Public Class DXAccessRemoteTests
     End Sub
 
     <Fact>
-    Public Sub J005_5_Advance_ValidateTicksTablesThatDiffer_ApplySetsThem()
+    Public Sub Advance_ValidateTicksTablesThatDiffer_ApplySetsThem()
         MakeDatabase(SOURCE_DB)
         MakeDatabase(DESTINATION_DB)
         For Each sDb As String In New String() {SOURCE_DB, DESTINATION_DB}
@@ -169,7 +169,7 @@ Public Class DXAccessRemoteTests
     End Sub
 
     <Fact>
-    Public Sub J005_6_Transfer_PreparesMySqlDestinationFromTheScripts()
+    Public Sub Transfer_PreparesMySqlDestinationFromTheScripts()
         MakeSourceDataset()
         MakeDatabase(DESTINATION_DB)
         SaveMySqlConnection(1, "Source", SOURCE_DB)
@@ -209,7 +209,7 @@ Public Class DXAccessRemoteTests
     End Sub
 
     <Fact>
-    Public Sub J005_7_About_OpensTheAboutBox()
+    Public Sub About_OpensTheAboutBox()
         Dim oMain As New frmMain
         oMain.Show()
         Using oAnswer As New DialogAnswer("OK", "AboutForm")
@@ -220,7 +220,7 @@ Public Class DXAccessRemoteTests
     End Sub
 
     <Fact>
-    Public Sub J005_8_Exit_AsksFirst()
+    Public Sub Exit_AsksFirst()
         Dim oMain As New frmMain
         oMain.Show()
         Using oAnswer As New DialogAnswer("No")

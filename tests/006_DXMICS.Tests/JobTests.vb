@@ -7,7 +7,7 @@ Imports NPOI.HSSF.UserModel
 Public Class JobTests
 
     <Fact>
-    Public Sub J006_1_SelectHtmlFile_SetsTheFileAndRemembersTheFolder()
+    Public Sub SelectHtmlFile_SetsTheFileAndRemembersTheFolder()
         Start()
         Dim sDir As String = NewFolder()
         WriteHtmlTable(sDir, "mics.htm")
@@ -25,7 +25,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J006_2_InformationButton_ShowsTheClickedFile()
+    Public Sub InformationButton_ShowsTheClickedFile()
         Start()
         Dim frm As frmSelectHTML = CType(AppGeneral.oFormsArray(0), frmSelectHTML)
         Call_(frm, "DI5_SelectionList2_ClickAVL", "mics.htm")
@@ -39,7 +39,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J006_3_HeaderLayout_ParsesTheTableIntoLabelsHeadersAndValues()
+    Public Sub HeaderLayout_ParsesTheTableIntoLabelsHeadersAndValues()
         Start()
         AppGeneral.gsHTML_Filename = WriteHtmlTable(NewFolder(), "mics.htm")
         Dim frm As frmDefault = CType(AppGeneral.oFormsArray(1), frmDefault)
@@ -57,7 +57,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J006_4_ChooseDatabase_SetsTheMainDatabaseFile()
+    Public Sub ChooseDatabase_SetsTheMainDatabaseFile()
         Start()
         Dim sDir As String = NewFolder()
         File.WriteAllText(Path.Combine(sDir, "survey.mdb"), "")
@@ -74,7 +74,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J006_5_MappingAColumnHeader_RecordsTheElementAndItsType()
+    Public Sub MappingAColumnHeader_RecordsTheElementAndItsType()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "mics.htm"))
         frm.ucUGridCol1.ActiveCell = frm.ucUGridCol1.Rows(0).Cells(2)
         SetField(frm, "msInvokedBY", "COLS")
@@ -86,7 +86,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J006_6_TableDefaults_AreKeptPerTable()
+    Public Sub TableDefaults_AreKeptPerTable()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "mics.htm"))
         WithModals(Sub() Call_(frm, "btnTime_Click", frm.btnTime, EventArgs.Empty),
                    Sub(f)
@@ -117,7 +117,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J006_7_SaveMappings_WritesTheDxcFile()
+    Public Sub SaveMappings_WritesTheDxcFile()
         Dim sDir As String = NewFolder()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(sDir, "mics.htm"))
         AppGeneral.gsSpreadsheetFldrpath = sDir
@@ -130,7 +130,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J006_8_LoadMappings_ReplacesTheChosenParts()
+    Public Sub LoadMappings_ReplacesTheChosenParts()
         Dim sDir As String = NewFolder()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(sDir, "mics.htm"))
         AppGeneral.gsSpreadsheetFldrpath = sDir
@@ -153,7 +153,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J006_9_CellInformation_ShowsWhatTheCellResolvesTo()
+    Public Sub CellInformation_ShowsWhatTheCellResolvesTo()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "mics.htm"))
         frm.ucUGridCol1.ActiveCell = frm.ucUGridCol1.Rows(0).Cells(0)
         SetField(frm, "msInvokedBY", "COLS")
@@ -171,7 +171,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J006_10_Finish_WritesTheDataEntryWorkbook()
+    Public Sub Finish_WritesTheDataEntryWorkbook()
         Dim sDir As String = NewFolder()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(sDir, "mics.htm"))
         AppGeneral.gsSpreadsheetFldrpath = sDir
@@ -204,7 +204,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J006_11_Navigation_MovesBetweenStepsAndCancelAsks()
+    Public Sub Navigation_MovesBetweenStepsAndCancelAsks()
         Start()
         Dim frm As frmSelectTemplate = CType(AppGeneral.oFormsArray(2), frmSelectTemplate)
         Call_(frm, "uc_DI5_NavigationBar1_DINav_Previous_Clicked")

@@ -2,7 +2,7 @@
 Public Class RuleTests
 
     <Fact>
-    Public Sub J006_1_RecentFolders_NewGoesFirstKnownSwapsWithFirst()
+    Public Sub RecentFolders_NewGoesFirstKnownSwapsWithFirst()
         Settings()
         Dim sFolders() As String = {NewFolder(), NewFolder(), NewFolder(), NewFolder(), NewFolder()}
         Dim oCombo As New ComboBox
@@ -16,7 +16,7 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub J006_3_BlankHeaderCell_TakesTheTextBeforeIt()
+    Public Sub BlankHeaderCell_TakesTheTextBeforeIt()
         Settings()
         Dim sFile As String = Path.Combine(NewFolder(), "blank.htm")
         File.WriteAllText(sFile, "<TABLE><TR><TD></TD><TD>Urban</TD><TD></TD><TD>Rural</TD></TR>" & _

@@ -7,7 +7,7 @@ Imports NPOI.HSSF.UserModel
 Public Class JobTests
 
     <Fact>
-    Public Sub J007_1_SelectEpiInfoOutput_SetsTheFileAndRemembersTheFolder()
+    Public Sub SelectEpiInfoOutput_SetsTheFileAndRemembersTheFolder()
         Start()
         Dim sDir As String = NewFolder()
         WriteHtmlTable(sDir, "epi.htm")
@@ -28,7 +28,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J007_2_InformationButton_ShowsTheClickedFile()
+    Public Sub InformationButton_ShowsTheClickedFile()
         Start()
         Dim frm As frmSelectHTML = CType(AppGeneral.oFormsArray(0), frmSelectHTML)
         Call_(frm, "DI5_SelectionList2_ClickAVL", "epi.htm")
@@ -42,7 +42,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J007_3_MappingARowHeader_RecordsTheElementAndItsType()
+    Public Sub MappingARowHeader_RecordsTheElementAndItsType()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "epi.htm"))
         frm.ucUGridRow1.ActiveCell = frm.ucUGridRow1.Rows(1).Cells(0)
         SetField(frm, "msInvokedBY", "ROWS")
@@ -54,7 +54,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J007_4_TableDefaults_AreKeptPerTable()
+    Public Sub TableDefaults_AreKeptPerTable()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "epi.htm"))
         Call_(frm, "frmTime_AddTime", "2006")
         Call_(frm, "frmArea_SetArea", "North", "N01")
@@ -67,7 +67,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J007_5_ViewTab_ShowsHeadingsAndValuesTogether()
+    Public Sub ViewTab_ShowsHeadingsAndValuesTogether()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "epi.htm"))
         Dim oSPO As DataTable = CType(Field(frm, "moSPOTable"), DataTable())(0)
 
@@ -77,7 +77,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J007_6_LoadMappings_ReplacesTheChosenParts()
+    Public Sub LoadMappings_ReplacesTheChosenParts()
         Dim sDir As String = NewFolder()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(sDir, "epi.htm"))
         AppGeneral.gsSpreadsheetFldrpath = sDir
@@ -98,7 +98,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J007_7_CellInformation_ShowsWhatTheCellResolvesTo()
+    Public Sub CellInformation_ShowsWhatTheCellResolvesTo()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "epi.htm"))
         frm.ucUGridRow1.ActiveCell = frm.ucUGridRow1.Rows(1).Cells(0)
         SetField(frm, "msInvokedBY", "ROWS")
@@ -114,7 +114,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J007_8_Finish_WritesTheDataEntryWorkbook()
+    Public Sub Finish_WritesTheDataEntryWorkbook()
         Dim sDir As String = NewFolder()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(sDir, "epi.htm"))
         AppGeneral.gsSpreadsheetFldrpath = sDir
@@ -137,7 +137,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J007_9_Cancel_AsksBeforeLeaving()
+    Public Sub Cancel_AsksBeforeLeaving()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "epi.htm"))
         Dim oAsked As List(Of Form) = WithModals(Sub() Call_(frm, "uc_DI5_NavigationBar1_DINav_Cancel_Clicked"),
                                                  Sub(f)

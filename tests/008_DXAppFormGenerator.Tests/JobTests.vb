@@ -1,11 +1,11 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-<Assembly: TestCaseOrderer("DX_App_Form_Generator.Tests.ByJobNumber", "008_DXAppFormGenerator.Tests")>
+<Assembly: TestCaseOrderer("DX_App_Form_Generator.Tests.InWrittenOrder", "008_DXAppFormGenerator.Tests")>
 
 ''' <summary>One test per job of the form generator, each through its own steps and handlers.</summary>
 Public Class JobTests
 
     <Fact>
-    Public Sub J008_1_OpenAFormDefinition_SetsTheFileAndRemembersTheFolder()
+    Public Sub OpenAFormDefinition_SetsTheFileAndRemembersTheFolder()
         NewDefinition()
         Dim sDir As String = NewFolder()
         SaveAndRead(Path.Combine(sDir, "survey.xml"))
@@ -32,7 +32,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J008_2_ChooseTheDatabase_OpensItAsAccessOverOdbc()
+    Public Sub ChooseTheDatabase_OpensItAsAccessOverOdbc()
         Start()
         Dim sDir As String = NewFolder()
         Dim sFile As String = Path.Combine(sDir, "survey.mdb")
@@ -67,7 +67,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J008_3_ChooseTheFont_IsSavedAsTheFontFamilyRow()
+    Public Sub ChooseTheFont_IsSavedAsTheFontFamilyRow()
         NewDefinition()
         Dim frm As frmSelectFont = CType([Global].oFormsArray(2), frmSelectFont)
         Call_(frm, "frmSelectFont_Activated", frm, EventArgs.Empty)
@@ -81,7 +81,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J008_4_RequiredQuestions_MarkTheFixedRowsRequired()
+    Public Sub RequiredQuestions_MarkTheFixedRowsRequired()
         NewDefinition()
         Dim frm As frmRequiredQuestions = CType([Global].oFormsArray(3), frmRequiredQuestions)
         Call_(frm, "frmRequiredQuestions_Activated", frm, EventArgs.Empty)
@@ -97,7 +97,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J008_5_QuestionList_AddsEditsAndDeletesQuestions()
+    Public Sub QuestionList_AddsEditsAndDeletesQuestions()
         NewDefinition()
         Dim frm As FrmQuestions = CType([Global].oFormsArray(4), FrmQuestions)
         AddQuestion("How many births?", "TBN")
@@ -111,7 +111,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J008_6_DefineAnOptionQuestion_ManageOptionsAddsTheOption()
+    Public Sub DefineAnOptionQuestion_ManageOptionsAddsTheOption()
         NewDefinition()
         Dim dlg As New FrmSelectIUS
         WithModals(Sub() Call_(dlg, "BtnNew_Click", Nothing, EventArgs.Empty),
@@ -131,7 +131,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J008_7_CalculatedFormula_IsParsedAndComputedInExcel()
+    Public Sub CalculatedFormula_IsParsedAndComputedInExcel()
         NewDefinition()
         AddQuestion("Boys", "TBN")
         AddQuestion("Girls", "TBN")
@@ -152,7 +152,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J008_8_AggregateQuestion_BuildsTheSumFormula()
+    Public Sub AggregateQuestion_BuildsTheSumFormula()
         NewDefinition()
         AddQuestion("Boys", "TBN")
         AddQuestion("Mother's name", "TB")
@@ -165,7 +165,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J008_9_GridQuestion_HeadersAreTakenAndCellsBecomeQuestions()
+    Public Sub GridQuestion_HeadersAreTakenAndCellsBecomeQuestions()
         NewDefinition()
         Dim dlg As New FrmSelectIUS
         dlg.numColumns.Value = 2
@@ -204,7 +204,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J008_10_AssignQuestionsToPages_WritesThePagesTable()
+    Public Sub AssignQuestionsToPages_WritesThePagesTable()
         NewDefinition()
         AddQuestion("Boys", "TBN")
         AddQuestion("Girls", "TBN")
@@ -224,7 +224,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J008_11_SaveTheFormDefinition_AddsTheFixedRowsAndHidesJumpTargets()
+    Public Sub SaveTheFormDefinition_AddsTheFixedRowsAndHidesJumpTargets()
         NewDefinition()
         AddQuestion("Any children?", "TBN")
         AddQuestion("How many?", "TBN")
@@ -245,14 +245,14 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J008_12_About_OpensTheAboutBox()
+    Public Sub About_OpensTheAboutBox()
         Start()
         Dim shown As List(Of Form) = WithModals(Sub() Call_([Global].gFrmMain, "MenuItem4_Click", Nothing, EventArgs.Empty))
         Assert.Equal("AboutForm", shown.Single().GetType().Name)
     End Sub
 
     <Fact>
-    Public Sub J008_13_Exit_ClosesTheProgram()
+    Public Sub Exit_ClosesTheProgram()
         Start()
         [Global].gbSaved = True
         [Global].gDBConnection = Nothing

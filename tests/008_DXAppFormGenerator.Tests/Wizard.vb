@@ -1,10 +1,10 @@
 Imports System.Reflection
 
-''' <summary>Runs the jobs in their number order, so that Exit (J008.13) comes last.</summary>
-Public Class ByJobNumber
+''' <summary>Runs the jobs in the order they are written in, so that Exit comes last.</summary>
+Public Class InWrittenOrder
     Implements Xunit.Sdk.ITestCaseOrderer
     Public Function OrderTestCases(Of TTestCase As Xunit.Abstractions.ITestCase)(ByVal testCases As IEnumerable(Of TTestCase)) As IEnumerable(Of TTestCase) Implements Xunit.Sdk.ITestCaseOrderer.OrderTestCases
-        Return testCases.OrderBy(Function(t) If(t.TestMethod.Method.Name.StartsWith("J008_"), CInt(t.TestMethod.Method.Name.Split("_"c)(1)), 0))
+        Return testCases.OrderBy(Function(t) DirectCast(t.TestMethod.Method, Xunit.Abstractions.IReflectionMethodInfo).MethodInfo.MetadataToken)
     End Function
 End Class
 

@@ -5,7 +5,7 @@
 Public Class JobTests
 
     <Fact>
-    Public Sub J009_1_PickFilledForms_CopiesThemToTempAndCalculates()
+    Public Sub PickFilledForms_CopiesThemToTempAndCalculates()
         Start()
         Dim sDir As String = NewFolder()
         Dim sSource As String = WriteFilledForm(sDir, "house1.xml")
@@ -29,7 +29,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J009_2_ChooseTemplate_CopiesItAndOpensTheCopyThroughOdbc()
+    Public Sub ChooseTemplate_CopiesItAndOpensTheCopyThroughOdbc()
         Start()
         Dim sDir As String = NewFolder()
         File.WriteAllText(Path.Combine(sDir, "survey.tpl"), "template")
@@ -56,7 +56,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J009_3_IUSMapping_MapsTheUnmatchedIUSToATargetIUS()
+    Public Sub IUSMapping_MapsTheUnmatchedIUSToATargetIUS()
         Start()
         AppGeneral.gDBConnection = ClosedAccessConnection()
         AppGeneral.gQuery = New Query
@@ -74,7 +74,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J009_4_AreaMapping_RecordsTheMappedAreaIds()
+    Public Sub AreaMapping_RecordsTheMappedAreaIds()
         Start()
         AppGeneral.gDBConnection = ClosedAccessConnection()
         AppGeneral.gQuery = New Query
@@ -91,7 +91,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J009_5_Finish_PutsTheImportedCopyInPlaceOfTheDatabase()
+    Public Sub Finish_PutsTheImportedCopyInPlaceOfTheDatabase()
         Start()
         AppGeneral.gDBConnection = ClosedAccessConnection()
         AppGeneral.gQuery = New Query
@@ -112,7 +112,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J009_6_Cancel_ConfirmsAndDisposesTheConnection()
+    Public Sub Cancel_ConfirmsAndDisposesTheConnection()
         Start()
         AppGeneral.gDBConnection = ClosedAccessConnection()
         AppGeneral.gQuery = New Query

@@ -1,10 +1,10 @@
 Imports System.Reflection
 
-''' <summary>Runs the jobs in their order: Cancel (J009.6) and Finish (J009.5) end the program.</summary>
+''' <summary>Runs the jobs in the order they are written in: Finish and then Cancel end the program.</summary>
 Public Class JobOrder
     Implements Xunit.Sdk.ITestCaseOrderer
     Public Function OrderTestCases(Of TTestCase As Xunit.Abstractions.ITestCase)(ByVal testCases As IEnumerable(Of TTestCase)) As IEnumerable(Of TTestCase) Implements Xunit.Sdk.ITestCaseOrderer.OrderTestCases
-        Return testCases.OrderBy(Function(t) t.TestMethod.Method.Name)
+        Return testCases.OrderBy(Function(t) DirectCast(t.TestMethod.Method, Xunit.Abstractions.IReflectionMethodInfo).MethodInfo.MetadataToken)
     End Function
 End Class
 

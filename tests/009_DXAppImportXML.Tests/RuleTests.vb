@@ -1,4 +1,4 @@
-''' <summary>The rules that picking the filled forms (J009.1) and the step navigation rest on.</summary>
+''' <summary>The rules that picking the filled forms and the step navigation rest on.</summary>
 Public Class RuleTests
 
     Private Shared Function PickAndGoNext(ByVal sPath As String) As List(Of String)

@@ -13,7 +13,7 @@ Partial Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub J010_1_RunSyntax_PointsGetFileAtTheSavFileAndCapturesTheOutput()
+    Public Sub RunSyntax_PointsGetFileAtTheSavFileAndCapturesTheOutput()
         Start()
         Dim sDir As String = NewFolder()
         Dim sSav As String = Path.Combine(sDir, "survey.sav")
@@ -37,7 +37,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J010_2_InformationButton_ShowsTheSyntaxFileAndSavesTheEdit()
+    Public Sub InformationButton_ShowsTheSyntaxFileAndSavesTheEdit()
         Start()
         Dim sDir As String = NewFolder()
         File.WriteAllText(Path.Combine(sDir, "a.sps"), "FREQUENCIES region.")
@@ -57,7 +57,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J010_3_ChooseDatabase_WithSeveralInputFilesAsksTheSharedDefaults()
+    Public Sub ChooseDatabase_WithSeveralInputFilesAsksTheSharedDefaults()
         Start()
         Dim sDir As String = NewFolder()
         File.WriteAllText(Path.Combine(sDir, "survey.mdb"), "")
@@ -91,7 +91,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J010_4_MappingHeaders_RecordsTheElementAndItsType()
+    Public Sub MappingHeaders_RecordsTheElementAndItsType()
         Dim frm As frmMapping = MappingOn()
         Map(frm, "COLS", 2, "Polio immunization || POLIO", "INDICATOR")
         Map(frm, "ROWS", 1, "South || S01", "AREA")
@@ -104,7 +104,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J010_5_TableDefaults_AreKeptPerTable()
+    Public Sub TableDefaults_AreKeptPerTable()
         Dim frm As frmMapping = MappingOn()
         WithModals(Sub() Call_(frm, "btnTime_Click", frm.btnTime, EventArgs.Empty),
                    Sub(f)
@@ -133,7 +133,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J010_6_Denominator_IsSetForTheTickedColumnsAndRemoved()
+    Public Sub Denominator_IsSetForTheTickedColumnsAndRemoved()
         Dim frm As frmMapping = MappingOn()
         frm.dgSPO.ActiveCell = frm.dgSPO.Rows(2).Cells(2)
         WithModals(Sub() frm.mnuSetDeno.PerformClick(),
@@ -163,7 +163,7 @@ Partial Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub J010_7_SaveMappings_WritesTheDxsFileWithItsNineTables()
+    Public Sub SaveMappings_WritesTheDxsFileWithItsNineTables()
         Dim frm As frmMapping = MappingOn()
         Map(frm, "COLS", 0, "Measles immunization || MEASLES", "INDICATOR")
         Dim oDS As New DataSet
@@ -176,7 +176,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J010_8_LoadMappings_MatchesColumnsByTheirHeaderText()
+    Public Sub LoadMappings_MatchesColumnsByTheirHeaderText()
         Dim frm As frmMapping = MappingOn()
         Map(frm, "COLS", 0, "Measles immunization || MEASLES", "INDICATOR")
         Dim sDxs As String = ExportMappings(frm, NewFolder())
@@ -196,7 +196,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J010_9_CellInformation_ShowsWhatTheCellResolvesTo()
+    Public Sub CellInformation_ShowsWhatTheCellResolvesTo()
         Dim frm As frmMapping = MappingOn()
         Map(frm, "COLS", 0, "Measles immunization || MEASLES", "INDICATOR")
         Map(frm, "ROWS", 0, "North || N01", "AREA")
@@ -216,7 +216,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J010_10_Finish_WritesTheDataEntryWorkbook()
+    Public Sub Finish_WritesTheDataEntryWorkbook()
         Dim sDir As String = NewFolder()
         Dim frm As frmMapping = MappingOn()
         AppGeneral.gsSpreadsheetFldrpath = sDir
@@ -258,7 +258,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J010_11_Navigation_MovesBetweenStepsAndCancelAsks()
+    Public Sub Navigation_MovesBetweenStepsAndCancelAsks()
         Start()
         Dim frm As frmMapping = CType(AppGeneral.goFormsArray(2), frmMapping)
         Call_(frm, "ucDI5NavigationBar_DINav_Previous_Clicked")

@@ -2,7 +2,7 @@
 Partial Public Class JobTests
 
     <Fact>
-    Public Sub J010_1_IncludedSyntax_IsRewrittenToo()
+    Public Sub IncludedSyntax_IsRewrittenToo()
         Start()
         Dim sDir As String = NewFolder()
         Dim sSav As String = Path.Combine(sDir, "households.sav")
@@ -22,7 +22,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J010_8_SeveralFiles_TheSharedDefaultsGoIntoEachDxsAndTable()
+    Public Sub SeveralFiles_TheSharedDefaultsGoIntoEachDxsAndTable()
         Dim frm As frmMapping = MappingOn()
         Dim oDefault As DataTable = Tables(frm, "mdtbDefaultDT")
         oDefault.Select("Element='Timeperiod'")(0)("Value") = "1999"
@@ -46,7 +46,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J010_9_RowMappingWinsOverColumnMappingOverDefault()
+    Public Sub RowMappingWinsOverColumnMappingOverDefault()
         Dim frm As frmMapping = MappingOn()
         Dim oDefault As DataTable = Tables(frm, "mdtbDefaultDT")
         oDefault.Select("Element='Area'")(0)("Value") = "Country"

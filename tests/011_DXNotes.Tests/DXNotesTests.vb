@@ -1,7 +1,7 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' One test per job of the comments wizard (J011.1-J011.6), run through the program's own steps
+''' One test per job of the comments wizard, run through the program's own steps
 ''' from the start main makes. The database is a DevInfo dataset in MariaDB reached by the online
 ''' login; MS Access (Jet) is not here, so the offline path is followed up to its Jet call. The
 ''' DevInfo viewer is not here either: where it would send its window messages, the test delivers
@@ -32,7 +32,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_1_SelectDatabase_OnlineLogin_CreatesTheNotesTablesAndOpensStep2()
+    Public Sub SelectDatabase_OnlineLogin_CreatesTheNotesTablesAndOpensStep2()
         MakeOnlineDataset()
         LoginOnline("Admin", "pw")
 
@@ -48,7 +48,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_1_SelectDatabase_WrongPassword_StaysOnStep1()
+    Public Sub SelectDatabase_WrongPassword_StaysOnStep1()
         MakeOnlineDataset()
         Using oAnswer As New DialogAnswer("OK")
             LoginOnline("Admin", "wrong")
@@ -59,7 +59,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_1_SelectDatabase_OfflineMdb_IsCheckedThroughJet()
+    Public Sub SelectDatabase_OfflineMdb_IsCheckedThroughJet()
         Dim sFolder As String = Path.Combine(OutputPath, "data")
         Directory.CreateDirectory(sFolder)
         File.WriteAllText(Path.Combine(sFolder, "survey.mdb"), "")
@@ -78,7 +78,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_2_Profiles_NewEditAndNextRemembersTheProfile()
+    Public Sub Profiles_NewEditAndNextRemembersTheProfile()
         MakeOnlineDataset()
         LoginOnline("Admin", "pw")
         Dim oStep As Frm_DX_Profiles = CType(oFrmArray(1), Frm_DX_Profiles)
@@ -105,7 +105,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_2_Profiles_SecondProfileWithTheSameEMail_IsRefused()
+    Public Sub Profiles_SecondProfileWithTheSameEMail_IsRefused()
         ReachStep4()
         Dim oStep As Frm_DX_Profiles = CType(oFrmArray(1), Frm_DX_Profiles)
         oStep.FillRecord()
@@ -120,7 +120,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_2_Profiles_DeleteRemovesTheProfilesComments()
+    Public Sub Profiles_DeleteRemovesTheProfilesComments()
         ReachStep4()
         Execute("INSERT INTO UT_Notes_en (Profile_NId, Classification_NId, Notes) VALUES (" & gsProfileNId & ", 1, 'Estimate')", _
                 "INSERT INTO UT_Notes_Data (Notes_NId, Data_NId) VALUES (1, 11)")
@@ -137,7 +137,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_2_Profiles_ImportFromXml_AddsTheNewEMailsOnly()
+    Public Sub Profiles_ImportFromXml_AddsTheNewEMailsOnly()
         ReachStep4()
         Dim dsFile As New DataSet
         Dim dtProfile As DataTable = dsFile.Tables.Add("Notes_Profile")
@@ -169,7 +169,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_3_CommentTypes_AddRefuseDuplicateDelete()
+    Public Sub CommentTypes_AddRefuseDuplicateDelete()
         ReachStep4()
         Dim oStep As Frm_DX_Classifications = CType(oFrmArray(2), Frm_DX_Classifications)
         oStep.Show()
@@ -214,7 +214,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_4_ManageComments_SaveShowsAndDeletesAComment()
+    Public Sub ManageComments_SaveShowsAndDeletesAComment()
         ReachStep4()
         ' Entering step 4 starts the viewer beside it; the viewer is not installed here.
         Using oAnswer As New DialogAnswer("OK")
@@ -254,7 +254,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_4_ManageComments_WithoutTheViewer_TheFailedStartIsReportedAndTheStepStaysOpen()
+    Public Sub ManageComments_WithoutTheViewer_TheFailedStartIsReportedAndTheStepStaysOpen()
         ReachStep4()
         FindAndDisplayThisAppForm("Frm_DX_Classifications")
         Dim oStep3 As Form = oFrmArray(2)
@@ -271,7 +271,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_4_ManageComments_FiltersByDataViewDatabaseAndAuthor()
+    Public Sub ManageComments_FiltersByDataViewDatabaseAndAuthor()
         ReachStep4()
         Execute("INSERT INTO UT_Notes_Profile (Profile_Name, Profile_EMail) VALUES ('Li Wei', 'li@example.org')", _
                 "INSERT INTO UT_Notes_en (Profile_NId, Classification_NId, Notes, Notes_Approved) VALUES (1, 1, 'On value 11', 1), (2, 1, 'On value 30', 0)", _
@@ -295,7 +295,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_4_ManageComments_ImportFromXml_MatchesAuthorAndType()
+    Public Sub ManageComments_ImportFromXml_MatchesAuthorAndType()
         ReachStep4()
         Dim dsFile As New DataSet
         Dim sTables()() As String = {New String() {"Notes_Profile", "Profile_NId", "Profile_Name", "Profile_EMail", "Profile_Country", "Profile_Org", "Profile_Org_Type"}, _
@@ -326,7 +326,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_5_Finish_Offline_CopiesTheWorkingCopyBackAndRemovesIt()
+    Public Sub Finish_Offline_CopiesTheWorkingCopyBackAndRemovesIt()
         Dim sFolder As String = Path.Combine(OutputPath, "data")
         Directory.CreateDirectory(sFolder)
         geDBLocation = DBLocation.offline
@@ -348,7 +348,7 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
-    Public Sub J011_6_ExitAsksOnce_AboutShowsTheProgram()
+    Public Sub ExitAsksOnce_AboutShowsTheProgram()
         Using oAnswer As New DialogAnswer("OK", "frmAbout")
             CallPrivate(gFrmMain, "MenuAbout_Click", gFrmMain, EventArgs.Empty)
             Assert.Equal({"DX Comments"}, oAnswer.Closed.ToArray)

@@ -25,7 +25,7 @@ Public Class DXAppConvTests
     End Function
 
     <Fact>
-    Public Sub J012_1_Step_1_takes_the_browsed_file_and_refuses_it_when_it_does_not_open_as_a_DevInfo_4_database()
+    Public Sub Step_1_takes_the_browsed_file_and_refuses_it_when_it_does_not_open_as_a_DevInfo_4_database()
         Dim sRoot As String = StartProgram()
         Dim frm As frmDBCon_SelectSrcDB = CType(goFormsArray(0), frmDBCon_SelectSrcDB)
         File.WriteAllText(sRoot & "/census.mdb", "not a database")
@@ -65,7 +65,7 @@ Public Class DXAppConvTests
     End Sub
 
     <Fact>
-    Public Sub J012_2_Step_2_lists_the_shape_files_of_the_browsed_map_folder_and_keeps_a_folder_that_is_gone()
+    Public Sub Step_2_lists_the_shape_files_of_the_browsed_map_folder_and_keeps_a_folder_that_is_gone()
         Dim sRoot As String = StartProgram()
         Dim sMaps As String = sRoot & "/maps"
         Directory.CreateDirectory(sMaps)
@@ -91,7 +91,7 @@ Public Class DXAppConvTests
     End Sub
 
     <Fact>
-    Public Sub J012_3_Next_on_step_2_copies_the_template_and_converts_up_to_the_Jet_open()
+    Public Sub Next_on_step_2_copies_the_template_and_converts_up_to_the_Jet_open()
         Dim sRoot As String = StartProgram()
         ' The Access template is not shipped: an empty file in its place lets the conversion copy
         ' it and reach the Jet open, the host this machine lacks.
@@ -109,7 +109,7 @@ Public Class DXAppConvTests
     End Sub
 
     <Fact>
-    Public Sub J012_4_Apply_splits_the_parts_found_in_the_value_and_moves_it_to_the_converted_list()
+    Public Sub Apply_splits_the_parts_found_in_the_value_and_moves_it_to_the_converted_list()
         StartProgram()
         LeaveClosedConnection()
         Dim frm As FrmDBCon_Subgroup = ShowAvailableSubgroups(CType(goFormsArray(2), FrmDBCon_Subgroup))
@@ -131,7 +131,7 @@ Public Class DXAppConvTests
     End Sub
 
     <Fact>
-    Public Sub J012_5_Use_DevInfo_Registry_reads_the_registry_named_in_da_xml_and_a_matching_name_is_split_alike()
+    Public Sub Use_DevInfo_Registry_reads_the_registry_named_in_da_xml_and_a_matching_name_is_split_alike()
         Dim sRoot As String = StartProgram()
         LeaveClosedConnection()
         Dim frm As FrmDBCon_Subgroup = ShowAvailableSubgroups(CType(goFormsArray(2), FrmDBCon_Subgroup))
@@ -153,7 +153,7 @@ Public Class DXAppConvTests
     End Sub
 
     <Fact>
-    Public Sub J012_6_Remove_undoes_a_split_and_offers_the_value_again()
+    Public Sub Remove_undoes_a_split_and_offers_the_value_again()
         StartProgram()
         LeaveClosedConnection()
         Dim frm As FrmDBCon_Subgroup = CType(goFormsArray(2), FrmDBCon_Subgroup)
@@ -170,7 +170,7 @@ Public Class DXAppConvTests
     End Sub
 
     <Fact>
-    Public Sub J012_7_Finish_saves_the_converted_database_under_the_chosen_name_up_to_the_JRO_compaction()
+    Public Sub Finish_saves_the_converted_database_under_the_chosen_name_up_to_the_JRO_compaction()
         Dim sRoot As String = StartProgram()
         g_SourceDb.FileNameWPath = sRoot & "/census.mdb"
         g_DestinationDb.FileNameWPath = gsFldrTemp & "NEW_CONVERTED_DB.mdb"
@@ -196,7 +196,7 @@ Public Class DXAppConvTests
     End Sub
 
     <Fact>
-    Public Sub J012_8_About_shows_the_program_name_and_the_Data_Admin_settings()
+    Public Sub About_shows_the_program_name_and_the_Data_Admin_settings()
         StartProgram()
         Dim oAbout As AboutForm = Nothing
         Using New UiDriver("OK", Sub(f)

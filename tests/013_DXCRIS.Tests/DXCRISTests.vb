@@ -5,7 +5,7 @@ Imports NPOI.HSSF.UserModel
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' One test per job of the CRIS exchange wizard (J013.1-J013.8), run through the tool's own steps
+''' One test per job of the CRIS exchange wizard, run through the tool's own steps
 ''' and classes. MS Access (Jet) is not here: where a job reads a table that the tool opens in an
 ''' Access file, the test hands the tool that table; the DevInfo database of the conversion is a
 ''' MariaDB dataset of this machine.
@@ -22,7 +22,7 @@ Public Class DXCRISTests
     End Sub
 
     <Fact>
-    Public Sub J013_1_CrisToDevInfo_ChosenInStep1_ReadsTheCrisFileThenAsksForTheTemplate()
+    Public Sub CrisToDevInfo_ChosenInStep1_ReadsTheCrisFileThenAsksForTheTemplate()
         Dim sFolder As String = Path.Combine(gsAppPath, "cris")
         WriteCrisFile(sFolder, "kenya.cris")
         File.WriteAllText(Path.Combine(sFolder, "notes.txt"), "")
@@ -50,7 +50,7 @@ Public Class DXCRISTests
     End Sub
 
     <Fact>
-    Public Sub J013_1_DevInfoToCris_AsksForADatabase_AndAFileThatIsNoCrisXmlIsRefused()
+    Public Sub DevInfoToCris_AsksForADatabase_AndAFileThatIsNoCrisXmlIsRefused()
         Dim sFolder As String = Path.Combine(gsAppPath, "data")
         Directory.CreateDirectory(sFolder)
         File.WriteAllText(Path.Combine(sFolder, "survey.mdb"), "")
@@ -79,7 +79,7 @@ Public Class DXCRISTests
     End Sub
 
     <Fact>
-    Public Sub J013_2_Source_NewNameGetsAGidKeptInSourceXml()
+    Public Sub Source_NewNameGetsAGidKeptInSourceXml()
         goProcess.DevInfoLocation = "survey.mdb"
         gofrmMain.Show()
         gofrmMain.ShowStep(3)
@@ -118,7 +118,7 @@ Public Class DXCRISTests
     End Function
 
     <Fact>
-    Public Sub J013_3_GeoCodes_CrisColumnsEditableFromDevInfo_OnlyShownFromCris()
+    Public Sub GeoCodes_CrisColumnsEditableFromDevInfo_OnlyShownFromCris()
         SetField(goProcess, "moGeoCodeDT", GeoCodeTable())
         Dim oStep As frmStep4 = CType(gArrForms(3), frmStep4)
         oStep.LoadStep()
@@ -139,7 +139,7 @@ Public Class DXCRISTests
     End Sub
 
     <Fact>
-    Public Sub J013_4_Convert_WritesTheDatabaseAsCrisXml()
+    Public Sub Convert_WritesTheDatabaseAsCrisXml()
         Using oDb As New DevInfoDataset
             goProcess.SetOrgSources("UNAIDS Kenya", "SRC-GID-1")
             goProcess.SelectedSource = "UNAIDS Kenya"
@@ -172,7 +172,7 @@ Public Class DXCRISTests
     End Sub
 
     <Fact>
-    Public Sub J013_5_Finish_MovesTheCrisFileWhereTheUserSavesIt()
+    Public Sub Finish_MovesTheCrisFileWhereTheUserSavesIt()
         Dim sTemp As String = Path.Combine(gsAppPath, "Cris.txt")
         File.WriteAllText(sTemp, "<aidsSchema/>")
         goProcess.CrisXMLLocation = sTemp
@@ -185,7 +185,7 @@ Public Class DXCRISTests
     End Sub
 
     <Fact>
-    Public Sub J013_6_AreaMapping_PicksTheTemplateAreaOfTheRowAndSearchesByName()
+    Public Sub AreaMapping_PicksTheTemplateAreaOfTheRowAndSearchesByName()
         Dim oStep As frmStep6 = CType(gArrForms(5), frmStep6)
         gofrmMain.Show()
         oStep.TopLevel = False
@@ -215,7 +215,7 @@ Public Class DXCRISTests
     End Sub
 
     <Fact>
-    Public Sub J013_7_NextIndicator_WritesItsDataEntrySpreadsheet()
+    Public Sub NextIndicator_WritesItsDataEntrySpreadsheet()
         goProcess = DXCris.Load(False)
         Dim oProcess As Cris2Devinfo = CType(goProcess, Cris2Devinfo)
         Assert.True(oProcess.IsValidCRISXML(WriteCrisFile(gsAppPath, "kenya.cris")))
@@ -257,7 +257,7 @@ Public Class DXCRISTests
     End Sub
 
     <Fact>
-    Public Sub J013_8_Finish_CopiesTheSpreadsheetsToTheFolderAndDropsTheTempFolder()
+    Public Sub Finish_CopiesTheSpreadsheetsToTheFolderAndDropsTheTempFolder()
         goProcess = DXCris.Load(False)
         Directory.CreateDirectory(gsTempPath)
         File.WriteAllText(Path.Combine(gsTempPath, "Data_A_U1.xls"), "a")

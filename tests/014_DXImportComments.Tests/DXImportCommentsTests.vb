@@ -1,7 +1,7 @@
 Imports DI5_MessageBox
 Imports GaltaRio.Lib.DI_LibRTL
 
-''' <summary>One short test per job J014.1-J014.10, each from the program's start.</summary>
+''' <summary>One short test per job, each from the program's start.</summary>
 Public Class DXImportCommentsTests
     Implements IDisposable
 
@@ -31,11 +31,11 @@ Public Class DXImportCommentsTests
     End Sub
 
     ''' <summary>
-    ''' J014.1: two spreadsheets made here are chosen in step 1 with Select All, read back, and
+    ''' Two spreadsheets made here are chosen in step 1 with Select All, read back, and
     ''' taken by Next to step 2; Remove All puts them back, and Next then refuses.
     ''' </summary>
     <Fact>
-    Public Sub J014_1_ChooseSourceSpreadsheet()
+    Public Sub ChooseSourceSpreadsheet()
         Dim sFolder As String = LayoutRoot & "/sheets"
         Directory.CreateDirectory(sFolder)
         Dim oXl As New Microsoft.Office.Interop.Excel.Application()
@@ -75,13 +75,13 @@ Public Class DXImportCommentsTests
     End Sub
 
     ''' <summary>
-    ''' J014.2: in step 2 (part 003's) a double-click checks the chosen database on Jet, which refuses
+    ''' In step 2 (part 003's) a double-click checks the chosen database on Jet, which refuses
     ''' it here; for a DevInfo database it keeps the path, and Next copies it to the working copy
     ''' Imp_To.mdb, names it in the title, and opens it on Jet (the host call) before the work
     ''' tables and the spreadsheet import, staying on step 2.
     ''' </summary>
     <Fact>
-    Public Sub J014_2_TargetToWorkingCopy_UpToJet()
+    Public Sub TargetToWorkingCopy_UpToJet()
         Dim sFolder As String = LayoutRoot & "/targets"
         Directory.CreateDirectory(sFolder)
         File.WriteAllText(sFolder & "/Target.mdb", "not an Access file")
@@ -129,25 +129,25 @@ Public Class DXImportCommentsTests
     End Sub
 
     <Fact>
-    Public Sub J014_3_MatchIndicator_UpToJet()
+    Public Sub MatchIndicator_UpToJet()
         ApplyMatch(2, "BtnApply_Click", "Literacy", "Literacy rate")
         Assert.Equal(1, clsImpMapping.mdtbMappedIND.Rows.Count)
     End Sub
 
     <Fact>
-    Public Sub J014_4_MatchUnit_UpToJet()
+    Public Sub MatchUnit_UpToJet()
         ApplyMatch(3, "BtnApply_Click", "Pct", "Percent")
         Assert.Equal(1, clsImpMapping.mdtbMappedUnit.Rows.Count)
     End Sub
 
     <Fact>
-    Public Sub J014_5_MatchSubgroup_UpToJet()
+    Public Sub MatchSubgroup_UpToJet()
         ApplyMatch(4, "BtnApply_Click", "All", "Total")
         Assert.Equal(1, clsImpMapping.mdtbMappedSubgroup.Rows.Count)
     End Sub
 
     <Fact>
-    Public Sub J014_6_MatchIUS_UpToJet()
+    Public Sub MatchIUS_UpToJet()
         AppGeneral.gbExcelorMDB = True
         Assert.True(JetCallFails())
         Dim frm As Form = AppGeneral.ArrayForms(5)
@@ -171,7 +171,7 @@ Public Class DXImportCommentsTests
     End Sub
 
     <Fact>
-    Public Sub J014_7_MatchArea_UpToJet()
+    Public Sub MatchArea_UpToJet()
         AppGeneral.gbExcelorMDB = True
         Assert.True(JetCallFails())
         Dim frm As Form = AppGeneral.ArrayForms(6)
@@ -181,9 +181,9 @@ Public Class DXImportCommentsTests
         Assert.Equal(1, clsImpMapping.mdtbMappedArea.Rows.Count)
     End Sub
 
-    ''' <summary>J014.8: the import of a source database begins with opening it on Jet.</summary>
+    ''' <summary>The import of a source database begins with opening it on Jet.</summary>
     <Fact>
-    Public Sub J014_8_ImportDataAndNotes_UpToJet()
+    Public Sub ImportDataAndNotes_UpToJet()
         AppGeneral.gbExcelorMDB = True
         Dim sSrc As String = LayoutRoot & "/Source.mdb"
         File.WriteAllText(sSrc, "not an Access file")
@@ -198,9 +198,9 @@ Public Class DXImportCommentsTests
         Assert.NotNull(AppGeneral.goIMP_QueriesSource)
     End Sub
 
-    ''' <summary>J014.9: Finish asks for the database name in the main window's savetplFile, then logs and compacts (Jet).</summary>
+    ''' <summary>Finish asks for the database name in the main window's savetplFile, then logs and compacts (Jet).</summary>
     <Fact>
-    Public Sub J014_9_SaveImportedDatabase_UpToJet()
+    Public Sub SaveImportedDatabase_UpToJet()
         AppGeneral.gsIMP_Filename = "Target.mdb"
         AppGeneral.gbIMP_SelectedDatabase = True
         Dim sOut As String = LayoutRoot & "/Imported.mdb"
@@ -212,9 +212,9 @@ Public Class DXImportCommentsTests
         Assert.Equal("Microsoft Access(*.mdb)|*.mdb", AppGeneral.goFrmMain.savetplFile.Filter)
     End Sub
 
-    ''' <summary>J014.10: the toolbar's Save copies the mapping file to the chosen .xml.</summary>
+    ''' <summary>The toolbar's Save copies the mapping file to the chosen .xml.</summary>
     <Fact>
-    Public Sub J014_10_SaveMappingFile()
+    Public Sub SaveMappingFile()
         clsImpMapping.InsertUNIT_Mapping("Percent", "gid-p", "", "Pct")
         clsImpMapping.CreateIMPMappingXMLFile(AppGeneral.gsIMPMappingFile)
         Dim sOut As String = LayoutRoot & "/MyMapping.xml"

@@ -16,7 +16,7 @@ Public Class NORREDEX3WTests
     End Sub
 
     <Fact>
-    Public Sub J015_1_New_saves_a_tested_MySQL_connection_and_Delete_renumbers_the_rest()
+    Public Sub New_saves_a_tested_MySQL_connection_and_Delete_renumbers_the_rest()
         Dim sBin As String = ResetProgram()
         MakeNorredexDatabase()
         Dim frm As New frmMain
@@ -49,7 +49,7 @@ Public Class NORREDEX3WTests
     End Sub
 
     <Fact>
-    Public Sub J015_2_Next_opens_the_3W_database_and_starts_the_import_up_to_the_Access_copy()
+    Public Sub Next_opens_the_3W_database_and_starts_the_import_up_to_the_Access_copy()
         Dim sBin As String = ResetProgram()
         MakeNorredexDatabase()
         SaveConnection("3W")
@@ -75,7 +75,7 @@ Public Class NORREDEX3WTests
     End Sub
 
     <Fact>
-    Public Sub J015_3_Step_2_checks_the_map_folder_and_collects_each_area_s_shape_file()
+    Public Sub Step_2_checks_the_map_folder_and_collects_each_area_s_shape_file()
         ResetProgram()
         Dim frm As New frmArea
         ' The grid's rows come from the Access database; its columns are laid out before that read.
@@ -94,7 +94,7 @@ Public Class NORREDEX3WTests
     End Sub
 
     <Fact>
-    Public Sub J015_4_Finish_saves_the_map_links_and_runs_the_conversion_up_to_the_Access_writes()
+    Public Sub Finish_saves_the_map_links_and_runs_the_conversion_up_to_the_Access_writes()
         Dim sBin As String = ResetProgram()
         MakeNorredexDatabase()
         goApplication.NORREDEXConnection.ConnectionString = ConnectionString(NORREDEX_DB)
@@ -117,7 +117,7 @@ Public Class NORREDEX3WTests
     End Sub
 
     <Fact>
-    Public Sub J015_5_About_shows_the_program_name_and_build_stamp()
+    Public Sub About_shows_the_program_name_and_build_stamp()
         ResetProgram()
         Dim sStamp As String = ""
         Using New UiDriver("OK", GetType(frmAbout), Sub(f)
@@ -130,7 +130,7 @@ Public Class NORREDEX3WTests
     End Sub
 
     <Fact>
-    Public Sub J015_6_Exit_asks_for_confirmation_and_No_keeps_the_program_running()
+    Public Sub Exit_asks_for_confirmation_and_No_keeps_the_program_running()
         ResetProgram()
         Using oDriver As New UiDriver("No")
             ClearObjects(True)

@@ -25,7 +25,7 @@ namespace DX_STATA.Tests
         }
 
         [Fact]
-        public void J016_1_PickTheStataFileFromTheRecentFolder()
+        public void PickTheStataFileFromTheRecentFolder()
         {
             // The recent folder from DX_Pref.xml [mru_stata] is in the combo and its .xml files are listed.
             Assert.Equal(SourceFolder, Step1.cmbFile.Text);
@@ -48,7 +48,7 @@ namespace DX_STATA.Tests
         }
 
         [Fact]
-        public void J016_2_TheStataFileIsReadWithItsLabelsAndPreviewed()
+        public void TheStataFileIsReadWithItsLabelsAndPreviewed()
         {
             GoToMapping("literacy.xml");
 
@@ -82,7 +82,7 @@ namespace DX_STATA.Tests
         }
 
         [Fact]
-        public void J016_3_AColumnIsMappedToAnAreaLevelAndUnmapped()
+        public void AColumnIsMappedToAnAreaLevelAndUnmapped()
         {
             GoToMapping("literacy.xml");
             Step2.tab.SelectedTab = Step2.tbColumns;
@@ -105,7 +105,7 @@ namespace DX_STATA.Tests
         }
 
         [Fact]
-        public void J016_4_AValueColumnGetsItsIndicatorUnitAndSubgroup()
+        public void AValueColumnGetsItsIndicatorUnitAndSubgroup()
         {
             GoToMapping("literacy.xml");
             Step2.tab.SelectedTab = Step2.tbColumns;
@@ -129,7 +129,7 @@ namespace DX_STATA.Tests
         }
 
         [Fact]
-        public void J016_5_DefaultTimeAndSourceComeFromTheirDialogs()
+        public void DefaultTimeAndSourceComeFromTheirDialogs()
         {
             GoToMapping("literacy.xml");
             Step2.tab.SelectedTab = Step2.tbtable;
@@ -157,7 +157,7 @@ namespace DX_STATA.Tests
         }
 
         [Fact]
-        public void J016_6_FinishCopiesTheTemplateAndRunsTheImportIntoIt()
+        public void FinishCopiesTheTemplateAndRunsTheImportIntoIt()
         {
             // The template is an Access database, which can't be made here: a stand-in file lets the
             // copy run; the inserts stop at the Access provider, which Mono lacks, so the failed
@@ -200,7 +200,7 @@ namespace DX_STATA.Tests
         }
 
         [Fact]
-        public void J016_7_BackGotoAndCancelWithConfirmation()
+        public void BackGotoAndCancelWithConfirmation()
         {
             GoToMapping("literacy.xml");
 

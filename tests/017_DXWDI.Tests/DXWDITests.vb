@@ -1,7 +1,7 @@
 Imports DI5_INIFile
 
 ''' <summary>
-''' One test per job of the WDI import (J017.1-J017.7), run through the tool's own steps. The
+''' One test per job of the WDI import, run through the tool's own steps. The
 ''' workbooks are read through the Excel stand-in; the DevInfo dataset the mapping and the import
 ''' read is held on MariaDB, since MS Access (Jet) is not here.
 ''' </summary>
@@ -20,7 +20,7 @@ Public Class DXWDITests
     End Sub
 
     <Fact>
-    Public Sub J017_1_TheWorkbooksArePickedFromTheRecentFolder()
+    Public Sub TheWorkbooksArePickedFromTheRecentFolder()
         ' The recent folder of DX_Pref.xml [mru_dx_wdi] is in the combo and only its .xls files are listed.
         Assert.Equal(WdiFolder, Step1.cmbFile.Text)
         Dim sOther As String = Path.Combine(Root, "other")
@@ -42,7 +42,7 @@ Public Class DXWDITests
     End Sub
 
     <Fact>
-    Public Sub J017_2_TheTargetDatabaseIsChosenAndCopiedForTheImport()
+    Public Sub TheTargetDatabaseIsChosenAndCopiedForTheImport()
         FindAndDisplayThisAppForm("frmSelectTemplate")
         Pump()
         ' The recent database folder of pref.xml [mru_databases] lists its .mdb files.
@@ -65,7 +65,7 @@ Public Class DXWDITests
     End Sub
 
     <Fact>
-    Public Sub J017_3_ASeriesIsMappedToAnIndicatorUnitAndSubgroup()
+    Public Sub ASeriesIsMappedToAnIndicatorUnitAndSubgroup()
         LoadSeriesMapping(moFixture)
 
         ' The dataset's IUS combinations and the workbook's distinct series are listed.
@@ -88,7 +88,7 @@ Public Class DXWDITests
     End Sub
 
     <Fact>
-    Public Sub J017_4_WorkbookAreasAreMatchedByIdOrByHand()
+    Public Sub WorkbookAreasAreMatchedByIdOrByHand()
         GoToAreaMapping(moFixture)
 
         ' AFG has a DevInfo area of that ID and is matched at once; ALB is left to map by hand.
@@ -106,7 +106,7 @@ Public Class DXWDITests
     End Sub
 
     <Fact>
-    Public Sub J017_5_TheSourceIsConfirmedAndTheImportRunsUpToMsAccess()
+    Public Sub TheSourceIsConfirmedAndTheImportRunsUpToMsAccess()
         GoToAreaMapping(moFixture)
         ClickButton(Step4.ucDI5NavigationBar, "Next")
 
@@ -131,7 +131,7 @@ Public Class DXWDITests
     End Sub
 
     <Fact>
-    Public Sub J017_6_TheAboutBoxNamesTheToolAndItsVersion()
+    Public Sub TheAboutBoxNamesTheToolAndItsVersion()
         Dim sName As String = ""
         Dim sVersion As String = ""
         Answers.On("frmAbout", Sub(oForm)
@@ -146,7 +146,7 @@ Public Class DXWDITests
     End Sub
 
     <Fact>
-    Public Sub J017_7_CancelAsksAndOnYesReleasesTheDatabase()
+    Public Sub CancelAsksAndOnYesReleasesTheDatabase()
         OpenDataset(moFixture)
         clsMapping.GetIUSAndAreaFrmDatabase()
 

@@ -79,7 +79,7 @@ namespace DX_Import_Free_Format_XLS.Tests
         }
 
         [Fact]
-        public void J018_1_WorkbooksPickedFromARecentFolderBecomeTheSourceFiles()
+        public void WorkbooksPickedFromARecentFolderBecomeTheSourceFiles()
         {
             File.WriteAllText(Path.Combine(Sheets, "second.xls"), "");
             File.WriteAllText(Path.Combine(Sheets, "notes.txt"), "");
@@ -96,7 +96,7 @@ namespace DX_Import_Free_Format_XLS.Tests
         }
 
         [Fact]
-        public void J018_1_ComingBackToTheStepKeepsAllFourRecentFolders()
+        public void ComingBackToTheStepKeepsAllFourRecentFolders()
         {
             ComboBox recent = new ComboBox();
             for (int i = 1; i <= 4; i++)
@@ -114,7 +114,7 @@ namespace DX_Import_Free_Format_XLS.Tests
         }
 
         [Fact]
-        public void J018_2_ThePickedDatabaseIsCopiedToTheTempFolder()
+        public void ThePickedDatabaseIsCopiedToTheTempFolder()
         {
             string databases = Path.Combine(Root, "databases");
             Directory.CreateDirectory(databases);
@@ -133,7 +133,7 @@ namespace DX_Import_Free_Format_XLS.Tests
         }
 
         [Fact]
-        public void J018_3_ADoubleClickedCellIsLinkedAndTheLinkSavedInTheDILinkSheet()
+        public void ADoubleClickedCellIsLinkedAndTheLinkSavedInTheDILinkSheet()
         {
             frmLinkingStep step = LinkingStep();
             ExcelControl excel = Excel(step);
@@ -181,7 +181,7 @@ namespace DX_Import_Free_Format_XLS.Tests
         }
 
         [Fact]
-        public void J018_4_CopiedLinksArePastedWithTheirReferencesMoved()
+        public void CopiedLinksArePastedWithTheirReferencesMoved()
         {
             WriteLinks(null, "$B$2", Link("B1", MappingType.Reference, "WHO_Survey_2005", MappingType.Multiple));
             ExcelControl excel = Excel(LinkingStep());
@@ -219,7 +219,7 @@ namespace DX_Import_Free_Format_XLS.Tests
         }
 
         [Fact]
-        public void J018_5_ClearedCellsLoseTheirLinks()
+        public void ClearedCellsLoseTheirLinks()
         {
             WriteLinks(null, "$B$2", Link("2005", MappingType.Value, "WHO_Survey_2005", MappingType.Multiple),
                              "$C$2", Link("2006", MappingType.Value, "WHO_Survey_2005", MappingType.Multiple));
@@ -233,7 +233,7 @@ namespace DX_Import_Free_Format_XLS.Tests
         }
 
         [Fact]
-        public void J018_6_FindAndReplaceRewritesTheLinksOfTheWorkbook()
+        public void FindAndReplaceRewritesTheLinksOfTheWorkbook()
         {
             WriteLinks(null, "$B$2", Link("2005", MappingType.Value, "WHO_Survey_2005", MappingType.Multiple),
                              "$B$3", Link("2005", MappingType.Value, "WHO_Survey_2005", MappingType.Multiple));
@@ -257,7 +257,7 @@ namespace DX_Import_Free_Format_XLS.Tests
         }
 
         [Fact]
-        public void J018_7_TheImportReadsTheLinksAndGoesToTheAccessDatabase()
+        public void TheImportReadsTheLinksAndGoesToTheAccessDatabase()
         {
             WriteLinks(null, "$B$2", Link("2005", MappingType.Value, "WHO_Survey_2005", MappingType.Multiple));
             Utility.SourceFiles.Add(Book);
@@ -274,7 +274,7 @@ namespace DX_Import_Free_Format_XLS.Tests
         }
 
         [Fact]
-        public void J018_8_FinishSavesTheImportedDatabaseWhereTheUserSays()
+        public void FinishSavesTheImportedDatabaseWhereTheUserSays()
         {
             Utility.TargetDataBasePath = Utility.ExchangeDefaultTempFolder + "target.mdb";
             File.WriteAllText(Utility.TargetDataBasePath, "imported");
@@ -301,7 +301,7 @@ namespace DX_Import_Free_Format_XLS.Tests
         }
 
         [Fact]
-        public void J018_9_AboutShowsTheToolAndExitAsksFirst()
+        public void AboutShowsTheToolAndExitAsksFirst()
         {
             frmMain main = new frmMain();
             string about = null;

@@ -65,7 +65,7 @@ Public Class WizFormTests
         e.Cancel = True
     End Sub
 
-    <Fact> ' J019.1
+    <Fact>
     Public Sub AStepNameIsRegisteredOnceAndCanBeRemoved()
         Dim oFirst As New WizForm
         WizFormsCollection.AddForm("J1", "First", oFirst)
@@ -80,7 +80,7 @@ Public Class WizFormTests
         Assert.False(oFirst.Visible)
     End Sub
 
-    <Fact> ' J019.2
+    <Fact>
     Public Sub LoadFormsDocksLabelsAndLinksEveryStep()
         Dim oSteps() As WizForm = Wizard("A2", "B2", "C2")
 
@@ -102,7 +102,7 @@ Public Class WizFormTests
         Assert.False(NavBar(oSteps(2)).diprop_EnableButton(eNext))
     End Sub
 
-    <Fact> ' J019.3
+    <Fact>
     Public Sub ShowFormShowsTheStepAndMakesItCurrent()
         Dim oSteps() As WizForm = Wizard("A3", "B3")
 
@@ -113,7 +113,7 @@ Public Class WizFormTests
         Assert.Equal("B3", Member(GetType(WizFormsCollection), "CurrentFormName"))
     End Sub
 
-    <Fact> ' J019.4
+    <Fact>
     Public Sub NextAndBackMoveUnlessAHandlerCancels()
         Dim oSteps() As WizForm = Wizard("A4", "B4", "C4")
         WizFormsCollection.ShowForm("A4")
@@ -130,7 +130,7 @@ Public Class WizFormTests
         Assert.Equal("C4", Member(GetType(WizFormsCollection), "CurrentFormName"))
     End Sub
 
-    <Fact> ' J019.4: a cancelled jump puts the jump list back on the current step
+    <Fact> ' A cancelled jump puts the jump list back on the current step
     Public Sub CancelledJumpKeepsTheCurrentStepSelected()
         Dim oSteps() As WizForm = Wizard("A5", "B5")
         WizFormsCollection.ShowForm("A5")
@@ -144,7 +144,7 @@ Public Class WizFormTests
         Assert.Equal("A5", Member(GetType(WizFormsCollection), "CurrentFormName"))
     End Sub
 
-    <Fact> ' J019.5
+    <Fact>
     Public Sub ToolBarPositionsRaiseTheirNamedEventsOrTheGeneralOne()
         Dim oSteps() As WizForm = Wizard("A6")
         AddHandler oSteps(0).DAFormSaveButtonClicked, Sub() moSaved += 1
@@ -157,7 +157,7 @@ Public Class WizFormTests
         Assert.Equal(9, moOther)
     End Sub
 
-    <Fact> ' J019.6
+    <Fact>
     Public Sub FacadeTurnsToolBarButtonsOffAndOnAndFinishFollowsItsProperty()
         Dim oSteps() As WizForm = Wizard("A7")
         WizFormsCollection.ShowForm("A7")

@@ -12,7 +12,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_1_Offline_Next_copies_the_picked_file_and_opens_the_copy_with_Jet()
+    Public Sub Offline_Next_copies_the_picked_file_and_opens_the_copy_with_Jet()
         Dim sRoot As String = ResetProgram()
         Directory.CreateDirectory(sRoot & "/data")
         File.WriteAllText(sRoot & "/data/sample.mdb", "not a Jet file")
@@ -32,7 +32,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_2_Online_Next_logs_the_user_in_and_saves_the_database_in_the_preferences()
+    Public Sub Online_Next_logs_the_user_in_and_saves_the_database_in_the_preferences()
         MakeAssistantDatabase()
         ResetProgram()
         Dim oMessages As List(Of String) = OpenOnline()
@@ -54,7 +54,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_2_A_wrong_password_is_refused_and_the_step_stays()
+    Public Sub A_wrong_password_is_refused_and_the_step_stays()
         MakeAssistantDatabase()
         ResetProgram()
         Assert.Equal({"The value is not valid."}, OpenOnline("wrong").ToArray())
@@ -63,7 +63,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_3_A_new_online_connection_is_tested_saved_as_db2_and_listed()
+    Public Sub A_new_online_connection_is_tested_saved_as_db2_and_listed()
         MakeAssistantDatabase()
         ResetProgram()
         Dim frmStep As frmSelectDatabase = CType(goFormsArray(0), frmSelectDatabase)
@@ -93,7 +93,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_4_Step_2_makes_the_tables_and_its_toolbar_adds_renames_and_deletes_topics()
+    Public Sub Step_2_makes_the_tables_and_its_toolbar_adds_renames_and_deletes_topics()
         MakeAssistantDatabase()
         ResetProgram()
         OpenOnline()
@@ -123,7 +123,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_5_Import_checks_the_source_file_and_reads_it_with_Jet()
+    Public Sub Import_checks_the_source_file_and_reads_it_with_Jet()
         Dim sRoot As String = ResetProgram()
         File.WriteAllText(sRoot & "/other.mdb", "not a Jet file")
         Assert.False(IsDevInfo5Database(sRoot & "/other.mdb"))
@@ -134,7 +134,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_6_The_topic_introduction_is_saved_in_every_language()
+    Public Sub The_topic_introduction_is_saved_in_every_language()
         MakeAssistantDatabase()
         ResetProgram()
         OpenOnline()
@@ -150,7 +150,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_7_A_section_written_from_the_template_is_saved_in_every_language()
+    Public Sub A_section_written_from_the_template_is_saved_in_every_language()
         MakeAssistantDatabase()
         Dim sRoot As String = ResetProgram()
         OpenOnline()
@@ -176,7 +176,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_8_The_eBook_PDF_holds_the_cover_contents_topic_and_sections()
+    Public Sub The_eBook_PDF_holds_the_cover_contents_topic_and_sections()
         MakeAssistantDatabase()
         ResetProgram()
         OpenOnline()
@@ -202,7 +202,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_9_Finish_saves_the_viewing_order_of_a_section_moved_up_and_ends_the_program()
+    Public Sub Finish_saves_the_viewing_order_of_a_section_moved_up_and_ends_the_program()
         MakeAssistantDatabase()
         ResetProgram()
         OpenOnline()
@@ -225,7 +225,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_10_The_indicator_step_after_the_introduction_links_the_topic_to_the_indicator_picked()
+    Public Sub The_indicator_step_after_the_introduction_links_the_topic_to_the_indicator_picked()
         MakeAssistantDatabase()
         ResetProgram()
         OpenOnline()
@@ -248,7 +248,7 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
-    Public Sub J021_11_Help_About_shows_the_tool_s_About_box()
+    Public Sub Help_About_shows_the_tool_s_About_box()
         ResetProgram()
         Dim sTitle As String = ""
         Using New UiDriver("OK", GetType(frmAbout), Sub(f)

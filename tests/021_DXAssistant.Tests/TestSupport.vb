@@ -117,6 +117,6 @@ End Module
 Public Class FinishLast
     Implements Xunit.Sdk.ITestCaseOrderer
     Public Function OrderTestCases(Of TTestCase As Xunit.Abstractions.ITestCase)(ByVal testCases As IEnumerable(Of TTestCase)) As IEnumerable(Of TTestCase) Implements Xunit.Sdk.ITestCaseOrderer.OrderTestCases
-        Return testCases.OrderBy(Function(t) t.TestMethod.Method.Name.Contains("_Finish_"))
+        Return testCases.OrderBy(Function(t) t.TestMethod.Method.Name.StartsWith("Finish_"))
     End Function
 End Class

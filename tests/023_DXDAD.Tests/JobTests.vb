@@ -16,7 +16,7 @@ Partial Public Class JobTests
         "    Wells - DFID" & vbLf & "      Committed - 450,000" & vbLf & "      Disbursed - 400,000" & vbLf
 
     <Fact>
-    Public Sub J023_1_SelectDADFile_SetsTheFileAndRemembersTheFolder()
+    Public Sub SelectDADFile_SetsTheFileAndRemembersTheFolder()
         Start()
         Dim frm As frmSelectDAD = CType(oFormsArray(0), frmSelectDAD)
         Dim sDir As String = DADFolder(frm)
@@ -31,7 +31,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J023_2_InformationButton_ShowsTheSectorsIndicatorsAndAmounts()
+    Public Sub InformationButton_ShowsTheSectorsIndicatorsAndAmounts()
         Start()
         Dim frm As frmSelectDAD = CType(oFormsArray(0), frmSelectDAD)
         Dim sDir As String = DADFolder(frm)
@@ -47,7 +47,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J023_3_SelectSourceDatabase_SetsTheMainDatabaseFile()
+    Public Sub SelectSourceDatabase_SetsTheMainDatabaseFile()
         Start()
         Dim sDir As String = NewFolder()
         File.WriteAllText(Path.Combine(sDir, "source.mdb"), "")
@@ -65,7 +65,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J023_4_Options_TimeAndSourceComeFromTheirDialogs()
+    Public Sub Options_TimeAndSourceComeFromTheirDialogs()
         Start()
         Dim frm As frmDefault = CType(oFormsArray(2), frmDefault)
         WithModals(Sub() Call_(frm, "btnTime_Click", frm, EventArgs.Empty),
@@ -88,7 +88,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J023_5_Finish_CopiesTheTemplateAndOpensItThroughJet()
+    Public Sub Finish_CopiesTheTemplateAndOpensItThroughJet()
         Start()
         Dim frm As frmDefault = CType(oFormsArray(2), frmDefault)
         gsDADFileName = WriteDAD(NewFolder(), "dad.htm")
@@ -117,7 +117,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J023_6_Cancel_AsksToConfirmExit()
+    Public Sub Cancel_AsksToConfirmExit()
         Start()
         Dim frm As frmSelectDAD = CType(oFormsArray(0), frmSelectDAD)
         Dim sAsked As String = ""

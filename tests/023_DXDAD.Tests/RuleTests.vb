@@ -2,7 +2,7 @@
 Partial Public Class JobTests
 
     <Fact>
-    Public Sub J023_1_NextWithAMissingFile_WarnsAndClearsTheFile()
+    Public Sub NextWithAMissingFile_WarnsAndClearsTheFile()
         Start()
         Dim frm As frmSelectDAD = CType(oFormsArray(0), frmSelectDAD)
         DADFolder(frm)
@@ -17,7 +17,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J023_4_TimeWithAnInvalidMonth_IsRefusedAndTheDialogStaysOpen()
+    Public Sub TimeWithAnInvalidMonth_IsRefusedAndTheDialogStaysOpen()
         Start()
         Dim frm As frmDefault = CType(oFormsArray(2), frmDefault)
         frm.txtTime.Text = ""
@@ -44,7 +44,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J023_5_ThousandSeparatorsAreDroppedFromNumbersOnly()
+    Public Sub ThousandSeparatorsAreDroppedFromNumbersOnly()
         Start()
         Dim frm As frmDefault = CType(oFormsArray(2), frmDefault)
         Assert.Equal("1200000", frm.RemoveThousandSeperator("1,200,000"))

@@ -7,7 +7,7 @@ Imports System.Reflection
 Public Class FinishLast
     Implements Xunit.Sdk.ITestCaseOrderer
     Public Function OrderTestCases(Of TTestCase As Xunit.Abstractions.ITestCase)(ByVal testCases As IEnumerable(Of TTestCase)) As IEnumerable(Of TTestCase) Implements Xunit.Sdk.ITestCaseOrderer.OrderTestCases
-        Return testCases.OrderBy(Function(t) If(t.TestMethod.Method.Name.Contains("_Finish_"), Integer.MaxValue, 0)).ThenBy(Function(t) t.TestMethod.Method.Name)
+        Return testCases.OrderBy(Function(t) If(t.TestMethod.Method.Name.StartsWith("Finish_"), Integer.MaxValue, DirectCast(t.TestMethod.Method, Xunit.Abstractions.IReflectionMethodInfo).MethodInfo.MetadataToken))
     End Function
 End Class
 

@@ -66,7 +66,7 @@ Public Class RegistryUpdateTests
         Return oUpdate
     End Function
 
-    <Fact> ' J024.1 (up to the Access open)
+    <Fact> ' Up to the Access open
     Public Sub UpdateRequiredOpensTheLocalAccessDatabaseBeforeAnyOnlineConnection()
         Dim oUpdate As New DI5_RegistryUpdate.DI5_RegistryUpdate(IO.Path.Combine(IO.Path.GetTempPath(), "none.mdb"), "pwd")
 
@@ -76,7 +76,7 @@ Public Class RegistryUpdateTests
         Assert.Equal(-1, Field(oUpdate, "miVersion").GetValue(oUpdate))
     End Sub
 
-    <Fact> ' J024.2
+    <Fact>
     Public Sub UpdateNowCopiesTheNewSubgroupValueWithItsSubgroupsAndStampsTheVersion()
         Dim oUpdate As DI5_RegistryUpdate.DI5_RegistryUpdate = Connected(2)
         AddHandler oUpdate.RegUpdateStarted, Sub(n As Integer) moEvents.Add("started " & n)
@@ -97,7 +97,7 @@ Public Class RegistryUpdateTests
         Assert.Equal(2, CInt(moLocal.ExecuteScalar("SELECT Reg_Version FROM DB_Registry_Version")))
     End Sub
 
-    <Fact> ' J024.2: a DEL row removes the local subgroup values by the GId read online
+    <Fact> ' A DEL row removes the local subgroup values by the GId read online
     Public Sub UpdateNowDeletesTheSubgroupValuesOfADelRowByGId()
         moOnline.ExecuteNonQuery("INSERT INTO UT_Registry VALUES (3, 'UT_SG', 'DEL', '7', 'en')")
         moLocal.ExecuteNonQuery("INSERT INTO UT_Subgroup_Vals_en VALUES (4, 'Female 0-4 yr', 'F_0_4', 1, 1, 1, -1, -1), (5, 'Male', 'M', 1, -1, 1, -1, -1)")
@@ -108,7 +108,7 @@ Public Class RegistryUpdateTests
         Assert.Equal(3, CInt(moLocal.ExecuteScalar("SELECT Reg_Version FROM DB_Registry_Version")))
     End Sub
 
-    <Fact> ' J024.3
+    <Fact>
     Public Sub CreateSubgroupUpdatesAnExistingNameAndInsertsANewOne()
         Dim oUpdate As DI5_RegistryUpdate.DI5_RegistryUpdate = Connected(2)
         Dim oQueries As Object = Field(oUpdate, "moDA_Queries").GetValue(oUpdate)
@@ -124,7 +124,7 @@ Public Class RegistryUpdateTests
         Assert.Equal(2, CInt(moLocal.ExecuteScalar("SELECT Subgroup_Type FROM UT_Subgroup_en WHERE Subgroup_NId = " & iNew)))
     End Sub
 
-    <Fact> ' J024.4
+    <Fact>
     Public Sub CloseOnlineConnectionClosesBothDatabases()
         Dim oUpdate As DI5_RegistryUpdate.DI5_RegistryUpdate = Connected(2)
 

@@ -9,7 +9,7 @@ namespace SdmxApi.Tests
     {
         static string TempFile() { return Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() + ".xml"); }
 
-        [Fact] // J025.1
+        [Fact]
         public void TimeSeriesDocumentIsWrittenAndReadBack()
         {
             string file = TempFile();
@@ -46,7 +46,7 @@ namespace SdmxApi.Tests
             Assert.Equal("Survey", read.Observations[0].AttributeList.AttributeList[0].Value);
         }
 
-        [Fact] // J025.2
+        [Fact]
         public void CodeListIsWrittenReadAndSearchedByValue()
         {
             string file = TempFile();
@@ -64,7 +64,7 @@ namespace SdmxApi.Tests
             Assert.Null(back.GetCode("XXX"));
         }
 
-        [Fact] // J025.3
+        [Fact]
         public void CodeConstructorsSetTheTypeAttribute()
         {
             Assert.Equal("Indicator", new Code(CodeType.Indicator, "1", "Births").Type);
@@ -75,7 +75,7 @@ namespace SdmxApi.Tests
             Assert.True(typed.IsGlobal);
         }
 
-        [Fact] // J025.4
+        [Fact]
         public void KeyFamiliesAreWrittenAndReadBack()
         {
             string file = TempFile();
