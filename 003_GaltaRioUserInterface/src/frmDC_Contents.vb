@@ -802,7 +802,7 @@ Public Class frmDC_Contents
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteButton.Click
+    Private Sub cmdDeleteButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteButton.Click
         Dim key As String = String.Empty
         If moUltraGrid.Selected.Rows.Count > 0 Then
             key = moUltraGrid.Selected.Rows(0).Cells(KeyColumn).Value

@@ -40,7 +40,7 @@ Public Class frmIMP_AreaMatch
     ''' Despite its name, this handler runs on Activated, so captions, fonts and the tooltip are
     ''' reapplied each time the step is shown again.
     ''' </summary>
-    Private Sub frmMDU_Selection_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmIMP_AreaMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ApplyUserPreferences()
     End Sub
 
@@ -48,7 +48,7 @@ Public Class frmIMP_AreaMatch
     ''' Despite its name, this handler runs on Load, so the lists are filled and the automatic
     ''' matching runs only once per form instance.
     ''' </summary>
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmIMP_AreaMatch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The form is repainted before the wait cursor and the queries, which hold the UI thread.
         Me.Refresh()
         Me.Cursor = Cursors.WaitCursor

@@ -4,7 +4,7 @@ Public Class frmIMP_IUSMatch
     ''' This runs on every activation, so both lists are reloaded each time the user returns to this
     ''' step.
     ''' </summary>
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmIMP_IUSMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         Me.Refresh()
         Me.Cursor = Cursors.WaitCursor

@@ -50,11 +50,11 @@ Public Class frmIMP_IndMatch
     ''' Runs on every activation, so fonts, captions and tooltip text are reapplied whenever the
     ''' user comes back to this step.
     ''' </summary>
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmIMP_IndMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ApplyUserPreferences()
     End Sub
 
-    Private Sub frmMDU_Selection_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmIMP_IndMatch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AppGeneral.disableAllToolBarButtons(DI5_ToolBar1)
         ' The combo must be filled before the count check below, which decides whether the lists
         ' and saved mappings are loaded at all.
@@ -81,7 +81,7 @@ Public Class frmIMP_IndMatch
         uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
     End Sub
 
-    Private Sub BtnApply_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnApply.Click
+    Private Sub BtnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnApply.Click
         ' Both guards are needed because the code below reads SelectedItem and SelectedItems(0),
         ' which would fail with nothing chosen.
         If cmbAvalablelist.Text.Length = 0 Then

@@ -38,11 +38,11 @@ Public Class frmIMP_SGMatch
 #End Region
 
 #Region " Form Load, Activated and user preferences related events "
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmIMP_SGMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ApplyUserPreferences()
     End Sub
 
-    Private Sub frmMDU_Selection_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmIMP_SGMatch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Refresh()
         disableAllToolBarButtons(Me.DI5_ToolBar1)
 

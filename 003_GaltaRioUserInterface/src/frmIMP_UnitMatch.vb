@@ -29,14 +29,14 @@ Public Class frmIMP_UnitMatch
     End Sub
 
 #Region "Form Events"
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmIMP_UnitMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' Runs on every activation, so captions, fonts and the form list follow the current
         ' language each time the step is shown.
         ApplyUserPreferences()
     End Sub
 
 #Region "Form Load"
-    Private Sub frmMDU_Selection_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmIMP_UnitMatch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Refresh()
         disableAllToolBarButtons(DI5_ToolBar1)
         FillCombo()

@@ -40,7 +40,7 @@ Public Class frmIMP_Process
 
     End Sub
 
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmIMP_Process_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' Runs on every activation, so the language strings are re-read each time the form is
         ' shown.
         ApplyUserPreferences()

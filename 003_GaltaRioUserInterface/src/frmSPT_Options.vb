@@ -41,7 +41,7 @@ Public Class frmSPT_Options
 
     End Sub
 
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmSPT_Options_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ApplyUserPreferences()
 
         ' Activated fires on every return to this step, so the level list is queried again and

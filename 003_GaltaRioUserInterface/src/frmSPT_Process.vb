@@ -60,7 +60,7 @@ Public Class frmSPT_Process
         EnableDisableToolBar()
         msLastSelectedValue = ""
     End Sub
-    Private Sub frmMDU_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmSPT_Process_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Me.Refresh()
         ApplyUserPreferences()
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None

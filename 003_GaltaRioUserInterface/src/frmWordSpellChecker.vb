@@ -140,7 +140,7 @@ Public Class frmWordSpellChecker
         changeWords(False)
     End Sub
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
+    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         ' Tells the handler of SpellCheck_Closed to stop checking. Skip Table sends False.
         mbStopSpellChecker = True
         Me.Close()

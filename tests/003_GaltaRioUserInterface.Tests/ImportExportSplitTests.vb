@@ -305,7 +305,7 @@ Public Class ImportExportSplitTests
         Dim oCombo As ComboBox = CType(DataAdmin2.Member(oOptions, "cmbFile"), ComboBox)
         oCombo.SelectedIndex = oCombo.Items.Add(sFolder & "/Out")
         DataAdmin2.Invoke(oOptions, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-        DataAdmin2.Invoke(Shown("frmSPT_Process"), "frmMDU_Selection_Activated", Nothing, EventArgs.Empty)
+        DataAdmin2.Invoke(Shown("frmSPT_Process"), "frmSPT_Process_Activated", Nothing, EventArgs.Empty)
         oTimer.Stop()
         ' The copy is made and named for its selection; trimming it and compacting it need Jet.
         Assert.Equal("Health_Literacy rate.mdb", DataAdmin2.Member(Shown("frmSPT_Process"), "msExcelFiles"))
