@@ -89,6 +89,8 @@ Public Class ChangedDataNids
         Dim notesNids As String = String.Empty
         Dim Query As String = String.Empty
         Dim Counter As Integer = 0
+        ' No changed data rows, no notes to check (a Template save passes none when all data matches).
+        If changedNidList.Trim(","c).Length = 0 Then Exit Sub
         Try
             ' Note Nids must be read before their data rows are deleted, because the link to
             ' changedNidList is gone afterwards.
@@ -104,6 +106,7 @@ Public Class ChangedDataNids
             'delete Notes nids not having friend data entry
             Query = Queries.DeleteNotesFromNotesData(changedNidList, TablePrefix, DefaultLanguage)
             Database.ExecuteNonQuery(Query)
+            If notesNids.Length = 0 Then Exit Sub
 
             ' Returns the notes among these that other data rows still reference; those have to
             ' stay.
@@ -129,9 +132,12 @@ Public Class ChangedDataNids
             tempDataTable = Database.ExecuteDataset(Query).Tables(0)
 
 
-            ' Any empty entry still left after this fails the lookup below and is skipped by the
-            ' inner Catch.
-            notesNids = notesNids.Replace(",,", ",")
+            ' Repeating the replace collapses every run of commas, so no empty entry is left unless
+            ' every note is still in use; that lone empty entry fails the lookup below and is
+            ' skipped by the inner Catch.
+            While notesNids.Contains(",,")
+                notesNids = notesNids.Replace(",,", ",")
+            End While
             notesNids = notesNids.TrimEnd(",")
             notesNids = notesNids.TrimStart(",")
             For Each Indicator As String In Split(notesNids, ",")
@@ -164,6 +170,7 @@ Public Class ChangedDataNids
             profilesNid = profilesNid.Trim(",")
             DeleteNotesRecords(notesNids, classificationNid, profilesNid)
         Catch ex As Exception
+            Throw
         End Try
     End Sub 'CheckDataNidExistenceForNotes
 
