@@ -243,9 +243,12 @@ Module DE_Module
 
                     ' Horizontal gradient from goGradColor_1 on the left to goGradColor_2 on the
                     ' right, covering only the clip area.
-                    Dim oGradient As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, _
+                    Using oGradient As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, _
                                     goGradColor_1, goGradColor_2, System.Drawing.Drawing2D.LinearGradientMode.Horizontal)
-                    e.Graphics.FillRegion(oGradient, New System.Drawing.Region(e.ClipRectangle))
+                        Using oRegion As New System.Drawing.Region(e.ClipRectangle)
+                            e.Graphics.FillRegion(oGradient, oRegion)
+                        End Using
+                    End Using
 
 
                     If TypeOf (oCtrl) Is Splitter Then
@@ -260,12 +263,18 @@ Module DE_Module
             Case GRAD_EffectFor.TOOLBAR
                 Try
                     DirectCast(oCtrl, Panel).SuspendLayout()
-                    ' The toolbar gradient runs top to bottom, from goGradColor_TLB_1 to
-                    ' goGradColor_TLB_2.
-                    Dim oGradient As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, _
-                                    goGradColor_TLB_1, goGradColor_TLB_2, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
-                    e.Graphics.FillRegion(oGradient, New System.Drawing.Region(e.ClipRectangle))
-                    DirectCast(oCtrl, Panel).ResumeLayout()
+                    Try
+                        ' The toolbar gradient runs top to bottom, from goGradColor_TLB_1 to
+                        ' goGradColor_TLB_2.
+                        Using oGradient As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, _
+                                        goGradColor_TLB_1, goGradColor_TLB_2, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
+                            Using oRegion As New System.Drawing.Region(e.ClipRectangle)
+                                e.Graphics.FillRegion(oGradient, oRegion)
+                            End Using
+                        End Using
+                    Finally
+                        DirectCast(oCtrl, Panel).ResumeLayout()
+                    End Try
 
                 Catch ex As Exception
                 End Try
@@ -559,9 +568,9 @@ Module DE_Module
             End If
 
         Catch ex As Exception
+            If Not oDBasic Is Nothing Then oDBasic.Dispose()
             Return Nothing
         Finally
-            If Not oDBasic Is Nothing Then oDBasic.Dispose()
             oDBasic = Nothing
         End Try
     End Function
