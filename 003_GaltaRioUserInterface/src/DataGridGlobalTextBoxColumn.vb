@@ -97,6 +97,7 @@ Public Class DataGridGlobalTextBoxColumn
             Me.TextBox.Font = tmpEvent.TextFont
         End If
         g.DrawString(curText, Me.TextBox.Font, foreBrush, lBounds, mDrawTxt)
+        rBrush.Dispose()
         bSizeUpdated = True
     End Sub
 
