@@ -315,14 +315,18 @@ Partial Module ExportData
                     End If 'Data Population End
 
 
-                    ' Close runs only if no DocumentException was raised above. It is what flushes
-                    ' and closes the file.
-                    myDoc.Close()
+                    ' Close runs in Finally whether or not an exception was raised above. It is what
+                    ' flushes and closes the file.
                 Catch de As DocumentException
+                    Exit Function
+                Finally
+                    If myDoc.IsOpen() Then
+                        myDoc.Close()
+                    End If
                 End Try
             End With
         ElseIf TypeOf oDataObject Is RTLListView Then
-            ' Any exception in the list view export is swallowed, so the path is still returned.
+            ' A failure in the list view export other than a DocumentException returns Nothing.
             Try
                 With CType(oDataObject, RTLListView)
                     Dim oDocDimension As New iTextSharp.text.Rectangle(101.0F, 601.0F)
@@ -472,12 +476,16 @@ Partial Module ExportData
                         myDoc.Add(TableReport)
 
                     Catch de As DocumentException
+                    Finally
+                        ' This Close runs even after an exception, so whatever content was
+                        ' already added is written out.
+                        If myDoc.IsOpen() Then
+                            myDoc.Close()
+                        End If
                     End Try
-                    ' This Close runs even after a DocumentException, so whatever content was
-                    ' already added is written out.
-                    myDoc.Close()
                 End With
             Catch ex As Exception
+                Exit Function
             End Try
         ElseIf TypeOf oDataObject Is DataTable Then
 
@@ -532,8 +540,8 @@ Partial Module ExportData
                         For i As Integer = 0 To CInt(.Columns.Count - 1)
                             colCount += 1
                             arrTemp(UBound(arrTemp)) = dv.Table.Columns(i).ColumnName
-                            arrTempHeadDesc(UBound(arrTempHeadDesc)) = .Columns(i).Header.Caption
-                            arrColWidth(UBound(arrColWidth)) = CInt(.Columns(i).Width / 50 * 100)
+                            arrTempHeadDesc(UBound(arrTempHeadDesc)) = .Columns(i).ColumnName
+                            arrColWidth(UBound(arrColWidth)) = 20
 
                             ReDim Preserve arrTemp(UBound(arrTemp) + 1)
                             ReDim Preserve arrTempHeadDesc(UBound(arrTempHeadDesc) + 1)
@@ -641,12 +649,15 @@ Partial Module ExportData
 
                 myDoc.Add(TableReport)
 
-                myDoc.Close()
             Catch de As DocumentException
+            Finally
+                If myDoc.IsOpen() Then
+                    myDoc.Close()
+                End If
             End Try
         End If
 
-        ' The path is returned even when an export error left the file partial or empty.
+        ' The path is also returned when a DocumentException in the list view or DataTable export left the file partial.
         Export_PDF = sFileName
 
     End Function
