@@ -66,7 +66,7 @@ Partial Module ExportData
                     End If
                 End If
             Catch ex As Exception
-
+                Exit Function
             End Try
         ElseIf TypeOf (oDataObject) Is ListView Then
 
@@ -88,12 +88,12 @@ Partial Module ExportData
                 lds.Tables.Add(ldt)
                 ldt.DataSet.WriteXml(lssFileName)
             Catch ex As Exception
-
+                Exit Function
             End Try
 
         End If
 
-        ' A failed write above leaves no file but still returns this path.
+        ' A failed list view write above leaves no file but still returns this path.
         Return lssFileName
 
     End Function
@@ -118,10 +118,11 @@ Partial Module ExportData
             Exit Function
         End Try
 
+        Dim Out As StreamWriter = Nothing
         Try
             ' Encoding.Default is the system ANSI code page, so characters outside it do not
             ' survive.
-            Dim Out As New StreamWriter(lssFileName, False, System.Text.Encoding.Default)
+            Out = New StreamWriter(lssFileName, False, System.Text.Encoding.Default)
             Dim counter As Integer
             Dim delim As String
             Dim oDT As DataTable
@@ -140,7 +141,7 @@ Partial Module ExportData
 
                 For Each Col As DataColumn In oDT.Columns
                     Out.Write(delim)
-                    Out.Write(Col.ColumnName)
+                    Out.Write("""" & Col.ColumnName.Replace("""", """""") & """")
                     delim = ","
                 Next
 
@@ -154,6 +155,7 @@ Partial Module ExportData
                 If mTranslationType = 2 Or mTranslationType = 1 Then
                     For Each Row As DataRow In oDT.Rows
                         delim = ""
+                        If Row.RowState = DataRowState.Deleted Then Continue For
                         For counter = 1 To 2
                             Out.Write(delim)
                             Out.Write(""""c)
@@ -174,7 +176,7 @@ Partial Module ExportData
                                 Out.Write(delim)
                                 If TypeOf (field) Is String Then
                                     Out.Write(""""c)
-                                    Out.Write(field)
+                                    Out.Write(CStr(field).Replace("""", """"""))
 
                                     Out.Write(""""c)
                                 ElseIf IsDBNull(field) Then
@@ -278,6 +280,7 @@ Partial Module ExportData
             Out.Close()
 
         Catch ex As Exception
+            If Out IsNot Nothing Then Out.Close()
             ShowErrorMessage(ex)
         End Try
         Return lssFileName
@@ -322,7 +325,7 @@ Partial Module ExportData
         End If
         cell.Border = 0
         cell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_RIGHT
-        cell.VerticalAlignment = iTextSharp.text.Element.ALIGN_CENTER
+        cell.VerticalAlignment = iTextSharp.text.Element.ALIGN_MIDDLE
         table.AddCell(cell)
         table.Width = 100
         table.Cellpadding = 0
