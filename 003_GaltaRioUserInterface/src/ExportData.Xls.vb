@@ -108,8 +108,8 @@ Partial Friend Module ExportData
                 ' below shows mapped values in that color.
                 oBook.Colors(28) = RGB(goGlobalColor.R, goGlobalColor.G, goGlobalColor.B)
 
-                ' The grid's DataSource must be a DataTable. If the cast fails, the Try below
-                ' swallows the error and nothing is written to the sheet. Rows come from
+                ' The grid's DataSource must be a DataTable. If the cast fails, the workbook is
+                ' discarded and Nothing is returned. Rows come from
                 ' DefaultView, so the view's sort and filter apply.
                 oDataView = CType(ugdDG.DataSource, DataTable).DefaultView
                 ' Each array keeps one empty slot past the last filled entry. Loops over them
@@ -132,7 +132,7 @@ Partial Friend Module ExportData
                             ' are not exported.
                             If Not .Columns(iColumn).Hidden And oDataView.Table.Columns.Contains(.Columns(iColumn).Key) Then
                                 iColCount = iColCount + 1
-                                arrColumnNames(UBound(arrColumnNames)) = oDataView.Table.Columns(iColumn).ColumnName
+                                arrColumnNames(UBound(arrColumnNames)) = oDataView.Table.Columns(.Columns(iColumn).Key).ColumnName
                                 arrColumnCaptions(UBound(arrColumnCaptions)) = .Columns(iColumn).Header.Caption
                                 ReDim Preserve arrColumnNames(UBound(arrColumnNames) + 1)
                                 ReDim Preserve arrColumnCaptions(UBound(arrColumnCaptions) + 1)
@@ -240,9 +240,11 @@ Partial Friend Module ExportData
                 End If
 
             Catch ex As System.Exception
+                oBook = Nothing
             End Try
 
         ElseIf TypeOf oDataObject Is System.Windows.Forms.ListView Then
+            Try
 
             Dim ilvwList As ListView
             Dim iLastCol As Integer
@@ -275,7 +277,7 @@ Partial Friend Module ExportData
                 .Range(.Cells(iRow, 1), .Cells(iRow, iCol - 1)).Font.Name = gsAppFontName
                 .Range(.Cells(iRow, 1), .Cells(iRow, iCol - 1)).Font.Size = giAppFontSize + 2
 
-                ' This branch has no Try, no locked columns and no sheet protection.
+                ' This branch has no locked columns and no sheet protection.
                 For Each oItem In ilvwList.Items
                     iRow = iRow + 1
                     iCol = 1
@@ -298,6 +300,10 @@ Partial Friend Module ExportData
                 .Range(.Cells(iBegRow, 1), .Cells(iRow, iCol)).Font.Size = giAppFontSize
 
             End With
+
+            Catch ex As System.Exception
+                oBook = Nothing
+            End Try
 
         ElseIf TypeOf oDataObject Is System.Data.DataTable Then
             'For GaltaRio Table
@@ -456,24 +462,26 @@ Partial Friend Module ExportData
         Try
 
             ' If no branch created a workbook, or an earlier step failed, this throws and is
-            ' caught. The path is still returned with no file written.
+            ' caught, and Nothing is returned.
             oBook.SaveAs(sFile, , , , , , Excel.XlSaveAsAccessMode.xlShared)
             oBook.Close()
 
+        Catch ex As Exception
+            sFile = Nothing
+        Finally
             ' Quitting ends the Excel instance started by CreateObject. Clearing the references
-            ' lets the COM objects be released.
+            ' lets the COM objects be released. Alerts are off so an unsaved workbook does not block Quit.
+            oApp.DisplayAlerts = False
             oApp.Quit()
 
             oSheet = Nothing
             oBook = Nothing
             oApp = Nothing
-
-        Catch ex As Exception
         End Try
 
         GC.WaitForPendingFinalizers()   'Request the Finalizer to run
 
-        ' The path is returned whether or not the save succeeded.
+        ' The path is returned only when the save succeeded.
         Return sFile
 
     End Function
