@@ -59,9 +59,9 @@ Partial Module ExportData
 
         ' Any other object type writes no file, but the path is still returned.
         If TypeOf (oDataObject) Is Infragistics.Win.UltraWinGrid.UltraGrid Then
+            Dim oStreamWriter As StreamWriter = Nothing
             Try
                 'create objects from an ultra grid
-                Dim oStreamWriter As StreamWriter
                 Dim uGrid As Infragistics.Win.UltraWinGrid.UltraGrid
                 Dim oDataView As System.Data.DataView
                 Dim sColName() As String
@@ -190,8 +190,8 @@ Partial Module ExportData
                                         Exit For
                                     End If
                                     ' A flag value that CBool cannot convert throws. The outer
-                                    ' Catch then ends the whole grid export silently, and the path
-                                    ' is still returned.
+                                    ' Catch then ends the whole grid export, and Nothing is
+                                    ' returned.
                                     bIsSupplemental = CBool(oDataView(J).Item(str(ValuePosition)))
                                     Exit For
                                 End If
@@ -200,7 +200,7 @@ Partial Module ExportData
 
                         ' DBNull cells are written as an empty string. IIf evaluates both
                         ' branches, so the row item is read twice.
-                        sMap = IIf(IsDBNull(oDataView(J).Item(sColName(i))), "", oDataView(J).Item(sColName(i)))
+                        sMap = HtmlText(IIf(IsDBNull(oDataView(J).Item(sColName(i))), "", oDataView(J).Item(sColName(i))))
 
                         If bIsSupplemental = True Then
                             ' The outer font tag sets the application face and size, and the inner
@@ -226,13 +226,16 @@ Partial Module ExportData
                                     "</HTML>")
                 oStreamWriter.Close()
             Catch exp As Exception
+                Return Nothing
+            Finally
+                If oStreamWriter IsNot Nothing Then oStreamWriter.Close()
             End Try
 
         ElseIf TypeOf (oDataObject) Is System.Windows.Forms.ListView Then   'listview
 
+            Dim oStreamWriter As StreamWriter = Nothing
             Try
                 'create objects from listview
-                Dim oStreamWriter As StreamWriter
                 Dim oListView As System.Windows.Forms.ListView
 
                 'create new filestream, overwrite if it exists
@@ -282,7 +285,7 @@ Partial Module ExportData
                         If bIsSupplemental = True Then
                             oStreamWriter.Write(sFont & "<font color='" & ColorTranslator.ToHtml(AppGeneral.goGlobalColor) & "'>")
                             oStreamWriter.Write(sMap)
-                            oStreamWriter.Write("</font>")
+                            oStreamWriter.Write("</font>" & "</font>")
                         Else
                             oStreamWriter.Write(sFont & sMap & "</font>")
                         End If
@@ -299,13 +302,16 @@ Partial Module ExportData
                                     "</HTML>")
                 oStreamWriter.Close()
             Catch exp As Exception
+                Return Nothing
+            Finally
+                If oStreamWriter IsNot Nothing Then oStreamWriter.Close()
             End Try
 
         ElseIf TypeOf (oDataObject) Is DataTable Then
 
+            Dim oStreamWriter As StreamWriter = Nothing
             Try
                 'create objects from DataTable
-                Dim oStreamWriter As StreamWriter
 
                 Dim oDataView As DataView
                 Dim sColName() As String
@@ -431,13 +437,20 @@ Partial Module ExportData
                                     "</HTML>")
                 oStreamWriter.Close()
             Catch exp As Exception
+            Finally
+                If oStreamWriter IsNot Nothing Then oStreamWriter.Close()
             End Try
 
         End If
 
-        ' The path is returned whether or not writing succeeded, because exceptions inside each
-        ' branch are swallowed.
+        ' For a DataTable the path is returned whether or not writing succeeded, because exceptions
+        ' in that branch are swallowed. The grid and list view branches return Nothing on an error.
         Return sHTMLFile
+    End Function
+
+    Private Function HtmlText(ByVal sText As String) As String
+        If sText Is Nothing Then Return ""
+        Return sText.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;").Replace("""", "&quot;").Replace("'", "&#39;")
     End Function
 
 End Module
