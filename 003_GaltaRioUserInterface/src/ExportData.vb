@@ -182,8 +182,8 @@ Partial Friend Module ExportData
     End Function
 
     ''' <summary>
-    ''' Every error after the old file is deleted is swallowed, so the returned path may name a
-    ''' file that was never written.
+    ''' Every error after the old file is deleted is swallowed, and an empty string is returned
+    ''' instead of a path.
     ''' </summary>
     Private Function Export_SDMX(ByRef oDataObject As Object, ByVal eCodeListType As SdmxApi.CodeListType, Optional ByVal oDT As DataTable = Nothing)
         Dim sSDMXFile As String = sFileFolder & "/Export_SDMX_" & GetDateTimeStamp() & ".xml"
@@ -264,7 +264,7 @@ Partial Friend Module ExportData
 
             objCodeList.Write(sSDMXFile)
         Catch ex As Exception
-
+            sSDMXFile = ""
         End Try
 
         Return sSDMXFile
