@@ -350,7 +350,7 @@ Public Class FindAndReplace
                             ByVal matchWordOnly As Boolean)
 
         Dim currentIndex As Integer
-        Dim sReplacedString As String = ""
+        Dim sReplacedString As String = Nothing
 
         Dim findTxt2 As String
         Dim findTxt3 As String
@@ -445,7 +445,7 @@ Public Class FindAndReplace
 
                     'This situation occurs when we want to change an Xml element that has
                     'single quote data which should also be replaced by other single quote data
-                    If slVal2.Length = findTxt.Length Then
+                    If slVal2 = findTxt Then
                         sReplacedString = replaceTxt
                     End If
 
@@ -457,7 +457,7 @@ Public Class FindAndReplace
             End If
 
             'Responsible for replacing value of data cell
-            If sReplacedString.Length > 0 Then
+            If sReplacedString IsNot Nothing Then
                 If Not mbAllowEditing = True Then
                     moDataGrid.Rows(rowNumber).Cells(2).Value = sReplacedString
                     moDataGrid.Rows(rowNumber).Update()
@@ -537,7 +537,7 @@ Public Class FindAndReplace
 #Region "IDisposable Members"
 
     Public Sub Dispose() Implements IDisposable.Dispose
-
+        mFrmFindAndReplace.Dispose()
     End Sub
 
 #End Region
