@@ -380,8 +380,9 @@ Public Class FrmDE_AddSource
     End Function
     ''' <summary>
     ''' Adds or edits a source (bNew True means add). If bCreateParent is True, the publisher row is
-    ''' inserted first; otherwise iParentNId is the existing publisher. Returns False only when the
-    ''' full name already exists and no icon is involved.
+    ''' inserted first; otherwise iParentNId is the existing publisher. Returns False when the
+    ''' database has no languages, or when the full name already exists and this is not an edit
+    ''' with an icon.
     ''' </summary>
     Private Function CreateUpdateSources(ByVal bNew As Boolean, Optional ByVal bCreateParent As Boolean = False, Optional ByVal iParentNId As Integer = -1) As Boolean
         Dim nSourceNId As Integer
@@ -407,6 +408,8 @@ Public Class FrmDE_AddSource
             ' goes to every DB_AddSource call, so each statement runs once per piece. For example,
             ' "a[{~~}]b" gives "_a" and "_b".
             prevMeta_Data = Split(langstring, "[{~~}]")
+        Else
+            Return False
         End If
 
         'create parent
@@ -452,9 +455,9 @@ Public Class FrmDE_AddSource
             ' and not the parent.
             FillTreeNode(nParentNId, bNew)
         Else
-            ' A name that already exists is accepted only as an icon change, when a file is chosen
-            ' or a picture is shown. Otherwise it is reported as a duplicate.
-            If txtIcon.Text.Length > 0 Or Not IsNothing(PictureBox1.Image) Then
+            ' A name that already exists is accepted only as an icon change in an edit, when a file
+            ' is chosen or a picture is shown. Otherwise it is reported as a duplicate.
+            If Not bNew AndAlso (txtIcon.Text.Length > 0 Or Not IsNothing(PictureBox1.Image)) Then
                 FillTreeNode(nParentNId, bNew)
                 ' > Source and icon will come here.
                 Return True
@@ -666,6 +669,8 @@ Public Class FrmDE_AddSource
                 ' keeps 10x12. iWd and iHt keep the original size, not the scaled one.
                 tmpImage = AppGeneral.GetImage(tmpImage, System.Math.Min(16, tmpImage.Width), System.Math.Min(16, tmpImage.Height))
                 tmpImage.Save(tmpMemoryStream, tmpImage.RawFormat)
+                ' GetImage disposes the image read from the file; the scaled copy is disposed here.
+                tmpImage.Dispose()
                 ReDim arrImageData(CInt(tmpMemoryStream.Length) - 1)
                 tmpMemoryStream.Position = 0
                 tmpMemoryStream.Read(arrImageData, 0, CInt(tmpMemoryStream.Length))
