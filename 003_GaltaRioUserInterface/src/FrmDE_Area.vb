@@ -49,6 +49,7 @@ Partial Public Class FrmDE_Area
     Private moMapBorderClr As System.Drawing.Color
     Private moMapSelClr As System.Drawing.Color
     Private eMapFunction As FrmDE_Area.MapFunction
+    Private moToolTip As ToolTip
 #End Region
 
     Public Sub New()
@@ -320,6 +321,7 @@ Partial Public Class FrmDE_Area
                 bShowTime = frmAutoselect.Time
                 If Not frmAutoselect.Continue Then
                     Me.Cursor = Cursors.Default
+                    frmAutoselect.Dispose()
                     Exit Sub
                 End If
                 frmAutoselect.Dispose()
@@ -550,7 +552,7 @@ Partial Public Class FrmDE_Area
             Case 8
                 If DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.HighlightIndicator) Then
                     eMapFunction = MapFunction.MapSelect
-                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.HighLight)
+                    UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.HighlightIndicator)
                     picMap.Cursor = New Cursor(gsFldrImages & "Select_to_highlight.CUR")
                 Else
                     eMapFunction = MapFunction.Select_Default
@@ -662,7 +664,9 @@ Partial Public Class FrmDE_Area
 
             moMap.zoom(mi_MouseX, mi_MouseY, e.X, e.Y)
             ' Clearing the image and the flag lets Paint draw the zoomed map again.
+            Dim oSnapshot As System.Drawing.Image = picMap.Image
             picMap.Image = Nothing
+            If oSnapshot IsNot Nothing Then oSnapshot.Dispose()
             PanelRB.Visible = False
             mbDrawMapRect = False
             picMap.Image = Nothing
@@ -724,6 +728,7 @@ Partial Public Class FrmDE_Area
                     ' Tag holds the NId as a string and is compared with an Integer here
                     ' through late binding.
                     If lstSel.Items.Item(iCount).Tag = iAreaNid Then
+                        lstSel.SelectedItems.Clear()
                         lstSel.Items(iCount).Selected = True
                         ' Going through list_DoubleClick reuses the removal path for the
                         ' selected list, which also rebuilds Areas and refreshes the counts.
@@ -806,8 +811,8 @@ Partial Public Class FrmDE_Area
                         ExportData.ExportDataValues(lstSel, oExportOptions.GetExportOption)
                     End If
                     Me.Cursor = Cursors.Default
-                    oExportOptions.Dispose()
                 End If
+                oExportOptions.Dispose()
             Case 11, 12 '  ==============================    simple search 
                 Dim dvDataStore As DataRowView
 
@@ -982,7 +987,8 @@ Partial Public Class FrmDE_Area
         SetLabelPanel(lblPanAvl, "AVAILABLE")
         SetLabelPanel(lblPanSel, "SELECTED")
 
-        Dim toolTip1 As New ToolTip()
+        If moToolTip Is Nothing Then moToolTip = New ToolTip()
+        Dim toolTip1 As ToolTip = moToolTip
 
         toolTip1.SetToolTip(cmdSelectAll, AppGeneral2.GetLngStringValue(oLng, "SELECTALL"))
         toolTip1.SetToolTip(btntrautoselect, AppGeneral2.GetLngStringValue(oLng, "AUTOSELECT"))
@@ -1478,9 +1484,11 @@ Partial Public Class FrmDE_Area
                 moitem.Remove()
             Next
             UpdateUserSelectionsForArea()
+            If sAreaIDs.Length > 0 Then SetMapSelections(sAreaIDs, True)
         Else
             goUserSelection.Areas = ""
             lstSel.Items.Clear()
+            SetMapSelections("", True)
         End If
 
         ShowCount()
@@ -1496,7 +1504,8 @@ Partial Public Class FrmDE_Area
     Private Sub lstSel_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragDrop
 
         ' batch selection of areas from the list view
-        Dim myListViewItem As System.Windows.Forms.ListView.SelectedListViewItemCollection = e.Data.GetData(e.Data.GetFormats()(0), True)
+        Dim myListViewItem As System.Windows.Forms.ListView.SelectedListViewItemCollection = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), System.Windows.Forms.ListView.SelectedListViewItemCollection)
+        If myListViewItem Is Nothing Then Exit Sub
 
         'Loop through all items in myListViewItem
         For Each lvi As ListViewItem In myListViewItem
