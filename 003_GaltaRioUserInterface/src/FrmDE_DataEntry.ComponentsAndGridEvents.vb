@@ -391,7 +391,7 @@ Partial Public Class FrmDE_DataEntry
             If (sender.ACTIVEcELL.TEXT.ToString.Length > 0) Then
                 ' Column 6 values above 2147000000 are reset to 0, which keeps them just under
                 ' Int32.MaxValue (2147483647).
-                If (CDbl(sender.ActiveCell.Text) > 2147000000.0) Then
+                If IsNumeric(sender.ActiveCell.Text) AndAlso (CDbl(sender.ActiveCell.Text) > 2147000000.0) Then
                     sender.ACTIVECELL.VALUE = 0
                 End If
             End If
@@ -420,11 +420,11 @@ Partial Public Class FrmDE_DataEntry
 
             End Select
 
-            ' With no active cell but an active row, any key reaches this point, not only Ctrl+C.
+            ' With no active cell but an active row, only Ctrl+C goes on past this point.
             ' It copies cells 0 to 6 of each selected row, one value per line, plus a trailing
             ' null char. For example, 2 selected rows give 14 lines.
             If Me.UltraGrid.ActiveCell Is Nothing Then
-                If Me.UltraGrid.ActiveRow Is Nothing Then
+                If Me.UltraGrid.ActiveRow Is Nothing OrElse Asc(e.KeyChar) <> 3 Then
                     Exit Sub
                 End If
                 Dim sb As New System.Text.StringBuilder
@@ -463,6 +463,8 @@ Partial Public Class FrmDE_DataEntry
             e.Handled = True
         End If
     End Sub
+    Private moCommentsImage As Drawing.Image
+
     Private Sub UltraGrid_InitializeRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs) Handles UltraGrid.InitializeRow
         Dim rRow As Infragistics.Win.UltraWinGrid.UltraGridRow
 
@@ -490,12 +492,15 @@ Partial Public Class FrmDE_DataEntry
         rRow = Nothing
 
         ' Cell 17 holds the footnote count. An icon goes on cell 3 only when the count is above 0.
-        ' DBNull or 0 clears the icon. The image file is loaded from disk each time a row is
-        ' initialised.
+        ' DBNull or 0 clears the icon. The image file is loaded from disk once and shared by
+        ' every row.
         If IsDBNull(e.Row.Cells(17).Value) = False Then
 
             If CInt(e.Row.Cells(17).Value) > 0 Then
-                e.Row.Cells(3).Appearance.Image = Drawing.Image.FromFile(AppGeneral.gsFldrImages & "Comments.gif")
+                If moCommentsImage Is Nothing Then
+                    moCommentsImage = Drawing.Image.FromFile(AppGeneral.gsFldrImages & "Comments.gif")
+                End If
+                e.Row.Cells(3).Appearance.Image = moCommentsImage
                 e.Row.Cells(3).Appearance.ImageHAlign = Infragistics.Win.HAlign.Center
 
             Else
