@@ -12,6 +12,7 @@ Partial Public Class FrmDE_DataEntry
     Inherits RTLForm
 
 #Region "Member variables"
+    Private mbSaveFailed As Boolean
 
 #End Region
 
@@ -45,6 +46,10 @@ Partial Public Class FrmDE_DataEntry
                                 ' Grid values are written to the working database before
                                 ' DE_SaveData stores the file.
                                 Call Savedata()
+                                If mbSaveFailed Then
+                                    mbDontExit = True
+                                    Return
+                                End If
                                 Threading.Thread.Sleep(1000)
                                 ' After the first save the operation becomes "OPEN", so later
                                 ' saves skip the file dialog.
@@ -56,6 +61,10 @@ Partial Public Class FrmDE_DataEntry
                         End If
                     ElseIf AppGeneral.gsCurrentDE_Operation.ToUpper = "OPEN" Then
                         Call Savedata()
+                        If mbSaveFailed Then
+                            mbDontExit = True
+                            Return
+                        End If
                         Threading.Thread.Sleep(1000)
                         mbCloseForm = AppGeneral.DE_SaveData("", False) 'To save the Data in Offline mode
                     End If
@@ -77,6 +86,7 @@ Partial Public Class FrmDE_DataEntry
                 Dim frmExpOption As frmExportOptions
                 frmExpOption = New frmExportOptions()
 
+                Try
                 frmExpOption.ShowDialog()
 
                 Me.Refresh()
@@ -106,8 +116,10 @@ Partial Public Class FrmDE_DataEntry
                         ExportData.ExportDataValues(UltraGrid, frmExpOption.GetExportOption(), "", True, Nothing, "", ExportData.TranslationType.None, "")
                     End If
                     Me.Cursor = Cursors.Default
-                    frmExpOption.Dispose()
                 End If
+                Finally
+                    frmExpOption.Dispose()
+                End Try
             Case DI5_ToolBar.clsButton.ButtonTypes.Sort_button
                 UltraGrid.PerformAction(UltraGridAction.CommitRowUpdate)
                 oFrm_sort = New FrmDE_Sort()
@@ -278,7 +290,9 @@ Partial Public Class FrmDE_DataEntry
             If sid = -1 Then
                 UltraGrid.ActiveRow.Cells(3).Appearance.Image = Nothing
             Else
-                UltraGrid.ActiveRow.Cells(3).Appearance.Image = Image.FromFile(AppGeneral.gsFldrImages & "Comments.gif")
+                ' The comment icon is loaded once and shared with the rows that InitializeRow marks.
+                If moCommentsImage Is Nothing Then moCommentsImage = Image.FromFile(AppGeneral.gsFldrImages & "Comments.gif")
+                UltraGrid.ActiveRow.Cells(3).Appearance.Image = moCommentsImage
                 UltraGrid.ActiveRow.Cells(3).Appearance.ImageHAlign = Infragistics.Win.HAlign.Right
             End If
         Else
@@ -328,6 +342,7 @@ Partial Public Class FrmDE_DataEntry
         Dim nsDecimal As String = Thread.CurrentThread.CurrentCulture.NumberFormat.NumberGroupSeparator
 
         sChangedNids = String.Empty
+        mbSaveFailed = False
 
         Try
 
@@ -415,6 +430,7 @@ Partial Public Class FrmDE_DataEntry
                 iChangedNodes.CheckDataNidExistenceForNotes()
             End If
         Catch ex As Exception
+            mbSaveFailed = True
             AppGeneral.ShowErrorMessage(ex)
         Finally
             ' The progress bar is hidden even when saving fails.
@@ -529,6 +545,7 @@ Partial Public Class FrmDE_DataEntry
             dtResult = Nothing
 
         Catch ex As Exception
+            mbSaveFailed = True
             AppGeneral.ShowErrorMessage(ex)
         End Try
         Return 0
