@@ -285,6 +285,11 @@ Partial Public Class FrmDE_DataEntry
                                                         strValue = dtTemp.Rows(0).Item(0)
                                                         dtTemp = Nothing
                                                     Else
+                                                        If isSubgroup = True Then
+                                                            isSubgroup = False
+                                                            strGID_Unit = sTempGid
+                                                            strGID_Ind = strIndGid
+                                                        End If
                                                         GoTo NextRow
                                                     End If
 
@@ -456,7 +461,7 @@ NextRow:
 
                         Next
                     Else
-                        Exit For
+                        Continue For
                     End If
 
                     rngData = Nothing
