@@ -47,8 +47,10 @@ Partial Public Class FrmDE_DataEntry
         Dim MetadataStr As String
 
         Dim oEx As New clsExcel(True)
+        Dim bExcelOpen As Boolean = False
         Try
             oEx.LoadExcel()
+            bExcelOpen = True
 
             objWB = oEx.ExcelApp
             oDt = New DataTable
@@ -85,7 +87,7 @@ Partial Public Class FrmDE_DataEntry
                 str1 = ""
 
                 ' Builds a "%"-joined list of distinct values. A value equal to the previous row's
-                ' is skipped. Any other value already found inside the accumulated string is also
+                ' is skipped. Any other value already in the accumulated list is also
                 ' skipped.
                 For Each DirRow In oDv
                     str1 = DirRow(col)
@@ -94,7 +96,7 @@ Partial Public Class FrmDE_DataEntry
                     'column header list. Required escpecially for Unit column name.
                     If (dir1 <> str1) Then
                         If dir1.Length > 0 Then
-                            If StrDir.IndexOf(str1) <> -1 Then
+                            If Array.IndexOf(StrDir.Split("%"c), str1) <> -1 Then
                                 Continue For
                             Else
                                 StrDir = StrDir & "%"
@@ -141,11 +143,11 @@ Partial Public Class FrmDE_DataEntry
                 ' even on failure.
                 objT1.CurrentCulture = New System.Globalization.CultureInfo("en-US")
 
-                'Overwrite an existing file from the save dialog
-                If File.Exists(gfrmMain.savetplFile.FileName) Then File.Delete(gfrmMain.savetplFile.FileName)
-
                 'Create seperate sheet for each indicator wherein this indicator is linked with units and time periods.
                 dir1 = gfrmMain.savetplFile.FileName.Replace(Path.GetFileName(gfrmMain.savetplFile.FileName), CStr(IIf(gfrmMain.savetplFile.FileName.IndexOf("Data_") = -1, "Data_", "") & Path.GetFileName(gfrmMain.savetplFile.FileName)))
+
+                'Overwrite an existing output file
+                If File.Exists(dir1) Then File.Delete(dir1)
 
                 ' dir1 is the chosen path with "Data_" put before the file name, e.g.
                 ' C:\x\Report.xls becomes C:\x\Data_Report.xls. The prefix is left out when
@@ -313,6 +315,7 @@ Partial Public Class FrmDE_DataEntry
                     Next
 
                     oEx.Close()
+                    bExcelOpen = False
                 End Try
 
             Catch objErr As Exception
@@ -330,6 +333,7 @@ Partial Public Class FrmDE_DataEntry
 
             Me.Cursor = Cursors.Default
             msSort = ""
+            If bExcelOpen Then oEx.Close()
         End Try
     End Sub
 
