@@ -63,12 +63,21 @@ Public Class FrmDL_NewLanguage
         ToolTip1.SetToolTip(Me.cmdCancel, AppGeneral2.GetLngStringValue(XMLdoc, "CANCEL"))
         msYes = AppGeneral2.GetLngStringValue(XMLdoc, "YES")
         msNo = AppGeneral2.GetLngStringValue(XMLdoc, "NO")
+        Dim liSel As Integer = cmbRTL.SelectedIndex
         cmbRTL.Items.Clear()
         cmbRTL.Items.Add(msYes)
         cmbRTL.Items.Add(msNo)
         ' Items(1) is the "No" entry. This runs on every activation, so the list is rebuilt and
-        ' the selection returns to "No" each time.
-        cmbRTL.SelectedItem = cmbRTL.Items(1)
+        ' the previous selection is kept; the first time, an edited language uses its stored direction.
+        If liSel < 0 Then
+            liSel = 1
+            If msLangName IsNot Nothing AndAlso mDataset IsNot Nothing AndAlso mDataset.Tables.Count > 0 Then
+                For Each loRow As DataRow In mDataset.Tables(0).Rows
+                    If loRow.Item(0).ToString() = msLangName AndAlso loRow.Item(2).ToString() = "rtl" Then liSel = 0
+                Next
+            End If
+        End If
+        cmbRTL.SelectedItem = cmbRTL.Items(liSel)
         Me.cmdOk.Size = New System.Drawing.Size(75, 21)
         Me.cmdCancel.Size = New System.Drawing.Size(75, 21)
         XMLdoc = Nothing
@@ -134,9 +143,15 @@ Public Class FrmDL_NewLanguage
                 ' example, "Hindi" and "hin" give "DI_Hindi [hin]".
                 lsLanguageName = "DI_" & txtBx_LngName.Text & " [" & txtBx_Code.Text & "]"
 
-                ' The edit path writes and returns before the duplicate checks below, so the new
-                ' name and code are not compared with other rows.
+                ' The edit path compares the new name and code with the other rows, then writes
+                ' and returns before the add checks below.
                 If Not (msLangName Is Nothing) Then 'edit languege details request
+                    mDataset.Tables(0).DefaultView.RowFilter = "(LANGUAGE_NAME='" & Replace(lsLanguageName, "'", "''") & "' OR LANGUAGE_CODE='" & Replace(Me.txtBx_Code.Text, "'", "''") & "') AND LANGUAGE_NAME<>'" & Replace(msLangName, "'", "''") & "'"
+                    If mDataset.Tables(0).DefaultView.Count > 0 Then
+                        mDataset.Tables(0).DefaultView.RowFilter = ""
+                        AppGeneral.ShowMsg(AppGeneral.MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                        Return False
+                    End If
                     ' Single quotes are doubled so a name containing a quote still forms a valid
                     ' RowFilter expression.
                     mDataset.Tables(0).DefaultView.RowFilter = "LANGUAGE_NAME='" & Replace(msLangName, "'", "''") & "'"
@@ -212,6 +227,7 @@ Public Class FrmDL_NewLanguage
             End If
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
+            lbReturn = False
         End Try
         Return lbReturn
     End Function
