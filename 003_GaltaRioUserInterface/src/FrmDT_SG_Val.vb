@@ -363,7 +363,7 @@ Public Class frmDT_SG_Val
     Private Sub ultragridsubval_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ultragridsubval.KeyPress
 
 
-        gbDL_AppSaved = False
+        gbDT_AppSaved = False
         With ultragridsubval
 
             Select Case AscW(e.KeyChar)
@@ -906,6 +906,7 @@ Public Class frmDT_SG_Val
             End If
 
         Catch ex As Exception
+            ShowErrorMessage(ex)
 
         End Try
 
@@ -1121,15 +1122,18 @@ Public Class frmDT_SG_Val
 
             ' The icon is shown at most 16 pixels per side, e.g. 32×24 becomes 16×16 and 10×40
             ' becomes 10×16.
-            ultragridsubval.Rows(miRownum).Cells("IMAGE").Appearance.Image = GetImage(System.Drawing.Image.FromFile(OpenFileDialog1.FileName), Math.Min(16, System.Drawing.Image.FromFile(OpenFileDialog1.FileName).Width), Math.Min(16, System.Drawing.Image.FromFile(OpenFileDialog1.FileName).Height))
+            ' GetImage disposes the picture it is given, so its size is read first.
+            Dim oSrcImg As System.Drawing.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(OpenFileDialog1.FileName)))
+            Dim iWidth As Integer = oSrcImg.Width, iHeight As Integer = oSrcImg.Height
+            ultragridsubval.Rows(miRownum).Cells("IMAGE").Appearance.Image = GetImage(oSrcImg, Math.Min(16, iWidth), Math.Min(16, iHeight))
 
             ultragridsubval.Rows(miRownum).Cells("IMAGE").Style = UltraWinGrid.ColumnStyle.EditButton
 
             ultragridsubval.Rows(miRownum).Cells("IMAGE").Tag = OpenFileDialog1.FileName
             ' WIDTH and HEIGHT keep the file's own size, not the displayed size. UpdateImages
             ' stores these values with the icon.
-            ultragridsubval.Rows(miRownum).Cells("WIDTH").Value = System.Drawing.Image.FromFile(OpenFileDialog1.FileName).Width
-            ultragridsubval.Rows(miRownum).Cells("HEIGHT").Value = System.Drawing.Image.FromFile(OpenFileDialog1.FileName).Height
+            ultragridsubval.Rows(miRownum).Cells("WIDTH").Value = iWidth
+            ultragridsubval.Rows(miRownum).Cells("HEIGHT").Value = iHeight
             ' A picked icon is written to the database at once, not only on Save.
             Call UpdateImages()
 
@@ -1162,7 +1166,7 @@ Public Class frmDT_SG_Val
                             ultragridsubval.Rows(iCol).Cells("IMAGE").Value = ""
                             ultragridsubval.Rows(iCol).Cells("IMAGE").Appearance.Image = System.Drawing.Image.FromStream(mstream)
                             ultragridsubval.Rows(iCol).Cells("IMAGE").Style = UltraWinGrid.ColumnStyle.EditButton
-                            mstream.Dispose()
+                            ' The stream stays open for the life of the image, which reads from it when saved.
 
                         Else
                             ultragridsubval.Rows(iCol).Cells("IMAGE").Appearance.Image = Nothing
@@ -1353,7 +1357,7 @@ Public Class frmDT_SG_Val
                     Next
 
                 Catch ex As Exception
-
+                    ShowErrorMessage(ex)
                 End Try
 
             Next
