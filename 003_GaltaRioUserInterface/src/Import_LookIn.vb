@@ -51,8 +51,8 @@ Module Import_LookIn
         sIndName = AppGeneral2.RemoveQuotes(sIndName)
         sIndInfo = AppGeneral2.RemoveQuotes(sIndInfo)
 
+        Dim rdtmp As OleDb.OleDbDataReader = Nothing
         Try
-            Dim rdtmp As OleDb.OleDbDataReader
 
             'check if indicator already exists
             rdtmp = TargetDB.ExecuteReader(TargetQurey.Get_IndicatorInfo_Ids("'" & sIndName & "'", DI5_DAQuery.Queries.IDType.Name, , True), CommandBehavior.Default)
@@ -70,6 +70,8 @@ Module Import_LookIn
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
             bindgGlobal = True
+        Finally
+            If rdtmp IsNot Nothing AndAlso Not rdtmp.IsClosed Then rdtmp.Close()
         End Try
 
         If bExists And (Not bindgGlobal Or bGlobal) Then
@@ -143,9 +145,9 @@ Module Import_LookIn
         If TargetDB Is Nothing Then TargetDB = AppGeneral.goDT_DB
         If TargetQurey Is Nothing Then TargetQurey = AppGeneral.goDA_Queries
 
+        Dim rdtmp As OleDb.OleDbDataReader = Nothing
         Try
             'check if Unit already exists
-            Dim rdtmp As OleDb.OleDbDataReader
 
             rdtmp = TargetDB.ExecuteReader(TargetQurey.Get_UnitInfo_IDs("'" & sUnitName & "'", DI5_DAQuery.Queries.IDType.Name), CommandBehavior.Default)
 
@@ -161,6 +163,8 @@ Module Import_LookIn
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
             bUnitGlobal = True
+        Finally
+            If rdtmp IsNot Nothing AndAlso Not rdtmp.IsClosed Then rdtmp.Close()
         End Try
 
 
@@ -211,9 +215,9 @@ Module Import_LookIn
             oDQry = AppGeneral.goDA_Queries
         End If
 
+        Dim rdtmp As OleDb.OleDbDataReader = Nothing
         Try
             'check if SubGroup already exists
-            Dim rdtmp As OleDb.OleDbDataReader
 
             rdtmp = oDB.ExecuteReader(oDQry.Get_SubgroupInfo_Ids("'" & AppGeneral2.RemoveQuotes(sSubName) & "'", DI5_DAQuery.Queries.IDType.Name, , True), CommandBehavior.Default)
 
@@ -229,6 +233,8 @@ Module Import_LookIn
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
             bSubGroupGlobal = True
+        Finally
+            If rdtmp IsNot Nothing AndAlso Not rdtmp.IsClosed Then rdtmp.Close()
         End Try
 
         If bExists And (Not bSubGroupGlobal Or bGlobal) Then
@@ -274,6 +280,8 @@ Module Import_LookIn
             Catch Ex As Exception
                 AppGeneral.ShowErrorMessage(Ex)
             End Try
+        Else
+            iIUS_NId = CInt(oResultIUS_NId)
         End If
 
         Return iIUS_NId
@@ -286,7 +294,7 @@ Module Import_LookIn
         Dim bExists As Boolean
         Dim bSubgroup_Val_Global As Boolean = False
         Dim iSubgroup_Val_NId As Integer
-        Dim oRdr As OleDb.OleDbDataReader
+        Dim oRdr As OleDb.OleDbDataReader = Nothing
 
         Dim oRdr_GET_SG_VALS_NOT_IN_MasterFile As OleDb.OleDbDataReader
         Dim iNewSG_Id As Integer
@@ -309,6 +317,8 @@ Module Import_LookIn
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
             bSubgroup_Val_Global = True
+        Finally
+            If oRdr IsNot Nothing AndAlso Not oRdr.IsClosed Then oRdr.Close()
         End Try
 
         '****************************************************************************************************
@@ -318,7 +328,7 @@ Module Import_LookIn
         '****************************************************************************************************
         oRdr_GET_SG_VALS_NOT_IN_MasterFile = oDt_SrcDb.ExecuteReader(moDA_SrcQueries.Get_SubgroupInfo_Ids(iSubgroup_Val_Age & "," & iSubgroup_Val_Sex & "," & iSubgroup_Val_Location & "," & iSubgroup_Val_Others, DI5_DAQuery.Queries.IDType.NId, , True), CommandBehavior.Default)
         While oRdr_GET_SG_VALS_NOT_IN_MasterFile.Read
-            iNewSG_Id = CreateSubgroup(oRdr_GET_SG_VALS_NOT_IN_MasterFile.Item("Subgroup_Name"), oRdr_GET_SG_VALS_NOT_IN_MasterFile.Item("Subgroup_GId").ToString(), CBool(oRdr_GET_SG_VALS_NOT_IN_MasterFile("Subgroup_Global")), CInt(oRdr_GET_SG_VALS_NOT_IN_MasterFile("Subgroup_Type")))
+            iNewSG_Id = CreateSubgroup(oRdr_GET_SG_VALS_NOT_IN_MasterFile.Item("Subgroup_Name"), oRdr_GET_SG_VALS_NOT_IN_MasterFile.Item("Subgroup_GId").ToString(), CBool(oRdr_GET_SG_VALS_NOT_IN_MasterFile("Subgroup_Global")), CInt(oRdr_GET_SG_VALS_NOT_IN_MasterFile("Subgroup_Type")), oDt_SrcDb, moDA_SrcQueries)
             If (oRdr_GET_SG_VALS_NOT_IN_MasterFile("Subgroup_Type") = 1) Then
                 iSubgroup_Val_Sex = iNewSG_Id
             End If
