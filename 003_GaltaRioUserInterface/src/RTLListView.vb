@@ -27,9 +27,9 @@ Public Class RTLListView
         m.HWnd = Handle
         ' &H1000 + 54 gives &H1036.
         m.Msg = LVM_GETEXTENDEDLISTVIEWSTYLE
-        ' The style bits sum to 1 + 2 + 4 + 8 + &H20 = &H2F.
-        m.LParam = New IntPtr(LVS_EX_GRIDLINES + LVS_EX_SUBITEMIMAGES + LVS_EX_CHECKBOXES + LVS_EX_TRACKSELECT + LVS_EX_FULLROWSELECT)
-        m.WParam = IntPtr.Zero
+        ' The style bits sum to 1 + 2 = &H3.
+        m.LParam = New IntPtr(LVS_EX_GRIDLINES + LVS_EX_SUBITEMIMAGES)
+        m.WParam = New IntPtr(LVS_EX_GRIDLINES + LVS_EX_SUBITEMIMAGES)
         Me.WndProc(m)
 
     End Sub
