@@ -181,6 +181,9 @@ Partial Public Class WordSpellChecker
                 ofrmSpellChecker.prp_SetText = msOrgString
                 ofrmSpellChecker.prp_setIgnoreWords = msarrIgnoreWords
                 ofrmSpellChecker.ShowDialog()
+                If Not IsNothing(ofrmSpellChecker) Then
+                    ofrmSpellChecker.Dispose()
+                End If
                 ofrmSpellChecker = Nothing
             End If
 
@@ -371,7 +374,7 @@ Partial Public Class WordSpellChecker
                     If mbDatabaseChanged = True Then
                         Exit For
                     End If
-                Else
+                ElseIf mbStopSpellChecking Then
                     Exit For
                 End If
             Next
@@ -669,7 +672,7 @@ Partial Public Class WordSpellChecker
                         Exit For
 
                     End If
-                Else
+                ElseIf mbStopSpellChecking Then
                     Exit For
                 End If
             Next
