@@ -326,6 +326,10 @@ Public Class OnlineGallery
 
 #Region "Methods"
 
+    <DllImport("gdi32.dll")> _
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
+
     ''' <summary>
     ''' Asks the shell's image extractor for the file's thumbnail. The steps are: get the desktop
     ''' folder, parse the parent path, bind to the parent folder, parse the file name, then get the
@@ -357,7 +361,7 @@ Public Class OnlineGallery
 
         ' GetLocation writes into this buffer. MAX_PATH is the size passed with it, and the buffer
         ' is freed after extraction.
-        Dim buf As IntPtr = Marshal.AllocHGlobal(MAX_PATH)
+        Dim buf As IntPtr = Marshal.AllocHGlobal(MAX_PATH * 2)
 
         ' Interface id passed to BindToObject for the folder object returned in psiThumb.
         Dim iid As New Guid("000214E6-0000-0000-C000-000000000046")
@@ -402,7 +406,8 @@ Public Class OnlineGallery
         Marshal.FreeCoTaskMem(pu)
         Marshal.FreeCoTaskMem(pidlParent)
         If phBmp.Equals(IntPtr.Zero) = False Then
-            Return Image.FromHbitmap(phBmp)
+            psimageRetVal = Image.FromHbitmap(phBmp)
+            DeleteObject(phBmp)
         End If
         Return psimageRetVal
 
@@ -436,8 +441,8 @@ Public Class OnlineGallery
             End If
         Catch ex As Exception
         Finally
-            objGraphic.Dispose()
-            objBitmap.Dispose()
+            If Not objGraphic Is Nothing Then objGraphic.Dispose()
+            If Not objBitmap Is Nothing Then objBitmap.Dispose()
         End Try
 
     End Function
@@ -474,7 +479,7 @@ Public Class OnlineGallery
 
         Finally
             sizImageSize = Nothing
-            imgThumbNail.Dispose()
+            If Not imgThumbNail Is Nothing Then imgThumbNail.Dispose()
             sFileName = Nothing
         End Try
 
@@ -826,6 +831,7 @@ Public Class OnlineGallery
 
                         'Save the generated file to the specified folder
                         Dim xlSheet As Excel.Worksheet
+                        p_MapChart = Nothing
                         Try
                             p_MapChart = .Charts(1)
                             p_MapChart.Activate()
@@ -870,6 +876,7 @@ Public Class OnlineGallery
 
             End With
             Try
+                If IsNothing(marrFileName4JS) Then marrFileName4JS = New String() {}
                 For xi = 0 To marrFileName4JS.Length - 1
                     marrFileName4JS(xi) = "'" + EncodeJsString(marrFileName4JS(xi)) + "'"
                 Next
