@@ -95,7 +95,8 @@ Public Class frmAbout
             ' If the key is missing, OpenSubKey returns Nothing and the call below throws; the
             ' exception is caught and KeyVal keeps the value it came in with, so callers must
             ' pass a non-Nothing string.
-            KeyVal = CStr(skey.GetValue(SubKeyRef, Chr(0)))
+            KeyVal = CStr(skey.GetValue(SubKeyRef, ""))
+            skey.Close()
 
         Catch ex As Exception
             Console.WriteLine("GetKeyValue - Error: " & ex.Message.ToString)
