@@ -289,6 +289,7 @@ Public Class frmDCR_ReferenceDB
         Catch ex As Exception
             ' Any failure, including in the language query, counts as unavailable.
             isDatabaseAvailable = False
+            Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         Finally
             oQueryBase = Nothing
             'To dispose any open connection
