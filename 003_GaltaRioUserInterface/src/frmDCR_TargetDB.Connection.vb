@@ -48,6 +48,7 @@ Partial Public Class frmDCR_TargetDB
 
     Catch ex As Exception
       AppGeneral.ShowErrorMessage(ex)
+      Return False
     End Try
 
     ChangeDatabase(DE_Module.DBLocation.offline, Trim(gDCR_TempDatabasePath))
