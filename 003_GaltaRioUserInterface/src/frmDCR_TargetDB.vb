@@ -235,8 +235,7 @@ Partial Public Class frmDCR_TargetDB
 #End Region
 #Region "      Bottom NavigationBar Events "
     Private Sub ChangeView()
-        ' This always moves to the "PREV" entry of garrDCRForms relative to this form,
-        ' whichever form name the navigation bar passed in.
+        ' This always moves to the "PREV" entry of garrDCRForms relative to this form.
         FindAndDisplayThisAppForm("DCR", CStr(GetNavigationForm(garrDCRForms, Me.Name, "PREV")))
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Prev_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked
@@ -254,7 +253,7 @@ Partial Public Class frmDCR_TargetDB
         If mbProcessing Then
             Exit Sub
         End If
-        ChangeView()
+        FindAndDisplayThisAppForm("DCR", sFormName)
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Finish_Clicked() Handles uc_DI5_NavigationBar1.DINav_Finish_Clicked
         ' Finish needs both a non-blank folder and at least one item picked in the list.
