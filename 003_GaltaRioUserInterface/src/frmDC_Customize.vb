@@ -162,7 +162,7 @@ Partial Public Class frmDC_Customize
         ' this call.
         With gfrmMain.opentplFile
             .DefaultExt = ".jpg" 'Make sure the extention is saved as jpg in project file
-            .Filter = "Icon Files(*.ico)|*.ico"
+            .Filter = "JPEG Files(*.jpg)|*.jpg"
         End With
         If gfrmMain.opentplFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             selectImageFile = gfrmMain.opentplFile.FileName
