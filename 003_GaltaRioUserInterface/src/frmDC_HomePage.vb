@@ -173,6 +173,7 @@ Partial Public Class frmDC_HomePage
       File.Copy(sFileNameWPath, strTargetfile, True)
     Catch ex As Exception
       AppGeneral.ShowErrorMessage(ex)
+      Return False
     End Try
     Return True
   End Function
