@@ -256,6 +256,7 @@ Public Class frmDC_Indicator
         chkInstitution.Enabled = CBool(IIf(arrBuf(5) = "-1", False, True))
         chkConvention.Checked = CBool(IIf(arrBuf(6) = "1", True, False))
         chkConvention.Enabled = CBool(IIf(arrBuf(6) = "-1", False, True))
+        IndicatorTabChange(Me, EventArgs.Empty)
 
         iDefaultTreeIndex = msDefaultTree
         ' These tags are the positions in the "treeviews" list. They are also the values stored as
