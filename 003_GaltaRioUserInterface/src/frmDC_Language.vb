@@ -351,21 +351,22 @@ Public Class frmDC_Language
             StyleTable.Rows.Add("Bold", 1)
         End If
 
-        If objInstalledFonts.Families(1).IsStyleAvailable(FontStyle.Italic) Then
+        If objInstalledFonts.Families(0).IsStyleAvailable(FontStyle.Italic) Then
             StyleTable.Rows.Add("Italic", 2)
         End If
 
-        If objInstalledFonts.Families(2).IsStyleAvailable(FontStyle.Regular) Then
+        If objInstalledFonts.Families(0).IsStyleAvailable(FontStyle.Regular) Then
             StyleTable.Rows.Add("Regular", 0)
         End If
 
-        If objInstalledFonts.Families(3).IsStyleAvailable(FontStyle.Underline) Then
+        If objInstalledFonts.Families(0).IsStyleAvailable(FontStyle.Underline) Then
             StyleTable.Rows.Add("Underline", 4)
         End If
 
-        If objInstalledFonts.Families(4).IsStyleAvailable(FontStyle.Strikeout) Then
+        If objInstalledFonts.Families(0).IsStyleAvailable(FontStyle.Strikeout) Then
             StyleTable.Rows.Add("Strikeout", 8)
         End If
+        objInstalledFonts.Dispose()
 
         Dim row As DataRow
         For Each row In StyleTable.Rows
