@@ -203,7 +203,11 @@ Public Class frmDC_Preview
         Dim bResult As Boolean
         bResult = AppGeneral.DC_SaveValues()
         ' The tab is closed only when saving succeeds; otherwise the form stays open.
-        If bResult = True Then AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
+        If bResult = True Then
+            AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
+        Else
+            LoadHomePageButtons()
+        End If
         Cursor = Cursors.Default
     End Sub
 
@@ -378,10 +382,12 @@ Public Class frmDC_Preview
 
 
             For Each oThisHPButton In hpButtons.Buttons.Values
+                ' A slot with no image (as the shipped DI5UI.xml has them) is not set up.
+                If oThisHPButton.Image = "" Then Continue For
                 picboxButtons(iCnt) = New PictureBox
 
-                ' Image.FromFile throws on a missing or unreadable file; the outer Catch then ends
-                ' the loop, so only the buttons before it are shown.
+                ' Image.FromFile throws on a missing or unreadable file; the outer Catch then shows
+                ' the error and ends the loop, so only the buttons before it are shown.
                 oButtonImage = Image.FromFile(sImagePath & oThisHPButton.Image)
 
                 iHeight = oButtonImage.Height
@@ -443,7 +449,8 @@ Public Class frmDC_Preview
 
 
         Catch ex As Exception
-
+            AppGeneral.ShowErrorMessage(ex)
+            ResetHomepageButtonPanel()
         End Try
 
     End Sub
@@ -497,7 +504,7 @@ Public Class frmDC_Preview
             If Not IsNothing(lblButtons) Then
                 For iCnt As Integer = 0 To lblButtons.Length - 1
                     If Not IsNothing(lblButtons(iCnt)) Then
-
+                        lblButtons(iCnt).Dispose()
                         lblButtons(iCnt) = Nothing
                     End If
                 Next
@@ -512,6 +519,8 @@ Public Class frmDC_Preview
                         Catch ex As Exception
 
                         End Try
+                        picboxButtons(iCnt).Dispose()
+                        picboxButtons(iCnt) = Nothing
                     End If
                 Next
             End If
