@@ -451,7 +451,7 @@ Partial Public Class frmDC_ProductInfo
         Catch ex As Exception
             ShowErrorMessage(ex)
         Finally
-            sw.Close()
+            If sw IsNot Nothing Then sw.Close()
         End Try
 
         ' The globals are updated even if writing product.txt failed.
