@@ -461,6 +461,7 @@ Partial Public Class frmDE_Indicator
 
                 ' Cancelling the dialog ends the whole autoselect before any query.
                 If Not oAutoselect.Continue Then
+                    oAutoselect.Dispose()
                     Exit Sub
                 Else
                     oAutoselect.Dispose()
@@ -919,8 +920,11 @@ Partial Public Class frmDE_Indicator
 
             ' Node Urls in the diagram hold IC_NID values. Captions are then overwritten with
             ' the names from the database so they match the current data.
-            Lassalle.XMLFlow.Serial.XMLToFlow(xtr, moAddFlow)
-            sw.Close() : fs.Close()
+            Try
+                Lassalle.XMLFlow.Serial.XMLToFlow(xtr, moAddFlow)
+            Finally
+                sw.Close() : xtr.Close() : fs.Close()
+            End Try
 
             Dim iIDCode As Integer
             Dim sDescription As String
@@ -1143,6 +1147,8 @@ Partial Public Class frmDE_Indicator
                 .CanDrawLink = False : .CanChangeOrg = False : .CanChangeDst = False
                 .CanSizeNode = False : .CanStretchLink = False : .Grid.Draw = False
                 .BackColor = System.Drawing.Color.White
+                RemoveHandler moAddFlow.MouseDown, AddressOf addFlow_CF_MouseDown
+                RemoveHandler moAddFlow.MouseMove, AddressOf addFlow_CF_MouseMove
                 AddHandler moAddFlow.MouseDown, AddressOf addFlow_CF_MouseDown
                 AddHandler moAddFlow.MouseMove, AddressOf addFlow_CF_MouseMove
                 .CursorSetting = Lassalle.Flow.CursorSetting.Custom
@@ -1163,7 +1169,7 @@ Partial Public Class frmDE_Indicator
                 End If
             End If
         Next
-        bTvwExist = False
+        If bTvwExist Then m_TvwArray(CInt(p_Classification)).BringToFront()
         If Not bTvwExist Then
             Dim tvw As RTLTreeView = New RTLTreeView
             pnlTree.Controls.Add(tvw)
@@ -1301,15 +1307,15 @@ Partial Public Class frmDE_Indicator
             If goUserSelection.ShowIUS Then
                 oRow("IUSNId") = lstSel.Items(i).Tag
                 oRow("Indicator_Name") = lstSel.Items(i).Text
-                oRow("Indicator_Global") = IIf((lstSel.Items(i).ForeColor.R = goGlobalColor.R), True, False)
+                oRow("Indicator_Global") = IIf(lstSel.Items(i).ForeColor.Equals(goGlobalColor), True, False)
                 oRow("Unit_Name") = lstSel.Items(i).SubItems(1).Text
-                oRow("Unit_Global") = IIf((lstSel.Items(i).SubItems(1).ForeColor.G = goGlobalColor.G), True, False)
+                oRow("Unit_Global") = IIf(lstSel.Items(i).SubItems(1).ForeColor.Equals(goGlobalColor), True, False)
                 oRow("Subgroup_Val") = lstSel.Items(i).SubItems(2).Text
-                oRow("Subgroup_Val_Global") = IIf((lstSel.Items(i).SubItems(2).ForeColor.B = goGlobalColor.B), True, False)
+                oRow("Subgroup_Val_Global") = IIf(lstSel.Items(i).SubItems(2).ForeColor.Equals(goGlobalColor), True, False)
             Else
                 oRow("Indicator_NId") = lstSel.Items(i).Tag
                 oRow("Indicator_Name") = lstSel.Items(i).Text
-                oRow("Indicator_Global") = IIf((lstSel.Items(i).ForeColor.R = goGlobalColor.R), True, False)
+                oRow("Indicator_Global") = IIf(lstSel.Items(i).ForeColor.Equals(goGlobalColor), True, False)
             End If
             DT.Rows.Add(oRow)
         Next
