@@ -550,7 +550,9 @@ Public Class frmDE_Information
                     msIcon = New System.IO.MemoryStream(byIcon)
                     ' Column 1 supplies the file name and column 2 the extension. A later icon
                     ' with the same NId and type overwrites the earlier file.
-                    Image.FromStream(msIcon).Save((gsFldrTemp & "/" & dsIcons.Tables(0).Rows(i).Item(1).ToString & ".") + dsIcons.Tables(0).Rows(i).Item(2))
+                    Using imgIcon As Image = Image.FromStream(msIcon)
+                        imgIcon.Save((gsFldrTemp & "/" & dsIcons.Tables(0).Rows(i).Item(1).ToString & ".") + dsIcons.Tables(0).Rows(i).Item(2))
+                    End Using
                     msIcon.Dispose()
                 Next
             End If
