@@ -513,7 +513,7 @@ Public Class frmDE_LookIn
                 sLbl = Split(dr(0)("LABEL").ToString, "{[~-~]}")
                 lvItem.Text = sLbl(0)
                 For i As Integer = 1 To sLbl.Length - 1
-                    lvItem.SubItems.Item(i).Text = sLbl(i)
+                    lvItem.SubItems.Add(sLbl(i))
                 Next
                 lvItem.SubItems.Add(dRow("ACT_LABEL").ToString)
             Else
