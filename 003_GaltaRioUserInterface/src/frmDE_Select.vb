@@ -192,7 +192,9 @@ Public Class frmDE_Select
 
 			SavePrefrences()
 
-			goStatusBar.Panels.Item(1).Icon = System.Drawing.Icon.FromHandle(CType(Image.FromFile(gsFldrImages & "online.png"), System.Drawing.Bitmap).GetHicon)
+			Using bmpOnline As System.Drawing.Bitmap = CType(Image.FromFile(gsFldrImages & "online.png"), System.Drawing.Bitmap)
+				goStatusBar.Panels.Item(1).Icon = System.Drawing.Icon.FromHandle(bmpOnline.GetHicon)
+			End Using
 
 			' The form closes before navigating, so the next step opens without this one
 			' behind it.
@@ -272,6 +274,7 @@ Public Class frmDE_Select
 				ShowErrorMessage(ex)
 			End Try
 
+			If Not IsNothing(dr) AndAlso Not dr.IsClosed Then dr.Close()
 
 			' This second lookup runs when the first query returned no rows or threw. Here
 			' column 0 holds the access letter and column 1 the user id. In the first lookup
@@ -738,8 +741,9 @@ Public Class frmDE_Select
 
 		While True
 
-			' The loop leaves only after a copy succeeds. Any exception from delete or copy
-			' moves to the next index and tries again: with gDE_TempFileIndex at 0 it tries
+			' The loop leaves after a copy succeeds, or returns False when the copy fails
+			' with no temp file left at the path. An exception while the temp file is still
+			' there moves to the next index and tries again: with gDE_TempFileIndex at 0 it tries
 			' gsFldrTemp\DE_Temp0.tpl, then DE_Temp1.tpl, and so on. The index is kept for
 			' later calls.
 			gDE_TempDatabasePath = gsFldrTemp & "/DE_Temp" & gDE_TempFileIndex & ".tpl"
@@ -765,6 +769,9 @@ Public Class frmDE_Select
 
 				End If
 			Catch ex As Exception
+				If Not File.Exists(gDE_TempDatabasePath) Then
+					Return False
+				End If
 				gDE_TempFileIndex = gDE_TempFileIndex + 1
 			End Try
 
