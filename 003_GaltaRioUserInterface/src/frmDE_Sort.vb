@@ -74,8 +74,8 @@ Public Class FrmDE_Sort
         Dim lvItem As ListViewItem
         Dim orectListView As Point
 
-        orectListView = Cursor.Position
-        ' Removal only goes ahead when the pointer's screen X is at least the available panel
+        orectListView = Me.PointToClient(Cursor.Position)
+        ' Removal only goes ahead when the pointer's form X is at least the available panel
         ' width plus the splitter plus 16. Keyboard calls read Cursor.Position too, so they are
         ' also held to this check.
         If orectListView.X < (pnlSortAvl.Width + spltSort.Width + 16) Then Exit Sub
@@ -183,7 +183,10 @@ Public Class FrmDE_Sort
         Dim nIndex As Integer
         Dim i As Integer
 
-        For Each lvItem In lstSortSel.SelectedItems
+        Dim aSelItems(lstSortSel.SelectedItems.Count - 1) As ListViewItem
+        lstSortSel.SelectedItems.CopyTo(aSelItems, 0)
+        For i = aSelItems.Length - 1 To 0 Step -1
+            lvItem = aSelItems(i)
 
             nIndex = lstSortSel.Items.IndexOf(lvItem)
 
@@ -365,7 +368,7 @@ Public Class FrmDE_Sort
                 End If
                 ' The saved column is matched as a substring anywhere in the whole definition
                 ' entry, not only against its Column part.
-                If sSortOrder(j).IndexOf(sSort(0)) > -1 Then
+                If sSort(0).Length > 0 AndAlso sSortOrder(j).IndexOf(sSort(0)) > -1 Then
 
                     sSortl = Split(sSortOrder(j), " ")
                     ' Passing p_Loading = True skips the duplicate check, so saved entries are
@@ -437,7 +440,8 @@ Public Class FrmDE_Sort
         Dim lvItem As ListViewItem
 
         ' The data is read as the SelectedListViewItemCollection passed by lstsortAvl_ItemDrag.
-        sIData = e.Data.GetData(e.Data.GetFormats()(0), True)
+        sIData = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), System.Windows.Forms.ListView.SelectedListViewItemCollection)
+        If sIData Is Nothing Then Exit Sub
         selitems = sIData
         'loops for each item selected in available list view
 
