@@ -9,6 +9,7 @@ Public Class frmDE_Time
     Private moDS_Ind As System.Data.DataSet
     Private moDA_SrcQueries As DI5_DAQuery.Queries
     Dim mbUserManagment As Boolean
+    Private moToolTip As ToolTip
     ''' <summary>
     ''' True during an import so that duplicate entries raise no message.
     ''' </summary>
@@ -90,7 +91,10 @@ Public Class frmDE_Time
 
                 bIndicator = frmTemp.Indicator 'Defaults set to: TRUE
                 bArea = frmTemp.Area 'Defaults set to: TRUE
-                If frmTemp.[Continue] = False Then Exit Sub
+                If frmTemp.[Continue] = False Then
+                    frmTemp.Dispose()
+                    Exit Sub
+                End If
 
                 frmTemp.Dispose()
             End If
@@ -240,8 +244,8 @@ Public Class frmDE_Time
                     End If
 
                     Me.Cursor = Cursors.Default
-                    ofrmExport.Dispose()
                 End If
+                ofrmExport.Dispose()
 
         End Select
 
@@ -258,7 +262,8 @@ Public Class frmDE_Time
 
         ' Takes the first format offered. The payload is the SelectedListViewItemCollection passed
         ' to DoDragDrop from lstAvl_ItemDrag.
-        olvCol = e.Data.GetData(e.Data.GetFormats()(0), True)
+        olvCol = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If olvCol Is Nothing Then Exit Sub
 
         For Each oItem In olvCol
             sValue = oItem.SubItems(0).Text 'because we are dragging from the Available list.
@@ -386,7 +391,8 @@ Public Class frmDE_Time
         SetLabelPanel(lblPanSel, "SELECTED")
 
 
-        Dim oToolTip As New ToolTip
+        If moToolTip Is Nothing Then moToolTip = New ToolTip
+        Dim oToolTip As ToolTip = moToolTip
         oToolTip.SetToolTip(btnSelectHighlighted, GetLngStringValue(xmlDoc, "SELECTHIGHLIGHTED"))
         oToolTip.SetToolTip(btnSelectAll, GetLngStringValue(xmlDoc, "SELECTALL"))
         oToolTip.SetToolTip(btnAutoselect, GetLngStringValue(xmlDoc, "AUTOSELECT"))
@@ -462,9 +468,13 @@ Public Class frmDE_Time
                 mbLookinSelected = False
             End If
         Catch ex As Exception
+            ShowErrorMessage(ex)
+            FormatListViews()
+            AddSelections()
         Finally
             ' Runs whether or not the import succeeded, so the progress bar and wait cursor never
             ' stay on.
+            mbLookinSelected = False
             goStatusBar.progressBar.Visible = False
             Me.Cursor = Cursors.Default
         End Try
