@@ -119,7 +119,7 @@ Public Class frmDG_NewGallery
             Me.lblLogo.Text = GetLngStringValue(xmldoc, "LOGO_FILE")
 
             'Set tool Tip for Buttons
-            Dim tip6 As New System.Windows.Forms.ToolTip()
+            Static tip6 As New System.Windows.Forms.ToolTip()
             tip6.SetToolTip(Me.cmdDestination, GetLngStringValue(xmldoc, "BROWSE"))
             tip6.SetToolTip(Me.cmdLogo, GetLngStringValue(xmldoc, "BROWSE"))
             tip6.SetToolTip(Me.cmdsrc, GetLngStringValue(xmldoc, "BROWSE"))
@@ -264,9 +264,9 @@ Public Class frmDG_NewGallery
                 writetopLevelFles_HTML(output, oMHT)
             Next
 
+            'This will write "main files end" at root level within folder structure.
+            writeTopLvlFlsFooter_HTMl(output)
         End If
-        'This will write "main files end" at root level within folder structure.
-        writeTopLvlFlsFooter_HTMl(output)
 
         iTotCount = countSubDirAndFiles(oSrcDir)
         SetProgressbar(0, iTotCount)
@@ -528,9 +528,9 @@ Public Class frmDG_NewGallery
 
         'Convert files in root level before insert in sub folders file an folder structure   
         For Each oFileInfo In oSrcDir.GetFiles '
-            ' Root-level files are converted only when the extension is exactly ".xls",
-            ' case-sensitive. Subfolder files go through ConvertAllFilesToMHT without this check.
-            If oFileInfo.Extension = ".xls" Then
+            ' Root-level files are converted only when the extension is ".xls",
+            ' case-insensitive. Subfolder files go through ConvertAllFilesToMHT without this check.
+            If oFileInfo.Extension.ToLower = ".xls" Then
                 fileConversion(sSrcDirPath & "/" & oFileInfo.Name)
             End If
         Next
@@ -754,12 +754,12 @@ Public Class frmDG_NewGallery
         Next
     End Function
     Private Function countSubDirAndFiles(ByVal mainSrcDir As IO.DirectoryInfo) As Integer
-        ' Static, so the recursive calls add into one shared total. The value also carries over
-        ' between top-level calls. Each call adds 1 for its folder, and each subfolder adds 1 plus
+        ' Each recursive call returns its own total, which is added into this one. Each call
+        ' adds 1 for its folder, and each subfolder adds 1 plus
         ' its own file count. Root-level files are not counted. Example: a first call on a root
         ' with subfolders holding 3 and 0 files, and nothing deeper, returns 1 + (1+3) + (1+0) =
         ' 6.
-        Static iTotCount As Integer = 0
+        Dim iTotCount As Integer = 0
         'Get ALL the subdirectories within the mainSrcDir dir 
         Dim oSubDir As IO.DirectoryInfo
         Dim subSrcDirectories As IO.DirectoryInfo() = mainSrcDir.GetDirectories()
@@ -771,7 +771,7 @@ Public Class frmDG_NewGallery
             Dim subTrgDirectories As New IO.DirectoryInfo(oSubDir.FullName)
             If subTrgDirectories.GetDirectories.Length > 0 Then
                 'Service a subfolder within the given directory
-                countSubDirAndFiles(subTrgDirectories)
+                iTotCount += countSubDirAndFiles(subTrgDirectories)
             End If
         Next
         Return iTotCount
