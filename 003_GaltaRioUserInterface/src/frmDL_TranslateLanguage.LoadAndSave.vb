@@ -63,9 +63,9 @@ Partial Public Class frmDL_TranslateLanguage
 
                             If .ShowDialog() = DialogResult.OK Then
                                 Me.Refresh()
-                                ' The comparison is case-sensitive, so a file chosen with an
-                                ' upper-case ".XLS" extension is not imported.
-                                If Path.GetExtension(.FileName) = ".xls" Then
+                                ' The comparison ignores case, so a file chosen with an
+                                ' upper-case ".XLS" extension is imported too.
+                                If Path.GetExtension(.FileName).ToLower() = ".xls" Then
                                     Call ImportAllTable(.FileName)
                                 End If
                             End If
@@ -287,7 +287,9 @@ Partial Public Class frmDL_TranslateLanguage
                         'get row
                         RowX = mDataTable.Rows.Find(xmlReader_Imported(0)) 'changed in 11690 to find the correct row by matching the node value in the xml with the one in the dataTable
                         'Target String value = xml Column2 value
-                        RowX(2) = xmlReader_Imported(1)
+                        If Not RowX Is Nothing Then
+                            RowX(2) = xmlReader_Imported(1)
+                        End If
                         ' AcceptChanges marks each row Unchanged once its target text is
                         ' loaded, so only later grid edits count as modifications.
                         mDataTable.AcceptChanges()
@@ -328,6 +330,7 @@ Partial Public Class frmDL_TranslateLanguage
 
         Me.Cursor = Cursors.WaitCursor
         Dim TempFileName As String
+        Dim bWriteFailed As Boolean = False
 
         ' When exporting, the XML goes to Export_XML.xml and no copy is made (see the check
         ' below). tmp_file is set only when not exporting, which is the only case that uses
@@ -370,6 +373,7 @@ Partial Public Class frmDL_TranslateLanguage
                     dataSet1.ReadXml(xmlReader1)
                     dataSet1.Tables("Destination").DefaultView.Sort = "LANGUAGE_NAME"
                 Catch x As Exception
+                    bWriteFailed = True
                     ShowErrorMessage(x)
                 Finally
                     xmlReader1.Close()
@@ -379,6 +383,7 @@ Partial Public Class frmDL_TranslateLanguage
                 End Try
 
             Catch x As Exception
+                bWriteFailed = True
                 ShowErrorMessage(x)
             End Try
 
@@ -463,6 +468,7 @@ Partial Public Class frmDL_TranslateLanguage
 
 
         Catch xEx As Exception
+            bWriteFailed = True
             ShowErrorMessage(xEx)
         Finally
             ' The writer is closed in Finally, before copy_file runs, so the temp file is
@@ -472,8 +478,11 @@ Partial Public Class frmDL_TranslateLanguage
         End Try
 
         goStatusBar.progressBar.Visible = False
-        If Not exporting Then
+        If Not exporting AndAlso Not bWriteFailed Then
             copy_file(TempFileName, tmp_file, bShowSaveDialog, bFinishBtnClicked)
+            Me.Cursor = Cursors.Default
+        ElseIf Not exporting Then
+            mb_FileSaved = False
             Me.Cursor = Cursors.Default
         End If
     End Sub
@@ -531,7 +540,7 @@ Partial Public Class frmDL_TranslateLanguage
             SaveFileDialog1.InitialDirectory = gdL_lastSelectedPath & "/"
 
             ' Only XML types get the name check. The SPREADSHEET and MDB types both take the
-            ' else branch, which proposes a ".mdb" file name.
+            ' else branch, which proposes a ".tpl" or ".mdb" file name to match the type.
             If gDL_TranslationType = AppGeneral.enumDL_Type.XML Then
                 SaveFileDialog1.DefaultExt = ".xml"
                 SaveFileDialog1.FileName = lngFileName
@@ -562,10 +571,12 @@ Partial Public Class frmDL_TranslateLanguage
                         mb_FileSaved = False
                         ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     End If
+                Else
+                    mb_FileSaved = False
                 End If
             Else
                 'mdb
-                SaveFileDialog1.FileName = DE_Module.MakeValidFileName(Path.GetFileNameWithoutExtension(gdL_selectedFile)) & ".mdb"
+                SaveFileDialog1.FileName = DE_Module.MakeValidFileName(Path.GetFileNameWithoutExtension(gdL_selectedFile)) & If(gDL_TranslationType = AppGeneral.enumDL_Type.SPREADSHEET, ".tpl", ".mdb")
                 If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
                     Me.Refresh()
                     trg_path = SaveFileDialog1.FileName
