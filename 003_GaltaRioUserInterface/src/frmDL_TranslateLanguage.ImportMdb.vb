@@ -588,6 +588,7 @@ Partial Public Class frmDL_TranslateLanguage
             If check_table = 2 Then
                 sqlstring = ""
                 sqlstring = fetch_records_table(AppGeneral.gdL_SelectedTblName, "", 0, True, prefix_value, False, False)
+                AppGeneral.gDL_SrcDB.Dispose()
                 fillTable = fill_ImportTbl(sqlstring, filename)
                 Call replace_value_importingMDB_TPL(fillTable)
             End If
