@@ -82,7 +82,7 @@ Partial Public Class frmDL_TranslateLanguage
                 lrows = mDataTable.Select(mDataTable.Columns(1).ColumnName & "='" & RemoveQuotes(CStr(row(1))) & "'")
                 For j = 0 To lrows.Length - 1
                     l_moDL_datareplace = lrows(j)
-                    l_moDL_datareplace(2) = row(2)
+                    If Not row(2).ToString = "" Then l_moDL_datareplace(2) = row(2)
                     ' Each write is accepted at once, which leaves the row Unchanged, so a later
                     ' RejectChanges cannot restore the old text.
                     mDataTable.AcceptChanges()
@@ -134,7 +134,7 @@ Partial Public Class frmDL_TranslateLanguage
         Try
             Do While (xmlTextRead.Read())
                 If xmlTextRead.HasAttributes = True And xmlTextRead.NodeType = System.Xml.XmlNodeType.Element Then
-                    If Not xmlTextRead.Item(1) Is Nothing And Not xmlTextRead.Item(1) = "" Then
+                    If xmlTextRead.AttributeCount > 1 AndAlso Not xmlTextRead.Item(1) Is Nothing AndAlso Not xmlTextRead.Item(1) = "" Then
                         ' After "Yes to all", l_rowindx is no longer looked up and keeps its last
                         ' value. Writes then go through Rows.Find by key alone.
                         If blnRead Then
