@@ -216,11 +216,10 @@ Partial Public Class frmDL_TranslateLanguage
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
         Finally
-            ' Every workbook open in this Excel instance is saved and closed, including the
+            ' Every workbook open in this Excel instance is closed without saving, including the
             ' imported file, even when reading failed.
             For Each oWorkBook As Object In oExcelWorkBooks.Workbooks
-                oWorkBook.Save()
-                oWorkBook.Close(True)
+                oWorkBook.Close(False)
             Next
             objExcel.Close()
             oCth.CurrentCulture = oCc
