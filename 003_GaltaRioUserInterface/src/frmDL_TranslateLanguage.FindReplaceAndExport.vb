@@ -274,7 +274,7 @@ Partial Public Class frmDL_TranslateLanguage
 
 				'from second field
 				icount = 0
-				While srcStr2.IndexOf(Othertxt) <> -1
+				While srcStr2.IndexOf(Othertxt, icount) <> -1
 					Dim index As Integer = srcStr2.IndexOf(Othertxt, icount)
 					' Both bounding spaces are put back around the replacement.
 					newString = srcStr.Substring(0, index) & " " & replaceTxt & " " & srcStr.Substring(index + (Othertxt.Length))
@@ -292,7 +292,7 @@ Partial Public Class frmDL_TranslateLanguage
 				End If
 
 
-				If srcStr2.Length = findTxt.Length Then 'the whole text is to be replaced.
+				If srcStr2 = findTxt Then 'the whole text is to be replaced.
 					newString = replaceTxt
 				End If
 			End If
