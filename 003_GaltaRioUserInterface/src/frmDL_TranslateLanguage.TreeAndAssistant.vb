@@ -140,6 +140,7 @@ Partial Public Class frmDL_TranslateLanguage
 
         ' chnage query column if new tags are used
         oChildDataView = getTreeChildRecords(Parent_ID, sClassifciationType, tblName)
+        If oChildDataView Is Nothing Then Exit Sub
         If (tblName = "INDICATOR_CLASSIFICATIONS") Then
             strNameColumn = "IC_NAME"
             strNidColumn = "IC_NID"
@@ -337,10 +338,10 @@ Partial Public Class frmDL_TranslateLanguage
 
                 ' The Topic_Nid value is placed directly into the WHERE clause.
                 strSubTopicSQL = moDA_SrcQueries.GetALLTopics(mTablePrefix & "_Assistant_" & gDL_srclng, " where Topic_Nid=" & drow.Item("Topic_Nid").ToString)
-                drSubTopicResult = gDL_SrcDB.ExtractDataView(strSubTopicSQL)
                 ' A failure while reading one topic's entries is shown, but that topic node is
                 ' still added and the loop continues with the next topic.
                 Try
+                    drSubTopicResult = gDL_SrcDB.ExtractDataView(strSubTopicSQL)
 
                     For Each dsubrow In drSubTopicResult
                         Dim oSubChildNode As New TreeNode
