@@ -124,7 +124,7 @@ Partial Public Class frmDL_TranslateLanguage
     Private Sub mDataTable_ColumnChanged(ByVal sender As System.Object, ByVal e As System.Data.DataColumnChangeEventArgs) Handles mDataTable.ColumnChanged
         ' Assigning Value here raises ColumnChanged again. The second pass sees length 0 and
         ' stops, so this cannot recurse further.
-        If Not moDL_UltraGrid.ActiveRow Is Nothing Then
+        If Not moDL_UltraGrid.ActiveRow Is Nothing AndAlso Not moDL_UltraGrid.ActiveCell Is Nothing Then
             ' Had to put this to converrt empty spaces to a blank/empty textbox.
             If moDL_UltraGrid.ActiveCell.Column.Index = 2 Then
                 If moDL_UltraGrid.ActiveCell.Value.ToString.Length > 0 Then
@@ -391,7 +391,9 @@ Partial Public Class frmDL_TranslateLanguage
         Finally
             ' The global connection is disposed and set to Nothing on every path, so it never
             ' outlives this call.
-            gDL_SrcDB.Dispose()
+            If Not gDL_SrcDB Is Nothing Then
+                gDL_SrcDB.Dispose()
+            End If
             gDL_SrcDB = Nothing
         End Try
 
