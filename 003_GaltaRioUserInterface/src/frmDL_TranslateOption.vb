@@ -375,6 +375,7 @@ Public Class frmDL_TranslateOption
             If AppGeneral.gDL_newCopiedFile = "" Or (AppGeneral.gdL_selectedFile <> Me.DI5_SelectionList.diprop_GetSelectedItems) Then
                 Call clearGlobalVairable()
                 Call get_file(Me.cmbFile.Text)
+                If AppGeneral.gDL_newCopiedFile = "" Then Return False
             End If
 
             AppGeneral.gdL_lastSelectedPath = Me.cmbFile.Text
@@ -391,6 +392,7 @@ Public Class frmDL_TranslateOption
                     If AppGeneral.gDL_xmlLanguage_file = "" Or AppGeneral.gDL_xmlLanguage_file Is Nothing Or (AppGeneral.gdL_selectedFile <> Me.DI5_SelectionList.diprop_GetSelectedItems) Then
                         Call clearGlobalVairable()
                         Call get_file(Me.cmbFile.Text)
+                        If AppGeneral.gDL_xmlLanguage_file = "" Then Return False
                     End If
                 Else
                     AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
@@ -483,6 +485,8 @@ Public Class frmDL_TranslateOption
             File.SetAttributes(FinalPath, FileAttributes.Normal)
 
         Catch ex As Exception
+            AppGeneral.gDL_newCopiedFile = ""
+            AppGeneral.gDL_xmlLanguage_file = ""
             AppGeneral.ShowErrorMessage(ex)
         End Try
     End Sub
