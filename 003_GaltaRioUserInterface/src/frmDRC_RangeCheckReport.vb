@@ -97,8 +97,11 @@ Public Class frmDRC_RangeCheckReport
         If Me.DI5_SelectionList.diprop_GetSelectedItems = "" Then
             AppGeneral.ShowMsg(AppGeneral.MessageStrings.Enter_FileName)
         Else
+            ' Connections from this form are always made offline.
+            geDBLocation = DBLocation.offline
+            ConnectDatabase()
             ' The tab is closed only when the report was created.
-            If createExcel_RC_Report() Then
+            If Me.DI5_SelectionList.diprop_GetSelectedItems <> "" AndAlso createExcel_RC_Report() Then
                 AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
             End If
         End If
@@ -181,8 +184,8 @@ Public Class frmDRC_RangeCheckReport
 
     ''' <summary>
     ''' Builds the range check report for the selected database and saves it to a user-chosen .xls
-    ''' file. It then opens that file. Returns False only when the save dialog is cancelled or no
-    ''' path is given, and the caller then keeps the tab open.
+    ''' file. It then opens that file. Returns False when the save dialog is cancelled, no path is
+    ''' given or building the report fails, and the caller then keeps the tab open.
     ''' </summary>
     Private Function createExcel_RC_Report() As Boolean
 
@@ -191,6 +194,7 @@ Public Class frmDRC_RangeCheckReport
         Const METADATA_ROW As Integer = 6
 
         Dim sFilePath As String = ""
+        Dim bReportCreated As Boolean = True
 
         Dim mExcelHelper As clsExcel
         Dim oExcelApp As Object
@@ -377,7 +381,7 @@ Public Class frmDRC_RangeCheckReport
                                             .Borders(Excel.XlBordersIndex.xlEdgeTop).Weight = Excel.XlBorderWeight.xlThin
                                             .Borders(Excel.XlBordersIndex.xlEdgeBottom).Weight = Excel.XlBorderWeight.xlThin
                                             .Borders(Excel.XlBordersIndex.xlEdgeLeft).Weight = Excel.XlBorderWeight.xlThin
-                                            .Borders(Excel.XlBordersIndex.xlEdgeBottom).Weight = Excel.XlBorderWeight.xlThin
+                                            .Borders(Excel.XlBordersIndex.xlEdgeRight).Weight = Excel.XlBorderWeight.xlThin
                                             .Borders(Excel.XlBordersIndex.xlInsideHorizontal).Weight = Excel.XlBorderWeight.xlThin
                                             .Borders(Excel.XlBordersIndex.xlInsideVertical).Weight = Excel.XlBorderWeight.xlThin
 
@@ -409,16 +413,18 @@ Public Class frmDRC_RangeCheckReport
                         oExcelWorkBook.SaveAs(sFilePath, , , , , , Excel.XlSaveAsAccessMode.xlShared)
 
                     Catch ex As Exception
+                        bReportCreated = False
                         AppGeneral.ShowErrorMessage(ex)
                     Finally
                         oExcelWorkSheet = Nothing
-                        ' Every workbook open in this Excel instance is saved and closed before
-                        ' the helper shuts Excel down. This also runs when building the report
-                        ' failed.
-                        For Each oExcelWorkBook In oExcelApp.Workbooks
-                            oExcelWorkBook.Save()
-                            oExcelWorkBook.Close(True)
-                        Next
+                        ' Every workbook open in this Excel instance is closed unsaved before the
+                        ' helper shuts Excel down: the report was written by SaveAs above. This
+                        ' also runs when building the report failed.
+                        If oExcelApp IsNot Nothing Then
+                            For Each oExcelWorkBook In oExcelApp.Workbooks
+                                oExcelWorkBook.Close(False)
+                            Next
+                        End If
                         mExcelHelper.Close()
                     End Try
                 Finally
@@ -442,7 +448,7 @@ Public Class frmDRC_RangeCheckReport
 
             End Try
 
-            Return True
+            Return bReportCreated
         Else
             Me.Cursor = Cursors.Default
             Return False
