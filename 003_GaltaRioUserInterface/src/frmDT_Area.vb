@@ -79,9 +79,16 @@ Public Class frmDT_Area
     Private mi_MouseX As Integer
     Private mi_MouseY As Integer
     Private moDA_SrcQueries As DI5_DAQuery.Queries
+    ' Set while the step stays shown, so that only a return from another step loads it again.
+    Private mbLoaded As Boolean = False
 #End Region
 #Region "Form Level Methods Added/Updated manually"
+    Private Sub frmDT_Area_VisibleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.VisibleChanged
+        If Not Visible Then mbLoaded = False
+    End Sub
     Private Sub frmDT_IndClassifications_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
+        If mbLoaded Then Exit Sub
+        mbLoaded = True
         Dim oINIFile As DI5_INIFile.DI5_IniFileReader
         oINIFile = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/da.xml")
         With oINIFile
@@ -238,10 +245,10 @@ Public Class frmDT_Area
 
             Case DI5_ToolBar.DI5_ToolBar.DIToolBar_ButtonLocation.dibtnloc_Labels
                 If DI5_ToolBar2.diprop_Checked(clsButton.ButtonTypes.dibtn_Labels) Then
-                    moMap.Layers(0).LabelVisible = True
+                    If moMap.Layers.Count > 0 Then moMap.Layers(0).LabelVisible = True
                     mbShowMapLabel = True
                 Else
-                    moMap.Layers(0).LabelVisible = False
+                    If moMap.Layers.Count > 0 Then moMap.Layers(0).LabelVisible = False
                     mbShowMapLabel = False
                 End If
                 picMap.Refresh()
@@ -545,8 +552,8 @@ Public Class frmDT_Area
                         ExportData.ExportDataValues(lstVWAreas, frmExport.GetExportOption)
                     End If
                     Me.Cursor = Cursors.Default
-                    frmExport.Dispose()
                 End If
+                frmExport.Dispose()
 
             Case DI5_ToolBar.DI5_ToolBar.DIToolBar_ButtonLocation.dibtnloc_Refresh
                 FillAreaListView(-1, DI5_ToolBar1.diprop_SearchValue)
@@ -901,7 +908,7 @@ Public Class frmDT_Area
 
         Dim sTempMapShapeFile As String = ""
         picMap.Refresh()
-        sTempMapShapeFile = ExtractShapeFile(iAreaNId, -1)
+        sTempMapShapeFile = ExtractShapeFile(iAreaNId, iLayerNId)
         If sTempMapShapeFile.Length = 0 Then
             Exit Sub
         End If
@@ -1087,6 +1094,7 @@ Public Class frmDT_Area
         drDataReader = goDT_DB.ExecuteReader(goDA_Queries.Get_AreaInfo_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.Parent_NId), CommandBehavior.Default)
 
         While drDataReader.Read
+            If InStr(drDataReader.Item("Area_Name").ToString(), sSearch, CompareMethod.Text) = 0 Then Continue While
             Dim objListItem As New ListViewItem
 
             objListItem.Text = drDataReader.Item("Area_Name")
@@ -1385,9 +1393,9 @@ Public Class frmDT_Area
                                     sMetadata = .Item(i).Item("Metadata_Text").ToString
                                 End If
                             End If
-                            goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Insert_Area_Map_Metadata(RemoveQuotes(sMetadata), iNewMapLayerId, sLayerName))
+                            If iNewMapLayerId <> -1 Then goDT_DB.ExecuteNonQuery(goDA_Queries.DB_Insert_Area_Map_Metadata(RemoveQuotes(sMetadata), iNewMapLayerId, sLayerName))
                         End If
-                        AddAreaMap(iAreaNId_New, bIsAreaFeature, iNewAreaFeatureId, iNewMapLayerId)
+                        If iNewMapLayerId <> -1 Then AddAreaMap(iAreaNId_New, bIsAreaFeature, iNewAreaFeatureId, iNewMapLayerId)
                     End If
                     goStatusBar.progressBar.Value = i
                 Next
@@ -1529,6 +1537,7 @@ Public Class frmDT_Area
             End If
         Catch ex As Exception
             ShowErrorMessage(ex)
+            Return -1
         End Try
     End Function
 #End Region
