@@ -251,9 +251,10 @@ Public Class frmDT_AreaLevels
             End With
             SetGridAppearence()
 
-            ResumeLayout()
         Catch ex As Exception
-
+            ShowErrorMessage(ex)
+        Finally
+            ResumeLayout()
         End Try
     End Sub
     'Function Sets the Area Level Grid Appearence
