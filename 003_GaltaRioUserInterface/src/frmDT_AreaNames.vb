@@ -957,11 +957,11 @@ Public Class frmDT_AreaNames
 
 
                     If sAreaName.Length > iAreaNameLen And iAreaNameLen <> -1 Then
-                        sAreaName = sAreaName.Substring(0, (iAreaNameLen - 1))
+                        sAreaName = sAreaName.Substring(0, iAreaNameLen)
                     End If
 
                     If sAreaId.Length > iAreaIDLen And iAreaIDLen <> -1 Then
-                        sAreaId = sAreaId.Substring(0, (iAreaIDLen - 1))
+                        sAreaId = sAreaId.Substring(0, iAreaIDLen)
                     End If
 
                     CreateAreaChainFromExtDB(CInt(.Item(iCount).Item("Area_NId")), CInt(.Item(iCount).Item("Area_Parent_NId")), sAreaId, sAreaName, (.Item(iCount).Item("Area_GId").ToString), CStr(.Item(iCount).Item("Area_Level")), CStr(IIf(IsDBNull(.Item(iCount).Item("Area_Map")), " ", (.Item(iCount).Item("Area_Map").ToString))), CStr(IIf(IsDBNull(.Item(iCount).Item("Area_Block")), " ", (.Item(iCount).Item("Area_Block").ToString))), CBool(.Item(iCount).Item("Area_Global")), moDA_SrcQueries, oDT_SrcDB)
@@ -1204,6 +1204,7 @@ Public Class frmDT_AreaNames
 
         Catch ex As Exception
             ShowErrorMessage(ex)
+            Return -1
 
         End Try
 
@@ -1215,6 +1216,7 @@ Public Class frmDT_AreaNames
                 'Import 'ing Icons Map Info for Area
                 dictNewShapeLyrInfo = GaltaRio.UserInterface.TALMENEX.clsIcons.ImportElement(NidInSourceDB, iAreaNId, GaltaRio.UserInterface.TALMENEX.clsIcons.ElementTypes.MetadataArea, SourceQuery, SourceDB, goDA_Queries, goDT_DB)
 
+                sNewShapeLyrInfo = sShpFileName
                 For Each mKey2Replace As String In dictNewShapeLyrInfo.Keys
                     sNewShapeLyrInfo = sNewShapeLyrInfo.Replace(mKey2Replace, dictNewShapeLyrInfo(mKey2Replace).ToString)
                 Next
@@ -1311,6 +1313,7 @@ Public Class frmDT_AreaNames
         Dim oDa As OleDb.OleDbDataAdapter
         Dim oDs As DataSet
         Dim NewImg As Image
+        Dim oSrcImg As Image
         Dim oWidth As Integer
         Dim oHeight As Integer
         Dim strImageKind As String
@@ -1326,6 +1329,7 @@ Public Class frmDT_AreaNames
                 NewImg = Image.FromFile(txtIcon.Text)
                 oWidth = NewImg.Width
                 oHeight = NewImg.Height
+                oSrcImg = NewImg
                 NewImg = GetImage(NewImg, Math.Min(16, NewImg.Width), Math.Min(16, NewImg.Height))
                 NewImg.Save(oMs, NewImg.RawFormat)
                 ReDim oBa(CInt(oMs.Length - 1))
@@ -1359,6 +1363,7 @@ Public Class frmDT_AreaNames
                     oCmd.ExecuteNonQuery()
 
                 Catch exc As Exception
+                    ShowErrorMessage(exc)
                 Finally
                     If Not IsNothing(oCmd) Then
                         oCmd.Dispose()
@@ -1377,6 +1382,9 @@ Public Class frmDT_AreaNames
         Catch exc As Exception
 
 
+        Finally
+            If Not IsNothing(NewImg) Then NewImg.Dispose()
+            If Not IsNothing(oSrcImg) AndAlso Not oSrcImg Is NewImg Then oSrcImg.Dispose()
         End Try
 
     End Sub
