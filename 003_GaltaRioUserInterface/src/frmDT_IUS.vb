@@ -308,6 +308,12 @@ Public Class frmDT_IUS
         If IsNothing(sSlectedInd) = True OrElse lstvw_Unit.CheckedItems.Count = 0 OrElse lstvw_SubVal.CheckedItems.Count = 0 Then
             If mbeditflag = True Then
                 refrehctrl()
+                Try
+                    goDT_DB.ExecuteNonQuery(goDA_Queries.dropTempIUS)
+                    goDT_DB.ExecuteNonQuery(goDA_Queries.dropTempIC_IUS())
+                Catch ex As Exception
+
+                End Try
                 Exit Sub
             Else
                 ShowMsg(MessageStrings.No_records_found, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
@@ -432,6 +438,7 @@ Public Class frmDT_IUS
             If (oDR.IsClosed = False) Then
                 oDR.close()
             End If
+            ShowErrorMessage(ex)
         End Try
         oDR = Nothing
 
@@ -467,6 +474,7 @@ Public Class frmDT_IUS
             If (oDR.IsClosed = False) Then
                 oDR.close()
             End If
+            ShowErrorMessage(ex)
         End Try
         oDR = Nothing
     End Sub
@@ -656,7 +664,7 @@ Public Class frmDT_IUS
 
             Getgridsubval()
         Catch ex As Exception
-
+            ShowErrorMessage(ex)
         End Try
     End Sub
 
