@@ -576,17 +576,25 @@ Partial Public Class frmDT_Import
         Me.lstImportIUS.Items.Clear()
         ' The update runs against the currently selected database. The list is then reloaded
         ' from msRegistryFile below.
-        moRegistry = New DI5_RegistryUpdate.DI5_RegistryUpdate(mLastSelDB, "REGISTRY_PASSWORD_PLACEHOLDER")
-        If moRegistry.UpdateRequired Then
-            moRegistry.UpdateNow()
-        End If
-        ' Clearing the WithEvents field detaches the progress handlers, so registry events are
-        ' only handled during this update.
-        moRegistry.CloseOnlineConnection()
-        moRegistry = Nothing
-        mLastSelDB = msRegistryFile
-        GetData()
-        Me.Cursor = Cursors.Default
+        Try
+            Try
+                moRegistry = New DI5_RegistryUpdate.DI5_RegistryUpdate(mLastSelDB, "REGISTRY_PASSWORD_PLACEHOLDER")
+                If moRegistry.UpdateRequired Then
+                    moRegistry.UpdateNow()
+                End If
+            Finally
+                ' Clearing the WithEvents field detaches the progress handlers, so registry events are
+                ' only handled during this update.
+                If Not IsNothing(moRegistry) Then
+                    moRegistry.CloseOnlineConnection()
+                End If
+                moRegistry = Nothing
+            End Try
+            mLastSelDB = msRegistryFile
+            GetData()
+        Finally
+            Me.Cursor = Cursors.Default
+        End Try
 
     End Sub
 
