@@ -66,12 +66,17 @@ Partial Public Class frmDT_Import
             If System.IO.File.Exists(_frmImp_des.BrowsedFile) Then
                 Dim _streamRead As IO.StreamReader
                 _streamRead = New IO.StreamReader(_frmImp_des.BrowsedFile)
-                msMetadataInfo = _streamRead.ReadToEnd
-                ' Drops the last character of the file. An empty file gives a length of -1
-                ' here, and Substring throws.
-                msMetadataInfo = msMetadataInfo.Substring(0, msMetadataInfo.Length - 1)
-                _streamRead.Close()
-                _streamRead.Dispose()
+                Try
+                    msMetadataInfo = _streamRead.ReadToEnd
+                    ' Drops the last character of the file. An empty file is left
+                    ' as it is.
+                    If msMetadataInfo.Length > 0 Then
+                        msMetadataInfo = msMetadataInfo.Substring(0, msMetadataInfo.Length - 1)
+                    End If
+                Finally
+                    _streamRead.Close()
+                    _streamRead.Dispose()
+                End Try
                 _streamRead = Nothing
                 ApplySelItems()
                 Me.Hide()
@@ -95,6 +100,7 @@ Partial Public Class frmDT_Import
                 ' The Tag holds the toggle state, with "IND" switching to the IUS view and
                 ' back. FillListView reads the same Tag to choose between FillIUS and
                 ' FillIndicator, so the Tag and the image must change together.
+                Dim oldImage As Image = btnIUS.Image
                 If CType(btnIUS, Control).Tag = "IND" Then
                     mSelectedFor = "IUS"
                     CType(btnIUS, Control).Tag = "IUS"
@@ -104,6 +110,7 @@ Partial Public Class frmDT_Import
                     CType(btnIUS, Control).Tag = "IND"
                     btnIUS.Image = Image.FromFile(AppGeneral.gsFldrImages & "IUS_normal.png")
                 End If
+                If oldImage IsNot Nothing Then oldImage.Dispose()
         End Select
 
 
@@ -576,6 +583,7 @@ Partial Public Class frmDT_Import
                     dtIUS = mo_SelectedDB.ExtractDataView(sICQuery)
                 Catch excp As Exception
                     MsgBox(excp.Message)
+                    Continue For
                 End Try
                 If dtIUS.Count > 0 Then
 
