@@ -186,7 +186,8 @@ Partial Public Class frmDT_Import
 
         Dim iCount As Integer = 1
 
-        For Each oDR As DataRow In oDT.Rows
+        For Each oDRV As DataRowView In oDT.DefaultView
+            Dim oDR As DataRow = oDRV.Row
 
             iCount = iCount + 1
 
@@ -399,7 +400,7 @@ Partial Public Class frmDT_Import
                             ' loop continues.
                             AppGeneral.ShowErrorMessage(objException)
                         Finally
-                            If oICRead.IsClosed = False Then oICRead.Close()
+                            If oICRead IsNot Nothing AndAlso oICRead.IsClosed = False Then oICRead.Close()
                         End Try
 
                         sIndicatorName = saValue(i, 3)
@@ -429,7 +430,7 @@ Partial Public Class frmDT_Import
             oXLWB = Nothing
             oXLApp = Nothing
 
-            oDBExport.Dispose()
+            If oDBExport IsNot Nothing Then oDBExport.Dispose()
             oDBExport = Nothing
             oQry = Nothing
             AppGeneral.goStatusBar.progressBar.Visible = False
