@@ -274,7 +274,7 @@ Partial Public Class frmDT_Import
       xlsWriteBook = Nothing
       xlsImport = Nothing
 
-      oDbTemp.Dispose()
+      If Not oDbTemp Is Nothing Then oDbTemp.Dispose()
       oDbTemp = Nothing
       odaTemp = Nothing
 
@@ -347,6 +347,13 @@ Partial Public Class frmDT_Import
         mLastSelDB = sOpFnlDBPath
         GetData()
         Me.Cursor = Cursors.Default
+      Else
+        Me.Cursor = Cursors.Default
+        txtDBSelection.Text = ""
+        If Not IsNothing(mo_SelectedDB) Then
+          mo_SelectedDB.Dispose()
+          mo_SelectedDB = Nothing
+        End If
       End If
       Exit Sub
     Else
