@@ -507,6 +507,7 @@ Partial Public Class frmDT_Import
             doc.Load(oReader)
           End Using
         Catch e1 As Exception
+          AppGeneral.ShowErrorMessage(e1)
           lstImportIUS.Items.Clear()
           lstImportIUS.Columns.Clear()
           Me.Cursor = Cursors.Default
