@@ -131,6 +131,7 @@ Public Class frmDT_ImportXLS
 
         'Starts Excel and gets Application object.
         oReference = CreateObject("Excel.Application")
+        Try
         iRowHdr = CInt(txtHeaderRow.Text)
 
         oReference.Workbooks.Open(msXLSFileName)
@@ -162,18 +163,22 @@ Public Class frmDT_ImportXLS
         ' holds the header cells and data starts at row 2.
         mArrData = oWorkSheet.Range(oWorkSheet.Cells(iRowHdr, 1), oWorkSheet.Cells(iColIndex, iTotCols)).Value
 
+        Finally
         ' Excel is closed without saving before the mapping controls are built, so from here on
         ' the sheet data lives only in mArrData.
         oWorkSheet = Nothing
 
-        oBook.Close(False)
+        If oBook IsNot Nothing Then oBook.Close(False)
 
         oReference.Quit()
 
         oBook = Nothing
         oReference = Nothing
+        End Try
 
         AppGeneral2.GarbageCollector()
+
+        ClearMappedFields()
 
         '# Now add columns
         For Ctr = 1 To iTotCols
@@ -191,6 +196,7 @@ Public Class frmDT_ImportXLS
         With oLbl
             .Parent = grpMapFields
             .Name = "lbl" & iCtr
+            .Tag = "MapField"
             .Visible = True
             .Text = sStr
             .AutoSize = True
@@ -205,6 +211,7 @@ Public Class frmDT_ImportXLS
         'Line
         With oUMLbl52
             .Parent = grpMapFields
+            .Tag = "MapField"
             .Top = oLbl.Top + oLbl.Height + 7
             .Left = oLbl.Left - 5 : .Height = 1 : .BackColor = System.Drawing.Color.Gray
         End With
@@ -212,6 +219,7 @@ Public Class frmDT_ImportXLS
         With oCmb
             .Parent = grpMapFields
             .Name = "cmb" & iCtr
+            .Tag = "MapField"
             .Visible = True
             .DropDownStyle = ComboBoxStyle.DropDownList
             .Top = oLbl.Top
@@ -229,12 +237,16 @@ Public Class frmDT_ImportXLS
         MapThisField = oLbl
     End Function
 
+    'Removes the label, line and combo added for each column on an earlier pass
+    Private Sub ClearMappedFields()
+        Dim Ctr As Integer
+        For Ctr = grpMapFields.Controls.Count - 1 To 0 Step -1
+            If "MapField".Equals(grpMapFields.Controls(Ctr).Tag) Then grpMapFields.Controls(Ctr).Dispose()
+        Next
+    End Sub
+
     Private Sub ShowStep3()
         SetGroups(grpProcessing)
-
-        cmdNext.Visible = False
-        cmdBack.Visible = False
-        cmdCancel.Visible = False
 
         Dim Rctr, Cctr As Integer
         Dim sPath, sFileName, sTableName As String
@@ -252,6 +264,10 @@ Public Class frmDT_ImportXLS
 
             Exit Sub
         End If
+
+        cmdNext.Visible = False
+        cmdBack.Visible = False
+        cmdCancel.Visible = False
 
         'Copy template to temp folder
         sPath = AppGeneral.gsAppPath & "/temp/"
