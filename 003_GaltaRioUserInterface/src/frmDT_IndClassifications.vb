@@ -75,6 +75,7 @@ Public Class frmDT_IndClassifications
     Private mbAfterAutoNodeAdd As Boolean = False
     Private moCurrentCFItem As Lassalle.Flow.Item
     Private mbLinkSelected As Boolean = False
+    Private mbFormActivated As Boolean = False
 
     Dim sLngSector As String = "Sector"
     Dim sLngGoal As String = "Goal"
@@ -116,9 +117,12 @@ Public Class frmDT_IndClassifications
     End Sub
 
     ''' <summary>
-    ''' Runs on every activation, resetting the view to Sector and reloading the IUS list.
+    ''' Runs when the step is shown, not again while it stays shown, setting the view to Sector
+    ''' and loading the IUS list.
     ''' </summary>
     Private Sub frmDT_IndClassifications_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        If mbFormActivated Then Exit Sub
+        mbFormActivated = True
 
         Me.ApplyUserPreferences()
 
@@ -154,14 +158,18 @@ Public Class frmDT_IndClassifications
 
         ' The line-style button is hidden and each colour button moves up one slot. Each location
         ' is read before it is overwritten: fill 176 to 141, border 199 to 176 and fore 223 to
-        ' 199.
-        If gbPiSP2 Then
+        ' 199. Once moved, the fill button stands in the line-style button's place.
+        If gbPiSP2 AndAlso cmdFillColor.Location <> cmdLineStyles.Location Then
 
             cmdLineStyles.Visible = False
             cmdForeColor.Location = cmdBorderColor.Location
             cmdBorderColor.Location = cmdFillColor.Location
             cmdFillColor.Location = cmdLineStyles.Location
         End If
+    End Sub
+
+    Private Sub frmDT_IndClassifications_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
+        If Not Visible Then mbFormActivated = False
     End Sub
 
     Private Sub trvClassification_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles trvClassification.AfterSelect
@@ -419,19 +427,19 @@ Public Class frmDT_IndClassifications
             ' Without a selected classification node there is nothing to link the IUS to, so
             ' nothing is written.
             If trvClassification.SelectedNode Is Nothing Then
-                e.NewValue = IIf(e.NewValue = CheckState.Checked, False, True)
+                e.NewValue = IIf(e.NewValue = CheckState.Checked, CheckState.Unchecked, CheckState.Checked)
                 mbHandlingLVWClick = False
                 Exit Sub
             Else
                 If trvClassification.SelectedNode.Tag = -1 Then
-                    e.NewValue = IIf(e.NewValue = CheckState.Checked, False, True)
+                    e.NewValue = IIf(e.NewValue = CheckState.Checked, CheckState.Unchecked, CheckState.Checked)
                     mbHandlingLVWClick = False
                     Exit Sub
                 End If
             End If
         Else
             If moCurrentCFItem Is Nothing Then
-                e.NewValue = IIf(e.NewValue = CheckState.Checked, False, True)
+                e.NewValue = IIf(e.NewValue = CheckState.Checked, CheckState.Unchecked, CheckState.Checked)
                 mbHandlingLVWClick = False
                 Exit Sub
             End If
@@ -442,7 +450,7 @@ Public Class frmDT_IndClassifications
             ' Outside CF only leaf nodes take IUS links directly. A node with children refuses the
             ' change.
             If trvClassification.SelectedNode IsNot Nothing AndAlso trvClassification.SelectedNode.Nodes.Count > 0 And Not miSelClsf = CLSF_CF Then
-                e.NewValue = IIf(e.NewValue = CheckState.Checked, False, True)
+                e.NewValue = IIf(e.NewValue = CheckState.Checked, CheckState.Unchecked, CheckState.Checked)
                 mbHandlingLVWClick = False
                 Exit Sub
             End If
@@ -690,7 +698,11 @@ Public Class frmDT_IndClassifications
                 goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_IC(DI5_DAQuery.Queries.QueryType.Insert, RemoveQuotes(sCFText), ITEM_NOT_CHECKED, GetGUID, NEW_ITEM_NID, -1, False, DI5_DAQuery.Queries.ClassificationType.CF))
                 Return goDT_DB.ExecuteScalar("SELECT @@IDENTITY")
             ElseIf ePgOperation = PgOperation.UPDATE Then
-                goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_IC(DI5_DAQuery.Queries.QueryType.Update, RemoveQuotes(sCFText), ITEM_NOT_CHECKED, GetGUID, CInt(moCurrentCFItem.Url), -1, False, DI5_DAQuery.Queries.ClassificationType.CF))
+                Dim sCFGId As String = GetGUID
+                Dim oRsCF As OleDb.OleDbDataReader = goDT_DB.ExecuteReader(goDA_Queries.Get_IC_Info_NId(CInt(moCurrentCFItem.Url)), CommandBehavior.Default)
+                If oRsCF.Read() Then sCFGId = oRsCF.Item("IC_GId").ToString
+                oRsCF.Close()
+                goDT_DB.ExecuteNonQuery(goDA_Queries.DB_InsertUpdate_IC(DI5_DAQuery.Queries.QueryType.Update, RemoveQuotes(sCFText), ITEM_NOT_CHECKED, sCFGId, CInt(moCurrentCFItem.Url), -1, False, DI5_DAQuery.Queries.ClassificationType.CF))
                 Return CInt(moCurrentCFItem.Url)
             End If
 
@@ -1357,8 +1369,8 @@ Public Class frmDT_IndClassifications
             End If
         End If
 
-        ' SetUpdateMode recognises global nodes only by this colour, so nodes without it can be
-        ' renamed.
+        ' The colour only marks global nodes. SetUpdateMode reads IC_Global to refuse renaming
+        ' them.
         If bGlobal AndAlso gbGlobalColorShow Then oNode.ForeColor = goGlobalColor
         If IsNothing(p_ParentNode) Then
             trvClassification.Nodes.Add(oNode)
@@ -1392,12 +1404,11 @@ Public Class frmDT_IndClassifications
         'Remove all new items which are only in edit mode
         RemoveNewItems()
 
-        'If the Node of Global data then do not process.
-        If trvClassification.SelectedNode.ForeColor.R = goGlobalColor.R And trvClassification.SelectedNode.ForeColor.G = goGlobalColor.G And trvClassification.SelectedNode.ForeColor.B = goGlobalColor.B Then Exit Sub
-
-
         'Fill all global variables according to the address from Treeview node
         SetClasfInformation(trvClassification.SelectedNode.Tag)
+
+        'If the Node of Global data then do not process.
+        If msSelGlobal.Length > 0 AndAlso CBool(msSelGlobal) Then Exit Sub
 
         'SET edit MODE
         mePgOperation = PgOperation.UPDATE
@@ -1701,11 +1712,11 @@ Public Class frmDT_IndClassifications
 
 
                     Try
-                        sStrLevelNIDs = sNewParentNIds
+                        sStrLevelNIDs = sRemoveNIDS.Trim(","c)
 
 
-                        ' With no siblings at this level, nothing is spared, and the whole
-                        ' candidate list is removed from the parent.
+                        ' With no siblings at this level, nothing more is spared, and the
+                        ' candidates still left are removed from the parent.
                         If sLevelNIds.Length > 0 Then
                             sLevelNIds = Microsoft.VisualBasic.Mid(sLevelNIds, 2)
 
@@ -1717,7 +1728,7 @@ Public Class frmDT_IndClassifications
                                         sRemoveNIDS = sRemoveNIDS.Replace("," & oDataView.Item(i).Item(0) & ",", ",")
                                     End If
                                 Next
-                                sStrLevelNIDs = Microsoft.VisualBasic.Mid(sRemoveNIDS, 2, Len(sRemoveNIDS) - 1)
+                                sStrLevelNIDs = sRemoveNIDS.Trim(","c)
 
                             End If
                         End If
@@ -1727,8 +1738,8 @@ Public Class frmDT_IndClassifications
                         End If
 
 
-                    Catch
-
+                    Catch ex As Exception
+                        ShowErrorMessage(ex)
                     End Try
                 Loop
             End If
@@ -1932,6 +1943,10 @@ Public Class frmDT_IndClassifications
         OpenFileDialog1.ShowDialog()
     End Sub
 
+    Private Sub trvClassification_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles trvClassification.NodeMouseClick
+        If e.Button = System.Windows.Forms.MouseButtons.Right Then trvClassification.SelectedNode = e.Node
+    End Sub
+
     ''' <summary>
     ''' After deleting, the icon is reloaded. When none remains, the node goes back to index 0 and
     ''' the Add menu.
@@ -2036,7 +2051,7 @@ Public Class frmDT_IndClassifications
     ''' <summary>
     ''' Stores a classification icon. The image is shrunk to at most 16 by 16, but the original
     ''' width and height are saved. 32x24 becomes 16x16 and 10x40 becomes 10x16. Errors are
-    ''' swallowed.
+    ''' reported.
     ''' </summary>
     Private Sub UpdateImages(ByVal iICNId As Integer, ByVal sPath As String)
         Dim buf As Byte()
@@ -2051,12 +2066,15 @@ Public Class frmDT_IndClassifications
             sImgExt = IO.Path.GetExtension(sPath).Substring(1)
             '' Declare a new Bitmap type to store the image 
             Dim nImage As Image = Image.FromFile(sPath)
+            Dim oSrcImage As Image = nImage
             Dim elmWidth As Integer = nImage.Width
             Dim elmHeight As Integer = nImage.Height
 
             ' now save image in memorystream
             nImage = GetImage(nImage, Math.Min(16, nImage.Width), Math.Min(16, nImage.Height))
             nImage.Save(produceImage, nImage.RawFormat)
+            If Not oSrcImage Is nImage Then oSrcImage.Dispose()
+            nImage.Dispose()
 
             ' Declare a new byte array to store the image. The array is the same size as the stream we are retrieving data from.
             buf = New Byte(produceImage.Length - 1) {}
@@ -2100,7 +2118,7 @@ Public Class frmDT_IndClassifications
                 olecomm.ExecuteNonQuery()
 
             Catch ex As Exception
-
+                ShowErrorMessage(ex)
             Finally
                 If Not IsNothing(olecomm) Then : olecomm.Dispose() : olecomm = Nothing : End If
                 If Not IsNothing(DA) Then : DA.Dispose() : DA = Nothing : End If
@@ -2109,7 +2127,7 @@ Public Class frmDT_IndClassifications
 
             Exit Sub
         Catch ex As Exception
-
+            ShowErrorMessage(ex)
         End Try
 
 
