@@ -187,7 +187,7 @@ Public Class frmDT_Indicator
     End Sub
 
     Private Sub UltraGridInd_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles UltraGridInd.KeyPress
-        gbDL_AppSaved = False
+        gbDT_AppSaved = False
         With UltraGridInd
             ' Only the copy, paste and Ctrl+F characters are handled; other keys reach the grid
             ' unchanged.
@@ -580,6 +580,7 @@ Public Class frmDT_Indicator
                                         CreateClassificationChainFromExtDB(dv_src_IcIus_sc.Item(0)("IC_NID"), dv_src_IcIus_sc.Item(0)("IC_Parent_NId"), dv_src_IcIus_sc.Item(0)("IC_GId").ToString(), dv_src_IcIus_sc.Item(0)("IC_Name").ToString(), dv_src_IcIus_sc.Item(0)("IC_Type").ToString(), IIf(IsDBNull(dv_src_IcIus_sc.Item(0)("IC_Info")), " ", dv_src_IcIus_sc.Item(0)("IC_Info").ToString), dv_src_IcIus_sc.Item(0)("IC_Global"), moDA_SrcQueries, oDT_SrcDB, -1)
                                     End If
                                 Catch ex As Exception
+                                    ShowErrorMessage(ex)
                                 Finally
                                     If Not IsNothing(dv_src_IcIus_sc) Then
                                         dv_src_IcIus_sc.Dispose()
@@ -594,8 +595,9 @@ Public Class frmDT_Indicator
                                 dw_xslt_info = oDT_SrcDB.ExtractDataView(strsql_xslt)
                             Catch ex As Exception
                                 ShowErrorMessage(ex)
+                                dw_xslt_info = Nothing
                             End Try
-                            If (dw_xslt_info.Count > 0) Then
+                            If Not IsNothing(dw_xslt_info) AndAlso dw_xslt_info.Count > 0 Then
                                 ' The transform is attached to the indicator's destination NId.
                                 CreateIndicatorTransformInfo(dw_xslt_info(0)("XSLT_Text").ToString(), dw_xslt_info(0)("XSLT_File").ToString(), lCread_NIDIC, "I") 'Insert Element_Xslt, Xslt table info
                             End If
@@ -665,6 +667,7 @@ Public Class frmDT_Indicator
                                     End If
 
                                 Catch ex As Exception
+                                    ShowErrorMessage(ex)
                                 Finally
                                     If Not IsNothing(dv_src_IcIus_sc) Then
                                         dv_src_IcIus_sc.Dispose()
@@ -761,7 +764,7 @@ Public Class frmDT_Indicator
                 ' Recursion goes up to the root before creating anything, so each level is created
                 ' under its parent's new NId. For a source chain A > B > C: A is created, then B
                 ' under A, then C under B.
-                lCreatedNid_ParentIC = CreateClassificationChainFromExtDB(-99, .Item(0)("IC_Parent_NId"), .Item(0)("IC_GId").ToString, .Item(0)("IC_Name").ToString, .Item(0)("IC_Type").ToString, IIf(IsDBNull(.Item(0)("IC_Info")), " ", .Item(0)("IC_Info").ToString), .Item(0)("IC_Global"), moDA_SrcQueries, oDT_SrcDB, iIUSNId)
+                lCreatedNid_ParentIC = CreateClassificationChainFromExtDB(iSrcParentNId, .Item(0)("IC_Parent_NId"), .Item(0)("IC_GId").ToString, .Item(0)("IC_Name").ToString, .Item(0)("IC_Type").ToString, IIf(IsDBNull(.Item(0)("IC_Info")), " ", .Item(0)("IC_Info").ToString), .Item(0)("IC_Global"), moDA_SrcQueries, oDT_SrcDB, iIUSNId)
             End With
             dv_src_IC.Dispose()
             lCreatedNid_IC = CreateClassification(-99, lCreatedNid_ParentIC, sSrcICGid, sSrcICName, sSrcICInfo, bGlobal, iSrcICNId, oDT_SrcDB, oDA_SrcQueries)
@@ -948,14 +951,17 @@ Public Class frmDT_Indicator
 
             ' The picture is shrunk to at most 16 by 16: 32x24 becomes 16x16 and 10x12 stays as it
             ' is.
-            UltraGridInd.Rows(miRownum).Cells("IMAGE").Appearance.Image = GetImage(Image.FromFile(OpenFileDialog1.FileName), Math.Min(16, Image.FromFile(OpenFileDialog1.FileName).Width), Math.Min(16, Image.FromFile(OpenFileDialog1.FileName).Height))
+            ' GetImage disposes the picture it is given, so its size is read first.
+            Dim oSrcImg As Image = Image.FromFile(OpenFileDialog1.FileName)
+            Dim iWidth As Integer = oSrcImg.Width, iHeight As Integer = oSrcImg.Height
+            UltraGridInd.Rows(miRownum).Cells("IMAGE").Appearance.Image = GetImage(oSrcImg, Math.Min(16, iWidth), Math.Min(16, iHeight))
             UltraGridInd.Rows(miRownum).Cells("IMAGE").Style = ColumnStyle.EditButton
             ' Tag keeps the file path; UpdateImages reads the file extension from it.
             UltraGridInd.Rows(miRownum).Cells("IMAGE").Tag = OpenFileDialog1.FileName
 
             ' The full picture size is stored for the icon record, not the 16-pixel thumbnail.
-            UltraGridInd.Rows(miRownum).Cells("WIDTH").Value = Image.FromFile(OpenFileDialog1.FileName).Width
-            UltraGridInd.Rows(miRownum).Cells("HEIGHT").Value = Image.FromFile(OpenFileDialog1.FileName).Height
+            UltraGridInd.Rows(miRownum).Cells("WIDTH").Value = iWidth
+            UltraGridInd.Rows(miRownum).Cells("HEIGHT").Value = iHeight
 
         Catch ex As Exception
             ShowErrorMessage(ex)
@@ -1004,7 +1010,7 @@ Public Class frmDT_Indicator
                             UltraGridInd.Rows(i).Cells("IMAGE").Value = ""
                             UltraGridInd.Rows(i).Cells("IMAGE").Appearance.Image = Image.FromStream(Stream)
                             UltraGridInd.Rows(i).Cells("IMAGE").Style = ColumnStyle.Button
-                            Stream.Dispose()
+                            ' The stream stays open for as long as the image uses it.
                         Else
                             UltraGridInd.Rows(i).Cells("IMAGE").Appearance.Image = Nothing
                             UltraGridInd.Rows(i).Cells("IMAGE").Value = "..."
