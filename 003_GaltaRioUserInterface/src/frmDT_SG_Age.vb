@@ -60,6 +60,9 @@ Public Class frmDT_SG_Age
     Private Sub frmDT_SG_Age_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
         ApplyUserPreferences()
+        If Not IsNothing(moDS_Age) Then
+            UpdateFormRecords()
+        End If
         GetAge("")
         fillDropDown()
         SetToolBar()
@@ -240,7 +243,7 @@ Public Class frmDT_SG_Age
         End With
     End Sub
     Private Sub UltraGridAge_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles UltraGridAge.KeyPress
-        gbDL_AppSaved = False
+        gbDT_AppSaved = False
         With UltraGridAge
             ' 3 and 22 are the control characters that Ctrl+C and Ctrl+V send to KeyPress.
             Select Case AscW(e.KeyChar)
@@ -531,7 +534,8 @@ Public Class frmDT_SG_Age
 
                     End If
                 Catch Exc As Exception
-                    'ignore
+                    ShowErrorMessage(Exc)
+                    Exit Sub
                 End Try
             End If
         End With
@@ -615,9 +619,10 @@ Public Class frmDT_SG_Age
             While UltraGridAge.Selected.Cells.Count > 0
                 For Each UgrdCell In UltraGridAge.Selected.Cells
                     Try
-                        DeleteSubgroupValsForAge(UgrdCell.Row.Cells("Subgroup_Val_Nid").ToString(), goDT_DB, Replace(goDA_Queries.TablePrefix, "_", ""))
+                        DeleteSubgroupValsForAge(UgrdCell.Row.Cells("Subgroup_NID").Value.ToString(), goDT_DB, Replace(goDA_Queries.TablePrefix, "_", ""))
                     Catch Exc As Exception
-                        'ignore
+                        ShowErrorMessage(Exc)
+                        Exit Sub
                     End Try
                     UgrdCell.Row.Delete()
                 Next
