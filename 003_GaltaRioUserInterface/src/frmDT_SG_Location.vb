@@ -213,7 +213,7 @@ Public Class frmDT_SG_Location
         End If
     End Function
     Private Sub UltraGridLoc_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles UltraGridLoc.KeyPress
-        AppGeneral.gbDL_AppSaved = False
+        AppGeneral.gbDT_AppSaved = False
         With UltraGridLoc
             ' KeyChar 3 is Ctrl+C, 22 is Ctrl+V and 6 is Ctrl+F. For Ctrl+F, e.Handled is not set,
             ' so the grid still receives the key.
