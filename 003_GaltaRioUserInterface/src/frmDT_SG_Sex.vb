@@ -300,7 +300,7 @@ Partial Public Class frmDT_SG_Sex
 #Region "UltraGrid KeyPress Event"
 
     Private Sub UltraGridSex_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles UltraGridSex.KeyPress
-        gbDL_AppSaved = False
+        gbDT_AppSaved = False
 
         With UltraGridSex
             Select Case AscW(e.KeyChar)
@@ -521,9 +521,10 @@ Partial Public Class frmDT_SG_Sex
                 CheckGlobalItemSelected(UltraGridSex)
             End If
 
-            Me.ResumeLayout()
         Catch ex As Exception
             ShowErrorMessage(ex)
+        Finally
+            Me.ResumeLayout()
         End Try
 
     End Sub
