@@ -33,12 +33,13 @@ Public Class frmEXP_Options
 
     ''' <summary>
     ''' When no database is selected, the GUID option is disabled along with the data options. The
-    ''' enabling branch leaves chkDSE_GUID as it was.
+    ''' enabling branch enables chkDSE_GUID again.
     ''' </summary>
     Private Sub frmEXP_Options_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         If AppGeneral.gbEXP_SelectedDatabase = True Then
             Me.chkDSE.Enabled = True
             Me.chkSingleWorkbook.Enabled = True
+            Me.chkDSE_GUID.Enabled = True
         Else
             Me.chkDSE.Enabled = False
             Me.chkSingleWorkbook.Enabled = False
