@@ -218,18 +218,20 @@ SaveWorkbooks:
             ' optional-sheet workbooks.
             xlWbk_Data = Nothing
 
-            For Each xlWbk In xlApp.Workbooks
+            Dim iWbk As Integer
+            For iWbk = xlApp.Workbooks.Count To 1 Step -1
+                xlWbk = xlApp.Workbooks(iWbk)
                 xlWbk.Save()
                 xlWbk.Close(True)
             Next
 
-            xlApp1.Close()
-
             AppGeneral.goStatusBar.progressBar.Visible = False
+
+        Finally
+            xlApp1.Close()
 
             Me.Cursor = Cursors.Default
 
-        Finally
             oCurrentThread.CurrentCulture = sCultureOld
         End Try
     End Sub
