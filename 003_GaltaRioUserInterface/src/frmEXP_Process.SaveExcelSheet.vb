@@ -63,6 +63,7 @@ Partial Public Class frmEXP_Process
 			For i As Integer = 0 To UBound(str)
 
 				Order = Excel.XlSortOrder.xlAscending
+				Key = Type.Missing
 
 				' Sort entries are compared in lower case, so their case does not matter; "
 				' asc" and " desc" are recognised only with a leading space.
