@@ -96,7 +96,7 @@ Partial Public Class frmEXP_Process
                     MsgBox(ex.Message)
                 End Try
 
-                If dvICInfo.Count > 0 Then
+                If dvICInfo IsNot Nothing AndAlso dvICInfo.Count > 0 Then
                     For Each dvICInfoRow In dvICInfo
                         ' A new array is needed for every row. The Collection keeps a reference,
                         ' so reusing one array would leave every entry showing the last row's
@@ -178,12 +178,12 @@ Partial Public Class frmEXP_Process
         oExlWS.Range(oExlWS.Cells(XcelCC, 1), oExlWS.Cells(XcelCC, XcelNC)).Borders.ColorIndex = Excel.XlColorIndex.xlColorIndexAutomatic
         For intCntr2 = 0 To intCntr1
             'set each label column for some equal width
-            oExlWS.Range(oExlWS.Cells(XcelCC, intCntr2 + 1 + 1), oExlWS.Cells(XcelCC, intCntr2 + 1 + 1)).ColumnWidth = 20
+            oExlWS.Range(oExlWS.Cells(XcelCC, intCntr2 + 1), oExlWS.Cells(XcelCC, intCntr2 + 1)).ColumnWidth = 20
         Next
         'Setting column width for the columns after the labels
-        oExlWS.Range(oExlWS.Cells(XcelCC, intCntr2 + 2), oExlWS.Cells(XcelCC, intCntr2 + 2)).ColumnWidth = 40
+        oExlWS.Range(oExlWS.Cells(XcelCC, intCntr2 + 1), oExlWS.Cells(XcelCC, intCntr2 + 1)).ColumnWidth = 40
         ' AutoFit only resizes to the contents of the rows in this range.
-        oExlWS.Range(oExlWS.Cells(XcelCC, intCntr2 + 3), oExlWS.Cells(XcelCC + intCntr, intCntr2 + 4)).Columns.AutoFit()
+        oExlWS.Range(oExlWS.Cells(XcelCC, intCntr2 + 2), oExlWS.Cells(XcelCC + intCntr, intCntr2 + 3)).Columns.AutoFit()
         AppGeneral.goStatusBar.progressBar.Value = 6 ''End of IC insertion and enter 5 as the status under information extraction
 
     End Function
