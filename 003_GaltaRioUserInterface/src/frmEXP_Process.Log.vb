@@ -59,8 +59,10 @@ Partial Public Class frmEXP_Process
         ' Entries are separated by "{[~]}". Only the file name part of each entry is listed.
         arrTemp = Split(msExcelFiles, "{[~]}")
         For i = 0 To arrTemp.Length - 1
-            output.Write("<Li>" & Path.GetFileName(arrTemp(i)) & "<br>")
-            I2 = True
+            If arrTemp(i).Length > 0 Then
+                output.Write("<Li>" & Path.GetFileName(arrTemp(i)) & "<br>")
+                I2 = True
+            End If
         Next i
 
         If gsExp_OtherSpreadsheets.Length > 0 Then
