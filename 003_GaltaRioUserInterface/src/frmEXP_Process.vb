@@ -8,6 +8,7 @@ Partial Public Class frmEXP_Process
     Inherits RTLForm
 
     Private msLocation As String
+    Private moToolTip As ToolTip
 
 #Region "    Designer Code    "
 
@@ -39,6 +40,9 @@ Partial Public Class frmEXP_Process
         If disposing Then
             If Not (components Is Nothing) Then
                 components.Dispose()
+            End If
+            If Not (moToolTip Is Nothing) Then
+                moToolTip.Dispose()
             End If
         End If
         MyBase.Dispose(disposing)
@@ -378,7 +382,8 @@ Partial Public Class frmEXP_Process
         msDenominator = GetLngStringValue(oXML, "DENOMINATOR")
 
         btnBrowse.Size = New Size(25, 21)
-        oToolTip = New ToolTip
+        If moToolTip Is Nothing Then moToolTip = New ToolTip
+        oToolTip = moToolTip
         oToolTip.SetToolTip(btnBrowse, GetLngStringValue(oXML, "BROWSE"))
         oToolTip = Nothing
 
