@@ -332,6 +332,8 @@ Public Class frmEXP_SelectDB
             oDB = Nothing
 
             If CheckDatabaseAvailable() = False Then
+                Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                Me.DI5_SelectionList.diprop_ClearSelectedItems = True
                 Exit Sub
             End If
         End If
