@@ -141,10 +141,10 @@ Public Class frmEXP_Sort
     Private Sub lstsortSel_RemoveItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSortRemove.Click, lstSortSel.DoubleClick
         Dim item As ListViewItem
         Dim p As Point = Cursor.Position
-        ' Remove acts only when the screen cursor X is at least the Available panel width plus the
-        ' splitter width plus 16, e.g. 328 + 4 + 16 = 348. The Enter and Delete keys call this
-        ' handler too, so the same cursor test applies to them.
-        If p.X < pnlSortAvl.Width + spltSort.Width + 16 Then Exit Sub
+        ' In left-to-right layout a mouse Remove acts only when the screen cursor X is at least the
+        ' Available panel width plus the splitter width plus 16, e.g. 328 + 4 + 16 = 348. The Enter
+        ' and Delete keys call this handler with no sender, so the cursor test does not apply to them.
+        If sender IsNot Nothing AndAlso AppGeneral.gbRTL = False AndAlso p.X < pnlSortAvl.Width + spltSort.Width + 16 Then Exit Sub
         For Each item In lstSortSel.SelectedItems
             item.Remove()
         Next
@@ -262,9 +262,16 @@ Public Class frmEXP_Sort
         Dim iSelectedItem As Integer = 0
         Dim iItemIndex As Integer = 0
 
-        For Each item In lstSortSel.SelectedItems
+        ' Bottom-up; an item at the bottom, or just above a selected item left in place, stays.
+        Dim iLimit As Integer = lstSortSel.Items.Count - 1
+        Dim arrSelected(lstSortSel.SelectedItems.Count - 1) As ListViewItem
+        lstSortSel.SelectedItems.CopyTo(arrSelected, 0)
+        For iSelectedItem = arrSelected.Length - 1 To 0 Step -1
+            item = arrSelected(iSelectedItem)
             iItemIndex = lstSortSel.Items.IndexOf(item)
-            If iItemIndex < lstSortSel.Items.Count - 1 Then
+            If iItemIndex >= iLimit Then
+                iLimit = iItemIndex - 1
+            Else
                 ' Inserting the clone two places on leaves the original at iItemIndex, so it is
                 ' removed there. For example, moving A in A,B,C gives A,B,A',C and then B,A',C.
                 ' The last item never moves.
@@ -430,8 +437,9 @@ Public Class frmEXP_Sort
     Private Sub lstsortSel_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSortSel.DragDrop
         Dim item As ListViewItem
         ' Takes the first format offered and expects the SelectedListViewItemCollection passed by
-        ' lstsortAvl_ItemDrag. Other dropped data will not have that type.
-        Dim col As ListView.SelectedListViewItemCollection = CType(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        ' lstsortAvl_ItemDrag. Other dropped data will not have that type and is ignored.
+        Dim col As ListView.SelectedListViewItemCollection = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If col Is Nothing Then Exit Sub
         For Each item In col
             AddSort(True, item.Tag.ToString, item.Text, False, item.SubItems(1).Text)
         Next
