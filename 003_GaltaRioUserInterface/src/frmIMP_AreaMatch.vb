@@ -31,7 +31,7 @@ Public Class frmIMP_AreaMatch
     End Sub
 
 #Region "Declarations"
-
+    Private toolTip1 As ToolTip
 #End Region
 
 #Region "Form & UI"
@@ -212,7 +212,7 @@ Public Class frmIMP_AreaMatch
         LstLinkList.Columns(1).Text = GetLngStringValue(xmlDoc, "MAP_TO")
         ' Manual matching is offered only while gbIMP_Process is set.
         BtnApply.Enabled = gbIMP_Process
-        Dim toolTip1 As New ToolTip
+        If toolTip1 Is Nothing Then toolTip1 = New ToolTip
         toolTip1.SetToolTip(BtnApply, GetLngStringValue(xmlDoc, "APPLY"))
         xmlDoc = Nothing
     End Sub
@@ -388,6 +388,8 @@ Public Class frmIMP_AreaMatch
                     strAreaID = drRows(0).Item("Area_ID").ToString()
                     strAreaUID = drRows(0).Item("Area_GID").ToString()
 
+                    clsImpMapping.mdvAvailArea.Dispose()
+                    clsImpMapping.mdvAvailArea = goIMP_ConnectionTarget.ExtractDataView(goIMP_QueriesTarget.getUnlinkedTarget("AREA"))
                     clsImpMapping.mdvAvailArea.RowFilter = ""
                     clsImpMapping.mdvAvailArea.RowFilter = "Area_ID='" & strAreaID & "'"
                     If clsImpMapping.mdvAvailArea.Count > 0 Then
@@ -455,10 +457,10 @@ Public Class frmIMP_AreaMatch
             End If
         End Try
 
+        FillCombo()
         If LstUnmatchedArea.Items.Count = 0 Then
             LstLinking.Items.Clear()
         End If
-        FillCombo()
         setCount()
 
     End Sub
