@@ -140,7 +140,7 @@ Public Class frmIMP_IUSMatch
 
         LstLinkList.Columns(1).Text = AppGeneral2.GetLngStringValue(xDoc, "MAP_TO")
 
-        Dim ToolTip1 As New ToolTip
+        Static ToolTip1 As New ToolTip
         ToolTip1.SetToolTip(BtnApply, AppGeneral2.GetLngStringValue(xDoc, "APPLY"))
 
         Me.BtnApply.Enabled = gbIMP_Process
