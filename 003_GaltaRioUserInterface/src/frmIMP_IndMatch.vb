@@ -120,9 +120,9 @@ Public Class frmIMP_IndMatch
 
             If AppGeneral.gbPiSP2 = True Then
 
-                ' When the last combo row read had no GId, the mapping is saved with an empty GId
+                ' When the selected item has no GId, the mapping is saved with an empty GId
                 ' and only the name.
-                If mbGidAvailable = True Then
+                If bUpdateValue = True Then
                     clsImpMapping.InsertRecordInINDMapping(AppGeneral2.RemoveQuotes(LstLinking.SelectedItems(0).Text), LstLinking.SelectedItems(0).Tag, CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), cmbAvalablelist.Text)
                 Else
                     clsImpMapping.InsertRecordInINDMapping(AppGeneral2.RemoveQuotes(LstLinking.SelectedItems(0).Text), LstLinking.SelectedItems(0).Tag, "", cmbAvalablelist.Text)
@@ -319,7 +319,7 @@ Public Class frmIMP_IndMatch
         ' Apply is available only while an import process is active.
         BtnApply.Enabled = AppGeneral.gbIMP_Process
 
-        oTooltip = New ToolTip
+        If oTooltip Is Nothing Then oTooltip = New ToolTip
         oTooltip.SetToolTip(BtnApply, AppGeneral2.GetLngStringValue(oLanguageFile, "APPLY"))
         
         oLanguageFile = Nothing
@@ -376,8 +376,9 @@ Public Class frmIMP_IndMatch
                 Dim sMapedIndGId As String = CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)
                 Dim sMapedInd As String = cmbAvalablelist.SelectedItem.Text
                 Dim dr() As DataRow
+                Dim bItemHasGid As Boolean = (CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(0, 1) = "G")
 
-                If mbGidAvailable = True Then
+                If bItemHasGid = True Then
                     bWithIndGId = True
                     dr = clsImpMapping.mdtbMappedIND.Select(sIndGIdColName & " ='" & AppGeneral2.RemoveQuotes(sMapedIndGId) & "'")
                     ' When no saved row matches the GId, the lookup falls back to the indicator
@@ -412,7 +413,7 @@ Public Class frmIMP_IndMatch
 
                         If AppGeneral.gbExcelorMDB = True Then
 
-                            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.UpdateStatus("IND", CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), AppGeneral2.RemoveQuotes(sInd), mbGidAvailable))
+                            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.UpdateStatus("IND", CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), AppGeneral2.RemoveQuotes(sInd), bItemHasGid))
 
                             AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.IMP_UpadateIUS("IND", CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), AppGeneral2.RemoveQuotes(sInd)))
 
@@ -420,7 +421,7 @@ Public Class frmIMP_IndMatch
 
                         Else
 
-                            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.UpdateStatus("IND", AppGeneral2.RemoveQuotes(CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), AppGeneral2.RemoveQuotes(sInd), mbGidAvailable))
+                            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.UpdateStatus("IND", AppGeneral2.RemoveQuotes(CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), AppGeneral2.RemoveQuotes(sInd), bItemHasGid))
 
 
                             AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.LinkIndicator("IND", AppGeneral2.RemoveQuotes(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).Text), AppGeneral2.RemoveQuotes(sIND_NId), False))
