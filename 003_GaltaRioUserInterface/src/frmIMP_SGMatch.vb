@@ -6,6 +6,7 @@ Imports DI5_MessageBox
 Public Class frmIMP_SGMatch
 #Region " Declarations "
     Dim mbGidAvailable As Boolean = True
+    Dim mToolTip As ToolTip
 #End Region
 
 #Region " Constructor "
@@ -141,7 +142,7 @@ Public Class frmIMP_SGMatch
                 mbInd = True
             End If
             If (gbPiSP2 = True) Then
-                If mbGidAvailable Then
+                If mbInd Then
                     clsImpMapping.InsertSubgroup_Mapping(RemoveQuotes(LstLinking.SelectedItems(0).Text), LstLinking.SelectedItems(0).Tag, CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), cmbAvalablelist.Text)
                 Else
                     ' With no GID, the mapping is saved with an empty GID, so a later import
@@ -165,6 +166,7 @@ Public Class frmIMP_SGMatch
         ' Reloading removes the pair just applied from the unmatched lists and adds it to the
         ' linked list.
         FillCombo()
+        FillList()
         FillLinkList()
         setCount()
     End Sub
@@ -200,7 +202,8 @@ Public Class frmIMP_SGMatch
         ' activation.
         BtnApply.Enabled = gbIMP_Process
 
-        Dim TT As New ToolTip()
+        If mToolTip Is Nothing Then mToolTip = New ToolTip()
+        Dim TT As ToolTip = mToolTip
         TT.SetToolTip(BtnApply, GetLngStringValue(xmlLangDoc, "APPLY"))
 
         xmlLangDoc = Nothing
@@ -379,7 +382,7 @@ Public Class frmIMP_SGMatch
                             goIMP_ConnectionTarget.ExecuteNonQuery(CStr(goIMP_QueriesTarget.IMP_Update_MAP_IUS()))
                         Else
 
-                            goIMP_ConnectionTarget.ExecuteNonQuery(CStr(goIMP_QueriesTarget.UpdateStatus("SUB", RemoveQuotes(CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(sVal), mbGidAvailable)))
+                            goIMP_ConnectionTarget.ExecuteNonQuery(CStr(goIMP_QueriesTarget.UpdateStatus("SUB", RemoveQuotes(CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(sVal), CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(0, 1) = "G")))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.LinkIndicator("SUB", RemoveQuotes(cmbAvalablelist.Text), sMMdIDNid, False))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(cmbAvalablelist.Text), CInt(sMMdIDNid), 2, True, False))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(cmbAvalablelist.Text), CInt(sMMdIDNid), 2, True, True))
