@@ -159,7 +159,7 @@ Public Class frmIMP_SelectDataBase
     ''' <summary>
     ''' Runs the import for the selected target. It opens a working copy, builds the temporary
     ''' tables, disposes later wizard forms, resets caches and skip logs, and picks the import by
-    ''' source type. It returns False only when no source file is chosen or no target is selected;
+    ''' source type. It returns False only when no source file is chosen or no target is opened;
     ''' errors inside the import routines are shown and still return True.
     ''' </summary>
     Private Function Process() As Boolean
@@ -281,14 +281,14 @@ Public Class frmIMP_SelectDataBase
 #Region " Apply user preferences "
     Public Sub ApplyUserPreferences()
       AppGeneral2.ApplyFont(Me)
-      Dim toolTipBrowse As ToolTip
+      Static toolTipBrowse As ToolTip
       Dim xmlNode As System.Xml.XmlDocument = AppGeneral2.GetLanguageFile("")
       uc_DI5_CaptionBar.diprop_CaptionLeft = AppGeneral2.GetLngStringValue(xmlNode, "IMP_STEP_2")
       AppGeneral.SetToolBarText(xmlNode, DI5_ToolBar1)
       uc_DI5_NavigationBar1.diprop_SetForms = AppGeneral.garrIMPForms
       AppGeneral.SetNavigationBarText(xmlNode, uc_DI5_NavigationBar1)
 
-      toolTipBrowse = New ToolTip()
+      If toolTipBrowse Is Nothing Then toolTipBrowse = New ToolTip()
       With toolTipBrowse
         .SetToolTip(Bopen, AppGeneral2.GetLngStringValue(xmlNode, "BROWSE"))
       End With
@@ -738,7 +738,7 @@ Public Class frmIMP_SelectDataBase
                 'Data Value
                 sValue = ""
                 If aDataValues(iSG, 4) IsNot Nothing Then
-                  sValue = CStr(aDataValues(iSG, 4))
+                  sValue = Convert.ToString(aDataValues(iSG, 4), theCultureInfo)
                   If sValue.Trim.Length <> 0 Then
                     ' The user's culture is switched back only around IsNumeric and the separator
                     ' rewrite, so text typed with local separators is recognised, and en-US is set
@@ -981,7 +981,7 @@ Public Class frmIMP_SelectDataBase
                     End If
                   End If
 
-                  If aDataValues(iSG, 8) IsNot Nothing Then
+                  If iTotalNo > 7 AndAlso aDataValues(iSG, 8) IsNot Nothing Then
                     sDenominator = Trim(CStr(aDataValues(iSG, 8)))
                   End If
                 End If
@@ -1574,8 +1574,8 @@ Public Class frmIMP_SelectDataBase
           sSrcLinkTbl = "lnk_Source"
 
           AppGeneral2.CreateLinkTable(AppGeneral.gsTemp_Path, sConn, sSrcLinkTbl, sTbleSource, AppGeneral.goIMP_ConnectionTarget)
-          rc = 0
-          Do While rc <= 0
+          rc = -1
+          Do While rc < 0
             rc = CInt(AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT count(*) FROM " & sSrcLinkTbl))
           Loop
 
@@ -1634,8 +1634,8 @@ Public Class frmIMP_SelectDataBase
           sSrcLinkTbl = "lnk_Footnote"
 
           AppGeneral2.CreateLinkTable(AppGeneral.gsTemp_Path, sConn, sSrcLinkTbl, sTbleSource, AppGeneral.goIMP_ConnectionTarget)
-          rc = 0
-          Do While rc <= 0
+          rc = -1
+          Do While rc < 0
             rc = CInt(AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT count(*) FROM " & sSrcLinkTbl))
           Loop
 
@@ -1691,8 +1691,8 @@ Public Class frmIMP_SelectDataBase
 #Region "Navigation"
     ''' <summary>
     ''' Works on a copy: the file at gsIMP_Path is copied to gsTemp_Path, and the target connection
-    ''' opens the copy. Returns False only when nothing is selected. Copy errors are shown, but
-    ''' ChangeDatabase still runs and True is returned.
+    ''' opens the copy. Returns False when nothing is selected or the copy fails. Copy errors are
+    ''' shown, and ChangeDatabase is then not run.
     ''' </summary>
     Private Function ConnectDatabase() As Boolean
       Dim bIsDbConnect As Boolean = True
@@ -1713,6 +1713,7 @@ Public Class frmIMP_SelectDataBase
         AppGeneral2.SetMainFormText()
       Catch ex As Exception
         MsgBox(ex.Message)
+        Return False
       End Try
       ChangeDatabase()
       Return bIsDbConnect
