@@ -6,6 +6,7 @@ Public Class frmIMP_SelectFile
     Inherits RTLForm
 
     Dim mFilePath As String = ""
+    Private mToolTip As ToolTip
 
     ''' <summary>
     ''' The layout is mirrored only when gbRTL is set. Both the selection list and the option panel
@@ -296,7 +297,8 @@ Public Class frmIMP_SelectFile
         Call SetNavigationBarText(xmlDoc, uc_DI5_NavigationBar1)
 
         'Set tooltips
-        oToolTip = New ToolTip
+        If mToolTip Is Nothing Then mToolTip = New ToolTip
+        oToolTip = mToolTip
         With oToolTip
             .SetToolTip(Bopen, GetLngStringValue(xmlDoc, "BROWSE"))
         End With
