@@ -5,6 +5,7 @@ Imports DI5_MessageBox
 
 Public Class frmIMP_UnitMatch
     Private mbGidAvailable As Boolean = True
+    Private Tolltip1 As System.Windows.Forms.ToolTip
 
     Public Sub New()
         MyBase.New()
@@ -188,7 +189,7 @@ Public Class frmIMP_UnitMatch
         Me.LstLinking.Columns.Item(0).Text = GetLngStringValue(xmlLngDoc, "UNIT")
         ' Apply is enabled only while gbIMP_Process is set.
         Me.BtnApply.Enabled = gbIMP_Process
-        Dim Tolltip1 As New System.Windows.Forms.ToolTip()
+        If Tolltip1 Is Nothing Then Tolltip1 = New System.Windows.Forms.ToolTip()
         Tolltip1.SetToolTip(Me.BtnApply, GetLngStringValue(xmlLngDoc, "APPLY"))
         xmlLngDoc = Nothing
     End Sub
@@ -313,9 +314,9 @@ Public Class frmIMP_UnitMatch
                 cmbAvalablelist.SelectedIndex = iCnt
                 strMappedUnitGID = CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)
                 strMappedUnitName = CStr(cmbAvalablelist.SelectedItem.Text)
-                ' This flag comes from the last row FillCombo read, and it applies to every item
-                ' in the loop.
-                If mbGidAvailable = True Then
+                ' This flag comes from the current item's ItemData prefix.
+                Dim bItemHasGid As Boolean = CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).StartsWith("G")
+                If bItemHasGid = True Then
                     bGidAvailable = True
                     ' Quotes are removed because the value is embedded inside single quotes in the
                     ' filter expression.
@@ -342,11 +343,11 @@ Public Class frmIMP_UnitMatch
                         ' Unit_NID is later passed through CInt, so it must be numeric.
                         strUnitNid = clsImpMapping.mdvAvailUnit(0)("Unit_NID")
                         If gbExcelorMDB Then
-                            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("UNIT", CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), RemoveQuotes(strUnitName), mbGidAvailable))
+                            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("UNIT", CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), RemoveQuotes(strUnitName), bItemHasGid))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_UpadateIUS("UNIT", CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), RemoveQuotes(strUnitName)))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_Update_MAP_IUS())
                         Else
-                            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("UNIT", RemoveQuotes(CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(strUnitName), mbGidAvailable))
+                            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("UNIT", RemoveQuotes(CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(strUnitName), bItemHasGid))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.LinkIndicator("UNIT", RemoveQuotes(cmbAvalablelist.Text), CInt(strUnitNid), False))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(cmbAvalablelist.Text), CInt(strUnitNid), 1, True, False))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(cmbAvalablelist.Text), CInt(strUnitNid), 1, True, True))
