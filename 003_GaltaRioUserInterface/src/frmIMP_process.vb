@@ -239,9 +239,7 @@ Public Class frmIMP_Process
                     CreateLinkTable(AppGeneral.gsTemp_Path, sSrcDBName, "lnk_IC_IUS", tableName, AppGeneral.goIMP_ConnectionTarget)
 
                     Dim countIC As Integer = 0
-                    Do
-                        countIC = AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT count(*) FROM " & tableName)
-                    Loop While countIC <= 0
+                    countIC = AppGeneral.goIMP_ConnectionTarget.ExecuteScalar("SELECT count(*) FROM " & tableName)
                     AppGeneral.goStatusBar.progressBar.Value = 10
 
                     AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery("Drop table _Data")
@@ -483,6 +481,7 @@ Public Class frmIMP_Process
             End If
             For Each DR As DataRowView In oDV_OtherLngs
                 TRGLngCode = DR("Language_Code").ToString
+                CreateSrcConnection(oDT_DB, sSrcDB)
                 ' Only target languages that also exist in the source are processed.
                 If oDT_DB.ExecuteScalar(oDA_Queries.check_language_exists(TRGLngCode, "", False)) > 0 Then
                     Try
@@ -574,7 +573,8 @@ Public Class frmIMP_Process
 
                 End If
             Next
-        Catch
+        Catch ex As Exception
+            AppGeneral.ShowErrorMessage(ex)
         Finally
             If Not IsNothing(oDV_OtherLngs) Then
                 oDV_OtherLngs.Dispose()
@@ -862,8 +862,9 @@ Public Class frmIMP_Process
                                     End If
 
                                 Catch ex As Exception
-                                    ' A failure on one topic only releases its view, and the loop
-                                    ' goes on to the next topic.
+                                    ' A failure on one topic is shown and its view released, and
+                                    ' the loop goes on to the next topic.
+                                    AppGeneral.ShowErrorMessage(ex)
                                     If Not IsNothing(oTargetDV) Then
                                         oTargetDV.Dispose()
                                         oTargetDV = Nothing
@@ -967,7 +968,7 @@ Public Class frmIMP_Process
             ' With more than one part, the unit and subgroup must both resolve. A GId with exactly
             ' two parts makes ArrGid(2) throw, which the Catch turns into False.
             If ArrGid.Length > 1 Then
-                retVal = True
+                If ArrGid(0).Trim.Length = 0 Then retVal = True
                 sUnitID = GetValue(ArrGid(1), meQueryType.Unit)
                 If sUnitID.Length = 0 Then retVal = False
 
