@@ -197,6 +197,7 @@ Public Class frmImport_DES : Inherits RTLForm
         lsUnit = ""
         lsAreaName = ""
 
+        Try
         If System.IO.File.Exists(lsTempDBPath) Then System.IO.File.Delete(lsTempDBPath)
 
         ' The import writes into a copy, leaving New Template.tpl as it was.
@@ -218,9 +219,8 @@ Public Class frmImport_DES : Inherits RTLForm
         moDT_Qry.TablePrefix = moDT_DB.ExecuteScalar(moDT_Qry.Import_Prefix())
 
 
-        ' Errors from any workbook are caught and dropped. msTempDatabase is assigned only after
-        ' every file has been read, so after a failure GetTempDatabase keeps its earlier value.
-        Try
+        ' Errors from any workbook are caught and reported. msTempDatabase is assigned only after
+        ' every file has been read, and is cleared after a failure.
             liTotalRows = 0
 
             ' This first pass only counts the worksheets in all files to size the progress bar;
@@ -460,6 +460,8 @@ Public Class frmImport_DES : Inherits RTLForm
             msTempDatabase = lsTempDBPath
 
         Catch oErr As Exception
+            msTempDatabase = Nothing
+            MsgBox(oErr.Message)
 
         Finally
             'Release object references.
@@ -478,7 +480,7 @@ Public Class frmImport_DES : Inherits RTLForm
             oExcel = Nothing
 
             'Close access database connection
-            moDT_DB.Dispose()
+            If moDT_DB IsNot Nothing Then moDT_DB.Dispose()
             moDT_DB = Nothing
 
             moDT_Qry = Nothing
