@@ -217,6 +217,9 @@ Partial Public Class frmMain
             oPropForm.StartPosition = FormStartPosition.CenterScreen
 
             oPropForm.ShowDialog()
+
+            oPropForm.Dispose()
+            oPropForm = Nothing
          Case 1      ' Exit
             Me.Close()
       End Select
@@ -506,11 +509,13 @@ Partial Public Class frmMain
       ' A NEW template is saved with an empty location. An opened one is saved back to the
       ' location it was opened from.
       If AppGeneral.gsCurrentDT_Operation = "NEW" Then
-         If (AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File, "", ".tpl") Is Nothing) And (bRemoveTab = True) Then
+         SaveDTApp = Not (AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File, "", ".tpl") Is Nothing)
+         If (Not SaveDTApp) And (bRemoveTab = True) Then
             bRemoveTab = False
          End If
       Else
-         If (AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File, AppGeneral.gsDTOpenFileLoc, ".tpl") Is Nothing) And (bRemoveTab = True) Then
+         SaveDTApp = Not (AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File, AppGeneral.gsDTOpenFileLoc, ".tpl") Is Nothing)
+         If (Not SaveDTApp) And (bRemoveTab = True) Then
             bRemoveTab = False
          End If
       End If
