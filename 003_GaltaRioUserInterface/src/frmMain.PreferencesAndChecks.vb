@@ -590,7 +590,9 @@ Partial Public Class frmMain
               If AppGeneral.gsCurrentDE_Operation.ToUpper = "NEW" Then
                 ' Set dialog filters to Access databases
                 AppGeneral.gfrmMain.savetplFile.Filter = "Microsoft Access(*.mdb)|*.mdb"
-                AppGeneral.gfrmMain.savetplFile.ShowDialog()
+                If AppGeneral.gfrmMain.savetplFile.ShowDialog() <> DialogResult.OK Then
+                  Return False
+                End If
                 AppGeneral.DE_SaveData(AppGeneral.gfrmMain.savetplFile.FileName)
               Else
                 AppGeneral.DE_SaveData()
