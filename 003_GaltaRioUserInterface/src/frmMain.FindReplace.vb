@@ -104,6 +104,7 @@ Partial Public Class frmMain
 				lfrmMapArea = CType(gfrmMain.ActiveMdiChild, frmMap_Area)
 				If lfrmMapArea.ActiveControl Is Nothing Then
 					lfrmMapArea.MenuItem1.PerformClick()
+					Exit Sub
 				End If
 				' Focus on the map-area grid, or on a control inside it, runs the grid's own
 				' context-menu command; any other focus uses MenuItem1.
