@@ -12,6 +12,8 @@ Imports System.IO
 Partial Public Class frmMap_Area
     Inherits RTLForm
 
+    Private moToolTip As ToolTip
+
 #Region "All Form Releted Events"
     Private Sub frmMap_Area_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The day lists are always 1 to 31, whatever the month, so a combination such as 31/2
@@ -57,8 +59,7 @@ Partial Public Class frmMap_Area
         ' are re-read from the current map database.
         moQueries = New DI5_DAQuery.Queries()
         moQueries.Language = gsAppLngCode
-        ' Any exception from here on ends this activation's setup at that point, with no
-        ' message.
+        ' Any exception from here on ends this activation's setup at that point and is shown.
         Try
             ' The prefix is needed before the language query, which takes it as an argument.
             moQueries.TablePrefix = goMap_DB.ExecuteScalar(moQueries.Import_Prefix())
@@ -196,7 +197,7 @@ Partial Public Class frmMap_Area
             End If
 
         Catch ex As Exception
-
+            ShowErrorMessage(ex)
         End Try
     End Sub
 
@@ -332,7 +333,10 @@ Partial Public Class frmMap_Area
         tcMapArea.TabPages(1).Text = GetLngStringValue(lngDoc, "NAME")
 
         'new tooltips added
-        Dim tt As Object = New ToolTip
+        If moToolTip Is Nothing Then
+            moToolTip = New ToolTip
+        End If
+        Dim tt As Object = moToolTip
         tt.SetToolTip(cmdApply, GetLngStringValue(lngDoc, "APPLY"))
         tt.SetToolTip(cmdShapeBrowse, GetLngStringValue(lngDoc, "BROWSE"))
         tt.SetToolTip(btnSelAll, GetLngStringValue(lngDoc, "SELECTALL"))
@@ -493,7 +497,7 @@ Partial Public Class frmMap_Area
                 Dim strSpilted As String() = .GetString(1).Split(",")
 
                 'shp file contents are in column 2
-                ReDim binShpFile(CInt(strSpilted(0)))
+                ReDim binShpFile(CInt(strSpilted(0)) - 1)
                 Dim fsShpFile As New FileStream(gsFldrTemp & "/" & slayerName & ".Shp", FileMode.Create)
                 Dim bwShpFile As New BinaryWriter(fsShpFile)
                 ' GetBytes copies exactly the stated length from column 2, starting at offset
@@ -506,7 +510,7 @@ Partial Public Class frmMap_Area
                 fsShpFile.Close()
 
                 'shx file contents are in column 3
-                ReDim binShxFile(CInt(strSpilted(1)))
+                ReDim binShxFile(CInt(strSpilted(1)) - 1)
 
                 Dim fsShxFile As New FileStream(gsFldrTemp & "/" & slayerName & ".Shx", FileMode.Create)
 
@@ -517,7 +521,7 @@ Partial Public Class frmMap_Area
                 bwShxFile.Close()
                 fsShxFile.Close()
                 'dbf file contents are in column 4
-                ReDim binDbfFile(CInt(strSpilted(2)))
+                ReDim binDbfFile(CInt(strSpilted(2)) - 1)
 
                 Dim fsDbfFile As New FileStream(gsFldrTemp & "/" & slayerName & ".Dbf", FileMode.Create)
 
@@ -554,7 +558,13 @@ Partial Public Class frmMap_Area
             If bRefresh Then
                 p_ParentNode.Nodes.Clear()
             Else
-                If p_ParentNode.GetNodeCount(True) > 0 Then
+                Dim bLoaded As Boolean = False
+                For Each tvChild As TreeNode In p_ParentNode.Nodes
+                    If tvChild.BackColor <> moBlockColor Then
+                        bLoaded = True
+                    End If
+                Next
+                If bLoaded Then
                     p_ParentNode.Expand()
                     Exit Sub
                 End If

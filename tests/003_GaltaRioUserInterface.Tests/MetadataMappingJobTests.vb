@@ -92,8 +92,11 @@ Public Class MetadataMappingJobTests
         Dim oSelect As Form = Child("frmMap_Select")
         Assert.NotNull(oSelect)
         Assert.Equal(NextWithTemplate(oSelect), DataAdmin2.G("gsMap_SrcDatabasePath"))
+        ' Without Jet the step has no database, so its setup error is shown: it is answered.
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
         DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "MAP", "frmMap_Area")
         Application.DoEvents()
+        oTimer.Stop()
         Return Child("frmMap_Area")
     End Function
 
