@@ -127,8 +127,8 @@ Partial Public Class frmMap_Area
             Case MapLink.Area
                 ' When rows are selected in the map file grid, the layer is linked to each
                 ' selected row's area. Cell 0 holds the area NId, and rows with an empty cell
-                ' 1 are skipped. A failure on one row is written to the console and the loop
-                ' moves on to the next row.
+                ' 1 are skipped. A failure on one row is shown and the loop moves on to the
+                ' next row.
                 If ugMapFile.Selected.Rows.Count > 0 Then
                     ' An existing layer with the same name is reused rather than inserted
                     ' again.
@@ -138,8 +138,10 @@ Partial Public Class frmMap_Area
                     Else
                         'Insert layer in the database
                         lnLayerId = InsertLayer(lsMapPath, False)
-                        'Save Map file type metadata
-                        AddAreaMapMetadata(lnLayerId, MakeValidFileName(txtMapName.Text), "")
+                        If lnLayerId <> -1 Then
+                            'Save Map file type metadata
+                            AddAreaMapMetadata(lnLayerId, MakeValidFileName(txtMapName.Text), "")
+                        End If
                     End If
                     Dim lvRow As UltraGridRow
                     For Each lvRow In ugMapFile.Selected.Rows
@@ -150,7 +152,7 @@ Partial Public Class frmMap_Area
                                     AddAreaMap(lnAreaNId, lnLayerId, False, -1)
                                 End If
                             Catch ex As Exception
-                                Console.Write(ex.Message)
+                                ShowMsg(ex.Message, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                             End Try
                         End If
                     Next
@@ -188,7 +190,7 @@ Partial Public Class frmMap_Area
                                     ' The suffix is at most 20 characters: six underscores, a
                                     ' four-digit year and five fields of up to two digits. 36
                                     ' + 20 keeps the name within 56.
-                                    lsShpName = CType(lsArea.Substring(0, 36) & "_" & Now.Month & "_" & Now.Day & "_" & Now.Year & "_" & Now.Hour & "_" & Now.Minute & "_" & Now.Second, String)
+                                    lsShpName = CType(MakeValidFileName(lsArea).Substring(0, 36) & "_" & Now.Month & "_" & Now.Day & "_" & Now.Year & "_" & Now.Hour & "_" & Now.Minute & "_" & Now.Second, String)
                                 End If
                                 GaltaRio.UserInterface.Mapping.ShapeFileReader.CreateShapeFile(lsAreaID, lsFolder, lsFile, lsTempFolder, lsShpName)
                             End If
@@ -225,8 +227,10 @@ Partial Public Class frmMap_Area
                             lnLayerId = loDV(0).Item(0)
                         Else
                             lnLayerId = InsertLayer(lsMapPath, False)
-                            'Save Map file type metadata
-                            AddAreaMapMetadata(lnLayerId, MakeValidFileName(txtMapName.Text), "")
+                            If lnLayerId <> -1 Then
+                                'Save Map file type metadata
+                                AddAreaMapMetadata(lnLayerId, MakeValidFileName(txtMapName.Text), "")
+                            End If
                         End If
                         ' GetNodeCount(False) counts only direct children. When there are any,
                         ' the layer is linked to every child area, whose NId is in the node's
