@@ -316,7 +316,7 @@ Partial Public Class frmMap_Area
               End If
 
               txtIndex = 0
-              Do While tempTxt.IndexOf(middleWord) <> -1
+              Do While tempTxt.IndexOf(middleWord, txtIndex) <> -1
                   txtLocation = tempTxt.IndexOf(middleWord, txtIndex)
                   updatedText = sourceText.Substring(0, txtLocation) + " " + replaceTxt + " " _
                       + sourceText.Substring(txtLocation + middleWord.Length)
@@ -340,7 +340,7 @@ Partial Public Class frmMap_Area
               End If
 
               'we need to check if the whole string is the word to be replaced
-              If tempTxt.Length = findTxt.Length Then
+              If String.Compare(mugc.Rows(rowNumber).Cells(colIndex).Text, findTxt, Not matchCase) = 0 Then
                   updatedText = replaceTxt
               End If
           End If
