@@ -227,7 +227,9 @@ Public Class frmMap_Info
 				msMap.Dispose()
 
 				fs = New System.IO.FileStream(gsFldrTemp & "/" & miElementNId.ToString & ".png", System.IO.FileMode.Open, System.IO.FileAccess.Read)
-				picMap.Image = Image.FromStream(fs)
+				Using img As Image = Image.FromStream(fs)
+					picMap.Image = New Bitmap(img)
+				End Using
 				fs.Close()
 				fs.Dispose()
 			Catch ex
