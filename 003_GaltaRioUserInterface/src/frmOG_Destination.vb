@@ -148,7 +148,11 @@ Public Class frmOG_Destination
     Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
         Dim objFolderBrowser As New System.Windows.Forms.FolderBrowserDialog
 
-        objFolderBrowser.SelectedPath = goOnlineGallery.DestinationFolder
+        Dim sFolder As String = goOnlineGallery.DestinationFolder
+        If sFolder IsNot Nothing AndAlso sFolder.EndsWith("/DI5_Gallery", StringComparison.OrdinalIgnoreCase) Then
+            sFolder = sFolder.Substring(0, sFolder.Length - "/DI5_Gallery".Length)
+        End If
+        objFolderBrowser.SelectedPath = sFolder
 
 
         If objFolderBrowser.ShowDialog = Windows.Forms.DialogResult.OK AndAlso objFolderBrowser.SelectedPath.Length > 0 Then
