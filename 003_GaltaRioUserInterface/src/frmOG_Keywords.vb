@@ -75,9 +75,10 @@ Public Class frmOG_Keywords
             System.Threading.Thread.Sleep(100) ' This just allows some time for Excel to be displayed
             lstFiles.Focus()
 
+        Catch exp As Exception
+        Finally
             'Restore current calture
             System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.GetCultureInfo(sCurrentCultureName)
-        Catch exp As Exception
         End Try
     End Sub
 
@@ -272,10 +273,11 @@ Public Class frmOG_Keywords
             System.Threading.Thread.Sleep(100) ' This just allows some time for Excel to be displayed
             lstFiles.Focus()
 
+        Catch exp As Exception
+            If Not IsNothing(excelApp) Then excelApp.ScreenUpdating = True
+        Finally
             'Restore current calture
             System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.GetCultureInfo(asCurrentCultureName)
-
-        Catch exp As Exception
         End Try
     End Sub
 
@@ -285,6 +287,7 @@ Public Class frmOG_Keywords
 
         sCurrentCultureName = System.Threading.Thread.CurrentThread.CurrentCulture.Name
         System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.GetCultureInfo("en-US")
+        Try
         With goOnlineGallery.ExcelApp
             With .ExcelApp
                 Dim defaultSheet As Excel.Worksheet
@@ -321,7 +324,9 @@ Public Class frmOG_Keywords
             ' Detaching lets the next step embed the same Excel instance in its own panel.
             .DetachExcel()
         End With
+        Finally
         System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.GetCultureInfo(sCurrentCultureName)
+        End Try
     End Sub
 
 End Class
