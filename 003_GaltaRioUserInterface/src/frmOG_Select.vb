@@ -58,6 +58,7 @@ Partial Public Class frmOG_Select
         If ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' The shared object is disposed before the wizard's tab is removed.
             goOnlineGallery.Dispose()
+            goOnlineGallery = Nothing
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
