@@ -9,6 +9,9 @@ Imports System.Drawing.Drawing2D
 Partial Public Class frmProperties
     Inherits RTLForm
 
+    ' True while the arrow images on the data-view buttons are turned for right-to-left text.
+    Private mbDVArrowsRotated As Boolean = False
+
     ''' <summary>
     ''' Runs the load steps in order: language list and fonts, then captions and layout, then
     ''' control values. Control values come last so that the change events they raise happen after
@@ -148,6 +151,7 @@ Partial Public Class frmProperties
             ' Building a Font is the check that the name, size and style combination exists. If it
             ' throws, all three controls go back to the saved application font.
             font = New System.Drawing.Font(cmbFontName.Text, CSng(cmbFontSize1.Value), CType(cmbFontStyle.SelectedValue, System.Drawing.FontStyle))
+            font.Dispose()
         Catch ex As Exception
             cmbFontName.Text = AppGeneral.gsAppFontName
             cmbFontStyle.SelectedValue = CInt(AppGeneral.giAppFontStyle).ToString
@@ -297,7 +301,10 @@ Partial Public Class frmProperties
         Dim liIndex As Integer 'old index
         Dim I As Integer 'new index
 
-        For Each lstI In lstDVSel.SelectedItems
+        Dim arrSel(lstDVSel.SelectedItems.Count - 1) As ListViewItem
+        lstDVSel.SelectedItems.CopyTo(arrSel, 0)
+        For I = arrSel.Length - 1 To 0 Step -1
+            lstI = arrSel(I)
             liIndex = lstDVSel.Items.IndexOf(lstI)
             If liIndex < lstDVSel.Items.Count - 1 Then
                 ' The clone goes in after the next item, and the original, still at index, is
@@ -460,11 +467,14 @@ Partial Public Class frmProperties
             xmlNodeLanguageFile = Nothing
         End Try
 
-        ' RotateFlip changes the button image in place. Each call of this method, on load and on
-        ' every Apply, turns the arrows by another 180 degrees.
-        Me.btnDVSelect.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
-        Me.btnDVRemove.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
-        Me.btnDVSelectAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
+        ' RotateFlip changes the button image in place, so the arrows are turned only when the
+        ' text direction differs from the way they currently face.
+        If mbDVArrowsRotated <> AppGeneral.gbRTL Then
+            Me.btnDVSelect.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
+            Me.btnDVRemove.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
+            Me.btnDVSelectAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
+            mbDVArrowsRotated = AppGeneral.gbRTL
+        End If
     End Sub
 
 
