@@ -13,6 +13,7 @@ Public Class frmREC_SRC_SelectDB
 
     Dim bCombofilled As Boolean
     Dim mFilePath As String = ""
+    Dim bDBAvailable As Boolean
     Private tblDatasets As New Hashtable
     Public Sub New()
         MyBase.New()
@@ -41,12 +42,15 @@ Public Class frmREC_SRC_SelectDB
                 Me.SuspendLayout()
                 ' Order matters: ConnectDatabase fills goUserSelection_REC_SRC, which
                 ' CreateTblsForTALMENEX reads. Both finish before the next form is shown.
-                ConnectDatabase()
+                If ConnectDatabase() Then
 
-                'Bug 10566 Modify and create tables for TALMENEX
-                CreateTblsForTALMENEX()
+                    'Bug 10566 Modify and create tables for TALMENEX
+                    CreateTblsForTALMENEX()
 
-                FindAndDisplayThisAppForm("REC_SRC", GetNavigationForm(garrREC_SRCForms, Me.Name, "NEXT"))
+                    FindAndDisplayThisAppForm("REC_SRC", GetNavigationForm(garrREC_SRCForms, Me.Name, "NEXT"))
+                Else
+                    uc_DI5_NavigationBar1.diprop_SelectedItem = "frmREC_SRC_SelectDB"
+                End If
 
             Else
                 uc_DI5_NavigationBar1.diprop_SelectedItem = "frmREC_SRC_SelectDB"
@@ -198,7 +202,8 @@ Public Class frmREC_SRC_SelectDB
             goUserSelection_REC_SRC.ServerType = DI5_DB.DBServerType.MsAccess
             goUserSelection_REC_SRC.Password = "DB_PASSWORD"
 
-            If Not isDatabaseAvailable() Then
+            bDBAvailable = isDatabaseAvailable()
+            If Not bDBAvailable Then
                 Exit Sub
             End If
         End If
@@ -263,9 +268,9 @@ CheckSrcFileName:
         ' later runs start from the last name that worked.
         gREC_SRC_TempDatabasePath = gsFldrTemp + "/REC_SRC_Temp" & gREC_SRC_TempFileIndex & ".tpl"
 
-        ' Any failure while preparing or copying bumps the index and retries with the next temp
-        ' file name, so a locked leftover file is stepped over. Retries go on until a copy
-        ' succeeds.
+        ' A failure while a leftover temp file is still in the way bumps the index and retries
+        ' with the next temp file name, so a locked leftover file is stepped over. Any other
+        ' failure (the dataset cannot be read or copied) ends with a message.
         Try
             Call Init_REC_SRC_Objects()
             'To make sure not an existing file that hasn't been cleaned up from previous Dev Info session is used:
@@ -278,12 +283,18 @@ CheckSrcFileName:
                 System.IO.File.Copy(sdbdestpath, gREC_SRC_TempDatabasePath)
             End If
         Catch ex1 As Exception
+            If Not System.IO.File.Exists(gREC_SRC_TempDatabasePath) Then
+                ShowMsg(MessageStrings.Invalid_File_Selection, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
+                Return False
+            End If
             gREC_SRC_TempFileIndex = gREC_SRC_TempFileIndex + 1
             GoTo CheckSrcFileName
         End Try
 
 
+        bDBAvailable = False
         ChangeDatabase(DE_Module.DBLocation.offline, Trim(gREC_SRC_TempDatabasePath))
+        bolRetValue = bDBAvailable
 
         Return bolRetValue
     End Function
@@ -311,6 +322,7 @@ CheckSrcFileName:
                 Return True
             End If
         Catch ex As Exception
+            ShowErrorMessage(ex)
             Return False
         Finally
             ' Runs on every path, including the early False return, so the shared source
