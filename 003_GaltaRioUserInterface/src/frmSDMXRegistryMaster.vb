@@ -73,6 +73,7 @@ Public Class frmSDMXRegistryMaster
         diniCurrUser = Nothing
     End Sub
     Private Sub cmbOnlineDB_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOnlineDB.SelectedIndexChanged
+        Me.uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = (Me.cmbOnlineDB.SelectedIndex <> -1)
         ' Each new selection rebuilds the five data categories, all checked.
         Me.lstDataSets.Items.Clear()
         Me.lstDataSets.CheckBoxes = True
