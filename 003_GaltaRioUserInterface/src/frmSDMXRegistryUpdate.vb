@@ -10,6 +10,7 @@ Partial Public Class frmSDMXRegistryUpdate
 
     Dim htKeyIDPrefix As New Hashtable
     Dim mbFormLoad As Boolean
+    Dim mbRegistryUpdated As Boolean
 #End Region
 
 #Region "Constructor"
@@ -44,10 +45,12 @@ Partial Public Class frmSDMXRegistryUpdate
     End Sub
 
     ''' <summary>
-    ''' Activated fires every time this form regains focus, so the update run and the confirmation
-    ''' message repeat on each activation, not just the first.
+    ''' Activated fires every time this form regains focus, but the update run and the confirmation
+    ''' message happen only on the first activation after the step is reached.
     ''' </summary>
     Private Sub frmSDMXRegistryUpdate_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        If mbRegistryUpdated Then Exit Sub
+        mbRegistryUpdated = True
         uc_DI5_NavigationBar1.diprop_SelectedItem = "frmSDMXRegistryUpdate"
         Application.DoEvents()
         UpdateLocalRegistry()
@@ -170,6 +173,7 @@ Partial Public Class frmSDMXRegistryUpdate
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked
+        mbRegistryUpdated = False
         FindAndDisplayThisAppForm("REG", CStr(GetNavigationForm(garrSdmxREGForm, Me.Name, "PREV")))
     End Sub
 
@@ -179,9 +183,10 @@ Partial Public Class frmSDMXRegistryUpdate
 
     Private Sub uc_DI5_NavigationBar1_DINav_FormSelection_Changed(ByVal sFormName As String) Handles uc_DI5_NavigationBar1.DINav_FormSelection_Changed
         ' mbFormLoad is set only at the end of Load, so selection changes raised before then are
-        ' ignored. Any later selection change goes to the previous form, whatever sFormName is.
+        ' ignored. Any later selection change displays the form named by sFormName.
         If mbFormLoad Then
-            uc_DI5_NavigationBar1_DINav_Previous_Clicked()
+            mbRegistryUpdated = False
+            FindAndDisplayThisAppForm("REG", sFormName)
         End If
     End Sub
 
