@@ -124,6 +124,7 @@ Public Class frmSPL_CheckSpelling
     Private Sub DI5_ToolBar1_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar1.DI_ToolBar_Button_Clicked
         ' SaveFile may close the database, so a new connection is opened either way.
         Call SaveFile()
+        Call DisconnectFrmDatabase()
         Call connectTODatabase()
 
     End Sub
