@@ -62,7 +62,9 @@ Public Class frmSPL_SelectDatabase
         ' The selection is a file name string; an empty name blocks moving on.
         If DI5_SelectionList1.diprop_GetSelectedItems.Length > 0 Then
             copyToTemp()
-            AppGeneral.FindAndDisplayThisAppForm("SPL", AppGeneral.GetNavigationForm(AppGeneral.garrSPLForms, Me.Name, "NEXT"))
+            If AppGeneral.gsSPL_TemplateFile <> "" Then
+                AppGeneral.FindAndDisplayThisAppForm("SPL", AppGeneral.GetNavigationForm(AppGeneral.garrSPLForms, Me.Name, "NEXT"))
+            End If
         Else
             'No selection => File Name is not entered, then give always error message of file is not selected
             AppGeneral.ShowMsg(AppGeneral.MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
@@ -75,7 +77,11 @@ Public Class frmSPL_SelectDatabase
         If sFormName.ToLower <> Me.Name.ToLower Then
             If Me.DI5_SelectionList1.diprop_GetSelectedItems.Length > 0 Then
                 copyToTemp()
-                AppGeneral.FindAndDisplayThisAppForm("SPL", sFormName)
+                If AppGeneral.gsSPL_TemplateFile <> "" Then
+                    AppGeneral.FindAndDisplayThisAppForm("SPL", sFormName)
+                Else
+                    uc_DI5_NavigationBar1.diprop_SelectedItem = Me.Name
+                End If
             Else
                 'No selection => File Name is not entered then give only error message if file name is not selected
                 AppGeneral.ShowMsg(AppGeneral.MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
@@ -137,7 +143,7 @@ Public Class frmSPL_SelectDatabase
             ' at 35 and 51 wide: 35+51+100=186, and lbl_Database at 186+18+3=207.
             Me.RdDatabase.Left = Me.lbl_Template.Left + Me.lbl_Template.Width + 100
             Me.lbl_Database.Left = Me.RdDatabase.Left + Me.RdDatabase.Width + 3
-            Dim ToolTip1 As New ToolTip()
+            Static ToolTip1 As New ToolTip()
             With ToolTip1
                 .SetToolTip(Bopen, AppGeneral2.GetLngStringValue(oXmlDoc, "BROWSE"))
             End With
@@ -234,8 +240,8 @@ Public Class frmSPL_SelectDatabase
         ' spell-check flags as they are.
         If AppGeneral.gsSPL_TemplateFile.ToLower = (cmbFile.Text & "/" & DI5_SelectionList1.diprop_GetSelectedItems).ToLower Then
         Else
-            ' Recorded before the copy, so if the copy throws, a later call with the same path
-            ' skips the copy.
+            ' Recorded before the copy, and cleared again if the copy throws so a later call
+            ' with the same path copies again.
             AppGeneral.gsSPL_TemplateFile = cmbFile.Text & "/" & DI5_SelectionList1.diprop_GetSelectedItems
 
             If System.IO.File.Exists(AppGeneral.gsSPL_TemplateFile) Then
@@ -251,15 +257,13 @@ Public Class frmSPL_SelectDatabase
                     If System.IO.File.Exists(msFilename) Then
                         System.IO.File.Delete(msFilename)
                     End If
-                    ' This clears attributes such as read-only on the user's own file, not only on
-                    ' the copy.
-                    Call System.IO.File.SetAttributes(AppGeneral.gsSPL_TemplateFile, IO.FileAttributes.Normal)
                     System.IO.File.Copy(AppGeneral.gsSPL_TemplateFile, msFilename)
                     ' File.Copy carries the source attributes over, so the copy is reset to Normal
                     ' for the next delete or write.
                     Call System.IO.File.SetAttributes(msFilename, IO.FileAttributes.Normal)
 
                 Catch ex As Exception
+                    AppGeneral.gsSPL_TemplateFile = ""
                     AppGeneral.ShowErrorMessage(ex)
                 End Try
             End If
