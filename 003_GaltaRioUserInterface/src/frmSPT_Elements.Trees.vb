@@ -52,6 +52,7 @@ Partial Public Class frmSPT_Elements
 				If oFrm.Continue = True Then
 					oFrm.Dispose()
 				Else
+					oFrm.Dispose()
 					Exit Sub
 				End If
 			End If
@@ -281,6 +282,8 @@ Partial Public Class frmSPT_Elements
 				.Grid.Draw = False
 				.BackColor = Color.White
 
+				RemoveHandler moAddFlow.MouseDown, AddressOf addFlow_CF_MouseDown
+				RemoveHandler moAddFlow.MouseMove, AddressOf addFlow_CF_MouseMove
 				AddHandler moAddFlow.MouseDown, AddressOf addFlow_CF_MouseDown
 				AddHandler moAddFlow.MouseMove, AddressOf addFlow_CF_MouseMove
 
