@@ -27,6 +27,7 @@ Public Class frmSPT_Options
 
     Dim msTablePrefix As String
     Dim msLngCode As String
+    Dim moToolTip As ToolTip
 
     Private Sub frmSPT_Options_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -45,7 +46,7 @@ Public Class frmSPT_Options
         ApplyUserPreferences()
 
         ' Activated fires on every return to this step, so the level list is queried again and
-        ' the selection reset to the maximum each time.
+        ' the current selection kept when it is still in range.
         fillArea_level()
 
         ' The area level does not apply when the Area table is selected.
@@ -119,8 +120,8 @@ Public Class frmSPT_Options
         Bopen.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         lbl_location.Text = GetLngStringValue(oLanguageFileData, "LOCATION")
 
-        Dim oToolTip As New ToolTip
-        oToolTip.SetToolTip(Bopen, GetLngStringValue(oLanguageFileData, "BROWSE"))
+        If moToolTip Is Nothing Then moToolTip = New ToolTip
+        moToolTip.SetToolTip(Bopen, GetLngStringValue(oLanguageFileData, "BROWSE"))
         oLanguageFileData = Nothing
     End Sub
 
@@ -210,13 +211,19 @@ Public Class frmSPT_Options
             goSPT_SrcDB.Dispose()
         End Try
 
+        Dim iSelectedLevel As Integer
+        Integer.TryParse(cmbArealvl.Text, iSelectedLevel)
         cmbArealvl.Items.Clear()
         For i As Integer = 1 To iMaxLevel
             cmbArealvl.Items.Add(i)
         Next
-        ' Selects the deepest level. This raises cmbArealvl_SelectedIndexChanged, which stores
-        ' the level and flags a re-run if it changed.
-        cmbArealvl.Text = CStr(iMaxLevel)
+        ' Keeps the current level if still in range, else selects the deepest level. This raises
+        ' cmbArealvl_SelectedIndexChanged, which stores the level and flags a re-run if it changed.
+        If iSelectedLevel >= 1 AndAlso iSelectedLevel <= iMaxLevel Then
+            cmbArealvl.Text = CStr(iSelectedLevel)
+        Else
+            cmbArealvl.Text = CStr(iMaxLevel)
+        End If
     End Sub
     Private Sub EnableDisableToolBar()
         With DI5_ToolBar1
