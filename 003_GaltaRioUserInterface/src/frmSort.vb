@@ -213,15 +213,22 @@ Public Class frmSort
     Private Sub DownSelectedItem()
 
         Dim iIndex As Integer
-        For Each itm As ListViewItem In lstSel.SelectedItems
+        ' Items are handled bottom-up so that a selected block moves down together.
+        Dim iLimit As Integer = lstSel.Items.Count - 1
+        Dim selItems(lstSel.SelectedItems.Count - 1) As ListViewItem
+        lstSel.SelectedItems.CopyTo(selItems, 0)
+        Array.Reverse(selItems)
+        For Each itm As ListViewItem In selItems
             iIndex = lstSel.Items.IndexOf(itm)
-            ' An item already at the bottom is left in place.
-            If iIndex < lstSel.Items.Count - 1 Then
+            ' An item already at the bottom, or just above a selected item left in place, is left
+            ' in place.
+            If iIndex < iLimit Then
                 Dim itm2 As ListViewItem = lstSel.Items.Item(iIndex)
                 lstSel.Items.RemoveAt(iIndex)
                 lstSel.Items.Insert(iIndex + 1, itm2)
                 lstSel.Items.Item(iIndex + 1).Selected = True
-
+            Else
+                iLimit = iIndex - 1
             End If
         Next itm
         lstAvl.Refresh()
@@ -315,8 +322,9 @@ Public Class frmSort
     Private Sub lstSel_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lstSel.KeyUp
 
         If e.KeyCode = Keys.Enter Then
-            ' This closes without calling GetFinalSelSortOrder, so Sel_Count keeps its last value.
-            Me.Close()
+            ' Same as OK: build the sort order and hide, so the instance survives for the next call.
+            GetFinalSelSortOrder()
+            Me.Hide()
         End If
 
     End Sub
