@@ -9,6 +9,8 @@ Public Class frmSpelling
     End Sub
 
 
+    Private objToolTip As ToolTip
+
     Public Sub ApplyUserPreferences()
 
         ApplyFont(Me)
@@ -17,7 +19,7 @@ Public Class frmSpelling
         Try
             Me.Text = GetLngStringValue(objLngDoc, "SPELLING")
 
-            Dim objToolTip As New ToolTip
+            If objToolTip Is Nothing Then objToolTip = New ToolTip
 
             objToolTip.SetToolTip(cmdOK, GetLngStringValue(objLngDoc, "OK"))
             objToolTip.SetToolTip(cmdCancel, GetLngStringValue(objLngDoc, "CANCEL"))
@@ -32,11 +34,18 @@ Public Class frmSpelling
     End Sub
 
     ''' <summary>
-    ''' Runs on every activation, so the language file is re-read and a new ToolTip created each
+    ''' Runs on every activation, so the language file is re-read and the ToolTip texts reapplied each
     ''' time the dialog regains focus.
     ''' </summary>
     Private Sub frmSpelling_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ApplyUserPreferences()
+    End Sub
+
+    Private Sub frmSpelling_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If objToolTip IsNot Nothing Then
+            objToolTip.Dispose()
+            objToolTip = Nothing
+        End If
     End Sub
     Public Event evt_OKClicked()
     Public Event evt_OptionsClicked()
