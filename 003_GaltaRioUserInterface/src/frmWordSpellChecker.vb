@@ -53,7 +53,7 @@ Public Class frmWordSpellChecker
         End Set
     End Property
 
-    Private msarrIgnoreWords As String()
+    Private msarrIgnoreWords As String() = New String() {}
    
     Public WriteOnly Property prp_setWordApplication() As Word.ApplicationClass
         Set(ByVal value As Word.ApplicationClass)
@@ -194,13 +194,14 @@ Public Class frmWordSpellChecker
                 Do Until j > Count
                     If moWrdDoc.Words(i).SpellingErrors.Count > 0 Then
                         msWords = moWrdDoc.Words(i).Text.Trim
-                        ' The ignore list must be assigned before the first check runs.
+                        ' The ignore list starts empty until the caller assigns one.
                         If Array.IndexOf(msarrIgnoreWords, msWords) < 0 Then
                             bSpellingErrorFound = True
                             rtxt.SelectionColor = Color.Red
-                            ' Marks the first occurrence of the word in the text, which is the
-                            ' range Change later replaces.
-                            rtxt.Select(rtxt.Text.IndexOf(msWords), msWords.Length)
+                            ' Marks the first whole-word occurrence of the word in the text, which
+                            ' is the range Change later replaces.
+                            Dim oWord As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(rtxt.Text, "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(msWords) & "(?!\w)")
+                            If oWord.Success Then rtxt.Select(oWord.Index, oWord.Length)
                             rtxt.SelectionColor = Color.Red
                             rtxt.HideSelection = True
                             lstBxSuggestion.Items.Clear()
@@ -240,9 +241,9 @@ Public Class frmWordSpellChecker
         If txtSuggested.Text.Trim.Length > 0 Then
             sWordSuggested = txtSuggested.Text
             If bAllWords = True Then
-                ' String.Replace is ordinal and case-sensitive, and it changes every occurrence of
+                ' The match is case-sensitive, and it changes every whole-word occurrence of
                 ' the word.
-                sRtxtText = rtxt.Text.Replace(msWords, sWordSuggested)
+                sRtxtText = System.Text.RegularExpressions.Regex.Replace(rtxt.Text, "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(msWords) & "(?!\w)", sWordSuggested.Replace("$", "$$"))
                 ' Lets the caller apply the same change elsewhere.
                 RaiseEvent SpellCheck_ChangeAll(msWords, sWordSuggested)
             Else
