@@ -23,8 +23,10 @@ Friend Module subMain
 system.Diagnostics.Process.GetCurrentProcess.ProcessName).Length > 1 Then
             Dim myProcs() As Process = system.Diagnostics.Process.GetProcessesByName( _
             system.Diagnostics.Process.GetCurrentProcess.ProcessName)
-            Call ShowWindowAsync(myProcs(0).MainWindowHandle, ShowWindowConstants.SW_SHOWMINIMIZED)
-            call ShowWindowAsync(myProcs(0).MainWindowHandle, ShowWindowConstants.SW_RESTORE)
+            Dim iOther As Integer = 0
+            If myProcs(0).Id = system.Diagnostics.Process.GetCurrentProcess.Id AndAlso myProcs.Length > 1 Then iOther = 1
+            Call ShowWindowAsync(myProcs(iOther).MainWindowHandle, ShowWindowConstants.SW_SHOWMINIMIZED)
+            call ShowWindowAsync(myProcs(iOther).MainWindowHandle, ShowWindowConstants.SW_RESTORE)
             Application.ExitThread()
             Application.Exit()
             Exit Sub
@@ -48,7 +50,7 @@ system.Diagnostics.Process.GetCurrentProcess.ProcessName).Length > 1 Then
             objStreamReader = System.IO.File.OpenText(AppGeneral.gsAppPath & "/" & AppGeneral.gsDAModFile)
 
             'Now, read the INI file 
-            sDA = objStreamReader.ReadLine()
+            sDA = If(objStreamReader.ReadLine(), "")
             'to remove the carriage return
             sDA = sDA.Replace(Chr(34), "") 'to remove "" 
             sDA = sDA.ToLower().Replace("da", "")
