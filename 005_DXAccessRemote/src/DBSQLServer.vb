@@ -144,6 +144,7 @@ Public Class dbSQLServer
         Return msConnectionString
     End Function
     Public Overrides Function TestConnection(ByVal sConnectionString As String, Optional ByVal bSource As Boolean = False) As Boolean
+        If Not IsNothing(moConnection) Then moConnection.Dispose()
         moConnection = New Data.SqlClient.SqlConnection(sConnectionString)
         Try
             moConnection.Open()
@@ -165,6 +166,7 @@ Public Class dbSQLServer
     End Sub
     Public Overrides Function GetListObjects() As Object
         Dim oHash As New Hashtable
+        If Not IsNothing(moConnection) Then moConnection.Dispose()
         moConnection = New Data.SqlClient.SqlConnection(msConnectionString)
         moConnection.Open()
         Dim oDatase As IDbCommand
@@ -178,6 +180,7 @@ Public Class dbSQLServer
         Loop
         oReader.Close()
         oReader = Nothing
+        oDatase.Dispose()
         Return oHash
     End Function
     Public Overrides Function GetDatasetINDB() As System.Data.DataTable
@@ -395,8 +398,10 @@ GetTables:
                         moSqlBulkInsert.NotifyAfter = 10
                     End If
                     moSqlBulkInsert.BatchSize = iBulkCount
+                    Dim oSrcReader As IDataReader = Nothing
                     Try
-                        moSqlBulkInsert.WriteToServer(Parent.Source.GetTableRecords(sTable))
+                        oSrcReader = Parent.Source.GetTableRecords(sTable)
+                        moSqlBulkInsert.WriteToServer(oSrcReader)
                     Catch ex As Exception
                         Dim oError As New UploadError
                         With oError
@@ -405,6 +410,8 @@ GetTables:
                             .Errors = ex
                         End With
                         marrErrors.Add(oError)
+                    Finally
+                        If Not IsNothing(oSrcReader) Then oSrcReader.Close()
                     End Try
                 Catch ex2 As Exception
                     Dim oError As New UploadError
@@ -468,10 +475,10 @@ GetTables:
         Return Nothing
     End Function
     Public Overrides Function GetErrorFile() As String
-        If File.Exists(Application.ExecutablePath & "Upload_Errors.htm") Then
-            File.Delete(Application.ExecutablePath & "Upload_Errors.htm")
+        If File.Exists(Path.Combine(Application.StartupPath, "Upload_Errors.htm")) Then
+            File.Delete(Path.Combine(Application.StartupPath, "Upload_Errors.htm"))
         End If
-        Dim sFileName As String = Application.ExecutablePath & "Upload_Errors.htm"
+        Dim sFileName As String = Path.Combine(Application.StartupPath, "Upload_Errors.htm")
         Dim builder As New System.Text.StringBuilder
         With builder
             For Each oResult As UploadError In marrErrors
