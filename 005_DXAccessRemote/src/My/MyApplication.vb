@@ -6,10 +6,12 @@ Namespace My
             Dim chDelimeter As Char = "*"
             If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
                 Dim parr As Process() = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
+                Dim iOther As Integer = 0
+                If parr(0).Id = Process.GetCurrentProcess.Id Then iOther = 1
                 ' There is already one running and there is no MainWindowHandle to activate it with.
                 ' So do the following:  
-                ShowWindowAsync(parr(0).MainWindowHandle, 2)
-                ShowWindowAsync(parr(0).MainWindowHandle, 9)
+                ShowWindowAsync(parr(iOther).MainWindowHandle, 2)
+                ShowWindowAsync(parr(iOther).MainWindowHandle, 9)
                 ' Cancel the startup event so we quietly quit the app.
                 e.Cancel = True
             Else
