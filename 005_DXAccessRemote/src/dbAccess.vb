@@ -204,6 +204,7 @@ Public Class dbAccess
 
     Public Overrides Function TestConnection(ByVal sConnectionString As String, Optional ByVal bSource As Boolean = False) As Boolean
         ' This replaces the current connection object even when the open fails.
+        If Not IsNothing(moConnection) Then moConnection.Dispose()
         moConnection = New OleDbConnection(sConnectionString)
         Try
             moConnection.Open()
@@ -578,6 +579,7 @@ Public Class dbAccess
 
         Next
         For Each slanguage_code As String In arrTable
+            Try
             'if subgroup values disaggregation 0 for global
             oCmd.CommandText = "UPDATE " & msPrefix & "_Subgroup_Vals_" & slanguage_code & " SET Subgroup_Val_Age = 0 WHERE Subgroup_Val_Age = -1 OR Subgroup_Val_Age IS NULL"
             oCmd.ExecuteNonQuery()
@@ -587,6 +589,8 @@ Public Class dbAccess
             oCmd.ExecuteNonQuery()
             oCmd.CommandText = "UPDATE " & msPrefix & "_Subgroup_Vals_" & slanguage_code & " SET Subgroup_Val_Others = 0 WHERE Subgroup_Val_Others = -1 OR Subgroup_Val_Others IS NULL"
             oCmd.ExecuteNonQuery()
+            Catch ex As Exception
+            End Try
         Next
         oCmd.Dispose()
         oCmd = Nothing
@@ -674,10 +678,10 @@ Public Class dbAccess
         Dim record As Long
         Dim sColumnValue As String
         Dim sheadInsertQry As String
+        Dim oReader As IDataReader = Nothing
         Try
             Dim oStr As New StringBuilder
             Dim arrValues As New List(Of Object)
-            Dim oReader As IDataReader
             ' Makes sure the table is added to sBlob only once, however many binary columns or
             ' rows it has.
             blobrecord = True
@@ -732,9 +736,9 @@ Public Class dbAccess
                             oStr = oStr.Append("''")
                         End If
                     ElseIf oReader.GetDataTypeName(icount).ToString.ToUpper.Contains("TINYINT") Then
-                        ' TINYINT columns become Access boolean literals: 0 gives False and any
-                        ' other value gives True.
-                        If CInt(oReader.Item(icount)) = 0 Then
+                        ' TINYINT columns become Access boolean literals: 0 or NULL gives False and
+                        ' any other value gives True.
+                        If oReader.IsDBNull(icount) OrElse CInt(oReader.Item(icount)) = 0 Then
                             oStr = oStr.Append(False)
                         Else
                             oStr = oStr.Append(True)
@@ -768,7 +772,15 @@ Public Class dbAccess
             End While
             oReader.Close()
         Catch ex As Exception
+            If Not IsNothing(oReader) Then oReader.Close()
             MsgBox(ex.Message)
+            Dim oErr As New UploadError
+            With oErr
+                .Occurance = "inserting"
+                .TableName = sTableName
+                .Errors = ex
+            End With
+            marrErrors.Add(oErr)
         End Try
     End Sub
 
