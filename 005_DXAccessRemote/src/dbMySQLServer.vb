@@ -130,6 +130,7 @@ Public Class dbMySQLServer
                     oDestField = oResReader.Item(i)
                     ' The destination value is converted to the source field's type before
                     ' Equals, so a 1 read as Int64 still equals a source Int32 1.
+                    If IsDBNull(oSrcField) AndAlso TypeOf oDestField Is String AndAlso CStr(oDestField).Length = 0 Then Continue For
                     oDestField = Convert.ChangeType(oDestField, oSrcField.GetType)
                     ' Transform rewrites 0 and NULL in the Subgroup_Vals columns to -1 after
                     ' upload, so a source 0 against a destination -1 is not counted as a
@@ -568,7 +569,15 @@ Public Class dbMySQLServer
         ' under it. SET GLOBAL needs server privileges, and MySQL applies it to sessions
         ' opened afterwards.
         oInsertCommand.CommandText = "set global max_allowed_packet=16777216"
-        oInsertCommand.ExecuteNonQuery()
+        Try
+            oInsertCommand.ExecuteNonQuery()
+            moConnection.Close()
+            MySqlConnection.ClearPool(moConnection)
+        Catch ex As Exception
+        End Try
+        If moConnection.State = ConnectionState.Closed Then
+            moConnection.Open()
+        End If
         'Now update the table and create the table
         iCounter = 0
         For Each sTbl In marrUpdateTable
@@ -817,15 +826,16 @@ Public Class dbMySQLServer
     Private Sub GetSchemaConnection()
         Dim schemaConnectionString As String = String.Empty
         schemaConnectionString = moConnection.ConnectionString
-        ' Replace swaps every occurrence of the database name in the connection string, not
-        ' only the database key, so the copy points at Information_schema; for example
-        ' "server=h;database=di;uid=u" becomes "server=h;database=Information_schema;uid=u".
-        schemaConnectionString = schemaConnectionString.Replace(moConnection.Database, "Information_schema")
+        ' Only the database key of the connection string is changed, so the copy points at
+        ' Information_schema and every other key is kept.
+        Dim oSchemaBuilder As New MySqlConnectionStringBuilder(schemaConnectionString)
+        oSchemaBuilder.Database = "Information_schema"
+        schemaConnectionString = oSchemaBuilder.ConnectionString
         ' The opened connection's ConnectionString no longer carries the password (Persist
         ' Security Info is off by default), so it is appended here from whichever side is
-        ' MySQL, checking the source first.
+        ' MySQL, checking the source first unless this instance is the destination.
         schemaConnectionString = schemaConnectionString.Insert(schemaConnectionString.Length, ";pwd=")
-        If goApplication.Source.ServerType = ServerType.MY_SQL Then
+        If goApplication.Source.ServerType = ServerType.MY_SQL AndAlso goApplication.Destination IsNot Me Then
             schemaConnectionString = schemaConnectionString.Insert(schemaConnectionString.Length, goApplication.Source.password)
         ElseIf goApplication.Destination.ServerType = ServerType.MY_SQL Then
             schemaConnectionString = schemaConnectionString.Insert(schemaConnectionString.Length, goApplication.Destination.password)
@@ -1001,6 +1011,13 @@ Public Class dbMySQLServer
                 .Errors = ex
             End With
             marrErrors.Add(ue)
+        Finally
+            If MyReader IsNot Nothing AndAlso Not MyReader.IsClosed Then MyReader.Close()
+            If moSchemaConnection IsNot Nothing Then
+                moSchemaConnection.Dispose()
+                moSchemaConnection = Nothing
+            End If
+            If oSrcReader IsNot Nothing AndAlso Not oSrcReader.IsClosed Then oSrcReader.Close()
         End Try
     End Sub
 
@@ -1012,10 +1029,11 @@ Public Class dbMySQLServer
         Dim sBuf As String = String.Empty
         Dim lRowsAffected As Long = 0
 
+        iSize = sQuery.Length + sCopyQuery.Length
         While (iSize > 12000000)
             iLen = ManagePacketSize(sQuery.ToString, iSize - sCopyQuery.Length)
-            Buf = sQuery.Length - iLen + Buf
-            iSize = iSize - Buf
+            Buf = sQuery.Length - iLen
+            iSize = iLen + sCopyQuery.Length
         End While
         If sQuery.Length + sCopyQuery.Length > 12000000 Then
             sBuf = sQuery.ToString.Substring(iSize - (sCopyQuery.Length) + 1, Buf - 2)
