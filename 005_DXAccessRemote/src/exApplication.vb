@@ -42,6 +42,8 @@ Public Class exApplication
     End Sub
 
     Public Sub SetExchangeOption(ByVal eSource As ServerType, ByVal eDestination As ServerType)
+        If moSource IsNot Nothing Then moSource.Dispose()
+        If moDestination IsNot Nothing Then moDestination.Dispose()
         moSource = dbConnect.CreateObject(eSource)
         moDestination = dbConnect.CreateObject(eDestination)
         ' Parent lets each connection reach the Friend notifier methods below.
