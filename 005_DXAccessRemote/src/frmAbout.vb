@@ -45,8 +45,9 @@ Public Class frmAbout
 
 		Dim LocKey As RegistryKey = Registry.LocalMachine
 		Try
-			Dim tmpKey As RegistryKey = LocKey.OpenSubKey(KeyName)
-			KeyVal = tmpKey.GetValue(SubKeyRef, vbNullChar).ToString
+			Using tmpKey As RegistryKey = LocKey.OpenSubKey(KeyName)
+				KeyVal = tmpKey.GetValue(SubKeyRef, String.Empty).ToString
+			End Using
 		Catch ex As Exception
 			Console.WriteLine("GetKeyValue - Error: " & ex.Message.ToString)
 		End Try
