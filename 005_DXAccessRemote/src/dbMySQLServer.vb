@@ -702,12 +702,10 @@ Public Class dbMySQLServer
     ''' </summary>
     ''' <returns>String containing file path.</returns>
     Overrides Function GetErrorFile() As String
-        ' ExecutablePath includes the exe file name, so the report is written beside it as,
-        ' for example, "C:\Tools\App.exeUpload_Errors.htm".
-        If (File.Exists(Application.ExecutablePath & "Upload_Errors.htm")) Then
-            File.Delete(Application.ExecutablePath & "Upload_Errors.htm")
+        If (File.Exists(Path.Combine(Application.StartupPath, "Upload_Errors.htm"))) Then
+            File.Delete(Path.Combine(Application.StartupPath, "Upload_Errors.htm"))
         End If
-        Dim sFileName As String = Application.ExecutablePath & "Upload_Errors.htm"
+        Dim sFileName As String = Path.Combine(Application.StartupPath, "Upload_Errors.htm")
         Dim sPageContent As StringBuilder = New StringBuilder()
         Dim upError As UploadError
         With sPageContent
