@@ -223,6 +223,7 @@ Public Class dbMySQLServer
     ''' <param name="sConnectionString">String containing Database Connection.</param>
     ''' <returns>True, If able to establish Connection to the database.</returns>
     Overrides Function TestConnection(ByVal sConnectionString As String, Optional ByVal bSource As Boolean = False) As Boolean
+        If Not IsNothing(moConnection) Then moConnection.Dispose()
         moConnection = New MySqlConnection(sConnectionString)
 
         Try
@@ -257,6 +258,7 @@ Public Class dbMySQLServer
         Dim oReader As IDataReader
         ' This replaces moConnection with a new open connection. Names are de-duplicated, and
         ' each name is both key and value.
+        If Not IsNothing(moConnection) Then moConnection.Dispose()
         moConnection = New MySqlConnection(msConnectionString)
         moConnection.Open()
         oCommand = moConnection.CreateCommand()
