@@ -439,6 +439,7 @@ GetTables:
         Next
         For Each sTempPrefix In sData
             Dim sValsTable As String = QuoteIdentifier(msPrefix & "_Subgroup_Vals_" & sTempPrefix)
+            Try
             oComm.CommandText = "UPDATE " & sValsTable & " SET Subgroup_Val_Age = -1 WHERE Subgroup_Val_Age = 0 OR Subgroup_Val_Age IS NULL"
             oComm.ExecuteNonQuery()
             oComm.CommandText = "UPDATE " & sValsTable & " SET Subgroup_Val_Sex = -1 WHERE Subgroup_Val_Sex = 0 OR Subgroup_Val_Sex IS NULL"
@@ -447,6 +448,8 @@ GetTables:
             oComm.ExecuteNonQuery()
             oComm.CommandText = "UPDATE " & sValsTable & " SET Subgroup_Val_Others = -1 WHERE Subgroup_Val_Others = 0 OR Subgroup_Val_Others IS NULL"
             oComm.ExecuteNonQuery()
+            Catch ex As Exception
+            End Try
         Next
         oComm.Dispose()
         oComm = Nothing

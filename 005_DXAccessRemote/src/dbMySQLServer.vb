@@ -652,6 +652,7 @@ Public Class dbMySQLServer
         'Sub group val expects -1 in subgroupval_age while source db has 0
         For Each sLanguage As String In sLanguages
             ' The source stores 0 or NULL for these columns, and the destination expects -1.
+            Try
             oInsertCommand.CommandText = "UPDATE " & msPrefix & "_Subgroup_Vals_" & sLanguage & " SET Subgroup_Val_Age = -1 WHERE Subgroup_Val_Age = 0 OR Subgroup_Val_Age IS NULL"
             oInsertCommand.ExecuteNonQuery()
             oInsertCommand.CommandText = "UPDATE " & msPrefix & "_Subgroup_Vals_" & sLanguage & " SET Subgroup_Val_Sex = -1 WHERE Subgroup_Val_Sex = 0 OR Subgroup_Val_Sex IS NULL"
@@ -660,6 +661,8 @@ Public Class dbMySQLServer
             oInsertCommand.ExecuteNonQuery()
             oInsertCommand.CommandText = "UPDATE " & msPrefix & "_Subgroup_Vals_" & sLanguage & " SET Subgroup_Val_Others = -1 WHERE Subgroup_Val_Others = 0 OR Subgroup_Val_Others IS NULL"
             oInsertCommand.ExecuteNonQuery()
+            Catch ex As Exception
+            End Try
         Next
         oInsertCommand.Dispose()
         oInsertCommand = Nothing
