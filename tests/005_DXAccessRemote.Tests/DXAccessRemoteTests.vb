@@ -136,9 +136,10 @@ Public Class DXAccessRemoteTests
                     "CREATE TABLE UT_Notes_Classification_en (Classification_NId INT NOT NULL, Classification_Name VARCHAR(255), PRIMARY KEY (Classification_NId))")
             MakeTable(sDb, "UT", "Language")
         Next
-        Execute(SOURCE_DB, "INSERT INTO UT_Notes_Classification_en VALUES (1, 'Survey')", _
+        ' An empty note is uploaded as an empty string, so NULL on the source matches it.
+        Execute(SOURCE_DB, "INSERT INTO UT_Notes_Classification_en VALUES (1, 'Survey')", "INSERT INTO UT_Notes_en VALUES (3, NULL)", _
                 "CREATE TABLE UT_Unit_en (Unit_NId INT NOT NULL, Unit_Name VARCHAR(255), PRIMARY KEY (Unit_NId))")
-        Execute(DESTINATION_DB, "INSERT INTO UT_Notes_Classification_en VALUES (1, 'Census')", _
+        Execute(DESTINATION_DB, "INSERT INTO UT_Notes_Classification_en VALUES (1, 'Census')", "INSERT INTO UT_Notes_en VALUES (3, '')", _
                 "CREATE TABLE UT_Unit_en (Unit_NId INT NOT NULL, Unit_Label VARCHAR(255), PRIMARY KEY (Unit_NId))")
         SaveMySqlConnection(1, "Source", SOURCE_DB)
         SaveMySqlConnection(2, "Target", DESTINATION_DB)
