@@ -160,6 +160,7 @@ Public Class dbMySQLServer
             oCommand.Dispose()
             oCommand = Nothing
         Catch ex As Exception
+            If oResReader IsNot Nothing AndAlso Not oResReader.IsClosed Then oResReader.Close()
             bResponse = True
         End Try
         Return bResponse
