@@ -345,10 +345,10 @@ Public Class frmIMP_SGMatch
                 cmbAvalablelist.SelectedIndex = i
                 sNid = CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)
                 sVal = cmbAvalablelist.SelectedItem.Text
-                If mbGidAvailable Then
+                If CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(0, 1) = "G" Then
                     bGidFlag = True
                     ' Saved mappings are matched by GID first. When no row matches, or the
-                    ' list holds no GIDs, they are matched by subgroup name.
+                    ' item has no GID, they are matched by subgroup name.
                     arDataRows = clsImpMapping.mdtbMappedSubgroup.Select(sUnMatcheSubgroupGid & " ='" & RemoveQuotes(sNid) & "'")
                     If arDataRows.Length = 0 Then
                         bGidFlag = False
