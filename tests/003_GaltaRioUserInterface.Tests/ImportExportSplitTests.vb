@@ -152,6 +152,14 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
+    Public Sub AnIUSAlreadyInTheTargetIsReturnedAndNotAddedAgain()
+        Using oDB As DI5_DB.DataBase = moDb.Open()
+            Assert.Equal(1, CInt(DataAdmin2.Run("Import_LookIn", "CreateSubgroupValues", 1, 1, 1, oDB, DevInfoTables.NewQueries())))
+            Assert.Equal(1, CInt(oDB.ExecuteScalar("SELECT COUNT(*) FROM UT_Indicator_Unit_Subgroup")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheTemplateImportDialogHandsBackTheChosenMetadataFile()
         Dim sFolder As String = Path.Combine(mo.AppDir, "Metadata" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(sFolder)

@@ -194,6 +194,7 @@ Public Class MetadataMappingJobTests
             Assert.Equal({"Local registry"}, oCombo.Items.Cast(Of String).ToArray())
             oCombo.SelectedIndex = 0
             Assert.Equal(5, CType(DataAdmin2.Member(oMaster, "lstDataSets"), ListView).Items.Count)
+            Assert.True(CType(DataAdmin2.Member(DataAdmin2.Member(oMaster, "uc_DI5_NavigationBar1"), "btnNext"), Button).Enabled)
 
             ' The update step fills the five categories in about 20 seconds, then says so in a message box.
             Dim iDone() As Integer = {0}
