@@ -1244,8 +1244,11 @@ Module AppGeneral2
                 sTmp = goDA_Queries.DT_DeleteFootnote(sPrefix, "_" & oRow.Item("Language_Code"), sFootnotetoDelete)
                 oDI5DB.ExecuteNonQuery(sTmp)
             Next
-            ocdn = New ChangedDataNids(oDI5DB, sDatatoDelete, "")
-            ocdn.CheckDataNidExistenceForNotes()
+            ' A database without the notes tables has no notes to clear.
+            If IsNotesDataTblExists(sPrefix, oDI5DB) Then
+                ocdn = New ChangedDataNids(oDI5DB, sDatatoDelete, "")
+                ocdn.CheckDataNidExistenceForNotes()
+            End If
 
             dtVew.Dispose()
             dtVew = Nothing
