@@ -250,14 +250,13 @@ Module DE_Module
                         End Using
                     End Using
 
-
+                Catch ex As Exception
+                Finally
                     If TypeOf (oCtrl) Is Splitter Then
                         DirectCast(oCtrl, Splitter).ResumeLayout()
                     ElseIf TypeOf (oCtrl) Is Panel Then
                         DirectCast(oCtrl, Panel).ResumeLayout()
                     End If
-
-                Catch ex As Exception
                 End Try
                 Exit Sub
             Case GRAD_EffectFor.TOOLBAR
