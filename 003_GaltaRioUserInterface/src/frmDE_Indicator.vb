@@ -24,6 +24,7 @@ Partial Public Class frmDE_Indicator
     ''' </summary>
     Dim miAvlLstCount As Integer
     Dim moAddFlow As Lassalle.Flow.AddFlow
+    Dim moToolTip As ToolTip
     ''' <summary>
     ''' When True, FillList lists the indicators of framework node miCFSelected instead of the
     ''' selected tree node.
@@ -574,8 +575,8 @@ Partial Public Class frmDE_Indicator
                     End If
 
                     Me.Cursor = Cursors.Default
-                    oDlgExportOptions.Dispose()
                 End If
+                oDlgExportOptions.Dispose()
             Case DI5_ToolBar.clsButton.ButtonTypes.TbFindNext, DI5_ToolBar.clsButton.ButtonTypes.DIFix_Find_Record
                 ' Search results replace the available list and are not paged. The pages combo
                 ' is emptied and the count rises once per row returned.
@@ -647,8 +648,8 @@ Partial Public Class frmDE_Indicator
 
             ' Populate Navigation Bar
             uc_DI5_NavigationBar1.diprop_SetForms = CType(garrDEForms, System.Array)
-            Dim ttInfo As New ToolTip
-            With ttInfo
+            If moToolTip Is Nothing Then moToolTip = New ToolTip
+            With moToolTip
                 .SetToolTip(imgFirst, GetLngStringValue(XmlDOc, "FIRST"))
                 .SetToolTip(imgPrevious, GetLngStringValue(XmlDOc, "PREVIOUS"))
                 .SetToolTip(imgNext, GetLngStringValue(XmlDOc, "NEXT"))
@@ -807,8 +808,7 @@ Partial Public Class frmDE_Indicator
             ' The separators are AutoSize, so these four spaces set the gaps
             ' ShowClassifications uses when it lays the labels out afterwards.
             lblsepGoal.Text = "    " : lblsepInstitution.Text = "    " : lblsepSource.Text = "    "
-            Dim tlTipObj As New ToolTip
-            With tlTipObj
+            With moToolTip
                 .SetToolTip(btnIUS, GetLngStringValue(XmlDOc, "SHOW_IUS"))
 
                 .SetToolTip(btnTrSelAll, GetLngStringValue(XmlDOc, "SELECTALL"))
