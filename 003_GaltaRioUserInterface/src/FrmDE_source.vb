@@ -16,6 +16,7 @@ Public Class FrmDE_source
     Private bpnlSelTop As Boolean
     Private bpnlGroups As Boolean
     Dim imgList As New ImageList
+    Dim moToolTip As ToolTip
     Public Sub New()
         MyBase.New()
         InitializeComponent()
@@ -293,8 +294,8 @@ Public Class FrmDE_source
                 bTime = AS_Form.Time
                 ' Cancelling here leaves the current selection untouched, because it is cleared
                 ' only below.
-                If Not AS_Form.Continue Then Exit Sub
                 AS_Form.Dispose()
+                If Not AS_Form.Continue Then Exit Sub
             End If
         End If
 
@@ -511,8 +512,8 @@ Public Class FrmDE_source
 
                     End If
                     Me.Cursor = Cursors.Default
-                    exp.Dispose()
                 End If
+                exp.Dispose()
 
         End Select
     End Sub
@@ -614,8 +615,8 @@ Public Class FrmDE_source
         Try
             SetLabelPanel(lblPanAvl, "AVAILABLE", "")
             SetLabelPanel(lblPanSel, "SELECTED", "")
-            Dim oToolTip As ToolTip = New ToolTip
-            With oToolTip
+            If moToolTip Is Nothing Then moToolTip = New ToolTip
+            With moToolTip
                 .SetToolTip(btnTrSelAll, GetLngStringValue(xmlDoc, "SELECTALL"))
                 .SetToolTip(btnTrAutoselect, GetLngStringValue(xmlDoc, "AUTOSELECT"))
                 .SetToolTip(btnAvlSelHighlighted, GetLngStringValue(xmlDoc, "SELECTHIGHLIGHTED"))
@@ -1354,7 +1355,8 @@ Public Class FrmDE_source
         Dim oSelLstItemCol As ListView.SelectedListViewItemCollection
         ' The first data format is read back as the collection lstAvl_ItemDrag passes. AddToList
         ' drops IDs that are already selected.
-        oSelLstItemCol = e.Data.GetData(e.Data.GetFormats()(0), True)
+        oSelLstItemCol = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If oSelLstItemCol Is Nothing Then Exit Sub
 
         Dim itm As ListViewItem
         Dim bGlobal As Boolean = False
