@@ -160,6 +160,21 @@ Public Class DataEntryJobTests
         oTimer.Stop()
         Assert.Equal("working copy", File.ReadAllText(sSaveAs))
     End Sub
+    <Fact>
+    Public Sub ASavedValueChangeDropsTheNotesThatNoOtherValueKeeps()
+        LogIn("admin", "secret", New List(Of String))
+        Using oDB As DI5_DB.DataBase = moDb.Open()
+            For Each sSql As String In {"DELETE FROM UT_Notes_Data", "DELETE FROM UT_Notes_en",
+                    "INSERT INTO UT_Notes_en (Notes_NId, Profile_NId, Classification_NId, Notes) VALUES (1, 1, 1, 'a'), (2, 1, 1, 'b'), (3, 1, 1, 'c'), (4, 1, 1, 'd')",
+                    "INSERT INTO UT_Notes_Data (Notes_NId, Data_NId) VALUES (1, 2), (2, 2), (3, 2), (4, 2), (2, 1), (3, 1)"}
+                oDB.ExecuteNonQuery(sSql)
+            Next
+            ' Nepal's value (data 2) changed: notes 2 and 3 stay on India's value, notes 1 and 4 go.
+            Call New ChangedDataNids(oDB, "2", "UT_").CheckDataNidExistenceForNotes()
+            Assert.Equal("2,3", oDB.ExecuteScalar("SELECT GROUP_CONCAT(Notes_NId ORDER BY Notes_NId) FROM UT_Notes_en").ToString)
+        End Using
+    End Sub
+
     Private Shared Sub Click(ByVal oForm As Form, ByVal sButton As String)
         DataAdmin2.Invoke(DataAdmin2.Member(oForm, sButton), "OnClick", EventArgs.Empty)
         Application.DoEvents()
