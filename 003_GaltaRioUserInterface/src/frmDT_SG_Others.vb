@@ -220,7 +220,7 @@ Partial Public Class frmDT_SG_Others
     End Function
 
     Private Sub UltraGridOthers_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles UltraGridOthers.KeyPress
-        gbDL_AppSaved = False
+        gbDT_AppSaved = False
         ' Ctrl+C, Ctrl+V and Ctrl+F arrive in KeyPress as characters 3, 22 and 6.
         Select Case Asc(e.KeyChar)
             Case Copy  'to handle copy (ctrl+c)

@@ -414,7 +414,7 @@ Public Class frmDT_Unit
 
     Private Sub UltraGridUnit_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles UltraGridUnit.KeyPress
 
-        gbDL_AppSaved = False
+        gbDT_AppSaved = False
 
         ' Sets whether the key press from the user is Copy or Paste
         Select Case AscW(e.KeyChar)
