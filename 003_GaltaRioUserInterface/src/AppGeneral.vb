@@ -1849,7 +1849,7 @@ Module AppGeneral
         bmp = Nothing
         g.Dispose()
         g = Nothing
-        stream.Dispose()
+        ' The stream is not closed: the image reads from it when it is saved.
         stream = Nothing
         img.Dispose()
         img = Nothing
