@@ -730,7 +730,7 @@ Public Class frmDT_Unit
                             UltraGridUnit.Rows(i).Cells("IMAGE").Value = ""
                             UltraGridUnit.Rows(i).Cells("IMAGE").Appearance.Image = System.Drawing.Image.FromStream(ms)
                             UltraGridUnit.Rows(i).Cells("IMAGE").Style = Infragistics.Win.UltraWinGrid.ColumnStyle.EditButton
-                            ms.Dispose()
+                            ' The stream stays open for as long as the image uses it.
 
                         Else
                             UltraGridUnit.Rows(i).Cells("IMAGE").Appearance.Image = Nothing
@@ -999,12 +999,15 @@ Public Class frmDT_Unit
     Private Sub OpenFileDialog1_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
         Try
             UltraGridUnit.Rows(miRownum).Cells("IMAGE").Value = ""
-            UltraGridUnit.Rows(miRownum).Cells("IMAGE").Appearance.Image = GetImage(System.Drawing.Image.FromFile(OpenFileDialog1.FileName), System.Math.Min(16, System.Drawing.Image.FromFile(OpenFileDialog1.FileName).Width), System.Math.Min(16, System.Drawing.Image.FromFile(OpenFileDialog1.FileName).Height))
+            ' GetImage disposes the picture it is given, so its size is read first.
+            Dim oSrcImg As System.Drawing.Image = System.Drawing.Image.FromFile(OpenFileDialog1.FileName)
+            Dim iWidth As Integer = oSrcImg.Width, iHeight As Integer = oSrcImg.Height
+            UltraGridUnit.Rows(miRownum).Cells("IMAGE").Appearance.Image = GetImage(oSrcImg, System.Math.Min(16, iWidth), System.Math.Min(16, iHeight))
             UltraGridUnit.Rows(miRownum).Cells("IMAGE").Style = Infragistics.Win.UltraWinGrid.ColumnStyle.EditButton
             ' The path is kept so UpdateImages can take the file extension from it.
             UltraGridUnit.Rows(miRownum).Cells("IMAGE").Tag = OpenFileDialog1.FileName
-            UltraGridUnit.Rows(miRownum).Cells("WIDTH").Value = System.Drawing.Image.FromFile(OpenFileDialog1.FileName).Width
-            UltraGridUnit.Rows(miRownum).Cells("HEIGHT").Value = System.Drawing.Image.FromFile(OpenFileDialog1.FileName).Height
+            UltraGridUnit.Rows(miRownum).Cells("WIDTH").Value = iWidth
+            UltraGridUnit.Rows(miRownum).Cells("HEIGHT").Value = iHeight
 
 
         Catch ex As Exception
