@@ -847,10 +847,10 @@ Public Class frmDT_SG_Val
             Me.ultragridsubval.DisplayLayout.Scrollbars = Scrollbars.Both
             Me.ultragridsubval.DisplayLayout.ScrollStyle = ScrollStyle.Deferred
 
-            Me.ResumeLayout()
-
         Catch ex As Exception
             ShowErrorMessage(ex)
+        Finally
+            Me.ResumeLayout()
         End Try
 
 

@@ -571,12 +571,13 @@ Public Class frmDT_IUS
             End With
             SetUltraGrid(UltraGridIUS, False)
             AfterFillReaddOnlyGrid(UltraGridIUS)
-            Me.ResumeLayout()
 
             UltraGridIUS.DisplayLayout.Bands(0).Columns(COL_IND_NAME).CellActivation = Activation.Disabled
         Catch ex As Exception
             ShowErrorMessage(ex)
 
+        Finally
+            Me.ResumeLayout()
         End Try
     End Sub
 #End Region

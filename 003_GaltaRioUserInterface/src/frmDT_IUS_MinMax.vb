@@ -257,9 +257,10 @@ Public Class frmDT_IUS_MinMax
                 .GroupByBox.Hidden = False
                 .Override.AllowAddNew = AllowAddNew.Yes
             End With
-            Me.ResumeLayout()
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
+        Finally
+            Me.ResumeLayout()
         End Try
 
     End Sub

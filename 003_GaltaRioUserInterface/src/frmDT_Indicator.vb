@@ -482,9 +482,10 @@ Public Class frmDT_Indicator
                 UltraGridInd.Rows(0).Cells(COL_NAME).Activated = True
                 Call CheckGlobalItemSelected(UltraGridInd)
             End If
-            Me.ResumeLayout()
         Catch ex As System.Exception
             ShowErrorMessage(ex)
+        Finally
+            Me.ResumeLayout()
         End Try
 
     End Sub

@@ -458,9 +458,10 @@ Partial Public Class frmDT_SG_Others
                 UltraGridOthers.Rows(0).Cells(COL_NAME).Activated = True
                 CheckGlobalItemSelected(UltraGridOthers)
             End If
-            Me.ResumeLayout()
         Catch ex As Exception
             ShowErrorMessage(ex)
+        Finally
+            Me.ResumeLayout()
         End Try
 
     End Sub

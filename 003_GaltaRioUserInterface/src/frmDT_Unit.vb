@@ -604,9 +604,10 @@ Public Class frmDT_Unit
                 UltraGridUnit.Rows(0).Cells(COL_NAME).Activated = True
                 CheckGlobalItemSelected(UltraGridUnit)
             End If
-            Me.ResumeLayout()
         Catch ex As Exception
             ShowErrorMessage(ex)
+        Finally
+            Me.ResumeLayout()
         End Try
     End Sub
 
