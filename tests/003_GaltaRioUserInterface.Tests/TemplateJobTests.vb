@@ -121,6 +121,22 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
+    Public Sub TypingInAStepsGridMarksTheTemplateUnsaved()
+        Dim bDTSaved As Object = DataAdmin2.G("gbDT_AppSaved"), bDLSaved As Object = DataAdmin2.G("gbDL_AppSaved")
+        For Each sStep As String() In From s In {"frmDT_Indicator UltraGridInd", "frmDT_Unit UltraGridUnit", "frmDT_SG_Sex UltraGridSex", "frmDT_SG_Location UltraGridLoc",
+                                                  "frmDT_SG_Age UltraGridAge", "frmDT_SG_Others UltraGridOthers", "FrmDT_SG_Val ultragridsubval"} Select s.Split(" "c)
+            Dim oGrid As Control = Ctl(OpenStep(sStep(0)), sStep(1))
+            DataAdmin2.SetG("gbDT_AppSaved", True)
+            DataAdmin2.SetG("gbDL_AppSaved", True)
+            oGrid.GetType().GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oGrid, {New KeyPressEventArgs("a"c)})
+            Assert.False(CBool(DataAdmin2.G("gbDT_AppSaved")), sStep(0))
+            Assert.True(CBool(DataAdmin2.G("gbDL_AppSaved")), sStep(0))
+        Next
+        DataAdmin2.SetG("gbDT_AppSaved", bDTSaved)
+        DataAdmin2.SetG("gbDL_AppSaved", bDLSaved)
+    End Sub
+
+    <Fact>
     Public Sub ClassificationShapeButtonsMarkOnlyTheChosenShape()
         Dim oIC As Form = OpenStep("frmDT_IndClassifications")
         Dim oCircle As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton = Ctl(oIC, "shpCircle")
