@@ -36,7 +36,7 @@ Partial Public Class frmDCR_TargetDB
         Dim i, iRow As Integer
 
         Try
-            ConnectDatabase()
+            If Not ConnectDatabase() Then Exit Sub
             Dim sPrefix As String = goUserSelection_DCR.DataPrefix
             Dim sLanguage As String = goUserSelection_DCR.DefaultLanguage
             For i = 0 To msElements.GetUpperBound(0)
