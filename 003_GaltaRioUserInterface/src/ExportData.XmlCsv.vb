@@ -159,7 +159,7 @@ Partial Module ExportData
                         For counter = 1 To 2
                             Out.Write(delim)
                             Out.Write(""""c)
-                            Out.Write(Row(counter))
+                            Out.Write(Row(counter).ToString.Replace("""", """"""))
                             Out.Write(""""c)
                             delim = ","
                         Next
@@ -199,7 +199,7 @@ Partial Module ExportData
                     delim = ""
                     For counter = 0 To lLV.Columns.Count - 1
                         Out.Write(delim)
-                        Out.Write(lLV.Columns(counter).Text)
+                        Out.Write("""" & lLV.Columns(counter).Text.Replace("""", """""") & """")
                         delim = ","
                     Next
                     Out.WriteLine()
@@ -212,7 +212,7 @@ Partial Module ExportData
                             ' Text is always a String, so every subitem is written in quotes.
                             If TypeOf (lsi.Text) Is String Then
                                 Out.Write(""""c)
-                                Out.Write(lsi.Text)
+                                Out.Write(lsi.Text.Replace("""", """"""))
 
                                 Out.Write(""""c)
                             Else
@@ -229,7 +229,7 @@ Partial Module ExportData
                         Dim lDT As DataTable = CType(oDataObject, DataTable)
                         For Each Col As DataColumn In lDT.Columns
                             Out.Write(delim)
-                            Out.Write(Col.ColumnName)
+                            Out.Write("""" & Col.ColumnName.Replace("""", """""") & """")
                             delim = ","
                         Next
                         Out.WriteLine()
@@ -238,10 +238,11 @@ Partial Module ExportData
                         If mTranslationType = 2 Or mTranslationType = 1 Then
                             For Each Row As DataRow In lDT.Rows
                                 delim = ""
+                                If Row.RowState = DataRowState.Deleted Then Continue For
                                 For counter = 1 To 2
                                     Out.Write(delim)
                                     Out.Write(""""c)
-                                    Out.Write(Row(counter))
+                                    Out.Write(Row(counter).ToString.Replace("""", """"""))
                                     Out.Write(""""c)
                                     delim = ","
                                 Next
@@ -256,7 +257,7 @@ Partial Module ExportData
                                         Out.Write(delim)
                                         If TypeOf (field) Is String Then
                                             Out.Write(""""c)
-                                            Out.Write(field)
+                                            Out.Write(CStr(field).Replace("""", """"""))
 
                                             Out.Write(""""c)
                                         ElseIf IsDBNull(field) Then
