@@ -107,7 +107,7 @@ Partial Friend Module ExportData
         End Try
 
         If bLaunchFile = True Then
-            If sFileName.Length > 0 Then
+            If Len(sFileName) > 0 Then
                 Try
                     Dim MyProcessStartInfo As New ProcessStartInfo(sFileName)
                     MyProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
