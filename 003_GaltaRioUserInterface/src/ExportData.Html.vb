@@ -281,7 +281,7 @@ Partial Module ExportData
                         oSubItem.ForeColor.B = AppGeneral.goGlobalColor.B) Then
                             bIsSupplemental = True
                         End If
-                        sMap = oSubItem.Text
+                        sMap = HtmlText(oSubItem.Text)
                         If bIsSupplemental = True Then
                             oStreamWriter.Write(sFont & "<font color='" & ColorTranslator.ToHtml(AppGeneral.goGlobalColor) & "'>")
                             oStreamWriter.Write(sMap)
@@ -414,7 +414,7 @@ Partial Module ExportData
                             Next
                         End If
 
-                        sMap = IIf(IsDBNull(oDataView(J).Item(sColName(i))), "", oDataView(J).Item(sColName(i)))
+                        sMap = HtmlText(IIf(IsDBNull(oDataView(J).Item(sColName(i))), "", oDataView(J).Item(sColName(i))))
 
                         If bIsSupplemental Then
                             oStreamWriter.Write(sFont & "<font color='" & ColorTranslator.ToHtml(AppGeneral.goGlobalColor) & "'>")
