@@ -210,6 +210,24 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
+    Public Sub HighlightedSortFieldsMoveDownTogether()
+        OpenExportDatabase("1", "1,2")
+        DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "EXP", "frmEXP_Sort")
+        Dim oSort As Form = Shown("frmEXP_Sort")
+        Dim oAvl As ListView = CType(DataAdmin2.Member(oSort, "lstSortAvl"), ListView)
+        Dim oSel As ListView = CType(DataAdmin2.Member(oSort, "lstSortSel"), ListView)
+        For i As Integer = 0 To 2 : oAvl.Items(i).Selected = True : Next
+        DataAdmin2.Invoke(oSort, "lstSortAvl_SelectItems", Nothing, EventArgs.Empty)
+        oSel.Items(0).Selected = True : oSel.Items(1).Selected = True
+        DataAdmin2.Invoke(oSort, "btnSortDown_Click", Nothing, EventArgs.Empty)
+        Assert.Equal("Area_Name ASC,TimePeriod ASC,Area_ID ASC", DataAdmin2.G("gsEXP_Sort"))
+        ' The block at the bottom stays as it is.
+        DataAdmin2.Invoke(oSort, "btnSortDown_Click", Nothing, EventArgs.Empty)
+        Assert.Equal("Area_Name ASC,TimePeriod ASC,Area_ID ASC", DataAdmin2.G("gsEXP_Sort"))
+        DataAdmin2.SetG("gsEXP_Sort", "")
+    End Sub
+
+    <Fact>
     Public Sub AUnitPickedAtTheElementsStepNarrowsTheExportToIt()
         Using oConnection As DI5_DB.DataBase = moDb.Open()
             oConnection.ExecuteNonQuery("INSERT INTO UT_Unit_en (Unit_NId, Unit_Name, Unit_GId, Unit_Global) VALUES (2, 'Number', 'NUMBER', 0)")
@@ -258,6 +276,16 @@ Public Class ImportExportSplitTests
         Dim oSheet As Microsoft.Office.Interop.Excel.Worksheet = CType(oBook.Worksheets(1), Microsoft.Office.Interop.Excel.Worksheet)
         Assert.Contains("Literacy rate", CellTexts(oSheet))
         oBook.Close(False)
+    End Sub
+
+    <Fact>
+    Public Sub AQuoteInAGridValueStaysInsideItsCsvField()
+        Dim oTable As New DataTable
+        oTable.Columns.Add("Indicator_Name")
+        oTable.Columns.Add("Unit_Name")
+        oTable.Rows.Add("Children ""under 5""", "Percent")
+        Dim sFile As String = Export("", "CSV", oTable)
+        Assert.Equal("""Children """"under 5"""""",""Percent""", File.ReadAllLines(sFile)(1))
     End Sub
 
     Private Shared Function CellTexts(ByVal oSheet As Microsoft.Office.Interop.Excel.Worksheet) As List(Of String)
