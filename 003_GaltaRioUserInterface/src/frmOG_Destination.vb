@@ -116,6 +116,7 @@ Public Class frmOG_Destination
             ' while the tab is being removed.
             mbClosing = True
             goOnlineGallery.Dispose()
+            goOnlineGallery = Nothing
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
 
         End If

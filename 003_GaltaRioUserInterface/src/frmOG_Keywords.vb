@@ -193,6 +193,7 @@ Public Class frmOG_Keywords
             ' Excel_Navigation must run before Dispose, because it still uses
             ' goOnlineGallery.ExcelApp.
             goOnlineGallery.Dispose()
+            goOnlineGallery = Nothing
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub

@@ -80,6 +80,7 @@ Public Class frmOG_Publish
       'Added following lines to dispose
       'the OG object so that publish task won't run in the background
       AppGeneral.goOnlineGallery.Dispose()
+      AppGeneral.goOnlineGallery = Nothing
       AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
     End If
   End Sub
@@ -95,6 +96,7 @@ Public Class frmOG_Publish
       oBackGroundWorker = Nothing
 
       AppGeneral.goOnlineGallery.Dispose()
+      AppGeneral.goOnlineGallery = Nothing
       AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
     Catch ex As Exception
       AppGeneral.ShowMsg(AppGeneral.MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
