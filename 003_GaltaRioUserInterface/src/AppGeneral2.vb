@@ -1707,7 +1707,7 @@ Module AppGeneral2
                 '' ==== 'shp' Process
 
                 alShpShxDbfInfo = dtrMap.GetString(1).Split(","C)
-                alShpBytes = New Byte(CInt(alShpShxDbfInfo(0))) {}
+                alShpBytes = New Byte(CInt(alShpShxDbfInfo(0)) - 1) {}
                 oShpFileStream = New System.IO.FileStream(sPath & "/" & sFileName & ".Shp", System.IO.FileMode.Create)
                 oShpWriter = New System.IO.BinaryWriter(oShpFileStream)
                 dtrMap.GetBytes(2, 0, alShpBytes, 0, CInt(alShpShxDbfInfo(0)))
@@ -1720,7 +1720,7 @@ Module AppGeneral2
 
                 '' ==== 'shx' Process
 
-                alShxBytes = New Byte(CInt(alShpShxDbfInfo(1))) {}
+                alShxBytes = New Byte(CInt(alShpShxDbfInfo(1)) - 1) {}
                 oShxFileStream = New System.IO.FileStream(sPath & "/" & sFileName & ".Shx", System.IO.FileMode.Create)
                 oShxWriter = New System.IO.BinaryWriter(oShxFileStream)
                 dtrMap.GetBytes(3, 0, alShxBytes, 0, CInt(alShpShxDbfInfo(1)))
@@ -1732,7 +1732,7 @@ Module AppGeneral2
 
                 '' ==== 'dbf' Process
 
-                ReDim aData(CInt(alShpShxDbfInfo(2)))
+                ReDim aData(CInt(alShpShxDbfInfo(2)) - 1)
                 oDbfFileStream = New System.IO.FileStream(sPath & "/" & sFileName & ".Dbf", System.IO.FileMode.Create)
                 oDbfWriter = New System.IO.BinaryWriter(oDbfFileStream)
                 dtrMap.GetBytes(4, 0, aData, 0, CInt(alShpShxDbfInfo(2)))
