@@ -609,13 +609,12 @@ Public Class frmDC_Contents
         txtHomePageButtonText.Enabled = False
         ClearValuesForNewHomePageButton()
 
+        Static oToolTip As New ToolTip
         If CanAddNewHomePageButton() = True Then
             cmdAddButton.Text = "Add"
             cmdAddButton.Enabled = True
             cmdNewHomeButton.Enabled = True
             cmdUrlBrowse.Enabled = True
-            Dim oToolTip As New ToolTip
-
             oToolTip.SetToolTip(cmdAddButton, AddText)
 
         Else
@@ -623,7 +622,6 @@ Public Class frmDC_Contents
             cmdAddButton.Text = "Update"
             cmdAddButton.Enabled = False
             cmdUrlBrowse.Enabled = False
-            Dim oToolTip As New ToolTip
 
 
             oToolTip.SetToolTip(cmdAddButton, UpdateText)

@@ -151,7 +151,7 @@ Public Class frmSPT_Process
         col_location.Width = lstFile.Width
         btnopen.Width = 25
         btnopen.Height = 21
-        Dim tltp As New System.Windows.Forms.ToolTip
+        Static tltp As New System.Windows.Forms.ToolTip
         With tltp
             .SetToolTip(btnopen, GetLngStringValue(oLanguage, "BROWSE"))
         End With

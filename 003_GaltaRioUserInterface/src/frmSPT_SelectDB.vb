@@ -190,7 +190,7 @@ Public Class frmSPT_SelectDB
         Dim oXMLDoc As System.Xml.XmlDocument
         ApplyFont(Me)
         oXMLDoc = GetLanguageFile("")
-        Dim ToolTip1 As ToolTip
+        Static ToolTip1 As ToolTip
         uc_DI5_CaptionBar.diprop_CaptionLeft = GetLngStringValue(oXMLDoc, "SPT_STEP_1")
         SetToolBarText(oXMLDoc, DI5_ToolBar1)
         uc_DI5_NavigationBar1.diprop_SetForms = garrSPTForms
@@ -199,7 +199,7 @@ Public Class frmSPT_SelectDB
         SetSelectionList(oXMLDoc, DI5_SelectionList)
         Me.btnopen.Width = 25
         Me.btnopen.Height = 21
-        ToolTip1 = New ToolTip
+        If ToolTip1 Is Nothing Then ToolTip1 = New ToolTip
         With ToolTip1
             .SetToolTip(Me.btnopen, GetLngStringValue(oXMLDoc, "BROWSE"))
         End With
