@@ -83,10 +83,17 @@ Public Class CustomizationGalleryJobTests
     <Fact>
     Public Sub IndicatorStepSavesItsTreesToPref()
         NewCustomization()
+        ' The last tree (Convention) is stored as disabled, and stays so.
+        Dim oPref As New DI5_INIFile.DI5_IniFileReader(Work & "Pref.xml")
+        oPref.SetIniValue("indicator", "treeviews", "1,0,0,0,0,0,-1")
+        oPref.OutputFilename = Work & "Pref.xml"
+        oPref.Save()
         Dim oForm As Form = ShowStep("frmDC_Indicator")
         CType(DataAdmin2.Member(oForm, "chkShowIUS"), CheckBox).Checked = True
         DataAdmin2.Invoke(oForm, "setValueInPref")
-        Assert.Equal("True", New DI5_INIFile.DI5_IniFileReader(Work & "Pref.xml").GetIniValue("indicator", "showIUS"))
+        oPref = New DI5_INIFile.DI5_IniFileReader(Work & "Pref.xml")
+        Assert.Equal("True", oPref.GetIniValue("indicator", "showIUS"))
+        Assert.Equal("1,0,0,0,0,0,-1", oPref.GetIniValue("indicator", "treeviews"))
     End Sub
 
     <Fact>
@@ -158,6 +165,20 @@ Public Class CustomizationGalleryJobTests
         CType(DataAdmin2.Member(DataAdmin2.Member(oKeywords, "uc_DI5_NavigationBar1"), "btnNext"), Button).PerformClick()
         Application.DoEvents()
         Assert.Same(Child("frmOG_Destination"), mo.Main.ActiveMdiChild)
+    End Sub
+    <Fact>
+    Public Sub OnlineGalleryCancelledAtItsFirstStepStartsAfreshNextTime()
+        DataAdmin2.Invoke(mo.Main, "lnlOG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnlOG_New"), Nothing)
+        Application.DoEvents()
+        Dim oFirst As Object = DataAdmin2.G("goOnlineGallery")
+        DataAdmin2.OnDialog("frmMessage", Sub(oBox) CType(oBox.Controls.Find("btnYes", True)(0), Button).PerformClick())
+        DataAdmin2.Invoke(Child("frmOG_Select"), "uc_DI5_NavigationBar1_DINav_Cancel_Clicked")
+        Application.DoEvents()
+        DataAdmin2.Invoke(mo.Main, "lnlOG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnlOG_New"), Nothing)
+        Application.DoEvents()
+        Dim oGallery As Object = DataAdmin2.G("goOnlineGallery")
+        Assert.NotSame(oFirst, oGallery)
+        Assert.False(CBool(DataAdmin2.Member(oGallery, "disposedValue")))
     End Sub
     <Fact>
     Public Sub PublishCopiesEachWorkbookIntoTheGalleryAndShowsAKeywordFailure()
