@@ -298,8 +298,7 @@ Partial Public Class frmDL_TranslateLanguage
             Finally
                 'release the objects
                 For Each oWb In oApp.Workbooks
-                    oWb.Save()
-                    oWb.Close(True)
+                    oWb.Close(False)
                 Next
                 oExcel.Close()
                 currentCulture.CurrentCulture = currentCultureInfo
