@@ -214,7 +214,7 @@ Partial Public Class frmDL_TranslateLanguage
 
 	Private Sub replace_txt(ByVal findTxt As String, ByVal replaceTxt As String, ByVal rowNumber As String, ByVal matchCase As Boolean, ByVal matchWholeWord As Boolean, ByVal matchWordOnly As Boolean)
 		Dim icount As Integer
-		Dim newString As String = ""
+		Dim newString As String = Nothing
 
 		Dim selRowObj As DataRow
 		' The row number arrives as a String, so CInt converts it for every grid access.
@@ -302,9 +302,7 @@ Partial Public Class frmDL_TranslateLanguage
 			newString = replaceTxt
 		End If
 
-		' An empty result leaves the row unchanged, so a replacement that would empty the cell
-		' is not stored.
-		If newString.Length > 0 Then
+		If newString IsNot Nothing Then
 			selRowObj.Item(2) = newString
 			mDataTable.AcceptChanges()
 			moDL_UltraGrid.Rows(CInt(rowNumber)).Cells(2).Activated = True
