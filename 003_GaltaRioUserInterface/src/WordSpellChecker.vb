@@ -329,10 +329,9 @@ Partial Public Class WordSpellChecker
                     If oDataGrid.DisplayLayout.Bands(0).Columns(iCol).Hidden = False Then
                         sCellText = oDataGrid.Rows(iRow).Cells(iCol).Text
 
-                        ' String.Replace is case-sensitive and also matches inside longer
-                        ' words. For example, "colour" to "color" turns "colours" into
-                        ' "colors" but leaves "Colour" alone.
-                        sTemptext = sCellText.Replace(sOldText, sUpdatedText)
+                        ' The match is case-sensitive and takes whole words only. For example,
+                        ' "colour" to "color" leaves "colours" and "Colour" alone.
+                        sTemptext = System.Text.RegularExpressions.Regex.Replace(sCellText, "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(sOldText) & "(?!\w)", sUpdatedText.Replace("$", "$$"))
 
                         ' The texts are compared after trimming, so a change that only adds or
                         ' removes outer spaces is not written.
@@ -464,7 +463,7 @@ Partial Public Class WordSpellChecker
 
                 sTempText = ""
                 sCellText = ooDataRowView(msTextColumnName).ToString
-                sTempText = sCellText.Replace(sOldText, sUpdatedText)
+                sTempText = System.Text.RegularExpressions.Regex.Replace(sCellText, "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(sOldText) & "(?!\w)", sUpdatedText.Replace("$", "$$"))
 
                 iCurrNid = CType(ooDataRowView(msNIDColumnName), Integer)
                 iParentNid = CType(ooDataRowView(msParentNIDColName), Integer)
@@ -733,7 +732,7 @@ Partial Public Class WordSpellChecker
             For Each oDataRowView In moDV
                 sTemptext = ""
                 sCellText = oDataRowView(msTextColumnName).ToString
-                sTemptext = sCellText.Replace(sOldText, sUpdatedText)
+                sTemptext = System.Text.RegularExpressions.Regex.Replace(sCellText, "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(sOldText) & "(?!\w)", sUpdatedText.Replace("$", "$$"))
                 ' checkForDuplicacy and updateRecordsInTable both read miCurrentNID, so it has
                 ' to hold this row's NID before either is called. After the loop it holds the
                 ' last row's NID.
