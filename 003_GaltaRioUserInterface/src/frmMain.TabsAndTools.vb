@@ -521,6 +521,7 @@ Partial Public Class frmMain
         mbShowSpellingOptions = False
         moFrmSpelling = New frmSpelling()
         moFrmSpelling.ShowDialog()
+        moFrmSpelling.Dispose()
 
         If mbShowSpelling Then
             ' This list must match the forms that mnuEdit_Click enables Spelling for. A name
