@@ -88,6 +88,18 @@ Public Class LanguageJobTests
     End Sub
 
     <Fact>
+    Public Sub AKeyOfTheTargetFileThatTheSourceLacksLeavesTheOtherTranslationsShown()
+        Try
+            File.WriteAllText(msWork & "/DI_French [fr].xml", "<?xml version=""1.0""?><!DOCTYPE language [<!ELEMENT language (item*)><!ELEMENT item EMPTY><!ATTLIST item id ID #REQUIRED value CDATA #REQUIRED>]>" & _
+                "<language><item id=""OLDKEY"" value=""Vieux"" /><item id=""APPLY"" value=""Appliquer"" /></language>")
+            Dim oDt As DataTable = CType(DataAdmin2.Member(OpenXmlTranslation(), "moDL_UltraGrid").DataSource, DataTable)
+            Assert.Equal("Appliquer", oDt.Select("[Key Value] = 'APPLY'")(0)(2).ToString())
+        Finally
+            mo.CloseTabs("DL")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ATranslatedStringIsSavedIntoTheInterfaceLanguageFile()
         Try
             Dim oTr As Form = OpenXmlTranslation()
@@ -217,6 +229,29 @@ Public Class LanguageJobTests
     End Sub
 
     <Fact>
+    Public Sub RenamingALanguageOnTheTargetStepKeepsItsPageDirection()
+        Dim sList As String = mo.AppDir & "/Templates/Destination_Language.xml"
+        Dim sOld As String = File.ReadAllText(sList)
+        Try
+            Dim oTo As Form = TargetStep()
+            DataAdmin2.Invoke(oTo, "DI5_SelectionList_ClickAVL", "DI_Arabic [ar]")
+            Dim oTimer As Timer = Answer(New List(Of String), Nothing, GetType(FrmDL_NewLanguage), Sub(oNew)
+                                                                                                      CType(DataAdmin2.Member(oNew, "txtBx_LngName"), TextBox).Text = "Egyptian Arabic"
+                                                                                                      CType(DataAdmin2.Member(oNew, "cmdOk"), Button).PerformClick()
+                                                                                                      If oNew.Visible Then oNew.Close()
+                                                                                                  End Sub)
+            ClickToolBar(CType(DataAdmin2.Member(oTo, "DI5_ToolBar1"), DI5_ToolBar.DI5_ToolBar), DI5_ToolBar.clsButton.ButtonTypes.btnRekeyStart)
+            oTimer.Stop()
+            Dim oXml As New Xml.XmlDocument
+            oXml.Load(sList)
+            Assert.Equal("rtl", oXml.SelectSingleNode("//Destination[LANGUAGE_NAME='DI_Egyptian Arabic [ar]']/PAGEDIRECTION").InnerText)
+        Finally
+            mo.CloseTabs("DL")
+            File.WriteAllText(sList, sOld)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ATranslationGoesOutToAWorkbookAndComesBackFromItIntoTheLanguageFile()
         Dim sBook As String = msWork & "/French.xls"
         Try
@@ -230,8 +265,10 @@ Public Class LanguageJobTests
             Assert.Equal("AREANAME", oSheet.Cells(4, 1).Value)
             oSheet.Cells(4, 3).Value = "Nom de zone"
             oExcel.Workbooks(1).Close(True)
+            Dim dWritten As Date = File.GetLastWriteTimeUtc(sBook)
             DataAdmin2.Invoke(oTr, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 9)
             oTimer.Stop()
+            Assert.Equal(dWritten, File.GetLastWriteTimeUtc(sBook))
             DataAdmin2.Invoke(oTr, "write_key_Attribute", False, False, False)
             Dim oXml As New Xml.XmlDocument
             oXml.Load(msWork & "/DI_French [fr].xml")
