@@ -1012,7 +1012,7 @@ Public Class frmDT_AreaFeatures
                 ' The reader is read by ordinal. The layer query must return the size string at
                 ' ordinal 1 and the shp, shx and dbf blobs at ordinals 2, 3 and 4.
                 Dim sLayerSizes() As String = .GetString(1).Split(CType(",", Char))
-                ReDim bMap(CInt(sLayerSizes(0)))
+                ReDim bMap(CInt(sLayerSizes(0)) - 1)
 
                 fsShp = New System.IO.FileStream(gsFldrTemp & "/" & .Item("Layer_NId").ToString & ".Shp", System.IO.FileMode.Create)
                 bwShp = New System.IO.BinaryWriter(fsShp)
@@ -1027,7 +1027,7 @@ Public Class frmDT_AreaFeatures
                 Dim bwShx As System.IO.BinaryWriter
                 Dim bMapx() As Byte
 
-                ReDim bMapx(CInt(sLayerSizes(1)))
+                ReDim bMapx(CInt(sLayerSizes(1)) - 1)
 
                 fsShx = New System.IO.FileStream(gsFldrTemp & "/" & .Item("Layer_NId").ToString & ".Shx", System.IO.FileMode.Create)
                 bwShx = New System.IO.BinaryWriter(fsShx)
@@ -1042,7 +1042,7 @@ Public Class frmDT_AreaFeatures
                 Dim bwDbf As System.IO.BinaryWriter
                 Dim bMapD() As Byte
 
-                ReDim bMapD(CInt(sLayerSizes(2)))
+                ReDim bMapD(CInt(sLayerSizes(2)) - 1)
 
                 fsDbf = New System.IO.FileStream(gsFldrTemp & "/" & .Item("Layer_NId").ToString & ".Dbf", System.IO.FileMode.Create)
                 bwDbf = New System.IO.BinaryWriter(fsDbf)

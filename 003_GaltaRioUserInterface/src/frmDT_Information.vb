@@ -633,7 +633,7 @@ Public Class frmDT_Information
                     iLen = (myReader.GetString(1)).Split(","c)
 
                     'Shape file
-                    ReDim biShp(iLen(0))
+                    ReDim biShp(CInt(iLen(0)) - 1)
                     ' FileMode.Create overwrites any existing file of the same name.
                     fsShp = New IO.FileStream(p_DestinationPath & "/" & rowLayer("Layer_Name").ToString & ".Shp", IO.FileMode.Create)
                     bwShp = New IO.BinaryWriter(fsShp)
@@ -644,7 +644,7 @@ Public Class frmDT_Information
                     fsShp.Close()
 
                     'Shapex file
-                    ReDim biShx(iLen(1))
+                    ReDim biShx(CInt(iLen(1)) - 1)
                     fsShx = New IO.FileStream(p_DestinationPath & "/" & rowLayer("Layer_Name").ToString & ".Shx", IO.FileMode.Create)
                     bwShx = New IO.BinaryWriter(fsShx)
                     myReader.GetBytes(3, 0, biShx, 0, CInt(iLen(1)))
@@ -654,7 +654,7 @@ Public Class frmDT_Information
                     fsShx.Close()
 
                     'Dbf file
-                    ReDim biDbf(iLen(2))
+                    ReDim biDbf(CInt(iLen(2)) - 1)
                     fsDbf = New IO.FileStream(p_DestinationPath & "/" & rowLayer("Layer_Name").ToString & ".Dbf", IO.FileMode.Create)
                     bwDbf = New IO.BinaryWriter(fsDbf)
                     myReader.GetBytes(4, 0, biDbf, 0, CInt(iLen(2)))
