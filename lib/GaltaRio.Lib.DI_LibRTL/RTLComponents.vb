@@ -472,8 +472,8 @@ Public Class RTLListView
         '  Properties transferred in the managed lParams struct of a Message object
         msg.HWnd = Me.Handle   '  handle for the instance of the control
         msg.Msg = LVM_GETEXTENDEDLISTVIEWSTYLE   '  Message value for extended ListView style
-        msg.LParam = CType(47, IntPtr)   '  Value to instantiate the style by
-        msg.WParam = IntPtr.Zero
+        msg.LParam = CType(LVS_EX_GRIDLINES + LVS_EX_SUBITEMIMAGES, IntPtr)   '  Value to instantiate the style by
+        msg.WParam = CType(LVS_EX_GRIDLINES + LVS_EX_SUBITEMIMAGES, IntPtr)
         ' Goes through this control's own message handling rather than the native SendMessage
         ' declared above.
         Me.WndProc(msg)   '  passes the Message to the framework for processing as a Windows message
