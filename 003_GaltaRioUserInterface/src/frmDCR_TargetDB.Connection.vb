@@ -108,6 +108,7 @@ Partial Public Class frmDCR_TargetDB
       End If
 
     Catch ex As Exception
+      Call ShowMsg(MessageStrings.Invalid_File_Selection, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
       Return False
 
     Finally
