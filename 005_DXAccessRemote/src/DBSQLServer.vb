@@ -144,6 +144,7 @@ Public Class dbSQLServer
         Return msConnectionString
     End Function
     Public Overrides Function TestConnection(ByVal sConnectionString As String, Optional ByVal bSource As Boolean = False) As Boolean
+        If Not IsNothing(moConnection) Then moConnection.Dispose()
         moConnection = New Data.SqlClient.SqlConnection(sConnectionString)
         Try
             moConnection.Open()
@@ -165,6 +166,7 @@ Public Class dbSQLServer
     End Sub
     Public Overrides Function GetListObjects() As Object
         Dim oHash As New Hashtable
+        If Not IsNothing(moConnection) Then moConnection.Dispose()
         moConnection = New Data.SqlClient.SqlConnection(msConnectionString)
         moConnection.Open()
         Dim oDatase As IDbCommand
@@ -178,6 +180,7 @@ Public Class dbSQLServer
         Loop
         oReader.Close()
         oReader = Nothing
+        oDatase.Dispose()
         Return oHash
     End Function
     Public Overrides Function GetDatasetINDB() As System.Data.DataTable
@@ -395,8 +398,10 @@ GetTables:
                         moSqlBulkInsert.NotifyAfter = 10
                     End If
                     moSqlBulkInsert.BatchSize = iBulkCount
+                    Dim oSrcReader As IDataReader = Nothing
                     Try
-                        moSqlBulkInsert.WriteToServer(Parent.Source.GetTableRecords(sTable))
+                        oSrcReader = Parent.Source.GetTableRecords(sTable)
+                        moSqlBulkInsert.WriteToServer(oSrcReader)
                     Catch ex As Exception
                         Dim oError As New UploadError
                         With oError
@@ -405,6 +410,8 @@ GetTables:
                             .Errors = ex
                         End With
                         marrErrors.Add(oError)
+                    Finally
+                        If Not IsNothing(oSrcReader) Then oSrcReader.Close()
                     End Try
                 Catch ex2 As Exception
                     Dim oError As New UploadError
@@ -432,6 +439,7 @@ GetTables:
         Next
         For Each sTempPrefix In sData
             Dim sValsTable As String = QuoteIdentifier(msPrefix & "_Subgroup_Vals_" & sTempPrefix)
+            Try
             oComm.CommandText = "UPDATE " & sValsTable & " SET Subgroup_Val_Age = -1 WHERE Subgroup_Val_Age = 0 OR Subgroup_Val_Age IS NULL"
             oComm.ExecuteNonQuery()
             oComm.CommandText = "UPDATE " & sValsTable & " SET Subgroup_Val_Sex = -1 WHERE Subgroup_Val_Sex = 0 OR Subgroup_Val_Sex IS NULL"
@@ -440,6 +448,8 @@ GetTables:
             oComm.ExecuteNonQuery()
             oComm.CommandText = "UPDATE " & sValsTable & " SET Subgroup_Val_Others = -1 WHERE Subgroup_Val_Others = 0 OR Subgroup_Val_Others IS NULL"
             oComm.ExecuteNonQuery()
+            Catch ex As Exception
+            End Try
         Next
         oComm.Dispose()
         oComm = Nothing
@@ -468,10 +478,10 @@ GetTables:
         Return Nothing
     End Function
     Public Overrides Function GetErrorFile() As String
-        If File.Exists(Application.ExecutablePath & "Upload_Errors.htm") Then
-            File.Delete(Application.ExecutablePath & "Upload_Errors.htm")
+        If File.Exists(Path.Combine(Application.StartupPath, "Upload_Errors.htm")) Then
+            File.Delete(Path.Combine(Application.StartupPath, "Upload_Errors.htm"))
         End If
-        Dim sFileName As String = Application.ExecutablePath & "Upload_Errors.htm"
+        Dim sFileName As String = Path.Combine(Application.StartupPath, "Upload_Errors.htm")
         Dim builder As New System.Text.StringBuilder
         With builder
             For Each oResult As UploadError In marrErrors

@@ -152,6 +152,14 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
+    Public Sub AnIUSAlreadyInTheTargetIsReturnedAndNotAddedAgain()
+        Using oDB As DI5_DB.DataBase = moDb.Open()
+            Assert.Equal(1, CInt(DataAdmin2.Run("Import_LookIn", "CreateSubgroupValues", 1, 1, 1, oDB, DevInfoTables.NewQueries())))
+            Assert.Equal(1, CInt(oDB.ExecuteScalar("SELECT COUNT(*) FROM UT_Indicator_Unit_Subgroup")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheTemplateImportDialogHandsBackTheChosenMetadataFile()
         Dim sFolder As String = Path.Combine(mo.AppDir, "Metadata" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(sFolder)
@@ -198,6 +206,24 @@ Public Class ImportExportSplitTests
         Dim sData As String = Path.Combine(ExportWith("chkDSE", "chkDSE_Blank"), "Data_" & moDb.Name & ".xls")
         Assert.Equal({"2005", "WLD", "World", " "}, Cells(sData, 11, 4))
         Assert.Equal({"2005", "IND", "India", " "}, Cells(sData, 12, 4))
+        DataAdmin2.SetG("gsEXP_Sort", "")
+    End Sub
+
+    <Fact>
+    Public Sub HighlightedSortFieldsMoveDownTogether()
+        OpenExportDatabase("1", "1,2")
+        DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "EXP", "frmEXP_Sort")
+        Dim oSort As Form = Shown("frmEXP_Sort")
+        Dim oAvl As ListView = CType(DataAdmin2.Member(oSort, "lstSortAvl"), ListView)
+        Dim oSel As ListView = CType(DataAdmin2.Member(oSort, "lstSortSel"), ListView)
+        For i As Integer = 0 To 2 : oAvl.Items(i).Selected = True : Next
+        DataAdmin2.Invoke(oSort, "lstSortAvl_SelectItems", Nothing, EventArgs.Empty)
+        oSel.Items(0).Selected = True : oSel.Items(1).Selected = True
+        DataAdmin2.Invoke(oSort, "btnSortDown_Click", Nothing, EventArgs.Empty)
+        Assert.Equal("Area_Name ASC,TimePeriod ASC,Area_ID ASC", DataAdmin2.G("gsEXP_Sort"))
+        ' The block at the bottom stays as it is.
+        DataAdmin2.Invoke(oSort, "btnSortDown_Click", Nothing, EventArgs.Empty)
+        Assert.Equal("Area_Name ASC,TimePeriod ASC,Area_ID ASC", DataAdmin2.G("gsEXP_Sort"))
         DataAdmin2.SetG("gsEXP_Sort", "")
     End Sub
 
@@ -250,6 +276,16 @@ Public Class ImportExportSplitTests
         Dim oSheet As Microsoft.Office.Interop.Excel.Worksheet = CType(oBook.Worksheets(1), Microsoft.Office.Interop.Excel.Worksheet)
         Assert.Contains("Literacy rate", CellTexts(oSheet))
         oBook.Close(False)
+    End Sub
+
+    <Fact>
+    Public Sub AQuoteInAGridValueStaysInsideItsCsvField()
+        Dim oTable As New DataTable
+        oTable.Columns.Add("Indicator_Name")
+        oTable.Columns.Add("Unit_Name")
+        oTable.Rows.Add("Children ""under 5""", "Percent")
+        Dim sFile As String = Export("", "CSV", oTable)
+        Assert.Equal("""Children """"under 5"""""",""Percent""", File.ReadAllLines(sFile)(1))
     End Sub
 
     Private Shared Function CellTexts(ByVal oSheet As Microsoft.Office.Interop.Excel.Worksheet) As List(Of String)

@@ -92,8 +92,11 @@ Public Class MetadataMappingJobTests
         Dim oSelect As Form = Child("frmMap_Select")
         Assert.NotNull(oSelect)
         Assert.Equal(NextWithTemplate(oSelect), DataAdmin2.G("gsMap_SrcDatabasePath"))
+        ' Without Jet the step has no database, so its setup error is shown: it is answered.
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
         DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "MAP", "frmMap_Area")
         Application.DoEvents()
+        oTimer.Stop()
         Return Child("frmMap_Area")
     End Function
 
@@ -191,6 +194,7 @@ Public Class MetadataMappingJobTests
             Assert.Equal({"Local registry"}, oCombo.Items.Cast(Of String).ToArray())
             oCombo.SelectedIndex = 0
             Assert.Equal(5, CType(DataAdmin2.Member(oMaster, "lstDataSets"), ListView).Items.Count)
+            Assert.True(CType(DataAdmin2.Member(DataAdmin2.Member(oMaster, "uc_DI5_NavigationBar1"), "btnNext"), Button).Enabled)
 
             ' The update step fills the five categories in about 20 seconds, then says so in a message box.
             Dim iDone() As Integer = {0}
