@@ -478,10 +478,10 @@ GetTables:
         Return Nothing
     End Function
     Public Overrides Function GetErrorFile() As String
-        If File.Exists(Path.Combine(Application.StartupPath, "Upload_Errors.htm")) Then
-            File.Delete(Path.Combine(Application.StartupPath, "Upload_Errors.htm"))
-        End If
         Dim sFileName As String = Path.Combine(Application.StartupPath, "Upload_Errors.htm")
+        If File.Exists(sFileName) Then
+            File.Delete(sFileName)
+        End If
         Dim builder As New System.Text.StringBuilder
         With builder
             For Each oResult As UploadError In marrErrors

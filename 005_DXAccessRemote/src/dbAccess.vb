@@ -306,8 +306,8 @@ Public Class dbAccess
     End Function
 
     Public Overrides Function GetErrorFile() As String
-        If File.Exists(Path.Combine(Application.StartupPath, "Upload_Errors.htm")) Then File.Delete(Path.Combine(Application.StartupPath, "Upload_Errors.htm"))
         Dim sLogFile As String = Path.Combine(Application.StartupPath, "Upload_Errors.htm")
+        If File.Exists(sLogFile) Then File.Delete(sLogFile)
         Dim oStrBuilder As New StringBuilder
         With oStrBuilder
             Dim oError As UploadError

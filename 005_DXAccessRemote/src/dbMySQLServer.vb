@@ -708,10 +708,10 @@ Public Class dbMySQLServer
     ''' </summary>
     ''' <returns>String containing file path.</returns>
     Overrides Function GetErrorFile() As String
-        If (File.Exists(Path.Combine(Application.StartupPath, "Upload_Errors.htm"))) Then
-            File.Delete(Path.Combine(Application.StartupPath, "Upload_Errors.htm"))
-        End If
         Dim sFileName As String = Path.Combine(Application.StartupPath, "Upload_Errors.htm")
+        If (File.Exists(sFileName)) Then
+            File.Delete(sFileName)
+        End If
         Dim sPageContent As StringBuilder = New StringBuilder()
         Dim upError As UploadError
         With sPageContent
