@@ -331,7 +331,7 @@ Partial Public Class WordSpellChecker
 
                         ' The match is case-sensitive and takes whole words only. For example,
                         ' "colour" to "color" leaves "colours" and "Colour" alone.
-                        sTemptext = System.Text.RegularExpressions.Regex.Replace(sCellText, "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(sOldText) & "(?!\w)", sUpdatedText.Replace("$", "$$"))
+                        sTemptext = ReplaceWholeWord(sCellText, sOldText, sUpdatedText)
 
                         ' The texts are compared after trimming, so a change that only adds or
                         ' removes outer spaces is not written.
@@ -463,7 +463,7 @@ Partial Public Class WordSpellChecker
 
                 sTempText = ""
                 sCellText = ooDataRowView(msTextColumnName).ToString
-                sTempText = System.Text.RegularExpressions.Regex.Replace(sCellText, "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(sOldText) & "(?!\w)", sUpdatedText.Replace("$", "$$"))
+                sTempText = ReplaceWholeWord(sCellText, sOldText, sUpdatedText)
 
                 iCurrNid = CType(ooDataRowView(msNIDColumnName), Integer)
                 iParentNid = CType(ooDataRowView(msParentNIDColName), Integer)
@@ -732,7 +732,7 @@ Partial Public Class WordSpellChecker
             For Each oDataRowView In moDV
                 sTemptext = ""
                 sCellText = oDataRowView(msTextColumnName).ToString
-                sTemptext = System.Text.RegularExpressions.Regex.Replace(sCellText, "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(sOldText) & "(?!\w)", sUpdatedText.Replace("$", "$$"))
+                sTemptext = ReplaceWholeWord(sCellText, sOldText, sUpdatedText)
                 ' checkForDuplicacy and updateRecordsInTable both read miCurrentNID, so it has
                 ' to hold this row's NID before either is called. After the loop it holds the
                 ' last row's NID.
@@ -855,4 +855,18 @@ Partial Public Class WordSpellChecker
         moDV = Nothing
         moWord = Nothing
     End Sub
+
+    ''' <summary>
+    ''' The pattern that matches sWord as a whole word, not inside a longer word.
+    ''' </summary>
+    Friend Shared Function WholeWordPattern(ByVal sWord As String) As String
+        Return "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(sWord) & "(?!\w)"
+    End Function
+
+    ''' <summary>
+    ''' Replaces each whole-word, case-sensitive occurrence of sWord in sText with sNewWord.
+    ''' </summary>
+    Friend Shared Function ReplaceWholeWord(ByVal sText As String, ByVal sWord As String, ByVal sNewWord As String) As String
+        Return System.Text.RegularExpressions.Regex.Replace(sText, WholeWordPattern(sWord), sNewWord.Replace("$", "$$"))
+    End Function
 End Class

@@ -200,7 +200,7 @@ Public Class frmWordSpellChecker
                             rtxt.SelectionColor = Color.Red
                             ' Marks the first whole-word occurrence of the word in the text, which
                             ' is the range Change later replaces.
-                            Dim oWord As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(rtxt.Text, "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(msWords) & "(?!\w)")
+                            Dim oWord As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(rtxt.Text, WordSpellChecker.WholeWordPattern(msWords))
                             If oWord.Success Then rtxt.Select(oWord.Index, oWord.Length)
                             rtxt.SelectionColor = Color.Red
                             rtxt.HideSelection = True
@@ -243,7 +243,7 @@ Public Class frmWordSpellChecker
             If bAllWords = True Then
                 ' The match is case-sensitive, and it changes every whole-word occurrence of
                 ' the word.
-                sRtxtText = System.Text.RegularExpressions.Regex.Replace(rtxt.Text, "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(msWords) & "(?!\w)", sWordSuggested.Replace("$", "$$"))
+                sRtxtText = WordSpellChecker.ReplaceWholeWord(rtxt.Text, msWords, sWordSuggested)
                 ' Lets the caller apply the same change elsewhere.
                 RaiseEvent SpellCheck_ChangeAll(msWords, sWordSuggested)
             Else
