@@ -345,7 +345,8 @@ Public Class frmIMP_SGMatch
                 cmbAvalablelist.SelectedIndex = i
                 sNid = CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)
                 sVal = cmbAvalablelist.SelectedItem.Text
-                If CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(0, 1) = "G" Then
+                Dim bItemHasGid As Boolean = (CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(0, 1) = "G")
+                If bItemHasGid Then
                     bGidFlag = True
                     ' Saved mappings are matched by GID first. When no row matches, or the
                     ' item has no GID, they are matched by subgroup name.
@@ -382,7 +383,7 @@ Public Class frmIMP_SGMatch
                             goIMP_ConnectionTarget.ExecuteNonQuery(CStr(goIMP_QueriesTarget.IMP_Update_MAP_IUS()))
                         Else
 
-                            goIMP_ConnectionTarget.ExecuteNonQuery(CStr(goIMP_QueriesTarget.UpdateStatus("SUB", RemoveQuotes(CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(sVal), CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(0, 1) = "G")))
+                            goIMP_ConnectionTarget.ExecuteNonQuery(CStr(goIMP_QueriesTarget.UpdateStatus("SUB", RemoveQuotes(CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(sVal), bItemHasGid)))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.LinkIndicator("SUB", RemoveQuotes(cmbAvalablelist.Text), sMMdIDNid, False))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(cmbAvalablelist.Text), CInt(sMMdIDNid), 2, True, False))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(cmbAvalablelist.Text), CInt(sMMdIDNid), 2, True, True))
