@@ -243,12 +243,7 @@ Module DE_Module
 
                     ' Horizontal gradient from goGradColor_1 on the left to goGradColor_2 on the
                     ' right, covering only the clip area.
-                    Using oGradient As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, _
-                                    goGradColor_1, goGradColor_2, System.Drawing.Drawing2D.LinearGradientMode.Horizontal)
-                        Using oRegion As New System.Drawing.Region(e.ClipRectangle)
-                            e.Graphics.FillRegion(oGradient, oRegion)
-                        End Using
-                    End Using
+                    FillClipGradient(e, goGradColor_1, goGradColor_2, System.Drawing.Drawing2D.LinearGradientMode.Horizontal)
 
                 Catch ex As Exception
                 Finally
@@ -265,12 +260,7 @@ Module DE_Module
                     Try
                         ' The toolbar gradient runs top to bottom, from goGradColor_TLB_1 to
                         ' goGradColor_TLB_2.
-                        Using oGradient As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, _
-                                        goGradColor_TLB_1, goGradColor_TLB_2, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
-                            Using oRegion As New System.Drawing.Region(e.ClipRectangle)
-                                e.Graphics.FillRegion(oGradient, oRegion)
-                            End Using
-                        End Using
+                        FillClipGradient(e, goGradColor_TLB_1, goGradColor_TLB_2, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
                     Finally
                         DirectCast(oCtrl, Panel).ResumeLayout()
                     End Try
@@ -283,6 +273,17 @@ Module DE_Module
         ' empty Color.
         oCtrl.BackColor = oColor
 
+    End Sub
+
+    ''' <summary>
+    ''' Fills the paint's clip area with a linear gradient; the brush and region are released.
+    ''' </summary>
+    Private Sub FillClipGradient(ByVal e As PaintEventArgs, ByVal oColor1 As Color, ByVal oColor2 As Color, ByVal eMode As System.Drawing.Drawing2D.LinearGradientMode)
+        Using oGradient As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, oColor1, oColor2, eMode)
+            Using oRegion As New System.Drawing.Region(e.ClipRectangle)
+                e.Graphics.FillRegion(oGradient, oRegion)
+            End Using
+        End Using
     End Sub
 
     Public Function ShowMessage1(ByVal sMsg As String) As Object
