@@ -57,6 +57,16 @@ Public Class ImportExportSplitTests
         oSelection.Indicators = sIndicators : oSelection.Time = "1" : oSelection.Areas = sAreas
     End Sub
 
+    ''' <summary>The export's sort step for indicator 1 and areas 1 and 2, with its two lists.</summary>
+    Private Function SortStep(ByRef oAvl As ListView, ByRef oSel As ListView) As Form
+        OpenExportDatabase("1", "1,2")
+        DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "EXP", "frmEXP_Sort")
+        Dim oSort As Form = Shown("frmEXP_Sort")
+        oAvl = CType(DataAdmin2.Member(oSort, "lstSortAvl"), ListView)
+        oSel = CType(DataAdmin2.Member(oSort, "lstSortSel"), ListView)
+        Return oSort
+    End Function
+
     ''' <summary>The options step with the named boxes ticked and a new folder, then Next; the process step exports when it is activated.</summary>
     Private Function ExportWith(ByVal ParamArray sBoxes() As String) As String
         Dim sFolder As String = Path.Combine(mo.AppDir, "Export" & Guid.NewGuid().ToString("N"))
@@ -192,11 +202,8 @@ Public Class ImportExportSplitTests
 
     <Fact>
     Public Sub BlankSheetsHoldEachSelectedAreaInTheOrderChosenAtTheSortStep()
-        OpenExportDatabase("1", "1,2")
-        DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "EXP", "frmEXP_Sort")
-        Dim oSort As Form = Shown("frmEXP_Sort")
-        Dim oAvl As ListView = CType(DataAdmin2.Member(oSort, "lstSortAvl"), ListView)
-        Dim oSel As ListView = CType(DataAdmin2.Member(oSort, "lstSortSel"), ListView)
+        Dim oAvl As ListView = Nothing, oSel As ListView = Nothing
+        Dim oSort As Form = SortStep(oAvl, oSel)
         oAvl.Items.Cast(Of ListViewItem)().First(Function(i) CStr(i.Tag) = "Area_ID").Selected = True
         DataAdmin2.Invoke(oSort, "lstSortAvl_SelectItems", Nothing, EventArgs.Empty)
         oSel.Items(0).Selected = True
@@ -211,11 +218,8 @@ Public Class ImportExportSplitTests
 
     <Fact>
     Public Sub HighlightedSortFieldsMoveDownTogether()
-        OpenExportDatabase("1", "1,2")
-        DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "EXP", "frmEXP_Sort")
-        Dim oSort As Form = Shown("frmEXP_Sort")
-        Dim oAvl As ListView = CType(DataAdmin2.Member(oSort, "lstSortAvl"), ListView)
-        Dim oSel As ListView = CType(DataAdmin2.Member(oSort, "lstSortSel"), ListView)
+        Dim oAvl As ListView = Nothing, oSel As ListView = Nothing
+        Dim oSort As Form = SortStep(oAvl, oSel)
         For i As Integer = 0 To 2 : oAvl.Items(i).Selected = True : Next
         DataAdmin2.Invoke(oSort, "lstSortAvl_SelectItems", Nothing, EventArgs.Empty)
         oSel.Items(0).Selected = True : oSel.Items(1).Selected = True
