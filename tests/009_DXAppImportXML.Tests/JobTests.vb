@@ -11,6 +11,8 @@ Public Class JobTests
         Dim sSource As String = WriteFilledForm(sDir, "house1.xml")
         WriteFilledForm(sDir, "house2.xml")
         Dim frm As Frm_DX_SelectXML = Step_(Of Frm_DX_SelectXML)(0)
+        ' A rule test may have run first and left its pick selected.
+        frm.DI5_SelectionList1.diprop_ClearSelectedItems = True
         frm.DI5_SelectionList1.diprop_Address = sDir
         frm.DI5_SelectionList1.diprop_SetSelectedItems = "house1.xml{[~]}house2.xml"
 
