@@ -82,7 +82,7 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         internal UltraGrid Grid => grid;
-        internal bool DataChanged { get; set; }
+        public bool DataChanged { get; internal set; }
         internal UltraGridCell CellFor(UltraGridColumn column)
         {
             if (!cells.TryGetValue(column, out var cell)) cells[column] = cell = new UltraGridCell(this, column);
@@ -93,7 +93,7 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraGridBand Band => grid.DisplayLayout.Bands[0];
         public CellsCollection Cells { get; }
         public Appearance Appearance { get; set; } = new Appearance();
-        internal object ListObject => GridRow.DataBoundItem;
+        public object ListObject => GridRow.DataBoundItem;
         public object Tag { get; set; }
         public bool Hidden
         {
