@@ -47,8 +47,9 @@ Public Class frmDestination
             If goApplication.Destination.isReady = False Then
 
                 ' The whole temp folder is deleted and recreated, then blank.mdb is copied in
-                ' fresh; any failure is caught here and shows up only through the connection test
-                ' below.
+                ' fresh; any failure is caught here, its message is shown and the connection test
+                ' below is skipped.
+                Dim bTempReady As Boolean = True
                 Try
                     If Directory.Exists(Path.GetDirectoryName(dbDestination)) Then
                         Directory.Delete(Path.GetDirectoryName(dbDestination), True)
@@ -60,14 +61,15 @@ Public Class frmDestination
                     File.Copy(sBlank, dbDestination)
 
                 Catch ex As Exception
-
+                    bTempReady = False
+                    System.Windows.Forms.MessageBox.Show(ex.Message, "", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
                 End Try
 
-                If goApplication.Destination.TestConnection(modMain.GetConnectionString(ServerType.ACCESS, dbDestination, "", "admin", "YOUR_DB_PASSWORD"), False) Then
+                If bTempReady AndAlso goApplication.Destination.TestConnection(modMain.GetConnectionString(ServerType.ACCESS, dbDestination, "", "admin", "YOUR_DB_PASSWORD"), False) Then
                     goApplication.Destination.SetConnection(Path.GetDirectoryName(dbDestination), dbDestination, "", "", "", 0)
                     ' An Access destination uses the same table prefix as the source.
                     goApplication.Destination.Prefix = goApplication.Source.Prefix
-                Else
+                ElseIf bTempReady Then
                     ' write error message to UI
                     modMain.ShowMsg(MessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End If
