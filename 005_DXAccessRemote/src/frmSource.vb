@@ -194,7 +194,7 @@ Public Class frmSource
         btnFolder.Click, btnServer.Click
         Try
             ' The connection dialog may change the source type, so the branch below is chosen only
-            ' after it closes. Any exception from the dialog or the refresh is swallowed.
+            ' after it closes. Any exception from the dialog or the refresh is shown to the user.
             goApplication.Source.ShowConnectionUI(Me)
             Select Case goApplication.Source.ServerType
                 Case DX_Access_Remote.ServerType.ACCESS
@@ -214,7 +214,7 @@ Public Class frmSource
                         .ValueMember = "ID"
                     End With
                     mbSettingValues = False
-                    txtConnectionName.Text = goApplication.Destination.ConnectionName
+                    txtConnectionName.Text = goApplication.Source.ConnectionName
                     With uc_Selectionlist
                         ' Remote sources list their databases from a hashtable instead of a
                         ' folder.
@@ -223,6 +223,7 @@ Public Class frmSource
                     End With
             End Select
         Catch ex As Exception
+            MessageBox.Show(Me, ex.Message)
         End Try
     End Sub
 
@@ -342,6 +343,9 @@ Public Class frmSource
                                 End If
                             End With
                         Catch ex As Exception
+                            uc_Selectionlist.diprop_isHashTable = True
+                            uc_Selectionlist.diprop_HashTableName = New Hashtable()
+                            MessageBox.Show(Me, ex.Message)
                         End Try
                     End If
                 End If
