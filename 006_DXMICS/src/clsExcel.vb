@@ -106,11 +106,12 @@ Public Class clsExcel
 
         On Error Resume Next
         mExcelApp = Nothing
-        ' With errors suppressed, this keeps calling CreateObject with no limit until an instance
-        ' is returned.
+        ' With errors suppressed, CreateObject is called until an instance is returned or the
+        ' call raises an error, in which case nothing is loaded.
         Do    'Try to Load Excel
             mExcelApp = CType(CreateObject("Excel.Application"), Excel.Application)
-        Loop Until mExcelApp IsNot Nothing
+        Loop Until mExcelApp IsNot Nothing OrElse Err.Number <> 0
+        If mExcelApp Is Nothing Then Exit Sub
 
         With mExcelApp
             .DisplayAlerts = False
@@ -188,10 +189,10 @@ Public Class clsExcel
         Exit Sub
 
 Err_No_Assoc_Open:
-        ' Error 424 (object required) is raised when no Excel instance is held, so there is
-        ' nothing to close. Any other error resumes at the next statement, so the later restore
-        ' steps still run.
-        If Err.Number = 424 Then
+        ' Error 424 (object required) or 91 (object variable not set) is raised when no Excel
+        ' instance is held, so there is nothing to close. Any other error resumes at the next
+        ' statement, so the later restore steps still run.
+        If Err.Number = 424 Or Err.Number = 91 Then
             Exit Sub
         End If
         Resume Next
