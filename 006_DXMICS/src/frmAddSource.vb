@@ -58,6 +58,7 @@ Public Class frmAddSource
 
             cmbISOCode.Items.Clear()
 
+            Try
             While xmlTR.Read()
                 If xmlTR.HasAttributes And (xmlTR.NodeType = XmlNodeType.Element) Then
                     Try
@@ -71,7 +72,9 @@ Public Class frmAddSource
                 End If
 
             End While
+            Finally
             xmlTR.Close()
+            End Try
             xmlTR = Nothing
 
             ' Leaves no item selected, so the combo opens with empty text.
@@ -130,7 +133,12 @@ Public Class frmAddSource
         ' plain concatenation.
         sTempfile = gsTempFldrPath & System.IO.Path.GetFileName(gsCountryISoCode_Filename)
 
-        xmlTw = New XmlTextWriter(sTempfile, Nothing)
+        Try
+            xmlTw = New XmlTextWriter(sTempfile, Nothing)
+        Catch
+            xmlTr.Close()
+            Throw
+        End Try
 
         Try
             xmlTw.Formatting = Formatting.Indented
@@ -145,7 +153,7 @@ Public Class frmAddSource
                 If xmlTr.HasAttributes And (xmlTr.NodeType = XmlNodeType.Element) Then
                     ' Skips the section element, whose only attribute is name="iso". Reading index
                     ' 1 on it would fail, and it must not be copied as an item.
-                    If xmlTr(0).ToString.ToUpper <> "ISO" Then
+                    If xmlTr(0).ToString.ToUpper <> "ISO" AndAlso xmlTr(0).ToString.ToUpper <> RemoveQuotes(cmbISOCode.Text.ToUpper) Then
                         xmlTw.WriteStartElement("item")
                         xmlTw.WriteAttributeString("key", xmlTr(0).ToString.ToUpper)
                         xmlTw.WriteAttributeString("value", xmlTr(1).ToString.ToUpper)
@@ -166,6 +174,7 @@ Public Class frmAddSource
 
         Catch Ex As Exception
             ShowErrorMessage(Ex)
+            Exit Sub
         Finally
             xmlTr.Close()
             xmlTr = Nothing
