@@ -108,7 +108,7 @@ Public Class frmAddTime
         ' Each format string is as long as its filled mask, e.g. "yyyy.mm" and "2020.05" are both
         ' 7 characters, so equal lengths mean every position of the chosen format is present.
         If Me.cmbFormat.Text.Length = Me.mskEdBox.FormattedText.Trim.Length Then
-            If Me.mskEdBox.defaultText.IndexOf("_") <> -1 Then
+            If Me.mskEdBox.FormattedText.IndexOf("_") <> -1 Then
                 Return False
             Else
                 Return True
@@ -181,10 +181,10 @@ Public Class frmAddTime
                         If (CInt(sDays) < 1) Or (CInt(sDays) > 30) Then
                             Return False
                         End If
-                    ' After the range check, only month 2 reaches here, and it allows up to 28
-                    ' days.
+                    ' After the range check, only month 2 reaches here, and it allows up to 29
+                    ' days in a leap year and 28 otherwise.
                     Case Else
-                        If (CInt(sDays) < 1) Or (CInt(sDays) > 28) Then
+                        If (CInt(sDays) < 1) Or (CInt(sDays) > If(mIsLeapYear(CInt(sText.Substring(0, sText.IndexOf(".")))), 29, 28)) Then
                             Return False
                         End If
                 End Select
@@ -239,7 +239,7 @@ Public Class frmAddTime
                 End Select
 
                 y1 = sYear.Substring(0, sYear.IndexOf("."))
-                d1 = CDate(sMonth & "." & sDays & "." & y1)
+                d1 = New Date(CInt(y1), CInt(sMonth), CInt(sDays))
                 sMonth = sYear2.Substring(sYear2.IndexOf(".") + 1, 2)
                 If (CInt(sMonth) < 1) Or (CInt(sMonth) > 12) Then
                     Return False
@@ -262,13 +262,17 @@ Public Class frmAddTime
                 End Select
 
                 y2 = sYear2.Substring(0, sYear2.IndexOf("."))
-                d2 = CDate(sMonth & "." & sDays & "." & y2)
+                d2 = New Date(CInt(y2), CInt(sMonth), CInt(sDays))
                 If d1 > d2 Then
                     Return False
                 End If
         End Select
 
         Return True
+    End Function
+
+    Private Function mIsLeapYear(ByVal y As Integer) As Boolean
+        Return ((y Mod 4 = 0) And (y Mod 100 <> 0)) Or (y Mod 400 = 0)
     End Function
 
 End Class
