@@ -5,6 +5,7 @@ Partial Public Class frmMappedData
 #Region "Variable Declaration"
 
     Private moDt As DataTable
+    Private moToolTip As ToolTip
 
 #End Region
 
@@ -48,6 +49,13 @@ Partial Public Class frmMappedData
         setGridAppearance()
 
         ApplyLanguageSettings()
+    End Sub
+
+    Private Sub frmMappedData_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If moToolTip IsNot Nothing Then
+            moToolTip.Dispose()
+            moToolTip = Nothing
+        End If
     End Sub
 
 #End Region
@@ -131,6 +139,7 @@ Partial Public Class frmMappedData
         Dim loLng As Xml.XmlDocument
         loLng = GetLanguageFile()
         Dim loToolTip As New ToolTip
+        moToolTip = loToolTip
         ' The language file needs the "IDENTIFY" and "OK" keys.
         Me.Text = GetLngStringValue(loLng, "IDENTIFY")
         loToolTip.SetToolTip(btnOk, GetLngStringValue(loLng, "OK"))
