@@ -404,6 +404,7 @@ Partial Public Class frmMapping
                 moDT_Indicator.DefaultView.RowFilter = ""
                 cmbIndicator.Text = sIndicator
             End If
+            moDT_Indicator.DefaultView.RowFilter = ""
         End If
 
         If Not moDT_Unit Is Nothing Then
@@ -414,6 +415,7 @@ Partial Public Class frmMapping
                 moDT_Unit.DefaultView.RowFilter = ""
                 cmbUnit.Text = sUnit
             End If
+            moDT_Unit.DefaultView.RowFilter = ""
         End If
 
         If Not moDT_Subgroup Is Nothing Then
@@ -424,6 +426,7 @@ Partial Public Class frmMapping
                 moDT_Subgroup.DefaultView.RowFilter = ""
                 cmbSubgroup.Text = sSubgroup
             End If
+            moDT_Subgroup.DefaultView.RowFilter = ""
         End If
 
         DRow = oDefault.Select("Element='Source'")
