@@ -78,7 +78,7 @@ Partial Public Class frmMapping
                     sArea_Name = oDRV.Item(i_CCI)
                     If sArea_Id <> sArea_Name Then
                         If sArea_Id.Length > 0 Then
-                            If sCI.IndexOf(sArea_Name) <> -1 Then
+                            If ("%" & sCI & "%").IndexOf("%" & sArea_Name & "%") <> -1 Then
                                 Continue For
                             End If
                             sCI += "%"
@@ -399,6 +399,9 @@ Partial Public Class frmMapping
             Case 5
                 If tabMapping.SelectedTab Is tpSPO Then
                     Dim iSelectedCol, iSelectedRow As Integer
+                    If ucUGridSPO.ActiveRow Is Nothing OrElse ucUGridSPO.ActiveCell Is Nothing Then
+                        Exit Select
+                    End If
                     iSelectedRow = ucUGridSPO.ActiveRow.Index
                     iSelectedCol = ucUGridSPO.ActiveCell.Column.Index
                     ' The grid shows the mapped row headers and column headers ahead of the data,
