@@ -8,6 +8,8 @@ Public Class frmSelectHTML
     ''' </summary>
     Private mSelectedAVL As String = ""
 
+    Private mToolTip As System.Windows.Forms.ToolTip
+
     Public Sub New()
         MyBase.New()
         InitializeComponent()
@@ -133,6 +135,7 @@ Public Class frmSelectHTML
                     objInfo.diprop_FilePath = Me.cmbFile.Text
                     objInfo.diprop_FileName = mSelectedAVL
                     objInfo.ShowDialog()
+                    objInfo.Dispose()
                 End If
 
 
@@ -145,7 +148,9 @@ Public Class frmSelectHTML
 
     Public Sub ApplyUserPreferences()
         Dim objLang As Xml.XmlDocument = GetLanguageFile()
-        Dim objToolTip As New System.Windows.Forms.ToolTip()
+        If mToolTip IsNot Nothing Then mToolTip.Dispose()
+        mToolTip = New System.Windows.Forms.ToolTip()
+        Dim objToolTip As System.Windows.Forms.ToolTip = mToolTip
 
         Me.ucDI5CaptionBar.diprop_CaptionLeft = sSPSFormsArray(0, 1)
         Me.ucDI5CaptionBar.diprop_RTL = AppGeneral.RTL
