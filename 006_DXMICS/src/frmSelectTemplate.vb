@@ -104,6 +104,7 @@ Public Class frmSelectTemplate
             ucDI5SelectionList.Enabled = True
             ' Unchecking restores the main database from the combo text.
             gsMainDatabaseFile = cmbFile.Text
+            cmbFile_SelectedIndexChanged(Nothing, Nothing)
         End If
     End Sub
 
@@ -157,7 +158,7 @@ Public Class frmSelectTemplate
 #Region "Public Functions"
     Public Sub ApplyUserPreferences()
         Dim xmlDoc As System.Xml.XmlDocument = GetLanguageFile()
-        Dim btn_ToolTip As New ToolTip
+        Static btn_ToolTip As New ToolTip
 
         ucDI5CaptionBar.diprop_CaptionLeft = sSPSFormsArray(2, 1)
         SetToolBarText(xmlDoc, ucDI5ToolBar)
