@@ -20,6 +20,8 @@ Partial Public Class frmMapping
     Dim msInvokedBY As String 'cols,rows or spo
     Dim msTableIndex As String
     Dim delimiter As String = " || "
+    Private miMapRowNum As Integer
+    Private miMapColNum As Integer
     ''' <summary>
     ''' The preview table name gets the table index appended.
     ''' </summary>
@@ -242,6 +244,8 @@ Partial Public Class frmMapping
             moFrmImportMapping.clearValues()
             ' Lookup uses the clicked cell's indices, which must be valid in both the mapped and
             ' map-type tables for this grid.
+            miMapRowNum = e.Cell.Row.Index
+            miMapColNum = e.Cell.Column.Index
             findAndDisplayLastSelectedValue(e.Cell.Row.Index, e.Cell.Column.Index, "COLS")
             moFrmImportMapping.Show()
         End If
@@ -255,6 +259,8 @@ Partial Public Class frmMapping
             End If
             moFrmImportMapping.setCaption = ucUGridRow1.ActiveCell.Value.ToString
             moFrmImportMapping.clearValues()
+            miMapRowNum = e.Cell.Row.Index
+            miMapColNum = e.Cell.Column.Index
             findAndDisplayLastSelectedValue(e.Cell.Row.Index, e.Cell.Column.Index, "ROWS")
             moFrmImportMapping.Show()
 
@@ -274,7 +280,7 @@ Partial Public Class frmMapping
         For i = 0 To moDT_Cols(msTableIndex).Rows.Count - 1
             ucUGridSPO.Rows(i).Appearance = oAppearance
         Next
-        i = moDT_Cols(msTableIndex).Rows.Count + 1
+        i = moDT_Cols(msTableIndex).Rows.Count
         ' The count check keeps a short preview from activating a row that does not exist.
         If ucUGridSPO.Rows.Count > i Then
             ucUGridSPO.Rows(i).Cells(0).Activated = True
@@ -421,10 +427,10 @@ Partial Public Class frmMapping
         Dim oTempMapTypeTable As DataTable
         ' Any caller other than "COLS" is treated as the row-heading grid.
         If msInvokedBY = "COLS" Then
-            ' The target is the cell active when the mapping is applied, not necessarily the one
-            ' double-clicked, since the dialog is shown modeless.
-            iRowNum = Me.ucUGridCol1.ActiveCell.Row.Index
-            iColNum = Me.ucUGridCol1.ActiveCell.Column.Index
+            ' The target is the cell that was double-clicked, even if another cell is active when
+            ' the mapping is applied, since the dialog is shown modeless.
+            iRowNum = miMapRowNum
+            iColNum = miMapColNum
 
             oTempMapTypeTable = moMapTypeDT_Cols(msTableIndex)
             ' The mapped table and the bound table get the same text. The element type goes into
@@ -440,8 +446,8 @@ Partial Public Class frmMapping
             ' mapping grid, which may have grown for multiline text.
             Me.ucUGridCol1.Rows(iRowNum).Height = Me.ucUGridCol2.Rows(iRowNum).Height
         Else
-            iRowNum = Me.ucUGridRow1.ActiveCell.Row.Index
-            iColNum = Me.ucUGridRow1.ActiveCell.Column.Index
+            iRowNum = miMapRowNum
+            iColNum = miMapColNum
 
             oTempMapTypeTable = moMapTypeDT_Rows(msTableIndex)
             moMappedDT_Rows(msTableIndex).Rows(iRowNum)(iColNum) = sText

@@ -114,6 +114,14 @@ Friend Module Wizard
         Return frm
     End Function
 
+    ''' <summary>Maps a header cell as the user does: a double-click opens the mapping dialog on it, whose Apply raises ApplyMapping.</summary>
+    Friend Sub MapCell(ByVal frm As frmMapping, ByVal sGrid As String, ByVal iRow As Integer, ByVal iCol As Integer, ByVal sText As String, ByVal sType As String)
+        Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = If(sGrid = "COLS", frm.ucUGridCol1, frm.ucUGridRow1)
+        oGrid.ActiveCell = oGrid.Rows(iRow).Cells(iCol)
+        Call_(frm, If(sGrid = "COLS", "moUGrid_Col1_DoubleClickCell", "moUGrid_Row1_DoubleClickCell"), oGrid, New Infragistics.Win.UltraWinGrid.DoubleClickCellEventArgs(oGrid.ActiveCell))
+        Call_(frm, "moFrmImportMapping_ApplyMapping", sText, sType)
+    End Sub
+
     Friend Function NewFolder() As String
         Dim s As String = Path.Combine(Path.GetTempPath(), "dxmics_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(s)

@@ -44,10 +44,7 @@ Public Class JobTests
     <Fact>
     Public Sub MappingARowHeader_RecordsTheElementAndItsType()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "epi.htm"))
-        frm.ucUGridRow1.ActiveCell = frm.ucUGridRow1.Rows(1).Cells(0)
-        SetField(frm, "msInvokedBY", "ROWS")
-
-        Call_(frm, "moFrmImportMapping_ApplyMapping", "South || S01", "AREA")
+        MapCell(frm, "ROWS", 1, 0, "South || S01", "AREA")
 
         Assert.Equal("South || S01", CType(Field(frm, "moMappedDT_Rows"), DataTable())(0).Rows(1)(0))
         Assert.Equal("AREA", CType(Field(frm, "moMapTypeDT_Rows"), DataTable())(0).Rows(1)(0))
@@ -81,9 +78,7 @@ Public Class JobTests
         Dim sDir As String = NewFolder()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(sDir, "epi.htm"))
         AppGeneral.gsSpreadsheetFldrpath = sDir
-        frm.ucUGridRow1.ActiveCell = frm.ucUGridRow1.Rows(0).Cells(0)
-        SetField(frm, "msInvokedBY", "ROWS")
-        Call_(frm, "moFrmImportMapping_ApplyMapping", "North || N01", "AREA")
+        MapCell(frm, "ROWS", 0, 0, "North || N01", "AREA")
         WithModals(Sub() Call_(frm, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 10))
 
         frm = MappingOn(AppGeneral.gsHTML_Filename)
@@ -100,9 +95,7 @@ Public Class JobTests
     <Fact>
     Public Sub CellInformation_ShowsWhatTheCellResolvesTo()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "epi.htm"))
-        frm.ucUGridRow1.ActiveCell = frm.ucUGridRow1.Rows(1).Cells(0)
-        SetField(frm, "msInvokedBY", "ROWS")
-        Call_(frm, "moFrmImportMapping_ApplyMapping", "South || S01", "AREA")
+        MapCell(frm, "ROWS", 1, 0, "South || S01", "AREA")
         Dim oShown As DataTable = Nothing
         WithModals(Sub() Call_(frm, "showMappedInfo", 1, 3),
                    Sub(f)
@@ -119,9 +112,7 @@ Public Class JobTests
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(sDir, "epi.htm"))
         AppGeneral.gsSpreadsheetFldrpath = sDir
         For i As Integer = 0 To 3
-            frm.ucUGridCol1.ActiveCell = frm.ucUGridCol1.Rows(0).Cells(i)
-            SetField(frm, "msInvokedBY", "COLS")
-            Call_(frm, "moFrmImportMapping_ApplyMapping", If(i < 2, "Measles immunization || MEASLES", "Polio immunization || POLIO"), "INDICATOR")
+            MapCell(frm, "COLS", 0, i, If(i < 2, "Measles immunization || MEASLES", "Polio immunization || POLIO"), "INDICATOR")
         Next
         Call_(frm, "frmArea_SetArea", "Country", "C00")
         Call_(frm, "frmTime_AddTime", "2006")
