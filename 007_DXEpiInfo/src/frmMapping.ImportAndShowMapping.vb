@@ -151,12 +151,13 @@ Partial Public Class frmMapping
       oMapDt.Columns.Add("Gid", GetType(String))
 
       findMappedValues(oMapDt, iRowNum, iColNum)
-      Dim oFrmMapData As New frmMappedData
+      Using oFrmMapData As New frmMappedData
       oFrmMapData.diprop_setData = oMapDt
       ' The cell value shown comes from the export-ready table at the same row and column as the
       ' clicked mapping.
       oFrmMapData.diprop_setDataValue = moValueDT(CInt(msTableIndex)).Rows(iRowNum).Item(iColNum).ToString
       oFrmMapData.ShowDialog()
+      End Using
 
     End Sub
 
