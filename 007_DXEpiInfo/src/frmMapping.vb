@@ -77,6 +77,9 @@ Partial Public Class frmMapping
         ucDI5CaptionBar.diprop_CaptionLeft = AppGeneral.sSPSFormsArray(3, 1)
         loadToolBarButtons(True)
         makeNavigationCombo(ucDI5NavigationBar)
+        If Not IsNothing(moBrush) Then
+            moBrush.Dispose()
+        End If
         moBrush = New SolidBrush(goGlobalColor)
         ucDI5NavigationBar.diprop_SelectedItem = Me.Name
 
@@ -381,8 +384,8 @@ Partial Public Class frmMapping
         cmbSource.Items.Clear()
         ' A blank first item lets the source be cleared.
         cmbSource.Items.Add(" ")
-        For Each oDR In moDT_Source.Rows
-            cmbSource.Items.Add(oDR.Item("IC_Name").ToString())
+        For Each oDRV As DataRowView In moDT_Source.DefaultView
+            cmbSource.Items.Add(oDRV.Item("IC_Name").ToString())
         Next
     End Sub
 
@@ -405,6 +408,7 @@ Partial Public Class frmMapping
                     moDT_Indicator.DefaultView.RowFilter = ""
                     cmbIndicator.Text = Value
                 End If
+                moDT_Indicator.DefaultView.RowFilter = ""
 
             End If
 
@@ -416,6 +420,7 @@ Partial Public Class frmMapping
                     moDT_Unit.DefaultView.RowFilter = ""
                     cmbUnit.Text = Value
                 End If
+                moDT_Unit.DefaultView.RowFilter = ""
 
             End If
 
@@ -428,6 +433,7 @@ Partial Public Class frmMapping
                     moDT_Subgroup.DefaultView.RowFilter = ""
                     cmbSubgroup.Text = Value
                 End If
+                moDT_Subgroup.DefaultView.RowFilter = ""
             End If
 
             oDR = .Select("Element='Source'")
@@ -486,6 +492,8 @@ Partial Public Class frmMapping
             ReDim moDT_Rows(iCount - 1)
             ReDim moMappedDT_Cols(iCount - 1)
             ReDim moMappedDT_Rows(iCount - 1)
+            ReDim moMapTypeDT_Cols(iCount - 1)
+            ReDim moMapTypeDT_Rows(iCount - 1)
             ReDim moValueDT(iCount - 1)
             ReDim moSPOTable(iCount - 1)
             ReDim moDefaultDT(iCount - 1)
