@@ -137,7 +137,7 @@ Public Class Database
     ''' <summary>
     ''' The command is not disposed because the reader still uses it. The caller owns the reader
     ''' and must close it. With CommandBehavior.CloseConnection, closing it also closes the
-    ''' shared connection. Nothing is returned on an OdbcException.
+    ''' shared connection. An OdbcException reaches the caller.
     ''' </summary>
     Public Function ExecuteReader(ByVal query As String, Optional ByVal p_CommandBehaviour As CommandBehavior = CommandBehavior.Default) As OdbcDataReader
 
@@ -151,7 +151,8 @@ Public Class Database
         Catch ex As OdbcException
             Dim strErrorText As String
             strErrorText = ex.Message
-
+            p_Command.Dispose()
+            Throw
         End Try
 
         p_Command.Parameters.Clear()
@@ -178,14 +179,13 @@ Public Class Database
     End Function
 
     ''' <summary>
-    ''' Any exception is swallowed and 0 is returned, the same as a statement that affects no
-    ''' rows.
+    ''' Errors from the statement reach the caller.
     ''' </summary>
     Public Function ExecuteNonQuery(ByVal query As String) As Integer
 
         Dim p_Rows As Integer
+        Dim p_Command As New OdbcCommand
         Try
-            Dim p_Command As New OdbcCommand
 
             
             PrepareCommand(p_Command, query)
@@ -196,7 +196,8 @@ Public Class Database
             p_Command.Dispose()
 
         Catch ex As Exception
-
+            p_Command.Dispose()
+            Throw
         End Try
 
         Return p_Rows
