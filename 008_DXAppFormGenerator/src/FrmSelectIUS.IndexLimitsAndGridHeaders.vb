@@ -93,7 +93,7 @@ Partial Public Class FrmSelectIUS
             Dim nSum As Integer = 0
             ' Rows up to and including the edited one keep their weights. nMax ends as what is
             ' left of 100 and nSum as what those rows already use. Weights are read from grid rows
-            ' but written to table rows below, so grid row order must match table row order.
+            ' and written through grid rows below, so the grid's displayed order is followed.
             For i = 0 To e.Row.Index
                 nMax = nMax - dgComIdx.Rows(i).Cells("Weight").Value
                 nSum = nSum + dgComIdx.Rows(i).Cells("Weight").Value
@@ -102,7 +102,7 @@ Partial Public Class FrmSelectIUS
             ' it had before editing.
             If nSum > 100 Then
                 e.Row.CancelUpdate()
-                e.Row.Cells("Weight").Value = e.Row.Cells("Weight").OriginalValue
+                CType(e.Row.ListObject, DataRowView).Row.RejectChanges()
                 Exit Sub
             End If
 
@@ -115,15 +115,15 @@ Partial Public Class FrmSelectIUS
                 ' 21, 21, 23.
                 nMax = Math.Floor(nMax / (dgComIdx.Rows.Count - 1 - e.Row.Index))
 
-                For i = e.Row.Index + 1 To mdtbComIdx.Rows.Count - 1
-                    mdtbComIdx.Rows(i)("Weight") = nMax
+                For i = e.Row.Index + 1 To dgComIdx.Rows.Count - 1
+                    CType(dgComIdx.Rows(i).ListObject, DataRowView).Row("Weight") = nMax
                     nSum = nSum + nMax
                     mdtbComIdx.AcceptChanges()
                 Next
                 If nSum < 100 Then
                     ' Column 2 is Weight. The last row takes the rounding gap so the total comes
                     ' back to exactly 100.
-                    mdtbComIdx.Rows(mdtbComIdx.Rows.Count - 1)(2) = nMax + (100 - nSum)
+                    CType(dgComIdx.Rows(dgComIdx.Rows.Count - 1).ListObject, DataRowView).Row(2) = nMax + (100 - nSum)
                     mdtbComIdx.AcceptChanges()
                 End If
             End If
