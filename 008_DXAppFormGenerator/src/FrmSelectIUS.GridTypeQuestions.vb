@@ -30,21 +30,25 @@ Partial Public Class FrmSelectIUS
             ' Columns.Count.
             iNumberOfColumnInGrid = mdtbGridTypeQuestionsTable.Columns.Count - 1
 
-            ' Each event adds or removes only one column, always the last one. When adding, the
-            ' new column's index equals numColumns.Value after the add.
+            ' When adding, columns are appended until the last column's index equals
+            ' numColumns.Value. When removing, only the last column is removed.
             If numColumns.Value > iNumberOfColumnInGrid Then
 
-                mdtbGridTypeQuestionsTable.Columns.Add(New DataColumn())
-                For Each mdtbRow In mdtbGridTypeQuestionsTable.Rows
-                    ' New grid cells show the "..." placeholder, while the matching temp cells
-                    ' start empty.
-                    mdtbRow(Convert.ToInt32(numColumns.Value)) = "..."
+                For iNewColumn As Integer = iNumberOfColumnInGrid + 1 To Convert.ToInt32(numColumns.Value)
+                    mdtbGridTypeQuestionsTable.Columns.Add(New DataColumn())
+                    For Each mdtbRow In mdtbGridTypeQuestionsTable.Rows
+                        ' New grid cells show the "..." placeholder, while the matching temp cells
+                        ' start empty.
+                        mdtbRow(iNewColumn) = "..."
+                    Next
                 Next
 
                 If Not IsNothing(mdtbTempGridTypeQuestionsTable) Then
-                    mdtbTempGridTypeQuestionsTable.Columns.Add(New DataColumn())
-                    For Each mdtbRowTemp In mdtbTempGridTypeQuestionsTable.Rows
-                        mdtbRowTemp(System.Convert.ToInt32(numColumns.Value)) = ""
+                    For iNewColumn As Integer = mdtbTempGridTypeQuestionsTable.Columns.Count To Convert.ToInt32(numColumns.Value)
+                        mdtbTempGridTypeQuestionsTable.Columns.Add(New DataColumn())
+                        For Each mdtbRowTemp In mdtbTempGridTypeQuestionsTable.Rows
+                            mdtbRowTemp(iNewColumn) = ""
+                        Next
                     Next
                     mdtbTempGridTypeQuestionsTable.AcceptChanges()
                 End If
@@ -82,26 +86,30 @@ Partial Public Class FrmSelectIUS
                 Return
             End If
 
-            ' Row 0 is the column header row, so the data row count is Rows.Count - 1. Only one
-            ' row is added or removed per event.
+            ' Row 0 is the column header row, so the data row count is Rows.Count - 1. Rows are
+            ' added or removed until the count matches the control.
             If numRows.Value > mdtbGridTypeQuestionsTable.Rows.Count - 1 Then
 
-                addRowInGridTypeTable(mdtbGridTypeQuestionsTable, "...")
-                If Not IsNothing(mdtbTempGridTypeQuestionsTable) Then
-                    addRowInGridTypeTable(mdtbTempGridTypeQuestionsTable, "")
-                End If
+                For iNewRow As Integer = mdtbGridTypeQuestionsTable.Rows.Count To Convert.ToInt32(numRows.Value)
+                    addRowInGridTypeTable(mdtbGridTypeQuestionsTable, "...")
+                    If Not IsNothing(mdtbTempGridTypeQuestionsTable) Then
+                        addRowInGridTypeTable(mdtbTempGridTypeQuestionsTable, "")
+                    End If
+                Next
 
             ElseIf numRows.Value < mdtbGridTypeQuestionsTable.Rows.Count - 1 Then
 
-                deleteRowInGridTypeTable(mdtbGridTypeQuestionsTable)
+                For iOldRow As Integer = Convert.ToInt32(numRows.Value) + 1 To mdtbGridTypeQuestionsTable.Rows.Count - 1
+                    deleteRowInGridTypeTable(mdtbGridTypeQuestionsTable)
 
-                If Not IsNothing(mdtbTempGridTypeQuestionsTable) Then
-                    ' The temp table loses its last row only while it has more data rows than the
-                    ' new count.
-                    If mdtbTempGridTypeQuestionsTable.Rows.Count - 1 > numRows.Value Then
-                        deleteRowInGridTypeTable(mdtbTempGridTypeQuestionsTable)
+                    If Not IsNothing(mdtbTempGridTypeQuestionsTable) Then
+                        ' The temp table loses its last row only while it has more data rows than the
+                        ' new count.
+                        If mdtbTempGridTypeQuestionsTable.Rows.Count - 1 > numRows.Value Then
+                            deleteRowInGridTypeTable(mdtbTempGridTypeQuestionsTable)
+                        End If
                     End If
-                End If
+                Next
 
             End If
 
@@ -187,12 +195,14 @@ Partial Public Class FrmSelectIUS
                 stype = String.Empty
                 For iIndex = 1 To iNumberOfRows
                     For jIndex As Integer = 1 To iNumberOfColumns
-                        ' Field 6 of the "{{~}}"-joined cell value is the answer-type code. Every
-                        ' data cell in the temp table must hold the full joined value, or indexing
-                        ' field 6 throws and the catch ends the loop early.
-                        stype = Split(mdtbTempGridTypeQuestionsTable.Rows(iIndex).Item(jIndex).ToString, "{{~}}")(6).ToString
-                        mdtbGridTypeQuestionsTable.Rows(iIndex).Item(jIndex) = getAnswerTypeInText(stype)
-                        mdtbGridTypeQuestionsTable.AcceptChanges()
+                        ' Field 6 of the "{{~}}"-joined cell value is the answer-type code. Cells
+                        ' without the full joined value are unassigned and keep their placeholder.
+                        Dim sarrFields() As String = Split(mdtbTempGridTypeQuestionsTable.Rows(iIndex).Item(jIndex).ToString, "{{~}}")
+                        If sarrFields.Length > 6 Then
+                            stype = sarrFields(6).ToString
+                            mdtbGridTypeQuestionsTable.Rows(iIndex).Item(jIndex) = getAnswerTypeInText(stype)
+                            mdtbGridTypeQuestionsTable.AcceptChanges()
+                        End If
                     Next
                 Next
             End If
