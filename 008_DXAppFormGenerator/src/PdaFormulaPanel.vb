@@ -21,9 +21,9 @@ Public Class PdaFormulaPanel
         Dim iPos1 As Integer
 
         Try
+            sFormulaXML = sFormulaXML.Replace(Chr(13) & Chr(10), "")
+            sFormulaXML = sFormulaXML.Replace(Chr(13) & Chr(10), "")
             sFormulaXML = sFormulaXML.Replace(Chr(13), "")
-            sFormulaXML = sFormulaXML.Replace(Chr(13) & Chr(10), "")
-            sFormulaXML = sFormulaXML.Replace(Chr(13) & Chr(10), "")
 
             For Each [cChar] In sFormulaXML
 
@@ -48,6 +48,11 @@ Public Class PdaFormulaPanel
 
                         End If
                     Next
+
+                    If iLoop = sFormulaXML.Length Then
+                        sFormulaXML &= "'"
+                        iPos1 += 1
+                    End If
 
                     If Array.IndexOf(Split(sQid, ","), ([cChar] & sQNum).ToUpper) < 0 Then
 
