@@ -160,7 +160,7 @@ Partial Public Class FrmSelectIUS
                 showMsg(MessageStrings.Select_SubGroup, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return False
 
-            ElseIf CmbType.Text = GRIDTYPEQUESTION Then
+            Else
 
                 For intCounter = 0 To GrdSubGroup.Rows.Count - 1
                     record = GrdSubGroup.Rows(intCounter)
@@ -574,6 +574,7 @@ Partial Public Class FrmSelectIUS
         frm.prp_SetFormula = strFormula
         frm.prp_SetSelectedQuestion = strSelectedQuestion
         frm.ShowDialog()
+        frm.Dispose()
 
 
     End Sub
