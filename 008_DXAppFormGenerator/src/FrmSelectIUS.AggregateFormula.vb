@@ -29,6 +29,7 @@ Partial Public Class FrmSelectIUS
                 ' separated.
                 If lschar.ToString.ToUpper = "Q" Or lschar.ToString.ToUpper = "S" Then
                     lsLoopDummy = ""
+                    Dim lbClosed As Boolean = False
                     newI = i
                     loPattern = loPattern.Substring(0, newI) & "'" & loPattern.Substring(newI)
                     i += 1
@@ -40,9 +41,14 @@ Partial Public Class FrmSelectIUS
                             newI = j
                             loPattern = loPattern.Substring(0, newI) & "'" & loPattern.Substring(newI)
                             i += 1
+                            lbClosed = True
                             Exit For
                         End If
                     Next j
+
+                    If Not lbClosed Then
+                        loPattern &= "'"
+                    End If
 
                     If Array.IndexOf(Split(lsUsedQ, ","), (lschar & lsLoopDummy).ToUpper) < 0 Then
                         If lsUsedQ.Trim.Length > 0 Then
