@@ -60,6 +60,7 @@ Public Class frmValidateFormula
 		Catch ex As Exception
 			showErrorMessage(ex)
 			Me.Dispose()
+			Exit Sub
 		End Try
 
 		Dim lForValue As Int32 = 100
@@ -107,6 +108,9 @@ Public Class frmValidateFormula
 			' The workbook is closed without saving before the application is closed. Errors are
 			' ignored so the dialog can always close.
 			xlWorkBook.CLOSE(False)
+		Catch ex As Exception
+		End Try
+		Try
 			oExcel.Close()
 		Catch ex As Exception
 		End Try
