@@ -146,6 +146,8 @@ Partial Public Class pdaOthersPanel
 
             ' For TBN the range fields are shown and the database lookup runs after the stored row
             ' was loaded, so it replaces the row's Min and Max unless the flag was turned off.
+            Me.lblDefaultValue.Visible = True
+            Me.txtDefaultValue.Visible = True
             If _answerType = "TBN" Then
                 Me.HideMinAndMax(True)
                 ProcessMinAndMaxFromDb()
