@@ -1,6 +1,7 @@
 Public Class pdaSubgroupPanel
     Private WithEvents frmAddName As frmAddName
     Public valueList As Infragistics.Win.ValueList
+    Private tip As System.Windows.Forms.ToolTip
 
     Public Event DeleteSubgroup()
 
@@ -8,9 +9,15 @@ Public Class pdaSubgroupPanel
     Public Sub New()
         InitializeComponent()
         'Show tooltip text on adjacent buttons
-        Dim tip As System.Windows.Forms.ToolTip = New System.Windows.Forms.ToolTip()
+        tip = New System.Windows.Forms.ToolTip()
         tip.SetToolTip(btnDelete, "Delete")
         tip.SetToolTip(BtnNew, "Manage Options")
+    End Sub
+
+    Private Sub pdaSubgroupPanel_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If tip IsNot Nothing Then
+            tip.Dispose()
+        End If
     End Sub
 #End Region
 
@@ -19,6 +26,7 @@ Public Class pdaSubgroupPanel
         ' routes its PassValue back to this panel.
         Me.frmAddName = New frmAddName()
         Me.frmAddName.ShowDialog()
+        Me.frmAddName.Dispose()
     End Sub
 
     Private Sub frmAddName_PassValue(ByVal sValue As String, ByVal sSubGroup As String) Handles frmAddName.PassValue
@@ -39,8 +47,8 @@ Public Class pdaSubgroupPanel
             Next
 
             If Me.GrdSubGroup.DisplayLayout.ValueLists.Exists("StringtblValuelist") = True Then
-                ' With no columns bound yet, the list is built but left unattached.
-                If Me.GrdSubGroup.DisplayLayout.Bands(0).Columns.Count = 0 Then
+                ' Without a second column bound, the list is built but left unattached.
+                If Me.GrdSubGroup.DisplayLayout.Bands(0).Columns.Count < 2 Then
                     Exit Sub
                 End If
                 Me.GrdSubGroup.DisplayLayout.ValueLists.Item("StringtblValuelist").DisplayStyle = Infragistics.Win.ValueListDisplayStyle.DisplayTextAndPicture
