@@ -72,8 +72,13 @@ Module AppGeneral
         ' any form or temp folder is touched.
         If Diagnostics.Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
             Dim ArrayProc As Process() = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
-            ShowWindowAsync(ArrayProc(0).MainWindowHandle, ShowWindowConstants.SW_SHOWMINIMIZED)
-            ShowWindowAsync(ArrayProc(0).MainWindowHandle, ShowWindowConstants.SW_RESTORE)
+            For Each oProc As Process In ArrayProc
+                If oProc.Id <> Process.GetCurrentProcess.Id Then
+                    ShowWindowAsync(oProc.MainWindowHandle, ShowWindowConstants.SW_SHOWMINIMIZED)
+                    ShowWindowAsync(oProc.MainWindowHandle, ShowWindowConstants.SW_RESTORE)
+                    Exit For
+                End If
+            Next
             Application.ExitThread()
             Application.Exit()
             ' The Return keeps the code below from running, since no message loop has started yet.
