@@ -71,9 +71,13 @@ Public Class Database
         prepareCommand(cmd, Query)
         Dim da As New OdbcDataAdapter(cmd)
         Dim ds As New DataSet()
-        da.Fill(ds)
-        cmd.Parameters.Clear()
-        cmd.Dispose()
+        Try
+            da.Fill(ds)
+        Finally
+            cmd.Parameters.Clear()
+            cmd.Dispose()
+            da.Dispose()
+        End Try
         Return ds.Copy
     End Function
 
@@ -82,14 +86,15 @@ Public Class Database
         Dim obj As Object
         prepareCommand(cmd, query)
         Try
-            ' On an OdbcException obj stays Nothing, the same result as a query that returns no
-            ' value.
+            ' An OdbcException is passed on to the caller.
             obj = cmd.ExecuteScalar
         Catch oException As OdbcException
             Dim sEx = oException.Message
+            Throw
+        Finally
+            cmd.Parameters.Clear()
+            cmd.Dispose()
         End Try
-        cmd.Parameters.Clear()
-        cmd.Dispose()
         Return obj
 
     End Function
@@ -104,6 +109,7 @@ Public Class Database
             dr = cmd.ExecuteReader(p_CommandBehaviour)
         Catch oException As OdbcException
             Dim sEx = oException.Message
+            Throw
         End Try
         cmd.Parameters.Clear()
         Return dr
@@ -122,14 +128,16 @@ Public Class Database
 
     Public Function executeNonQuery(ByVal query As String) As Integer
         Dim rowCount As Integer
+        Dim cmd As New OdbcCommand
         Try
-            Dim cmd As New OdbcCommand
             prepareCommand(cmd, query)
-            ' Any failure leaves rowCount at 0, the same as a statement that changes no rows.
+            ' Any failure is passed on to the caller.
             rowCount = cmd.ExecuteNonQuery
             cmd.Parameters.Clear()
-            cmd.Dispose()
         Catch ex As Exception
+            Throw
+        Finally
+            cmd.Dispose()
         End Try
         Return rowCount
 

@@ -44,8 +44,13 @@ Public Class Frm_DX_AreaMapping
         If lvwLinking.SelectedItems.Count = 0 Then Exit Sub
         ' The imported area goes by its name here, while the target goes by the Area_NId held in
         ' its Tag.
-        gDBConnection.executeNonQuery(gQuery.linkIndicator("AREA", removeQuotes(lvwUnmatchedArea.SelectedItems(0).Text), CStr(lvwLinking.SelectedItems(0).Tag), False))
-        gDBConnection.executeNonQuery(gQuery.updateStatus("AREA", removeQuotes(lvwUnmatchedArea.SelectedItems(0).SubItems(1).Text), removeQuotes(lvwLinking.SelectedItems(0).Text), False))
+        Try
+            gDBConnection.executeNonQuery(gQuery.linkIndicator("AREA", removeQuotes(lvwUnmatchedArea.SelectedItems(0).Text), CStr(lvwLinking.SelectedItems(0).Tag), False))
+            gDBConnection.executeNonQuery(gQuery.updateStatus("AREA", removeQuotes(lvwUnmatchedArea.SelectedItems(0).SubItems(1).Text), removeQuotes(lvwLinking.SelectedItems(0).Text), False))
+        Catch exp As Exception
+            showErrorMessage(exp)
+            Exit Sub
+        End Try
         ' Keyed by the imported Area_Id and holding the target's Area_Id.
         insertMappedAreaInfo(lvwUnmatchedArea.SelectedItems(0).SubItems(1).Text, lvwLinking.SelectedItems(0).SubItems(1).Text)
         ' fillAreainData and fillLinkList read the current selections, so they must run before

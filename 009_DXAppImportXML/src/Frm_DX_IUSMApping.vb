@@ -82,11 +82,16 @@ Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
         sArray(0) = removeQuotes(lvwUnmatchedIUS.SelectedItems(0).Text)
         sArray(1) = removeQuotes(lvwUnmatchedIUS.SelectedItems(0).SubItems(1).Text)
         sArray(2) = removeQuotes(lvwUnmatchedIUS.SelectedItems(0).SubItems(2).Text)
-        gDBConnection.executeNonQuery( _
-        gQuery.updateIUSMmap(sArray(0), _
-                             sArray(1), _
-                             sArray(2), _
-                             CStr(lvwLinking.SelectedItems(0).Tag)))
+        Try
+            gDBConnection.executeNonQuery( _
+            gQuery.updateIUSMmap(sArray(0), _
+                                 sArray(1), _
+                                 sArray(2), _
+                                 CStr(lvwLinking.SelectedItems(0).Tag)))
+        Catch ex As Exception
+            showErrorMessage(ex)
+            Exit Sub
+        End Try
         ' Order matters here. fillLinkList reads the current selections, so it must run before
         ' fillUnmatchedList clears lvwUnmatchedIUS and its selection.
         fillIUSinData()

@@ -58,7 +58,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub IUSMapping_MapsTheUnmatchedIUSToATargetIUS()
+    Public Sub IUSMapping_AMappingThatTheDatabaseRefusesIsShownAndNotListed()
         Start()
         AppGeneral.gDBConnection = ClosedAccessConnection()
         AppGeneral.gQuery = New Query
@@ -67,16 +67,17 @@ Public Class JobTests
         frm.lvwUnmatchedIUS.Items.Add(New ListViewItem(New String() {"Children", "", "SG1"})).Selected = True
         frm.lvwLinking.Items.Add(New ListViewItem(New String() {"Children under 5", "Number", "Total"}) With {.Tag = 7}).Selected = True
 
-        WithMessages(Sub() Call_(frm, "BtnApply_Click", Nothing, EventArgs.Empty))
+        Dim oMessages = WithMessages(Sub() Call_(frm, "BtnApply_Click", Nothing, EventArgs.Empty))
 
-        Assert.Equal("Children/SG1", frm.lvwLinkList.Items(0).Text)
-        Assert.Equal("Children under 5/Number/Total", frm.lvwLinkList.Items(0).SubItems(1).Text)
+        ' The closed database refuses the mapping's update: the step says so and lists nothing.
+        Assert.Single(oMessages)
+        Assert.Empty(frm.lvwLinkList.Items)
         Assert.Equal("UPDATE TempIUSUM SET MMapIUSNId = 7 WHERE Indicator_Name = 'Children' AND Unit_Name = '' AND Subgroup_Val = 'SG1'",
                      AppGeneral.gQuery.updateIUSMmap("Children", "", "SG1", "7"))
     End Sub
 
     <Fact>
-    Public Sub AreaMapping_RecordsTheMappedAreaIds()
+    Public Sub AreaMapping_AMappingThatTheDatabaseRefusesIsShownAndNotRecorded()
         Start()
         AppGeneral.gDBConnection = ClosedAccessConnection()
         AppGeneral.gQuery = New Query
@@ -86,14 +87,15 @@ Public Class JobTests
         frm.lvwUnmatchedArea.Items.Add(New ListViewItem(New String() {"", "AFG001", ""})).Selected = True
         frm.lvwLinking.Items.Add(New ListViewItem(New String() {"Afghanistan", "AFG", "1"}) With {.Tag = 1}).Selected = True
 
-        WithMessages(Sub() Call_(frm, "BtnApply_Click", Nothing, EventArgs.Empty))
+        Dim oMessages = WithMessages(Sub() Call_(frm, "BtnApply_Click", Nothing, EventArgs.Empty))
 
-        Assert.Equal("AFG", AppGeneral.gMappedAreas("AFG001"))
-        Assert.Equal("Afghanistan / AFG / 1", frm.lvwLinkList.Items(0).SubItems(1).Text)
+        Assert.Single(oMessages)
+        Assert.False(AppGeneral.gMappedAreas.Contains("AFG001"))
+        Assert.Empty(frm.lvwLinkList.Items)
     End Sub
 
     <Fact>
-    Public Sub Finish_PutsTheImportedCopyInPlaceOfTheDatabase()
+    Public Sub Finish_KeepsTheDatabaseWhenTheMergeFails()
         Start()
         AppGeneral.gDBConnection = ClosedAccessConnection()
         AppGeneral.gQuery = New Query
