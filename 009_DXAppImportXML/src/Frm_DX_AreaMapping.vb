@@ -58,6 +58,7 @@ Public Class Frm_DX_AreaMapping
         fillAreainData()
         fillLinkList()
         fillUnmatchedList()
+        fillList()
         setCount()
     End Sub
 
@@ -121,10 +122,11 @@ Public Class Frm_DX_AreaMapping
     End Sub
 
     Private Sub fillList()
+        Dim dataReader As OdbcDataReader = Nothing
         Try
             lvwLinking.Items.Clear()
 
-            Dim dataReader As OdbcDataReader = gDBConnection.ExecuteReader(gQuery.getUnlinkedTarget("AREA"), CommandBehavior.Default)
+            dataReader = gDBConnection.ExecuteReader(gQuery.getUnlinkedTarget("AREA"), CommandBehavior.Default)
 
             With dataReader
                 If .HasRows Then
@@ -144,6 +146,8 @@ Public Class Frm_DX_AreaMapping
             End With
         Catch exp As Exception
             showErrorMessage(exp)
+        Finally
+            If dataReader IsNot Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
         End Try
     End Sub
 
