@@ -9,6 +9,7 @@ Public Class Frm_DX_Finish
     ''' and the numerator is scaled by 100/denominator at the end.
     ''' </summary>
     Dim msarrPERC() As String
+    Dim mbSaveFailed As Boolean
 
     ''' <summary>
     ''' Selects which prefix (SUM, COUNT, AVG or PERC) is stripped from an aggregate Data_Value.
@@ -52,6 +53,10 @@ Public Class Frm_DX_Finish
         Me.Cursor = Cursors.WaitCursor
         If gbMdbToImport Then
             saveData()
+            If mbSaveFailed Then
+                Me.Cursor = Cursors.Default
+                Exit Sub
+            End If
             dropTables()
             CalculateValueForAggregateType()
             ' File.Copy without the overwrite flag throws if the target exists, so the target is
@@ -71,6 +76,10 @@ Public Class Frm_DX_Finish
 
 
                     saveData()
+                    If mbSaveFailed Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                     dropTables()
                     CalculateValueForAggregateType()
 
@@ -171,8 +180,8 @@ Public Class Frm_DX_Finish
                     iCountRecords = Split(msarrRecords(i), ",")(1)
                     sVal = gDBConnection.ExecuteDataset(gQuery.getDataValue(iNId)).Tables(0).Rows(0)(0).ToString
                     ' Example: a stored sum of 45 with the entry "57,3" is written back as 15. The
-                    ' stored value passes through CInt before the division.
-                    sVal = CInt(sVal) / iCountRecords
+                    ' stored value is read as a Double before the division.
+                    sVal = CDbl(sVal) / iCountRecords
                     gDBConnection.executeNonQuery(gQuery.UpdateRecordInData(iNId, sVal))
                 Next
             End If
@@ -324,7 +333,7 @@ Public Class Frm_DX_Finish
                                                     Dim sarrAreaComDataValue() As String
                                                     sarrAreaComDataValue = Split(sacDataValue, ",[")
 
-                                                    If iTotcomColumns = sarrComDataValue.Length - 3 Then 'if Valid COM then only check count of target
+                                                    If iTotcomColumns = sarrAreaComDataValue.Length - 3 Then 'if Valid COM then only check count of target
                                                         saveValueInComTbl(dtbCom, dtbSourceTbl2, iTotcomColumns, sarrAreaComDataValue, iAreaNid2, iUSNID2, sAreaComDataValue, iAreaSource_NId2, iMinimum_Scale, iMaximum_Scale)
                                                     End If
                                                 End If
@@ -617,7 +626,7 @@ Public Class Frm_DX_Finish
                     Dim dtbData_VAL As DataTable = gDBConnection.ExecuteDataset(gQuery.getRecordFrmData(iIUSNId_Perc, iParentAreaNId, sTimePeriod_Perc, iSource_NId_Perc)).Tables(0)
 
                     If dtbData_VAL.Rows.Count > 0 Then
-                        sValue = CInt(dtbData_VAL.Rows(0)("Data_Value")) + dblValue_Perc
+                        sValue = CDbl(dtbData_VAL.Rows(0)("Data_Value")) + dblValue_Perc
                         gDBConnection.executeNonQuery(gQuery.UpdateRecordInData(dtbData_VAL.Rows(0)("Data_Nid"), sValue))
 
 
@@ -689,7 +698,7 @@ Public Class Frm_DX_Finish
                 Dim dtbData_VAL As DataTable = gDBConnection.ExecuteDataset(gQuery.getRecordFrmData(iIUSNId_Avg, iParentAreaNId, sTimePeriod_Avg, iSource_NId_Avg)).Tables(0)
 
                 If dtbData_VAL.Rows.Count > 0 Then
-                    sValue = CInt(dtbData_VAL.Rows(0)("Data_Value")) + dblValue_Avg
+                    sValue = CDbl(dtbData_VAL.Rows(0)("Data_Value")) + dblValue_Avg
                     gDBConnection.executeNonQuery(gQuery.UpdateRecordInData(dtbData_VAL.Rows(0)("Data_Nid"), sValue))
 
 
@@ -756,7 +765,7 @@ Public Class Frm_DX_Finish
                     Dim dtbData_VAL As DataTable = gDBConnection.ExecuteDataset(gQuery.getRecordFrmData(iIUSNId_Count, iParentAreaNId, sTimePeriod_Count, iSource_NId_Count)).Tables(0)
 
                     If dtbData_VAL.Rows.Count > 0 Then
-                        sValue = CInt(dtbData_VAL.Rows(0)("Data_Value")) + dblValue_Count
+                        sValue = CDbl(dtbData_VAL.Rows(0)("Data_Value")) + dblValue_Count
                         gDBConnection.executeNonQuery(gQuery.UpdateRecordInData(dtbData_VAL.Rows(0)("Data_Nid"), sValue))
                     Else
                         sValue = dblValue_Count
@@ -806,9 +815,9 @@ Public Class Frm_DX_Finish
                     Dim dtbData_VAL As DataTable = gDBConnection.ExecuteDataset(gQuery.getRecordFrmData(iIUSNId_Sum, iParentAreaNId, sTimePeriod_Sum, iSource_NId_Sum)).Tables(0)
 
                     If dtbData_VAL.Rows.Count > 0 Then
-                        ' The existing stored value passes through CInt before this file's value
+                        ' The existing stored value is read as a Double before this file's value
                         ' is added.
-                        sValue = CInt(dtbData_VAL.Rows(0)("Data_Value")) + dblValue
+                        sValue = CDbl(dtbData_VAL.Rows(0)("Data_Value")) + dblValue
                         gDBConnection.executeNonQuery(gQuery.UpdateRecordInData(dtbData_VAL.Rows(0)("Data_Nid"), sValue))
                     Else
                         sValue = dblValue
@@ -964,11 +973,16 @@ Public Class Frm_DX_Finish
                 If sTargetQuestion.Length = 0 Then Return 0
             End If
 
-            If dtbData.Select("Key='" & sTargetQuestion & "'").Length = 0 Then
+            Dim sTrgKey As String = sTargetQuestion
+            If eAggType = meAggType.COUNT AndAlso sTargetQuestion.IndexOf(",") >= 0 Then
+                sTrgKey = sTargetQuestion.Substring(0, sTargetQuestion.IndexOf(","))
+            End If
+
+            If dtbData.Select("Key='" & sTrgKey & "'").Length = 0 Then
                 Return 0
             End If
 
-            drTrg = dtbData.Select("Key='" & sTargetQuestion & "'")(0)
+            drTrg = dtbData.Select("Key='" & sTrgKey & "'")(0)
             sAnsType = drTrg("AnsType").ToString
 
             Dim sOption As String
@@ -1107,12 +1121,13 @@ Public Class Frm_DX_Finish
 
     ''' <summary>
     ''' Lists each file, then runs the three bulk statements in this order. Afterwards it inserts
-    ''' any IUS and source pair that is not yet linked. Errors are shown but not passed on, so
-    ''' Finish still drops the tables and copies the database.
+    ''' any IUS and source pair that is not yet linked. Errors are shown and recorded in
+    ''' mbSaveFailed, so Finish stops before dropping the tables and copying the database.
     ''' </summary>
     Private Sub saveData()
 
             Dim i As Integer
+        mbSaveFailed = False
         Try
             Dim sarrQuery() As String
             Dim sTemp As String
@@ -1139,6 +1154,7 @@ Public Class Frm_DX_Finish
             Next
 
         Catch ex As Exception
+            mbSaveFailed = True
             showErrorMessage(ex)
         End Try
 

@@ -108,11 +108,13 @@ Public Class JobTests
         AppGeneral.gsXMLfilePath = WriteFilledForm(NewFolder(), "house1.xml")
         Dim frm As Frm_DX_Finish = Step_(Of Frm_DX_Finish)(4)
 
-        WithMessages(Sub() Call_(frm, "uc_DI5_NavigationBar1_DINav_Finish_Clicked"))
+        Dim oMessages = WithMessages(Sub() Call_(frm, "uc_DI5_NavigationBar1_DINav_Finish_Clicked"))
 
         Assert.Equal(AppGeneral.gsXMLfilePath, frm.lvwFile.Items(0).Text)
-        Assert.Equal("imported", File.ReadAllText(sTarget))
-        Assert.Null(AppGeneral.gDBConnection)
+        ' The closed database refuses the merge: the step says so and stays, and the target keeps its data.
+        Assert.Single(oMessages)
+        Assert.Equal("old", File.ReadAllText(sTarget))
+        Assert.NotNull(AppGeneral.gDBConnection)
     End Sub
 
     <Fact>

@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Runs the jobs in the order they are written in: Finish and then Cancel end the program.</summary>
+''' <summary>Runs the jobs in the order they are written in: Cancel ends the program.</summary>
 Public Class JobOrder
     Implements Xunit.Sdk.ITestCaseOrderer
     Public Function OrderTestCases(Of TTestCase As Xunit.Abstractions.ITestCase)(ByVal testCases As IEnumerable(Of TTestCase)) As IEnumerable(Of TTestCase) Implements Xunit.Sdk.ITestCaseOrderer.OrderTestCases
