@@ -131,7 +131,7 @@ Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
 
 #Region "fillUnmatchedList"
     Private Sub fillUnmatchedList()
-        Dim dataReader As Odbc.OdbcDataReader
+        Dim dataReader As Odbc.OdbcDataReader = Nothing
         Dim newItem As ListViewItem
         Try
             lvwUnmatchedIUS.Items.Clear()
@@ -156,6 +156,8 @@ Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
             End With
         Catch ex As Exception
             showErrorMessage(ex)
+        Finally
+            If dataReader IsNot Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
         End Try
     End Sub
 #End Region
@@ -165,7 +167,7 @@ Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
     ''' 1/15/2011 Filled the list with just lite information (refactoring)
     ''' </remarks>
     Private Sub fillList()
-        Dim datareader As Odbc.OdbcDataReader
+        Dim datareader As Odbc.OdbcDataReader = Nothing
         Dim item As ListViewItem
         Try
             lvwLinking.Items.Clear()
@@ -190,6 +192,8 @@ Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
             End With
         Catch ex As Exception
             showErrorMessage(ex)
+        Finally
+            If datareader IsNot Nothing AndAlso Not datareader.IsClosed Then datareader.Close()
         End Try
     End Sub
 #End Region
