@@ -206,6 +206,7 @@ Public Class Frm_DX_SelectTemplate
                 Try
                     DatasetXMl.ReadXml(sPath)
                 Catch exp As Exception
+                    showErrorMessage(exp)
                     Continue For
                 End Try
 
