@@ -331,9 +331,10 @@ Public Class Frm_DX_SelectXML
                 dtSxml.WriteXml(sFileName, XmlWriteMode.WriteSchema)
 
             Catch ex As Exception
+                msPrevSelectedFileWPath = ""
                 showErrorMessage(ex)
             Finally
-                objBook.CLOSE(False)
+                If objBook IsNot Nothing Then objBook.CLOSE(False)
                 myExcel.Close()
             End Try
         Finally
