@@ -316,9 +316,11 @@ Module AppGeneral
         ' brings that window forward and never shows its own form.
         If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then ' app. is running
             thisPr = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName())
+            Dim oOtherPr As Process = thisPr(0)
+            If oOtherPr.Id = Process.GetCurrentProcess.Id Then oOtherPr = thisPr(1)
             ' Minimize, then restore the window to bring it to front.
-            ShowWindowAsync(thisPr(0).MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
-            ShowWindowAsync(thisPr(0).MainWindowHandle, geShowWindowConstants.SW_RESTORE)
+            ShowWindowAsync(oOtherPr.MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
+            ShowWindowAsync(oOtherPr.MainWindowHandle, geShowWindowConstants.SW_RESTORE)
             ' Exit this instance
             Application.ExitThread()
             Application.Exit()
@@ -556,6 +558,7 @@ Module AppGeneral
             ShowErrorMessage(ex)
         End Try
         ' The first result table is returned as a copy, detached from the data set.
+        If odataSet.Tables.Count = 0 Then Return New DataTable
         Return odataSet.Tables(0).Copy()
     End Function
 
