@@ -111,14 +111,14 @@ Private Declare Function GetDesktopWindow Lib "user32.dll" () As Integer
         ' Static keeps the first captured rect for this object across later LoadExcel calls.
         Static mxlSizeIsOriginal As Boolean
         Dim r As Integer
-        Dim d As Object
+        Dim d As Object = Excel.XlWindowState.xlMaximized
         mExcelApp = Nothing
 XlAppErr:
-        ' Errors are swallowed here, so Nothing means creation failed and it jumps back to retry.
+        ' Errors are swallowed here, so Nothing means creation failed and the load stops.
         mExcelApp = CreateObject("Excel.Application")
 
         If mExcelApp Is Nothing Then
-            GoTo XlAppErr
+            Exit Sub
         End If
 
         With mExcelApp
