@@ -105,6 +105,7 @@ Public Class frmAddSource
             oXmlTextRdr.XmlResolver = Nothing
 
             cmbISOCode.Items.Clear()
+            Try
             Do While oXmlTextRdr.Read
                 If oXmlTextRdr.HasAttributes And oXmlTextRdr.NodeType = XmlNodeType.Element Then
                     Try
@@ -116,8 +117,9 @@ Public Class frmAddSource
                     End Try
                 End If
             Loop
-
+            Finally
             oXmlTextRdr.Close()
+            End Try
             oXmlTextRdr = Nothing
             If cmbISOCode.Items.Count >= 0 Then
                 cmbISOCode.SelectedIndex = -1
@@ -142,12 +144,13 @@ Public Class frmAddSource
 		Dim oTextWriter As XmlTextWriter
 		Dim oTextReader As XmlTextReader
 		Dim sTempFilename As String
-
-		Cursor = System.Windows.Forms.Cursors.WaitCursor
+		Dim bReadOk As Boolean = False
 
 		If gsCountryISoCode_Filename.Length = 0 Then
 			Return
 		End If
+
+		Cursor = System.Windows.Forms.Cursors.WaitCursor
 
 		'Read data from Xml config file.
 		Try
@@ -194,23 +197,26 @@ Public Class frmAddSource
 			oTextWriter.WriteEndElement()
 			oTextWriter.WriteEndElement()
 
+			bReadOk = True
 		Catch eEx As Exception
 			ShowErrorMessage(eEx)
 		Finally
-			oTextReader.Close()
+			If oTextReader IsNot Nothing Then oTextReader.Close()
 			oTextReader = Nothing
-			oTextWriter.Close()
-            oTextWriter.Close()
+			If oTextWriter IsNot Nothing Then oTextWriter.Close()
+            If oTextWriter IsNot Nothing Then oTextWriter.Close()
         End Try
 
 		'Saving configuration file
 		Try
 			' File.Move fails when the target exists, so the old file is deleted before the
 			' temporary copy replaces it.
+			If bReadOk Then
 			If File.Exists(gsCountryISoCode_Filename) Then
 				System.IO.File.Delete(gsCountryISoCode_Filename)
 			End If
 			System.IO.File.Move(sTempFilename, gsCountryISoCode_Filename)
+			End If
 		Catch eEx As Exception
 			ShowErrorMessage(eEx)
 		End Try
