@@ -90,15 +90,15 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
                 ' The day is what follows the second dot, e.g. "2004.11.30" gives month 11 and day
                 ' 30.
                 sFromDD = sTempValue.Substring(sTempValue.IndexOf(".") + 1)
-                ' Day limits by month are 31, 30, and 28 for February in every year, so 2004.02.29
-                ' and 2004.11.31 are both rejected.
+                ' Day limits by month are 31, 30, and 28 or 29 for February by leap year, so
+                ' 2004.02.29 passes and 2004.11.31 is rejected.
                 Select Case CInt(sEWH)
                     Case 1, 3, 5, 7, 8, 10, 12
                         If CInt(sFromDD) < 1 Or CInt(sFromDD) > 31 Then Return False
                     Case 4, 6, 9, 11
                         If CInt(sFromDD) < 1 Or CInt(sFromDD) > 30 Then Return False
                     Case Else
-                        If CInt(sFromDD) < 1 Or CInt(sFromDD) > 28 Then Return False
+                        If CInt(sFromDD) < 1 Or CInt(sFromDD) > FebruaryDays(sTimeVal.Substring(0, sTimeVal.IndexOf("."))) Then Return False
                 End Select
             Case 15
                 sFromMshYY = sTimeVal.Substring(0, sTimeVal.IndexOf("-"))
@@ -130,10 +130,10 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
                     Case 4, 6, 9, 11
                         If CInt(sFromDD) < 1 Or CInt(sFromDD) > 30 Then Return False
                     Case Else
-                        If CInt(sFromDD) < 1 Or CInt(sFromDD) > 28 Then Return False
+                        If CInt(sFromDD) < 1 Or CInt(sFromDD) > FebruaryDays(sFromMshYY.Substring(0, sFromMshYY.IndexOf("."))) Then Return False
                 End Select
                 sFromYY = sFromMshYY.Substring(0, sFromMshYY.IndexOf("."))
-                sFromD = CDate(sEWH & "." & sFromDD & "." & sFromYY)
+                sFromD = New Date(CInt(sFromYY), CInt(sEWH), CInt(sFromDD))
                 sEWH = sToMshYY.Substring(sToMshYY.IndexOf(".") + 1, 2)
                 If CInt(sEWH) < 1 Or CInt(sEWH) > 12 Then Return False
                 sTempValue = sToMshYY.Substring(sToMshYY.IndexOf(".") + 1)
@@ -144,10 +144,10 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
                     Case 4, 6, 9, 11
                         If CInt(sToDD) < 1 Or CInt(sToDD) > 30 Then Return False
                     Case Else
-                        If CInt(sToDD) < 1 Or CInt(sToDD) > 28 Then Return False
+                        If CInt(sToDD) < 1 Or CInt(sToDD) > FebruaryDays(sToMshYY.Substring(0, sToMshYY.IndexOf("."))) Then Return False
                 End Select
                 sToYY = sToMshYY.Substring(0, sToMshYY.IndexOf("."))
-                sToD = CDate(sEWH & "." & sToDD & "." & sToYY)
+                sToD = New Date(CInt(sToYY), CInt(sEWH), CInt(sToDD))
                 ' The range passes when the start day is on or before the end day.
                 If CDate(sFromD) > CDate(sToD) Then Return False
         End Select
@@ -203,7 +203,7 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
         ' The format string and the entry must be the same length, e.g. "yyyy.mm" and "2004.05"
         ' both have 7 characters.
         If cmbFormat.Text.Length = axMaskEdBox.FormattedText.Trim.Length Then
-            If Not axMaskEdBox.defaultText.IndexOf("_") = -1 Then
+            If Not axMaskEdBox.FormattedText.IndexOf("_") = -1 Then
                 Return False
             Else
                 Return True
@@ -211,6 +211,12 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
         Else
             Return False
         End If
+    End Function
+
+    Private Function FebruaryDays(ByVal sYear As String) As Integer
+        Dim iYear As Integer = CInt(sYear)
+        If iYear Mod 4 = 0 AndAlso (iYear Mod 100 <> 0 OrElse iYear Mod 400 = 0) Then Return 29
+        Return 28
     End Function
 
     Private Sub ApplyLanguageSettings()
