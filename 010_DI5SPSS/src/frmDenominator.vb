@@ -144,10 +144,10 @@ Public Class frmDenominator
         Call FillListView()
         'this is called to adjust the list following the combos selection
         For Each lvItem In lvwApply.Items
-            ' Both lists build their labels the same way, so the item matching the combo text is
-            ' the denominator itself. It is removed so a column cannot be applied to itself, and
-            ' only the first match counts.
-            If lvItem.Text = cmbDenominator.Text Then
+            ' Both lists add one entry per column in the same order, so the item whose column index
+            ' equals the combo's selected index is the denominator itself. It is removed so a column
+            ' cannot be applied to itself, and only the first match counts.
+            If CType(lvItem.Tag, Integer) = cmbDenominator.SelectedIndex Then
                 miDenominatorColNum = CType(lvItem.Tag, Integer)
                 lvItem.Remove()
                 Exit Sub
