@@ -76,6 +76,7 @@ Public Class frmInformation
             ' their designer text.
             ApplyLanguageSettings()
         Catch ex As Exception
+            btnSave.Enabled = False
             AppGeneral.ShowErrorMessage(ex)
         End Try
     End Sub
