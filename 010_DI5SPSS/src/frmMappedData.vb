@@ -85,7 +85,7 @@ Public Class frmMappedData
                 .ActiveRowAppearance.BackColor = Color.White
                 .ActiveRowAppearance.ForeColor = Color.Black
             End With
-            .Override.AllowAddNew = Infragistics.Win.UltraWinGrid.AllowAddNew.Yes
+            .Override.AllowAddNew = Infragistics.Win.UltraWinGrid.AllowAddNew.No
             .Appearance.BorderColor = Color.Gray
             .Appearance.BackColor = Color.White
             .Override.BorderStyleCell = Infragistics.Win.UIElementBorderStyle.Dotted
