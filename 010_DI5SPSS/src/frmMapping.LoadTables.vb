@@ -147,6 +147,7 @@ Partial Public Class frmMapping
         AppGeneral.MakeNavigationCombo(ucDI5NavigationBar)
 
         ' Picks up the current global colour; the brush is disposed in DisposeObjects.
+        If IsNothing(moBrush) = False Then moBrush.Dispose()
         moBrush = New SolidBrush(goGlobalColor)
 
         'NavigationBar --- To select the highlighted Item in the combo of NavigationBar 
@@ -245,6 +246,7 @@ Partial Public Class frmMapping
 
         ' The per-table arrays are filled together for each index, so a set mdtbCols(j) is taken
         ' to mean every other entry for j is set too.
+        If IsNothing(mdtbCols) Then Exit Sub
         For j As Integer = 0 To UBound(mdtbCols)
             If IsNothing(mdtbCols(j)) = False Then
                 mdtbCols(j).Dispose()
