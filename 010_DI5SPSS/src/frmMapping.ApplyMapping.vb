@@ -342,6 +342,15 @@ Partial Public Class frmMapping
             WriteDXSFileNameInLog(sFilename)
         End If
 
+        Dim oThread As Thread
+
+        oThread = Thread.CurrentThread()
+        Dim prevCul As CultureInfo = oThread.CurrentCulture
+        ' Excel automation calls can fail under some non-English cultures, so the thread runs as
+        ' en-US while the values are read (as ReadFrmPivotTable wrote them, with ".") and the
+        ' workbook is built; the Finally block below restores the previous culture.
+        oThread.CurrentCulture = New CultureInfo("en-US")
+
         ' There is one DataTable per combo entry; with no tables the loops do not run and the
         ' workbook gets no table sheets.
         iCounter = cmbTables.Items.Count - 1
@@ -358,15 +367,6 @@ Partial Public Class frmMapping
         If Not bForMultipleFiles Then
             WriteClosingTags()
         End If
-
-        Dim oThread As Thread
-
-        oThread = Thread.CurrentThread()
-        Dim prevCul As CultureInfo = oThread.CurrentCulture
-        ' Excel automation calls can fail under some non-English cultures, so the thread runs as
-        ' en-US while the workbook is built; the Finally block below restores the previous
-        ' culture.
-        oThread.CurrentCulture = New CultureInfo("en-US")
 
 
         moExcel.LoadExcel()

@@ -320,6 +320,8 @@ Partial Public Class frmMapping
             Catch ex As Exception
                 ShowErrorMessage(ex)
             End Try
+        Else
+            backup.CurrentCulture = backupCulture
         End If
     End Sub
 
