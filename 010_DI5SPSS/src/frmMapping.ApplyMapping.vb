@@ -27,8 +27,8 @@ Partial Public Class frmMapping
             liFontDataCap = dgSPO.Rows(liCol).Appearance.FontData
             liFontDataCap.Bold = DefaultableBoolean.True
         Next
-        liCol = mdtbCols(miTableIndex).Rows.Count + 1
-        If dgSPO.Rows.Count >= liCol Then
+        liCol = mdtbCols(miTableIndex).Rows.Count
+        If dgSPO.Rows.Count > liCol Then
             dgSPO.Rows(liCol).Cells(0).Activated = True
         End If
 
@@ -328,7 +328,7 @@ Partial Public Class frmMapping
             Catch ex As Exception
                 ' In multiple-file mode, if the existing file cannot be deleted, the output goes
                 ' to the temp spreadsheet folder instead.
-                sFilename = gsTempSpreadsheetFldr & sFilename
+                sFilename = gsTempSpreadsheetFldr & Path.GetFileName(sFilename)
             End Try
         Else
             ' The default name is used without deleting an existing file.
@@ -372,29 +372,38 @@ Partial Public Class frmMapping
         moExcel.LoadExcel()
         moXlApp = moExcel.ExcelApp
 
-        Dim objWorkBook As Object
-        objWorkBook = moXlApp.Workbooks.Add
+        Dim objWorkBook As Object = Nothing
         Dim lastCol As Integer
-        For iCntr = 0 To iCounter
-            ' Sheets are named "Table 1", "Table 2" and so on, in combo order.
-            BuildDesXLSFile(mdtaExcel(iCntr), sFilename, objWorkBook, "Table " & CStr(iCntr + 1), lastCol, iCntr)
-        Next
-
+        Dim bSaved As Boolean = False
         Try
-            ' A failed SaveAs is ignored here; the workbook is only opened afterwards if the file
-            ' exists on disk.
+            objWorkBook = moXlApp.Workbooks.Add
+            For iCntr = 0 To iCounter
+                ' Sheets are named "Table 1", "Table 2" and so on, in combo order.
+                BuildDesXLSFile(mdtaExcel(iCntr), sFilename, objWorkBook, "Table " & CStr(iCntr + 1), lastCol, iCntr)
+            Next
+
+            ' A failed build or SaveAs is reported here; the workbook is only opened afterwards if
+            ' it was saved.
             objWorkBook.SaveAs(sFilename, , , , , , Excel.XlSaveAsAccessMode.xlExclusive)
+            bSaved = True
         Catch ex As Exception
+            ShowErrorMessage(ex)
         Finally
             ' The reference is cleared before the variable is reused as the loop variable below.
             objWorkBook = Nothing
 
-            ' Every workbook open in this Excel instance is saved and closed, even when SaveAs
-            ' failed, before Excel itself is closed.
-            For Each objWorkBook In moXlApp.Workbooks
-                objWorkBook.Save()
-                objWorkBook.Close(True)
-            Next
+            ' Every workbook open in this Excel instance (none when it could not be started) is
+            ' closed, and saved only when SaveAs succeeded, before Excel itself is closed.
+            If moXlApp IsNot Nothing Then
+                For Each objWorkBook In moXlApp.Workbooks
+                    If bSaved Then
+                        objWorkBook.Save()
+                        objWorkBook.Close(True)
+                    Else
+                        objWorkBook.Close(False)
+                    End If
+                Next
+            End If
 
             moExcel.Close()
 
@@ -404,7 +413,7 @@ Partial Public Class frmMapping
         ' Opening the file and clearing the form's objects happen only for a single workbook with
         ' display requested.
         If Not bForMultipleFiles And bShowExcelFile Then
-            If IO.File.Exists(sFilename) Then
+            If bSaved AndAlso IO.File.Exists(sFilename) Then
                 Dim processStartInfo As New ProcessStartInfo(sFilename)
                 Dim p As New Process()
                 Try
