@@ -306,7 +306,11 @@ Partial Public Class frmMapping
                                         ValuesArr = Split(areaNmUN, msDelimiter)
                                     End If
                                     iArea_Val = ValuesArr(0)
-                                    iArea_Gid = ValuesArr(1)
+                                    If ValuesArr.Length > 1 AndAlso Not IsNothing(ValuesArr(1)) Then
+                                        iArea_Gid = ValuesArr(1)
+                                    Else
+                                        iArea_Gid = ""
+                                    End If
 
                                 Case "SEX"
                                     If sexValue.Length = 0 Then
@@ -402,7 +406,9 @@ Partial Public Class frmMapping
                         If areaNmUN.Length > 0 Then
                             ValuesArr = Split(areaNmUN, msDelimiter)
                             iArea_Val = ValuesArr(0)
-                            iArea_Gid = ValuesArr(1)
+                            If ValuesArr.Length > 1 AndAlso Not IsNothing(ValuesArr(1)) Then
+                                iArea_Gid = ValuesArr(1)
+                            End If
                         End If
 
                         If sexValue.Length > 0 Then
@@ -559,12 +565,6 @@ Partial Public Class frmMapping
                         If dr("IC_Name").ToString.Trim.Length = 0 Then
                             dr("IC_Name") = drD(0)("Value")
 
-                        End If
-
-                        If True Then
-                            dr("Indicator_GId") = ""
-                            dr("Subgroup_Val_GId") = ""
-                            dr("Unit_GId") = ""
                         End If
 
                         dtbDES.Rows.Add(dr)
