@@ -78,8 +78,8 @@ Partial Public Class frmMapping
                         If sIUcolname.Length > 0 Then
                             ' The sort is by indicator first, so the same unit can come back under
                             ' a later indicator. The IndexOf test skips any value already present
-                            ' as a substring of the list built so far, not only exact repeats.
-                            If sIndicColumnName.IndexOf(sIndicator) = -1 Then
+                            ' as a whole name in the list built so far.
+                            If ("%" + sIndicColumnName + "%").IndexOf("%" + sIndicator + "%") = -1 Then
                                 sIndicColumnName = sIndicColumnName + "%"
                             Else
                                 Continue For
