@@ -1163,10 +1163,10 @@ Public Class frmSelectSPSS
                             lsLine = lsLine.Replace("'", "")
                             lsLine = lsLine.Replace("""", "")
                             lsLine = lsLine.Substring(0, lsLine.Length - 1)
-                            If lsLine.IndexOf("include file =") > -1 Then
-                                lsLine = lsLine.Replace("include file =", "")
+                            If lsLine.ToLower.IndexOf("include file =") > -1 Then
+                                lsLine = Replace(lsLine, "include file =", "", 1, -1, CompareMethod.Text)
                             Else
-                                lsLine = lsLine.Replace("include file=", "")
+                                lsLine = Replace(lsLine, "include file=", "", 1, -1, CompareMethod.Text)
                             End If
 
                             If System.IO.File.Exists(cmbFile.Text & "/" & System.IO.Path.GetFileName(lsLine).TrimStart) Then
@@ -1196,6 +1196,7 @@ Public Class frmSelectSPSS
                     End If
                 Loop While lsLine IsNot Nothing
             Catch ex As Exception
+                bInvalidFile = True
                 AppGeneral.ShowErrorMessage(ex)
             Finally
                 ' Always runs, even after an early Return, so both streams are closed before the
@@ -1211,7 +1212,11 @@ Public Class frmSelectSPSS
             Return bInvalidFile
 
         Catch ex As Exception
+            If loSr IsNot Nothing Then
+                loSr.Close()
+            End If
             AppGeneral.ShowErrorMessage(ex)
+            Return True
         End Try
 
     End Function
