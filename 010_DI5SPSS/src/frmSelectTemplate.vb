@@ -247,7 +247,7 @@ Public Class frmSelectTemplate
             chkRegistry.Enabled = False
         End If
 
-        Dim oToolTip As New ToolTip
+        Static oToolTip As New ToolTip
         oToolTip.SetToolTip(btnDB, "Browse")
 
         Call ApplylanguageSettings(o)
@@ -318,6 +318,7 @@ Public Class frmSelectTemplate
                 Dim ofrmDefaultValue As New frmDefaultValues()
                 ofrmDefaultValue.prp_ResetDefaultValues = True
                 ofrmDefaultValue.ShowDialog()
+                ofrmDefaultValue.Dispose()
                 ofrmDefaultValue = Nothing
 
             End If
@@ -327,7 +328,7 @@ Public Class frmSelectTemplate
     End Sub
 
     Private Sub ApplylanguageSettings(ByRef xmlLngFile As XmlDocument)
-        Dim oToolTip As New ToolTip()
+        Static oToolTip As New ToolTip()
         Call AppGeneral.SetNavigationBarText(xmlLngFile, Me.ucDI5NavigationBar)
 
         oToolTip.SetToolTip(Me.btnDB, AppGeneral.GetLngStringValue(xmlLngFile, "BROWSE"))
