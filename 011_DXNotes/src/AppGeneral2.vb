@@ -167,7 +167,11 @@ Module AppGeneral2
                         ' BARS needs the paint arguments. Without them the exception is caught and
                         ' nothing is painted.
                         myBrush = New LinearGradientBrush(e.ClipRectangle, goGradColor_1, goGradColor_2, LinearGradientMode.Horizontal)
-                        e.Graphics.FillRegion(myBrush, New Region(e.ClipRectangle))
+                        Using myBrush
+                            Using oRegion As New Region(e.ClipRectangle)
+                                e.Graphics.FillRegion(myBrush, oRegion)
+                            End Using
+                        End Using
                         If TypeOf oCtrl Is System.Windows.Forms.Splitter Then
                             DirectCast(oCtrl, System.Windows.Forms.Splitter).ResumeLayout()
                         End If
@@ -185,7 +189,11 @@ Module AppGeneral2
                         ' caught, and nothing is painted.
                         DirectCast(oCtrl, System.Windows.Forms.Panel).SuspendLayout()
                         myBrush = New LinearGradientBrush(e.ClipRectangle, goGradColor_TLB_1, goGradColor_TLB_2, LinearGradientMode.Vertical)
-                        e.Graphics.FillRegion(myBrush, New Region(e.ClipRectangle))
+                        Using myBrush
+                            Using oRegion As New Region(e.ClipRectangle)
+                                e.Graphics.FillRegion(myBrush, oRegion)
+                            End Using
+                        End Using
                         DirectCast(oCtrl, System.Windows.Forms.Panel).ResumeLayout()
                     Catch ex As Exception
                     End Try
