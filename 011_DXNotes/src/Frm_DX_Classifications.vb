@@ -42,13 +42,13 @@ Public Class Frm_DX_Classifications
 
     ''' <summary>
     ''' Runs on every activation, including after the import dialog closes, so the grid is reloaded
-    ''' from the database each time.
+    ''' from the database each time unless the active row holds an uncommitted edit.
     ''' </summary>
     Private Sub Frm_DX_Classifications_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ApplyUserPreferences()
         Me.Refresh()
 
-        GetClassifications()
+        If UltraGridInd.ActiveRow Is Nothing OrElse Not UltraGridInd.ActiveRow.DataChanged Then GetClassifications()
         Me.Refresh()
         SetToolBar()
         AppGeneral2.SetControlGradientEffect(Me.pnlbottombar, AppGeneral2.GRAD_EffectFor.BOTTOM_LINE1)
@@ -196,11 +196,11 @@ Public Class Frm_DX_Classifications
         Try
             If geDBLocation = DBLocation.offline Then
                 ' Offline work is done on a temporary copy, and this overwrites the selected
-                ' database file with it. A failed copy shows no message.
+                ' database file with it. A failed copy shows an error message.
                 File.Copy(gsTempDBFilepath, gsSelectedDatabasePath, True)
             End If
         Catch ex As Exception
-
+            ShowErrorMessage(ex)
         End Try
     End Sub
 
@@ -255,7 +255,9 @@ Public Class Frm_DX_Classifications
             ' Reloading rebuilds the data set, so a newly inserted row gets its database NId and
             ' later saves of it take the update branch.
             GetClassifications()
+            Return True
         Catch ex As Exception
+            Return False
         End Try
     End Function
 
@@ -318,10 +320,10 @@ Public Class Frm_DX_Classifications
 
                         sLngText = dsLanguage.Tables(0).Rows(j)(1).ToString
                         sSql = "delete from " & gsTblPrefix & "Notes_Classification_" & sLngText & " where Classification_NId in (" & sCNIDSToBeDeleted & ")"
-                        iNumRows = AppGeneral.goDE_DB.ExecuteNonQuery(sSql)
+                        iNumRows += AppGeneral.goDE_DB.ExecuteNonQuery(sSql)
 
                     Next
-                    ' iNumRows holds only the count from the last language's delete. When that
+                    ' iNumRows holds the total count from the deletes of all languages. When that
                     ' count is zero, the linked notes are left in place and the method returns
                     ' False.
                     If iNumRows >= 1 Then
@@ -416,7 +418,9 @@ Public Class Frm_DX_Classifications
         ' The check runs only against the names loaded for the current language. DataTable.Select
         ' compares strings case-insensitively by default, so "health" counts as a duplicate of
         ' "Health".
-        oRows = oDS.Tables(0).Select(e.Row.Cells(iCol).Column.ToString & "='" & RemoveQuotes(e.Row.Cells(iCol).Text) & "'")
+        Dim sFilter As String = e.Row.Cells(iCol).Column.ToString & "='" & RemoveQuotes(e.Row.Cells(iCol).Text) & "'"
+        If e.Row.Cells(0).Text.Trim.Length > 0 Then sFilter = sFilter & " AND " & e.Row.Cells(0).Column.ToString & " <> " & e.Row.Cells(0).Text.Trim
+        oRows = oDS.Tables(0).Select(sFilter)
 
         If oRows.Length >= 1 Then
             AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_ALREADY_EXISTS, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
