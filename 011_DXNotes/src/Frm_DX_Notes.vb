@@ -60,13 +60,13 @@ Partial Public Class Frm_DX_Notes
             Case 3
 
                 Try
-                    ' This is the same offline copy-back that Finish does, but a failure here is
-                    ' silent. In online mode the button does nothing.
+                    ' This is the same offline copy-back that Finish does, and a failure here is
+                    ' reported the same way. In online mode the button does nothing.
                     If AppGeneral.geDBLocation = AppGeneral.DBLocation.offline Then
                         System.IO.File.Copy(AppGeneral.gsTempDBFilepath, AppGeneral2.gsSelectedDatabasePath, True)
                     End If
                 Catch ex As Exception
-
+                    showMsg(AppGeneral.geMessageStrings.FILE_IN_USE, 3, 1, True, Nothing)
                 End Try
 
 
