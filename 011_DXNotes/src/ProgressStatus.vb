@@ -21,6 +21,9 @@ Public Class ProgressStatus
             prp_SetProgressBar = miProgressBar
         End Get
         Set(ByVal Value As Integer)
+            If miProgressBar >= 0 AndAlso miProgressBar < Me.Panels.Count Then
+                Me.Panels(miProgressBar).Style = StatusBarPanelStyle.Text
+            End If
             miProgressBar = Value
             ' Owner-drawn panels raise DrawItem, which places the bar over that panel.
             Me.Panels(miProgressBar).Style = StatusBarPanelStyle.OwnerDraw
@@ -29,6 +32,7 @@ Public Class ProgressStatus
     '
     Private Sub Reposition(ByVal sender As Object, ByVal sbdevent As System.Windows.Forms.StatusBarDrawItemEventArgs) Handles Me.DrawItem
         '
+        If miProgressBar < 0 OrElse Me.Panels.IndexOf(sbdevent.Panel) <> miProgressBar Then Exit Sub
         mProgressBar.Location = New System.Drawing.Point(sbdevent.Bounds.X, sbdevent.Bounds.Y)
         ' The bar is resized on every panel redraw, so it follows status bar resizes.
         mProgressBar.Size = New System.Drawing.Size(sbdevent.Bounds.Width, sbdevent.Bounds.Height)
