@@ -281,9 +281,8 @@ Partial Public Class frmMain
             gFrmMain.FormBorderStyle = FormBorderStyle.Sizable
             gFrmMain.MinimizeBox = True
             gFrmMain.MaximizeBox = True
-            ' The handle used is the main window of the first process found with this program's
-            ' name.
-            Dim ps() As Process = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName())
+            ' The handle used is the main window of this program's own process.
+            Dim ps() As Process = {Process.GetCurrentProcess()}
             SetWindowPos(ps(0).MainWindowHandle, Me.Handle, 0, 0, giWidth, giHeight, 36)
         End If
     End Sub
@@ -301,7 +300,7 @@ Partial Public Class frmMain
         gFrmMain.FormBorderStyle = FormBorderStyle.Sizable
         gFrmMain.MinimizeBox = True
         gFrmMain.MaximizeBox = False
-        Dim ps() As Process = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName())
+        Dim ps() As Process = {Process.GetCurrentProcess()}
         ' This window goes to the lower half of the saved size, with the same flags as above. CInt
         ' rounds halves to even, so giHeight 767 gives 767 / 2 = 383.5, which becomes 384 for both
         ' the top and the height.
