@@ -27,6 +27,7 @@ Public Class FrmMain
         mAbout.XmlLanguageFile = AppGeneral.GetLanguageFile()
 
         mAbout.ShowDialog()
+        mAbout.Dispose()
     End Sub
 
     Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
