@@ -125,14 +125,18 @@ Public Class FrmDBCon_SelectFiles
         Dim fileInfo As System.IO.FileInfo
 
         g_MapFolder = sFldrname
-        dirInfo = New System.IO.DirectoryInfo(sFldrname)
         lstVew.Items.Clear()
-        For Each fileInfo In dirInfo.GetFiles
-            ' Lower-casing lets ".SHP" match as well.
-            If fileInfo.Extension.ToLower = ".shp" Then
-                lstVew.Items.Add(fileInfo.Name)
-            End If
-        Next
+        Try
+            dirInfo = New System.IO.DirectoryInfo(sFldrname)
+            For Each fileInfo In dirInfo.GetFiles
+                ' Lower-casing lets ".SHP" match as well.
+                If fileInfo.Extension.ToLower = ".shp" Then
+                    lstVew.Items.Add(fileInfo.Name)
+                End If
+            Next
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+        End Try
     End Sub
 
     Private Function checkValues() As Boolean
@@ -219,7 +223,7 @@ Public Class FrmDBCon_SelectFiles
     End Sub
 
     Private Sub ApplyLanguageSettings()
-        Dim ttToolTip As New ToolTip
+        Static ttToolTip As New ToolTip
         Dim oLngDoc As New System.Xml.XmlDocument
 
         oLngDoc = GetLanguageFile()
