@@ -26,8 +26,8 @@ Module modMain
         Dim oComm As New OleDbCommand(("Select count(*) from " & TableName), Connection)
         Try
             Dim nCount As Integer = CType(oComm.ExecuteScalar, Integer)
-            ' A table that exists but has no rows also gives False, as does any failing query.
-            If nCount > 0 Then Return True
+            ' Any answer, even a count of zero, means the table exists; any failing query gives False.
+            Return nCount >= 0
         Catch ex As Exception
             Return False
         End Try
