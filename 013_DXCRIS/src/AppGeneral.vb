@@ -52,8 +52,15 @@ Module AppGeneral
         If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
             processArray = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName) 'Current process name of Data Admin
             'Brings the running instance back on screen
-            ShowWindowAsync(processArray(0).MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
-            ShowWindowAsync(processArray(0).MainWindowHandle, geShowWindowConstants.SW_RESTORE)
+            Dim hRunning As IntPtr = IntPtr.Zero
+            For Each oProc As Process In processArray
+                If oProc.Id <> Process.GetCurrentProcess.Id Then
+                    hRunning = oProc.MainWindowHandle
+                    Exit For
+                End If
+            Next
+            ShowWindowAsync(hRunning, geShowWindowConstants.SW_SHOWMINIMIZED)
+            ShowWindowAsync(hRunning, geShowWindowConstants.SW_RESTORE)
             Application.ExitThread() 'Exits the current thread of application
             Application.Exit() 'Exit the application
 
