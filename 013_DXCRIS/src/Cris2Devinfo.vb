@@ -72,6 +72,7 @@ Friend Class Cris2Devinfo
                 End If
             End With
         Catch ex As Exception
+            AppGeneral.ShowErrorMessage(ex)
         Finally
             objFB.Dispose()
         End Try
@@ -236,6 +237,7 @@ Friend Class Cris2Devinfo
             For iCount1 = 0 To oXMLNode.ChildNodes.Count - 1
                 Dim oxmlNode2 As XmlNode = oXMLNode.ChildNodes(iCount1)
                 sKey = oxmlNode2.Attributes.GetNamedItem("key").Value
+                sValue = ""
                 For iCount4 = 0 To oxmlNode2.ChildNodes.Count - 1
                     Dim oxmlNode3 As XmlNode = oxmlNode2.ChildNodes(iCount4)
                     If oxmlNode3.Name = "org" AndAlso oxmlNode3.Attributes.GetNamedItem("lang").Value = "en" Then
@@ -268,6 +270,7 @@ Friend Class Cris2Devinfo
                 Dim oxmlNode2 As XmlNode = oNodeUnit.ChildNodes(iCount6)
                 If oxmlNode2.Name = "item" Then
                     sKey = oxmlNode2.Attributes.GetNamedItem("key").Value
+                    sValue = ""
                     For iCount7 = 0 To oxmlNode2.ChildNodes.Count - 1
                         Dim oxmlNode3 As XmlNode = oxmlNode2.ChildNodes(iCount7)
                         If oxmlNode3.Name = "value" AndAlso oxmlNode3.Attributes.GetNamedItem("lang").Value = "en" Then
@@ -289,6 +292,7 @@ Friend Class Cris2Devinfo
                 Dim oxmlNode2 As XmlNode = oNodeSubgroup.ChildNodes(iCount3)
                 If oxmlNode2.Name = "item" Then
                     sKey = oxmlNode2.Attributes.GetNamedItem("key").Value
+                    sValue = ""
                     For iCount5 = 0 To oxmlNode2.ChildNodes.Count - 1
                         Dim oxmlNode3 As XmlNode = oxmlNode2.ChildNodes(iCount5)
                         If oxmlNode3.Name = "value" AndAlso oxmlNode3.Attributes.GetNamedItem("lang").Value = "en" Then
@@ -334,10 +338,12 @@ Friend Class Cris2Devinfo
         Dim iCount2 As Integer
 
         'Gather geoCodes and names
+        Try
         With oNode
             For iCount1 = 0 To .ChildNodes.Count - 1
                 Dim oxmlNode2 As XmlNode = .ChildNodes(iCount1)
                 sKey = oxmlNode2.Attributes.GetNamedItem("key").Value
+                sNames = ""
                 For iCount2 = 0 To oxmlNode2.ChildNodes.Count - 1
                     Dim oxmlNode3 As XmlNode = oxmlNode2.ChildNodes(iCount2)
                     If oxmlNode3.Name = "name" AndAlso oxmlNode3.Attributes.GetNamedItem("lang").Value = "en" Then
@@ -382,6 +388,10 @@ Friend Class Cris2Devinfo
                 End With
             Next
         End With
+        Catch ex As Exception
+            oConn.Dispose()
+            Throw
+        End Try
 
         If IsNothing(moGeoCodeDT) Then
             With oConn
@@ -402,6 +412,8 @@ Friend Class Cris2Devinfo
 
             moGeoCodeDT.AcceptChanges()
 
+        Else
+            oConn.Dispose()
         End If
 
         Return moGeoCodeDT
@@ -504,6 +516,8 @@ Friend Class Cris2Devinfo
                                 sSource = m_Source(oXMLNode3.InnerText)
                             End If
                             If oXMLNode3.Name = "geoCode-key" Then
+                                sAreaId = ""
+                                sAreaName = ""
                                 Try
                                     Dim oDataRow As DataRow = moGeoCodeDT.Select("Source_AreaName='" & Replace(CStr(m_GeoCodes(oXMLNode3.InnerText)), "'", "''") & "'")(0)
                                     sAreaId = oDataRow.Item("AreaId").ToString
