@@ -82,6 +82,9 @@ Class DevInfo2Cris
             ' This returns True only when the user confirms the dialog. Cancel returns False and
             ' leaves the file in place.
             If (.ShowDialog() = DialogResult.OK) Then
+                If System.IO.File.Exists(.FileName) Then
+                    System.IO.File.Delete(.FileName)
+                End If
                 System.IO.File.Move(msCrisXml, .FileName)
                 System.IO.File.Delete(msCrisXml)
                 Return True
@@ -208,9 +211,9 @@ Class DevInfo2Cris
 
             Next
             If CBool(drSource.Item("IC_Global")) = True Then
-                WriteToFile("<disource-ext scope=" & Chr(34) & "global" & Chr(34) & "/>", "")
+                WriteToFile("<di:source-ext scope=" & Chr(34) & "global" & Chr(34) & "/>", "")
             Else
-                WriteToFile("<disource-ext scope=" & Chr(34) & "local" & Chr(34) & "/>", "")
+                WriteToFile("<di:source-ext scope=" & Chr(34) & "local" & Chr(34) & "/>", "")
             End If
 
             WriteToFile("</source>", "")
@@ -299,7 +302,14 @@ Class DevInfo2Cris
                 WriteToFile("<name lang=" & Chr(34) & sLang(iC) & Chr(34) & ">" & HttpUtility.HtmlEncode(drArea.Item("Area_Name").ToString) & "</name>", "")
             Next
 
-            WriteToFile("<di:country-ext key=" & Chr(34) & svrRow.Item("ISO_Ctry_Code").ToString & Chr(34) & " nameIso=" & Chr(34) & drArea.Item("Area_Name").ToString & Chr(34) & " scope=" & Chr(34) & drArea.Item("Area_Name").ToString & Chr(34) & " name=" & Chr(34) & drArea.Item("Area_Name").ToString & Chr(34) & " number=" & Chr(34) & drArea.Item("Area_NID").ToString & Chr(34) & " levelNumber=" & Chr(34) & svrRow.Item("CRIS_GeoLevelKey").ToString & Chr(34) & " MapFile=" & Chr(34) & svrRow.Item("Area_Map").ToString & Chr(34) & " AreaID=" & Chr(34) & drArea.Item("Area_ID").ToString & Chr(34) & " />", "")
+            If Not IsNothing(svrRow) Then
+                If CBool(svrRow.Item("Area_Global")) = True Then
+                    sTemp = "global"
+                Else
+                    sTemp = "local"
+                End If
+                WriteToFile("<di:country-ext key=" & Chr(34) & svrRow.Item("ISO_Ctry_Code").ToString & Chr(34) & " nameIso=" & Chr(34) & HttpUtility.HtmlEncode(drArea.Item("Area_Name").ToString) & Chr(34) & " scope=" & Chr(34) & sTemp & Chr(34) & " name=" & Chr(34) & HttpUtility.HtmlEncode(drArea.Item("Area_Name").ToString) & Chr(34) & " number=" & Chr(34) & drArea.Item("Area_NID").ToString & Chr(34) & " levelNumber=" & Chr(34) & svrRow.Item("CRIS_GeoLevelKey").ToString & Chr(34) & " MapFile=" & Chr(34) & svrRow.Item("Area_Map").ToString & Chr(34) & " AreaID=" & Chr(34) & drArea.Item("Area_ID").ToString & Chr(34) & " />", "")
+            End If
 
             WriteToFile("</country>", "")
         Next
@@ -435,6 +445,7 @@ Class DevInfo2Cris
             WriteToFile("</definition>", "")
 
             drData = moConnection.ExecuteReader("SELECT DISTINCT D.Data_Value,D.TimePeriod_NId,T.Timeperiod,IC.IC_GId,D.Area_NId,S.Subgroup_Val_GId FROM " & msPrefix & "_Indicator_Classifications" & sLanguageCode & " as IC," & msPrefix & "_timeperiod as T," & msPrefix & "_Data as D," & msPrefix & "_Subgroup_Vals" & sLanguageCode & " as S," & msPrefix & "_Indicator_Unit_Subgroup as IUS WHERE D.IUSNId = IUS.IUSNId AND D.Timeperiod_nid=T.Timeperiod_Nid AND IUS.Subgroup_Val_NId = S.Subgroup_Val_NId AND IC.IC_NId = D.Source_NId AND IUS.Indicator_Nid=" & drIndicator.Item("Indicator_Nid").ToString & " AND IUS.Unit_Nid=" & drIndicator.Item("Unit_Nid").ToString, CommandBehavior.Default)
+            Try
             While drData.Read
                 WriteToFile("<data>", "")
                 WriteToFile("<value>" & drData.Item("Data_Value").ToString & "</value>", "")
@@ -460,7 +471,9 @@ Class DevInfo2Cris
                 WriteToFile("</data>", "")
 
             End While
-            drData.Close()
+            Finally
+                drData.Close()
+            End Try
             drData = Nothing
 
             iD += 1
@@ -477,10 +490,13 @@ Class DevInfo2Cris
         Dim stTotalXML As StreamReader = System.IO.File.OpenText(msTempFile)
         Try
             ' The whole file is parsed so that XmlDocument writes the saved output. A parse
-            ' failure is caught and does not stop the method here.
+            ' failure closes the reader, is shown and ends the conversion, leaving the temp file
+            ' in place.
             xD.LoadXml(stTotalXML.ReadToEnd())
         Catch ex As Exception
-            sT = ""
+            stTotalXML.Close()
+            ShowErrorMessage(ex)
+            Exit Sub
         End Try
 
         ' The reader must be closed before the temp file can be deleted.
