@@ -36,7 +36,7 @@ Module FormatStrings
     'INSERT STATEMENT For AREA_ASSOC
     Friend Const msINSERT_INTO_AREA_ASSOC = "Insert into %sAREA_ASSOC ( AREA_CODE_PARENT, AREA_CODE_CHILD )" & vbNewLine & _
                                             "Select '%s','%s' From DUAL  " & vbNewLine & _
-                                            "Where ( %n NOT IN (Select distinct AREA_CODE_PARENT From %sAREA_ASSOC) Or %n NOT IN (Select distinct AREA_CODE_CHILD From %sAREA_ASSOC) )"
+                                            "Where ( %n NOT IN (Select distinct P.AREA_CODE_PARENT From %sAREA_ASSOC P Where P.AREA_CODE_CHILD = %n And P.AREA_CODE_CHILD In (Select C.AREA_CODE_CHILD From %sAREA_ASSOC C)) )"
 
     'INSERT STATEMENT For Geo Code level
     Friend Const msINSERT_INTO_INDICATOR_MULTILEVEL = "Insert into %sINDICATOR_MULTILEVEL ( GEOCODE_LEV%d ) " & vbNewLine & _
