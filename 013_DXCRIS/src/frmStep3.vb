@@ -59,7 +59,7 @@ Public Class frmStep3
     End Sub
 
     Private Sub cmbSource_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSource.SelectedIndexChanged
-        lblSourceGID.Text = goProcess.OrgSources(cmbSource.Text).ToString
+        lblSourceGID.Text = goProcess.OrgSources(cmbSource.Text.Trim).ToString
         frmStep3_Resize(Me, Nothing)
     End Sub
 
