@@ -77,7 +77,7 @@ Public Class frmStep4
     End Sub
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
-        Dim thThread As Threading.Thread
+        Static thThread As Threading.Thread
         If Not IsNothing(thThread) Then
             thThread.Abort()
             thThread = Nothing
