@@ -33,8 +33,8 @@ Public Class frmStep5
                 .EnablePreviousButton = False
                 .EnableFinishButtons = False
             End With
-            ' Both handlers run on the worker thread and update the list boxes directly, which
-            ' would otherwise throw.
+            ' Both handlers are raised on the worker thread and pass their updates to the UI
+            ' thread before touching any control.
             Control.CheckForIllegalCrossThreadCalls = False
             m_Thread = New Threading.Thread(AddressOf .Convert)
             ' Make it a background task
@@ -46,7 +46,13 @@ Public Class frmStep5
         End With
     End Function
 
+    Private Delegate Sub NotifyClientDelegate(ByVal sCrntString As String, ByVal sCrntGroup As String)
+
     Private Sub ConversionComplete()
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New MethodInvoker(AddressOf ConversionComplete))
+            Return
+        End If
         With gofrmMain
             .EnableNextButtons = False
             .EnablePreviousButton = True
@@ -56,6 +62,10 @@ Public Class frmStep5
     End Sub
 
     Private Sub NotifyClient(ByVal sCrntString As String, ByVal sCrntGroup As String)
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New NotifyClientDelegate(AddressOf NotifyClient), sCrntString, sCrntGroup)
+            Return
+        End If
         ' Selecting the newest line scrolls it into view. Doing so only every 1000th line or at
         ' "End of file" (case-insensitive) limits redraws.
         If m_Update = 1000 OrElse sCrntGroup.ToLower = "End of file".ToLower Then
