@@ -19,22 +19,33 @@ Public Class frmStep6
     End Function
 
     Public Overrides Function LoadStep() As Boolean
+        If AppGeneral.goTooltip IsNot Nothing Then AppGeneral.goTooltip.Dispose()
         AppGeneral.goTooltip = New System.Windows.Forms.ToolTip
         AppGeneral.goTooltip.SetToolTip(btnUpdate, "Update Areas")
         Dim rslt As Boolean
 
         Dim myThread As System.Threading.Thread
         myThread = New System.Threading.Thread(AddressOf FillData)
-        ' FillData sets grid and list data sources from the worker thread. The check is turned off
-        ' before Start so those calls do not throw.
+        ' FillData loads the data on the worker thread and binds the grid and list on the UI thread.
+        ' The check is turned off before Start.
         Control.CheckForIllegalCrossThreadCalls = False
         myThread.IsBackground = True
         myThread.Start()
 
         Return rslt
     End Function
+    Private Delegate Sub BindDataDelegate(ByVal oMapped As Object, ByVal oAreas As Object)
     Private Sub FillData()
-        grdMapped.DataSource = CType(AppGeneral.goProcess, Cris2Devinfo).GetMappedAreas
+        Dim oMapped As Object = CType(AppGeneral.goProcess, Cris2Devinfo).GetMappedAreas
+        Dim oAreas As Object = CType(AppGeneral.goProcess, Cris2Devinfo).GetTemplateAreas
+        If Me.InvokeRequired Then
+            Me.Invoke(New BindDataDelegate(AddressOf BindData), oMapped, oAreas)
+        Else
+            BindData(oMapped, oAreas)
+        End If
+    End Sub
+    Private Sub BindData(ByVal oMapped As Object, ByVal oAreas As Object)
+        grdMapped.DataSource = oMapped
         With grdMapped.DisplayLayout.Bands(0)
             .Columns(0).CellActivation = Activation.NoEdit
             .Columns(0).Hidden = True
@@ -47,7 +58,7 @@ Public Class frmStep6
         With lstAreas
             .DisplayMember = "Area_Name"
             .ValueMember = "Area_Id"
-            .DataSource = CType(AppGeneral.goProcess, Cris2Devinfo).GetTemplateAreas
+            .DataSource = oAreas
         End With
     End Sub
     Public Overrides Function SetStepValue() As Boolean
