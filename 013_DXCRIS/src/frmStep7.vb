@@ -102,6 +102,7 @@ Public Class frmStep7
             ' With no further indicator, m_CurrentIndicator keeps the last one and the fields
             ' below show it again.
             btnNextInd.Enabled = False
+            If IsNothing(m_CurrentIndicator) Then Exit Sub
         End If
 
         With m_CurrentIndicator
@@ -129,9 +130,9 @@ Public Class frmStep7
 
         With m_CurrentIndicator
             .SectorName = cmbSector.Text
-            .SectorGID = cmbSector.SelectedValue.ToString
+            .SectorGID = Convert.ToString(cmbSector.SelectedValue)
             .ClassName = cmbClass.Text
-            .ClassGID = cmbClass.SelectedValue.ToString
+            .ClassGID = Convert.ToString(cmbClass.SelectedValue)
             .IndicatorName = cmbIndicator.Text
             .IndicatorGID = cmbIndicator.SelectedValue.ToString
             .UnitName = cmbUnit.Text
