@@ -861,7 +861,7 @@ Module AppGeneral
 
     ''' <summary>
     ''' When pref.xml is absent, only the global colour is set, to black. The font name, size and
-    ''' style stay unset, and SetSelectionList builds its font from them.
+    ''' style stay unset, and SetSelectionList then keeps the list's own font.
     ''' </summary>
     Public Sub LoadPrefrences()
         Dim sPrefFile As String
@@ -1091,7 +1091,9 @@ Module AppGeneral
     Public Sub SetSelectionList(ByRef oXML As XmlDocument, ByVal oUC_DI5SelectionList As DI5_SelectionList.DI5_SelectionList)
         ' The font comes from the preference values, so LoadPrefrences must have run.
         With oUC_DI5SelectionList
-            .diprop_Font = New Font(gsAppFontName, giAppFontSize, CType(giAppFontStyle, FontStyle))
+            If giAppFontSize > 0 Then
+                .diprop_Font = New Font(gsAppFontName, giAppFontSize, CType(giAppFontStyle, FontStyle))
+            End If
             .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML, "AVAILABLE"))
             .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML, "SELECTED"))
             .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML, "FILES"))
@@ -1459,7 +1461,7 @@ Module AppGeneral
     ''' <summary>
     ''' The command builder must be attached to oDA before Update so the adapter gets its insert,
     ''' update and delete commands. Brackets quote table and column names. When there are no
-    ''' changes, nothing is sent. A concurrency error is shown; other errors are ignored.
+    ''' changes, nothing is sent. A concurrency error is shown, and so are other errors.
     ''' </summary>
     Public Sub UpdateRecords(ByRef oDA As OleDbDataAdapter, ByRef oDS As DataSet, ByVal sDT_Name As String)
         Dim oBld As New OleDbCommandBuilder
@@ -1478,7 +1480,7 @@ Module AppGeneral
 
             ShowErrorMessage(exception)
         Catch exception2 As Exception
-
+            ShowErrorMessage(exception2)
         Finally
             If Not IsNothing(oBld) Then
                 oBld.Dispose()
@@ -1826,7 +1828,7 @@ Module AppGeneral
 
 
     ''' <summary>
-    ''' Returns a new PNG-encoded copy scaled to iWidth by iHeight on a transparent background. The
+    ''' Returns a new copy, passed through PNG encoding, scaled to iWidth by iHeight on a transparent background. The
     ''' image passed in is disposed, so the caller must not use it afterwards. Nothing in gives
     ''' Nothing out.
     ''' </summary>
@@ -1843,13 +1845,15 @@ Module AppGeneral
         g.Clear(Color.Transparent)
         g.DrawImage(img, 0, 0, iWidth, iHeight)
         bmp.Save(stream, Imaging.ImageFormat.Png)
-        GetImage = Image.FromStream(stream)
+        Using oTmpImage As Image = Image.FromStream(stream)
+            GetImage = New Bitmap(oTmpImage)
+        End Using
 
         bmp.Dispose()
         bmp = Nothing
         g.Dispose()
         g = Nothing
-        ' The stream is not closed: the image reads from it when it is saved.
+        ' The copy returned does not read from the stream.
         stream = Nothing
         img.Dispose()
         img = Nothing
