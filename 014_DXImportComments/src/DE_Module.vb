@@ -287,13 +287,14 @@ Public Module DE_Module
                     ' Horizontal gradient from goGradColor_1 to goGradColor_2 over the clip
                     ' rectangle only. A partial repaint therefore spans the whole gradient inside
                     ' the invalidated area.
-                    Dim brush As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, goGradColor_1, goGradColor_2, Drawing2D.LinearGradientMode.Horizontal)
-                    e.Graphics.FillRegion(brush, New Region(e.ClipRectangle))
-
-                    If TypeOf (oCtrl) Is Splitter Then DirectCast(oCtrl, Splitter).ResumeLayout()
-                    If TypeOf (oCtrl) Is Panel Then DirectCast(oCtrl, Panel).ResumeLayout()
+                    Using brush As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, goGradColor_1, goGradColor_2, Drawing2D.LinearGradientMode.Horizontal), oRegion As New Region(e.ClipRectangle)
+                        e.Graphics.FillRegion(brush, oRegion)
+                    End Using
 
                 Catch ex As Exception
+                Finally
+                    If TypeOf (oCtrl) Is Splitter Then DirectCast(oCtrl, Splitter).ResumeLayout()
+                    If TypeOf (oCtrl) Is Panel Then DirectCast(oCtrl, Panel).ResumeLayout()
                 End Try
                 ' Painted cases return here, so their BackColor is left unchanged.
                 Exit Sub
@@ -302,8 +303,9 @@ Public Module DE_Module
                     DirectCast(oCtrl, Panel).SuspendLayout()
                     ' Toolbar gradient runs top to bottom, from goGradColor_TLB_1 to
                     ' goGradColor_TLB_2.
-                    Dim brush As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, goGradColor_TLB_1, goGradColor_TLB_2, Drawing2D.LinearGradientMode.Vertical)
-                    e.Graphics.FillRegion(brush, New Region(e.ClipRectangle))
+                    Using brush As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, goGradColor_TLB_1, goGradColor_TLB_2, Drawing2D.LinearGradientMode.Vertical), oRegion As New Region(e.ClipRectangle)
+                        e.Graphics.FillRegion(brush, oRegion)
+                    End Using
                     DirectCast(oCtrl, Panel).ResumeLayout()
                 Catch ex As Exception
                 End Try
@@ -405,7 +407,7 @@ Public Module DE_Module
     ''' </summary>
     Public Function ConnectDB(ByVal iSelDBType As Integer, ByVal sServer As String, ByVal sDBName As String, _
                         ByVal sUID As String, ByVal sPWD As String, Optional ByVal sPort As String = "") As Object
-        Dim oSelDB As New Object
+        Dim oSelDB As Object = Nothing
 
         Try
             Select Case iSelDBType
@@ -423,11 +425,11 @@ Public Module DE_Module
             Return oSelDB
 
         Catch ex As Exception
-            Return Nothing
-        Finally
             If Not oSelDB Is Nothing Then
                 oSelDB.Dispose()
             End If
+            Return Nothing
+        Finally
             oSelDB = Nothing
         End Try
 
