@@ -62,6 +62,7 @@ Public Class ProgressStatus
 	' Handle the DrawItem Event.
 	'
 	Private Sub Reposition(ByVal sender As Object, ByVal sbdevent As StatusBarDrawItemEventArgs) Handles Me.DrawItem
+		If Me.Panels.IndexOf(sbdevent.Panel) <> _progressBar Then Return
 		'
 		' Set ProgressBar to occupy the entire StatusBarPanel.
 		'
