@@ -63,7 +63,7 @@ Public Class frmIMP_AreaMatch
         LstLinkList.Columns.Item(1).Text = GetLngStringValue(objXmlDocument, "MAP_TO")
         ' Apply is available only while gbIMP_Process is set.
         BtnApply.Enabled = gbIMP_Process
-        Dim ToolTip1 As New ToolTip
+        Static ToolTip1 As New ToolTip
         ToolTip1.SetToolTip(BtnApply, GetLngStringValue(objXmlDocument, "APPLY"))
         objXmlDocument = Nothing
     End Sub
@@ -340,8 +340,14 @@ Public Class frmIMP_AreaMatch
 
                     sAreaNID = CStr(objDvAreaTarget(0)("Area_NID"))
 
-                    goIMP_ConnectionTarget.ExecuteNonQuery((goIMP_QueriesTarget.UpdateStatus("AREA", RemoveQuotes(sArea_ID), sAreaNID, _
-                            False)))
+                    If gbExcelorMDB Then
+                        goIMP_ConnectionTarget.ExecuteNonQuery((goIMP_QueriesTarget.UpdateStatus("AREA", RemoveQuotes(sArea_ID), sAreaNID, _
+                                False)))
+                    Else
+                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.LinkIndicator("AREA", RemoveQuotes(sAreaName), sAreaNID, False))
+                        goIMP_ConnectionTarget.ExecuteNonQuery((goIMP_QueriesTarget.UpdateStatus("AREA", RemoveQuotes(sArea_ID), RemoveQuotes(CStr(objDvAreaTarget(0)("Area_Name"))), False)))
+                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateDataArea(RemoveQuotes(sArea_ID), sAreaNID))
+                    End If
                 End If
             Next
             objDvAreaTarget.RowFilter = ""
