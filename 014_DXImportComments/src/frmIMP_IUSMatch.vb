@@ -43,7 +43,7 @@ Public Class frmIMP_IUSMatch
 
     Sub ApplyUserPreferences()
         Dim xmlDoc As Xml.XmlDocument
-        Dim oToolTip As ToolTip
+        Static oToolTip As ToolTip
 
         Call AppGeneral2.ApplyFont(Me)
 
@@ -65,7 +65,7 @@ Public Class frmIMP_IUSMatch
         Me.LstLinking.Columns(1).Text = AppGeneral2.GetLngStringValue(xmlDoc, "UNIT")
         Me.LstLinking.Columns(2).Text = AppGeneral2.GetLngStringValue(xmlDoc, "SUBGROUP")
         Me.LstLinkList.Columns(1).Text = AppGeneral2.GetLngStringValue(xmlDoc, "MAP_TO")
-        oToolTip = New ToolTip
+        If oToolTip Is Nothing Then oToolTip = New ToolTip
         oToolTip.SetToolTip(Me.BtnApply, AppGeneral2.GetLngStringValue(xmlDoc, "APPLY"))
         Me.BtnApply.Enabled = AppGeneral.gbIMP_Process
         xmlDoc = Nothing
