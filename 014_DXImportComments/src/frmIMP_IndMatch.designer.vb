@@ -3,7 +3,7 @@ Partial Class frmIMP_IndMatch
     Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
 
     'Form overrides dispose to clean up the component list.
-    Protected Overloads Sub Dispose(ByVal disposing As Boolean)
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
             If Not (components Is Nothing) Then
                 components.Dispose()
