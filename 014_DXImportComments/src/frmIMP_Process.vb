@@ -128,7 +128,7 @@ Public Class frmIMP_Process
                 Me.Cursor = Cursors.WaitCursor
 
                 ' To create the Import Log
-                If AppGeneral.gbIMP_SelectedDatabase = True Then
+                If AppGeneral.gbExcelorMDB = True Then
                     ' The log is written while the target connection is still open and before
                     ' DropTable removes the working tables that the log queries read. A database
                     ' import passes Nothing because its duplicates come from DSet_DuplicateRec
@@ -353,6 +353,7 @@ Public Class frmIMP_Process
 
         'Open Stream
         Dim sw As StreamWriter = New StreamWriter(sHTMLFileName, False, Encoding.UTF8)
+        Try
 
         ' Direction of Text is Right to left if true else Left to Right
         Dim sDirection As String = "ltr"
@@ -770,10 +771,10 @@ Public Class frmIMP_Process
         Next
         sw.Write("</ol></Body></HTML>")
 
-        sw.Close()
-        Try
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
+        Finally
+            sw.Close()
         End Try
 
     End Sub
