@@ -16,6 +16,8 @@ Public Class frmIMP_SGMatch
 #Region "Variable Declaration"
     ' Indicates whether the unmatched subgroups carry a GID
     Dim mbGidAvailable As Boolean = True
+    ' Tooltip of the Apply button, created once for the form
+    Dim mTooltipApply As ToolTip
 #End Region
 
 #Region "Language Translation"
@@ -41,7 +43,8 @@ Public Class frmIMP_SGMatch
         ' Linking is only possible while gbIMP_Process is set.
         Me.BtnApply.Enabled = AppGeneral.gbIMP_Process
 
-        Dim tooltipApply As ToolTip = New ToolTip()
+        If mTooltipApply Is Nothing Then mTooltipApply = New ToolTip()
+        Dim tooltipApply As ToolTip = mTooltipApply
         tooltipApply.SetToolTip(Me.BtnApply, AppGeneral2.GetLngStringValue(xmlTransDoc, "APPLY"))
         xmlTransDoc = Nothing
     End Sub
@@ -51,7 +54,7 @@ Public Class frmIMP_SGMatch
     ' Form Activated Event
     Private Sub frmIMP_SGMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Activated fires each time the form becomes active, so preferences are applied again,
-        ' including a new ToolTip every time.
+        ' reusing the same ToolTip every time.
         ApplyUserPreferences()
     End Sub
 
@@ -170,7 +173,7 @@ Public Class frmIMP_SGMatch
             End Select
 
             If AppGeneral.gbPiSP2 Then
-                If mbGidAvailable Then
+                If mbChkImp Then
                     clsImpMapping.InsertSubgroup_Mapping(AppGeneral2.RemoveQuotes(LstLinking.SelectedItems(0).Text), CStr(LstLinking.SelectedItems(0).Tag), CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), cmbAvalablelist.Text)
                 Else
                     ' With no GID, the mapping is stored with an empty GID, so a later import can
@@ -192,6 +195,7 @@ Public Class frmIMP_SGMatch
         ' The lists are refilled so that the linked subgroup drops out of the combo and the upper
         ' list, and the counts in the titles follow.
         FillCombo()
+        FillList()
         FillLinkList()
         setCount()
     End Sub
