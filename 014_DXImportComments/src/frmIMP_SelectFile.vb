@@ -12,6 +12,7 @@ Imports DI5_CaptionBar
 Public Class frmIMP_SelectFile
 
     Dim mFilePath As String = ""
+    Dim mToolTip As New ToolTip
 
     ''' <summary>
     ''' Runs on every activation, so font, language text and layout are reapplied each time the form
@@ -24,7 +25,7 @@ Public Class frmIMP_SelectFile
         AppGeneral.SetToolBarText(lngXML, DI5_ToolBar1)
         uc_DI5_NavigationBar1.diprop_SetForms = AppGeneral.ArrayFormsName
         AppGeneral.SetNavigationBarText(lngXML, uc_DI5_NavigationBar1)
-        Dim tp As New ToolTip
+        Dim tp As ToolTip = mToolTip
         With tp
             .SetToolTip(Bopen, AppGeneral2.GetLngStringValue(lngXML, "BROWSE"))
         End With
