@@ -116,9 +116,11 @@ Module ModMain
                         Diagnostics.Process.GetCurrentProcess.ProcessName).Length > 1 Then
             oProcesses = Diagnostics.Process.GetProcessesByName( _
                         Diagnostics.Process.GetCurrentProcess.ProcessName)
+            Dim iExisting As Integer = 0
+            If oProcesses.Length > 1 AndAlso oProcesses(0).Id = Diagnostics.Process.GetCurrentProcess.Id Then iExisting = 1
             ' Minimising and then restoring brings an already open window back to its normal size.
-            ShowWindowAsync(oProcesses(0).MainWindowHandle, ShowWindowConstants.SW_SHOWMINIMIZED)
-            ShowWindowAsync(oProcesses(0).MainWindowHandle, ShowWindowConstants.SW_RESTORE)
+            ShowWindowAsync(oProcesses(iExisting).MainWindowHandle, ShowWindowConstants.SW_SHOWMINIMIZED)
+            ShowWindowAsync(oProcesses(iExisting).MainWindowHandle, ShowWindowConstants.SW_RESTORE)
             Application.ExitThread()
             Application.Exit()
         Else
@@ -296,13 +298,17 @@ Module ModMain
         Dim objIniReader As DI5_IniFileReader
 
         If System.IO.File.Exists(gsDAAppPath & "/" & DA_APP_PREF_FILE) = False Then
-            ' Black is used only when the Data Admin folder exists but has no preference file.
+            ' Black is used when the Data Admin folder exists but has no preference file, or its colour cannot be read.
             goGlobalColor = Color.Black
         Else
             objIniReader = New DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_PREF_FILE)
 
             ' The stored value is an HTML colour string, such as "#RRGGBB" or a named colour.
-            goGlobalColor = System.Drawing.ColorTranslator.FromHtml(objIniReader.GetIniValue("general", "global_color"))
+            Try
+                goGlobalColor = System.Drawing.ColorTranslator.FromHtml(objIniReader.GetIniValue("general", "global_color"))
+            Catch ex As Exception
+                goGlobalColor = Color.Black
+            End Try
 
             objIniReader = Nothing
         End If
@@ -449,8 +455,11 @@ Module ModMain
         If System.IO.File.Exists(gsAppBinPath & DX_3W_MAPPING_FILE) = True Then
             Dim bnFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
             Dim stream As New System.IO.FileStream(gsAppBinPath & DX_3W_MAPPING_FILE, IO.FileMode.Open)
-            htMapping = CType(bnFormatter.Deserialize(stream), Hashtable)
-            stream.Close()
+            Try
+                htMapping = CType(bnFormatter.Deserialize(stream), Hashtable)
+            Finally
+                stream.Close()
+            End Try
         Else
             ' A missing mapping file gives an empty table, so this path never returns Nothing.
             htMapping = New Hashtable
