@@ -307,11 +307,11 @@ Friend Class NORREDEX3W
 						Using oReader As MySqlDataReader = .ExecuteReader
 							While oReader.Read
 								Try
-									moDevInfoCommand.CommandText = "SELECT IC_NId FROM UT_Indicator_Classifications_en WHERE IC_NAME='" & RemoveQuotes(oReader("name").ToString) & "'"
+									moDevInfoCommand.CommandText = "SELECT IC_NId FROM UT_Indicator_Classifications_en WHERE IC_NAME='" & RemoveQuotes(oReader("name").ToString) & "' AND IC_Type='TH'"
 
 									Dim iID As Integer = Convert.ToInt32(moDevInfoCommand.ExecuteScalar)
 									If iID <= 0 Then
-										' A theme whose name already exists as any classification
+										' A theme whose name already exists as a theme
 										' is not added again.
 										moDevInfoCommand.CommandText = "INSERT INTO UT_Indicator_Classifications_en(IC_Name,IC_GID,IC_Parent_Nid,IC_Type) VALUES('" & RemoveQuotes(oReader("name").ToString) & "','" & System.Guid.NewGuid.ToString.ToUpper & "',-1,'TH')"
 										moDevInfoCommand.ExecuteNonQuery()
@@ -601,7 +601,7 @@ Friend Class NORREDEX3W
 										End If
 									End If
 
-									' Exceptions are ignored here. One thrown before the indicator
+									' Exceptions are reported here. One thrown before the indicator
 									' insert leaves no trace of the project, while one thrown
 									' after it leaves the indicator row in place.
 									Try
@@ -610,11 +610,9 @@ Friend Class NORREDEX3W
 										m_Sector = GetSectorNid(oReader("sectorid").ToString, 0)
 
 										' subsectorid arrives as bytes and is decoded as ASCII
-										' into a comma list of ids. A null value cannot be
-										' decoded, so the exception reaches the catch below and
-										' the whole project is skipped. Nothing has been written
-										' for the project at this point.
-										m_SubSector = GetSectorNid(System.Text.ASCIIEncoding.ASCII.GetString(oReader("subsectorid")), 1)
+										' into a comma list of ids. A null value is read as an
+										' empty list, which gives no subsector link.
+										m_SubSector = GetSectorNid(If(IsDBNull(oReader("subsectorid")), "", System.Text.ASCIIEncoding.ASCII.GetString(oReader("subsectorid"))), 1)
 
 										m_Theme = GetSectorNid(oReader("projectthemeid").ToString, 2)
 
@@ -637,9 +635,9 @@ Friend Class NORREDEX3W
 										moDevInfoCommand.CommandText = "SELECT @@Identity"
 										m_CurrentIndicator = Convert.ToInt32(moDevInfoCommand.ExecuteScalar)
 
-										' Without a currency, m_FundingCurrency keeps the value
-										' from the last project that had one (0 before any), and
+										' Without a currency, m_FundingCurrency is 0, and
 										' the Total Amount Funded IUS row uses that unit.
+										m_FundingCurrency = 0
 										If Not IsDBNull(oReader("fundingCurrency")) Then
 											Try
 												' OLE DB binds ? placeholders by position, so the
@@ -675,7 +673,7 @@ Friend Class NORREDEX3W
 										_listbox.SelectedIndex = _listbox.Items.Count - 1
 
 									Catch objException As Exception
-										'Do Nothing
+										ShowMsg(objException.Message, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
 									End Try
 								End If
 							End While
@@ -689,22 +687,28 @@ Friend Class NORREDEX3W
 	End Sub
 
 	''' <summary>
-	''' Copies the temp database over DestFileName, and a failed copy is not reported. The
+	''' Copies the temp database over DestFileName, and a failed copy is reported and keeps the
+	''' temp database. The
 	''' connection is closed before the delete because Jet keeps the file open while connected.
 	''' </summary>
 	Public Sub EndImport(ByVal DestFileName As String)
+		Dim bCopied As Boolean = False
 		Try
 			File.Copy(m_DatabaseFile, DestFileName, True)
+			bCopied = True
 		Catch objException As Exception
+			ShowMsg(objException.Message, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
 		End Try
 
 		moDevInfoConnection.Close()
 		moDevInfoConnection.Dispose()
 
-		Try
-			File.Delete(m_DatabaseFile)
-		Catch objException As Exception
-		End Try
+		If bCopied Then
+			Try
+				File.Delete(m_DatabaseFile)
+			Catch objException As Exception
+			End Try
+		End If
 	End Sub
 
 	Private Function GetSectorNid(ByVal sID As String, ByVal iClassifcationType As Integer) As String
@@ -749,25 +753,32 @@ Friend Class NORREDEX3W
 					End Using
 
 					' Names are matched together with IC_Type ('SC' for sectors and subsectors,
-					' 'TH' for themes). A name with no classification adds an empty entry: ids
-					' "4,9" where only 4 matches give "12,".
+					' 'TH' for themes). A name with no classification is left out: ids
+					' "4,9" where only 4 matches give "12", and no match at all gives "-1".
 					moDevInfoCommand.CommandText = "SELECT IC_NId from UT_Indicator_Classifications_en WHERE IC_Name='" & RemoveQuotes(sID) & "'  AND IC_type='" & sName & "'"
+					Dim sNid As String = Convert.ToString(moDevInfoCommand.ExecuteScalar)
 
-					If oReturnArray = "" Then
-						oReturnArray = Convert.ToString(moDevInfoCommand.ExecuteScalar)
+					If sNid = "" Then
+						' skip it
+					ElseIf oReturnArray = "" Then
+						oReturnArray = sNid
 					Else
-						oReturnArray = oReturnArray & "," & Convert.ToString(moDevInfoCommand.ExecuteScalar)
+						oReturnArray = oReturnArray & "," & sNid
 					End If
 				Next
 			End With
 		End Using
 
+		If oReturnArray = "" Then
+			Return "-1"
+		End If
 		Return oReturnArray
 	End Function
 
 	Private Sub GetAreaNid(ByVal sprojectid As String)
 		Dim sAreaName As String = ""
 		Dim oIDs As New ArrayList
+		Dim oSeen As New ArrayList
 		Dim sAreaID As String = ""
 		Dim sAreaNid As String = ""
 		Dim oAreaLevels As New ArrayList
@@ -786,15 +797,15 @@ Friend Class NORREDEX3W
 
 				' For each location row, the deepest level with a positive id not collected before
 				' wins, because each later check overwrites sAreaID. admin1Id 5 and admin2Id 17
-				' with the rest null give id 17 at level 2. The seen check compares bare ids
-				' across all levels.
+				' with the rest null give id 17 at level 2. The seen check compares ids
+				' within the same level.
 				While oReader.Read
 					sAreaID = ""
 					iAreaLevel = 0
 
 					If Not (IsDBNull(oReader("admin1Id")) = True) Then
 						If Val(oReader("admin1Id")) > 0 Then
-							If Not oIDs.Contains(oReader("admin1Id").ToString) Then
+							If Not oSeen.Contains("1:" & oReader("admin1Id").ToString) Then
 								sAreaID = oReader("admin1Id").ToString
 								iAreaLevel = 1
 							End If
@@ -803,7 +814,7 @@ Friend Class NORREDEX3W
 
 					If Not (IsDBNull(oReader("admin2Id")) = True) Then
 						If Val(oReader("admin2Id")) > 0 Then
-							If Not oIDs.Contains(oReader("admin2Id").ToString) Then
+							If Not oSeen.Contains("2:" & oReader("admin2Id").ToString) Then
 								sAreaID = oReader("admin2Id").ToString
 								iAreaLevel = 2
 							End If
@@ -812,7 +823,7 @@ Friend Class NORREDEX3W
 
 					If Not (IsDBNull(oReader("admin3Id")) = True) Then
 						If Val(oReader("admin3Id")) > 0 Then
-							If Not oIDs.Contains(oReader("admin3Id").ToString) Then
+							If Not oSeen.Contains("3:" & oReader("admin3Id").ToString) Then
 								sAreaID = oReader("admin3Id").ToString
 								iAreaLevel = 3
 							End If
@@ -821,7 +832,7 @@ Friend Class NORREDEX3W
 
 					If Not (IsDBNull(oReader("admin4Id")) = True) Then
 						If Val(oReader("admin4Id")) > 0 Then
-							If Not oIDs.Contains(oReader("admin4Id").ToString) Then
+							If Not oSeen.Contains("4:" & oReader("admin4Id").ToString) Then
 								sAreaID = oReader("admin4Id").ToString
 								iAreaLevel = 4
 							End If
@@ -829,7 +840,7 @@ Friend Class NORREDEX3W
 					End If
 					If Not (IsDBNull(oReader("placeNameId")) = True) Then
 						If Val(oReader("placeNameId")) > 0 Then
-							If Not oIDs.Contains(oReader("placeNameId").ToString) Then
+							If Not oSeen.Contains("5:" & oReader("placeNameId").ToString) Then
 								sAreaID = oReader("placeNameId").ToString
 								iAreaLevel = 5
 							End If
@@ -838,6 +849,7 @@ Friend Class NORREDEX3W
 
 					If Not sAreaID = "" Then
 						oIDs.Add(sAreaID)
+						oSeen.Add(iAreaLevel & ":" & sAreaID)
 						oAreaLevels.Add(iAreaLevel)
 					End If
 				End While
@@ -900,10 +912,10 @@ Friend Class NORREDEX3W
 			' This fallback handles text that Convert.ToDateTime rejects. Parts split on "/" are
 			' read as year, month and day, and zero parts are dropped: "2012/00/00" gives "2012"
 			' and "2012/3/0" gives "2012.03".
-			oDate = sDate.ToString.Split("/"c)
+			oDate = (sDate.ToString & "//").Split("/"c)
 
-			' Input with fewer than two slashes throws here. ImportIndicators builds dates outside
-			' its Try, so that ends the whole project loop.
+			' Two slashes are appended so that input with fewer slashes reads its missing parts
+			' as zero.
 			If Val(oDate(0)) > 0 Then
 				sReturnDate = sReturnDate & oDate(0)
 			End If
@@ -1549,8 +1561,8 @@ Friend Class NORREDEX3W
 #End Region
 
 	''' <summary>
-	''' Closes both MySQL connections. The OLE DB connection is closed by EndImport or by the next
-	''' StartImport.
+	''' Closes both MySQL connections and releases the OLE DB connection, which EndImport or the
+	''' next StartImport may already have closed.
 	''' </summary>
 	Public Sub Dispose() Implements IDisposable.Dispose
 		With moNORREDEXConnection
@@ -1564,6 +1576,10 @@ Friend Class NORREDEX3W
 			.Dispose()
 		End With
 		moNORREDEXConnection2 = Nothing
+
+		If Not IsNothing(moDevInfoConnection) Then
+			moDevInfoConnection.Dispose()
+		End If
 
 		Dispose(True)
 		GC.SuppressFinalize(Me)
