@@ -30,10 +30,11 @@ Public Class frmAbout
         Dim rk As RegistryKey = Registry.LocalMachine
 
         Try
-            Dim RKey As RegistryKey = rk.OpenSubKey(KeyName)
-            ' A missing key leaves RKey as Nothing. The exception is logged, and KeyVal keeps
-            ' whatever it held on entry.
-            KeyVal = RKey.GetValue(SubKeyRef, vbNullChar).ToString()
+            Using RKey As RegistryKey = rk.OpenSubKey(KeyName)
+                ' A missing key leaves RKey as Nothing. The exception is logged, and KeyVal keeps
+                ' whatever it held on entry.
+                KeyVal = RKey.GetValue(SubKeyRef, String.Empty).ToString()
+            End Using
         Catch ex As Exception
             Console.WriteLine("GetKeyValue - Error: " & ex.Message.ToString())
         End Try
