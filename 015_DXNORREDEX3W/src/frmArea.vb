@@ -9,15 +9,24 @@ Imports System.Data.OleDb
 
 Public Class frmArea
 
+    Private mbReloadGrid As Boolean = True
+
     ''' <summary>
-    ''' Runs on every activation, not only the first, so the grid is rebuilt from goHtMapping each
-    ''' time this form regains focus. Shape file edits not yet written into goHtMapping by
-    ''' ImportShapeFile are replaced.
+    ''' Runs on every activation, not only the first. The grid is rebuilt from goHtMapping only
+    ''' when this step is entered from another step, so shape file edits survive dialogs and
+    ''' message boxes.
     ''' </summary>
     Private Sub frmArea_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         SetNavigationBar()
-        SetGridView()
+        If mbReloadGrid Then SetGridView()
+        mbReloadGrid = False
         cmbMapFolder.Text = gsFldrMap
+    End Sub
+
+    ''' <summary>Shows another step; the grid is rebuilt when this step is entered again.</summary>
+    Private Sub LeaveStep(ByVal sFormName As String)
+        mbReloadGrid = True
+        FindAndDisplayThisAppForm(sFormName, Me)
     End Sub
 
     Private Sub frmArea_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -192,12 +201,12 @@ Public Class frmArea
     End Sub
 
     Private Sub uc_NavigationBar_DINav_Previous_Clicked() Handles uc_NavigationBar.DINav_Previous_Clicked
-        FindAndDisplayThisAppForm(GetNavigationForm(sSPSFormsArray, Me.Name, "PREV"), Me)
+        LeaveStep(GetNavigationForm(sSPSFormsArray, Me.Name, "PREV"))
     End Sub
 
     Private Sub uc_NavigationBar_DINav_Next_Clicked() Handles uc_NavigationBar.DINav_Next_Clicked
         If MapFolderValidation() = True Then
-            FindAndDisplayThisAppForm(GetNavigationForm(sSPSFormsArray, Me.Name, "NEXT"), Me)
+            LeaveStep(GetNavigationForm(sSPSFormsArray, Me.Name, "NEXT"))
         Else
             ModMain.ShowMsg("Invalid Folder Selection", DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             cmbMapFolder.Focus()
@@ -208,9 +217,9 @@ Public Class frmArea
         If sFormName <> Me.Name Then
             ' The main form can always be reached, even with an invalid folder.
             If (sFormName.ToLower = "frmMain".ToLower) Then
-                FindAndDisplayThisAppForm(sFormName, Me)
+                LeaveStep(sFormName)
             ElseIf (MapFolderValidation() = True) Then
-                FindAndDisplayThisAppForm(sFormName, Me)
+                LeaveStep(sFormName)
             Else
                 ' Puts the selector back on this form because the move was refused.
                 Me.uc_NavigationBar.diprop_SelectedItem = Me.Name
@@ -293,9 +302,9 @@ Public Class frmArea
                 goHtMapping.Add(sAreaId, sLayerName)
             End If
             If (Not IsNothing(sLayerName) AndAlso sLayerName.Length > 0) Then
-                ' Drops the last four characters so the name can take other extensions, e.g.
+                ' Drops the extension so the name can take other extensions, e.g.
                 ' "Kenya.shp" becomes "Kenya".
-                sLayerName = sLayerName.Substring(0, sLayerName.Length - 4)
+                sLayerName = Path.ChangeExtension(sLayerName, Nothing)
                 If lstShapeFile.Contains(sLayerName) Then
                     ' Collects the Area_NIds of every row using this layer as a comma list, e.g.
                     ' "12,15,40". It is split again when the links are inserted.
@@ -333,9 +342,9 @@ Public Class frmArea
         oDataAdapter.Fill(oDataSet, "UT_Area_Map_Layer")
 
         For Each sLayer As String In lstShapeFile
-            ' Only the .shp file is checked. The .shx and .dbf with the same base name must sit
-            ' beside it, or opening them throws.
-            If (File.Exists(sMapPath + "/" + sLayer + ".shp")) Then
+            ' A layer is imported only when its .shp, .shx and .dbf with the same base name all
+            ' sit in the folder.
+            If (File.Exists(sMapPath + "/" + sLayer + ".shp") AndAlso File.Exists(sMapPath + "/" + sLayer + ".shx") AndAlso File.Exists(sMapPath + "/" + sLayer + ".dbf")) Then
                 oDataTable = oDataSet.Tables(0).NewRow()
 
                 sFileStream = New FileStream(sMapPath + "/" + sLayer + ".shp", FileMode.Open, FileAccess.Read)
@@ -355,6 +364,7 @@ Public Class frmArea
                 sDBFFileStream.Read(bDBFBytes, 0, sDBFFileStream.Length)
                 sDBFFileStream.Close()
 
+                oLayer = Nothing
                 Try
                     oLayer = GaltaRio.UserInterface.Mapping.ShapeFileReader.GetShapeInfo(sMapPath, sLayer)
                     oLayer.SourceType = GaltaRio.UserInterface.Mapping.SourceType.FromDB
@@ -424,12 +434,14 @@ Public Class frmArea
 
     Private Sub dgvAreaMap_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvAreaMap.KeyUp
         If e.KeyCode = Keys.Delete Then
-            ' Only the first selected cell's column is checked, then every selected cell is
-            ' cleared to "".
+            ' Only the first selected cell's column is checked, then every selected shape file
+            ' cell is cleared to "".
             If Me.dgvAreaMap.SelectedCells(0).ColumnIndex = 3 Then
                 Dim irec As Integer
                 For irec = 0 To Me.dgvAreaMap.SelectedCells.Count - 1
-                    Me.dgvAreaMap.SelectedCells(irec).Value = ""
+                    If Me.dgvAreaMap.SelectedCells(irec).ColumnIndex = 3 Then
+                        Me.dgvAreaMap.SelectedCells(irec).Value = ""
+                    End If
                 Next
             End If
         End If
@@ -469,15 +481,19 @@ Public Class frmArea
                     alCopiedData.Add(str)
                 End If
             End While
-            ' A single copied line fills every selected cell. With several lines, cells and lines
+            ' A single copied line fills every selected shape file cell. With several lines, cells and lines
             ' are paired in order up to the smaller count, so 3 lines and 5 cells fill 3 cells.
             If alCopiedData.Count = 1 Then
                 For i As Integer = 0 To Me.dgvAreaMap.SelectedCells.Count - 1
-                    Me.dgvAreaMap.SelectedCells(i).Value = alCopiedData(0).ToString
+                    If Me.dgvAreaMap.SelectedCells(i).ColumnIndex = 3 Then
+                        Me.dgvAreaMap.SelectedCells(i).Value = alCopiedData(0).ToString
+                    End If
                 Next
             ElseIf alCopiedData.Count > 1 Then
                 For i As Integer = 0 To System.Math.Min(Me.dgvAreaMap.SelectedCells.Count - 1, alCopiedData.Count - 1)
-                    Me.dgvAreaMap.SelectedCells(i).Value = alCopiedData(i).ToString
+                    If Me.dgvAreaMap.SelectedCells(i).ColumnIndex = 3 Then
+                        Me.dgvAreaMap.SelectedCells(i).Value = alCopiedData(i).ToString
+                    End If
                 Next
             End If
         End If
