@@ -234,11 +234,15 @@ Public Class frmMain
         locForm.ShowDialog()
         ' The list is reloaded only when the new connection dialog was not canceled. Afterwards
         ' the selection is cleared so a connection must be picked again.
-        If locForm.mbCanceled Then Exit Sub
+        If locForm.mbCanceled Then
+            locForm.Dispose()
+            Exit Sub
+        End If
         Me.FillOnlineCombo()
 
         If Me.cmbOnlineDB.Items.Count >= 0 Then Me.cmbOnlineDB.SelectedIndex = -1
 
+        locForm.Dispose()
         locForm = Nothing
     End Sub
 
