@@ -75,5 +75,6 @@ Public Class frmParent
 		Dim oAbout As New frmAbout
 
 		oAbout.ShowDialog()
+		oAbout.Dispose()
 	End Sub
 End Class
