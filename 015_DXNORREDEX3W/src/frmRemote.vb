@@ -70,6 +70,7 @@ Public Class frmRemote
 
 		' The test has already shown "Connection Failed" and reset the cursor.
 		If mbConnectionFailed = True Then
+			mbSaving = False
 			Exit Sub
 		End If
 
