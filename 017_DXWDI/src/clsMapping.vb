@@ -570,7 +570,10 @@ Partial Public Class clsMapping
                 sFootnote = AppGeneral.RemoveQuotes(dr.Item(COL_FOOTNOTE))
                 ' A lookup or insert happens only when the text differs from the previous row's,
                 ' so equal consecutive texts reuse the nid.
-                If sPreviousFootnote <> sFootnote Then
+                If sFootnote.Length = 0 Then
+                    sFootnote_Nid = ""
+                    sPreviousFootnote = ""
+                ElseIf sPreviousFootnote <> sFootnote Then
                     sFootnote_Nid = ""
                     sPreviousFootnote = sFootnote
                     dt = AppGeneral.goDE_DB.ExecuteDataset(AppGeneral.goDE_Queries.Get_Footnotes(sFootnote, DI5_DAQuery.Queries.IDType.Name)).Tables(0)
@@ -709,7 +712,7 @@ Partial Public Class clsMapping
                     ' mapped. Series are matched by name alone; areas need both sheet ID and sheet
                     ' name.
                     If Not IsNothing(arrTempData.GetValue(irow, Iname_Row)) Then
-                        sSeriesCode = RemoveQuotes(arrTempData.GetValue(irow, ICode_Row).ToString)
+                        sSeriesCode = RemoveQuotes(Convert.ToString(arrTempData.GetValue(irow, ICode_Row)))
                         sSeriesName = RemoveQuotes(arrTempData.GetValue(irow, Iname_Row).ToString)
                         If mdtbMappedSeries.Select(COL_SERIES_NAME & " ='" & sSeriesName & "'").Length > 0 Then
                             sAreaID = RemoveQuotes(arrTempData.GetValue(irow, iAreaId_Row).ToString)
@@ -721,7 +724,7 @@ Partial Public Class clsMapping
 
                                 For iCol = iTimePeriod_row To arrTempData.GetUpperBound(1)
                                     Try
-                                        sDataValue = arrTempData.GetValue(irow, iCol).ToString
+                                        sDataValue = Convert.ToString(arrTempData.GetValue(irow, iCol))
                                         ' The period label comes from row 1 of the same column.
                                         ' Columns whose label is not in mdtbTimeperiod are
                                         ' skipped.
@@ -907,7 +910,7 @@ Partial Public Class clsMapping
             ' Column A is scanned upward from the last used row, and the scan stops at the first
             ' empty cell. The "Source:" line must therefore sit in the unbroken run of filled
             ' cells at the bottom of column A.
-            For i = arrTempData.GetUpperBound(0) To 0 Step -1
+            For i = arrTempData.GetUpperBound(0) To arrTempData.GetLowerBound(0) Step -1
                 If IsNothing(arrTempData.GetValue(i, 1)) Then
                     Exit For
                 End If
@@ -1767,7 +1770,7 @@ Partial Public Class clsMapping
                     Else
                         sAreaID = ""
                     End If
-                    sAreaName = arrTempData.GetValue(irow, 2).ToString
+                    sAreaName = Convert.ToString(arrTempData.GetValue(irow, 2))
                     ' Areas are unique by the pair of sheet ID and name. Rows without a sheet ID
                     ' are skipped.
                     dr = mdtbArea.Select(COL_XLS_AREA_NAME & " ='" & AppGeneral.RemoveQuotes(sAreaName.ToString) & "' and " & COL_XLS_AREA_ID & " ='" & AppGeneral.RemoveQuotes(sAreaID) & "'")
@@ -1805,7 +1808,7 @@ Partial Public Class clsMapping
             End If
 
             cmbArea.DisplayMember = COL_AREA_NAME_ID
-            cmbArea.ValueMember = COL_AREA_ID
+            cmbArea.ValueMember = COL_AREA_NAME_ID
             cmbArea.DataSource = mdtbArea
 
         Catch ex As Exception
