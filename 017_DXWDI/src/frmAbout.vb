@@ -60,9 +60,11 @@ Public Class frmAbout
 
 		Try
 			regKey = regBase.OpenSubKey(sKeyName)
-			sKeyVal = CStr(regKey.GetValue(sSubKeyRef, ChrW(0)))
+			sKeyVal = CStr(regKey.GetValue(sSubKeyRef, ""))
 		Catch ex As Exception
 			System.Console.WriteLine("GetKeyValue - Error: " & ex.Message.ToString)
+		Finally
+			If regKey IsNot Nothing Then regKey.Close()
 		End Try
 
 		If sKeyVal.Length > 0 Then
