@@ -2,6 +2,7 @@ Public Class frmSelectTemplate
 
 #Region "Global Variables"
     Private msExtenstion As String
+    Private fldtooltip As New System.Windows.Forms.ToolTip()
 #End Region
 
 #Region "Form's Events"
@@ -12,6 +13,9 @@ Public Class frmSelectTemplate
         If gbMainDBChanged Then
             ApplyUserPreferences()
         End If
+    End Sub
+    Private Sub Frm_SelectTemplate_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        fldtooltip.Dispose()
     End Sub
     Private Sub frmSelectTemplate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ApplyUserPreferences()
@@ -152,7 +156,6 @@ Public Class frmSelectTemplate
             oNodeList = GetLanguageFile("")
 
             'Language Labels
-            Dim fldtooltip As New System.Windows.Forms.ToolTip()
             fldtooltip.SetToolTip(btnDB, GetLngStringValue(oNodeList, "BROWSE"))
             rbnDatabase.Text = GetLngStringValue(oNodeList, "DATABASE")
             rbnTemplate.Text = GetLngStringValue(oNodeList, "Template")
