@@ -11,6 +11,8 @@ Public Class frmSelectWDI
     'to clear selection in reopen
     Dim msLastSelectedFiles As String = ""
     Dim msLastSelectedFldr As String = ""
+    'tooltip for the browse button, created once and reused on each activation
+    Dim moBrowseTip As New ToolTip
 
     Private Sub Frm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
@@ -133,7 +135,7 @@ Public Class frmSelectWDI
         ucDI5NavigationBar.diprop_SelectedItem = gsarrFormsName(0, 1)
         Dim xmlLangFile As Xml.XmlDocument = GetLanguageFile("")
 
-        Dim tip As New ToolTip
+        Dim tip As ToolTip = moBrowseTip
         tip.SetToolTip(btnBrowse, GetLngStringValue(xmlLangFile, "BROWSE"))
 
         SetNavigationBarText(xmlLangFile, ucDI5NavigationBar)
