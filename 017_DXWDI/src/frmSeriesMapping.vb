@@ -6,6 +6,7 @@ Partial Class frmSeriesMapping
     Inherits System.Windows.Forms.Form
 
     Private msDBFilename As String = ""
+    Private ToolTip1 As ToolTip
 
 
     Private Sub frmSeriesMapping_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
@@ -197,7 +198,7 @@ Partial Class frmSeriesMapping
 
         Dim xml_doc As Xml.XmlDocument = GetLanguageFile("")
 
-        Dim ToolTip1 As New ToolTip()
+        If ToolTip1 Is Nothing Then ToolTip1 = New ToolTip()
 
         'Set Tooltip and column 
         lvwIUS.Columns.Item(0).Text = GetLngStringValue(xml_doc, "Indicator")
