@@ -44,7 +44,7 @@ Public Class frmContent
     ''' </summary>
     Private miLastTopicNid As Integer = -1
     ''' <summary>
-    ''' Maps topic name to the number of pages its sections take in the eBook. CreateEbook fills it
+    ''' Maps topic name and indicator text to the number of pages its sections take in the eBook. CreateEbook fills it
     ''' and the contents page reads it.
     ''' </summary>
     Private htTopics As New Hashtable
@@ -542,6 +542,7 @@ Public Class frmContent
                     goDE_DB.ExecuteNonQuery(sSql)
                     gbMainDBChanged = True
                 Catch ex As Exception
+                    ShowErrorMessage(ex)
                 End Try
 
             End If
@@ -560,6 +561,7 @@ Public Class frmContent
                     gbMainDBChanged = True
                 Next
             Catch ex As Exception
+                ShowErrorMessage(ex)
             Finally
                 If Not IsNothing(dv) Then
                     dv.Dispose()
@@ -687,10 +689,10 @@ Public Class frmContent
                             iValue = iValue + objReader.NumberOfPages
                         End If
                     Next
-                    ' Only the first topic with a given name is recorded, and the contents page
-                    ' looks the counts up by name.
-                    If Not htTopics.ContainsKey(sTopicName) Then
-                        htTopics.Add(sTopicName, iValue)
+                    ' Only the first topic with a given name and indicator is recorded, and the
+                    ' contents page looks the counts up by both.
+                    If Not htTopics.ContainsKey(sTopicName & sIndicator) Then
+                        htTopics.Add(sTopicName & sIndicator, iValue)
                     End If
                 Catch ex As Exception
                     ShowErrorMessage(ex)
@@ -846,7 +848,9 @@ Public Class frmContent
                         sTopicIndicatorGID = sTopicIndicatorGID & GetValue(goDE_DB, goDE_Queries, ArTopic(0), meQueryType.Indicator, False)
                         If ArTopic.Length > 1 Then
                             sTopicIndicatorGID = sTopicIndicatorGID & GetValue(goDE_DB, goDE_Queries, ArTopic(1), meQueryType.Unit, False)
-                            sTopicIndicatorGID = sTopicIndicatorGID & GetValue(goDE_DB, goDE_Queries, ArTopic(2), meQueryType.Subgroup_val, False)
+                            If ArTopic.Length > 2 Then
+                                sTopicIndicatorGID = sTopicIndicatorGID & GetValue(goDE_DB, goDE_Queries, ArTopic(2), meQueryType.Subgroup_val, False)
+                            End If
                         End If
                         sTopicIndicatorGID = sTopicIndicatorGID & ") "
                     End If
@@ -929,7 +933,9 @@ Public Class frmContent
                                 sTopicIndicatorGID = sTopicIndicatorGID & GetValue(goDE_DB, goDE_Queries, ArTopic(0), meQueryType.Indicator, False)
                                 If ArTopic.Length > 1 Then
                                     sTopicIndicatorGID = sTopicIndicatorGID & GetValue(goDE_DB, goDE_Queries, ArTopic(1), meQueryType.Unit, False)
-                                    sTopicIndicatorGID = sTopicIndicatorGID & GetValue(goDE_DB, goDE_Queries, ArTopic(2), meQueryType.Subgroup_val, False)
+                                    If ArTopic.Length > 2 Then
+                                        sTopicIndicatorGID = sTopicIndicatorGID & GetValue(goDE_DB, goDE_Queries, ArTopic(2), meQueryType.Subgroup_val, False)
+                                    End If
                                 End If
                                 sTopicIndicatorGID = sTopicIndicatorGID & ") "
                             End If
@@ -938,7 +944,7 @@ Public Class frmContent
                             sTopickNid = sTopickNid & sTopicIndicatorGID
                         End If
 
-                        .Tables.Add(htTopics.Count, 2, 13)
+                        .Tables.Add(dv.Count, 2, 13)
 
                         .Tables.GetItem(13).Columns.GetItem(1).Width = 9000
                         If iCounter > dv.Count Then
@@ -950,8 +956,8 @@ Public Class frmContent
                         ' arLstTopics alternates topic name and start page, matching the two table
                         ' columns that are filled cell by cell below.
                         arLstTopics.Add(iNextPageNumber)
-                        ' A topic name absent from htTopics converts to 0 and adds no pages.
-                        iNextPageNumber = iNextPageNumber + CInt(htTopics.Item(drv("Topic_Name").ToString))
+                        ' A topic absent from htTopics converts to 0 and adds no pages.
+                        iNextPageNumber = iNextPageNumber + CInt(htTopics.Item(sTopickNid))
                     Next
 
                     Dim i As Integer = 0
