@@ -367,8 +367,8 @@ Public Class frmImport
         lstImportIUS.Columns.Add(mLstTopicHeadingText, nColWidth, HorizontalAlignment.Left)
         lstImportIUS.Columns.Add(mLstTypeHeadingText, nColWidth, HorizontalAlignment.Left)
         lstImportIUS.Columns.Add(mLstIndHeadingText, nColWidth, HorizontalAlignment.Left)
-        lstImportIUS.Columns.Add(mLstSubHeadingText, nColWidth, HorizontalAlignment.Left)
         lstImportIUS.Columns.Add(mLstUnitHeadingText, nColWidth, HorizontalAlignment.Left)
+        lstImportIUS.Columns.Add(mLstSubHeadingText, nColWidth, HorizontalAlignment.Left)
 
         lstImportIUS.Refresh()
     End Sub
