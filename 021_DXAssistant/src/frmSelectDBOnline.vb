@@ -85,6 +85,7 @@ Partial Public Class frmSelectDBOnline
             ff.OutputFilename = gsDAAppPath & "/pref.xml"
             ff.Save()
             ff.AllKeysInSection("onlinedb").Remove("")
+            ff.Save()
         Else
             For Each odbKey As String In ff.AllKeysInSection("onlinedb")
                 If InStr(1, odbKey, ".connection_name") > 0 Then
