@@ -124,7 +124,7 @@ Public Class frmTopicIntro
                         goDE_DB.ExecuteNonQuery(goDE_Queries.UpdateTopicIntro(sTableName, RemoveQuotes(Me.ucDI5Assistant.prp_GetValue.ToString), RemoveQuotes(sDisplayTopicName), "", ""))
                         dataTable = goDE_DB.ExecuteDataset(goDE_Queries.GetTopicIntro(sTableName, RemoveQuotes(gsTopicName), "")).Tables(0)
                     ElseIf dataTable.Rows.Count > 0 Then
-                        If dataTable.Rows(0).Item(0).ToString.Length = 0 Then
+                        If dataTable.Rows(0).Item(0).ToString.Length = 0 OrElse "_" & datarowview("Language_Code").ToString = gsDBLngCode Then
                             goDE_DB.ExecuteNonQuery(goDE_Queries.UpdateTopicIntro(sTableName, RemoveQuotes(Me.ucDI5Assistant.prp_GetValue.ToString), RemoveQuotes(sDisplayTopicName), "", ""))
                         End If
                     End If
