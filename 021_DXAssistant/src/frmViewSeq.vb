@@ -167,6 +167,7 @@ Public Class frmViewSeq
         Next
 
 
+        Me.lstSel.ResumeLayout()
         Me.Cursor = Cursors.Default
     End Sub
 
