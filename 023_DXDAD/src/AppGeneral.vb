@@ -87,7 +87,12 @@ Module AppGeneral
         ' the request to that window.
         If Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess.ProcessName).Length > 1 Then
             arrProcess = Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess.ProcessName)
-            handle = arrProcess(0).MainWindowHandle
+            For Each oProc As Diagnostics.Process In arrProcess
+                If oProc.Id <> System.Diagnostics.Process.GetCurrentProcess.Id Then
+                    handle = oProc.MainWindowHandle
+                    Exit For
+                End If
+            Next
             ShowWindowAsync(handle, ShowWindowConstants.SW_SHOWMINIMIZED)
             ShowWindowAsync(handle, ShowWindowConstants.SW_RESTORE)
             System.Windows.Forms.Application.ExitThread()
@@ -345,6 +350,7 @@ Module AppGeneral
             objDataAdapter.Dispose()
         Catch ex As Exception
             ShowErrorMessage(ex)
+            Return New DataTable()
         End Try
 
         ' A copy is returned, so the table is detached from the local DataSet.
@@ -741,7 +747,7 @@ Module AppGeneral
             Next
 
         Catch ex As Exception
-            Console.Write(ex.Message)
+            ShowErrorMessage(ex)
         End Try
 
     End Sub
