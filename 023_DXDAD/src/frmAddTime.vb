@@ -74,7 +74,7 @@ Partial Public Class frmAddTime
     Private Function check_length() As Boolean
         ' The trimmed entry must be as long as the format name, e.g. 7 characters for "yyyy.mm".
         If cmbFormat.Text.Length = axMaskEdBox1.FormattedText.Trim.Length Then
-            If axMaskEdBox1.defaultText.IndexOf("_") <> -1 Then
+            If axMaskEdBox1.FormattedText.IndexOf("_") <> -1 Then
                 Return False
             Else
                 Return True
@@ -169,9 +169,9 @@ Partial Public Class frmAddTime
                             Return False
                         End If
                     Case Else
-                        ' February falls to Case Else, so any day above 28 is refused, leap years
-                        ' included.
-                        If CInt(day) < 1 Or CInt(day) > 28 Then
+                        ' February falls to Case Else, so any day above 28 is refused, except 29
+                        ' in a leap year.
+                        If CInt(day) < 1 Or CInt(day) > FebDays(CInt(axMaskEdBox1.FormattedText.Substring(0, 4))) Then
                             Return False
                         End If
                 End Select
@@ -233,14 +233,14 @@ Partial Public Class frmAddTime
                             Return False
                         End If
                     Case Else
-                        If CInt(day) < 1 Or CInt(day) > 28 Then
+                        If CInt(day) < 1 Or CInt(day) > FebDays(CInt(tmp1.Substring(0, tmp1.IndexOf(".")))) Then
                             Return False
                         End If
                 End Select
 
                 year1 = tmp1.Substring(0, tmp1.IndexOf("."))
 
-                _date1 = CDate(month & "." & day & "." & year1)
+                _date1 = New DateTime(CInt(year1), CInt(month), CInt(day))
 
                 month = tmp2.Substring(tmp2.IndexOf(".") + 1, 2)
                 If CInt(month) < 1 Or CInt(month) > 12 Then
@@ -261,14 +261,14 @@ Partial Public Class frmAddTime
                             Return False
                         End If
                     Case Else
-                        If CInt(day) < 1 Or CInt(day) > 28 Then
+                        If CInt(day) < 1 Or CInt(day) > FebDays(CInt(tmp2.Substring(0, tmp2.IndexOf(".")))) Then
                             Return False
                         End If
                 End Select
 
                 year2 = tmp2.Substring(0, tmp2.IndexOf("."))
 
-                _date2 = CDate(month & "." & day & "." & year2)
+                _date2 = New DateTime(CInt(year2), CInt(month), CInt(day))
 
                 If _date1 > _date2 Then
                     Return False
@@ -278,5 +278,12 @@ Partial Public Class frmAddTime
 
         Return True
 
+    End Function
+
+    Private Function FebDays(ByVal year As Integer) As Integer
+        If (year Mod 4 = 0 And year Mod 100 <> 0) Or year Mod 400 = 0 Then
+            Return 29
+        End If
+        Return 28
     End Function
 End Class
