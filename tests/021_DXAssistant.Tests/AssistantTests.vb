@@ -147,6 +147,10 @@ Public Class AssistantTests
         Assert.Contains("Why health indicators matter", CStr(Scalar("SELECT Topic_Intro FROM UT_Assistant_Topic_fr WHERE Topic_Name = '# Health'")))
         CallPrivate(frm, "GetTopicIntro")
         Assert.Equal("Why health indicators matter", frm.ucDI5Assistant.txtCtrl.Text.Trim())
+        ' An introduction that has text is saved again when edited.
+        frm.ucDI5Assistant.txtCtrl.Text = "Health indicators, revised"
+        CallPrivate(frm, "ucDI5ToolBar_DI_ToolBar_Button_Clicked", 3)
+        Assert.Contains("Health indicators, revised", CStr(Scalar("SELECT Topic_Intro FROM UT_Assistant_Topic_en")))
     End Sub
 
     <Fact>
