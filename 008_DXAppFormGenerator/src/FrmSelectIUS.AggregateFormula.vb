@@ -15,9 +15,9 @@ Partial Public Class FrmSelectIUS
         Dim lsLoopDummy As String = ""
 
         Try
+            loPattern = loPattern.Replace(vbCrLf, "")
+            loPattern = loPattern.Replace(vbCrLf, "")
             loPattern = loPattern.Replace(vbCr, "")
-            loPattern = loPattern.Replace(vbCrLf, "")
-            loPattern = loPattern.Replace(vbCrLf, "")
 
             ' For Each walks the string as it was before any quotes were inserted, while i tracks
             ' the same character's position in the growing loPattern. Each inserted quote adds one
