@@ -565,6 +565,7 @@ Partial Public Class FrmSelectIUS
         ' current dialog.
         frmAddName = New frmAddName
         frmAddName.ShowDialog()
+        frmAddName.Dispose()
     End Sub
 
 #End Region
