@@ -30,8 +30,8 @@ Partial Public Class FrmSelectIUS
             ' Columns.Count.
             iNumberOfColumnInGrid = mdtbGridTypeQuestionsTable.Columns.Count - 1
 
-            ' When adding, columns are appended until the last column's index equals
-            ' numColumns.Value. When removing, only the last column is removed.
+            ' Columns are appended or removed at the end until the last column's index equals
+            ' numColumns.Value.
             If numColumns.Value > iNumberOfColumnInGrid Then
 
                 For iNewColumn As Integer = iNumberOfColumnInGrid + 1 To Convert.ToInt32(numColumns.Value)
@@ -55,16 +55,18 @@ Partial Public Class FrmSelectIUS
 
             ElseIf numColumns.Value < iNumberOfColumnInGrid Then
 
-                mdtbGridTypeQuestionsTable.Columns.RemoveAt(iNumberOfColumnInGrid)
+                For iOldColumn As Integer = iNumberOfColumnInGrid To Convert.ToInt32(numColumns.Value) + 1 Step -1
+                    mdtbGridTypeQuestionsTable.Columns.RemoveAt(iOldColumn)
 
-                If Not IsNothing(mdtbTempGridTypeQuestionsTable) Then
-                    ' The temp table is trimmed only if it still has the column, so it never loses
-                    ' more columns than the grid.
-                    If mdtbTempGridTypeQuestionsTable.Columns.Count > iNumberOfColumnInGrid Then
-                        mdtbTempGridTypeQuestionsTable.Columns.RemoveAt(iNumberOfColumnInGrid)
-                        mdtbTempGridTypeQuestionsTable.AcceptChanges()
+                    If Not IsNothing(mdtbTempGridTypeQuestionsTable) Then
+                        ' The temp table is trimmed only if it still has the column, so it never loses
+                        ' more columns than the grid.
+                        If mdtbTempGridTypeQuestionsTable.Columns.Count > iOldColumn Then
+                            mdtbTempGridTypeQuestionsTable.Columns.RemoveAt(iOldColumn)
+                            mdtbTempGridTypeQuestionsTable.AcceptChanges()
+                        End If
                     End If
-                End If
+                Next
 
             End If
 
