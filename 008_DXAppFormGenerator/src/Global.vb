@@ -159,8 +159,10 @@ Module [Global]
             oProcesses = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
             ' Minimizing and then restoring returns the running window to normal size even when it
             ' was minimized.
-            ShowWindowAsync(oProcesses(0).MainWindowHandle, ShowWindowConstants.SW_SHOWMINIMIZED)
-            ShowWindowAsync(oProcesses(0).MainWindowHandle, ShowWindowConstants.SW_RESTORE)
+            Dim oRunning As Process = oProcesses(0)
+            If oRunning.Id = Process.GetCurrentProcess.Id Then oRunning = oProcesses(1)
+            ShowWindowAsync(oRunning.MainWindowHandle, ShowWindowConstants.SW_SHOWMINIMIZED)
+            ShowWindowAsync(oRunning.MainWindowHandle, ShowWindowConstants.SW_RESTORE)
             Application.ExitThread()
             Application.Exit()
             Exit Sub
