@@ -152,10 +152,11 @@ Public Class Frm_DX_AreaMapping
     End Sub
 
     Private Sub fillUnmatchedList()
+        Dim dataReader As OdbcDataReader = Nothing
         Try
             lvwUnmatchedArea.Items.Clear()
 
-            Dim dataReader As OdbcDataReader = gDBConnection.ExecuteReader(gQuery.getUnlinkedTargetCombo("AREA", 0), CommandBehavior.Default)
+            dataReader = gDBConnection.ExecuteReader(gQuery.getUnlinkedTargetCombo("AREA", 0), CommandBehavior.Default)
 
             With dataReader
                 If .HasRows Then
@@ -176,6 +177,8 @@ Public Class Frm_DX_AreaMapping
             End With
         Catch exp As Exception
             showErrorMessage(exp)
+        Finally
+            If dataReader IsNot Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
         End Try
     End Sub
 
