@@ -187,7 +187,7 @@ Public Class Frm_DX_Finish
             End If
 
             If Not IsNothing(msarrPERC) And Not gbMdbToImport Then
-                Dim iCountDenominator As Integer
+                Dim iCountDenominator As Double
                 Dim iNId_Perc As Integer
                 Dim sVal_Perc As String
 
@@ -199,7 +199,7 @@ Public Class Frm_DX_Finish
                     sVal_Perc = gDBConnection.ExecuteDataset(gQuery.getDataValue(iNId_Perc)).Tables(0).Rows(0)(0).ToString
                     ' Example: a stored numerator of 12 with the denominator 48 becomes 12*100/48
                     ' = 25.
-                    sVal_Perc = (CInt(sVal_Perc) * 100) / iCountDenominator
+                    sVal_Perc = (CDbl(sVal_Perc) * 100) / iCountDenominator
                     gDBConnection.executeNonQuery(gQuery.UpdateRecordInData(iNId_Perc, sVal_Perc))
                 Next
             End If
@@ -637,7 +637,7 @@ Public Class Frm_DX_Finish
                                 If sValPerc(0) = dtbData_VAL.Rows(0)("Data_Nid").ToString Then
                                     ' Example: the entry "57,20" with a denominator of 10 becomes
                                     ' "57,30".
-                                    msarrPERC(iPerc) = sValPerc(0) & "," & CInt(sValPerc(1)) + dblValue_denom
+                                    msarrPERC(iPerc) = sValPerc(0) & "," & CDbl(sValPerc(1)) + dblValue_denom
                                 End If
                             End If
                         Next
