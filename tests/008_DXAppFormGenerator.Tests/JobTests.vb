@@ -138,6 +138,7 @@ Public Class JobTests
         Dim dlg As New FrmSelectIUS
         dlg.txtFormula.Text = "Q1+Q2*2"
         Assert.Equal("'Q1'+'Q2'*2 @@@Q1,Q2", Call_(dlg, "parseFormula", "Q1+Q2*2", Nothing))
+        Assert.Equal("'Q1'+'Q2' @@@Q1,Q2", Call_(dlg, "parseFormula", "Q1+Q2", Nothing))
 
         Dim sValue As String = ""
         WithModals(Sub() Call_(dlg, "btnValidate_Click", Nothing, EventArgs.Empty),
@@ -184,6 +185,14 @@ Public Class JobTests
                    End Sub)
         Assert.Equal(New String() {"Boys", "Girls"}, CType(Field(dlg, "msarrColumnHeader"), String()))
         Assert.Equal("Girls", CType(Field(dlg, "mdtbGridTypeQuestionsTable"), DataTable).Rows(0)(2))
+        ' Counts typed two higher add two columns and two rows (the stand-in grid's layout of the
+        ' added columns reports an error, which is closed).
+        WithModals(Sub()
+                       dlg.numColumns.Value = 4
+                       dlg.numRows.Value = 3
+                   End Sub)
+        Assert.Equal(5, CType(Field(dlg, "mdtbGridTypeQuestionsTable"), DataTable).Columns.Count)
+        Assert.Equal(4, CType(Field(dlg, "mdtbGridTypeQuestionsTable"), DataTable).Rows.Count)
 
         ' A 1 x 1 grid (plus its header row and column) whose cell holds a question definition.
         AddQuestion("Births by sex", "Grid Type")
