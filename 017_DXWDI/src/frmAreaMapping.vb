@@ -1,5 +1,6 @@
 Public Class frmAreaMapping
     Dim msDBFilename As String = ""
+    Dim objdiToolTip As ToolTip
 
 #Region "Form_Activated Event"
     Private Sub frmAreaMapping_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
@@ -142,7 +143,6 @@ Public Class frmAreaMapping
 
     Sub ApplyUserPreferences()
         Dim objXDoc As Xml.XmlDocument
-        Dim objdiToolTip As ToolTip
 
 
         ucDI5CaptionBar.diprop_CaptionLeft = gsarrFormsName(3, 1)
@@ -158,7 +158,7 @@ Public Class frmAreaMapping
         '\JCR #2808
         'the following code take data from XML and apply to every non-varying
         objXDoc = GetLanguageFile("")
-        objdiToolTip = New ToolTip
+        If objdiToolTip Is Nothing Then objdiToolTip = New ToolTip
         lvwArea1.Columns(0).Text = GetLngStringValue(objXDoc, "AREAID")
         lvwArea1.Columns(1).Text = GetLngStringValue(objXDoc, "AREANAME")
         lvwMapped.Columns(0).Text = GetLngStringValue(objXDoc, "UNMATCHED_AREA")
