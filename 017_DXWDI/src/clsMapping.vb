@@ -716,7 +716,7 @@ Partial Public Class clsMapping
                         sSeriesName = RemoveQuotes(arrTempData.GetValue(irow, Iname_Row).ToString)
                         If mdtbMappedSeries.Select(COL_SERIES_NAME & " ='" & sSeriesName & "'").Length > 0 Then
                             sAreaID = RemoveQuotes(arrTempData.GetValue(irow, iAreaId_Row).ToString)
-                            sAreaName = RemoveQuotes(arrTempData.GetValue(irow, iAreaName_Row).ToString)
+                            sAreaName = RemoveQuotes(Convert.ToString(arrTempData.GetValue(irow, iAreaName_Row)))
                             If mdtbMappedArea.Select(COL_XLS_AREA_ID & " ='" & sAreaID & "' and " & COL_XLS_AREA_NAME & " ='" & sAreaName & "'").Length > 0 Then
 
                                 dr = mdtbMappedArea.Select(COL_XLS_AREA_ID & " ='" & sAreaID & "' and " & COL_XLS_AREA_NAME & " ='" & sAreaName & "'")(0)
