@@ -82,6 +82,13 @@ Public Class NORREDEX3WTests
         Assert.ThrowsAny(Of NullReferenceException)(Sub() CallPrivate(frm, "SetGridView"))
         frm.dgvAreaMap.Rows.Add(12, "KEN", "Kenya", "kenya.shp")
         frm.dgvAreaMap.Rows.Add(13, "SOM", "Somalia", Nothing)
+        ' Delete on a selection that starts in the shape file column clears only shape file cells.
+        frm.dgvAreaMap.Rows(0).Cells("ShapeFile").Selected = True
+        frm.dgvAreaMap.Rows(1).Cells("AreaId").Selected = True
+        Assert.Equal(3, frm.dgvAreaMap.SelectedCells(0).ColumnIndex)
+        CallPrivate(frm, "dgvAreaMap_KeyUp", frm.dgvAreaMap, New KeyEventArgs(Keys.Delete))
+        Assert.Equal({"", "SOM"}, {frm.dgvAreaMap.Rows(0).Cells("ShapeFile").Value, frm.dgvAreaMap.Rows(1).Cells("AreaId").Value})
+        frm.dgvAreaMap.Rows(0).Cells("ShapeFile").Value = "kenya.shp"
         frm.cmbMapFolder.Text = "/no/such/map/folder"
         Using oDriver As New UiDriver("OK")
             CallPrivate(frm, "uc_NavigationBar_DINav_Next_Clicked")
@@ -114,6 +121,12 @@ Public Class NORREDEX3WTests
         Assert.Equal("kenya.shp", GetMappingInfo()("KEN"))
         Assert.Equal("/maps/3w", New DI5_IniFileReader(sBin & "DX_Pref.xml").GetIniValue("dx_norredex_map", "mapfolder"))
         Assert.False(goStatusBar.progressBar.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub A_project_date_that_is_only_a_year_keeps_the_year()
+        ResetProgram()
+        Assert.Equal("2012", CallPrivate(goApplication, "GetValidDate", "2012"))
     End Sub
 
     <Fact>
