@@ -103,6 +103,16 @@ Public Class DXWDITests
         Assert.Equal({"AFG=AFG", "ALB=ALB01"}, oAreas.Rows.Cast(Of DataRow)().Select(Function(r) r("XLS_Area_ID").ToString & "=" & r("Area_ID").ToString).OrderBy(Function(s) s).ToArray())
         Assert.Equal(4, giCurrentFormIndex)
         Assert.Empty(Answers.Messages)
+
+        ' A sheet area whose name is empty is listed, and so are the areas below it.
+        Dim oRows As Array = Array.CreateInstance(GetType(Object), {2, 2}, {1, 1})
+        oRows.SetValue("KOS", 1, 1)
+        oRows.SetValue("MNE", 2, 1)
+        oRows.SetValue("Montenegro", 2, 2)
+        CallShared(GetType(clsMapping), "GetDistinctArea", oRows, 2)
+        Dim oSheetAreas As DataTable = CType(SharedField(GetType(clsMapping), "mdtbArea"), DataTable)
+        Assert.Equal({"KOS - ", "MNE - Montenegro"}, oSheetAreas.Rows.Cast(Of DataRow)().Select(Function(r) r("Area_Name_ID").ToString).Skip(oSheetAreas.Rows.Count - 2).ToArray())
+        Assert.Empty(Answers.Messages)
     End Sub
 
     <Fact>
