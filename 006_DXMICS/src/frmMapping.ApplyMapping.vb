@@ -107,7 +107,7 @@ Partial Public Class frmMapping
     ' Apply Mapping updates the List view elements to Mapped Elements DT for those columns whose data is changed 
 
     Private Sub moFrmImportMapping_ApplyMapping(ByVal sText As String, ByVal sElementType As String) Handles moFrmImportMapping.ApplyMapping
-        ' The text comes from the element list. The active cell of the left grid gives the
+        ' The text comes from the element list. The cell double-clicked in the left grid gives the
         ' position written in the mapped, bind and type tables, so all three must have the same
         ' shape.
         Dim mRowIndex As Integer
@@ -119,8 +119,8 @@ Partial Public Class frmMapping
         ' Any value other than "COLS" is treated as the row grids.
         If msInvokedBY = "COLS" Then
 
-            mRowIndex = CType(ucUGridCol1.ActiveCell.Row.Index, Integer)
-            mColIndex = CType(ucUGridCol1.ActiveCell.Column.Index, Integer)
+            mRowIndex = miMapRowNum
+            mColIndex = miMapColNum
 
             moEleType_DT = moMapTypeDT_Cols(CInt(msTableIndex))
 
@@ -136,8 +136,8 @@ Partial Public Class frmMapping
             ucUGridCol1.Rows(mRowIndex).Height = ucUGridCol2.Rows(mRowIndex).Height
         Else
 
-            mRowIndex = CType(ucUGridRow1.ActiveCell.Row.Index, Integer)
-            mColIndex = CType(ucUGridRow1.ActiveCell.Column.Index, Integer)
+            mRowIndex = miMapRowNum
+            mColIndex = miMapColNum
 
             moEleType_DT = moMapTypeDT_Rows(CInt(msTableIndex))
 

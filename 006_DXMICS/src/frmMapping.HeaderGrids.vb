@@ -366,6 +366,8 @@ Partial Public Class frmMapping
                 ' The grid's row and column index are used directly against the mapped tables.
                 ' This holds because those tables have the same shape as the header table bound to
                 ' this grid.
+                miMapRowNum = e.Cell.Row.Index
+                miMapColNum = e.Cell.Column.Index
                 findAndDisplayLastSelectedValue(e.Cell.Row.Index, e.Cell.Column.Index, "COLS")
                 moFrmImportMapping.Show()
             End If
@@ -382,6 +384,8 @@ Partial Public Class frmMapping
                 End If
                 moFrmImportMapping.setCaption = Me.ucUGridRow1.ActiveCell.Value.ToString
                 moFrmImportMapping.clearValues()
+                miMapRowNum = e.Cell.Row.Index
+                miMapColNum = e.Cell.Column.Index
                 findAndDisplayLastSelectedValue(e.Cell.Row.Index, e.Cell.Column.Index, "ROWS")
                 moFrmImportMapping.Show()
             End If

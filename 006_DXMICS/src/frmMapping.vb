@@ -54,6 +54,7 @@ Partial Public Class frmMapping
     Private xlApp As Excel.Application = New Excel.ApplicationClass
     Private WithEvents moFrmImportMapping As frmImportMappingInfo
     Private msInvokedBY As String
+    Private miMapRowNum, miMapColNum As Integer
     Private msTableIndex As String
     Private msTablePrefix As String
     Private msLngCode As String

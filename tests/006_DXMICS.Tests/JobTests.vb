@@ -76,10 +76,7 @@ Public Class JobTests
     <Fact>
     Public Sub MappingAColumnHeader_RecordsTheElementAndItsType()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "mics.htm"))
-        frm.ucUGridCol1.ActiveCell = frm.ucUGridCol1.Rows(0).Cells(2)
-        SetField(frm, "msInvokedBY", "COLS")
-
-        Call_(frm, "moFrmImportMapping_ApplyMapping", "Polio immunization || POLIO", "INDICATOR")
+        MapCell(frm, "COLS", 0, 2, "Polio immunization || POLIO", "INDICATOR")
 
         Assert.Equal("Polio immunization || POLIO", CType(Field(frm, "moMappedDT_Cols"), DataTable())(0).Rows(0)(2))
         Assert.Equal("INDICATOR", CType(Field(frm, "moMapTypeDT_Cols"), DataTable())(0).Rows(0)(2))
@@ -134,9 +131,7 @@ Public Class JobTests
         Dim sDir As String = NewFolder()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(sDir, "mics.htm"))
         AppGeneral.gsSpreadsheetFldrpath = sDir
-        frm.ucUGridCol1.ActiveCell = frm.ucUGridCol1.Rows(0).Cells(0)
-        SetField(frm, "msInvokedBY", "COLS")
-        Call_(frm, "moFrmImportMapping_ApplyMapping", "Measles immunization || MEASLES", "INDICATOR")
+        MapCell(frm, "COLS", 0, 0, "Measles immunization || MEASLES", "INDICATOR")
         WithModals(Sub() Call_(frm, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 10))
         Dim sDxc As String = Path.Combine(sDir, "DX App CSPRO mics.dxc")
 
@@ -155,9 +150,7 @@ Public Class JobTests
     <Fact>
     Public Sub CellInformation_ShowsWhatTheCellResolvesTo()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "mics.htm"))
-        frm.ucUGridCol1.ActiveCell = frm.ucUGridCol1.Rows(0).Cells(0)
-        SetField(frm, "msInvokedBY", "COLS")
-        Call_(frm, "moFrmImportMapping_ApplyMapping", "Measles immunization || MEASLES", "INDICATOR")
+        MapCell(frm, "COLS", 0, 0, "Measles immunization || MEASLES", "INDICATOR")
         Dim oShown As DataTable = Nothing
         Dim sValue As String = ""
         WithModals(Sub() Call_(frm, "showMappedInfo", 0, 0),
@@ -176,14 +169,10 @@ Public Class JobTests
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(sDir, "mics.htm"))
         AppGeneral.gsSpreadsheetFldrpath = sDir
         For i As Integer = 0 To 3
-            frm.ucUGridCol1.ActiveCell = frm.ucUGridCol1.Rows(0).Cells(i)
-            SetField(frm, "msInvokedBY", "COLS")
-            Call_(frm, "moFrmImportMapping_ApplyMapping", If(i < 2, "Measles immunization || MEASLES", "Polio immunization || POLIO"), "INDICATOR")
+            MapCell(frm, "COLS", 0, i, If(i < 2, "Measles immunization || MEASLES", "Polio immunization || POLIO"), "INDICATOR")
         Next
         For i As Integer = 0 To 1
-            frm.ucUGridRow1.ActiveCell = frm.ucUGridRow1.Rows(i).Cells(0)
-            SetField(frm, "msInvokedBY", "ROWS")
-            Call_(frm, "moFrmImportMapping_ApplyMapping", If(i = 0, "North || N01", "South || S01"), "AREA")
+            MapCell(frm, "ROWS", i, 0, If(i = 0, "North || N01", "South || S01"), "AREA")
         Next
         Call_(frm, "frmTime_AddTime", "2005")
         frm.nudDecimal.Value = 1
