@@ -413,7 +413,7 @@ Partial Public Class frmMapping
             Me.ucUGridSPO.Rows(iRow).Appearance = oAppear
         Next
 
-        iRow = moDT_Cols(CInt(msTableIndex)).Rows.Count + 1
+        iRow = moDT_Cols(CInt(msTableIndex)).Rows.Count
 
         ' This guard keeps Rows(iRow) in range when the preview has too few rows.
         If Me.ucUGridSPO.Rows.Count > iRow Then
