@@ -379,10 +379,8 @@ Partial Public Class frmMapping
         cmbSource.Items.Clear()
         ' The blank item is added before the names so that it comes first in the list.
         cmbSource.Items.Add(" ")
-        ' The loop walks Rows in table order, so the DefaultView sort above does not decide the
-        ' item order here.
-        For Each DRow In moDT_Source.Rows
-            cmbSource.Items.Add(DRow("IC_Name").ToString)
+        For Each oDRV As DataRowView In moDT_Source.DefaultView
+            cmbSource.Items.Add(oDRV("IC_Name").ToString)
         Next
 
     End Sub
