@@ -87,6 +87,9 @@ Partial Public Class frmMapping
         ' skips the first param if the order in the ucnav bar takes the form from the sFormsArray which is first param and is the method automatically sorts the array by order index ,3rd param tells u the index to be made as default displayed value
         makeNavigationCombo(ucDI5NavigationBar)
 
+        If Not IsNothing(moBrush) Then
+            moBrush.Dispose()
+        End If
         moBrush = New SolidBrush(goGlobalColor)
         ucDI5NavigationBar.diprop_SelectedItem = Me.Name 'show selected form in combo
         oLanguageFile = Nothing
