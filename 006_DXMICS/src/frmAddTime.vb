@@ -233,7 +233,7 @@ Public Class frmAddTime
                             Return False
                         End If
                     Case Else
-                        If (CInt(sDays) < 1) Or (CInt(sDays) > 28) Then
+                        If (CInt(sDays) < 1) Or (CInt(sDays) > If(mIsLeapYear(CInt(sYear.Substring(0, sYear.IndexOf(".")))), 29, 28)) Then
                             Return False
                         End If
                 End Select
@@ -256,7 +256,7 @@ Public Class frmAddTime
                             Return False
                         End If
                     Case Else
-                        If (CInt(sDays) < 1) Or (CInt(sDays) > 28) Then
+                        If (CInt(sDays) < 1) Or (CInt(sDays) > If(mIsLeapYear(CInt(sYear2.Substring(0, sYear2.IndexOf(".")))), 29, 28)) Then
                             Return False
                         End If
                 End Select
