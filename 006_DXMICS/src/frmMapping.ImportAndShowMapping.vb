@@ -179,6 +179,7 @@ Partial Public Class frmMapping
         ofrmMappedData.diprop_setData = otable
         ofrmMappedData.diprop_setDataValue = moValueDT(CInt(msTableIndex)).Rows(iRowNum).Item(iColNum).ToString
         ofrmMappedData.ShowDialog()
+        ofrmMappedData.Dispose()
     End Sub
 
     ''' <summary>
