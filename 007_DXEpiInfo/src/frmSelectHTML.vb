@@ -109,6 +109,7 @@ Public Class frmSelectHTML
                 oFrmMessage.diprop_FilePath = cmbFile.Text
                 oFrmMessage.diprop_FileName = mSelectedAVL
                 oFrmMessage.ShowDialog()
+                oFrmMessage.Dispose()
 
         End Select
     End Sub
