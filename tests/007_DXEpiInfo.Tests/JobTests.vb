@@ -51,6 +51,19 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub MappingDialog_AppliesToTheCellDoubleClicked()
+        Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "epi.htm"))
+        frm.ucUGridRow1.ActiveCell = frm.ucUGridRow1.Rows(1).Cells(0)
+        Call_(frm, "moUGrid_Row1_DoubleClickCell", frm.ucUGridRow1, New Infragistics.Win.UltraWinGrid.DoubleClickCellEventArgs(frm.ucUGridRow1.ActiveCell))
+        ' The dialog is modeless: a click elsewhere leaves no active cell before Apply.
+        frm.ucUGridRow1.ActiveCell = Nothing
+
+        Call_(frm, "moFrmImportMapping_ApplyMapping", "South || S01", "AREA")
+
+        Assert.Equal("South || S01", CType(Field(frm, "moMappedDT_Rows"), DataTable())(0).Rows(1)(0))
+    End Sub
+
+    <Fact>
     Public Sub TableDefaults_AreKeptPerTable()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "epi.htm"))
         Call_(frm, "frmTime_AddTime", "2006")
