@@ -164,6 +164,21 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub DataEntryWorkbook_KeepsAnIndicatorNamedInsideAnother()
+        Dim frm As frmMapping = MappingOn(WriteHtmlTable(NewFolder(), "mics.htm"))
+        For i As Integer = 0 To 3
+            MapCell(frm, "COLS", 0, i, If(i < 2, "Full immunization || FULL", "immunization || IMM"), "INDICATOR")
+        Next
+        Dim oDES As DataTable = CType(GetType(frmMapping).GetMethod("createDataTable", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, Type.EmptyTypes, Nothing).Invoke(frm, Nothing), DataTable)
+        Call_(frm, "readDataValues", oDES, 0)
+        Dim oBook As Microsoft.Office.Interop.Excel.Workbook = New Microsoft.Office.Interop.Excel.ApplicationClass().Workbooks.Add()
+
+        frm.buildDesXLSFile(oDES, "", oBook, "Table 1", 0, 0)
+
+        Assert.Equal("immunization", oBook.Worksheets("Table 1-2").Cells(5, 2).Value)
+    End Sub
+
+    <Fact>
     Public Sub Finish_WritesTheDataEntryWorkbook()
         Dim sDir As String = NewFolder()
         Dim frm As frmMapping = MappingOn(WriteHtmlTable(sDir, "mics.htm"))
