@@ -27,4 +27,16 @@ Public Class RuleTests
         Assert.Equal(New Object() {"Urban", "Urban", "Rural"}, AppGeneral.goDT_OriginalColsValue.Rows(0).ItemArray)
         Assert.Equal(New Object() {"1", "2", "3"}, AppGeneral.goDT_OriginalDataValues.Rows(0).ItemArray)
     End Sub
+
+    <Fact>
+    Public Sub LeapDay_IsAValidTime()
+        Using frm As New frmAddTime
+            frm.mskEdBox.Mask = "####.##.##-####.##.##"
+            frm.mskEdBox.Text = "2008.02.29-2012.02.29"
+            Assert.True(CBool(Call_(frm, "CheckDate")))
+            frm.mskEdBox.Mask = "####.##.##"
+            frm.mskEdBox.Text = "2008.02.29"
+            Assert.True(CBool(Call_(frm, "CheckDate")))
+        End Using
+    End Sub
 End Class
