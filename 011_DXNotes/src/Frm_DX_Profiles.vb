@@ -139,14 +139,14 @@ Public Class Frm_DX_Profiles
 
             If geDBLocation = DBLocation.offline Then
 
-                ' Overwrites the selected database file with the working copy. Any error is
-                ' ignored.
+                ' Overwrites the selected database file with the working copy. A failed copy
+                ' shows an error message.
                 System.IO.File.Copy(AppGeneral.gsTempDBFilepath, AppGeneral2.gsSelectedDatabasePath, True)
 
             End If
 
         Catch ex As Exception
-
+            ShowErrorMessage(ex)
         End Try
 
     End Sub
