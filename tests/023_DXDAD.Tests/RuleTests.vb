@@ -44,6 +44,30 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub TimeOnTheLeapDay_IsTaken()
+        Start()
+        Dim frm As frmDefault = CType(oFormsArray(2), frmDefault)
+        For Each sEntry() As String In {New String() {"yyyy.mm.dd", "20080229", "2008.02.29"}, New String() {"yyyy.mm.dd-yyyy.mm.dd", "2008022920080301", "2008.02.29-2008.03.01"}}
+            Dim sAsked As String = ""
+            ' The OK click is posted, so a warning it opens comes to the next tick of WithModals.
+            WithModals(Sub() Call_(frm, "btnTime_Click", frm, EventArgs.Empty),
+                       Sub(f)
+                           Dim t As frmAddTime = Application.OpenForms.OfType(Of frmAddTime)().First()
+                           If f Is t Then
+                               t.cmbFormat.SelectedItem = sEntry(0)
+                               t.axMaskEdBox1.Text = sEntry(1)
+                               t.BeginInvoke(New MethodInvoker(AddressOf t.btnOk.PerformClick))
+                           Else
+                               sAsked = Answer(f, "btnNo")
+                               t.BeginInvoke(New MethodInvoker(AddressOf t.Close))
+                           End If
+                       End Sub)
+            Assert.Equal("", sAsked)
+            Assert.Equal(sEntry(2), frm.txtTime.Text)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ThousandSeparatorsAreDroppedFromNumbersOnly()
         Start()
         Dim frm As frmDefault = CType(oFormsArray(2), frmDefault)
