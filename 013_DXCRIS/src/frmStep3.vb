@@ -66,6 +66,7 @@ Public Class frmStep3
 #Region "Base Function"
     Public Overrides Function LoadStep() As Boolean
         Dim sSource As String
+        If goTooltip IsNot Nothing Then goTooltip.Dispose()
         goTooltip = New ToolTip
         goTooltip.SetToolTip(btnGID, "Generate New Source GID")
         cmbSource.Items.Clear()

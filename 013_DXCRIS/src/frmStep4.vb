@@ -13,6 +13,7 @@ Public Class frmStep4
 
     Public Overrides Function LoadStep() As Boolean
 
+        If goTooltip IsNot Nothing Then goTooltip.Dispose()
         goTooltip = New ToolTip
         goTooltip.SetToolTip(btnUpdate, "Update CRIS GeoCodes")
 

@@ -23,6 +23,7 @@ Public Class frmStep7
     Public Overrides Function LoadStep() As Boolean
 
 
+        If goTooltip IsNot Nothing Then goTooltip.Dispose()
         goTooltip = New ToolTip()
         goTooltip.SetToolTip(btnNextInd, "Next Indicator")
 
