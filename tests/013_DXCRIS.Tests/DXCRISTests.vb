@@ -172,6 +172,29 @@ Public Class DXCRISTests
     End Sub
 
     <Fact>
+    Public Sub Convert_CountryWithAnAmpersandOrNoGeoCodeIsWritten()
+        Using oDb As New DevInfoDataset
+            goProcess.SetOrgSources("UNAIDS Kenya", "SRC-GID-1")
+            goProcess.SelectedSource = "UNAIDS Kenya"
+            SetField(goProcess, "moConnection", oDb.Open())
+            SetField(goProcess, "msPrefix", "UT")
+            SetField(goProcess, "moGeoCodeDT", GeoCodeTable())
+            oDb.Open().ExecuteNonQuery("UPDATE UT_Area_en SET Area_Name = 'Kenya & Co' WHERE Area_ID = 'KEN'")
+            oDb.Open().ExecuteNonQuery("INSERT INTO UT_Area_en VALUES (3, 1, 'TTO', 'Trinidad', 'G-TTO', 2, '', 0)")
+            Using oAnswer As New DialogAnswer("OK")
+                goProcess.Convert()
+                Assert.Equal(New String() {"Conversion Completed"}, oAnswer.Messages.ToArray)
+            End Using
+        End Using
+        Dim oXml As New XmlDocument
+        oXml.Load(goProcess.CrisXMLLocation)
+        Dim oNs As New XmlNamespaceManager(oXml.NameTable)
+        oNs.AddNamespace("c", "http://www.unaids.org/ns/indicators")
+        Assert.Equal("Kenya & Co", oXml.SelectSingleNode("//c:country[@key='KE']/*[local-name()='country-ext']/@nameIso", oNs).Value)
+        Assert.Equal("Trinidad", oXml.SelectSingleNode("//c:country[@key='UNKNOWN']/c:name", oNs).InnerText)
+    End Sub
+
+    <Fact>
     Public Sub Finish_MovesTheCrisFileWhereTheUserSavesIt()
         Dim sTemp As String = Path.Combine(gsAppPath, "Cris.txt")
         File.WriteAllText(sTemp, "<aidsSchema/>")
@@ -254,6 +277,22 @@ Public Class DXCRISTests
         Assert.Equal(New String() {"2005", "KEN", "Kenya", "6.1", "Female", "National Survey"}, Enumerable.Range(1, 6).Select(Function(c) fCell(10, c)).ToArray)
         Assert.Equal("S-F", fCell(10, 12))
         Assert.Equal("Nairobi City", fCell(11, 3))
+    End Sub
+
+    <Fact>
+    Public Sub NextIndicator_DataOfAnUnmappedGeoCodeGetsNoArea()
+        goProcess = DXCris.Load(False)
+        Dim oProcess As Cris2Devinfo = CType(goProcess, Cris2Devinfo)
+        Assert.True(oProcess.IsValidCRISXML(WriteCrisFile(gsAppPath, "kenya.cris")))
+        Dim oGeoCodes As New Hashtable
+        oGeoCodes.Add("GC-KE", "Kenya")
+        oGeoCodes.Add("GC-NB", "Nairobi")
+        SetField(oProcess, "m_GeoCodes", oGeoCodes)
+        ' Nairobi is not mapped to a template area yet.
+        SetField(oProcess, "moGeoCodeDT", NewTable("AreaNId,AreaId,AreaName,Source_AreaName", New Object() {1, "KEN", "Kenya", "Kenya"}))
+        Dim oRow As DataRow = oProcess.NextIndicator().DataEntry.Rows(1)
+        Assert.Equal("5.2", oRow(3).ToString)
+        Assert.Equal("", oRow(1).ToString & oRow(2).ToString)
     End Sub
 
     <Fact>
