@@ -306,8 +306,9 @@ Public Module DE_Module
                     Using brush As New System.Drawing.Drawing2D.LinearGradientBrush(e.ClipRectangle, goGradColor_TLB_1, goGradColor_TLB_2, Drawing2D.LinearGradientMode.Vertical), oRegion As New Region(e.ClipRectangle)
                         e.Graphics.FillRegion(brush, oRegion)
                     End Using
-                    DirectCast(oCtrl, Panel).ResumeLayout()
                 Catch ex As Exception
+                Finally
+                    If TypeOf (oCtrl) Is Panel Then DirectCast(oCtrl, Panel).ResumeLayout()
                 End Try
                 Exit Sub
         End Select
