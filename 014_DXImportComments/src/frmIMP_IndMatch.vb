@@ -37,7 +37,7 @@ Public Class frmIMP_IndMatch
     End Sub
 
     Private Sub frmIMP_IndMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        ' Runs on every activation, so the language texts, the Apply button state and a new
+        ' Runs on every activation, so the language texts, the Apply button state and the
         ' ToolTip are applied each time the form comes forward.
         ApplyUserPreferences()
     End Sub
@@ -243,7 +243,7 @@ Public Class frmIMP_IndMatch
         Me.LstLinkList.Columns.Item(1).Text = GetLngStringValue(oXMLDoc, "MAP_TO")
         Me.LstLinking.Columns.Item(0).Text = AppGeneral2.GetLngStringValue(oXMLDoc, "INDICATOR")
         Me.BtnApply.Enabled = gbIMP_Process
-        oTooltip = New System.Windows.Forms.ToolTip()
+        If oTooltip Is Nothing Then oTooltip = New System.Windows.Forms.ToolTip()
         oTooltip.SetToolTip(Me.BtnApply, GetLngStringValue(oXMLDoc, "APPLY"))
         oXMLDoc = Nothing
     End Sub

@@ -33,8 +33,8 @@ Public Class frmIMP_UnitMatch
 	End Sub
 
 	''' <summary>
-	''' Runs on every activation, so texts are re-read from the language file and a new ToolTip
-	''' is created each time.
+	''' Runs on every activation, so texts are re-read from the language file and the ToolTip
+	''' text is set each time.
 	''' </summary>
 	Public Sub ApplyUserPreferences()
 		ApplyFont(Me)
@@ -47,7 +47,7 @@ Public Class frmIMP_UnitMatch
 		LstLinkList.Columns.Item(1).Text = GetLngStringValue(mMsgDoc, "MAP_TO")
 		LstLinking.Columns.Item(0).Text = GetLngStringValue(mMsgDoc, "UNIT")
 		BtnApply.Enabled = gbIMP_Process
-		Dim objToolTip As New ToolTip
+		Static objToolTip As New ToolTip
 		objToolTip.SetToolTip(Me.BtnApply, GetLngStringValue(mMsgDoc, "APPLY"))
 		mMsgDoc = Nothing
 	End Sub
