@@ -94,8 +94,8 @@ Public Class frmIMP_IndMatch
                     bGIDAvailable = True
             End Select
             If gbPiSP2 Then
-                If mbGidAvailable Then
-                    ' When the last combo row had no GID, the mapping is saved with an empty GID
+                If bGIDAvailable Then
+                    ' When the chosen indicator has no GID, the mapping is saved with an empty GID
                     ' and only the name.
                     clsImpMapping.InsertRecordInINDMapping(RemoveQuotes(CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Text), CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Tag, CStr(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), Me.cmbAvalablelist.Text)
                 Else

@@ -151,7 +151,7 @@ Public Class frmIMP_UnitMatch
 
 
 			If gbPiSP2 Then
-				If mbGidAvailable Then
+				If gid_Flag Then
 					clsImpMapping.InsertUNIT_Mapping(RemoveQuotes(LstLinking.SelectedItems.Item(0).Text), _
 					 CStr(LstLinking.SelectedItems.Item(0).Tag), CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), cmbAvalablelist.Text)
 				Else
