@@ -114,13 +114,14 @@ Public Class DXImportCommentsTests
         Assert.False(AppGeneral.ArrayForms(2).Visible)
     End Sub
 
-    Private Sub ApplyMatch(ByVal iStep As Integer, ByVal sHandler As String, ByVal sUnmatched As String, ByVal sTarget As String)
-        AppGeneral.gbExcelorMDB = True
+    Private Sub ApplyMatch(ByVal iStep As Integer, ByVal sHandler As String, ByVal sUnmatched As String, ByVal sTarget As String, _
+                           Optional ByVal bDatabase As Boolean = True, Optional ByVal sItemData As String = "Ggid-target")
+        AppGeneral.gbExcelorMDB = bDatabase
         Assert.True(JetCallFails())
         Dim frm As Form = AppGeneral.ArrayForms(iStep)
         Dim cmb As ComboBox = Ctl(Of ComboBox)(frm, "cmbAvalablelist")
         cmb.Items.Clear()
-        cmb.Items.Add(New ValueDescriptionPair(sTarget, "Ggid-target"))
+        cmb.Items.Add(New ValueDescriptionPair(sTarget, sItemData))
         cmb.SelectedIndex = 0
         SelectOne(Ctl(Of ListView)(frm, "LstLinking"), sUnmatched, "gid-unmatched")
         ' The pairing is recorded; the next statement is the update on the Jet working copy, whose
@@ -144,6 +145,13 @@ Public Class DXImportCommentsTests
     Public Sub MatchSubgroup_UpToJet()
         ApplyMatch(4, "BtnApply_Click", "All", "Total")
         Assert.Equal(1, clsImpMapping.mdtbMappedSubgroup.Rows.Count)
+    End Sub
+
+    ''' <summary>From spreadsheets, a subgroup without a GID is paired under no GID, whatever the combo's last row has.</summary>
+    <Fact>
+    Public Sub MatchSubgroupWithoutGid_FromSpreadsheets()
+        ApplyMatch(4, "BtnApply_Click", "All", "Total", False, "NTotal")
+        Assert.Equal("", clsImpMapping.mdtbMappedSubgroup.Rows(0)(2))
     End Sub
 
     <Fact>
