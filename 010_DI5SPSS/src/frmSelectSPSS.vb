@@ -231,13 +231,11 @@ Public Class frmSelectSPSS
     Public Sub ApplyUserPreferences()
 
         Dim lXMLDoc As Xml.XmlDocument
-        Dim lTTip As ToolTip
+        Static lTTip As New ToolTip
 
         '-------------Get language file--------------
         lXMLDoc = AppGeneral.GetLanguageFile()
 
-        ' Set the ToolTips
-        lTTip = New ToolTip
         ucDI5CaptionBar.diprop_CaptionLeft = AppGeneral.gsSPSFormsArray(0, 1)
         ucDI5CaptionBar.diprop_RTL = AppGeneral.RTL
         ucDI5SelectionList.diprop_MultiSelect = True
