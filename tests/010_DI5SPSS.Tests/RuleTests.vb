@@ -64,4 +64,38 @@ Partial Public Class JobTests
         Assert.Equal("MEASLES", oShown.Select("Element='INDICATOR'")(0)("Gid"))
         Assert.Equal("2005", oShown.Select("Element='TIMEPERIOD'")(0)("Value"))
     End Sub
+
+    <Fact>
+    Public Sub TimeDefault_TakesTheLeapDay()
+        Start()
+        Dim oTime As New frmAddTime, sTime As String = ""
+        AddHandler oTime.AddTime, Sub(s) sTime = s
+        oTime.Show()
+        oTime.cmbFormat.SelectedIndex = oTime.cmbFormat.FindStringExact("yyyy.mm.dd")
+        oTime.axMaskEdBox.Text = "2004.02.29"
+        WithModals(Sub() oTime.btnOk.PerformClick())
+        oTime.Dispose()
+        Assert.Equal("2004.02.29", sTime)
+    End Sub
+
+    <Fact>
+    Public Sub DataEntrySheets_KeepTheGidsAreasWithoutGidAndShortUnitNames()
+        Dim frm As frmMapping = MappingOn()
+        For i As Integer = 0 To 3
+            Map(frm, "COLS", i, If(i < 2, "Measles immunization || MEASLES" & vbCrLf & "Percent of children || POC", "Polio immunization || POLIO" & vbCrLf & "Percent || PC"), "INDICATOR" & vbCrLf & "UNIT")
+        Next
+        Map(frm, "ROWS", 0, "North", "AREA")
+        Dim oDES As DataTable = CType(GetType(frmMapping).GetMethod("CreateDataTable", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, Type.EmptyTypes, Nothing).Invoke(frm, Nothing), DataTable)
+        Dim oBook As Object = CreateObject("Excel.Application").Workbooks.Add
+        Dim iSheets As Integer = 0
+        WithModals(Sub()
+                       Call_(frm, "ReadDataValues", oDES, 0)
+                       frm.BuildDesXLSFile(oDES, "", oBook, "Table 1", iSheets, 0)
+                   End Sub)
+        Assert.Equal(8, oDES.Rows.Count)
+        Assert.Equal("MEASLES", oDES.Select("Data='81.26'")(0)("Indicator_GId"))
+        Assert.Equal("North", oDES.Select("Data='81.26'")(0)("Area_Name"))
+        ' One sheet for measles in "Percent of children", one for polio in "Percent".
+        Assert.Equal(2, iSheets)
+    End Sub
 End Class
