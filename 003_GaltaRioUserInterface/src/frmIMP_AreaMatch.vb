@@ -425,7 +425,7 @@ Public Class frmIMP_AreaMatch
 
     ''' <summary>
     ''' Links each unmatched area to the first free target whose Area_ID equals the unmatched area
-    ''' ID. Only the status row is updated here.
+    ''' ID, the same way as a manual link.
     ''' </summary>
     Private Sub ImportAreaByID()
         Dim dvAreaID As DataView
@@ -443,7 +443,13 @@ Public Class frmIMP_AreaMatch
                 dvAreaID.RowFilter = "Area_ID='" & strUnMatchedAreaNId & "'"
                 If dvAreaID.Count > 0 Then
                     strAreaNId = dvAreaID(0).Item("Area_NID")
-                    goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("AREA", RemoveQuotes(strUnMatchedAreaNId), strAreaNId, False))
+                    If AppGeneral.gbExcelorMDB Then
+                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("AREA", RemoveQuotes(strUnMatchedAreaNId), strAreaNId, False))
+                    Else
+                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.LinkIndicator("AREA", RemoveQuotes(strUnmatchedAreaName), strAreaNId, False))
+                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("AREA", RemoveQuotes(strUnMatchedAreaNId), RemoveQuotes(dvAreaID(0).Item("Area_Name")), False))
+                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateDataArea(RemoveQuotes(strUnMatchedAreaNId), strAreaNId))
+                    End If
                 End If
             Next
             ' Reached only without an error. On error the view is disposed in Finally anyway.
