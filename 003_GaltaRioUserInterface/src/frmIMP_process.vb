@@ -53,8 +53,7 @@ Public Class frmIMP_Process
         If AppGeneral.gbIMP_Process Then
             Me.Cursor = Cursors.WaitCursor
             ' Read before Savedata so the duplicates staged by earlier wizard steps are kept.
-            ' CreateLog uses this table for non-database imports when a template rather than a
-            ' database was selected.
+            ' CreateLog uses this table for non-database imports.
             DTable_DuplicateRec = AppGeneral.goIMP_ConnectionTarget.ExecuteDataset(AppGeneral.goIMP_QueriesTarget.GetIMP_Log_DuplicateValues).Tables(0)
             Savedata()
             AppGeneral.gbIMP_Process = False
@@ -115,9 +114,8 @@ Public Class frmIMP_Process
             If AppGeneral.gfrmMain.savetplFile.FileName = "" Then Me.Cursor = Cursors.Default : Exit Sub
 
             Me.Cursor = Cursors.WaitCursor
-            ' When an existing database was selected, Nothing is passed, and the non-database
-            ' branch of CreateLog then writes no duplicate rows.
-            If AppGeneral.gbIMP_SelectedDatabase Then
+            ' A database import passes Nothing: CreateLog lists its duplicates from DSet_DuplicateRec.
+            If AppGeneral.gbExcelorMDB Then
                 ' CreateLog queries the target connection, so it runs before DropTable removes the
                 ' working tables and before the tab page is closed.
                 CreateLog(AppGeneral.gfrmMain.savetplFile.FileName, Nothing)
