@@ -691,7 +691,9 @@ Module AppGeneral2
                 ' top level, not inside nested containers.
                 If .Controls.Item(i).Name.ToLower <> "pnlrtf" Then
                     If TypeOf (.Controls.Item(i)) IsNot Button Then
-                        If Not SpecialControl(.Controls.Item(i)) Then
+                        If giAppFontSize <= 0 Then
+                            ' No pref.xml set the font size, so the control keeps its own font.
+                        ElseIf Not SpecialControl(.Controls.Item(i)) Then
                             .Controls.Item(i).Font = New Font(gsAppFontName, giAppFontSize, giAppFontStyle)
                         Else
                             .Controls.Item(i).Font = New Font(.Controls.Item(i).Font.Name, giAppFontSize, giAppFontStyle)
@@ -719,7 +721,9 @@ Module AppGeneral2
         With oControl
             For i = 0 To .Controls.Count - 1
                 If TypeOf (.Controls.Item(i)) IsNot Button Then
-                    If Not SpecialControl(.Controls.Item(i)) Then
+                    If giAppFontSize <= 0 Then
+                        ' As in ApplyFont: without a font size the control keeps its own font.
+                    ElseIf Not SpecialControl(.Controls.Item(i)) Then
                         .Controls.Item(i).Font = New Font(gsAppFontName, giAppFontSize, giAppFontStyle)
                     Else
                         .Controls.Item(i).Font = New Font(.Controls.Item(i).Font.Name, giAppFontSize, giAppFontStyle)
