@@ -138,8 +138,8 @@ Public Class DXCRISTests
         Assert.False(oStep.btnUpdate.Enabled)
     End Sub
 
-    <Fact>
-    Public Sub Convert_WritesTheDatabaseAsCrisXml()
+    ''' <summary>Converts the test database, after the given SQL, and expects no error.</summary>
+    Private Sub ConvertTestDatabase(ByVal ParamArray sSql() As String)
         Using oDb As New DevInfoDataset
             goProcess.SetOrgSources("UNAIDS Kenya", "SRC-GID-1")
             goProcess.SelectedSource = "UNAIDS Kenya"
@@ -147,11 +147,19 @@ Public Class DXCRISTests
             SetField(goProcess, "moConnection", oDb.Open())
             SetField(goProcess, "msPrefix", "UT")
             SetField(goProcess, "moGeoCodeDT", GeoCodeTable())
+            For Each s As String In sSql
+                oDb.Open().ExecuteNonQuery(s)
+            Next
             Using oAnswer As New DialogAnswer("OK")
                 goProcess.Convert()
                 Assert.Equal(New String() {"Conversion Completed"}, oAnswer.Messages.ToArray)
             End Using
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Convert_WritesTheDatabaseAsCrisXml()
+        ConvertTestDatabase()
 
         Dim oXml As New XmlDocument
         oXml.Load(goProcess.CrisXMLLocation)
@@ -173,19 +181,8 @@ Public Class DXCRISTests
 
     <Fact>
     Public Sub Convert_CountryWithAnAmpersandOrNoGeoCodeIsWritten()
-        Using oDb As New DevInfoDataset
-            goProcess.SetOrgSources("UNAIDS Kenya", "SRC-GID-1")
-            goProcess.SelectedSource = "UNAIDS Kenya"
-            SetField(goProcess, "moConnection", oDb.Open())
-            SetField(goProcess, "msPrefix", "UT")
-            SetField(goProcess, "moGeoCodeDT", GeoCodeTable())
-            oDb.Open().ExecuteNonQuery("UPDATE UT_Area_en SET Area_Name = 'Kenya & Co' WHERE Area_ID = 'KEN'")
-            oDb.Open().ExecuteNonQuery("INSERT INTO UT_Area_en VALUES (3, 1, 'TTO', 'Trinidad', 'G-TTO', 2, '', 0)")
-            Using oAnswer As New DialogAnswer("OK")
-                goProcess.Convert()
-                Assert.Equal(New String() {"Conversion Completed"}, oAnswer.Messages.ToArray)
-            End Using
-        End Using
+        ConvertTestDatabase("UPDATE UT_Area_en SET Area_Name = 'Kenya & Co' WHERE Area_ID = 'KEN'",
+                            "INSERT INTO UT_Area_en VALUES (3, 1, 'TTO', 'Trinidad', 'G-TTO', 2, '', 0)")
         Dim oXml As New XmlDocument
         oXml.Load(goProcess.CrisXMLLocation)
         Dim oNs As New XmlNamespaceManager(oXml.NameTable)
