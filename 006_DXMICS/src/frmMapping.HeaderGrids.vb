@@ -366,6 +366,8 @@ Partial Public Class frmMapping
                 ' The grid's row and column index are used directly against the mapped tables.
                 ' This holds because those tables have the same shape as the header table bound to
                 ' this grid.
+                miMapRowNum = e.Cell.Row.Index
+                miMapColNum = e.Cell.Column.Index
                 findAndDisplayLastSelectedValue(e.Cell.Row.Index, e.Cell.Column.Index, "COLS")
                 moFrmImportMapping.Show()
             End If
@@ -382,6 +384,8 @@ Partial Public Class frmMapping
                 End If
                 moFrmImportMapping.setCaption = Me.ucUGridRow1.ActiveCell.Value.ToString
                 moFrmImportMapping.clearValues()
+                miMapRowNum = e.Cell.Row.Index
+                miMapColNum = e.Cell.Column.Index
                 findAndDisplayLastSelectedValue(e.Cell.Row.Index, e.Cell.Column.Index, "ROWS")
                 moFrmImportMapping.Show()
             End If
@@ -409,7 +413,7 @@ Partial Public Class frmMapping
             Me.ucUGridSPO.Rows(iRow).Appearance = oAppear
         Next
 
-        iRow = moDT_Cols(CInt(msTableIndex)).Rows.Count + 1
+        iRow = moDT_Cols(CInt(msTableIndex)).Rows.Count
 
         ' This guard keeps Rows(iRow) in range when the preview has too few rows.
         If Me.ucUGridSPO.Rows.Count > iRow Then

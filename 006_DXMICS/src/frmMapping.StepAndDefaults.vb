@@ -87,6 +87,9 @@ Partial Public Class frmMapping
         ' skips the first param if the order in the ucnav bar takes the form from the sFormsArray which is first param and is the method automatically sorts the array by order index ,3rd param tells u the index to be made as default displayed value
         makeNavigationCombo(ucDI5NavigationBar)
 
+        If Not IsNothing(moBrush) Then
+            moBrush.Dispose()
+        End If
         moBrush = New SolidBrush(goGlobalColor)
         ucDI5NavigationBar.diprop_SelectedItem = Me.Name 'show selected form in combo
         oLanguageFile = Nothing
@@ -379,10 +382,8 @@ Partial Public Class frmMapping
         cmbSource.Items.Clear()
         ' The blank item is added before the names so that it comes first in the list.
         cmbSource.Items.Add(" ")
-        ' The loop walks Rows in table order, so the DefaultView sort above does not decide the
-        ' item order here.
-        For Each DRow In moDT_Source.Rows
-            cmbSource.Items.Add(DRow("IC_Name").ToString)
+        For Each oDRV As DataRowView In moDT_Source.DefaultView
+            cmbSource.Items.Add(oDRV("IC_Name").ToString)
         Next
 
     End Sub
@@ -404,6 +405,7 @@ Partial Public Class frmMapping
                 moDT_Indicator.DefaultView.RowFilter = ""
                 cmbIndicator.Text = sIndicator
             End If
+            moDT_Indicator.DefaultView.RowFilter = ""
         End If
 
         If Not moDT_Unit Is Nothing Then
@@ -414,6 +416,7 @@ Partial Public Class frmMapping
                 moDT_Unit.DefaultView.RowFilter = ""
                 cmbUnit.Text = sUnit
             End If
+            moDT_Unit.DefaultView.RowFilter = ""
         End If
 
         If Not moDT_Subgroup Is Nothing Then
@@ -424,6 +427,7 @@ Partial Public Class frmMapping
                 moDT_Subgroup.DefaultView.RowFilter = ""
                 cmbSubgroup.Text = sSubgroup
             End If
+            moDT_Subgroup.DefaultView.RowFilter = ""
         End If
 
         DRow = oDefault.Select("Element='Source'")

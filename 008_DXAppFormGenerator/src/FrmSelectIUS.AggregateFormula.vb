@@ -15,9 +15,9 @@ Partial Public Class FrmSelectIUS
         Dim lsLoopDummy As String = ""
 
         Try
+            loPattern = loPattern.Replace(vbCrLf, "")
+            loPattern = loPattern.Replace(vbCrLf, "")
             loPattern = loPattern.Replace(vbCr, "")
-            loPattern = loPattern.Replace(vbCrLf, "")
-            loPattern = loPattern.Replace(vbCrLf, "")
 
             ' For Each walks the string as it was before any quotes were inserted, while i tracks
             ' the same character's position in the growing loPattern. Each inserted quote adds one
@@ -29,6 +29,7 @@ Partial Public Class FrmSelectIUS
                 ' separated.
                 If lschar.ToString.ToUpper = "Q" Or lschar.ToString.ToUpper = "S" Then
                     lsLoopDummy = ""
+                    Dim lbClosed As Boolean = False
                     newI = i
                     loPattern = loPattern.Substring(0, newI) & "'" & loPattern.Substring(newI)
                     i += 1
@@ -40,9 +41,14 @@ Partial Public Class FrmSelectIUS
                             newI = j
                             loPattern = loPattern.Substring(0, newI) & "'" & loPattern.Substring(newI)
                             i += 1
+                            lbClosed = True
                             Exit For
                         End If
                     Next j
+
+                    If Not lbClosed Then
+                        loPattern &= "'"
+                    End If
 
                     If Array.IndexOf(Split(lsUsedQ, ","), (lschar & lsLoopDummy).ToUpper) < 0 Then
                         If lsUsedQ.Trim.Length > 0 Then

@@ -44,8 +44,13 @@ Public Class Frm_DX_AreaMapping
         If lvwLinking.SelectedItems.Count = 0 Then Exit Sub
         ' The imported area goes by its name here, while the target goes by the Area_NId held in
         ' its Tag.
-        gDBConnection.executeNonQuery(gQuery.linkIndicator("AREA", removeQuotes(lvwUnmatchedArea.SelectedItems(0).Text), CStr(lvwLinking.SelectedItems(0).Tag), False))
-        gDBConnection.executeNonQuery(gQuery.updateStatus("AREA", removeQuotes(lvwUnmatchedArea.SelectedItems(0).SubItems(1).Text), removeQuotes(lvwLinking.SelectedItems(0).Text), False))
+        Try
+            gDBConnection.executeNonQuery(gQuery.linkIndicator("AREA", removeQuotes(lvwUnmatchedArea.SelectedItems(0).Text), CStr(lvwLinking.SelectedItems(0).Tag), False))
+            gDBConnection.executeNonQuery(gQuery.updateStatus("AREA", removeQuotes(lvwUnmatchedArea.SelectedItems(0).SubItems(1).Text), removeQuotes(lvwLinking.SelectedItems(0).Text), False))
+        Catch exp As Exception
+            showErrorMessage(exp)
+            Exit Sub
+        End Try
         ' Keyed by the imported Area_Id and holding the target's Area_Id.
         insertMappedAreaInfo(lvwUnmatchedArea.SelectedItems(0).SubItems(1).Text, lvwLinking.SelectedItems(0).SubItems(1).Text)
         ' fillAreainData and fillLinkList read the current selections, so they must run before
@@ -53,6 +58,7 @@ Public Class Frm_DX_AreaMapping
         fillAreainData()
         fillLinkList()
         fillUnmatchedList()
+        fillList()
         setCount()
     End Sub
 
@@ -116,10 +122,11 @@ Public Class Frm_DX_AreaMapping
     End Sub
 
     Private Sub fillList()
+        Dim dataReader As OdbcDataReader = Nothing
         Try
             lvwLinking.Items.Clear()
 
-            Dim dataReader As OdbcDataReader = gDBConnection.ExecuteReader(gQuery.getUnlinkedTarget("AREA"), CommandBehavior.Default)
+            dataReader = gDBConnection.ExecuteReader(gQuery.getUnlinkedTarget("AREA"), CommandBehavior.Default)
 
             With dataReader
                 If .HasRows Then
@@ -139,14 +146,17 @@ Public Class Frm_DX_AreaMapping
             End With
         Catch exp As Exception
             showErrorMessage(exp)
+        Finally
+            If dataReader IsNot Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
         End Try
     End Sub
 
     Private Sub fillUnmatchedList()
+        Dim dataReader As OdbcDataReader = Nothing
         Try
             lvwUnmatchedArea.Items.Clear()
 
-            Dim dataReader As OdbcDataReader = gDBConnection.ExecuteReader(gQuery.getUnlinkedTargetCombo("AREA", 0), CommandBehavior.Default)
+            dataReader = gDBConnection.ExecuteReader(gQuery.getUnlinkedTargetCombo("AREA", 0), CommandBehavior.Default)
 
             With dataReader
                 If .HasRows Then
@@ -167,6 +177,8 @@ Public Class Frm_DX_AreaMapping
             End With
         Catch exp As Exception
             showErrorMessage(exp)
+        Finally
+            If dataReader IsNot Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
         End Try
     End Sub
 

@@ -82,11 +82,16 @@ Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
         sArray(0) = removeQuotes(lvwUnmatchedIUS.SelectedItems(0).Text)
         sArray(1) = removeQuotes(lvwUnmatchedIUS.SelectedItems(0).SubItems(1).Text)
         sArray(2) = removeQuotes(lvwUnmatchedIUS.SelectedItems(0).SubItems(2).Text)
-        gDBConnection.executeNonQuery( _
-        gQuery.updateIUSMmap(sArray(0), _
-                             sArray(1), _
-                             sArray(2), _
-                             CStr(lvwLinking.SelectedItems(0).Tag)))
+        Try
+            gDBConnection.executeNonQuery( _
+            gQuery.updateIUSMmap(sArray(0), _
+                                 sArray(1), _
+                                 sArray(2), _
+                                 CStr(lvwLinking.SelectedItems(0).Tag)))
+        Catch ex As Exception
+            showErrorMessage(ex)
+            Exit Sub
+        End Try
         ' Order matters here. fillLinkList reads the current selections, so it must run before
         ' fillUnmatchedList clears lvwUnmatchedIUS and its selection.
         fillIUSinData()
@@ -126,7 +131,7 @@ Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
 
 #Region "fillUnmatchedList"
     Private Sub fillUnmatchedList()
-        Dim dataReader As Odbc.OdbcDataReader
+        Dim dataReader As Odbc.OdbcDataReader = Nothing
         Dim newItem As ListViewItem
         Try
             lvwUnmatchedIUS.Items.Clear()
@@ -151,6 +156,8 @@ Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
             End With
         Catch ex As Exception
             showErrorMessage(ex)
+        Finally
+            If dataReader IsNot Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
         End Try
     End Sub
 #End Region
@@ -160,7 +167,7 @@ Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
     ''' 1/15/2011 Filled the list with just lite information (refactoring)
     ''' </remarks>
     Private Sub fillList()
-        Dim datareader As Odbc.OdbcDataReader
+        Dim datareader As Odbc.OdbcDataReader = Nothing
         Dim item As ListViewItem
         Try
             lvwLinking.Items.Clear()
@@ -185,6 +192,8 @@ Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
             End With
         Catch ex As Exception
             showErrorMessage(ex)
+        Finally
+            If datareader IsNot Nothing AndAlso Not datareader.IsClosed Then datareader.Close()
         End Try
     End Sub
 #End Region

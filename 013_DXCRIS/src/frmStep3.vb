@@ -59,13 +59,14 @@ Public Class frmStep3
     End Sub
 
     Private Sub cmbSource_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSource.SelectedIndexChanged
-        lblSourceGID.Text = goProcess.OrgSources(cmbSource.Text).ToString
+        lblSourceGID.Text = goProcess.OrgSources(cmbSource.Text.Trim).ToString
         frmStep3_Resize(Me, Nothing)
     End Sub
 
 #Region "Base Function"
     Public Overrides Function LoadStep() As Boolean
         Dim sSource As String
+        If goTooltip IsNot Nothing Then goTooltip.Dispose()
         goTooltip = New ToolTip
         goTooltip.SetToolTip(btnGID, "Generate New Source GID")
         cmbSource.Items.Clear()

@@ -13,6 +13,7 @@ Public Class frmStep4
 
     Public Overrides Function LoadStep() As Boolean
 
+        If goTooltip IsNot Nothing Then goTooltip.Dispose()
         goTooltip = New ToolTip
         goTooltip.SetToolTip(btnUpdate, "Update CRIS GeoCodes")
 
@@ -77,7 +78,7 @@ Public Class frmStep4
     End Sub
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
-        Dim thThread As Threading.Thread
+        Static thThread As Threading.Thread
         If Not IsNothing(thThread) Then
             thThread.Abort()
             thThread = Nothing

@@ -23,6 +23,7 @@ Public Class frmStep7
     Public Overrides Function LoadStep() As Boolean
 
 
+        If goTooltip IsNot Nothing Then goTooltip.Dispose()
         goTooltip = New ToolTip()
         goTooltip.SetToolTip(btnNextInd, "Next Indicator")
 
@@ -102,6 +103,7 @@ Public Class frmStep7
             ' With no further indicator, m_CurrentIndicator keeps the last one and the fields
             ' below show it again.
             btnNextInd.Enabled = False
+            If IsNothing(m_CurrentIndicator) Then Exit Sub
         End If
 
         With m_CurrentIndicator
@@ -129,9 +131,9 @@ Public Class frmStep7
 
         With m_CurrentIndicator
             .SectorName = cmbSector.Text
-            .SectorGID = cmbSector.SelectedValue.ToString
+            .SectorGID = Convert.ToString(cmbSector.SelectedValue)
             .ClassName = cmbClass.Text
-            .ClassGID = cmbClass.SelectedValue.ToString
+            .ClassGID = Convert.ToString(cmbClass.SelectedValue)
             .IndicatorName = cmbIndicator.Text
             .IndicatorGID = cmbIndicator.SelectedValue.ToString
             .UnitName = cmbUnit.Text

@@ -37,7 +37,7 @@ Public Class frmIMP_IndMatch
     End Sub
 
     Private Sub frmIMP_IndMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        ' Runs on every activation, so the language texts, the Apply button state and a new
+        ' Runs on every activation, so the language texts, the Apply button state and the
         ' ToolTip are applied each time the form comes forward.
         ApplyUserPreferences()
     End Sub
@@ -94,8 +94,8 @@ Public Class frmIMP_IndMatch
                     bGIDAvailable = True
             End Select
             If gbPiSP2 Then
-                If mbGidAvailable Then
-                    ' When the last combo row had no GID, the mapping is saved with an empty GID
+                If bGIDAvailable Then
+                    ' When the chosen indicator has no GID, the mapping is saved with an empty GID
                     ' and only the name.
                     clsImpMapping.InsertRecordInINDMapping(RemoveQuotes(CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Text), CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Tag, CStr(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), Me.cmbAvalablelist.Text)
                 Else
@@ -243,7 +243,7 @@ Public Class frmIMP_IndMatch
         Me.LstLinkList.Columns.Item(1).Text = GetLngStringValue(oXMLDoc, "MAP_TO")
         Me.LstLinking.Columns.Item(0).Text = AppGeneral2.GetLngStringValue(oXMLDoc, "INDICATOR")
         Me.BtnApply.Enabled = gbIMP_Process
-        oTooltip = New System.Windows.Forms.ToolTip()
+        If oTooltip Is Nothing Then oTooltip = New System.Windows.Forms.ToolTip()
         oTooltip.SetToolTip(Me.BtnApply, GetLngStringValue(oXMLDoc, "APPLY"))
         oXMLDoc = Nothing
     End Sub
