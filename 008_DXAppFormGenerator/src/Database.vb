@@ -193,11 +193,9 @@ Public Class Database
             p_Rows = p_Command.ExecuteNonQuery
 
             p_Command.Parameters.Clear()
-            p_Command.Dispose()
 
-        Catch ex As Exception
+        Finally
             p_Command.Dispose()
-            Throw
         End Try
 
         Return p_Rows

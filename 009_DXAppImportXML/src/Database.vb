@@ -134,8 +134,6 @@ Public Class Database
             ' Any failure is passed on to the caller.
             rowCount = cmd.ExecuteNonQuery
             cmd.Parameters.Clear()
-        Catch ex As Exception
-            Throw
         Finally
             cmd.Dispose()
         End Try
