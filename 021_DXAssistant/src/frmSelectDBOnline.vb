@@ -83,7 +83,6 @@ Partial Public Class frmSelectDBOnline
         If IsNothing(ff.AllKeysInSection("onlinedb")) Then
             ff.SetIniValue("onlinedb", "", "")
             ff.OutputFilename = gsDAAppPath & "/pref.xml"
-            ff.Save()
             ff.AllKeysInSection("onlinedb").Remove("")
             ff.Save()
         Else
