@@ -371,36 +371,36 @@ namespace XML_Editor
             {
                 if (inXmlNode.HasChildNodes)
                 {
-                    XmlNode xnTemp;
-                    TreeNode tTemp;
+                    XmlNode childXmlNode;
+                    TreeNode childTreeNode;
 
                     XmlNodeList nodeList = inXmlNode.ChildNodes;
 
                     for (int i = 0; i <= nodeList.Count - 1; i++)
                     {
-                        xnTemp = inXmlNode.ChildNodes[i];
+                        childXmlNode = inXmlNode.ChildNodes[i];
 
-                        inTreeNode.Nodes.Add(new TreeNode(xnTemp.Name));
-                        tTemp = inTreeNode.Nodes[i];
+                        inTreeNode.Nodes.Add(new TreeNode(childXmlNode.Name));
+                        childTreeNode = inTreeNode.Nodes[i];
 
                         // An element with exactly one child gets the simple-element image, one
                         // with none the CDATA image, and one with more the complex-element image.
-                        if (xnTemp.ChildNodes.Count == 1)
+                        if (childXmlNode.ChildNodes.Count == 1)
                         {
-                            tTemp.ImageIndex = 1;
-                            tTemp.SelectedImageIndex = 1;
+                            childTreeNode.ImageIndex = 1;
+                            childTreeNode.SelectedImageIndex = 1;
                         }
-                        else if (xnTemp.ChildNodes.Count == 0)
+                        else if (childXmlNode.ChildNodes.Count == 0)
                         {
-                            tTemp.ImageIndex = 2;
-                            tTemp.SelectedImageIndex = 2;
+                            childTreeNode.ImageIndex = 2;
+                            childTreeNode.SelectedImageIndex = 2;
                         }
                         else
                         {
-                            tTemp.ImageIndex = 0;
-                            tTemp.SelectedImageIndex = 0;
+                            childTreeNode.ImageIndex = 0;
+                            childTreeNode.SelectedImageIndex = 0;
                         }
-                        AddNode(xnTemp, tTemp);
+                        AddNode(childXmlNode, childTreeNode);
                     }
                 }
                 else
@@ -758,13 +758,13 @@ namespace XML_Editor
                                 }
                                 for (int k = 0; k < xn.ChildNodes[i].ChildNodes.Count; k++)
                                 {
-                                    string s = "#text";
+                                    string grandchildName = "#text";
                                     if (xn.ChildNodes[i].ChildNodes[k] != null)
                                     {
-                                        s = xn.ChildNodes[i].ChildNodes[k].Name;
+                                        grandchildName = xn.ChildNodes[i].ChildNodes[k].Name;
                                     }
 
-                                    if (s == "#text")
+                                    if (grandchildName == "#text")
                                     {
                                         if (!dgXmlData.Columns.Contains("TagName"))
                                         {
@@ -804,14 +804,14 @@ namespace XML_Editor
                                     {
                                         try
                                         {
-                                            string s2 = "#text";
+                                            string firstChildName = "#text";
                                             // For an empty grandchild the XmlNodeList indexer
-                                            // returns null rather than throwing. s2 then stays
+                                            // returns null rather than throwing. firstChildName then stays
                                             // "#text", and the grandchild gets a column with an
                                             // empty cell.
                                             if (xn.ChildNodes[i].ChildNodes[k].ChildNodes[0] != null)
                                             {
-                                                s2 = xn.ChildNodes[i].ChildNodes[k].ChildNodes[0].Name;
+                                                firstChildName = xn.ChildNodes[i].ChildNodes[k].ChildNodes[0].Name;
                                             }
 
                                             // SelectNodes matches on the qualified name, so prefixed
@@ -826,7 +826,7 @@ namespace XML_Editor
                                                     // Grandchildren whose first child is an element get
                                                     // no column; only elements whose first child is text
                                                     // (or that are empty) appear in the grid.
-                                                    if (s2 == "#text")
+                                                    if (firstChildName == "#text")
                                                     {
                                                         if (!dgXmlData.Columns.Contains("TagName"))
                                                         {
@@ -872,7 +872,7 @@ namespace XML_Editor
                                                 }
                                                 else
                                                 {
-                                                    if (s2 == "#text")
+                                                    if (firstChildName == "#text")
                                                     {
                                                         if (!dgXmlData.Columns.Contains("TagName"))
                                                         {
@@ -1066,13 +1066,13 @@ namespace XML_Editor
                                 }
                                 for (int k = 0; k < xn.ChildNodes[i].ChildNodes.Count; k++)
                                 {
-                                    string s = "#text";
+                                    string grandchildName = "#text";
                                     if (xn.ChildNodes[i].ChildNodes[k] != null)
                                     {
-                                        s = xn.ChildNodes[i].ChildNodes[k].Name;
+                                        grandchildName = xn.ChildNodes[i].ChildNodes[k].Name;
                                     }
 
-                                    if (s == "#text")
+                                    if (grandchildName == "#text")
                                     {
                                         if (i == 0 || i > topLevel)
                                         {
@@ -1090,10 +1090,10 @@ namespace XML_Editor
                                     {
                                         try
                                         {
-                                            string s2 = "#text";
+                                            string firstChildName = "#text";
                                             if (xn.ChildNodes[i].ChildNodes[k].ChildNodes[0] != null)
                                             {
-                                                s2 = xn.ChildNodes[i].ChildNodes[k].ChildNodes[0].Name;
+                                                firstChildName = xn.ChildNodes[i].ChildNodes[k].ChildNodes[0].Name;
                                             }
 
                                             XmlNodeList xnList = xn.ChildNodes[i].SelectNodes("*[name()='" + xn.ChildNodes[i].ChildNodes[k].Name + "']", xnManager);
@@ -1102,7 +1102,7 @@ namespace XML_Editor
                                             {
                                                 if (xnList.Count > 1)
                                                 {
-                                                    if (s2 == "#text")
+                                                    if (firstChildName == "#text")
                                                     {
                                                         if (i == 0 || i > topLevel)
                                                         {
@@ -1119,7 +1119,7 @@ namespace XML_Editor
                                                 }
                                                 else
                                                 {
-                                                    if (s2 == "#text")
+                                                    if (firstChildName == "#text")
                                                     {
                                                         if (i == 0 || i > topLevel)
                                                         {
@@ -1438,7 +1438,7 @@ namespace XML_Editor
                         // For a text leaf, counts tree nodes in document order that carry the
                         // parent's element name, up to the parent. This gives the parent's ordinal
                         // among elements with that name.
-                        string s2 = "";
+                        string elementName = "";
                         int index = -1, index2 = -1;
 
                         // Also matches a childless element shown as "<x></x>". Substring(1, index2
@@ -1447,10 +1447,10 @@ namespace XML_Editor
                         {
                             index = treeNode.Text.IndexOf("<");
                             index2 = treeNode.Text.IndexOf(">");
-                            s2 = treeNode.Text.Substring(index + 1, index2 - 1);
+                            elementName = treeNode.Text.Substring(index + 1, index2 - 1);
                         }
 
-                        if (treeNode.Text == tvwXmlTree.SelectedNode.Parent.Text || s2 == tvwXmlTree.SelectedNode.Parent.Text)
+                        if (treeNode.Text == tvwXmlTree.SelectedNode.Parent.Text || elementName == tvwXmlTree.SelectedNode.Parent.Text)
                         {
                             nodeLoc++;
 
@@ -1466,16 +1466,16 @@ namespace XML_Editor
                 {
                     // For an element with children, counts same-named nodes in pre-order up to the
                     // selection, which follows the order of their opening tags in the source.
-                    string s3 = "";
-                    int index3 = -1, index4 = -1;
+                    string elementName = "";
+                    int index = -1, index2 = -1;
 
                     if (treeNode.Text.StartsWith("<") && treeNode.Text.EndsWith(">") && treeNode.Text.Contains("</"))
                     {
-                        index3 = treeNode.Text.IndexOf("<");
-                        index4 = treeNode.Text.IndexOf(">");
-                        s3 = treeNode.Text.Substring(index3 + 1, index4 - 1);
+                        index = treeNode.Text.IndexOf("<");
+                        index2 = treeNode.Text.IndexOf(">");
+                        elementName = treeNode.Text.Substring(index + 1, index2 - 1);
                     }
-                    if (treeNode.Text == tvwXmlTree.SelectedNode.Text || s3 == tvwXmlTree.SelectedNode.Text)
+                    if (treeNode.Text == tvwXmlTree.SelectedNode.Text || elementName == tvwXmlTree.SelectedNode.Text)
                     {
                         nodeLoc++;
 
@@ -1590,18 +1590,18 @@ namespace XML_Editor
                     {
                         if (i < nodeLoc)
                         {
-                            string s = tvwXmlTree.SelectedNode.Text;
-                            string[] s1 = s.Split(' ');
+                            string selectedText = tvwXmlTree.SelectedNode.Text;
+                            string[] selectedWords = selectedText.Split(' ');
 
-                            iStart = rtbSource.Text.IndexOf(s1[0], iEnd);
+                            iStart = rtbSource.Text.IndexOf(selectedWords[0], iEnd);
                             iEnd = rtbSource.Text.IndexOf("/>", iStart);
                         }
                         else
                         {
-                            string s = tvwXmlTree.SelectedNode.Text;
-                            string[] s1 = s.Split(' ');
+                            string selectedText = tvwXmlTree.SelectedNode.Text;
+                            string[] selectedWords = selectedText.Split(' ');
 
-                            iStart = rtbSource.Text.IndexOf(s1[0], iEnd);
+                            iStart = rtbSource.Text.IndexOf(selectedWords[0], iEnd);
                             iEnd = rtbSource.Text.IndexOf("/>", iStart);
 
                             // iEnd sits on "/>", so adding 2 covers the whole empty element.
