@@ -605,83 +605,83 @@ namespace MetaDataEditor
                             }
                             else if (sPos.Length >= 2)
                             {
-                                int nFlag = sPos.Length;
+                                int repeatLevel = sPos.Length;
                                 for (int j = 1; j < sPos.Length; j++)
                                 {
                                     if (sPos[j] == "n")
-                                        nFlag = j;
+                                        repeatLevel = j;
                                 }
-                                System.Xml.XmlNodeList objNode;
-                                System.Xml.XmlNode objNode1;
-                                objNode = dom.DocumentElement.SelectNodes(sText[1], this.Manager);
+                                System.Xml.XmlNodeList nodes;
+                                System.Xml.XmlNode node;
+                                nodes = dom.DocumentElement.SelectNodes(sText[1], this.Manager);
                                 if (sPos[1] != "n")
                                 {
-                                    objNode1 = objNode[Convert.ToInt32(sPos[1]) - 1];
+                                    node = nodes[Convert.ToInt32(sPos[1]) - 1];
                                 }
                                 else
                                 {
-                                    objNode1 = dom.DocumentElement;
+                                    node = dom.DocumentElement;
                                 }
 
                                 if (xd.DocumentElement.ChildNodes[i].SelectNodes("Type")[0].InnerXml == "Element")
                                 {
-                                    for (int j = 2; j < nFlag; j++)
+                                    for (int j = 2; j < repeatLevel; j++)
                                     {
-                                        System.Xml.XmlNodeList objNode2 = objNode1.SelectNodes(sText[j],Manager);
-                                        objNode1 = objNode2[Convert.ToInt32(sPos[j]) - 1];
+                                        System.Xml.XmlNodeList matches = node.SelectNodes(sText[j],Manager);
+                                        node = matches[Convert.ToInt32(sPos[j]) - 1];
                                     }
-                                    if (nFlag == sPos.Length)
+                                    if (repeatLevel == sPos.Length)
                                     {
                                         LoadControl(nCounter, "", 1);
-                                        rtbDataValue[nCounter].Text = RemoveCharacterEntities(objNode1.InnerXml.TrimStart());
+                                        rtbDataValue[nCounter].Text = RemoveCharacterEntities(node.InnerXml.TrimStart());
                                         nCounter += 1;
                                     }
                                 }
                                 else if (xd.DocumentElement.ChildNodes[i].SelectNodes("Type")[0].InnerXml == "Attribute")
                                 {
-                                    for (int j = 2; j < nFlag - 1; j++)
+                                    for (int j = 2; j < repeatLevel - 1; j++)
                                     {
-                                        System.Xml.XmlNodeList objNode2 = objNode1.SelectNodes(sText[j],Manager);
-                                        objNode1 = objNode2[Convert.ToInt32(sPos[j]) - 1];
+                                        System.Xml.XmlNodeList matches = node.SelectNodes(sText[j],Manager);
+                                        node = matches[Convert.ToInt32(sPos[j]) - 1];
                                     }
-                                    if (nFlag == sPos.Length)
+                                    if (repeatLevel == sPos.Length)
                                     {
                                         LoadControl(nCounter, "", 1);
-                                        rtbDataValue[nCounter].Text = objNode1.Attributes.GetNamedItem(sText[sText.Length - 1]).Value.TrimStart();
+                                        rtbDataValue[nCounter].Text = node.Attributes.GetNamedItem(sText[sText.Length - 1]).Value.TrimStart();
                                         nCounter += 1;
                                     }
                                 }
-                                if (nFlag < sPos.Length)
+                                if (repeatLevel < sPos.Length)
                                 {
-                                    objNode = objNode1.SelectNodes(sText[nFlag],Manager);
+                                    nodes = node.SelectNodes(sText[repeatLevel],Manager);
 
-                                    for (int k = 0; k < objNode.Count; k++)
+                                    for (int k = 0; k < nodes.Count; k++)
                                     {
                                         try
                                         {
-                                            objNode1 = objNode[k];
+                                            node = nodes[k];
                                             if (xd.DocumentElement.ChildNodes[i].SelectNodes("Type")[0].InnerXml == "Element")
                                             {
-                                                for (int j = nFlag + 1; j < sText.Length; j++)
+                                                for (int j = repeatLevel + 1; j < sText.Length; j++)
                                                 {
-                                                    System.Xml.XmlNodeList objNode2 = objNode1.SelectNodes(sText[j],Manager);
-                                                    objNode1 = objNode2[Convert.ToInt32(sPos[j]) - 1];
+                                                    System.Xml.XmlNodeList matches = node.SelectNodes(sText[j],Manager);
+                                                    node = matches[Convert.ToInt32(sPos[j]) - 1];
                                                 }
                                                 LoadControl(nCounter, "", 1);
 
                                                 // Change Character Entities
-                                                rtbDataValue[nCounter].Text = (RemoveCharacterEntities(objNode1.InnerXml.TrimStart()));
+                                                rtbDataValue[nCounter].Text = (RemoveCharacterEntities(node.InnerXml.TrimStart()));
                                                 nCounter += 1;
                                             }
                                             else if (xd.DocumentElement.ChildNodes[i].SelectNodes("Type")[0].InnerXml == "Attribute")
                                             {
-                                                for (int j = nFlag + 1; j < sText.Length - 1; j++)
+                                                for (int j = repeatLevel + 1; j < sText.Length - 1; j++)
                                                 {
-                                                    System.Xml.XmlNodeList objNode2 = objNode1.SelectNodes(sText[j],Manager);
-                                                    objNode1 = objNode2[Convert.ToInt32(sPos[j]) - 1];
+                                                    System.Xml.XmlNodeList matches = node.SelectNodes(sText[j],Manager);
+                                                    node = matches[Convert.ToInt32(sPos[j]) - 1];
                                                 }
                                                 LoadControl(nCounter, "", 1);
-                                                rtbDataValue[nCounter].Text = objNode1.Attributes.GetNamedItem(sText[sText.Length - 1]).Value.TrimStart();
+                                                rtbDataValue[nCounter].Text = node.Attributes.GetNamedItem(sText[sText.Length - 1]).Value.TrimStart();
                                                 nCounter += 1;
                                             }
                                         }
@@ -782,8 +782,8 @@ namespace MetaDataEditor
                 }
                 else
                 {
-                    string temp = "";
-                    temp = xslt.Replace('\\', '/');
+                    string xsltPath = "";
+                    xsltPath = xslt.Replace('\\', '/');
 
                     string folder = xmlFile.Substring(0, xmlFile.LastIndexOf('/'));
                     System.IO.FileStream fs = System.IO.File.Create(folder + "/md_temp.htm");
@@ -797,7 +797,7 @@ namespace MetaDataEditor
                     sw.WriteLine("xml.load('" + xmlFile.Replace('\\', '/') + "')");
                     sw.WriteLine("var xsl = new ActiveXObject('Microsoft.XMLDOM')");
                     sw.WriteLine("xsl.async = false");
-                    sw.WriteLine("xsl.load('" + temp + "')");
+                    sw.WriteLine("xsl.load('" + xsltPath + "')");
                     sw.WriteLine("document.write(xml.transformNode(xsl))");
                     sw.WriteLine("</script>");
                     sw.WriteLine("</body>");
@@ -890,77 +890,77 @@ namespace MetaDataEditor
                             }
                             else if (sPos.Length >= 2)
                             {
-                                int nFlag = sPos.Length;
+                                int repeatLevel = sPos.Length;
                                 for (int j = 1; j < sPos.Length; j++)
                                 {
                                     if (sPos[j] == "n")
-                                        nFlag = j;
+                                        repeatLevel = j;
                                 }
-                                System.Xml.XmlNodeList objNode;
-                                System.Xml.XmlNode objNode1;
-                                objNode = dom.DocumentElement.SelectNodes(sText[1], this.Manager);
+                                System.Xml.XmlNodeList nodes;
+                                System.Xml.XmlNode node;
+                                nodes = dom.DocumentElement.SelectNodes(sText[1], this.Manager);
                                 if (sPos[1] != "n")
                                 {
-                                    objNode1 = objNode[Convert.ToInt32(sPos[1]) - 1];
+                                    node = nodes[Convert.ToInt32(sPos[1]) - 1];
                                 }
                                 else
                                 {
-                                    objNode1 = dom.DocumentElement;
+                                    node = dom.DocumentElement;
                                 }
 
                                 if (xd.DocumentElement.ChildNodes[i].SelectNodes("Type")[0].InnerXml == "Element")
                                 {
-                                    for (int j = 2; j < nFlag; j++)
+                                    for (int j = 2; j < repeatLevel; j++)
                                     {
-                                        System.Xml.XmlNodeList objNode2 = objNode1.SelectNodes(sText[j], this.Manager);
-                                        objNode1 = objNode2[Convert.ToInt32(sPos[j]) - 1];
+                                        System.Xml.XmlNodeList matches = node.SelectNodes(sText[j], this.Manager);
+                                        node = matches[Convert.ToInt32(sPos[j]) - 1];
                                     }
-                                    if (nFlag == sPos.Length)
+                                    if (repeatLevel == sPos.Length)
                                     {
-                                        objNode1.InnerXml = SetCharacterEntities(rtbDataValue[nCounter].Text);
+                                        node.InnerXml = SetCharacterEntities(rtbDataValue[nCounter].Text);
                                         nCounter += 1;
                                     }
                                 }
                                 else if (xd.DocumentElement.ChildNodes[i].SelectNodes("Type")[0].InnerXml == "Attribute")
                                 {
-                                    for (int j = 2; j < nFlag - 1; j++)
+                                    for (int j = 2; j < repeatLevel - 1; j++)
                                     {
-                                        System.Xml.XmlNodeList objNode2 = objNode1.SelectNodes(sText[j], this.Manager);
-                                        objNode1 = objNode2[Convert.ToInt32(sPos[j]) - 1];
+                                        System.Xml.XmlNodeList matches = node.SelectNodes(sText[j], this.Manager);
+                                        node = matches[Convert.ToInt32(sPos[j]) - 1];
                                     }
-                                    if (nFlag == sPos.Length)
+                                    if (repeatLevel == sPos.Length)
                                     {
-                                        objNode1.Attributes.GetNamedItem(sText[sText.Length - 1]).Value = rtbDataValue[nCounter].Text;
+                                        node.Attributes.GetNamedItem(sText[sText.Length - 1]).Value = rtbDataValue[nCounter].Text;
                                         nCounter += 1;
                                     }
                                 }
-                                if (nFlag < sPos.Length)
+                                if (repeatLevel < sPos.Length)
                                 {
-                                    objNode = objNode1.SelectNodes(sText[nFlag], this.Manager);
+                                    nodes = node.SelectNodes(sText[repeatLevel], this.Manager);
 
-                                    for (int k = 0; k < objNode.Count; k++)
+                                    for (int k = 0; k < nodes.Count; k++)
                                     {
                                         try
                                         {
-                                            objNode1 = objNode[k];
+                                            node = nodes[k];
                                             if (xd.DocumentElement.ChildNodes[i].SelectNodes("Type")[0].InnerXml == "Element")
                                             {
-                                                for (int j = nFlag + 1; j < sText.Length; j++)
+                                                for (int j = repeatLevel + 1; j < sText.Length; j++)
                                                 {
-                                                    System.Xml.XmlNodeList objNode2 = objNode1.SelectNodes(sText[j], this.Manager);
-                                                    objNode1 = objNode2[Convert.ToInt32(sPos[j]) - 1];
+                                                    System.Xml.XmlNodeList matches = node.SelectNodes(sText[j], this.Manager);
+                                                    node = matches[Convert.ToInt32(sPos[j]) - 1];
                                                 }
-                                                objNode1.InnerXml = SetCharacterEntities(rtbDataValue[nCounter].Text);
+                                                node.InnerXml = SetCharacterEntities(rtbDataValue[nCounter].Text);
                                                 nCounter += 1;
                                             }
                                             else if (xd.DocumentElement.ChildNodes[i].SelectNodes("Type")[0].InnerXml == "Attribute")
                                             {
-                                                for (int j = nFlag + 1; j < sText.Length - 1; j++)
+                                                for (int j = repeatLevel + 1; j < sText.Length - 1; j++)
                                                 {
-                                                    System.Xml.XmlNodeList objNode2 = objNode1.SelectNodes(sText[j], this.Manager);
-                                                    objNode1 = objNode2[Convert.ToInt32(sPos[j]) - 1];
+                                                    System.Xml.XmlNodeList matches = node.SelectNodes(sText[j], this.Manager);
+                                                    node = matches[Convert.ToInt32(sPos[j]) - 1];
                                                 }
-                                                objNode1.Attributes.GetNamedItem(sText[sText.Length - 1]).Value = rtbDataValue[nCounter].Text;
+                                                node.Attributes.GetNamedItem(sText[sText.Length - 1]).Value = rtbDataValue[nCounter].Text;
                                                 nCounter += 1;
                                             }
                                         }
