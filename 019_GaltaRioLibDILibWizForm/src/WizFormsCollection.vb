@@ -92,9 +92,9 @@ Public Class WizFormsCollection
     Public Shared Sub ShowForm(ByVal formName As String)
         If DAForms.ContainsKey(formName) Then
             CurrentFormName = formName
-            CType(DAForms(formName).Form, System.Windows.Forms.Control).Visible = True
-            CType(DAForms(formName).Form, System.Windows.Forms.Control).BringToFront()
-            CType(DAForms(formName).Form, System.Windows.Forms.Control).Show()
+            DAForms(formName).Form.Visible = True
+            DAForms(formName).Form.BringToFront()
+            DAForms(formName).Form.Show()
         End If
     End Sub
 #End Region
@@ -105,10 +105,10 @@ Public Class WizFormsCollection
         Try
             ' Every registered form must be a Form, and MDIForm must be an MDI container. Setting
             ' MdiParent to a form that is not a container throws ArgumentException.
-            CType(DAForms(formName).Form, System.Windows.Forms.Form).MdiParent = CType(MDIForm, System.Windows.Forms.Form)
-            CType(DAForms(formName).Form, System.Windows.Forms.Control).Dock = System.Windows.Forms.DockStyle.Fill
-            CType(DAForms(formName).Form, System.Windows.Forms.Form).FormBorderStyle = Windows.Forms.FormBorderStyle.None
-            CType(DAForms(formName).Form, System.Windows.Forms.Control).BringToFront()
+            DAForms(formName).Form.MdiParent = CType(MDIForm, System.Windows.Forms.Form)
+            DAForms(formName).Form.Dock = System.Windows.Forms.DockStyle.Fill
+            DAForms(formName).Form.FormBorderStyle = Windows.Forms.FormBorderStyle.None
+            DAForms(formName).Form.BringToFront()
         Catch ex As Exception
             DIExcpetion.ThrowException(ex)
         End Try
