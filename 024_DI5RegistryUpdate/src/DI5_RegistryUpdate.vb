@@ -103,9 +103,9 @@ Public Class DI5_RegistryUpdate
 
         ' Applies every registry row newer than the local version, then stamps the local registry
         ' with miVersion. Requires UpdateRequired to have run on this instance.
-        Dim sTableName, sMode, sListFields, sFldNIds, sTmp As String
+        Dim sTableName, sMode, sListFields, sFldNIds, sRegTableName As String
 
-        sTableName = "" : sMode = "" : sListFields = "" : sFldNIds = "" : sTmp = ""
+        sTableName = "" : sMode = "" : sListFields = "" : sFldNIds = "" : sRegTableName = ""
 
         Dim oDataView As DataView
         Dim oDRV As DataRowView
@@ -130,8 +130,8 @@ Public Class DI5_RegistryUpdate
                 ' The part after the first underscore selects the handler. For example "UT_AREA"
                 ' has its underscore at position 3, so Mid starts at 4 and gives "AREA". With no
                 ' underscore InStr returns 0 and the whole name is kept.
-                sTmp = oDRV("Reg_TableName")
-                sTableName = Mid(sTmp, InStr(1, sTmp, "_") + 1)
+                sRegTableName = oDRV("Reg_TableName")
+                sTableName = Mid(sRegTableName, InStr(1, sRegTableName, "_") + 1)
                 sMode = oDRV("Reg_Mode")
                 sFldNIds = oDRV("Reg_FldNId")
 
