@@ -476,10 +476,10 @@ namespace GaltaRio.UC.DI_UCExcel
                 // language file. The key is upper-cased first. An element without a "value"
                 // attribute throws, so OPEN_LINK then yields "#OPEN_LINK". An unknown key yields
                 // an empty string.
-                XmlElement Rootnode = XMLDoc.GetElementById(key);
-                if (Rootnode != null)
+                XmlElement keyElement = XMLDoc.GetElementById(key);
+                if (keyElement != null)
                 {
-                    value = Rootnode.Attributes["value"].Value;
+                    value = keyElement.Attributes["value"].Value;
                 }
             }
             catch (Exception)
