@@ -37,7 +37,6 @@ namespace SdmxApi
             XmlSerializer serializer = new XmlSerializer(this.GetType());
 
             SdmxDocument sd = new SdmxDocument();
-            bool done = false;
 
             FileStream fs = new FileStream(fileName, FileMode.Open);
             sd = (SdmxDocument)serializer.Deserialize(fs);
@@ -50,8 +49,7 @@ namespace SdmxApi
             fs.Flush();
             fs.Close();
 
-            done = true;
-            return done;
+            return true;
         }
         /// <summary>
         /// StreamWriter creates or overwrites the file; true is returned whenever no exception is
@@ -63,16 +61,13 @@ namespace SdmxApi
 
             StreamWriter sw = new StreamWriter(fileName);
 
-            bool done = false;
-
             // An empty XmlSerializerNamespaces stops the serializer from adding the default xsi
             // and xsd declarations to the root.
             serializer.Serialize(sw, this, new XmlSerializerNamespaces());
             sw.Flush();
             sw.Close();
 
-            done = true;
-            return done;
+            return true;
         }
     }
 
@@ -374,16 +369,13 @@ namespace SdmxApi
 
             StreamWriter sw = new StreamWriter(fileName);
 
-            bool done = false;
-
             // No namespace argument here, so the default xsi and xsd declarations are written,
             // unlike SdmxDocument.Write.
             serializer.Serialize(sw, this);
             sw.Flush();
             sw.Close();
 
-            done = true;
-            return done;
+            return true;
         }
 
 
@@ -397,7 +389,6 @@ namespace SdmxApi
             XmlSerializer serializer = new XmlSerializer(this.GetType());
 
             CodeList cl = new CodeList();
-            bool done = false;
 
             FileStream fs = new FileStream(fileName, FileMode.Open);
             cl = (CodeList)serializer.Deserialize(fs);
@@ -410,8 +401,7 @@ namespace SdmxApi
             fs.Flush();
             fs.Close();
 
-            done = true;
-            return done;
+            return true;
         }
 
 
@@ -553,7 +543,6 @@ namespace SdmxApi
             XmlSerializer serializer = new XmlSerializer(this.GetType());
 
             KeyFamilies kfs = new KeyFamilies();
-            bool done = false;
 
             FileStream fs = new FileStream(fileName, FileMode.Open);
             kfs = (KeyFamilies)serializer.Deserialize(fs);
@@ -563,8 +552,7 @@ namespace SdmxApi
             fs.Flush();
             fs.Close();
 
-            done = true;
-            return done;
+            return true;
         }
 
         public bool Write(string fileName)
@@ -573,14 +561,11 @@ namespace SdmxApi
 
             StreamWriter sw = new StreamWriter(fileName);
 
-            bool done = false;
-
             serializer.Serialize(sw, this);
             sw.Flush();
             sw.Close();
 
-            done = true;
-            return done;
+            return true;
         }
     }
 }
