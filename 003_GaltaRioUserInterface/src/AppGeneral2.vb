@@ -1211,7 +1211,6 @@ Module AppGeneral2
 
             'Delete DataValues For given filename that has unmatched Area between odc file and dt file
             sTmp = goDA_Queries.DT_GetDataNidForUnmatchedArea(sPrefix, goDA_Queries.Language)
-            ' Added for bug fix 745
             Dim ulst1 As New List(Of String)
             Dim utmpNID As String = "-1"
             Dim ucnt As Integer = 0
@@ -1220,7 +1219,6 @@ Module AppGeneral2
                 sDatatoDelete = sDatatoDelete & "," & tRow.Item("Data_Nid").ToString
             Next
 
-            ' Added for bug fix 745
             Dim sArray1() As String = sDatatoDelete.Split(",")
             For Each st As String In sArray1
                 If ucnt > 50 Then

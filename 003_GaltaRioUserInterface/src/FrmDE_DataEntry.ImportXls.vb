@@ -38,7 +38,7 @@ Partial Public Class FrmDE_DataEntry
         Dim w As Integer
         Dim i As Integer
 
-        'Bug Id 47 The rows were sorted and hence excel has data in alphabatical order.
+        'The rows were sorted and hence excel has data in alphabatical order.
         'To resolve above issue ,changed the code thoroughly with new code to import data directly from the Excel sheet from the row where the actual data starts.
         Dim dhIUS_Time As New Hashtable
         Dim dhIUS_Gids_Area As New Hashtable

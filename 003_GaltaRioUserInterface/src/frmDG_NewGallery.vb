@@ -445,7 +445,6 @@ Public Class frmDG_NewGallery
             ' folder. Attributes are reset to Normal first, because Directory.Delete fails on
             ' read-only files.
             If IO.Directory.Exists(msDestFldr & "/mht files/") Then
-                'Added to Fix bug ref 4422
                 SetDirectoryAndFilesAttribute(New IO.DirectoryInfo(msDestFldr & "/mht files"), IO.FileAttributes.Normal)
                 IO.Directory.Delete(msDestFldr & "/mht files/", True)
             End If
@@ -454,7 +453,7 @@ Public Class frmDG_NewGallery
             ' copying.
             copyDirectoryFldr(Me.msTempGalleryFldr, msDestFldr & "/mht files/", fileType.MHT)
 
-            'Added to Fix bug ref 5584 - Need to set the file attribute to normal
+            'Need to set the file attribute to normal
             Dim orgFileInfo As New IO.DirectoryInfo(msDestFldr & "/mht files/")
             orgFileInfo.Attributes = IO.FileAttributes.Normal
 
@@ -474,7 +473,7 @@ Public Class frmDG_NewGallery
                     If IO.File.Exists(sImagePath) Then IO.File.Delete(sImagePath)
                     IO.File.Copy(msLogoFilePath, sImagePath, True)
 
-                    'Added to Fix bug ref 5584 - Need to set the file attribute to normal
+                    'Need to set the file attribute to normal
                     IO.File.SetAttributes(sImagePath, IO.FileAttributes.Normal)
                 Catch ex As Exception
                     ShowErrorMessage(ex)
@@ -659,7 +658,7 @@ Public Class frmDG_NewGallery
             IO.Directory.CreateDirectory(sTrgDirPath)
 
             oTrgDirectories = New IO.DirectoryInfo(sTrgDirPath)
-            'Added to Fix bug ref 5584 - Need to set the file attribute to normal
+            'Need to set the file attribute to normal
             oTrgDirectories.Attributes = IO.FileAttributes.Normal
         End If
 
@@ -671,13 +670,13 @@ Public Class frmDG_NewGallery
             If oFileInfo.Extension.ToLower = FileExtension And bFilterWExtention Then
                 ' With extension 
                 IO.File.Copy(oFileInfo.FullName, sTrgDirPath & "/" & oFileInfo.Name, True)
-                'Added to Fix bug ref 5584 - Need to set the file attribute to normal
+                'Need to set the file attribute to normal
                 IO.File.SetAttributes(sTrgDirPath & "/" & oFileInfo.Name, IO.FileAttributes.Normal)
 
             ElseIf bFilterWExtention = False Then
                 'Without extension
                 IO.File.Copy(oFileInfo.FullName, sTrgDirPath & "/" & oFileInfo.Name, True)
-                'Added to Fix bug ref 5584 - Need to set the file attribute to normal
+                'Need to set the file attribute to normal
                 IO.File.SetAttributes(sTrgDirPath & "/" & oFileInfo.Name, IO.FileAttributes.Normal)
             End If
         Next
@@ -714,24 +713,24 @@ Public Class frmDG_NewGallery
             ' populated destination merges rather than fails.
             IO.Directory.CreateDirectory(sTrgSubDirPath)
             subTrgDirectories = New IO.DirectoryInfo(sTrgSubDirPath)
-            'Added to Fix bug ref 5584 - Need to set the file attribute to normal
+            'Need to set the file attribute to normal
             subTrgDirectories.Attributes = IO.FileAttributes.Normal
 
             For Each oFileInfofile As IO.FileInfo In oSubDir.GetFiles '
                 Dim sFilePath As Object
 
-                'Modified on 1 Nov 07 to fix issue #4422 - Folder deleted after Gallery generated
+                'Modified on 1 Nov 07 so that the folder is not deleted after the gallery is generated
                 'Changes done to set file attribute to normal
                 If oFileInfofile.Extension.ToLower = FileExtension And bFilterWExtention Then
                     sFilePath = sTrgSubDirPath & "/" & oFileInfofile.Name
                     IO.File.Copy(oFileInfofile.FullName, sFilePath, True)
-                    'Added to Fix bug ref 5584 - Need to set the file attribute to normal
+                    'Need to set the file attribute to normal
                     IO.File.SetAttributes(sFilePath, IO.FileAttributes.Normal)
 
                 ElseIf bFilterWExtention = False Then
                     sFilePath = sTrgSubDirPath & "/" & oFileInfofile.Name
                     IO.File.Copy(oFileInfofile.FullName, sFilePath, True)
-                    'Added to Fix bug ref 5584 - Need to set the file attribute to normal
+                    'Need to set the file attribute to normal
                     IO.File.SetAttributes(sFilePath, IO.FileAttributes.Normal)
 
 

@@ -185,7 +185,7 @@ Partial Public Class frmDL_TranslateLanguage
                 End If
             Case 13 'Return
                 'Clicking down the rows using enter key
-                e.Handled = True ' 30 Mar 10 - #33872v6.0.2Patch - Bug Number - 1637 - Adds a beep sound when enter key is pressed
+                e.Handled = True ' the enter key would otherwise add a beep sound
 
 
                 moDL_UltraGrid.PerformAction(UltraGridAction.BelowCell) '2 Nov 2010

@@ -947,7 +947,7 @@ Public Class frmDT_IUS
                             sGetElementTranslation = sGetElementTranslation & " set Indicator_Info='" & RemoveQuotes(sIndInfo) & "'" & " where Indicator_Nid in(" & iIndNId & ")"
                             goDT_DB.ExecuteNonQuery(sGetElementTranslation)
 
-                            '---------For sSelectionFor IS Ticket number 585
+                            '---------For sSelectionFor IS
                             'Transfer the Transform information.
 
                             sGetElementTranslation = "SELECT  El.Element_NId, xl.XSLT_Text, xl.XSLT_File" & " FROM " & sPrefix & "Element_XSLT AS El INNER JOIN " & sPrefix & "XSLT AS xl ON El.XSLT_NId = xl.XSLT_NId" & " WHERE (El.Element_Type='I') and EL.Element_NId in (" & CInt(oRowsInfo(i)("Indicator_Nid")) & ")"

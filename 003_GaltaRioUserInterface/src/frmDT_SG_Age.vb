@@ -41,7 +41,7 @@ Public Class frmDT_SG_Age
 
         'Set RTL Property for DI5_Toolbar
         Me.DI5_ToolBar1.diprop_RTL = gbRTL
-        Me.uc_DI5_NavigationBar1.diprop_RTL = gbRTL 'To Solve Ticket No. 360 
+        Me.uc_DI5_NavigationBar1.diprop_RTL = gbRTL
 
         Me.UltraGridAge.Mirrored = gbRTL
 
@@ -191,7 +191,6 @@ Public Class frmDT_SG_Age
     Private Sub UltraGridage_AfterRowsDeleted(ByVal sender As Object, ByVal e As System.EventArgs) Handles UltraGridAge.AfterRowsDeleted
 
     End Sub
-    'Ticket id 303
     Private Sub UltraGridage_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles UltraGridAge.AfterRowUpdate
         ' Any row edit marks the template as unsaved.
         gbDT_AppSaved = False
@@ -229,7 +228,6 @@ Public Class frmDT_SG_Age
                 Exit Sub
             End If
         End If
-        'Ticket id 303
         gbDT_AppSaved = False
     End Sub
 

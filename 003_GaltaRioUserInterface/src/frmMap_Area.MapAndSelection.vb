@@ -222,7 +222,6 @@ Partial Public Class frmMap_Area
 
         'To Avoid arror immediately after navigation
         If IsNothing(moMap) Then Exit Sub
-        'added for fix 9093
         'To avoid selection when selectionlabel object is visible
         If moMap.Insets.SelIndex <> -1 Then
             Exit Sub
@@ -476,7 +475,6 @@ Partial Public Class frmMap_Area
 
     Private Sub ugMapArea_BeforeRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CancelableRowEventArgs) Handles ugMapArea.BeforeRowUpdate
         If IsNothing(ugMapArea.ActiveCell) Then
-            'Bug 8241
             Exit Sub
         End If
         Select Case ugMapArea.ActiveCell.Column.Index
@@ -606,7 +604,7 @@ Partial Public Class frmMap_Area
                         data(lCount).Text = CType(ugCell.Value, System.String)
 
                     Case GetType(System.Decimal).ToString
-                        'Bug id 5847: assigning value in Decimal
+                        'assigning value in Decimal
                         curVal = CType(ugCell.Value, System.Decimal)
                         data(lCount).Text = curVal.ToString
 
@@ -617,11 +615,11 @@ Partial Public Class frmMap_Area
 
                 End Select
 
-                'Bug id 5847: take out value of the Lowest Column.index
+                'take out value of the Lowest Column.index
                 If data(lCount).ColIndex < lColCount Then
                     lColCount = data(lCount).ColIndex
                 End If
-                'Bug id 5847: take out value of the Highest Column.index
+                'take out value of the Highest Column.index
                 If data(lCount).ColIndex > lStartCol Then
                     lStartCol = data(lCount).ColIndex
                 End If
@@ -635,7 +633,7 @@ Partial Public Class frmMap_Area
             lStartCol = lColCount
 
             For iRow = data.GetLowerBound(0) To data.GetUpperBound(0)
-                'Bug id 5847: Selected cell has to be " , " seperated according to no of row and col selection
+                'Selected cell has to be " , " seperated according to no of row and col selection
                 If data(iRow).RowIndex <> lPrevRow Then
                     ' The trailing comma of the finished row is replaced by a line break.
                     sbText.Remove(sbText.Length - 1, 1)
@@ -644,7 +642,7 @@ Partial Public Class frmMap_Area
                     lStartCol = lColCount
                 End If
 
-                'Bug id 5847: add "," for column gap
+                'add "," for column gap
                 If lStartCol < data(iRow).ColIndex Then
                     lNextCol = CLng(data(iRow).ColIndex - lStartCol)
                     For iCol = 1 To lNextCol
@@ -669,7 +667,7 @@ Partial Public Class frmMap_Area
                             sbText.Append(ugActCel.Value + ",")
 
                         Case GetType(System.Decimal).ToString
-                            'Bug id 5847: assigning value in Decimal
+                            'assigning value in Decimal
                             curValA = CType(ugActCel.Value, System.Decimal)
                             sbText.Append(curValA.ToString & ",")
 
@@ -706,7 +704,7 @@ Partial Public Class frmMap_Area
 
         Select Case e.KeyCode
             Case Keys.Enter
-                'keyup event added for fix 7064 : Add the row to the select area on enter key
+                'keyup event: Add the row to the select area on enter key
                 With ugMapArea
 
                     'Add items to selection
@@ -786,7 +784,7 @@ Partial Public Class frmMap_Area
     Private Sub lvSel_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lvSel.KeyUp
         Dim mlvItem As ListViewItem
         If e.KeyCode = Keys.Delete Then
-            'Bug ID: 7270, added for fix : on delete key press remove the selected items from the listview
+            'on delete key press remove the selected items from the listview
             If lvSel.SelectedItems.Count > 0 Then
                 For Each mlvItem In lvSel.SelectedItems
                     If Not IsNothing(moMap) Then
@@ -866,7 +864,7 @@ Partial Public Class frmMap_Area
 
     Private Sub LoadShapeFile()
         Try
-            'Bug ID: 4863, added to load the map file
+            'added to load the map file
             LoadLayer(txtShapeFile.Text)
             txtMapName.Text = Path.GetFileNameWithoutExtension(moMap.Layers.Item(0).LayerPath)
             picMap.Refresh()
@@ -916,17 +914,17 @@ Partial Public Class frmMap_Area
                 mbShpTextLostFocus = False
                 Exit Sub
             End If
-            'Bug ID: 4863, make changes to load the shape file, added a seperate sub for loading the shape file
+            'make changes to load the shape file, added a seperate sub for loading the shape file
             'load shpae file rather than raise sBrowse.Click Event
             If geMapLink = AppGeneral.MapLink.Area Or geMapLink = AppGeneral.MapLink.Features Then
                 If IsNothing(moMap) OrElse moMap.Layers.Count = 0 Then
-                    'Added for bug fix: 5636, changed condition to check that whether Map has any layer while checking that what layer user has entered() 
+                    'changed condition to check that whether Map has any layer while checking that what layer user has entered()
                     LoadShapeFile()
                 Else
                     ' Paths are compared without regard to case, so refocusing on the already
                     ' loaded file does not reload it or reset the selection.
                     If txtShapeFile.Text.ToLower <> moMap.Layers.Item(0).LayerPath.ToLower Then
-                        'Bug :6009 - to make file exist check before we move to LoadShapeFile method
+                        'to make file exist check before we move to LoadShapeFile method
                         If File.Exists(txtShapeFile.Text) Then
                             LoadShapeFile()
                         Else
@@ -947,7 +945,6 @@ Partial Public Class frmMap_Area
                             Exit Sub
 
                         End If
-                        'End Bug ID: 4863
                     End If
 
                 End If

@@ -44,7 +44,7 @@ Public Class frmREC_SRC_SelectDB
                 ' CreateTblsForTALMENEX reads. Both finish before the next form is shown.
                 If ConnectDatabase() Then
 
-                    'Bug 10566 Modify and create tables for TALMENEX
+                    'Modify and create tables for TALMENEX
                     CreateTblsForTALMENEX()
 
                     FindAndDisplayThisAppForm("REC_SRC", GetNavigationForm(garrREC_SRCForms, Me.Name, "NEXT"))

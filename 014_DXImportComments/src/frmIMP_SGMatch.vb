@@ -88,7 +88,6 @@ Public Class frmIMP_SGMatch
         ' Fill the list with all subgroups avialable in the TImeSeries table of the database
         FillLinkList()
 
-        ' Added for bug Id : GZSCR00001347
         setCount()
         FormatList()
 
@@ -424,7 +423,6 @@ Public Class frmIMP_SGMatch
 
     End Sub
 
-    ' Added for bug Id : GZSCR00001347
     ' Routine for setting the Titles
     Private Sub setCount()
         Dim xmlTransDoc As XmlDocument = AppGeneral2.GetLanguageFile("")

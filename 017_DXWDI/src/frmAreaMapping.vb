@@ -9,7 +9,7 @@ Public Class frmAreaMapping
         ' Activated fires every time the form regains focus, so the lists are only rebuilt while
         ' gbLoadArea is set, and it is cleared straight after.
         If gbLoadArea = True Then
-            ApplyUserPreferences() 'JCR #3014
+            ApplyUserPreferences()
             fillArea()
             Me.Refresh()
             AutoUpdateUnmatchedArea()
@@ -134,9 +134,8 @@ Public Class frmAreaMapping
         Me.lblTotalMapped.Text = "(" & CStr(mapped) & ")"
     End Sub
 
-#Region "JCR 2813"
+#Region "User preferences"
     ''' <summary>
-    ''' SCR#15731
     ''' replaced hardcoded Next, Cancel, labels into language dependent.
     ''' </summary>
     ''' <remarks></remarks>
@@ -152,10 +151,8 @@ Public Class frmAreaMapping
         DisableAllToolBarButtons(Me.ucDI5ToolBar)
 
 
-        'JCR #2808  
         MakeNavigationCombo(ucDI5NavigationBar)
         ucDI5NavigationBar.diprop_SelectedItem = Me.Name
-        '\JCR #2808
         'the following code take data from XML and apply to every non-varying
         objXDoc = GetLanguageFile("")
         If objdiToolTip Is Nothing Then objdiToolTip = New ToolTip
