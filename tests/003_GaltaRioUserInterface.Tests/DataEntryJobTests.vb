@@ -107,7 +107,7 @@ Public Class DataEntryJobTests
     Public Sub DataEntryOpensAnOnlineDatabaseForAUserAndGoesOnToTheIndicators()
         Dim oTexts As New List(Of String)
         LogIn("timer", "clock", oTexts)
-        ' Only the first commit's SQL Server "backup log" fails on MySQL: the assistant, notes and icons tables are made.
+        ' Only the SQL Server "backup log" statement fails on MySQL: the assistant, notes and icons tables are made.
         Assert.Contains("Truncate_Only", Assert.Single(oTexts))
         Using oDB As DI5_DB.DataBase = moDb.Open()
             For Each sTable As String In {"UT_Assistant_en", "UT_Assistant_Topic_en", "UT_Assistant_eBook_en", "UT_Notes_en", "UT_Notes_Data", "UT_Icons"}
