@@ -488,7 +488,7 @@ Public Class FrmDE_Sort
 
     End Sub
 
-    Private Sub SpltTree_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles spltSort.Paint
+    Private Sub spltSort_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles spltSort.Paint
         DE_Module.SetControlGradientEffect(CType(sender, Control), DE_Module.GRAD_EffectFor.BARS, e)
     End Sub
 

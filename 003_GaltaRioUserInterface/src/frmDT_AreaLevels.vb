@@ -174,7 +174,7 @@ Public Class frmDT_AreaLevels
 
     'Handle BeforeRowsDeleted event of UltraGrid
     'Cancel the prompt message showing by the grid.
-    Private Sub UltraGridInd_BeforeRowsDeleted(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.BeforeRowsDeletedEventArgs) Handles UltraGridLevel.BeforeRowsDeleted
+    Private Sub UltraGridLevel_BeforeRowsDeleted(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.BeforeRowsDeletedEventArgs) Handles UltraGridLevel.BeforeRowsDeleted
         ' The grid's own confirmation prompt is suppressed.
         e.DisplayPromptMsg = False
     End Sub

@@ -198,7 +198,7 @@ Public Class frmDT_AreaMaps
 
 
 #Region "ListView Column Sort "
-    Private Sub lstSelMapAreas_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstVWAreas.ColumnClick
+    Private Sub lstVWAreas_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstVWAreas.ColumnClick
         AppGeneral.ApplyColumnSort(sender, e.Column)
     End Sub
 

@@ -281,7 +281,7 @@ Public Class frmDT_AreaNames
     End Sub
 
 
-    Private Sub lstSelMapAreas_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstVWAreas.ColumnClick
+    Private Sub lstVWAreas_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstVWAreas.ColumnClick
         ApplyColumnSort(CType(sender, ListView), e.Column)
     End Sub
 
