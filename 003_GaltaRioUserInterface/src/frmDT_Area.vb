@@ -1411,7 +1411,7 @@ Public Class frmDT_Area
 
     Function CreateAreaChainFromExtDB(ByVal iSrcAreaNId As Integer, ByVal iSrcParentNId As Integer, ByVal sSrcAreaID As String,
                                       ByVal sSrcAreaName As String, ByVal sSrcAreaGId As String,
-                                      ByVal iSrcAreaLevel As String, ByVal sSrcAreaMap As String,
+                                      ByVal sSrcAreaLevel As String, ByVal sSrcAreaMap As String,
                                       ByVal sSrcAreaBlock As String, ByVal bGlobal As Boolean,
                                       ByVal oDA_SrcQueries As DI5_DAQuery.Queries, ByVal oDT_SrcDB As DI5_DB.DataBase) As Integer
 
@@ -1421,7 +1421,7 @@ Public Class frmDT_Area
         Try
             If (iSrcParentNId = -1) Then
                 iParentNId = CreateArea(PgOperation.ANY, iSrcAreaNId, iSrcParentNId, sSrcAreaID, sSrcAreaName, sSrcAreaGId,
-                                        iSrcAreaLevel, sSrcAreaMap, sSrcAreaBlock, bGlobal)
+                                        sSrcAreaLevel, sSrcAreaMap, sSrcAreaBlock, bGlobal)
             Else
                 oChildAreaDataTable = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaInfo_IDs(iSrcParentNId, DI5_DAQuery.Queries.IDType.NId)).Tables(0)
                 With oChildAreaDataTable.Rows
@@ -1432,7 +1432,7 @@ Public Class frmDT_Area
                                   IIf(IsDBNull(.Item(0).Item("Area_Block")), " ", .Item(0).Item("Area_Block").ToString),
                                   .Item(0).Item("Area_Global"), moDA_SrcQueries, oDT_SrcDB)
                 End With
-                iParentNId = CreateArea(PgOperation.ANY, iSrcAreaNId, iSrcTempPrId, sSrcAreaID, sSrcAreaName, sSrcAreaGId, iSrcAreaLevel, sSrcAreaMap, sSrcAreaBlock, bGlobal)
+                iParentNId = CreateArea(PgOperation.ANY, iSrcAreaNId, iSrcTempPrId, sSrcAreaID, sSrcAreaName, sSrcAreaGId, sSrcAreaLevel, sSrcAreaMap, sSrcAreaBlock, bGlobal)
             End If
         Catch Ex As Exception
             ShowErrorMessage(Ex)

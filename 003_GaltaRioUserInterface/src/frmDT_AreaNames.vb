@@ -997,7 +997,7 @@ Public Class frmDT_AreaNames
 
     End Sub
 
-    Function CreateAreaChainFromExtDB(ByVal iSrcAreaNId As Integer, ByVal iSrcParentNId As Integer, ByVal sSrcAreaID As String, ByVal sSrcAreaName As String, ByVal sSrcAreaGId As String, ByVal iSrcAreaLevel As String, ByVal sSrcAreaMap As String, ByVal sSrcAreaBlock As String, ByVal bGlobal As Boolean, ByVal oDA_SrcQueries As DI5_DAQuery.Queries, ByVal oDT_SrcDB As DataBase) As Integer
+    Function CreateAreaChainFromExtDB(ByVal iSrcAreaNId As Integer, ByVal iSrcParentNId As Integer, ByVal sSrcAreaID As String, ByVal sSrcAreaName As String, ByVal sSrcAreaGId As String, ByVal sSrcAreaLevel As String, ByVal sSrcAreaMap As String, ByVal sSrcAreaBlock As String, ByVal bGlobal As Boolean, ByVal oDA_SrcQueries As DI5_DAQuery.Queries, ByVal oDT_SrcDB As DataBase) As Integer
         Dim odTableParent As DataTable
         Dim iParentNId As Integer
         Dim iNewAreaNid As Integer
@@ -1007,7 +1007,7 @@ Public Class frmDT_AreaNames
 
                 ' Handle case when source database is 2003 or later
 
-                iNewAreaNid = CreateArea(PgOperation.ANY, iSrcAreaNId, iSrcParentNId, sSrcAreaID, sSrcAreaName, sSrcAreaGId, CInt(iSrcAreaLevel), sSrcAreaMap, sSrcAreaBlock, bGlobal, iSrcAreaNId, oDT_SrcDB, moDA_SrcQueries)
+                iNewAreaNid = CreateArea(PgOperation.ANY, iSrcAreaNId, iSrcParentNId, sSrcAreaID, sSrcAreaName, sSrcAreaGId, CInt(sSrcAreaLevel), sSrcAreaMap, sSrcAreaBlock, bGlobal, iSrcAreaNId, oDT_SrcDB, moDA_SrcQueries)
             Else
                 ' Attempt to find parent Areas, recursively
                 odTableParent = oDT_SrcDB.ExecuteDataset(moDA_SrcQueries.Get_AreaInfo_IDs(iSrcParentNId, DI5_DAQuery.Queries.IDType.NId, False)).Tables(0)
@@ -1015,7 +1015,7 @@ Public Class frmDT_AreaNames
                     ' recursive call 1 to find out if other area has to be called 
                     iParentNId = CreateAreaChainFromExtDB(.Item(0).Item("Area_NId"), .Item(0).Item("Area_Parent_NId"), .Item(0).Item("Area_ID").ToString, .Item(0).Item("Area_Name").ToString, (.Item(0).Item("Area_GId").ToString), CStr(.Item(0).Item("Area_Level")), CStr(IIf(IsDBNull(.Item(0).Item("Area_Map")), " ", (.Item(0).Item("Area_Map").ToString))), CStr(IIf(IsDBNull(.Item(0).Item("Area_Block")), " ", (.Item(0).Item("Area_Block").ToString))), CBool(.Item(0).Item("Area_Global")), moDA_SrcQueries, oDT_SrcDB)
                     'call 2 is to find out if there is any area with same chain if not then add it 
-                    iNewAreaNid = CreateArea(PgOperation.ANY, iSrcAreaNId, iParentNId, sSrcAreaID, sSrcAreaName, sSrcAreaGId, CInt(iSrcAreaLevel), sSrcAreaMap, sSrcAreaBlock, bGlobal, iSrcAreaNId, oDT_SrcDB, moDA_SrcQueries)
+                    iNewAreaNid = CreateArea(PgOperation.ANY, iSrcAreaNId, iParentNId, sSrcAreaID, sSrcAreaName, sSrcAreaGId, CInt(sSrcAreaLevel), sSrcAreaMap, sSrcAreaBlock, bGlobal, iSrcAreaNId, oDT_SrcDB, moDA_SrcQueries)
                 End With
             End If
 
