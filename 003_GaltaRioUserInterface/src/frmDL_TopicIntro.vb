@@ -146,7 +146,7 @@ Public Class frmDL_TopicIntro
         ' Takes the code between the square brackets, e.g. "French [fr]" gives InStr 8 (1-based)
         ' and IndexOf 10, so Substring(8, 2) = "fr" and msTrgLngcode = "_fr". The name must
         ' contain "[" before "]"; this runs outside the Try, so other input throws out of Load.
-        msTrgLngcode = CStr("_" & AppGeneral.gDL_trglng.Substring(niLngStrPos, niFollowArrowPos - niLngStrPos))
+        msTrgLngcode = "_" & AppGeneral.gDL_trglng.Substring(niLngStrPos, niFollowArrowPos - niLngStrPos)
 
         Try
             'Init SrcQueries object

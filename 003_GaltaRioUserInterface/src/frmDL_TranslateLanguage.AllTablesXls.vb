@@ -322,7 +322,7 @@ Partial Public Class frmDL_TranslateLanguage
             Dim xlSheet As Excel.Worksheet
             xlSheet = xlworksheet
             ' The sheet must be named after the table, ignoring case, or nothing is read from it.
-            If xlSheet.Name.ToUpper <> CType(sTableName.ToUpper, String) Then
+            If xlSheet.Name.ToUpper <> sTableName.ToUpper Then
                 ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Return ImportResult.SHEETNAME_NOT_MATCHED
             End If
