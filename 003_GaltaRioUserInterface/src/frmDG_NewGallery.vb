@@ -506,13 +506,10 @@ Public Class frmDG_NewGallery
     ''' </summary>
     Private Function getFldrName(Optional ByVal sRootPath As String = "") As String
 
-        Dim sSelectedPath As String
-
         With gfrmMain.FldrBrwDlg
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Me.Refresh()
-                sSelectedPath = .SelectedPath
-                Return sSelectedPath
+                Return .SelectedPath
             End If
         End With
         Return Nothing

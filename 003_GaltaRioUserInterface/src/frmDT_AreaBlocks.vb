@@ -967,11 +967,10 @@ Public Class frmDT_AreaBlocks
 	''' on conversion.
 	''' </summary>
 	Private Function GetSelAreaNId(ByVal sAreaTagValue As String) As Integer
-		Dim sArray As Object, iAreaNId As Integer
+		Dim sArray As Object
 		If InStr(1, sAreaTagValue, "_", CompareMethod.Binary) > 0 Then
 			sArray = Split(sAreaTagValue, "_", -1)
-			iAreaNId = sArray(0)
-			Return iAreaNId
+			Return sArray(0)
 		Else
 			Return sAreaTagValue
 		End If
