@@ -103,8 +103,8 @@ Partial Public Class frmDL_TranslateLanguage
 		Dim mfindTxtCount As Integer
 		'Following Variables are declared for matchwordOnly and automatic replace.
 		Dim findTxtCheck As String
-		Dim otherFindTxt As String
-		Dim OtherFindTxt2 As String
+		Dim middleWordTxt As String
+		Dim lastWordTxt As String
 		Dim isFound_MatchWordOnly As Boolean
 
 		For irow = mfindTxtIndex To mDataTable.Rows.Count - 1
@@ -144,18 +144,18 @@ Partial Public Class frmDL_TranslateLanguage
 						' start, "THE CAT SAT" in the middle, "THE CAT" at the end, "CAT"
 						' exactly, but "CAT," does not.
 						findTxtCheck = findTxt + " "  'with a space at the end: the word at the start
-						otherFindTxt = " " + findTxt + " " 'with spaces on both sides: a word in the middle
-						OtherFindTxt2 = " " + findTxt   'with a space at the start: the word at the end
+						middleWordTxt = " " + findTxt + " " 'with spaces on both sides: a word in the middle
+						lastWordTxt = " " + findTxt   'with a space at the start: the word at the end
 
 						' Without this guard a text shorter than the suffix would give
 						' Substring a negative start.
-						If oldVal.Length >= (OtherFindTxt2.Length) Then 'to avoid substring err
-							If oldVal.Substring(oldVal.Length - (OtherFindTxt2.Length)) = OtherFindTxt2 Then
+						If oldVal.Length >= (lastWordTxt.Length) Then 'to avoid substring err
+							If oldVal.Substring(oldVal.Length - (lastWordTxt.Length)) = lastWordTxt Then
 								isFound_MatchWordOnly = True
 							End If
 						End If
 
-						If oldVal.IndexOf(findTxtCheck) = 0 Or (oldVal.IndexOf(otherFindTxt) > -1) Then
+						If oldVal.IndexOf(findTxtCheck) = 0 Or (oldVal.IndexOf(middleWordTxt) > -1) Then
 							isFound_MatchWordOnly = True
 						End If
 						If (oldVal.Length) = findTxt.Length Then ' Exact match
@@ -255,12 +255,12 @@ Partial Public Class frmDL_TranslateLanguage
 			Else
 				'Parameters for matchwordonly
 				Dim finding_TXT As String
-				Dim Othertxt As String
-				Dim Other2txt As String
+				Dim middleWordTxt As String
+				Dim lastWordTxt As String
 				'for first field.
 				finding_TXT = findTxt + " "  'with a space at the end: the word at the start
-				Othertxt = " " + findTxt + " " 'with spaces at the start and end
-				Other2txt = " " + findTxt    'only with a space at the start.
+				middleWordTxt = " " + findTxt + " " 'with spaces at the start and end
+				lastWordTxt = " " + findTxt    'only with a space at the start.
 				'for first field
 				If srcStr2.IndexOf(finding_TXT) = 0 Then  'Starts with the word
 					' The trailing space consumed by the match is put back after the
@@ -274,10 +274,10 @@ Partial Public Class frmDL_TranslateLanguage
 
 				'from second field
 				icount = 0
-				While srcStr2.IndexOf(Othertxt, icount) <> -1
-					Dim index As Integer = srcStr2.IndexOf(Othertxt, icount)
+				While srcStr2.IndexOf(middleWordTxt, icount) <> -1
+					Dim index As Integer = srcStr2.IndexOf(middleWordTxt, icount)
 					' Both bounding spaces are put back around the replacement.
-					newString = srcStr.Substring(0, index) & " " & replaceTxt & " " & srcStr.Substring(index + (Othertxt.Length))
+					newString = srcStr.Substring(0, index) & " " & replaceTxt & " " & srcStr.Substring(index + (middleWordTxt.Length))
 					srcStr = newString
 					srcStr2 = newString
 					icount = index + replaceTxt.Length
@@ -285,9 +285,9 @@ Partial Public Class frmDL_TranslateLanguage
 				End While
 				'Start to find the last field
 				If matchCase = False Then srcStr2 = srcStr2.ToUpper()
-				If srcStr2.Length >= (Other2txt.Length) Then 'to avoid substring err
-					If srcStr2.Substring(srcStr2.Length - (Other2txt.Length)) = Other2txt Then
-						newString = srcStr.Substring(0, srcStr2.Length - (Other2txt.Length)) & " " & replaceTxt
+				If srcStr2.Length >= (lastWordTxt.Length) Then 'to avoid substring err
+					If srcStr2.Substring(srcStr2.Length - (lastWordTxt.Length)) = lastWordTxt Then
+						newString = srcStr.Substring(0, srcStr2.Length - (lastWordTxt.Length)) & " " & replaceTxt
 					End If
 				End If
 
