@@ -500,7 +500,7 @@ Public Class frmDL_TransferTo
         Dim msPrefix As String
         Dim xmlReader As System.Xml.XmlTextReader
 
-        Dim strDS2 As String
+        Dim sLanguagesQuery As String
         gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "DB_PASSWORD_PLACEHOLDER", "", "")
 
         Dim sSql As String
@@ -511,8 +511,8 @@ Public Class frmDL_TransferTo
             msPrefix = gDL_SrcDB.ExecuteDataset(sSql).Tables(0).Rows(0).Item(0)
             msPrefix = msPrefix & "_"
 
-            strDS2 = objQ.GetDefaultLanguages(msPrefix, False)
-            mDataTable = gDL_SrcDB.ExecuteDataset(strDS2).Tables(0)
+            sLanguagesQuery = objQ.GetDefaultLanguages(msPrefix, False)
+            mDataTable = gDL_SrcDB.ExecuteDataset(sLanguagesQuery).Tables(0)
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
         Finally

@@ -699,10 +699,10 @@ Public Class frmDT_AreaMaps
                             Dim sLayerName As String = moDA_SrcQueries.TablePrefix
                             ' Only element type 'A' transforms tied to the source layer NId are
                             ' read. The first one found is attached to the new target layer.
-                            Dim queries4 As String = "SELECT  El.Element_NId, xl.XSLT_Text, xl.XSLT_File FROM " & sLayerName & "Element_XSLT AS El INNER JOIN " & sLayerName & "XSLT AS xl ON El.XSLT_NId = xl.XSLT_NId WHERE (El.Element_Type='A') and EL.Element_NId in (" & iLayerNId & ")"
+                            Dim sXsltQuery As String = "SELECT  El.Element_NId, xl.XSLT_Text, xl.XSLT_File FROM " & sLayerName & "Element_XSLT AS El INNER JOIN " & sLayerName & "XSLT AS xl ON El.XSLT_NId = xl.XSLT_NId WHERE (El.Element_Type='A') and EL.Element_NId in (" & iLayerNId & ")"
                             Dim dvFL As DataView
                             Try
-                                dvFL = oSrc_DB.ExtractDataView(queries4)
+                                dvFL = oSrc_DB.ExtractDataView(sXsltQuery)
                             Catch ex As Exception
                                 AppGeneral.ShowErrorMessage(ex)
                             End Try
