@@ -392,12 +392,11 @@ Public Class frmDE_Time
 
 
         If moToolTip Is Nothing Then moToolTip = New ToolTip
-        Dim oToolTip As ToolTip = moToolTip
-        oToolTip.SetToolTip(btnSelectHighlighted, GetLngStringValue(xmlDoc, "SELECTHIGHLIGHTED"))
-        oToolTip.SetToolTip(btnSelectAll, GetLngStringValue(xmlDoc, "SELECTALL"))
-        oToolTip.SetToolTip(btnAutoselect, GetLngStringValue(xmlDoc, "AUTOSELECT"))
-        oToolTip.SetToolTip(btnRmvHighlighted, GetLngStringValue(xmlDoc, "REMOVEHIGHLIGHTED"))
-        oToolTip.SetToolTip(btnRemoveAll, GetLngStringValue(xmlDoc, "REMOVEALL"))
+        moToolTip.SetToolTip(btnSelectHighlighted, GetLngStringValue(xmlDoc, "SELECTHIGHLIGHTED"))
+        moToolTip.SetToolTip(btnSelectAll, GetLngStringValue(xmlDoc, "SELECTALL"))
+        moToolTip.SetToolTip(btnAutoselect, GetLngStringValue(xmlDoc, "AUTOSELECT"))
+        moToolTip.SetToolTip(btnRmvHighlighted, GetLngStringValue(xmlDoc, "REMOVEHIGHLIGHTED"))
+        moToolTip.SetToolTip(btnRemoveAll, GetLngStringValue(xmlDoc, "REMOVEALL"))
 
         xmlDoc = Nothing
     End Sub
