@@ -119,10 +119,10 @@ Public Class frmDG_NewGallery
             Me.lblLogo.Text = GetLngStringValue(xmldoc, "LOGO_FILE")
 
             'Set tool Tip for Buttons
-            Static tip6 As New System.Windows.Forms.ToolTip()
-            tip6.SetToolTip(Me.cmdDestination, GetLngStringValue(xmldoc, "BROWSE"))
-            tip6.SetToolTip(Me.cmdLogo, GetLngStringValue(xmldoc, "BROWSE"))
-            tip6.SetToolTip(Me.cmdsrc, GetLngStringValue(xmldoc, "BROWSE"))
+            Static oToolTip As New System.Windows.Forms.ToolTip()
+            oToolTip.SetToolTip(Me.cmdDestination, GetLngStringValue(xmldoc, "BROWSE"))
+            oToolTip.SetToolTip(Me.cmdLogo, GetLngStringValue(xmldoc, "BROWSE"))
+            oToolTip.SetToolTip(Me.cmdsrc, GetLngStringValue(xmldoc, "BROWSE"))
 
             Me.cmdsrc.Size = New System.Drawing.Size(25, 21)
             Me.cmdLogo.Size = New System.Drawing.Size(25, 21)
