@@ -309,8 +309,8 @@ Partial Public Class frmDL_TranslateLanguage
 
 
     Private Function fetchRecordsFrmExcel(ByRef xlworksheet As Excel.Worksheet, ByRef oDT As DataTable, ByVal sTableName As String) As ImportResult
-        Dim colEng(0) As String
-        Dim colFrench(0) As String
+        Dim colSource(0) As String
+        Dim colTarget(0) As String
         Dim iRecNo As Integer
         iRecNo = 0
         Dim iCount As Integer
@@ -348,12 +348,12 @@ Partial Public Class frmDL_TranslateLanguage
                         Exit For
                     Else
                         If xlSheet.Cells(iCount, 2).value IsNot Nothing Then
-                            colEng(iRecNo) = xlSheet.Cells(iCount, 1).value
-                            colFrench(iRecNo) = xlSheet.Cells(iCount, 2).value
+                            colSource(iRecNo) = xlSheet.Cells(iCount, 1).value
+                            colTarget(iRecNo) = xlSheet.Cells(iCount, 2).value
                             ' The arrays grow by one after each pair is stored, so the next pair
                             ' always has a free slot.
-                            ReDim Preserve colEng(UBound(colEng) + 1)
-                            ReDim Preserve colFrench(UBound(colFrench) + 1)
+                            ReDim Preserve colSource(UBound(colSource) + 1)
+                            ReDim Preserve colTarget(UBound(colTarget) + 1)
                             iRecNo = iRecNo + 1
                         End If
                         If (goStatusBar.progressBar.Value < maxProgBar) Then
@@ -372,14 +372,14 @@ Partial Public Class frmDL_TranslateLanguage
             Dim i As Integer
             ' The arrays always end with one unused slot, so only indices 0 to UBound - 1 hold
             ' pairs. For example, three collected pairs give UBound 3 and indices 0..2.
-            For iCount = 0 To UBound(colEng) - 1
+            For iCount = 0 To UBound(colSource) - 1
                 ' Every row whose column 1 source text equals the sheet's column A text gets the
                 ' same translation. Quotes are stripped because the value sits inside a quoted
                 ' filter literal.
-                Dim foundRows() As DataRow = oDT.Select(oDT.Columns.Item(1).ColumnName & "='" & RemoveQuotes(colEng(iCount)) & "'")
+                Dim foundRows() As DataRow = oDT.Select(oDT.Columns.Item(1).ColumnName & "='" & RemoveQuotes(colSource(iCount)) & "'")
                 For i = 0 To foundRows.Length - 1
                     oRow = foundRows(i)
-                    oRow(2) = colFrench(iCount)
+                    oRow(2) = colTarget(iCount)
                     oDT.AcceptChanges()
                 Next
                 If iLen < (oDT.Rows.Count - 3) Then
