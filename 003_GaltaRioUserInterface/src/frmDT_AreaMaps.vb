@@ -250,24 +250,24 @@ Public Class frmDT_AreaMaps
 
         AppGeneral2.ApplyFont(Me)
 
-        Dim msLanguage As XmlDocument = AppGeneral2.GetLanguageFile("")
+        Dim oLanguageDoc As XmlDocument = AppGeneral2.GetLanguageFile("")
 
         Me.Text = "Manage Indicator Classifications"
-        Me.uc_DI5_CaptionBar.diprop_CaptionLeft = AppGeneral2.GetLngStringValue(msLanguage, "DT_STEP_12")
-        AppGeneral.SetToolBarText(msLanguage, Me.DI5_ToolBar1)
+        Me.uc_DI5_CaptionBar.diprop_CaptionLeft = AppGeneral2.GetLngStringValue(oLanguageDoc, "DT_STEP_12")
+        AppGeneral.SetToolBarText(oLanguageDoc, Me.DI5_ToolBar1)
         Me.uc_DI5_NavigationBar1.diprop_SetForms = AppGeneral.garrDTForms
-        AppGeneral.SetNavigationBarText(msLanguage, Me.uc_DI5_NavigationBar1)
+        AppGeneral.SetNavigationBarText(oLanguageDoc, Me.uc_DI5_NavigationBar1)
 
-        msArea = AppGeneral2.GetLngStringValue(msLanguage, "Area")
-        msAreaId = AppGeneral2.GetLngStringValue(msLanguage, "AREAID")
-        msAreaName = AppGeneral2.GetLngStringValue(msLanguage, "AREANAME")
-        msShapeFileName = AppGeneral2.GetLngStringValue(msLanguage, "SHAPE_FILE")
-        msMapFileName = AppGeneral2.GetLngStringValue(msLanguage, "LAYERNAME")
-        mLevelText = AppGeneral2.GetLngStringValue(msLanguage, "LEVEL")
-        mLevelName = AppGeneral2.GetLngStringValue(msLanguage, "LEVEL_NAME")
-        msStartDate = AppGeneral2.GetLngStringValue(msLanguage, "STARTDATE")
-        msEndDate = AppGeneral2.GetLngStringValue(msLanguage, "ENDDATE")
-        msLanguage = Nothing
+        msArea = AppGeneral2.GetLngStringValue(oLanguageDoc, "Area")
+        msAreaId = AppGeneral2.GetLngStringValue(oLanguageDoc, "AREAID")
+        msAreaName = AppGeneral2.GetLngStringValue(oLanguageDoc, "AREANAME")
+        msShapeFileName = AppGeneral2.GetLngStringValue(oLanguageDoc, "SHAPE_FILE")
+        msMapFileName = AppGeneral2.GetLngStringValue(oLanguageDoc, "LAYERNAME")
+        mLevelText = AppGeneral2.GetLngStringValue(oLanguageDoc, "LEVEL")
+        mLevelName = AppGeneral2.GetLngStringValue(oLanguageDoc, "LEVEL_NAME")
+        msStartDate = AppGeneral2.GetLngStringValue(oLanguageDoc, "STARTDATE")
+        msEndDate = AppGeneral2.GetLngStringValue(oLanguageDoc, "ENDDATE")
+        oLanguageDoc = Nothing
     End Sub
 
 #Region " ListView "
