@@ -1314,8 +1314,8 @@ Public Class frmDT_AreaNames
         Dim oDs As DataSet
         Dim NewImg As Image
         Dim oSrcImg As Image
-        Dim oWidth As Integer
-        Dim oHeight As Integer
+        Dim iWidth As Integer
+        Dim iHeight As Integer
         Dim strImageKind As String
         Dim strPresentTable As String
 
@@ -1327,8 +1327,8 @@ Public Class frmDT_AreaNames
                 strImageKind = ""
                 strImageKind = IO.Path.GetExtension(txtIcon.Text).Substring(1)
                 NewImg = Image.FromFile(txtIcon.Text)
-                oWidth = NewImg.Width
-                oHeight = NewImg.Height
+                iWidth = NewImg.Width
+                iHeight = NewImg.Height
                 oSrcImg = NewImg
                 NewImg = GetImage(NewImg, Math.Min(16, NewImg.Width), Math.Min(16, NewImg.Height))
                 NewImg.Save(oMs, NewImg.RawFormat)
@@ -1342,13 +1342,13 @@ Public Class frmDT_AreaNames
                     oDa.Fill(oDs)
                     If oDs.Tables.Count > 0 Then
                         If oDs.Tables(0).Rows.Count > 0 Then
-                            oCmd = New OleDb.OleDbCommand(goDA_Queries.FetchAndUpdateIcons(2, "Icons", strImageKind, oWidth, oHeight, "A", iAreaNId.ToString), CType(goDT_DB.GetConnection, OleDb.OleDbConnection))
+                            oCmd = New OleDb.OleDbCommand(goDA_Queries.FetchAndUpdateIcons(2, "Icons", strImageKind, iWidth, iHeight, "A", iAreaNId.ToString), CType(goDT_DB.GetConnection, OleDb.OleDbConnection))
                         Else
-                            oCmd = New OleDb.OleDbCommand(goDA_Queries.FetchAndUpdateIcons(1, "Icons", strImageKind, oWidth, oHeight, "A", iAreaNId.ToString), CType(goDT_DB.GetConnection, OleDb.OleDbConnection))
+                            oCmd = New OleDb.OleDbCommand(goDA_Queries.FetchAndUpdateIcons(1, "Icons", strImageKind, iWidth, iHeight, "A", iAreaNId.ToString), CType(goDT_DB.GetConnection, OleDb.OleDbConnection))
 
                         End If
                     Else
-                        oCmd = New OleDb.OleDbCommand(goDA_Queries.FetchAndUpdateIcons(1, "Icons", strImageKind, oWidth, oHeight, "A", iAreaNId.ToString), CType(goDT_DB.GetConnection, OleDb.OleDbConnection))
+                        oCmd = New OleDb.OleDbCommand(goDA_Queries.FetchAndUpdateIcons(1, "Icons", strImageKind, iWidth, iHeight, "A", iAreaNId.ToString), CType(goDT_DB.GetConnection, OleDb.OleDbConnection))
 
                     End If
                     oCmd.CommandType = CommandType.Text
