@@ -264,14 +264,14 @@ Partial Public Class frmDE_Indicator
         ' ShowLoading(True) empties the available list before it is refilled.
         iLoadingPos = ShowLoading(True)
 
-        Dim tvw_AfterSelecttree As TreeView = CType(sender, TreeView)
+        Dim oTree As TreeView = CType(sender, TreeView)
         ' Children load lazily: the first selection of a node queries its children, and later
         ' selections only expand it.
-        FillTree(tvw_AfterSelecttree, e.Node)
+        FillTree(oTree, e.Node)
 
         ' Tree views are created with Scrollable off, and it is switched on at the first user
         ' selection.
-        tvw_AfterSelecttree.Scrollable = True
+        oTree.Scrollable = True
 
         e.Node.Expand()
 
