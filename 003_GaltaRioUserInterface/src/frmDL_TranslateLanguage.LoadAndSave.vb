@@ -225,8 +225,8 @@ Partial Public Class frmDL_TranslateLanguage
     End Sub
 
     Private Sub readKey_Attribute_LangFile()
-        Dim m As Object
-        m = 1
+        Dim iProgress As Object
+        iProgress = 1
 
         SetProgressbar(0, 5)
 
@@ -270,7 +270,7 @@ Partial Public Class frmDL_TranslateLanguage
             goStatusBar.progressBar.Visible = False
         End Try
 
-        m = 1
+        iProgress = 1
         ' The progress range is sized by the number of source rows, but it advances per node
         ' of the target file.
         SetProgressbar(0, mDataTable.Rows.Count)
@@ -296,9 +296,9 @@ Partial Public Class frmDL_TranslateLanguage
                     End If
                 End If
                 'setup progress bar
-                If m < mDataTable.Rows.Count - 3 Then
-                    m = m + 1
-                    goStatusBar.progressBar.Value = m
+                If iProgress < mDataTable.Rows.Count - 3 Then
+                    iProgress = iProgress + 1
+                    goStatusBar.progressBar.Value = iProgress
                 End If
             End While
 
@@ -323,8 +323,8 @@ Partial Public Class frmDL_TranslateLanguage
     Private Sub write_key_Attribute(Optional ByVal exporting As Boolean = False, Optional ByVal bShowSaveDialog As Boolean = True, Optional ByVal bFinishBtnClicked As Boolean = True)
         'writes from the gdL_DataTable to the temp XML file
         Dim tmp_file As String
-        Dim n As Object
-        n = 1
+        Dim iProgress As Object
+        iProgress = 1
 
         SetProgressbar(0, gdL_DataTable.Rows.Count)
 
@@ -459,9 +459,9 @@ Partial Public Class frmDL_TranslateLanguage
 
                 ' The progress value stops at Rows.Count - 3. For 100 rows it ends at 97, and
                 ' with 3 or fewer rows it never moves.
-                If n < gdL_DataTable.Rows.Count - 3 Then
-                    n = n + 1
-                    goStatusBar.progressBar.Value = n
+                If iProgress < gdL_DataTable.Rows.Count - 3 Then
+                    iProgress = iProgress + 1
+                    goStatusBar.progressBar.Value = iProgress
                 End If
 
             Next
