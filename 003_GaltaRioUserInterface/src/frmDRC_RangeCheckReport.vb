@@ -337,22 +337,22 @@ Public Class frmDRC_RangeCheckReport
 
 
                                         i = i + 1
-                                        Dim k As String
-                                        For Each iRow1 As DataRowView In dv
-                                            DataArr(i, 0) = iRow1("TIMEPERIOD")
-                                            DataArr(i, 1) = iRow1("AREA_ID")
-                                            DataArr(i, 2) = iRow1("AREA_NAME")
+                                        Dim sDataValue As String
+                                        For Each oRowView As DataRowView In dv
+                                            DataArr(i, 0) = oRowView("TIMEPERIOD")
+                                            DataArr(i, 1) = oRowView("AREA_ID")
+                                            DataArr(i, 2) = oRowView("AREA_NAME")
                                             ' A null data value is written as a single space.
-                                            k = (IIf(IsDBNull(iRow1("Data_Value")), " ", iRow1("Data_Value")))
-                                            If IsNumeric(k) Then
+                                            sDataValue = (IIf(IsDBNull(oRowView("Data_Value")), " ", oRowView("Data_Value")))
+                                            If IsNumeric(sDataValue) Then
                                                 ' Column D is text formatted, so numbers are stored
                                                 ' as typed. With a comma separator, "12.5" becomes
                                                 ' "12,5".
-                                                k = k.Replace(".", sSep)
+                                                sDataValue = sDataValue.Replace(".", sSep)
                                             End If
 
-                                            DataArr(i, 3) = k
-                                            DataArr(i, 4) = iRow1("IC_NAME")
+                                            DataArr(i, 3) = sDataValue
+                                            DataArr(i, 4) = oRowView("IC_NAME")
                                             i = i + 1
                                             ' Keeps the value below the maximum set by
                                             ' SetProgressbar(0, nTotalRows). The value mixes a
