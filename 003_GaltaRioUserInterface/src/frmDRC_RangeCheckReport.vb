@@ -278,37 +278,37 @@ Public Class frmDRC_RangeCheckReport
                             ' set text format for Data Value column
                             oExcelWorkSheet.Range(oExcelWorkSheet.cells(1, 4), oExcelWorkSheet.cells(Math.Min(nTotalRows * METADATA_ROW + 10, MAX_EXCEL_ROWS), 4)).NumberFormat = "@"
 
-                            For Each iRow As DataRowView In dv
+                            For Each oIUSRow As DataRowView In dv
                                 ' When Indicator changes write its metadata
-                                If iRow("IUSNID") <> iUsnId Then
-                                    iUsnId = iRow("IUSNID")
+                                If oIUSRow("IUSNID") <> iUsnId Then
+                                    iUsnId = oIUSRow("IUSNID")
 
                                     ' Make metadata captions bold
                                     oExcelWorkSheet.Range(oExcelWorkSheet.Cells(iRowIndex, 1), oExcelWorkSheet.Cells(iRowIndex + 5, 1)).Font.Bold = True
 
                                     oExcelWorkSheet.Cells(iRowIndex, 1) = "Indicator"
-                                    oExcelWorkSheet.Cells(iRowIndex, 2) = iRow("Indicator_Name")
+                                    oExcelWorkSheet.Cells(iRowIndex, 2) = oIUSRow("Indicator_Name")
 
                                     'text = Unit Name
                                     iRowIndex += 1
                                     oExcelWorkSheet.Cells(iRowIndex, 1) = "Unit"
-                                    oExcelWorkSheet.Cells(iRowIndex, 2) = iRow("Unit_Name")
+                                    oExcelWorkSheet.Cells(iRowIndex, 2) = oIUSRow("Unit_Name")
 
                                     'text = Subgroup
                                     iRowIndex += 1
                                     oExcelWorkSheet.Cells(iRowIndex, 1) = "Subgroup"
-                                    oExcelWorkSheet.Cells(iRowIndex, 2) = iRow("Subgroup_Val")
+                                    oExcelWorkSheet.Cells(iRowIndex, 2) = oIUSRow("Subgroup_Val")
 
                                     'text = Min Caption
                                     iRowIndex += 1
                                     oExcelWorkSheet.Cells(iRowIndex, 1) = "Min"
-                                    oExcelWorkSheet.Cells(iRowIndex, 2) = iRow("MIN_VALUE")
+                                    oExcelWorkSheet.Cells(iRowIndex, 2) = oIUSRow("MIN_VALUE")
 
                                     'text = Max Caption
                                     iRowIndex += 1
                                     oExcelWorkSheet.Cells(iRowIndex, 1) = "Max"
 
-                                    oExcelWorkSheet.Cells(iRowIndex, 2) = iRow("MAX_VALUE")
+                                    oExcelWorkSheet.Cells(iRowIndex, 2) = oIUSRow("MAX_VALUE")
 
                                     iRowIndex += 1
 
