@@ -351,7 +351,7 @@ Partial Public Class frmDE_Indicator
     ''' </summary>
     Private Sub lstAvl_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lstAvl.KeyUp, lstSel.KeyUp
         Dim i As Integer
-        Dim miTempLVW As ListView
+        Dim oListView As ListView
 
         Select Case e.KeyCode
             Case Keys.Enter
@@ -368,9 +368,9 @@ Partial Public Class frmDE_Indicator
             ' Ctrl+A selects every row of whichever list raised the key.
             Case Keys.A
                 If Not e.Control Then Exit Sub
-                miTempLVW = CType(sender, ListView)
-                For i = 0 To miTempLVW.Items.Count - 1
-                    miTempLVW.Items.Item(i).Selected = True
+                oListView = CType(sender, ListView)
+                For i = 0 To oListView.Items.Count - 1
+                    oListView.Items.Item(i).Selected = True
                 Next
         End Select
         ' Counts are refreshed after every key, including keys that changed nothing.
