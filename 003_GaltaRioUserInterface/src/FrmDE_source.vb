@@ -755,19 +755,19 @@ Public Class FrmDE_source
     ''' </summary>
     Public Sub FillTree(Optional ByVal p_ParentNode As TreeNode = Nothing)
         Dim varRow As DataRowView
-        Dim iRootNode As TreeNode
-        Dim iChildrenNode As TreeNode
+        Dim oRootNode As TreeNode
+        Dim oChildNode As TreeNode
         Dim oDv As DataView
         Dim classifaction As AppGeneral.ClassificationType = AppGeneral.ClassificationType.Source
 
         'Put the Classifcation as the main root node
         If IsNothing(p_ParentNode) Then
-            iRootNode = New TreeNode
-            iRootNode.Text = GetLngStringValue(GetLanguageFile(""), classifaction.ToString())
-            iRootNode.Tag = -1
-            m_tvw.Nodes.Add(iRootNode)
-            p_ParentNode = iRootNode
-            iRootNode = Nothing
+            oRootNode = New TreeNode
+            oRootNode.Text = GetLngStringValue(GetLanguageFile(""), classifaction.ToString())
+            oRootNode.Tag = -1
+            m_tvw.Nodes.Add(oRootNode)
+            p_ParentNode = oRootNode
+            oRootNode = Nothing
         Else
             If p_ParentNode.GetNodeCount(True) > 0 Then
                 'Parent already expanded and children available
@@ -789,25 +789,25 @@ Public Class FrmDE_source
 
         oDv = ExecuteMethod("Indicator_GetTreeNodes", classifaction, CType(p_ParentNode.Tag, Integer))
         For Each varRow In oDv
-            iChildrenNode = New TreeNode
-            iChildrenNode.Text = varRow.Item("IC_Name").ToString()
-            iChildrenNode.Tag = varRow.Item("IC_NID").ToString()
+            oChildNode = New TreeNode
+            oChildNode.Text = varRow.Item("IC_Name").ToString()
+            oChildNode.Tag = varRow.Item("IC_NID").ToString()
 
             '<pisp2>
             If gbPiSP2 = True Then
                 Dim img1 As Image = LoadImage(varRow.Item("IC_NID"))
                 If Not img1 Is Nothing Then
                     imgList.Images.Add(img1)
-                    iChildrenNode.ImageIndex = imgList.Images.Count - 1
-                    iChildrenNode.SelectedImageIndex = imgList.Images.Count - 1
+                    oChildNode.ImageIndex = imgList.Images.Count - 1
+                    oChildNode.SelectedImageIndex = imgList.Images.Count - 1
                 Else
-                    iChildrenNode.ImageIndex = 0
-                    iChildrenNode.SelectedImageIndex = 0
+                    oChildNode.ImageIndex = 0
+                    oChildNode.SelectedImageIndex = 0
                 End If
             End If
             '</pisp2>
-            p_ParentNode.Nodes.Add(iChildrenNode)
-            iChildrenNode = Nothing
+            p_ParentNode.Nodes.Add(oChildNode)
+            oChildNode = Nothing
         Next
 
 
