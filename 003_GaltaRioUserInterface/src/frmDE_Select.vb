@@ -554,7 +554,7 @@ Public Class frmDE_Select
 	Private Sub ChangeDatabase(ByVal eLocation As DBLocation, ByVal sDBName As String)
 
 		' Kept before the reset so a failed online connection can put it back at 576.
-		Dim goOldUserSelection As GaltaRio.UserInterface.Queries.UserSelections = goUserSelection
+		Dim oOldUserSelection As GaltaRio.UserInterface.Queries.UserSelections = goUserSelection
 
 		goUserSelection.InitializeValues()
 		goUserSelection.ResetData()
@@ -631,7 +631,7 @@ Public Class frmDE_Select
 			goUserSelection.Indicators = ""
 
 			If Not DatabaseAvailable() Then
-				goUserSelection = goOldUserSelection
+				goUserSelection = oOldUserSelection
 			Else
 				' When the database is not available, goDE_DB is not replaced.
 				goDE_DB = New DI5_DB.DataBase(goUserSelection.ServerType, goUserSelection.DbName, goUserSelection.Password, goUserSelection.DBSource, goUserSelection.UserName)

@@ -313,7 +313,7 @@ Public Class frmDT_AreaLevels
         Dim dtSource As DataTable
         Dim icounter As Integer
         Dim iIDcounter As Integer
-        Dim goSrc_DB As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
+        Dim oSrc_DB As New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sSrc_DBName, "YOUR_DB_PASSWORD", "", "")
 
         moDA_SrcQueries = New DI5_DAQuery.Queries
         ' The prefix makes the source queries read that dataset's tables in the source
@@ -329,9 +329,9 @@ Public Class frmDT_AreaLevels
                     ' With -1 the query gets no NId list, so every unit the source query
                     ' returns is imported.
                     If iSelectionCount = -1 Then
-                        dtSource = goSrc_DB.ExecuteDataset(moDA_SrcQueries.Get_UnitInfo_IDs("", DI5_DAQuery.Queries.IDType.NId)).Tables(0)
+                        dtSource = oSrc_DB.ExecuteDataset(moDA_SrcQueries.Get_UnitInfo_IDs("", DI5_DAQuery.Queries.IDType.NId)).Tables(0)
                     Else
-                        dtSource = goSrc_DB.ExecuteDataset(moDA_SrcQueries.Get_UnitInfo_IDs(sSelectionNIDs, DI5_DAQuery.Queries.IDType.NId)).Tables(0)
+                        dtSource = oSrc_DB.ExecuteDataset(moDA_SrcQueries.Get_UnitInfo_IDs(sSelectionNIDs, DI5_DAQuery.Queries.IDType.NId)).Tables(0)
                     End If
                     With dtSource.Rows
                         SetProgressbar(0, .Count)
@@ -351,7 +351,7 @@ Public Class frmDT_AreaLevels
         End Select
         ' Reached even after a failed import, because the Catch inside the Select shows the
         ' error and continues.
-        goSrc_DB.Dispose()
+        oSrc_DB.Dispose()
         moDA_SrcQueries = Nothing
     End Sub
 #End Region
