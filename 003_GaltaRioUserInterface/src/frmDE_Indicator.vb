@@ -894,11 +894,11 @@ Partial Public Class frmDE_Indicator
     Private Sub FillClassification()
 
         Dim oRowView As DataRowView
-        Dim gsTempDirectory As String = gsFldrTemp + "/CF.xml"
+        Dim sCFFilePath As String = gsFldrTemp + "/CF.xml"
         Dim sContent As String = ""
 
         ' A CF.xml left from an earlier load is deleted first.
-        If System.IO.File.Exists(gsTempDirectory) Then System.IO.File.Delete(gsTempDirectory)
+        If System.IO.File.Exists(sCFFilePath) Then System.IO.File.Delete(sCFFilePath)
         ' Only the last row's CF_FlowChart is kept, and a DBNull becomes empty.
         For Each oRowView In ExecuteMethod("Get_IC_CF", New Object() {})
             sContent = CType(IIf(IsDBNull(oRowView("CF_FlowChart")), "", oRowView("CF_FlowChart").ToString), String)
@@ -906,12 +906,12 @@ Partial Public Class frmDE_Indicator
 
         ' With no diagram text, the AddFlow keeps whatever nodes it already shows.
         If sContent.Length > 0 Then
-            Dim fs As New System.IO.FileStream(gsTempDirectory, System.IO.FileMode.Create)
+            Dim fs As New System.IO.FileStream(sCFFilePath, System.IO.FileMode.Create)
             Dim sw As New System.IO.StreamWriter(fs)
             sw.Write(sContent)
             sw.Close() : fs.Close()
 
-            fs = New System.IO.FileStream(gsTempDirectory, System.IO.FileMode.Open)
+            fs = New System.IO.FileStream(sCFFilePath, System.IO.FileMode.Open)
             Dim xtr As New System.Xml.XmlTextReader(fs)
             ' Without a resolver, the reader fetches no external DTDs or entities named in the
             ' diagram XML.
