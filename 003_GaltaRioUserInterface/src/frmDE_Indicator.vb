@@ -264,14 +264,14 @@ Partial Public Class frmDE_Indicator
         ' ShowLoading(True) empties the available list before it is refilled.
         iLoadingPos = ShowLoading(True)
 
-        Dim tvw_AfterSelecttree As TreeView = CType(sender, TreeView)
+        Dim oTree As TreeView = CType(sender, TreeView)
         ' Children load lazily: the first selection of a node queries its children, and later
         ' selections only expand it.
-        FillTree(tvw_AfterSelecttree, e.Node)
+        FillTree(oTree, e.Node)
 
         ' Tree views are created with Scrollable off, and it is switched on at the first user
         ' selection.
-        tvw_AfterSelecttree.Scrollable = True
+        oTree.Scrollable = True
 
         e.Node.Expand()
 
@@ -351,7 +351,7 @@ Partial Public Class frmDE_Indicator
     ''' </summary>
     Private Sub lstAvl_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lstAvl.KeyUp, lstSel.KeyUp
         Dim i As Integer
-        Dim miTempLVW As ListView
+        Dim oListView As ListView
 
         Select Case e.KeyCode
             Case Keys.Enter
@@ -368,9 +368,9 @@ Partial Public Class frmDE_Indicator
             ' Ctrl+A selects every row of whichever list raised the key.
             Case Keys.A
                 If Not e.Control Then Exit Sub
-                miTempLVW = CType(sender, ListView)
-                For i = 0 To miTempLVW.Items.Count - 1
-                    miTempLVW.Items.Item(i).Selected = True
+                oListView = CType(sender, ListView)
+                For i = 0 To oListView.Items.Count - 1
+                    oListView.Items.Item(i).Selected = True
                 Next
         End Select
         ' Counts are refreshed after every key, including keys that changed nothing.
@@ -894,11 +894,11 @@ Partial Public Class frmDE_Indicator
     Private Sub FillClassification()
 
         Dim oRowView As DataRowView
-        Dim gsTempDirectory As String = gsFldrTemp + "/CF.xml"
+        Dim sCFFilePath As String = gsFldrTemp + "/CF.xml"
         Dim sContent As String = ""
 
         ' A CF.xml left from an earlier load is deleted first.
-        If System.IO.File.Exists(gsTempDirectory) Then System.IO.File.Delete(gsTempDirectory)
+        If System.IO.File.Exists(sCFFilePath) Then System.IO.File.Delete(sCFFilePath)
         ' Only the last row's CF_FlowChart is kept, and a DBNull becomes empty.
         For Each oRowView In ExecuteMethod("Get_IC_CF", New Object() {})
             sContent = CType(IIf(IsDBNull(oRowView("CF_FlowChart")), "", oRowView("CF_FlowChart").ToString), String)
@@ -906,12 +906,12 @@ Partial Public Class frmDE_Indicator
 
         ' With no diagram text, the AddFlow keeps whatever nodes it already shows.
         If sContent.Length > 0 Then
-            Dim fs As New System.IO.FileStream(gsTempDirectory, System.IO.FileMode.Create)
+            Dim fs As New System.IO.FileStream(sCFFilePath, System.IO.FileMode.Create)
             Dim sw As New System.IO.StreamWriter(fs)
             sw.Write(sContent)
             sw.Close() : fs.Close()
 
-            fs = New System.IO.FileStream(gsTempDirectory, System.IO.FileMode.Open)
+            fs = New System.IO.FileStream(sCFFilePath, System.IO.FileMode.Open)
             Dim xtr As New System.Xml.XmlTextReader(fs)
             ' Without a resolver, the reader fetches no external DTDs or entities named in the
             ' diagram XML.

@@ -278,37 +278,37 @@ Public Class frmDRC_RangeCheckReport
                             ' set text format for Data Value column
                             oExcelWorkSheet.Range(oExcelWorkSheet.cells(1, 4), oExcelWorkSheet.cells(Math.Min(nTotalRows * METADATA_ROW + 10, MAX_EXCEL_ROWS), 4)).NumberFormat = "@"
 
-                            For Each iRow As DataRowView In dv
+                            For Each oIUSRow As DataRowView In dv
                                 ' When Indicator changes write its metadata
-                                If iRow("IUSNID") <> iUsnId Then
-                                    iUsnId = iRow("IUSNID")
+                                If oIUSRow("IUSNID") <> iUsnId Then
+                                    iUsnId = oIUSRow("IUSNID")
 
                                     ' Make metadata captions bold
                                     oExcelWorkSheet.Range(oExcelWorkSheet.Cells(iRowIndex, 1), oExcelWorkSheet.Cells(iRowIndex + 5, 1)).Font.Bold = True
 
                                     oExcelWorkSheet.Cells(iRowIndex, 1) = "Indicator"
-                                    oExcelWorkSheet.Cells(iRowIndex, 2) = iRow("Indicator_Name")
+                                    oExcelWorkSheet.Cells(iRowIndex, 2) = oIUSRow("Indicator_Name")
 
                                     'text = Unit Name
                                     iRowIndex += 1
                                     oExcelWorkSheet.Cells(iRowIndex, 1) = "Unit"
-                                    oExcelWorkSheet.Cells(iRowIndex, 2) = iRow("Unit_Name")
+                                    oExcelWorkSheet.Cells(iRowIndex, 2) = oIUSRow("Unit_Name")
 
                                     'text = Subgroup
                                     iRowIndex += 1
                                     oExcelWorkSheet.Cells(iRowIndex, 1) = "Subgroup"
-                                    oExcelWorkSheet.Cells(iRowIndex, 2) = iRow("Subgroup_Val")
+                                    oExcelWorkSheet.Cells(iRowIndex, 2) = oIUSRow("Subgroup_Val")
 
                                     'text = Min Caption
                                     iRowIndex += 1
                                     oExcelWorkSheet.Cells(iRowIndex, 1) = "Min"
-                                    oExcelWorkSheet.Cells(iRowIndex, 2) = iRow("MIN_VALUE")
+                                    oExcelWorkSheet.Cells(iRowIndex, 2) = oIUSRow("MIN_VALUE")
 
                                     'text = Max Caption
                                     iRowIndex += 1
                                     oExcelWorkSheet.Cells(iRowIndex, 1) = "Max"
 
-                                    oExcelWorkSheet.Cells(iRowIndex, 2) = iRow("MAX_VALUE")
+                                    oExcelWorkSheet.Cells(iRowIndex, 2) = oIUSRow("MAX_VALUE")
 
                                     iRowIndex += 1
 
@@ -337,22 +337,22 @@ Public Class frmDRC_RangeCheckReport
 
 
                                         i = i + 1
-                                        Dim k As String
-                                        For Each iRow1 As DataRowView In dv
-                                            DataArr(i, 0) = iRow1("TIMEPERIOD")
-                                            DataArr(i, 1) = iRow1("AREA_ID")
-                                            DataArr(i, 2) = iRow1("AREA_NAME")
+                                        Dim sDataValue As String
+                                        For Each oRowView As DataRowView In dv
+                                            DataArr(i, 0) = oRowView("TIMEPERIOD")
+                                            DataArr(i, 1) = oRowView("AREA_ID")
+                                            DataArr(i, 2) = oRowView("AREA_NAME")
                                             ' A null data value is written as a single space.
-                                            k = (IIf(IsDBNull(iRow1("Data_Value")), " ", iRow1("Data_Value")))
-                                            If IsNumeric(k) Then
+                                            sDataValue = (IIf(IsDBNull(oRowView("Data_Value")), " ", oRowView("Data_Value")))
+                                            If IsNumeric(sDataValue) Then
                                                 ' Column D is text formatted, so numbers are stored
                                                 ' as typed. With a comma separator, "12.5" becomes
                                                 ' "12,5".
-                                                k = k.Replace(".", sSep)
+                                                sDataValue = sDataValue.Replace(".", sSep)
                                             End If
 
-                                            DataArr(i, 3) = k
-                                            DataArr(i, 4) = iRow1("IC_NAME")
+                                            DataArr(i, 3) = sDataValue
+                                            DataArr(i, 4) = oRowView("IC_NAME")
                                             i = i + 1
                                             ' Keeps the value below the maximum set by
                                             ' SetProgressbar(0, nTotalRows). The value mixes a
