@@ -1696,11 +1696,11 @@ Module AppGeneral
 
         ' Down jumps to the first cell of the last row and Up to the first row. This applies only
         ' with no modifier key held and only in the listed grid states.
-        Dim ActionMapEnumerator1 As GridKeyActionMapping = New GridKeyActionMapping(Keys.Down, UltraGridAction.LastRowFirstCell, UltraGridState.AddRowUIElementIsNotAvailable, UltraGridState.CellEditModeIsNotActive, SpecialKeys.All, SpecialKeys.None)
-        oGrid.KeyActionMappings.Add(ActionMapEnumerator1)
+        Dim oDownKeyMapping As GridKeyActionMapping = New GridKeyActionMapping(Keys.Down, UltraGridAction.LastRowFirstCell, UltraGridState.AddRowUIElementIsNotAvailable, UltraGridState.CellEditModeIsNotActive, SpecialKeys.All, SpecialKeys.None)
+        oGrid.KeyActionMappings.Add(oDownKeyMapping)
 
-        Dim ActionMapEnumerator3 As GridKeyActionMapping = New GridKeyActionMapping(Keys.Up, UltraGridAction.FirstRowFirstCell, UltraGridState.AddRowUIElementIsNotAvailable, UltraGridState.CellEditModeIsNotActive, SpecialKeys.All, SpecialKeys.None)
-        oGrid.KeyActionMappings.Add(ActionMapEnumerator3)
+        Dim oUpKeyMapping As GridKeyActionMapping = New GridKeyActionMapping(Keys.Up, UltraGridAction.FirstRowFirstCell, UltraGridState.AddRowUIElementIsNotAvailable, UltraGridState.CellEditModeIsNotActive, SpecialKeys.All, SpecialKeys.None)
+        oGrid.KeyActionMappings.Add(oUpKeyMapping)
     End Sub
     Public Sub setScrollbarsInGrid(ByRef grid As UltraGrid, ByVal vertical As Boolean, ByVal Horizontal As Boolean)
         Try
