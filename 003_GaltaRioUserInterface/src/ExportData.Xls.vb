@@ -54,8 +54,8 @@ Partial Friend Module ExportData
         Dim iTempCol As Integer
         Dim iNoCols As Integer
 
-        Dim iSkip1 As Integer
-        Dim iSkip2 As Integer
+        Dim iHeaderIndex As Integer
+        Dim iColumnIndex As Integer
         Dim sValue As String
         Dim sFile As String
 
@@ -149,8 +149,8 @@ Partial Friend Module ExportData
                     iBegRow = iRow
                     iCol = 1
 
-                    For iSkip1 = 0 To UBound(arrColumnNames) - 1
-                        .Cells(iRow, iCol) = arrColumnCaptions(iSkip1)
+                    For iHeaderIndex = 0 To UBound(arrColumnNames) - 1
+                        .Cells(iRow, iCol) = arrColumnCaptions(iHeaderIndex)
                         .Cells(iRow, iCol).Locked = True
                         iCol = iCol + 1
                     Next
@@ -172,8 +172,8 @@ Partial Friend Module ExportData
                         For llIndex = 0 To .Count - 1
                             iRow = iRow + 1
                             iCol = 1
-                            For iSkip2 = 0 To UBound(arrColumnNames) - 1
-                                If iSkip2 = 0 Then
+                            For iColumnIndex = 0 To UBound(arrColumnNames) - 1
+                                If iColumnIndex = 0 Then
                                     iTempCol = 1
                                 End If
 
@@ -186,10 +186,10 @@ Partial Friend Module ExportData
                                         ' 1, and each later matched column moves two further. For
                                         ' example, with "Name-GName-Desc-GDesc", Name reads GName
                                         ' and Desc reads GDesc.
-                                        If InStr(1, arrGlobalColumns(iRL), arrColumnNames(iSkip2)) > 0 Then
+                                        If InStr(1, arrGlobalColumns(iRL), arrColumnNames(iColumnIndex)) > 0 Then
                                             sStr = Split(arrGlobalColumns(iRL), "-")
 
-                                            If iSkip2 <> 0 Then
+                                            If iColumnIndex <> 0 Then
                                                 iTempCol = iTempCol + 2
                                             End If
 
@@ -207,13 +207,13 @@ Partial Friend Module ExportData
                                     Next
                                 End If
                                 ' DBNull values are written as empty cells.
-                                sValue = IIf(IsDBNull(.Item(llIndex)(arrColumnNames(iSkip2))), "", .Item(llIndex)(arrColumnNames(iSkip2)))
+                                sValue = IIf(IsDBNull(.Item(llIndex)(arrColumnNames(iColumnIndex))), "", .Item(llIndex)(arrColumnNames(iColumnIndex)))
                                 oSheet.Cells(iRow, iCol) = sValue
                                 If blnMapValue Then
                                     oSheet.Range(oSheet.Cells(iRow, iCol), oSheet.Cells(iRow, iCol)).Font.ColorIndex = 28
                                 End If
                                 iCol = iCol + 1
-                            Next iSkip2
+                            Next iColumnIndex
                         Next
                     End With
 
@@ -374,8 +374,8 @@ Partial Friend Module ExportData
                     iCol = 1
 
                     'Write field captions in heading
-                    For iSkip1 = 0 To UBound(strFieldArray) - 1
-                        .Cells(iRow, iCol) = strCaptionArray(iSkip1)
+                    For iHeaderIndex = 0 To UBound(strFieldArray) - 1
+                        .Cells(iRow, iCol) = strCaptionArray(iHeaderIndex)
                         .Cells(iRow, iCol).Locked = True
                         iCol = iCol + 1
                     Next
@@ -397,8 +397,8 @@ Partial Friend Module ExportData
                         For llIndex = 0 To .Count - 1
                             iRow = iRow + 1
                             iCol = 1
-                            For iSkip2 = 0 To UBound(strFieldArray) - 1
-                                If iSkip2 = 0 Then
+                            For iColumnIndex = 0 To UBound(strFieldArray) - 1
+                                If iColumnIndex = 0 Then
                                     iFieldCol = 1
                                 End If
 
@@ -408,10 +408,10 @@ Partial Friend Module ExportData
                                         ' Same "-" entry scheme as the grid branch: the index
                                         ' starts at 1 and moves by 2 for each later matched
                                         ' column.
-                                        If InStr(1, arrGlobalFields(iRL), strFieldArray(iSkip2)) > 0 Then
+                                        If InStr(1, arrGlobalFields(iRL), strFieldArray(iColumnIndex)) > 0 Then
                                             sFieldStr = Split(arrGlobalFields(iRL), "-")
 
-                                            If iSkip2 <> 0 Then
+                                            If iColumnIndex <> 0 Then
                                                 iFieldCol = iFieldCol + 2
                                             End If
 
@@ -425,14 +425,14 @@ Partial Friend Module ExportData
                                         End If
                                     Next
                                 End If
-                                sValue = IIf(IsDBNull(.Item(llIndex)(strFieldArray(iSkip2))), "", .Item(llIndex)(strFieldArray(iSkip2)))
+                                sValue = IIf(IsDBNull(.Item(llIndex)(strFieldArray(iColumnIndex))), "", .Item(llIndex)(strFieldArray(iColumnIndex)))
                                 oSheet.Cells(iRow, iCol) = sValue
                                 If blnMapValue Then
                                     oSheet.Range(oSheet.Cells(iRow, iCol), oSheet.Cells(iRow, iCol)).Font.ColorIndex = 28
                                 End If
 
                                 iCol = iCol + 1
-                            Next iSkip2
+                            Next iColumnIndex
                         Next
                     End With
 
