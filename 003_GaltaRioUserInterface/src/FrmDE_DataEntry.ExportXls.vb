@@ -34,13 +34,13 @@ Partial Public Class FrmDE_DataEntry
 
         Dim StrDir As String
         Dim dir1 As String
-        Dim arrDir As String()
+        Dim arrIndicators As String()
         Dim strSou As String
         Dim str1 As String
         Dim rowI As Integer
-        Dim arrSou As String()
+        Dim arrUnits As String()
 
-        Dim objT1 As Threading.Thread
+        Dim oCurThread As Threading.Thread
 
         Dim rsGeo As DataRowCollection
 
@@ -110,11 +110,11 @@ Partial Public Class FrmDE_DataEntry
 
                 If col = 7 Then
                     ' With no rows StrDir stays empty, and Split still returns one empty entry.
-                    arrDir = StrDir.Split("%"c)
+                    arrIndicators = StrDir.Split("%"c)
                 End If
 
                 If col = 8 Then
-                    arrSou = StrDir.Split("%"c)
+                    arrUnits = StrDir.Split("%"c)
                 End If
 
             Next
@@ -135,13 +135,13 @@ Partial Public Class FrmDE_DataEntry
 
             Me.Refresh()
             Me.Cursor = Cursors.WaitCursor
-            objT1 = Threading.Thread.CurrentThread
-            Dim oCurCulBackup As System.Globalization.CultureInfo = objT1.CurrentCulture
+            oCurThread = Threading.Thread.CurrentThread
+            Dim oCurCulBackup As System.Globalization.CultureInfo = oCurThread.CurrentCulture
 
             Try
                 ' Excel is driven under en-US, and the original culture comes back in the Finally
                 ' even on failure.
-                objT1.CurrentCulture = New System.Globalization.CultureInfo("en-US")
+                oCurThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
 
                 'Create seperate sheet for each indicator wherein this indicator is linked with units and time periods.
                 dir1 = gfrmMain.savetplFile.FileName.Replace(Path.GetFileName(gfrmMain.savetplFile.FileName), CStr(IIf(gfrmMain.savetplFile.FileName.IndexOf("Data_") = -1, "Data_", "") & Path.GetFileName(gfrmMain.savetplFile.FileName)))
@@ -160,7 +160,7 @@ Partial Public Class FrmDE_DataEntry
 
                 ' The maximum is the indicator count. The bar moves once per indicator, after all
                 ' its units.
-                AppGeneral.SetProgressbar(0, arrDir.Length)
+                AppGeneral.SetProgressbar(0, arrIndicators.Length)
                 goStatusBar.progressBar.Value = 0
 
                 Dim TempView As DataView = oDv
@@ -171,13 +171,13 @@ Partial Public Class FrmDE_DataEntry
                     TempView.Sort = msSort
                 End If
 
-                For coll = 0 To (arrDir.Length - 1)
+                For coll = 0 To (arrIndicators.Length - 1)
 
-                    For roww = 0 To arrSou.Length - 1
+                    For roww = 0 To arrUnits.Length - 1
 
                         ' Names pass through RemoveQuotes because they are placed inside
                         ' single-quoted filter literals.
-                        TempView.RowFilter = "Indicator_name = '" & RemoveQuotes(arrDir(coll)) & "' and Unit_Name = '" & RemoveQuotes(arrSou(roww)) & "'"
+                        TempView.RowFilter = "Indicator_name = '" & RemoveQuotes(arrIndicators(coll)) & "' and Unit_Name = '" & RemoveQuotes(arrUnits(roww)) & "'"
                         If TempView.Count <> 0 Then
 
                             'Fetch sector and class for the selected indicator
@@ -223,8 +223,8 @@ Partial Public Class FrmDE_DataEntry
                             objsheet.Cells(3, 2) = strTem
                             objsheet.Cells(4, 2) = strSou
 
-                            objsheet.Cells(5, 2) = arrDir(coll)
-                            objsheet.Cells(7, 2) = arrSou(roww)
+                            objsheet.Cells(5, 2) = arrIndicators(coll)
+                            objsheet.Cells(7, 2) = arrUnits(roww)
                             objsheet.Cells(3, 1) = "Sector"
                             objsheet.Cells(4, 1) = "Class"
                             objsheet.Cells(5, 1) = "Indicator"
@@ -321,7 +321,7 @@ Partial Public Class FrmDE_DataEntry
             Catch objErr As Exception
                 ShowErrorMessage(objErr)
             Finally
-                objT1.CurrentCulture = oCurCulBackup
+                oCurThread.CurrentCulture = oCurCulBackup
             End Try
 
         Catch objErr As Exception
