@@ -685,24 +685,24 @@ Partial Public Class frmDC_HomeFlash
             dGroupsAvailable = dGroupsAvailable - 1
         End If
 
-        Dim ww As StreamWriter = Nothing
+        Dim swFlashTxt As StreamWriter = Nothing
         Try
             ' The old file is deleted first because the writer below opens in append mode. Without
             ' the delete, each call would add another "v=N" to the end. File.Delete does not throw
             ' when the file is absent.
             File.Delete(msFlashTxtFile)
-            ww = New StreamWriter(msFlashTxtFile, True)
+            swFlashTxt = New StreamWriter(msFlashTxtFile, True)
             Dim sDefaultVarString As String = "v=" & dGroupsAvailable
             ' msTotalGroupAvailable changes only when this line is reached. Until the first call
             ' it is Nothing, and after a failure before this point it keeps its earlier value.
             msTotalGroupAvailable = sDefaultVarString
-            ww.Write(sDefaultVarString)
+            swFlashTxt.Write(sDefaultVarString)
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
 
         Finally
             ' Closing in Finally flushes the text and releases var.txt even when Write throws.
-            If ww IsNot Nothing Then ww.Close()
+            If swFlashTxt IsNot Nothing Then swFlashTxt.Close()
         End Try
 
     End Sub
