@@ -60,8 +60,8 @@ Partial Public Class FrmDE_DataEntry
         Dim strAddress As String
         Dim strLastCol As String
         Dim strLastRow As String
-        Dim u As Long
-        Dim v As Long
+        Dim lLastRow As Long
+        Dim lLastCol As Long
         Dim r As Long
         Dim sVal As Object(,)
         Dim sAppraiserName As String
@@ -165,17 +165,17 @@ Partial Public Class FrmDE_DataEntry
                         rngData = mExcelApp.Range("A11", strLastCol & strLastRow)
                         sVal = rngData.Value
 
-                        u = sVal.GetUpperBound(0)
-                        v = sVal.GetUpperBound(1)
+                        lLastRow = sVal.GetUpperBound(0)
+                        lLastCol = sVal.GetUpperBound(1)
 
                         'Progressbar support
                         dhIUS_Gids_IUS.Clear()
                         dhIUS_Gids_Subgroup.Clear()
-                        AppGeneral.SetProgressbar(0, u)
+                        AppGeneral.SetProgressbar(0, lLastRow)
 
                         'This is the row & Col loop 
-                        For r = 1 To u
-                            For c1 = 1 To v
+                        For r = 1 To lLastRow
+                            For c1 = 1 To lLastCol
 
                                 If CStr(sVal(r, c1)) Is Nothing Then
                                     Continue For
@@ -230,7 +230,7 @@ Partial Public Class FrmDE_DataEntry
 
                                         If dhIUS_Gids_Subgroup(strArea) Is Nothing Then
 
-                                            If v < 12 Then
+                                            If lLastCol < 12 Then
                                                 strTemp = sVal(r, 5).ToString()
                                                 strGID_Unit = strUnit_Name
                                                 strGID_Ind = strInd_Name
