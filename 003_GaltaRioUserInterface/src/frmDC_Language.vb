@@ -221,19 +221,19 @@ Public Class frmDC_Language
 
 
     Private Sub cmdLngFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdLngFile.Click
-        Dim D As OpenFileDialog = gfrmMain.opentplFile
-        D.Filter = "XML Files(*.xml)|*.xml"
-        D.Multiselect = True ' multiple files
+        Dim oOpenDialog As OpenFileDialog = gfrmMain.opentplFile
+        oOpenDialog.Filter = "XML Files(*.xml)|*.xml"
+        oOpenDialog.Multiselect = True ' multiple files
 
-        If D.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If oOpenDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Me.Cursor = Cursors.WaitCursor
 
-            SetProgressbar(0, D.FileNames.Length)
+            SetProgressbar(0, oOpenDialog.FileNames.Length)
             goStatusBar.progressBar.Value = 0
             ' for each selected file name in the dialog
             Dim selectedFileName As String
             Dim aFileNameVal As New DI5_FileNameCheck.DI5_FileNameCheck
-            For Each selectedFileName In D.FileNames
+            For Each selectedFileName In oOpenDialog.FileNames
 
                 aFileNameVal.FileName = System.IO.Path.GetFileNameWithoutExtension(selectedFileName)
                 ' Files with invalid names are skipped without advancing the progress bar, so the
@@ -261,18 +261,18 @@ Public Class frmDC_Language
             goStatusBar.progressBar.Visible = False
             Me.Cursor = Cursors.Default
         End If
-        D = Nothing
+        oOpenDialog = Nothing
     End Sub
 
     Private Sub showDefaultLanguage()
         If (lstVew_LngName.Items.Count > 0) Then
             Dim fileLocation As String = gsFldrTemp & "/customization/Pref.xml" 'default location
-            Dim te As DI5_INIFile.DI5_IniFileReader
+            Dim oIniReader As DI5_INIFile.DI5_IniFileReader
             Dim defaultLang As String
             Dim i As Integer
             Try
-                te = New DI5_INIFile.DI5_IniFileReader(fileLocation)
-                With te
+                oIniReader = New DI5_INIFile.DI5_IniFileReader(fileLocation)
+                With oIniReader
                     defaultLang = .GetIniValue("language", "languagename")
                     With lstVew_LngName
                         For i = 0 To .Items.Count - 1
@@ -285,7 +285,7 @@ Public Class frmDC_Language
                         Next
                     End With
                 End With
-                te = Nothing
+                oIniReader = Nothing
             Catch expt As Exception
                 ShowErrorMessage(expt)
 
@@ -415,10 +415,10 @@ Public Class frmDC_Language
     ''' </summary>
     Private Sub getValueFrmPREF()
         Dim fileLocation As String = gsFldrTemp & "/customization/Pref.xml" 'default location
-        Dim te As DI5_INIFile.DI5_IniFileReader
+        Dim oIniReader As DI5_INIFile.DI5_IniFileReader
         Try
-            te = New DI5_INIFile.DI5_IniFileReader(fileLocation)
-            With te
+            oIniReader = New DI5_INIFile.DI5_IniFileReader(fileLocation)
+            With oIniReader
                 txtfont.Text = .GetIniValue("language", "fontname")
                 If (LstFont.FindStringExact(txtfont.Text) <> -1) Then
                     LstFont.SelectedItem = txtfont.Text
@@ -443,7 +443,7 @@ Public Class frmDC_Language
                     txtStyle.Text = ""
                 End If
             End With
-            te = Nothing
+            oIniReader = Nothing
         Catch expt As Exception
             ShowErrorMessage(expt)
 
