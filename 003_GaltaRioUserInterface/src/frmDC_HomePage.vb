@@ -95,25 +95,25 @@ Partial Public Class frmDC_HomePage
 
   Public Sub ApplyUserPreferences()
     AppGeneral2.ApplyFont(Me)
-    Dim x As XmlDocument = AppGeneral2.GetLanguageFile("")
+    Dim oLngDoc As XmlDocument = AppGeneral2.GetLanguageFile("")
     Try
-      uc_DI5_CaptionBar.diprop_CaptionLeft = AppGeneral2.GetLngStringValue(x, "DC_STEP_2")
+      uc_DI5_CaptionBar.diprop_CaptionLeft = AppGeneral2.GetLngStringValue(oLngDoc, "DC_STEP_2")
       uc_DI5_CaptionBar.diprop_CaptionRight = ""
       uc_DI5_NavigationBar1.diprop_SetForms = AppGeneral.garrDCForms
-      AppGeneral.SetNavigationBarText(x, uc_DI5_NavigationBar1)
-      lblLinkonthisImg.Text = AppGeneral2.GetLngStringValue(x, "SET_LINK_ONTHIS_IMAGE")
-      lblStartupImg.Text = AppGeneral2.GetLngStringValue(x, "SET_SHOW_STARTUP_IMAGE")
-      lblProdImgBttm.Text = AppGeneral2.GetLngStringValue(x, "SET_PRODUCT_IMAGE_BOTTOM")
-      lblSetProdImg.Text = AppGeneral2.GetLngStringValue(x, "SET_PRODUCT_IMAGE")
-      ToolTip1.SetToolTip(cmdbttmImg1_Remove, AppGeneral2.GetLngStringValue(x, "REMOVE"))
-      ToolTip1.SetToolTip(cmdbttmImg2_Remove, AppGeneral2.GetLngStringValue(x, "REMOVE"))
+      AppGeneral.SetNavigationBarText(oLngDoc, uc_DI5_NavigationBar1)
+      lblLinkonthisImg.Text = AppGeneral2.GetLngStringValue(oLngDoc, "SET_LINK_ONTHIS_IMAGE")
+      lblStartupImg.Text = AppGeneral2.GetLngStringValue(oLngDoc, "SET_SHOW_STARTUP_IMAGE")
+      lblProdImgBttm.Text = AppGeneral2.GetLngStringValue(oLngDoc, "SET_PRODUCT_IMAGE_BOTTOM")
+      lblSetProdImg.Text = AppGeneral2.GetLngStringValue(oLngDoc, "SET_PRODUCT_IMAGE")
+      ToolTip1.SetToolTip(cmdbttmImg1_Remove, AppGeneral2.GetLngStringValue(oLngDoc, "REMOVE"))
+      ToolTip1.SetToolTip(cmdbttmImg2_Remove, AppGeneral2.GetLngStringValue(oLngDoc, "REMOVE"))
       ' Set after ApplyFont so both buttons end at 73 x 21 whatever the font step did.
       cmdbttmImg1_Remove.Size = New Size(73, 21)
       cmdbttmImg2_Remove.Size = New Size(73, 21)
     Catch ex As Exception
       AppGeneral.ShowErrorMessage(ex)
     Finally
-      x = Nothing
+      oLngDoc = Nothing
     End Try
   End Sub
   Private Sub chkBx_ImgLink_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkBx_ImgLink.CheckedChanged
