@@ -451,7 +451,7 @@ Partial Public Class FrmDE_DataEntry
         Dim sQuery As String = ""
         Dim dtResult As DataTable
         Dim drResult As DataRow
-        Dim sIUSVage As String
+        Dim sLinkedICNid As String
         Dim sIUSExistance As String = String.Empty
 
         Dim sParentICIN As String = String.Empty
@@ -464,8 +464,8 @@ Partial Public Class FrmDE_DataEntry
                 Return False
             End If
 
-            sIUSVage = AppGeneral.goDE_DB.ExecuteScalar(AppGeneral.goDE_Queries.CheckIUSExistance_IUS(sIUSid, sSourceId))
-            If sIUSVage Is Nothing Then
+            sLinkedICNid = AppGeneral.goDE_DB.ExecuteScalar(AppGeneral.goDE_Queries.CheckIUSExistance_IUS(sIUSid, sSourceId))
+            If sLinkedICNid Is Nothing Then
                 AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.InsertSourceIUS_IUS(sIUSid, sSourceId))
                 AppGeneral2.TruncateTransactionLog()
             End If
@@ -475,8 +475,8 @@ Partial Public Class FrmDE_DataEntry
 
             ' The same check-then-insert is repeated for the parent classification of the
             ' source. The link is inserted only when ExecuteScalar finds no row.
-            sIUSVage = AppGeneral.goDE_DB.ExecuteScalar(AppGeneral.goDE_Queries.CheckIUSExistance_IUS(sIUSid, sParentICIN))
-            If sIUSVage Is Nothing Then
+            sLinkedICNid = AppGeneral.goDE_DB.ExecuteScalar(AppGeneral.goDE_Queries.CheckIUSExistance_IUS(sIUSid, sParentICIN))
+            If sLinkedICNid Is Nothing Then
                 AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.InsertSourceIUS_IUS(sIUSid, sParentICIN))
                 AppGeneral2.TruncateTransactionLog()
             End If
