@@ -22,10 +22,10 @@ Public Class DbColumnInfoFactory
         Dim oConn As OleDbConnection
         Dim dTbl As DataTable
         Dim sCol As String = String.Empty
-        Dim dStringMaxLen As Long = 0
+        Dim lStringMaxLen As Long = 0
         Dim dSchemaTbl As DataTable
         Dim oDR As DataRow
-        Dim oDt As DataRow
+        Dim oColumnRow As DataRow
         Dim oRestrictions(3) As Object
 
         Try
@@ -49,15 +49,15 @@ Public Class DbColumnInfoFactory
 
                 dTbl = oConn.GetOleDbSchemaTable(OleDbSchemaGuid.Columns, oRestrictions)
 
-                For Each oDt In dTbl.Rows
-                    sCol = oDt.Item("COLUMN_NAME").ToString
+                For Each oColumnRow In dTbl.Rows
+                    sCol = oColumnRow.Item("COLUMN_NAME").ToString
                     ' Columns with no character maximum length are skipped. When a column name
                     ' appears in several tables, the first table read supplies its length.
-                    If Not IsDBNull(oDt.Item("CHARACTER_MAXIMUM_LENGTH")) And Not _DbColumns.ContainsKey(sCol) Then
-                        dStringMaxLen = CLng(oDt.Item("CHARACTER_MAXIMUM_LENGTH"))
-                        _DbColumns.Add(sCol, New DbColumnInfo(sCol, dStringMaxLen))
+                    If Not IsDBNull(oColumnRow.Item("CHARACTER_MAXIMUM_LENGTH")) And Not _DbColumns.ContainsKey(sCol) Then
+                        lStringMaxLen = CLng(oColumnRow.Item("CHARACTER_MAXIMUM_LENGTH"))
+                        _DbColumns.Add(sCol, New DbColumnInfo(sCol, lStringMaxLen))
                     End If
-                Next oDt
+                Next oColumnRow
 
             Next oDR
 
