@@ -137,23 +137,23 @@ Module AppGeneral2
     Public Sub CreateLinkTable(ByVal sTargetDatabase As String, ByVal sSourceDatabase As String, ByVal sTargetTable As String, ByVal sSourceTable As String, Optional ByRef oDI5DB As DI5_DB.DataBase = Nothing)
         Dim cat As ADOX.Catalog = New ADOX.Catalog()
         Dim tbl As ADOX.Table
-        Dim cnt As ADODB.Connection = New ADODB.Connection
+        Dim oConn As ADODB.Connection = New ADODB.Connection
         Dim dtTable As DataTable
         Dim sSchemaTableName As String
         Dim sTmp As String
         Dim oDB As DI5_DB.DataBase
 
-        cnt.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sTargetDatabase & ";Jet OLEDB:database password=YOUR_DB_PASSWORD"
+        oConn.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sTargetDatabase & ";Jet OLEDB:database password=YOUR_DB_PASSWORD"
 
-        cnt.Open()
+        oConn.Open()
 
         ' Dropping first lets the link be recreated. The error is ignored because the table may
         ' not exist yet.
         Try
-            cnt.Execute("Drop table [" & sTargetTable & "]")
+            oConn.Execute("Drop table [" & sTargetTable & "]")
         Catch ex As Exception
         End Try
-        cat.ActiveConnection = cnt
+        cat.ActiveConnection = oConn
 
         tbl = New ADOX.Table()
         tbl.ParentCatalog = cat
@@ -169,8 +169,8 @@ Module AppGeneral2
             sTmp = tbl.Name & "    " & tbl.Columns.Count
         Next
         cat = Nothing
-        cnt.Close()
-        cnt = Nothing
+        oConn.Close()
+        oConn = Nothing
 
         sSchemaTableName = ""
         ' Reopens the target database until its schema lists the new linked table. The only exit
