@@ -1037,15 +1037,15 @@ Module AppGeneral2
     Public Sub PasteGridCell(ByVal oGrid As UltraGrid, ByVal oDS As DataSet, ByVal oTblName As String, ByVal ColName As String, ByVal ColGID As String, Optional ByVal iColSubval As Integer = 0)
         Dim oDRow As DataRow
         Dim oT_oDRow() As DataRow
-        Dim iObj As IDataObject
+        Dim oClipData As IDataObject
         Dim bExceeded As Boolean
 
-        iObj = Clipboard.GetDataObject
+        oClipData = Clipboard.GetDataObject
         Dim oActiveCell As UltraGridCell
         oActiveCell = oGrid.ActiveCell
 
-        If iObj.GetDataPresent("System.String", True) Then
-            Dim oStrReader As StringReader = New StringReader(CStr(iObj.GetData("System.String")))
+        If oClipData.GetDataPresent("System.String", True) Then
+            Dim oStrReader As StringReader = New StringReader(CStr(oClipData.GetData("System.String")))
 
             If oActiveCell IsNot Nothing Then
 
