@@ -1608,8 +1608,8 @@ Module AppGeneral2
     Public Sub SetUpdateAndDeleteCommand(ByRef oDA As OleDb.OleDbDataAdapter, ByRef oDS As DataSet, ByRef oConnection As OleDb.OleDbConnection, ByVal sDT_Name As String, ByVal sTablePrefix As String, ByVal sLngCode As String)
 
         ' Update command for data adapter
-        Dim updateDA As OleDb.OleDbCommand
-        Dim deleteDA As OleDb.OleDbCommand
+        Dim updateCmd As OleDb.OleDbCommand
+        Dim deleteCmd As OleDb.OleDbCommand
         Dim UpdateParam As OleDb.OleDbParameter
         Dim KeyParam As OleDb.OleDbParameter
         Dim sCol_Update_Name As String = ""
@@ -1642,32 +1642,32 @@ Module AppGeneral2
             ' be added in the order their placeholders appear in the SQL, value first and key
             ' second.
             sSqlUpdate = "UPDATE " & sTbl_Name & " SET " & sCol_Update_Name & " = @UpdateCol " & " WHERE " & sCol_Key_Name & " = @KeyCol"
-            updateDA = New OleDb.OleDbCommand(sSqlUpdate, oConnection)
+            updateCmd = New OleDb.OleDbCommand(sSqlUpdate, oConnection)
             UpdateParam = New OleDb.OleDbParameter("@UpdateCol", OleDb.OleDbType.Char)
             UpdateParam.SourceColumn = sCol_Update_Name
             UpdateParam.SourceVersion = DataRowVersion.Current
-            updateDA.Parameters.Add(UpdateParam)
+            updateCmd.Parameters.Add(UpdateParam)
             KeyParam = New OleDb.OleDbParameter("@KeyCol", OleDb.OleDbType.Integer)
             KeyParam.SourceColumn = sCol_Key_Name
             ' The key is bound to the Original row version, so an edit that changes the key column
             ' still targets the row as it was loaded.
             KeyParam.SourceVersion = DataRowVersion.Original
-            updateDA.Parameters.Add(KeyParam)
+            updateCmd.Parameters.Add(KeyParam)
 
-            oDA.UpdateCommand = updateDA
+            oDA.UpdateCommand = updateCmd
         Catch ex As Exception
             ShowErrorMessage(ex)
         End Try
 
         Try
             sSqlDelete = "Delete from " & sTbl_Name & " where " & sCol_Key_Name & " =@KeyCol"
-            deleteDA = New OleDb.OleDbCommand(sSqlDelete, oConnection)
+            deleteCmd = New OleDb.OleDbCommand(sSqlDelete, oConnection)
             KeyParam = New OleDb.OleDbParameter("@KeyCol", OleDb.OleDbType.Integer)
             KeyParam.SourceColumn = sCol_Key_Name
             KeyParam.SourceVersion = DataRowVersion.Original
-            deleteDA.Parameters.Add(KeyParam)
+            deleteCmd.Parameters.Add(KeyParam)
 
-            oDA.DeleteCommand = deleteDA
+            oDA.DeleteCommand = deleteCmd
         Catch ex As Exception
             ShowErrorMessage(ex)
         End Try
