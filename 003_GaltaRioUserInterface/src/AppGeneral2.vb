@@ -320,14 +320,14 @@ Module AppGeneral2
                 Dim sTmpTplFile As String = Path.ChangeExtension(sSrcFile, ".tpl")
                 Dim oTplDB As DI5_DB.DataBase = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sTmpTplFile, "YOUR_DB_PASSWORD", "", "")
                 Dim sPrefix = oTplDB.ExecuteScalar(goDA_Queries.Import_Prefix()) & "_"
-                Dim dtLang As DataView = oTplDB.ExtractDataView(goDA_Queries.GetDefaultLanguages(sPrefix, False))
+                Dim dvLang As DataView = oTplDB.ExtractDataView(goDA_Queries.GetDefaultLanguages(sPrefix, False))
 
                 ' --- Delete the Data in Pi tables
                 oTplDB.ExecuteNonQuery("DELETE FROM " & sPrefix & "Data")
                 oTplDB.ExecuteNonQuery("DELETE FROM " & sPrefix & "TimePeriod")
 
                 Dim oDRV As DataRowView
-                For Each oDRV In dtLang
+                For Each oDRV In dvLang
                     ' Column 1 of the language view holds the code used in table names. In each
                     ' language, only SR classifications and footnotes other than NId -1 are
                     ' removed.
@@ -335,8 +335,8 @@ Module AppGeneral2
                     oTplDB.ExecuteNonQuery("DELETE FROM " & sPrefix & "FootNote_" & oDRV.Item(1) & " WHERE FootNote_NId<>-1")
                 Next
 
-                dtLang.Dispose()
-                dtLang = Nothing
+                dvLang.Dispose()
+                dvLang = Nothing
 
                 oTplDB.Dispose()
                 oTplDB = Nothing
@@ -1189,7 +1189,7 @@ Module AppGeneral2
         ' language's footnote table.
         Dim sFootnotetoDelete As String = "0"
         Dim oDI5DB As DI5_DB.DataBase
-        Dim dtVew As DataView
+        Dim dvLanguages As DataView
         Dim sPrefix As Object
         Dim ls_DeleteDataNid As New Generic.List(Of String)
         Dim sDeleteNids As String
@@ -1201,7 +1201,7 @@ Module AppGeneral2
         Try
             oDI5DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, filename, "YOUR_DB_PASSWORD", "", "")
             sPrefix = oDI5DB.ExecuteScalar(goDA_Queries.Import_Prefix()) & "_"
-            dtVew = oDI5DB.ExtractDataView(goDA_Queries.GetDefaultLanguages(sPrefix, False))
+            dvLanguages = oDI5DB.ExtractDataView(goDA_Queries.GetDefaultLanguages(sPrefix, False))
 
             'Delete DataValues For given filename that has unmatched Unit/Subg/Ind between odc file and dt file
             sTmp = goDA_Queries.DT_GetDataNidForUnmatchedIUS(sPrefix)
@@ -1244,7 +1244,7 @@ Module AppGeneral2
                 sFootnotetoDelete = sFootnotetoDelete & "," & fRow.Item("Footnote_Nid").ToString
             Next
 
-            For Each oRow In dtVew
+            For Each oRow In dvLanguages
                 sTmp = goDA_Queries.DT_DeleteFootnote(sPrefix, "_" & oRow.Item("Language_Code"), sFootnotetoDelete)
                 oDI5DB.ExecuteNonQuery(sTmp)
             Next
@@ -1254,8 +1254,8 @@ Module AppGeneral2
                 ocdn.CheckDataNidExistenceForNotes()
             End If
 
-            dtVew.Dispose()
-            dtVew = Nothing
+            dvLanguages.Dispose()
+            dvLanguages = Nothing
             oDI5DB.Dispose()
             oDI5DB = Nothing
 
