@@ -408,7 +408,7 @@ Partial Public Class FrmDE_DataEntry
 
 	Private Sub pasteTranslatedCell()
 		Dim iColumnIndex As Integer
-		Dim iData As IDataObject = Clipboard.GetDataObject()
+		Dim oClipData As IDataObject = Clipboard.GetDataObject()
 		Dim destCell As UltraGridCell
 		If UltraGrid.ActiveCell Is Nothing Then
 			Exit Sub
@@ -421,8 +421,8 @@ Partial Public Class FrmDE_DataEntry
 		destCell = UltraGrid.ActiveCell
 		Dim strData As String
 
-		If iData.GetDataPresent("System.String", True) Then
-			Dim sr As New StringReader(CStr(iData.GetData("System.String")))
+		If oClipData.GetDataPresent("System.String", True) Then
+			Dim sr As New StringReader(CStr(oClipData.GetData("System.String")))
 
 			If Not destCell Is Nothing Then
 				iColumnIndex = destCell.Column.Index
