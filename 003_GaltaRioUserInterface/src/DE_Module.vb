@@ -577,7 +577,7 @@ Module DE_Module
 
 
 
-    Private Sub Button4_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PlayPhoneCallSound(ByVal sender As Object, ByVal e As EventArgs)
         gsSoundFile = Application.StartupPath & "\phonecall@hp-yays.wav"
         Dim th As New System.Threading.Thread(AddressOf PlayMusic)
         th.Start()
