@@ -962,7 +962,7 @@ Public Class frmDC_Contents
 
     End Sub
 
-    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picUp.Click
+    Private Sub picUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picUp.Click
         Dim oldRowIndex As Integer
         Dim newRowIndex As Integer
 

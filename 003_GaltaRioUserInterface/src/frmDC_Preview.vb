@@ -83,7 +83,7 @@ Public Class frmDC_Preview
     ''' Activated fires on every return to this form, so all loading below repeats; that is why old
     ''' images are disposed before each reload.
     ''' </summary>
-    Private Sub frmHome_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Cursor = Cursors.WaitCursor
         ApplyUserPreferences()
         ' Label texts are set before ActivateForm so the AutoSize widths used to centre the
@@ -803,7 +803,7 @@ Public Class frmDC_Preview
 
 #End Region
 
-    Private Sub PictureBox6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picNewLink_Hd_Others.Click
+    Private Sub picNewLink_Hd_Others_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picNewLink_Hd_Others.Click
 
     End Sub
 End Class
