@@ -137,23 +137,23 @@ Module AppGeneral2
     Public Sub CreateLinkTable(ByVal sTargetDatabase As String, ByVal sSourceDatabase As String, ByVal sTargetTable As String, ByVal sSourceTable As String, Optional ByRef oDI5DB As DI5_DB.DataBase = Nothing)
         Dim cat As ADOX.Catalog = New ADOX.Catalog()
         Dim tbl As ADOX.Table
-        Dim cnt As ADODB.Connection = New ADODB.Connection
+        Dim oConn As ADODB.Connection = New ADODB.Connection
         Dim dtTable As DataTable
         Dim sSchemaTableName As String
         Dim sTmp As String
         Dim oDB As DI5_DB.DataBase
 
-        cnt.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sTargetDatabase & ";Jet OLEDB:database password=YOUR_DB_PASSWORD"
+        oConn.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sTargetDatabase & ";Jet OLEDB:database password=YOUR_DB_PASSWORD"
 
-        cnt.Open()
+        oConn.Open()
 
         ' Dropping first lets the link be recreated. The error is ignored because the table may
         ' not exist yet.
         Try
-            cnt.Execute("Drop table [" & sTargetTable & "]")
+            oConn.Execute("Drop table [" & sTargetTable & "]")
         Catch ex As Exception
         End Try
-        cat.ActiveConnection = cnt
+        cat.ActiveConnection = oConn
 
         tbl = New ADOX.Table()
         tbl.ParentCatalog = cat
@@ -169,8 +169,8 @@ Module AppGeneral2
             sTmp = tbl.Name & "    " & tbl.Columns.Count
         Next
         cat = Nothing
-        cnt.Close()
-        cnt = Nothing
+        oConn.Close()
+        oConn = Nothing
 
         sSchemaTableName = ""
         ' Reopens the target database until its schema lists the new linked table. The only exit
@@ -320,14 +320,14 @@ Module AppGeneral2
                 Dim sTmpTplFile As String = Path.ChangeExtension(sSrcFile, ".tpl")
                 Dim oTplDB As DI5_DB.DataBase = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, sTmpTplFile, "YOUR_DB_PASSWORD", "", "")
                 Dim sPrefix = oTplDB.ExecuteScalar(goDA_Queries.Import_Prefix()) & "_"
-                Dim dtLang As DataView = oTplDB.ExtractDataView(goDA_Queries.GetDefaultLanguages(sPrefix, False))
+                Dim dvLang As DataView = oTplDB.ExtractDataView(goDA_Queries.GetDefaultLanguages(sPrefix, False))
 
                 ' --- Delete the Data in Pi tables
                 oTplDB.ExecuteNonQuery("DELETE FROM " & sPrefix & "Data")
                 oTplDB.ExecuteNonQuery("DELETE FROM " & sPrefix & "TimePeriod")
 
                 Dim oDRV As DataRowView
-                For Each oDRV In dtLang
+                For Each oDRV In dvLang
                     ' Column 1 of the language view holds the code used in table names. In each
                     ' language, only SR classifications and footnotes other than NId -1 are
                     ' removed.
@@ -335,8 +335,8 @@ Module AppGeneral2
                     oTplDB.ExecuteNonQuery("DELETE FROM " & sPrefix & "FootNote_" & oDRV.Item(1) & " WHERE FootNote_NId<>-1")
                 Next
 
-                dtLang.Dispose()
-                dtLang = Nothing
+                dvLang.Dispose()
+                dvLang = Nothing
 
                 oTplDB.Dispose()
                 oTplDB = Nothing
@@ -1037,15 +1037,15 @@ Module AppGeneral2
     Public Sub PasteGridCell(ByVal oGrid As UltraGrid, ByVal oDS As DataSet, ByVal oTblName As String, ByVal ColName As String, ByVal ColGID As String, Optional ByVal iColSubval As Integer = 0)
         Dim oDRow As DataRow
         Dim oT_oDRow() As DataRow
-        Dim iObj As IDataObject
+        Dim oClipData As IDataObject
         Dim bExceeded As Boolean
 
-        iObj = Clipboard.GetDataObject
+        oClipData = Clipboard.GetDataObject
         Dim oActiveCell As UltraGridCell
         oActiveCell = oGrid.ActiveCell
 
-        If iObj.GetDataPresent("System.String", True) Then
-            Dim oStrReader As StringReader = New StringReader(CStr(iObj.GetData("System.String")))
+        If oClipData.GetDataPresent("System.String", True) Then
+            Dim oStrReader As StringReader = New StringReader(CStr(oClipData.GetData("System.String")))
 
             If oActiveCell IsNot Nothing Then
 
@@ -1189,7 +1189,7 @@ Module AppGeneral2
         ' language's footnote table.
         Dim sFootnotetoDelete As String = "0"
         Dim oDI5DB As DI5_DB.DataBase
-        Dim dtVew As DataView
+        Dim dvLanguages As DataView
         Dim sPrefix As Object
         Dim ls_DeleteDataNid As New Generic.List(Of String)
         Dim sDeleteNids As String
@@ -1201,7 +1201,7 @@ Module AppGeneral2
         Try
             oDI5DB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, filename, "YOUR_DB_PASSWORD", "", "")
             sPrefix = oDI5DB.ExecuteScalar(goDA_Queries.Import_Prefix()) & "_"
-            dtVew = oDI5DB.ExtractDataView(goDA_Queries.GetDefaultLanguages(sPrefix, False))
+            dvLanguages = oDI5DB.ExtractDataView(goDA_Queries.GetDefaultLanguages(sPrefix, False))
 
             'Delete DataValues For given filename that has unmatched Unit/Subg/Ind between odc file and dt file
             sTmp = goDA_Queries.DT_GetDataNidForUnmatchedIUS(sPrefix)
@@ -1242,7 +1242,7 @@ Module AppGeneral2
                 sFootnotetoDelete = sFootnotetoDelete & "," & fRow.Item("Footnote_Nid").ToString
             Next
 
-            For Each oRow In dtVew
+            For Each oRow In dvLanguages
                 sTmp = goDA_Queries.DT_DeleteFootnote(sPrefix, "_" & oRow.Item("Language_Code"), sFootnotetoDelete)
                 oDI5DB.ExecuteNonQuery(sTmp)
             Next
@@ -1252,8 +1252,8 @@ Module AppGeneral2
                 ocdn.CheckDataNidExistenceForNotes()
             End If
 
-            dtVew.Dispose()
-            dtVew = Nothing
+            dvLanguages.Dispose()
+            dvLanguages = Nothing
             oDI5DB.Dispose()
             oDI5DB = Nothing
 
@@ -1606,8 +1606,8 @@ Module AppGeneral2
     Public Sub SetUpdateAndDeleteCommand(ByRef oDA As OleDb.OleDbDataAdapter, ByRef oDS As DataSet, ByRef oConnection As OleDb.OleDbConnection, ByVal sDT_Name As String, ByVal sTablePrefix As String, ByVal sLngCode As String)
 
         ' Update command for data adapter
-        Dim updateDA As OleDb.OleDbCommand
-        Dim deleteDA As OleDb.OleDbCommand
+        Dim updateCmd As OleDb.OleDbCommand
+        Dim deleteCmd As OleDb.OleDbCommand
         Dim UpdateParam As OleDb.OleDbParameter
         Dim KeyParam As OleDb.OleDbParameter
         Dim sCol_Update_Name As String = ""
@@ -1640,32 +1640,32 @@ Module AppGeneral2
             ' be added in the order their placeholders appear in the SQL, value first and key
             ' second.
             sSqlUpdate = "UPDATE " & sTbl_Name & " SET " & sCol_Update_Name & " = @UpdateCol " & " WHERE " & sCol_Key_Name & " = @KeyCol"
-            updateDA = New OleDb.OleDbCommand(sSqlUpdate, oConnection)
+            updateCmd = New OleDb.OleDbCommand(sSqlUpdate, oConnection)
             UpdateParam = New OleDb.OleDbParameter("@UpdateCol", OleDb.OleDbType.Char)
             UpdateParam.SourceColumn = sCol_Update_Name
             UpdateParam.SourceVersion = DataRowVersion.Current
-            updateDA.Parameters.Add(UpdateParam)
+            updateCmd.Parameters.Add(UpdateParam)
             KeyParam = New OleDb.OleDbParameter("@KeyCol", OleDb.OleDbType.Integer)
             KeyParam.SourceColumn = sCol_Key_Name
             ' The key is bound to the Original row version, so an edit that changes the key column
             ' still targets the row as it was loaded.
             KeyParam.SourceVersion = DataRowVersion.Original
-            updateDA.Parameters.Add(KeyParam)
+            updateCmd.Parameters.Add(KeyParam)
 
-            oDA.UpdateCommand = updateDA
+            oDA.UpdateCommand = updateCmd
         Catch ex As Exception
             ShowErrorMessage(ex)
         End Try
 
         Try
             sSqlDelete = "Delete from " & sTbl_Name & " where " & sCol_Key_Name & " =@KeyCol"
-            deleteDA = New OleDb.OleDbCommand(sSqlDelete, oConnection)
+            deleteCmd = New OleDb.OleDbCommand(sSqlDelete, oConnection)
             KeyParam = New OleDb.OleDbParameter("@KeyCol", OleDb.OleDbType.Integer)
             KeyParam.SourceColumn = sCol_Key_Name
             KeyParam.SourceVersion = DataRowVersion.Original
-            deleteDA.Parameters.Add(KeyParam)
+            deleteCmd.Parameters.Add(KeyParam)
 
-            oDA.DeleteCommand = deleteDA
+            oDA.DeleteCommand = deleteCmd
         Catch ex As Exception
             ShowErrorMessage(ex)
         End Try
