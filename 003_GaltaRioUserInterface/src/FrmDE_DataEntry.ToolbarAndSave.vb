@@ -470,7 +470,7 @@ Partial Public Class FrmDE_DataEntry
                 AppGeneral2.TruncateTransactionLog()
             End If
 
-            'DINID_1559: If a parent source is assigned an IUS inside Data Entry, this is not added to the IUS table automatically
+            'If a parent source is assigned an IUS inside Data Entry, this is not added to the IUS table automatically
             sParentICIN = AppGeneral.goDE_DB.ExecuteScalar(AppGeneral.goDE_Queries.SPT_GetParent_IC_NID_SR_TYPE_IndicatorClassifications(sSourceId))
 
             ' The same check-then-insert is repeated for the parent classification of the

@@ -285,7 +285,7 @@ Partial Public Class frmDL_TranslateLanguage
                     xmlReader_Imported(0) <> "LANGUAGE_NAME" And xmlReader_Imported(0) <> "LANGUAGE_CODE" Then
                         Dim RowX As DataRow
                         'get row
-                        RowX = mDataTable.Rows.Find(xmlReader_Imported(0)) 'changed in 11690 to find the correct row by matching the node value in the xml with the one in the dataTable
+                        RowX = mDataTable.Rows.Find(xmlReader_Imported(0)) 'to find the correct row by matching the node value in the xml with the one in the dataTable
                         'Target String value = xml Column2 value
                         If Not RowX Is Nothing Then
                             RowX(2) = xmlReader_Imported(1)
