@@ -190,7 +190,7 @@ Public Class frmDT_ImportXLS
 
     Private Function MapThisField(ByVal sStr As String, ByVal oReferenceButton As Object, ByVal iCtr As Integer) As Object
         Dim oLbl As New Label, oCmb As New ComboBox
-        Dim oUMLbl52 As New Panel
+        Dim oLine As New Panel
         Dim Ctr As Integer
 
         With oLbl
@@ -209,7 +209,7 @@ Public Class frmDT_ImportXLS
         End With
 
         'Line
-        With oUMLbl52
+        With oLine
             .Parent = grpMapFields
             .Tag = "MapField"
             .Top = oLbl.Top + oLbl.Height + 7
@@ -232,7 +232,7 @@ Public Class frmDT_ImportXLS
             Next
         End With
 
-        oUMLbl52.Width = oCmb.Left + oCmb.Width - oUMLbl52.Left + 5
+        oLine.Width = oCmb.Left + oCmb.Width - oLine.Left + 5
 
         MapThisField = oLbl
     End Function
