@@ -54,14 +54,14 @@ Partial Public Class frmEXP_Process
         output.Write("<B>Destination Folder</B>" & " : " & txtFolderLocation.Text & "<br>")
         ' Set once any list item is written. If it stays False, a "Records not found" item is
         ' written instead.
-        Dim I2 As Boolean = False
+        Dim bFileListed As Boolean = False
         Dim arrTemp As String()
         ' Entries are separated by "{[~]}". Only the file name part of each entry is listed.
         arrTemp = Split(msExcelFiles, "{[~]}")
         For i = 0 To arrTemp.Length - 1
             If arrTemp(i).Length > 0 Then
                 output.Write("<Li>" & Path.GetFileName(arrTemp(i)) & "<br>")
-                I2 = True
+                bFileListed = True
             End If
         Next i
 
@@ -69,7 +69,7 @@ Partial Public Class frmEXP_Process
             Dim sOtherFiles As String() = gsExp_OtherSpreadsheets.Split(",")
             Dim sWXLNName As String
             For Each sOtherFile In sOtherFiles
-                I2 = True
+                bFileListed = True
                 sWXLNName = ""
                 ' Each comma-separated code maps to a fixed workbook name. An unknown code writes
                 ' an empty list item.
@@ -96,7 +96,7 @@ Partial Public Class frmEXP_Process
             Next
         End If
 
-        If I2 = False Then
+        If bFileListed = False Then
             output.Write("<li>" & " Records not found" & " <br>")
         End If
 
