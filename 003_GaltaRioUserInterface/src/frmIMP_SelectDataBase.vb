@@ -457,7 +457,7 @@ Public Class frmIMP_SelectDataBase
       Dim oDataRange As Object
       Dim aDataValues As System.Array
 
-      Dim bBoi As Boolean
+      Dim bHasSGGidColumn As Boolean
       Dim bIsReadyToSave As Boolean
       Dim bIsSkipped As Boolean
       Dim bIsSGExists As Boolean
@@ -514,7 +514,7 @@ Public Class frmIMP_SelectDataBase
           sGid = ""
           sSearchData = ""
           iFileCnt = 0
-          bBoi = False
+          bHasSGGidColumn = False
           bIsReadyToSave = False
 
           ' gsExcelfilePath holds every selected source file joined with "{[~]}". The Excel, XML
@@ -638,9 +638,9 @@ Public Class frmIMP_SelectDataBase
               ' Subgroup Gids are read from column 12 only when the used area is exactly 12
               ' columns wide. At any other width subgroups are searched by name.
               If iTotalNo = 12 Then
-                bBoi = True
+                bHasSGGidColumn = True
               Else
-                bBoi = False
+                bHasSGGidColumn = False
               End If
               ' The progress bar range is the row count of the current sheet and restarts with
               ' every sheet.
@@ -661,7 +661,7 @@ Public Class frmIMP_SelectDataBase
                   sCellValue = AppGeneral2.RemoveQuotes(CStr(aDataValues(iSG, 5)))
                   sSearchData = sCellValue
                   If sCellValue.Trim.Length <> 0 Then
-                    If bBoi Then
+                    If bHasSGGidColumn Then
                       sGid = CStr(aDataValues(iSG, 12))
                       If Not IsNothing(sGid) Then
                         sSearchData = sGid
