@@ -61,11 +61,11 @@ Public Class frmEXP_Sort
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        Dim iDummy As DI5_MessageBox.frmMessage.Msg_Buttons
+        Dim eResult As DI5_MessageBox.frmMessage.Msg_Buttons
 
-        iDummy = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
+        eResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 
-        If iDummy = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
+        If eResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             ' The whole tab closes only on Yes; No leaves the wizard as it is.
             AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         End If
