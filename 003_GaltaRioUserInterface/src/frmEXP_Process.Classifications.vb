@@ -15,7 +15,7 @@ Partial Public Class frmEXP_Process
         Dim arrData As Object = Nothing
         Dim XcelNR As Integer
         Dim XcelNC As Integer
-        Dim intCntr1 As Integer
+        Dim iMaxLevel As Integer
         Dim icRow As DataRow
         Dim icRows() As DataRow
         Dim oQueries As DI5_DAQuery.Queries
@@ -63,8 +63,8 @@ Partial Public Class frmEXP_Process
                 ' with n segments gives its child n+1 segments.
                 ArrLBL = Split(icRows(0)("LABEL").ToString, "{[~-~]}") 'This gives us number of indents.
                 ' The largest parent segment count seen equals the UBound of the deepest labels.
-                ' For example, a three-level path gives intCntr1 = 2.
-                If intCntr1 < ArrLBL.Length Then intCntr1 = ArrLBL.Length
+                ' For example, a three-level path gives iMaxLevel = 2.
+                If iMaxLevel < ArrLBL.Length Then iMaxLevel = ArrLBL.Length
                 icRow("LABEL") = icRows(0)("LABEL").ToString & "{[~-~]}" & datRdr("IC_Name").ToString
             Else
                 icRow("LABEL") = datRdr("IC_Name")
@@ -75,7 +75,7 @@ Partial Public Class frmEXP_Process
         AppGeneral.goStatusBar.progressBar.Value = 4 ''This is to show progressbar after label extraction
 
         ''Total number of level of label possible under this IC type
-        XcelNC = intCntr1 + 1 + 3 'We need two columns for Indicator and Subgroup. and one for Unit = Two
+        XcelNC = iMaxLevel + 1 + 3 'We need two columns for Indicator and Subgroup. and one for Unit = Two
         XcelNR = 0 'XcelNR Initialized for later use
         ExcelAppICInfo = New Collection
         arrData = New Object(0 To XcelNC - 1) {}
@@ -85,7 +85,7 @@ Partial Public Class frmEXP_Process
             ArrLBL = Split(tempICinfo.Rows(intCntr)("LABEL").ToString, "{[~-~]}")
 
             'Lets make sure it has the length as number of column to insert
-            If UBound(ArrLBL) = intCntr1 Then
+            If UBound(ArrLBL) = iMaxLevel Then
                 'Now we know that number of columns inclusive of IC label and Inicator Name etc. If IC under consideration does not have child then 
                 'initialize all columns to empty string
                 dvICInfo = Nothing
@@ -146,8 +146,8 @@ Partial Public Class frmEXP_Process
         ' Row 0 holds the headings, and rows 1 to Count hold the data.
         arDataToEnter = New Object(0 To ExcelAppICInfo.Count + 1, 0 To XcelNC) {}
         'Then start assiging data other then from sector
-        For intCntr2 = 0 To intCntr1
-            ' This gives headings such as "SECTOR Label 1" up to "SECTOR Label " & (intCntr1 + 1).
+        For intCntr2 = 0 To iMaxLevel
+            ' This gives headings such as "SECTOR Label 1" up to "SECTOR Label " & (iMaxLevel + 1).
             arDataToEnter(0, intCntr2) = strICInfoType & " Label " & CStr(intCntr2 + 1)
         Next
         arDataToEnter(0, intCntr2) = "INDICATOR"
@@ -176,7 +176,7 @@ Partial Public Class frmEXP_Process
         ''Set header borders
         oExlWS.Range(oExlWS.Cells(XcelCC, 1), oExlWS.Cells(XcelCC, XcelNC)).Borders.LineStyle = Excel.XlLineStyle.xlContinuous
         oExlWS.Range(oExlWS.Cells(XcelCC, 1), oExlWS.Cells(XcelCC, XcelNC)).Borders.ColorIndex = Excel.XlColorIndex.xlColorIndexAutomatic
-        For intCntr2 = 0 To intCntr1
+        For intCntr2 = 0 To iMaxLevel
             'set each label column for some equal width
             oExlWS.Range(oExlWS.Cells(XcelCC, intCntr2 + 1), oExlWS.Cells(XcelCC, intCntr2 + 1)).ColumnWidth = 20
         Next
