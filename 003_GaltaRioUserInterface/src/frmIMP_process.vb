@@ -810,8 +810,8 @@ Public Class frmIMP_Process
         Dim sIntroValue As String = "Topic_Intro"
         Dim sGidValue As String = "Indicator_Gid"
         Dim sAssistant As String = "Assistant"
-        Dim asstypestr As String = "ASSISTANT"
-        Dim assquny As String = "Assistant_Topic"
+        Dim sAssistantTblName As String = "ASSISTANT"
+        Dim sAssistantTopicTblName As String = "Assistant_Topic"
         Dim sTargetTable As String = ""
         Dim oTargetDV As DataView
         Try
@@ -829,7 +829,7 @@ Public Class frmIMP_Process
                         ' built for this language.
                         oDA_Queries.Language = TRGLngCode
                         TRGLngCode = "_" & TRGLngCode
-                        sTargetTable = sTRGTblPrefix & asstypestr & TRGLngCode
+                        sTargetTable = sTRGTblPrefix & sAssistantTblName & TRGLngCode
                         CheckAndCreateAssistantTbl(sTRGTblPrefix, TRGLngCode)
 
                         ImportEBook(oDT_DB, oDA_Queries, TRGLngCode)
@@ -838,10 +838,10 @@ Public Class frmIMP_Process
 
                         Try
                             'Get all topics which status='inprogress
-                            DVData = oDT_DB.ExtractDataView(oDA_Queries.GetALLTopics(oDA_Queries.TablePrefix & assquny & TRGLngCode, ""))
+                            DVData = oDT_DB.ExtractDataView(oDA_Queries.GetALLTopics(oDA_Queries.TablePrefix & sAssistantTopicTblName & TRGLngCode, ""))
                             For Each drTopic As DataRowView In DVData
                                 Try
-                                    sTargetTable = sTRGTblPrefix & assquny & TRGLngCode
+                                    sTargetTable = sTRGTblPrefix & sAssistantTopicTblName & TRGLngCode
                                     oTargetDV = AppGeneral.goIMP_ConnectionTarget.ExtractDataView(AppGeneral.goIMP_QueriesTarget.GetALLTopics(sTargetTable, " where Topic_Name='" & RemoveQuotes(drTopic(sTopicValue).ToString()) & "' "))
 
                                     ' An existing topic with the same name gets its intro and GId
@@ -898,7 +898,7 @@ Public Class frmIMP_Process
                                             ' Relies on the topic pass above having inserted this
                                             ' topic. If the lookup finds no row, indexing (0)
                                             ' throws and the error is shown for this row only.
-                                            sTargetImportdata = AppGeneral.goIMP_QueriesTarget.GetALLTopics(sTRGTblPrefix & assquny & TRGLngCode, " where Topic_Name ='" & RemoveQuotes(drAssistant(sTopicValue).ToString()) & "' ")
+                                            sTargetImportdata = AppGeneral.goIMP_QueriesTarget.GetALLTopics(sTRGTblPrefix & sAssistantTopicTblName & TRGLngCode, " where Topic_Name ='" & RemoveQuotes(drAssistant(sTopicValue).ToString()) & "' ")
                                             Dim list As String = AppGeneral.goIMP_ConnectionTarget.ExtractDataView(sTargetImportdata)(0)(sTopic).ToString
                                             sTargetImportdata = AppGeneral.goIMP_QueriesTarget.CreateNewAssistantInfo(sTargetTable, CInt(list), drAssistant(AssistntType), RemoveQuotes(drAssistant(sAssistant).ToString), drAssistant("Assistant_Order"))
                                         End If
