@@ -868,7 +868,7 @@ SkipCode:
         Dim sTblName As String
         Dim tblItemArr As String() = {"Data", "Indicator_Unit_Subgroup", "TimePeriod", "Indicator_Classifications", _
                                 "Indicator", "Unit", "Subgroup", "Area"}
-        Dim sR As String
+        Dim sSql As String
         Dim iRowNo As String
         iRecLenCal = 8 * lngCodes.Length
         SetProgressbar(0, iRecLenCal)
@@ -893,12 +893,12 @@ SkipCode:
         ' Indices 0 to 2 are the tables without a language suffix.
         For iTblLpCount = 0 To 2
             sTblName = msTablePrefix + tblItemArr(iTblLpCount)
-            sR = moDA_Queries.Validate_TotalRecords(sTblName)
+            sSql = moDA_Queries.Validate_TotalRecords(sTblName)
             Dim iResults As Integer = 0
 
             Try
                 ' A failed count leaves 0 in the sheet after the message.
-                iResults = moVLD_SrcDB.ExecuteDataset(sR).Tables(0).Rows(0).Item(0)
+                iResults = moVLD_SrcDB.ExecuteDataset(sSql).Tables(0).Rows(0).Item(0)
             Catch ex As Exception
                 ShowErrorMessage(ex)
             End Try
@@ -939,11 +939,11 @@ SkipCode:
                 Dim sTblNameCode As String
                 sTblNameCode = msTablePrefix + tblItemArr(iTblLpCount) + sLangCd
 
-                sR = moDA_Queries.Validate_TotalRecords(sTblNameCode)
+                sSql = moDA_Queries.Validate_TotalRecords(sTblNameCode)
                 Dim iResults As Integer = 0
 
                 Try
-                    iResults = moVLD_SrcDB.ExecuteDataset(sR).Tables(0).Rows(0).Item(0)
+                    iResults = moVLD_SrcDB.ExecuteDataset(sSql).Tables(0).Rows(0).Item(0)
                 Catch ex As Exception
                     ShowErrorMessage(ex)
                 End Try
