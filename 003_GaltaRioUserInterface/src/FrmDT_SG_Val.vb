@@ -1348,7 +1348,7 @@ Public Class frmDT_SG_Val
                             Else
 
                                 Try
-                                    goDT_DB.ExecuteNonQuery(goDA_Queries.FetchAndUpdateIcons(3, "Icons", "", , , "S", CStr(loRs.Tables(DATA_SET_TBL_NAME).Rows(iRow).Item(0).ToString())))
+                                    goDT_DB.ExecuteNonQuery(goDA_Queries.FetchAndUpdateIcons(3, "Icons", "", , , "S", loRs.Tables(DATA_SET_TBL_NAME).Rows(iRow).Item(0).ToString()))
 
                                 Catch ex As Exception
                                 End Try
