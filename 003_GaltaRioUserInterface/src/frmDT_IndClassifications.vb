@@ -2022,9 +2022,7 @@ Public Class frmDT_IndClassifications
                     ' Create a memorystream using the Byte array.
                     Dim produceImage As New MemoryStream(arrfile)
                     ' Retrieve the Image from the stream
-                    Dim img As Image = Image.FromStream(produceImage)
-
-                    Return img
+                    Return Image.FromStream(produceImage)
                 Else
 
                     Return Nothing
