@@ -248,11 +248,10 @@ Public Class frmFindAndReplace
             mcheckMatchWholeWord = False
         End If
 
-        ' These values must match SearchColumn.SourceColumn and SearchColumn.TranslatedColumn.
         If rdBtnSrcLang.Checked = True Then
-            mSearchColumnName = 0
+            mSearchColumnName = SearchColumn.SourceColumn
         Else
-            mSearchColumnName = 1
+            mSearchColumnName = SearchColumn.TranslatedColumn
         End If
         If chkBoxWordOnly.Checked = True Then
             mcheckWordOnly = True
