@@ -16,7 +16,7 @@ Public Class frmFindAndReplace
     Private mcheckMatchCase As Boolean
     Private mcheckMatchWholeWord As Boolean
     Private mcheckWordOnly As Boolean
-    Private mSearchColumnName As Integer
+    Private mSearchColumn As Integer
     Private mFindCounter As Integer
     Private mbAllowSourceReplace As Boolean
     Private mbAllowNullString As Boolean
@@ -118,7 +118,7 @@ Public Class frmFindAndReplace
         mcheckWordOnly = False
         ' This stays -1 only until checkSearchingCondition runs, and that always happens before an
         ' event is raised.
-        mSearchColumnName = -1
+        mSearchColumn = -1
 
         Me.cmbFindText.Focus()
         ' prp_AllowEditing must be set before the form loads for this to apply. For example, a
@@ -209,7 +209,7 @@ Public Class frmFindAndReplace
                 cmbFindText.Items.Add(cmbFindText.Text)
             End If
             checkSearchingCondition()
-            RaiseEvent findValue(Me.cmbFindText.Text, CType(mSearchColumnName, SearchColumn), False, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, False, "")
+            RaiseEvent findValue(Me.cmbFindText.Text, CType(mSearchColumn, SearchColumn), False, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, False, "")
             Me.oDL_StBar.Text = CStr(mFindCounter) & " Cells Found"
         End If
         Cursor = Cursors.Default
@@ -229,7 +229,7 @@ Public Class frmFindAndReplace
                 cmbFindText.Items.Add(cmbFindText.Text)
             End If
             checkSearchingCondition()
-            RaiseEvent findValue(Me.cmbFindText.Text, CType(mSearchColumnName, SearchColumn), True, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, False, "")
+            RaiseEvent findValue(Me.cmbFindText.Text, CType(mSearchColumn, SearchColumn), True, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, False, "")
             Me.oDL_StBar.Text = CStr(mFindCounter) & " Cells Found"
         End If
         Cursor = Cursors.Default
@@ -249,9 +249,9 @@ Public Class frmFindAndReplace
         End If
 
         If rdBtnSrcLang.Checked = True Then
-            mSearchColumnName = SearchColumn.SourceColumn
+            mSearchColumn = SearchColumn.SourceColumn
         Else
-            mSearchColumnName = SearchColumn.TranslatedColumn
+            mSearchColumn = SearchColumn.TranslatedColumn
         End If
         If chkBoxWordOnly.Checked = True Then
             mcheckWordOnly = True
@@ -272,7 +272,7 @@ Public Class frmFindAndReplace
                 checkSearchingCondition()
                 ' The replace is raised first, then a Find Next moves on to the following match.
                 RaiseEvent replaceValue(Me.cmbReplaceText.Text, cmbFindText.Text, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly)
-                RaiseEvent findValue(Me.cmbFindText.Text, CType(mSearchColumnName, SearchColumn), False, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, False, "")
+                RaiseEvent findValue(Me.cmbFindText.Text, CType(mSearchColumn, SearchColumn), False, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, False, "")
                 Me.oDL_StBar.Text = CStr(mFindCounter) & " Cell Found and Replaced"
             End If
         End If
@@ -287,7 +287,7 @@ Public Class frmFindAndReplace
                 checkSearchingCondition()
                 ' Replace All is a single findValue call with both flags True; replaceValue is not
                 ' raised.
-                RaiseEvent findValue(Me.cmbFindText.Text, CType(mSearchColumnName, SearchColumn), True, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, True, Me.cmbReplaceText.Text)
+                RaiseEvent findValue(Me.cmbFindText.Text, CType(mSearchColumn, SearchColumn), True, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, True, Me.cmbReplaceText.Text)
                 Me.oDL_StBar.Text = CStr(mFindCounter) & " Cells Found and Replaced"
             End If
         End If
