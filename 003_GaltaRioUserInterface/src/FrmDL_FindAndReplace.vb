@@ -80,16 +80,12 @@ Partial Public Class FrmDL_FindAndReplace
 
 	''' <summary>varibale for column containing the translated language to able to search in translated language</summary>
 	''' <remarks></remarks>
-	Private mSearchColumnName As Integer
+	Private mSearchColumn As Integer
 	''' <summary>variable for store the numbers of cell which is found and replace</summary>
 	''' <remarks></remarks>
 	Private mFindCounter As Integer
 #End Region
 
-	''' <summary>
-	''' Member values 0 and 1 must stay in step with the integers checkSearchingCondition writes
-	''' to mSearchColumnName.
-	''' </summary>
 	Enum SearchColumn As Int32
 		SourceColumn
 		TranslatedColumn
@@ -125,7 +121,7 @@ Partial Public Class FrmDL_FindAndReplace
 		'initialized Word Only selection check box to false state
            mcheckWordOnly = False
 		'initislized the select column to -1 so that searchin cannot proceed without setting the select column to 0 or 1
-		mSearchColumnName = -1
+		mSearchColumn = -1
 
 		cmbFindText.Focus()
 
@@ -218,7 +214,7 @@ Partial Public Class FrmDL_FindAndReplace
 			' Flags and column must be read from the controls before raising, or the handler
 			' gets the options from the last search.
 			checkSearchingCondition()
-			RaiseEvent findValue(cmbFindText.Text, mSearchColumnName, False, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, False, "")
+			RaiseEvent findValue(cmbFindText.Text, mSearchColumn, False, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, False, "")
 			oDL_StBar.Text = mFindCounter & " Cells Found"
 		End If
 		Me.Cursor = Cursors.Default
@@ -246,7 +242,7 @@ Partial Public Class FrmDL_FindAndReplace
 				cmbFindText.Items.Add(cmbFindText.Text)
 			End If
 			checkSearchingCondition()
-			RaiseEvent findValue(cmbFindText.Text, mSearchColumnName, True, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, False, "")
+			RaiseEvent findValue(cmbFindText.Text, mSearchColumn, True, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, False, "")
 			oDL_StBar.Text = mFindCounter & " Cells Found"
 		End If
 		Me.Cursor = Cursors.Default
@@ -270,9 +266,9 @@ Partial Public Class FrmDL_FindAndReplace
 		' Anything but the source button gives 1, so after this call the column is never the
 		' -1 set in Load.
 		If rdBtnSrcLang.Checked = True Then
-			mSearchColumnName = 0
+			mSearchColumn = SearchColumn.SourceColumn
 		Else
-			mSearchColumnName = 1
+			mSearchColumn = SearchColumn.TranslatedColumn
 		End If
            If chkBoxWordOnly.Checked = True Then
                mcheckWordOnly = True
@@ -297,7 +293,7 @@ Partial Public Class FrmDL_FindAndReplace
 				' The current match is replaced first, then a single findValue moves on to the
 				' next match. The count shown comes from that search.
 				RaiseEvent replaceValue(cmbReplaceText.Text, cmbFindText.Text, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly)
-				RaiseEvent findValue(cmbFindText.Text, mSearchColumnName, False, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, False, "")
+				RaiseEvent findValue(cmbFindText.Text, mSearchColumn, False, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, False, "")
 				oDL_StBar.Text = mFindCounter & " Cell Found and Replaced"
 			End If
 		End If
@@ -315,7 +311,7 @@ Partial Public Class FrmDL_FindAndReplace
 				checkSearchingCondition()
 				' Replace All does not use replaceValue. It is a find-all with replaceAllTxt
 				' True and the replacement text.
-				RaiseEvent findValue(cmbFindText.Text, mSearchColumnName, True, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, True, cmbReplaceText.Text)
+				RaiseEvent findValue(cmbFindText.Text, mSearchColumn, True, mcheckMatchCase, mcheckMatchWholeWord, mcheckWordOnly, True, cmbReplaceText.Text)
 				oDL_StBar.Text = mFindCounter & " Cells Found and Replaced"
 			End If
 		End If
