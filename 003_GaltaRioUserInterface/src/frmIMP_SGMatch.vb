@@ -80,7 +80,7 @@ Public Class frmIMP_SGMatch
             clsImpMapping.CreateIMPMappingXMLFile(gsIMPMappingFile)
         End If
 
-        FindAndDisplayThisAppForm("IMP", CStr(GetNavigationForm(garrIMPForms, MyBase.Name, "NEXT")))
+        FindAndDisplayThisAppForm("IMP", GetNavigationForm(garrIMPForms, MyBase.Name, "NEXT"))
 
 
     End Sub
@@ -91,7 +91,7 @@ Public Class frmIMP_SGMatch
         End If
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked
-        FindAndDisplayThisAppForm("IMP", CStr(GetNavigationForm(garrIMPForms, MyBase.Name, "PREV")))
+        FindAndDisplayThisAppForm("IMP", GetNavigationForm(garrIMPForms, MyBase.Name, "PREV"))
 
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Finish_Clicked() Handles uc_DI5_NavigationBar1.DINav_Finish_Clicked
@@ -122,15 +122,15 @@ Public Class frmIMP_SGMatch
             End If
 
             goIMP_ConnectionTarget.ExecuteNonQuery(
-                CStr(goIMP_QueriesTarget.UpdateStatus(
+                goIMP_QueriesTarget.UpdateStatus(
                 "SUB", CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1),
-                    RemoveQuotes(LstLinking.SelectedItems(0).Text), True)))
+                    RemoveQuotes(LstLinking.SelectedItems(0).Text), True))
 
             goIMP_ConnectionTarget.ExecuteNonQuery(
             goIMP_QueriesTarget.IMP_UpadateIUS("SG", CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1),
                 RemoveQuotes(LstLinking.SelectedItems(0).Text)))
 
-            goIMP_ConnectionTarget.ExecuteNonQuery(CStr(goIMP_QueriesTarget.IMP_Update_MAP_IUS()))
+            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_Update_MAP_IUS())
 
         Else
             ' The first character of ItemData tells whether the chosen subgroup has a GID
@@ -152,7 +152,7 @@ Public Class frmIMP_SGMatch
                 End If
             End If
 
-            goIMP_ConnectionTarget.ExecuteNonQuery(CStr(goIMP_QueriesTarget.UpdateStatus("SUB", RemoveQuotes(CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(LstLinking.SelectedItems(0).Text), mbInd)))
+            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("SUB", RemoveQuotes(CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(LstLinking.SelectedItems(0).Text), mbInd))
             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.LinkIndicator("SUB", RemoveQuotes(cmbAvalablelist.Text), LstLinking.SelectedItems(0).Tag, False))
             ' The Tag of the target row is its identifier from column 3 of the unlinked query,
             ' and it must convert to an integer.
@@ -312,9 +312,9 @@ Public Class frmIMP_SGMatch
         Dim xmlLangDoc As XmlDocument : xmlLangDoc = GetLanguageFile("")
         ' The label counts unmatched imported subgroups (combo items). The list label counts
         ' the target rows available to map to.
-        lblSubgroup.Text = GetLngStringValue(xmlLangDoc, "UNMATCHED_SUBGROUP") & " (" & CInt(cmbAvalablelist.Items.Count) & ")"
-        lblSGList.Text = GetLngStringValue(xmlLangDoc, "MAP_TO") & " (" & CInt(LstLinking.Items.Count) & ")"
-        LstLinkList.Columns(0).Text = GetLngStringValue(xmlLangDoc, "UNMATCHED_SUBGROUP") & " (" & CInt(LstLinkList.Items.Count) & ")"
+        lblSubgroup.Text = GetLngStringValue(xmlLangDoc, "UNMATCHED_SUBGROUP") & " (" & cmbAvalablelist.Items.Count & ")"
+        lblSGList.Text = GetLngStringValue(xmlLangDoc, "MAP_TO") & " (" & LstLinking.Items.Count & ")"
+        LstLinkList.Columns(0).Text = GetLngStringValue(xmlLangDoc, "UNMATCHED_SUBGROUP") & " (" & LstLinkList.Items.Count & ")"
         xmlLangDoc = Nothing
     End Sub
 
@@ -373,17 +373,17 @@ Public Class frmIMP_SGMatch
                         sMMdIDNid = CStr(clsImpMapping.mdvAvailSubgroup.Item(0)("Subgroup_VAl_NID"))
                         If gbExcelorMDB Then
                             goIMP_ConnectionTarget.ExecuteNonQuery(
-                                CStr(goIMP_QueriesTarget.UpdateStatus(
+                                goIMP_QueriesTarget.UpdateStatus(
                                 "SUB", CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1),
-                                    RemoveQuotes(sVal), True)))
+                                    RemoveQuotes(sVal), True))
 
                             goIMP_ConnectionTarget.ExecuteNonQuery(
                                 goIMP_QueriesTarget.IMP_UpadateIUS("SG", CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1),
                                     RemoveQuotes(sVal)))
-                            goIMP_ConnectionTarget.ExecuteNonQuery(CStr(goIMP_QueriesTarget.IMP_Update_MAP_IUS()))
+                            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_Update_MAP_IUS())
                         Else
 
-                            goIMP_ConnectionTarget.ExecuteNonQuery(CStr(goIMP_QueriesTarget.UpdateStatus("SUB", RemoveQuotes(CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(sVal), bItemHasGid)))
+                            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("SUB", RemoveQuotes(CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(sVal), bItemHasGid))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.LinkIndicator("SUB", RemoveQuotes(cmbAvalablelist.Text), sMMdIDNid, False))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(cmbAvalablelist.Text), CInt(sMMdIDNid), 2, True, False))
                             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(cmbAvalablelist.Text), CInt(sMMdIDNid), 2, True, True))

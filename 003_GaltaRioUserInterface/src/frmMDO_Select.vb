@@ -80,7 +80,7 @@ Public Class frmMDO_Select
                 ' Only the file name of the source is kept for the main form title.
                 gsMD_CurrentFile = System.IO.Path.GetFileName(gMD_SrcDatabasePath)
                 AppGeneral2.SetMainFormText()
-                FindAndDisplayThisAppForm("MDO", CStr(GetNavigationForm(garrMDOForms, Me.Name, "NEXT")))
+                FindAndDisplayThisAppForm("MDO", GetNavigationForm(garrMDOForms, Me.Name, "NEXT"))
             End If
 
             Me.Cursor = Cursors.Default

@@ -239,7 +239,7 @@ Partial Public Class frmMain
       Dim source As Object
       ' The target control is the one the context menu was opened on. Both menu sets share this
       ' handler, so each must keep the order Count, Select All, Unselect All.
-      source = CType(CType(CType(sender, System.Windows.Forms.MenuItem).Parent, System.Windows.Forms.ContextMenu).SourceControl, Object)
+      source = CType(CType(sender, System.Windows.Forms.MenuItem).Parent, System.Windows.Forms.ContextMenu).SourceControl
 
       If TypeOf source Is System.Windows.Forms.ListView Then
           ' ListView
@@ -352,7 +352,7 @@ Partial Public Class frmMain
 
       Dim source As Object
 
-      source = CType(CType(sender, System.Windows.Forms.ContextMenu).SourceControl, Object)
+      source = CType(sender, System.Windows.Forms.ContextMenu).SourceControl
 
       If TypeOf source Is System.Windows.Forms.ListView Then
          Dim oListView As System.Windows.Forms.ListView
@@ -381,7 +381,7 @@ Partial Public Class frmMain
       Dim source As Object
       Dim oForm As Object
 
-      source = CType(CType(CType(sender, System.Windows.Forms.MenuItem).Parent, System.Windows.Forms.ContextMenu).SourceControl, Object)
+      source = CType(CType(sender, System.Windows.Forms.MenuItem).Parent, System.Windows.Forms.ContextMenu).SourceControl
 
       If TypeOf source Is System.Windows.Forms.ListView Then
          Dim oListView As System.Windows.Forms.ListView
@@ -408,7 +408,7 @@ Partial Public Class frmMain
       ' Selected ListView Context Menu
       Dim source As Object
 
-      source = CType(CType(sender, System.Windows.Forms.ContextMenu).SourceControl, Object)
+      source = CType(sender, System.Windows.Forms.ContextMenu).SourceControl
 
       If TypeOf source Is System.Windows.Forms.ListView Then
          Dim oListView As System.Windows.Forms.ListView
@@ -436,7 +436,7 @@ Partial Public Class frmMain
       Dim source As Object
       Dim oForm As Object
 
-      source = CType(CType(CType(sender, System.Windows.Forms.MenuItem).Parent, System.Windows.Forms.ContextMenu).SourceControl, Object)
+      source = CType(CType(sender, System.Windows.Forms.MenuItem).Parent, System.Windows.Forms.ContextMenu).SourceControl
 
       If TypeOf source Is System.Windows.Forms.ListView Then
          Dim oListView As System.Windows.Forms.ListView

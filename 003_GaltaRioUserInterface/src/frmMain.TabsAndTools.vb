@@ -205,7 +205,7 @@ Partial Public Class frmMain
         sBarPanel.AutoSize = StatusBarPanelAutoSize.Spring
 
         Dim sbDateStamp As New System.Windows.Forms.StatusBarPanel()
-        sbDateStamp.Text = CType(Format(System.DateTime.Now, "yyyy.MM.dd"), String)
+        sbDateStamp.Text = Format(System.DateTime.Now, "yyyy.MM.dd")
         sbDateStamp.Alignment = HorizontalAlignment.Center
         sbDateStamp.Width = 80
 

@@ -184,13 +184,13 @@ Partial Public Class frmMap_Area
                             'If layer is already in database,delete it and insert again with the changes in shape file
                             loDV = goMap_DB.ExtractDataView("SELECT Layer_NId FROM " & moQueries.TablePrefix & "Area_Map_Metadata" & moQueries.Language & " WHERE Layer_Name = '" & RemoveQuotes(lsShpName) & "'")
                             If loDV.Count > 0 Then
-                                lsShpName = CType(lsArea & "_" & Now.Month & "_" & Now.Day & "_" & Now.Year & "_" & Now.Hour & "_" & Now.Minute & "_" & Now.Second, String)
+                                lsShpName = lsArea & "_" & Now.Month & "_" & Now.Day & "_" & Now.Year & "_" & Now.Hour & "_" & Now.Minute & "_" & Now.Second
                                 lsShpName = MakeValidFileName(lsShpName)
                                 If lsShpName.Length > 56 Then
                                     ' The suffix is at most 20 characters: six underscores, a
                                     ' four-digit year and five fields of up to two digits. 36
                                     ' + 20 keeps the name within 56.
-                                    lsShpName = CType(MakeValidFileName(lsArea).Substring(0, 36) & "_" & Now.Month & "_" & Now.Day & "_" & Now.Year & "_" & Now.Hour & "_" & Now.Minute & "_" & Now.Second, String)
+                                    lsShpName = MakeValidFileName(lsArea).Substring(0, 36) & "_" & Now.Month & "_" & Now.Day & "_" & Now.Year & "_" & Now.Hour & "_" & Now.Minute & "_" & Now.Second
                                 End If
                                 GaltaRio.UserInterface.Mapping.ShapeFileReader.CreateShapeFile(lsAreaID, lsFolder, lsFile, lsTempFolder, lsShpName)
                             End If

@@ -477,7 +477,7 @@ Partial Public Class frmMap_Area
                             If oRow.Cells(1).Text <> "" Then
                                 iAreaNId = CInt(oRow.Cells(0).Text)
                                 iLayerNId = CInt(oRow.Cells(1).Text)
-                                goMap_DB.ExecuteNonQuery(CStr(moQueries.DB_Delete_Area_Map(iAreaNId, iLayerNId)))
+                                goMap_DB.ExecuteNonQuery(moQueries.DB_Delete_Area_Map(iAreaNId, iLayerNId))
 
                                 'Delete Records from Area_Map_Layer and Area_Map_LayerText
                                 'Check first that the LayerNids are not shared with any other Areas
@@ -486,8 +486,8 @@ Partial Public Class frmMap_Area
                                 'No Shared LayerNIDs - Thus delete them from Maps
                                 If oDataView.Count = 0 Then
                                     ' Layer text rows are removed before the layer row.
-                                    goMap_DB.ExecuteNonQuery(CStr(moQueries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.MapMetaData, CStr(iLayerNId), -1)))
-                                    goMap_DB.ExecuteNonQuery(CStr(moQueries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.TABLE_LAYERS, CStr(iLayerNId), -1)))
+                                    goMap_DB.ExecuteNonQuery(moQueries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.MapMetaData, CStr(iLayerNId), -1))
+                                    goMap_DB.ExecuteNonQuery(moQueries.DB_Delete_Area_Map_Layer(DI5_DAQuery.Queries.TableType.TABLE_LAYERS, CStr(iLayerNId), -1))
                                 End If
                                 oDataView = Nothing
                             End If

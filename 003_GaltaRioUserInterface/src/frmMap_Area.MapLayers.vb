@@ -143,7 +143,7 @@ Partial Public Class frmMap_Area
         oDv = Nothing
         ' Makes sure a level row exists for the new level, named from msLevelText and the
         ' number, e.g. "Level 3".
-        oDv = goMap_DB.ExtractDataView(CStr(moQueries.Get_Area_Level(CStr(miParentLevel + 1))))
+        oDv = goMap_DB.ExtractDataView(moQueries.Get_Area_Level(CStr(miParentLevel + 1)))
         If oDv.Count = 0 Then
             Dim iLevel As Integer = miParentLevel + 1
             Try

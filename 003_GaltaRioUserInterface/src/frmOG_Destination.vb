@@ -85,7 +85,7 @@ Public Class frmOG_Destination
         SetToolBarText(oLngDom, DI5_ToolBar1)
 
         ' The step list is garrOGForms, the same array GetNavigationForm uses for NEXT and PREV.
-        uc_DI5_NavigationBar1.diprop_SetForms = CType(garrOGForms, Array)
+        uc_DI5_NavigationBar1.diprop_SetForms = garrOGForms
         SetNavigationBarText(oLngDom, uc_DI5_NavigationBar1)
 
 
@@ -103,7 +103,7 @@ Public Class frmOG_Destination
 
         ' Next needs a non-blank folder; with none chosen, the click does nothing.
         If txtDetinationFolder.Text.Trim.Length > 0 Then
-            FindAndDisplayThisAppForm("OG", CStr(GetNavigationForm(garrOGForms, Me.Name, "NEXT")))
+            FindAndDisplayThisAppForm("OG", GetNavigationForm(garrOGForms, Me.Name, "NEXT"))
         End If
 
     End Sub
@@ -125,7 +125,7 @@ Public Class frmOG_Destination
 
     Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked
 
-        FindAndDisplayThisAppForm("OG", CStr(GetNavigationForm(garrOGForms, Me.Name, "PREV")))
+        FindAndDisplayThisAppForm("OG", GetNavigationForm(garrOGForms, Me.Name, "PREV"))
 
     End Sub
 

@@ -86,7 +86,7 @@ Public Class frmOG_Publish
   End Sub
 
   Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked
-    AppGeneral.FindAndDisplayThisAppForm("OG", CType(AppGeneral.GetNavigationForm(AppGeneral.garrOGForms, Me.Name, "PREV"), String))
+    AppGeneral.FindAndDisplayThisAppForm("OG", AppGeneral.GetNavigationForm(AppGeneral.garrOGForms, Me.Name, "PREV"))
   End Sub
 
   Private Sub uc_DI5_NavigationBar1_DINav_Finish_Clicked() Handles uc_DI5_NavigationBar1.DINav_Finish_Clicked

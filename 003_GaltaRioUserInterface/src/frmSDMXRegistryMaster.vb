@@ -196,7 +196,7 @@ Public Class frmSDMXRegistryMaster
             AppGeneral.ShowMsg(AppGeneral.MessageStrings.Invalid_Selections, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
-        AppGeneral.FindAndDisplayThisAppForm("REG", CStr(AppGeneral.GetNavigationForm(AppGeneral.garrSdmxREGForm, Me.Name, "NEXT")))
+        AppGeneral.FindAndDisplayThisAppForm("REG", AppGeneral.GetNavigationForm(AppGeneral.garrSdmxREGForm, Me.Name, "NEXT"))
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked

@@ -174,7 +174,7 @@ Partial Public Class frmSDMXRegistryUpdate
 
     Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked
         mbRegistryUpdated = False
-        FindAndDisplayThisAppForm("REG", CStr(GetNavigationForm(garrSdmxREGForm, Me.Name, "PREV")))
+        FindAndDisplayThisAppForm("REG", GetNavigationForm(garrSdmxREGForm, Me.Name, "PREV"))
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Finish_Clicked() Handles uc_DI5_NavigationBar1.DINav_Finish_Clicked

@@ -62,7 +62,7 @@ Public Class frmSPT_Options
 
     Private Sub uc_DI5_NavigationBar1_DINav_Next_Clicked() Handles uc_DI5_NavigationBar1.DINav_Next_Clicked
 
-        FindAndDisplayThisAppForm("SPT", CStr(GetNavigationForm(garrSPTForms, Me.Name, "NEXT")))
+        FindAndDisplayThisAppForm("SPT", GetNavigationForm(garrSPTForms, Me.Name, "NEXT"))
 
     End Sub
 
@@ -77,7 +77,7 @@ Public Class frmSPT_Options
     End Sub
 
     Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked
-        FindAndDisplayThisAppForm("SPT", CStr(GetNavigationForm(garrSPTForms, Me.Name, "PREV")))
+        FindAndDisplayThisAppForm("SPT", GetNavigationForm(garrSPTForms, Me.Name, "PREV"))
 
     End Sub
 
@@ -201,7 +201,7 @@ Public Class frmSPT_Options
             msLngCode = msLngCode.Substring(1)
             moDA_SrcQueries.TablePrefix = (msTablePrefix)
             moDA_SrcQueries.Language = (msLngCode)
-            sSQL = CStr(moDA_SrcQueries.Get_AreaMaxLevel())
+            sSQL = moDA_SrcQueries.Get_AreaMaxLevel()
             iMaxLevel = CInt(goSPT_SrcDB.ExecuteScalar(sSQL))
 
         Catch oExcept As Exception
