@@ -188,7 +188,6 @@ Partial Public Class frmMain
        End Sub
 
        Private Function CheckCurrentSPLOperations() As Boolean
-           Dim lblnCheck As Boolean = True
            ' An SPL tab that is already selected is removed before the run below; this function
            ' always returns True.
            If Not (TabControlMain.SelectedTab Is Nothing) Then
@@ -196,7 +195,7 @@ Partial Public Class frmMain
                    RemoveTabPage(TabControlMain.SelectedTab)
                End If
            End If
-           Return lblnCheck
+           Return True
        End Function
 #End Region
 

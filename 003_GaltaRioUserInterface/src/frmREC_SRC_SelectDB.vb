@@ -253,7 +253,6 @@ Public Class frmREC_SRC_SelectDB
 
     Private Function ConnectDatabase() As Boolean
 
-        Dim bolRetValue As Boolean = True
         Dim sdbdestpath As String = ""
 
         'Check if no dataset is selected in list
@@ -294,9 +293,8 @@ CheckSrcFileName:
 
         bDBAvailable = False
         ChangeDatabase(DE_Module.DBLocation.offline, Trim(gREC_SRC_TempDatabasePath))
-        bolRetValue = bDBAvailable
 
-        Return bolRetValue
+        Return bDBAvailable
     End Function
 
     Private Function isDatabaseAvailable() As Boolean
