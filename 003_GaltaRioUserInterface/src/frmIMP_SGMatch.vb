@@ -107,7 +107,7 @@ Public Class frmIMP_SGMatch
 
 
     Private Sub BtnApply_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnApply.Click
-        Dim mbInd As Boolean
+        Dim bGidAvailable As Boolean
 
 
         ' Apply needs both a subgroup in the combo and a target row selected in the list.
@@ -137,12 +137,12 @@ Public Class frmIMP_SGMatch
             ' ("G") or only a value ("N"). This sets the indicator passed to UpdateStatus.
             Dim sCombo As String = CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(0, 1)
             If sCombo = "N" Then
-                mbInd = False
+                bGidAvailable = False
             ElseIf sCombo = "G" Then
-                mbInd = True
+                bGidAvailable = True
             End If
             If (gbPiSP2 = True) Then
-                If mbInd Then
+                If bGidAvailable Then
                     clsImpMapping.InsertSubgroup_Mapping(RemoveQuotes(LstLinking.SelectedItems(0).Text), LstLinking.SelectedItems(0).Tag, CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), cmbAvalablelist.Text)
                 Else
                     ' With no GID, the mapping is saved with an empty GID, so a later import
@@ -152,7 +152,7 @@ Public Class frmIMP_SGMatch
                 End If
             End If
 
-            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("SUB", RemoveQuotes(CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(LstLinking.SelectedItems(0).Text), mbInd))
+            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("SUB", RemoveQuotes(CStr(DirectCast(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), RemoveQuotes(LstLinking.SelectedItems(0).Text), bGidAvailable))
             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.LinkIndicator("SUB", RemoveQuotes(cmbAvalablelist.Text), LstLinking.SelectedItems(0).Tag, False))
             ' The Tag of the target row is its identifier from column 3 of the unlinked query,
             ' and it must convert to an integer.
