@@ -546,38 +546,38 @@ Partial Public Class WordSpellChecker
         Dim iCnt_1, iTblIndex As Integer
         ' The array has eight rows, but only rows 0 to 6 are filled and searched. Column 0 is
         ' the base table name, column 1 the text column and column 2 the NID column.
-        Dim sCmability(7, 2) As String
+        Dim sTableColumns(7, 2) As String
 
         Dim sSqlText As String
         Dim sStringToCheck As String
 
-        sCmability(0, 0) = "Area"
-        sCmability(0, 1) = "Area_Name"
-        sCmability(0, 2) = "Area_Nid"
+        sTableColumns(0, 0) = "Area"
+        sTableColumns(0, 1) = "Area_Name"
+        sTableColumns(0, 2) = "Area_Nid"
 
-        sCmability(1, 0) = "Indicator"
-        sCmability(1, 1) = "Indicator_Name"
-        sCmability(1, 2) = "Indicator_Nid"
+        sTableColumns(1, 0) = "Indicator"
+        sTableColumns(1, 1) = "Indicator_Name"
+        sTableColumns(1, 2) = "Indicator_Nid"
 
-        sCmability(2, 0) = "Unit"
-        sCmability(2, 1) = "Unit_Name"
-        sCmability(2, 2) = "Unit_Nid"
+        sTableColumns(2, 0) = "Unit"
+        sTableColumns(2, 1) = "Unit_Name"
+        sTableColumns(2, 2) = "Unit_Nid"
 
-        sCmability(3, 0) = "Subgroup"
-        sCmability(3, 1) = "Subgroup_Name"
-        sCmability(3, 2) = "Subgroup_Nid"
+        sTableColumns(3, 0) = "Subgroup"
+        sTableColumns(3, 1) = "Subgroup_Name"
+        sTableColumns(3, 2) = "Subgroup_Nid"
 
-        sCmability(4, 0) = "Subgroup_Vals"
-        sCmability(4, 1) = "Subgroup_Val"
-        sCmability(4, 2) = "Subgroup_Val_Nid"
+        sTableColumns(4, 0) = "Subgroup_Vals"
+        sTableColumns(4, 1) = "Subgroup_Val"
+        sTableColumns(4, 2) = "Subgroup_Val_Nid"
 
-        sCmability(5, 0) = "FootNote"
-        sCmability(5, 1) = "FootNote"
-        sCmability(5, 2) = "FootNote_Nid"
+        sTableColumns(5, 0) = "FootNote"
+        sTableColumns(5, 1) = "FootNote"
+        sTableColumns(5, 2) = "FootNote_Nid"
 
-        sCmability(6, 0) = "Indicator_Classifications"
-        sCmability(6, 1) = "IC_Name"
-        sCmability(6, 2) = "IC_Nid"
+        sTableColumns(6, 0) = "Indicator_Classifications"
+        sTableColumns(6, 1) = "IC_Name"
+        sTableColumns(6, 2) = "IC_Nid"
 
         ' The names must be the seven base names below, separated by commas with no spaces, in
         ' any case, for example "Area,Unit". Any other name leaves iTblIndex at -1, and
@@ -586,7 +586,7 @@ Partial Public Class WordSpellChecker
         For Each osTable As String In arrTable
             iTblIndex = -1
             For iCnt_1 = 0 To 6
-                If sCmability(iCnt_1, 0).ToUpper = osTable.ToUpper Then
+                If sTableColumns(iCnt_1, 0).ToUpper = osTable.ToUpper Then
                     iTblIndex = iCnt_1
                     Exit For
                 End If
@@ -595,14 +595,14 @@ Partial Public Class WordSpellChecker
 
             ' The real table name is prefix + base name + language. The completion and skip
             ' events strip both parts back off to report the base name.
-            msTblName = moDA_Queries.TablePrefix + sCmability(iTblIndex, 0) + moDA_Queries.Language
-            RaiseEvent WordSpellChecker_setTableName(sCmability(iTblIndex, 0))
+            msTblName = moDA_Queries.TablePrefix + sTableColumns(iTblIndex, 0) + moDA_Queries.Language
+            RaiseEvent WordSpellChecker_setTableName(sTableColumns(iTblIndex, 0))
 
             ' This is reset for each table. The skip handler sets it, which ends the row loop
             ' and suppresses the completion event for that table.
             mbTblSkipped = False
-            msTextColumnName = sCmability(iTblIndex, 1)
-            msNIDColumnName = sCmability(iTblIndex, 2)
+            msTextColumnName = sTableColumns(iTblIndex, 1)
+            msNIDColumnName = sTableColumns(iTblIndex, 2)
 
             If Not IsNothing(moDV) Then
                 moDV.Dispose()
