@@ -65,7 +65,7 @@ Public Class frmMDO_Metadata
     ''' it closes. The prefix, the language and the visible list or tree are therefore reloaded each
     ''' time.
     ''' </summary>
-    Private Sub frmMDO_Selection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmMDO_Metadata_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Dim dv As DataView
 
         ' Every query below is built with the table prefix, so the prefix is read first.

@@ -33,7 +33,7 @@ Public Class frmMDO_Select
 
     End Sub
 
-    Private Sub frmDT_Indicator_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmMDO_Select_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
 
         'set flag is form is loading.
         'This would determine whether or not to connect database

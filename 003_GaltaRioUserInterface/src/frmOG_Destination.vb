@@ -32,7 +32,7 @@ Public Class frmOG_Destination
     End Sub
 
 
-    Private Sub frmOG_Keywords_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmOG_Destination_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         ' Skips the refresh once this wizard is cancelling or the main application is closing.
         If Not mbClosing Then

@@ -32,7 +32,7 @@ Public Class frmOG_Publish
   ''' This runs on every activation, so each return to this step clears the list and starts a new
   ''' build.
   ''' </summary>
-  Private Sub frmDT_Indicator_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+  Private Sub frmOG_Publish_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
     If mbClosing Then Exit Sub
     'Make sure that the user has not selected OG tab excidentally after close the form
     If AppGeneral.gbOGMainAppClosing Then Exit Sub

@@ -29,7 +29,7 @@ Partial Public Class frmOG_Select
     ''' Creates the shared goOnlineGallery only when it is Nothing and neither this form nor the
     ''' main application is closing.
     ''' </summary>
-    Private Sub frmDT_Indicator_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmOG_Select_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' Next and form-selection handlers do nothing while mbFormLoad is False.
         mbFormLoad = False
         If mbClosing = False AndAlso gbOGMainAppClosing = False AndAlso IsNothing(goOnlineGallery) = True Then

@@ -83,7 +83,7 @@ Public Class frmREC_SRC_SelectDB
         ChangeView()
     End Sub
 
-    Private Sub frmDT_Indicator_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmREC_SRC_SelectDB_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         geDBLocation_REC_SRC = DE_Module.DBLocation.offline
         ApplyUserPreferences()
         GetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath)

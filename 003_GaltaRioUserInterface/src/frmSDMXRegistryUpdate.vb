@@ -34,7 +34,7 @@ Partial Public Class frmSDMXRegistryUpdate
 
 #Region "Form events"
 
-    Private Sub frmSDMXRegistryMaster_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSDMXRegistryUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ApplyUserPreferences()
         ApplyLanguageSettings()

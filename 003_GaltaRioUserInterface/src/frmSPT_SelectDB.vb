@@ -23,7 +23,7 @@ Public Class frmSPT_SelectDB
 
     End Sub
 
-    Private Sub frmSPT_Selection_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSPT_SelectDB_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Reset all split state on load so a new run does not carry the folder, level, tables or
         ' selections of an earlier run. "0" is the empty marker that the length check on form

@@ -87,7 +87,7 @@ Public Class frmSort
     End Property
 
 
-    Private Sub frmDT_Sorting_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmSort_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' This must run before SetForm, because SetListView uses mLstAvlText and mLstSelText as
         ' column headers.
         ApplyUserPreferences()

@@ -84,7 +84,7 @@ Public Class frmWordSpellChecker
 
     End Sub
 
-    Private Sub frmSpellChecker_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmWordSpellChecker_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.ApplyUserPreferences()
 
         ' With Skip hidden, Close moves into its slot so the button column has no gap.
