@@ -812,7 +812,7 @@ Partial Public Class WordSpellChecker
     End Sub
 
     '-------------------------------------------------------------------------------
-    Private Sub ofrmSpellChecker_SpellCheck_Closed1(ByVal bStopSpellChecker As Boolean) Handles ofrmSpellChecker.SpellCheck_Closed
+    Private Sub ofrmSpellChecker_SpellCheck_Closed(ByVal bStopSpellChecker As Boolean) Handles ofrmSpellChecker.SpellCheck_Closed
         gfrmMain.Refresh()
         ' The dialog decides whether closing it means stopping all further checking.
         mbStopSpellChecking = bStopSpellChecker

@@ -428,7 +428,7 @@ Partial Public Class frmMain
     ''' Runs on Select, i.e. each time the Edit menu opens, so the item states always follow the
     ''' current child form.
     ''' </summary>
-    Private Sub mnuEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEdit.Select
+    Private Sub mnuEdit_Select(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEdit.Select
         Dim stabName As String
 
         ' Hiding depends on the feature flags. Enabling depends on the active form. A hidden item
@@ -449,7 +449,7 @@ Partial Public Class frmMain
         stabName = gfrmMain.ActiveMdiChild.Name.ToUpper
 
         ' Names are compared in upper case against the active child form. Spelling is enabled for
-        ' exactly the eight forms that Menuspelling_Click_1 can spell-check.
+        ' exactly the eight forms that mnuSpelling_Click can spell-check.
         Select Case stabName
             Case "FRMDT_INDICATOR", "FRMDT_UNIT", "FRMDT_SG_SEX", _
                   "FRMDT_SG_OTHERS", "FRMDT_SG_LOCATION", "FRMDL_TRANSLATELANGUAGE"
@@ -512,7 +512,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub Menuspelling_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSpelling.Click
+    Private Sub mnuSpelling_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSpelling.Click
         If gfrmMain.ActiveMdiChild Is Nothing Then Exit Sub
 
         ' Both flags are reset before the modal dialog opens. The dialog's OK and Options events
@@ -524,7 +524,7 @@ Partial Public Class frmMain
         moFrmSpelling.Dispose()
 
         If mbShowSpelling Then
-            ' This list must match the forms that mnuEdit_Click enables Spelling for. A name
+            ' This list must match the forms that mnuEdit_Select enables Spelling for. A name
             ' enabled there but missing here would silently do nothing.
             Select Case gfrmMain.ActiveMdiChild.Name.ToUpper
                 Case "FRMDT_INDICATOR"

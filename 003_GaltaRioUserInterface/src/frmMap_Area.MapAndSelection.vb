@@ -701,7 +701,7 @@ Partial Public Class frmMap_Area
     ''' <summary>
     ''' Despite its name, this handles KeyDown, so Enter acts when the key is pressed.
     ''' </summary>
-    Private Sub ugMapArea_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ugMapArea.KeyDown
+    Private Sub ugMapArea_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ugMapArea.KeyDown
         Dim iRowIndex As Integer
 
         Select Case e.KeyCode

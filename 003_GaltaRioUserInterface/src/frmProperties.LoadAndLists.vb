@@ -56,7 +56,7 @@ Partial Public Class frmProperties
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+    Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         Me.Close()
     End Sub
 
@@ -205,7 +205,7 @@ Partial Public Class frmProperties
         EnableDisableApplyButton()
     End Sub
 
-    Private Sub lstsortSel_RemoveItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstDVSel.DoubleClick, btnDVRemove.Click
+    Private Sub lstDVSel_RemoveItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstDVSel.DoubleClick, btnDVRemove.Click
         Dim lstI As ListViewItem
         Dim lstI1 As ListViewItem
         For Each lstI In lstDVSel.SelectedItems
@@ -220,10 +220,10 @@ Partial Public Class frmProperties
         lstI = Nothing
     End Sub
 
-    Private Sub lstsortSel_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstDVSel.DragDrop
+    Private Sub lstDVSel_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstDVSel.DragDrop
         ' The dropped data is ignored. A drop always moves whatever is currently selected in the
         ' available list.
-        lstAvl_AddItems(Nothing, Nothing)
+        lstDVAvl_AddItems(Nothing, Nothing)
     End Sub
 
     Private Sub lstDVSel_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstDVSel.DragEnter
@@ -240,7 +240,7 @@ Partial Public Class frmProperties
         End If
     End Sub
 
-    Private Sub lstAvl_AddItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstDVAvl.DoubleClick, btnDVSelect.Click, btnDVSelectAll.Click
+    Private Sub lstDVAvl_AddItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstDVAvl.DoubleClick, btnDVSelect.Click, btnDVSelectAll.Click
         Dim lstI As ListViewItem
         Dim lstI1 As ListViewItem
 

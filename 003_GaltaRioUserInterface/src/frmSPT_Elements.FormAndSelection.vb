@@ -407,12 +407,12 @@ Partial Public Class frmSPT_Elements
 
     End Sub
 
-    Private Sub lstsortSel_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragDrop
+    Private Sub lstSel_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragDrop
         ' A drop adds the items currently selected in lstAvl, not the dragged data.
         Add_Highlighted(Nothing, Nothing)
     End Sub
 
-    Private Sub lstsortSel_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragEnter
+    Private Sub lstSel_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragEnter
         If e.Data.GetDataPresent(DataFormats.Text) Then
             ' KeyState 1 means only the left mouse button is down, which gives Copy; any modifier
             ' key gives Move.
@@ -426,7 +426,7 @@ Partial Public Class frmSPT_Elements
         End If
     End Sub
 
-    Private Sub lstsortAvl_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles lstAvl.ItemDrag
+    Private Sub lstAvl_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles lstAvl.ItemDrag
         lstAvl.DoDragDrop(lstAvl.SelectedItems, DragDropEffects.All)
 
     End Sub
