@@ -43,7 +43,7 @@ Public Class frmSPL_CheckSpelling
     End Sub
 
 
-    Private Sub frmSPL_SelectDatabase_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmSPL_CheckSpelling_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.Cursor = Cursors.WaitCursor
         ' Reloads only when the table list differs, ignoring case, or a fresh check was requested.
         ' Both are reset below, so the repeated call at the end of this block does nothing unless
@@ -77,7 +77,7 @@ Public Class frmSPL_CheckSpelling
             Call StartSpellChecking()
             ' This call re-runs the test above. It only loops again if gsSPL_Tables or
             ' gbSPL_StartSpellCheck was changed while the spell check ran.
-            Call Me.frmSPL_SelectDatabase_Activate(Me, Nothing)
+            Call Me.frmSPL_CheckSpelling_Activated(Me, Nothing)
         End If
         Me.Cursor = Cursors.Default
     End Sub

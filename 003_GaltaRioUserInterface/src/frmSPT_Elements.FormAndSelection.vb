@@ -3,7 +3,7 @@ Partial Public Class frmSPT_Elements
 
 #Region "Form Event"
 
-    Private Sub frmSPT_formload(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSPT_Elements_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' A new session starts on the Indicator table with the Sector classification and no
         ' selected values.
         gsSPT_TableSelected = "Indicator"
@@ -21,7 +21,7 @@ Partial Public Class frmSPT_Elements
         bProcessing = True
     End Sub
 
-    Private Sub frmSPT_Elements_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmSPT_Elements_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Activated fires every time the form regains focus, so the form is rebuilt only when the
         ' database folder has changed since the last load.
         If gsSPT_LastselectedPath <> gsSPT_DbFldrPath Then
