@@ -199,17 +199,17 @@ Public Class frmIMP_UnitMatch
 
     Private Sub FillLinkList()
         LstLinkList.Items.Clear()
-        Dim iRdr As OleDbDataReader = goIMP_ConnectionTarget.ExecuteReader(goIMP_QueriesTarget.getUnlinkedTargetCombo("UNIT", 1), CommandBehavior.Default)
-        With iRdr
+        Dim oRdr As OleDbDataReader = goIMP_ConnectionTarget.ExecuteReader(goIMP_QueriesTarget.getUnlinkedTargetCombo("UNIT", 1), CommandBehavior.Default)
+        With oRdr
             If .HasRows = True Then
                 While .Read = True
                     ' Column 0 becomes the unit and column 1 its mapped target.
-                    LstLinkList.Items.Add(CStr(iRdr(0))).SubItems.Add(CStr(iRdr(1)))
+                    LstLinkList.Items.Add(CStr(oRdr(0))).SubItems.Add(CStr(oRdr(1)))
                 End While
             End If
         End With
-        iRdr.Close()
-        iRdr = Nothing
+        oRdr.Close()
+        oRdr = Nothing
 
     End Sub
 
@@ -236,48 +236,48 @@ Public Class frmIMP_UnitMatch
             clsImpMapping.mdvAvailUnit = goIMP_ConnectionTarget.ExtractDataView(goIMP_QueriesTarget.getUnlinkedTarget("UNIT"))
         End If
 
-        Dim iRdr As OleDbDataReader = goIMP_ConnectionTarget.ExecuteReader(goIMP_QueriesTarget.getUnlinkedTarget("UNIT"), CommandBehavior.Default)
+        Dim oRdr As OleDbDataReader = goIMP_ConnectionTarget.ExecuteReader(goIMP_QueriesTarget.getUnlinkedTarget("UNIT"), CommandBehavior.Default)
         Dim alistitem As System.Windows.Forms.ListViewItem
-        With iRdr
+        With oRdr
             If .HasRows = True Then
                 While .Read = True
                     alistitem = New ListViewItem
                     ' Tag keeps column 3 and is later converted with CInt, so it must be numeric.
                     ' The displayed text is column 4.
-                    alistitem.Tag = iRdr(3)
-                    alistitem.Text = CStr(iRdr(4))
+                    alistitem.Tag = oRdr(3)
+                    alistitem.Text = CStr(oRdr(4))
                     LstLinking.Items.Add(alistitem)
                 End While
             End If
         End With
-        iRdr.Close()
-        iRdr = Nothing
+        oRdr.Close()
+        oRdr = Nothing
     End Sub
     Private Sub FillCombo()
         cmbAvalablelist.Items.Clear()
-        Dim iRdr As OleDbDataReader
+        Dim oRdr As OleDbDataReader
         Dim strSql As String
         strSql = goIMP_QueriesTarget.getUnlinkedTargetCombo("UNIT", 0)
-        iRdr = goIMP_ConnectionTarget.ExecuteReader(strSql, CommandBehavior.Default)
-        With iRdr
+        oRdr = goIMP_ConnectionTarget.ExecuteReader(strSql, CommandBehavior.Default)
+        With oRdr
             If .HasRows = True Then
                 While .Read = True
                     ' The prefix letter on ItemData records the key type: "G" and the GID when
                     ' Unit_Gid is present, else "N" and the name. Every reader strips it with
                     ' Substring(1), so ItemData "G42" yields "42". mbGidAvailable is overwritten
                     ' per row and ends holding the last row's state.
-                    If Not IsDBNull(iRdr.Item("Unit_Gid")) Then
+                    If Not IsDBNull(oRdr.Item("Unit_Gid")) Then
                         mbGidAvailable = True
-                        cmbAvalablelist.Items.Add(New ValueDescriptionPair((CStr(iRdr.Item("Unit_Name"))), "G" & (iRdr.Item("Unit_Gid"))))
+                        cmbAvalablelist.Items.Add(New ValueDescriptionPair((CStr(oRdr.Item("Unit_Name"))), "G" & (oRdr.Item("Unit_Gid"))))
                     Else
                         mbGidAvailable = False
-                        cmbAvalablelist.Items.Add(New ValueDescriptionPair((CStr(iRdr.Item("Unit_Name"))), "N" & (iRdr.Item("Unit_Name"))))
+                        cmbAvalablelist.Items.Add(New ValueDescriptionPair((CStr(oRdr.Item("Unit_Name"))), "N" & (oRdr.Item("Unit_Name"))))
                     End If
                 End While
             End If
         End With
-        iRdr.Close()
-        iRdr = Nothing
+        oRdr.Close()
+        oRdr = Nothing
     End Sub
 
     Private Sub setCount()

@@ -400,7 +400,7 @@ Partial Public Class frmMain
   'Check current operation window open for Customize Labels
   Private Function CheckCurrentDCOperations() As Boolean
     Dim loTmpPage As System.Windows.Forms.TabPage
-    Dim lsMessage As DI5_MessageBox.frmMessage.Msg_Buttons
+    Dim leMsgResult As DI5_MessageBox.frmMessage.Msg_Buttons
 
     ' Prompts only when a Customize Labels operation is active and unsaved. The DC tab is
     ' brought forward first, so the question refers to it.
@@ -413,15 +413,15 @@ Partial Public Class frmMain
       End If
 
       If Not TabControlMain.SelectedTab Is Nothing Then
-        lsMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
+        leMsgResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
 
 
-        If lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
+        If leMsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
           ' A failed save returns False, so the caller keeps the tab and the window open.
           If AppGeneral.DC_SaveValues() = False Then
             Return False
           End If
-        ElseIf lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
+        ElseIf leMsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
           Return False
         End If
         ' No discards changes and closes the tab, the same as a successful Yes.
@@ -480,7 +480,7 @@ Partial Public Class frmMain
 
   Private Function CheckCurrentDLOperations() As Boolean
     Dim loTmpPage As System.Windows.Forms.TabPage
-    Dim lsMessage As DI5_MessageBox.frmMessage.Msg_Buttons
+    Dim leMsgResult As DI5_MessageBox.frmMessage.Msg_Buttons
 
     If AppGeneral.gsCurrentDL_Operation.Length <> 0 And _
     AppGeneral.gbDL_AppSaved = False Then
@@ -495,9 +495,9 @@ Partial Public Class frmMain
         If TabControlMain.SelectedTab.Tag = "DL" Then
           ' Recorded so later closing code knows the user was already asked.
           mbClosingMsgPrompted = True
-          lsMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
+          leMsgResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
 
-          If lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
+          If leMsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             Dim dlTransAppForm As frmDL_TranslateLanguage
             dlTransAppForm = New frmDL_TranslateLanguage
             ' Yes saves through a new frmDL_TranslateLanguage instance. A False result keeps the
@@ -505,7 +505,7 @@ Partial Public Class frmMain
             If dlTransAppForm.DL_Save_Data() = False Then
               Return False
             End If
-          ElseIf lsMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
+          ElseIf leMsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
             Return False
           End If
           RemoveTabPage(TabControlMain.SelectedTab)
@@ -526,14 +526,14 @@ Partial Public Class frmMain
   Private Function CheckCurrentDTOperations() As Boolean
     If AppGeneral.gsCurrentDT_Operation.Length <> 0 And _
     AppGeneral.gbDT_AppSaved = False Then
-      Dim sMessage As DI5_MessageBox.frmMessage.Msg_Buttons
+      Dim eMsgResult As DI5_MessageBox.frmMessage.Msg_Buttons
       mbClosingMsgPrompted = True
-      sMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
+      eMsgResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
       ' The flag is set before the answer is checked. No and Cancel put it back below, so it
       ' stays True only after Yes.
       AppGeneral.gbDT_AppSaved = True
 
-      If sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
+      If eMsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
         Dim i As Integer
 
         ' Finds the child form named in gsDT_LastActiveForm and calls UpdateFormRecords
@@ -556,8 +556,8 @@ Partial Public Class frmMain
           AppGeneral2.Save_DT_File(AppGeneral.gsCurrentDT_DB_File, AppGeneral.gsDTOpenFileLoc, ".tpl")
         End If
 
-      ElseIf sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Or _
-          sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.No Then
+      ElseIf eMsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Or _
+          eMsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.No Then
         AppGeneral.gbDT_AppSaved = False
         Return False
       End If
@@ -581,10 +581,10 @@ Partial Public Class frmMain
         If TabControlMain.SelectedTab.Tag = "DE" Then
           ' Online databases get no save prompt, but the DE tab is still closed below.
           If DE_Module.geDBLocation <> DE_Module.DBLocation.online Then
-            Dim sMessage As DI5_MessageBox.frmMessage.Msg_Buttons
-            sMessage = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
+            Dim eMsgResult As DI5_MessageBox.frmMessage.Msg_Buttons
+            eMsgResult = AppGeneral.ShowMsg(AppGeneral.MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
 
-            If sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
+            If eMsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
               ' A new data-entry file has no location yet, so the user picks an .mdb path before
               ' saving.
               If AppGeneral.gsCurrentDE_Operation.ToUpper = "NEW" Then
@@ -598,7 +598,7 @@ Partial Public Class frmMain
                 AppGeneral.DE_SaveData()
               End If
 
-            ElseIf sMessage = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
+            ElseIf eMsgResult = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
               Return False
             End If
           End If

@@ -382,13 +382,13 @@ Partial Public Class frmMap_Area
         If moMap.Layers.Count = 0 Then Exit Sub
 
         Dim mldTemp As Layer = moMap.Layers.Item(0)
-        Dim sMapFeature As DataTable
+        Dim dtMapFeature As DataTable
         Dim mlvItem As ListViewItem
         Dim i As Integer
 
         Dim sLayerPath As String = mldTemp.LayerPath.ToLower
 
-        sMapFeature = CType(ugMapArea.DataSource, DataTable)
+        dtMapFeature = CType(ugMapArea.DataSource, DataTable)
         If geMapLink = AppGeneral.MapLink.Blocks Then
 
             'While Loading for new layer all selcted area within previous layer should removed
@@ -399,7 +399,7 @@ Partial Public Class frmMap_Area
                     ' Rows.Contains looks up by primary key, so in Blocks mode the feature
                     ' table must have one; items from other layers whose id also appears in
                     ' this table are dropped before the whole table is re-added.
-                    If sMapFeature.Rows.Contains(lvItem.SubItems.Item(0).Text) = True Then
+                    If dtMapFeature.Rows.Contains(lvItem.SubItems.Item(0).Text) = True Then
                         lvItem.Remove()
                     End If
                 End If
@@ -410,13 +410,13 @@ Partial Public Class frmMap_Area
         End If
         'Select All Area will used to select all area as per current filter, 
         mldTemp.SelectedArea.Clear()
-        For i = 0 To sMapFeature.Rows.Count - 1
-            mlvItem = New System.Windows.Forms.ListViewItem(sMapFeature.Rows(i).Item(0).ToString)
-            mlvItem.Name = sMapFeature.Rows(i).Item(0).ToString
+        For i = 0 To dtMapFeature.Rows.Count - 1
+            mlvItem = New System.Windows.Forms.ListViewItem(dtMapFeature.Rows(i).Item(0).ToString)
+            mlvItem.Name = dtMapFeature.Rows(i).Item(0).ToString
 
-            mldTemp.SelectedArea.Add(sMapFeature.Rows(i).Item(0).ToString)
+            mldTemp.SelectedArea.Add(dtMapFeature.Rows(i).Item(0).ToString)
 
-            mlvItem.SubItems.Add(sMapFeature.Rows(i).Item(1).ToString)
+            mlvItem.SubItems.Add(dtMapFeature.Rows(i).Item(1).ToString)
             mlvItem.Tag = sLayerPath
 
             lvSel.Items.Add(mlvItem)

@@ -209,22 +209,22 @@ Public Class frmMap_Info
 		Dim fs As System.IO.FileStream
 		Dim ex As Exception
 		If AppGeneral2.ExtractMapFile(goMap_DB, moQueries.TablePrefix, miElementNId, gsFldrTemp, miElementNId.ToString) = True Then
-			Dim msMap As Map = New Map
+			Dim oMap As Map = New Map
 			' The map is rendered at the picture box size, so the image fits the thumbnail.
-			msMap.Width = picMap.Width
-			msMap.Height = picMap.Height
-			msMap.Layers.AddShapeFile(gsFldrTemp, miElementNId.ToString)
-			Dim l As Layer = msMap.Layers.Item(0)
+			oMap.Width = picMap.Width
+			oMap.Height = picMap.Height
+			oMap.Layers.AddShapeFile(gsFldrTemp, miElementNId.ToString)
+			Dim l As Layer = oMap.Layers.Item(0)
 			' A transparent fill with a black border draws only the outline of the area.
 			l.FillColor = Color.Transparent
 			l.BorderColor = Color.Black
 			l = Nothing
 
-			msMap.SetFullExtent()
+			oMap.SetFullExtent()
 
 			Try
-				msMap.GetMapImage(gsFldrTemp, miElementNId.ToString, "png", True)
-				msMap.Dispose()
+				oMap.GetMapImage(gsFldrTemp, miElementNId.ToString, "png", True)
+				oMap.Dispose()
 
 				fs = New System.IO.FileStream(gsFldrTemp & "/" & miElementNId.ToString & ".png", System.IO.FileMode.Open, System.IO.FileAccess.Read)
 				Using img As Image = Image.FromStream(fs)

@@ -143,8 +143,8 @@ Public Class frmSDMXRegistryMaster
         ' and the renumbering below counts them.
         Dim arrXmlNodes(xmlSectionNode.ChildNodes.Count) As String
         Dim bAddNode As Boolean
-        Dim dEmptySpaceCount As Integer
-        Dim dRecordDeleted As Integer
+        Dim iEmptySpaceCount As Integer
+        Dim iRecordDeleted As Integer
         'read out all the registry and recreate in Pref.xml file
         For Each xmlCurrentNode In xmlSectionNode.ChildNodes
             bAddNode = True
@@ -163,20 +163,20 @@ Public Class frmSDMXRegistryMaster
         xmlSectionNode.InnerXml = ""
         For i As Integer = 0 To arrXmlNodes.Length - 1
             If Not IsNothing(arrXmlNodes(i)) Then
-                If dRecordDeleted > 0 Then
+                If iRecordDeleted > 0 Then
                     ' Node i (zero-based) belongs to registry Ceiling((i + 1) / 2), so the order
                     ' must stay name, url, name, url. Every removed pair moves later registries
                     ' down by one. Deleting sr2 of three empties slots 2 and 3, so slot 4 turns
                     ' "sr3." into "sr2.". This keeps the numbering that FillSdmxRegistry needs.
                     arrXmlNodes(i) = Replace(arrXmlNodes(i), _
                         "sr" & CInt(Math.Ceiling((i + 1) / 2)) & ".", _
-                        "sr" & (CInt(Math.Ceiling((i + 1) / 2)) - dRecordDeleted) & _
+                        "sr" & (CInt(Math.Ceiling((i + 1) / 2)) - iRecordDeleted) & _
                         ".")
                 End If
                 xmlSectionNode.InnerXml &= arrXmlNodes(i)
             Else
-                dEmptySpaceCount += 1
-                dRecordDeleted = CInt(Math.Floor(dEmptySpaceCount / 2))
+                iEmptySpaceCount += 1
+                iRecordDeleted = CInt(Math.Floor(iEmptySpaceCount / 2))
             End If
         Next
 
