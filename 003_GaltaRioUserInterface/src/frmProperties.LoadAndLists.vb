@@ -207,16 +207,16 @@ Partial Public Class frmProperties
 
     Private Sub lstDVSel_RemoveItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstDVSel.DoubleClick, btnDVRemove.Click
         Dim lstI As ListViewItem
-        Dim lstI1 As ListViewItem
+        Dim lstINew As ListViewItem
         For Each lstI In lstDVSel.SelectedItems
             ' Only Text and Tag move between the lists; the Tag identifies the column when the
             ' data-view string is rebuilt.
-            lstI1 = lstDVAvl.Items.Add(lstI.Text)
-            lstI1.Tag = lstI.Tag
+            lstINew = lstDVAvl.Items.Add(lstI.Text)
+            lstINew.Tag = lstI.Tag
             lstI.Remove()
         Next
         UpdateDataViewString()
-        lstI1 = Nothing
+        lstINew = Nothing
         lstI = Nothing
     End Sub
 
@@ -242,7 +242,7 @@ Partial Public Class frmProperties
 
     Private Sub lstDVAvl_AddItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstDVAvl.DoubleClick, btnDVSelect.Click, btnDVSelectAll.Click
         Dim lstI As ListViewItem
-        Dim lstI1 As ListViewItem
+        Dim lstINew As ListViewItem
 
         If Not sender Is Nothing Then
             If TypeOf sender Is DI5_XPControls.Forms.Controls.DI5_HoverGradientButton Then
@@ -257,14 +257,14 @@ Partial Public Class frmProperties
         End If
 
         For Each lstI In lstDVAvl.SelectedItems
-            lstI1 = lstDVSel.Items.Add(lstI.Text)
-            lstI1.Tag = lstI.Tag
+            lstINew = lstDVSel.Items.Add(lstI.Text)
+            lstINew.Tag = lstI.Tag
             lstI.Remove()
         Next
 
         UpdateDataViewString()
 
-        lstI1 = Nothing
+        lstINew = Nothing
         lstI = Nothing
     End Sub
 

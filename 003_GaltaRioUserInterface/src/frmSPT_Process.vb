@@ -873,10 +873,10 @@ Public Class frmSPT_Process
                     ' listed only once.
                     Dim drow() As DataRow = dtNid.Select("area_nid=" & varNextArea)
                     If drow.Length = 0 Then
-                        Dim drow1 As DataRow = dtNid.NewRow
-                        drow1(0) = dvrows.Item(0).Item("area_nid")
-                        drow1(1) = dvrows.Item(0).Item("area_parent_nid")
-                        dtNid.Rows.Add(drow1)
+                        Dim drowNew As DataRow = dtNid.NewRow
+                        drowNew(0) = dvrows.Item(0).Item("area_nid")
+                        drowNew(1) = dvrows.Item(0).Item("area_parent_nid")
+                        dtNid.Rows.Add(drowNew)
                     End If
                     drow = Nothing
 
