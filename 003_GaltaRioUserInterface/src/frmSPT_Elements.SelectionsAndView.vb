@@ -475,19 +475,19 @@ Partial Public Class frmSPT_Elements
     Public Sub HighlightClassification(ByVal iTag As Integer)
 
         Select Case iTag
-            Case 0
+            Case ClassificationType.Sector
                 lblSector.ForeColor = ColorTranslator.FromHtml(gsLabelSelColor)
-            Case 1
+            Case ClassificationType.Goal
                 lblGoal.ForeColor = ColorTranslator.FromHtml(gsLabelSelColor)
-            Case 2
+            Case ClassificationType.CF
                 lblCF.ForeColor = ColorTranslator.FromHtml(gsLabelSelColor)
-            Case 3
+            Case ClassificationType.Theme
                 lblTheme.ForeColor = ColorTranslator.FromHtml(gsLabelSelColor)
-            Case 4
+            Case ClassificationType.Source
                 lblSource.ForeColor = ColorTranslator.FromHtml(gsLabelSelColor)
-            Case 5
+            Case ClassificationType.Institution
                 lblInstitution.ForeColor = ColorTranslator.FromHtml(gsLabelSelColor)
-            Case 6
+            Case ClassificationType.Convention
                 lblConvention.ForeColor = ColorTranslator.FromHtml(gsLabelSelColor)
 
         End Select
