@@ -32,7 +32,7 @@ Public Class frmOG_Publish
   ''' This runs on every activation, so each return to this step clears the list and starts a new
   ''' build.
   ''' </summary>
-  Private Sub frmDT_Indicator_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+  Private Sub frmOG_Publish_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
     If mbClosing Then Exit Sub
     'Make sure that the user has not selected OG tab excidentally after close the form
     If AppGeneral.gbOGMainAppClosing Then Exit Sub
@@ -86,7 +86,7 @@ Public Class frmOG_Publish
   End Sub
 
   Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked
-    AppGeneral.FindAndDisplayThisAppForm("OG", CType(AppGeneral.GetNavigationForm(AppGeneral.garrOGForms, Me.Name, "PREV"), String))
+    AppGeneral.FindAndDisplayThisAppForm("OG", AppGeneral.GetNavigationForm(AppGeneral.garrOGForms, Me.Name, "PREV"))
   End Sub
 
   Private Sub uc_DI5_NavigationBar1_DINav_Finish_Clicked() Handles uc_DI5_NavigationBar1.DINav_Finish_Clicked

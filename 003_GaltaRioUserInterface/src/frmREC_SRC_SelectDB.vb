@@ -83,7 +83,7 @@ Public Class frmREC_SRC_SelectDB
         ChangeView()
     End Sub
 
-    Private Sub frmDT_Indicator_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmREC_SRC_SelectDB_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         geDBLocation_REC_SRC = DE_Module.DBLocation.offline
         ApplyUserPreferences()
         GetMRU(MRU_KEY.MRU_DATABASES, cmbFilePath)
@@ -253,7 +253,6 @@ Public Class frmREC_SRC_SelectDB
 
     Private Function ConnectDatabase() As Boolean
 
-        Dim bolRetValue As Boolean = True
         Dim sdbdestpath As String = ""
 
         'Check if no dataset is selected in list
@@ -294,9 +293,8 @@ CheckSrcFileName:
 
         bDBAvailable = False
         ChangeDatabase(DE_Module.DBLocation.offline, Trim(gREC_SRC_TempDatabasePath))
-        bolRetValue = bDBAvailable
 
-        Return bolRetValue
+        Return bDBAvailable
     End Function
 
     Private Function isDatabaseAvailable() As Boolean

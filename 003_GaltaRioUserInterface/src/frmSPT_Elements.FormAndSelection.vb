@@ -3,7 +3,7 @@ Partial Public Class frmSPT_Elements
 
 #Region "Form Event"
 
-    Private Sub frmSPT_formload(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSPT_Elements_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' A new session starts on the Indicator table with the Sector classification and no
         ' selected values.
         gsSPT_TableSelected = "Indicator"
@@ -21,7 +21,7 @@ Partial Public Class frmSPT_Elements
         bProcessing = True
     End Sub
 
-    Private Sub frmSPT_Elements_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmSPT_Elements_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Activated fires every time the form regains focus, so the form is rebuilt only when the
         ' database folder has changed since the last load.
         If gsSPT_LastselectedPath <> gsSPT_DbFldrPath Then
@@ -407,12 +407,12 @@ Partial Public Class frmSPT_Elements
 
     End Sub
 
-    Private Sub lstsortSel_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragDrop
+    Private Sub lstSel_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragDrop
         ' A drop adds the items currently selected in lstAvl, not the dragged data.
         Add_Highlighted(Nothing, Nothing)
     End Sub
 
-    Private Sub lstsortSel_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragEnter
+    Private Sub lstSel_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragEnter
         If e.Data.GetDataPresent(DataFormats.Text) Then
             ' KeyState 1 means only the left mouse button is down, which gives Copy; any modifier
             ' key gives Move.
@@ -426,7 +426,7 @@ Partial Public Class frmSPT_Elements
         End If
     End Sub
 
-    Private Sub lstsortAvl_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles lstAvl.ItemDrag
+    Private Sub lstAvl_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles lstAvl.ItemDrag
         lstAvl.DoDragDrop(lstAvl.SelectedItems, DragDropEffects.All)
 
     End Sub
