@@ -26,7 +26,7 @@ Public Class RTLListView
         ' Reading Handle creates the window handle here, inside the constructor.
         m.HWnd = Handle
         ' &H1000 + 54 gives &H1036.
-        m.Msg = LVM_GETEXTENDEDLISTVIEWSTYLE
+        m.Msg = LVM_SETEXTENDEDLISTVIEWSTYLE
         ' The style bits sum to 1 + 2 = &H3.
         m.LParam = New IntPtr(LVS_EX_GRIDLINES + LVS_EX_SUBITEMIMAGES)
         m.WParam = New IntPtr(LVS_EX_GRIDLINES + LVS_EX_SUBITEMIMAGES)
@@ -78,7 +78,7 @@ Public Class RTLListView
     Public Const LVIF_TEXT As Integer = &H1
     Public Const LVIF_IMAGE As Integer = &H2
     Public Const LVW_FIRST As Integer = &H1000
-    Public Const LVM_GETEXTENDEDLISTVIEWSTYLE As Integer = LVW_FIRST + 54
+    Public Const LVM_SETEXTENDEDLISTVIEWSTYLE As Integer = LVW_FIRST + 54
 
     Public Const LVS_EX_GRIDLINES As Integer = &H1
     Public Const LVS_EX_SUBITEMIMAGES As Integer = &H2

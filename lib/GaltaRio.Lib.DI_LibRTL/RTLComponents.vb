@@ -438,10 +438,10 @@ Public Class RTLListView
     Public Const LVIF_IMAGE As Integer = &H2
 
     ''' <summary>
-    ''' Same base as LVM_FIRST; LVM_GETEXTENDEDLISTVIEWSTYLE comes to &amp;H1036.
+    ''' Same base as LVM_FIRST; LVM_SETEXTENDEDLISTVIEWSTYLE comes to &amp;H1036.
     ''' </summary>
     Public Const LVW_FIRST As Integer = &H1000
-    Public Const LVM_GETEXTENDEDLISTVIEWSTYLE As Integer = LVW_FIRST + 54
+    Public Const LVM_SETEXTENDEDLISTVIEWSTYLE As Integer = LVW_FIRST + 54
     Public Const LVS_EX_FULLROWSELECT As Integer = &H20
     Public Const LVS_EX_GRIDLINES As Integer = &H1
     Public Const LVS_EX_HEADERDRAGDROP As Integer = &H10
@@ -471,7 +471,7 @@ Public Class RTLListView
         Dim msg As New Message()
         '  Properties transferred in the managed lParams struct of a Message object
         msg.HWnd = Me.Handle   '  handle for the instance of the control
-        msg.Msg = LVM_GETEXTENDEDLISTVIEWSTYLE   '  Message value for extended ListView style
+        msg.Msg = LVM_SETEXTENDEDLISTVIEWSTYLE   '  Message value for extended ListView style
         msg.LParam = CType(LVS_EX_GRIDLINES + LVS_EX_SUBITEMIMAGES, IntPtr)   '  Value to instantiate the style by
         msg.WParam = CType(LVS_EX_GRIDLINES + LVS_EX_SUBITEMIMAGES, IntPtr)
         ' Goes through this control's own message handling rather than the native SendMessage
