@@ -34,7 +34,7 @@ Public Class FrmDL_NewLanguage
     End Property
     Public Event DestinationFileChanged()
 
-    Private Sub FrmDL_FindAndReplace_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmDL_NewLanguage_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.AcceptButton = Me.cmdOk
         Me.CancelButton = Me.cmdCancel
@@ -48,7 +48,7 @@ Public Class FrmDL_NewLanguage
         End If
     End Sub
 
-    Private Sub FrmDL_FindAndReplace_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
+    Private Sub FrmDL_NewLanguage_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
         ApplyUserPreferences()
     End Sub
 

@@ -73,7 +73,7 @@ Public Class frmDCR_ReferenceDB
         ChangeView()
     End Sub
 
-    Private Sub frmDT_Indicator_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmDCR_ReferenceDB_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.mbProcessing = True
         ' Each load starts in offline mode, so ChangeView takes the file-check path.
         geDBLocation_DCR = DBLocation.offline
@@ -94,7 +94,7 @@ Public Class frmDCR_ReferenceDB
 
     End Sub
 
-    Private Sub frmDT_Indicator_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmDCR_ReferenceDB_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
         ' Marks this step again in the navigation bar on every activation, without running
         ' ChangeView.

@@ -273,7 +273,7 @@ Partial Public Class frmDCR_TargetDB
 #End Region
 
 #Region " form overrides "
-    Private Sub frmDCR_Indicator_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDCR_TargetDB_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' by default DB location is set to offline
         geDBLocation_DCR = DBLocation.offline

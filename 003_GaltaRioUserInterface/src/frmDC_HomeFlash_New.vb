@@ -106,7 +106,7 @@ Public Class frmDC_HomeFlash_New
 
     End Sub
 
-    Private Sub frmDC_HomeFlash_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub frmDC_HomeFlash_New_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
 
         Try
             If PictBx_a1.Image IsNot Nothing Then

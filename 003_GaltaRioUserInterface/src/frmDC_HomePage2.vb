@@ -66,7 +66,7 @@ Partial Public Class frmDC_HomePage2
     End Sub
 
     'Releases the images shown in the picture boxes.
-    Private Sub frmDC_HomePage_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+    Private Sub frmDC_HomePage2_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
         ' Images assigned to a PictureBox are not disposed with the control, so they are released
         ' here.
         If Not PictureBx_Area.Image Is Nothing Then

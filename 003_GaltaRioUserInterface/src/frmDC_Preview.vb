@@ -106,7 +106,7 @@ Public Class frmDC_Preview
         Cursor = Cursors.Default
     End Sub
 
-    Private Sub frmDC_Preview_Disposed1(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
+    Private Sub frmDC_Preview_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
         ClearControls()
     End Sub
 

@@ -243,7 +243,7 @@ Public Class frmDE_LookIn
     ''' Preferences must run first, because SetForm builds the columns from the heading texts they
     ''' set.
     ''' </summary>
-    Private Sub frmDT_Information_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub frmDE_LookIn_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ApplyUserPreferences()
         ' The browse button is forced back to its designer size after the preferences are applied.
         btnImport.Size = New Size(25, 21)
@@ -256,7 +256,7 @@ Public Class frmDE_LookIn
     ''' KeyPreview is on, so Enter pressed in any control runs the search with the current search
     ''' text.
     ''' </summary>
-    Private Sub frmDT_Import_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub frmDE_LookIn_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         If txtSearchIndicator.Text.Trim.Length = 0 Then
             mbSearchText = False
         Else

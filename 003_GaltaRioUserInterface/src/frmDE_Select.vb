@@ -48,7 +48,7 @@ Public Class frmDE_Select
 	Private Sub frmDE_Select_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 		ApplyUserPreferences()
 	End Sub
-	Private Sub frmDT_Indicator_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub frmDE_Select_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		ApplyUserPreferences()
 
 		' Only NEW and OPEN are handled, compared in upper case. NEW lists .tpl templates and

@@ -492,7 +492,7 @@ Public Class FrmDE_Sort
         DE_Module.SetControlGradientEffect(CType(sender, Control), DE_Module.GRAD_EffectFor.BARS, e)
     End Sub
 
-    Private Sub frmDataSort_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub FrmDE_Sort_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Layout is suspended so the widths and button positions recomputed in SetPageLayout are
         ' applied together.
         Me.SuspendLayout()

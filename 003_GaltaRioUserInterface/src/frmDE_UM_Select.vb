@@ -98,7 +98,7 @@ Public Class frmDE_UM_Select
 
     End Sub
 
-    Private Sub frmDT_Indicator_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmDE_UM_Select_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ApplyUserPreferences()
         ApplyLanguageSettings()
         SetDEToolBar(DI5_ToolBar1)

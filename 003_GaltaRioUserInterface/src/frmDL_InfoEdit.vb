@@ -55,7 +55,7 @@ Public Class frmDL_InfoEdit
         End If
     End Sub
 
-    Private Sub frmMDO_Edit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDL_InfoEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim dvLng As DataView
         Dim iColonPos As Integer
         Dim drTarget() As DataRow

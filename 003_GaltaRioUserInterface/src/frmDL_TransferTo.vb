@@ -58,7 +58,7 @@ Public Class frmDL_TransferTo
         End Try
     End Sub
 
-    Private Sub frmDL_SelectLanguage_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmDL_TransferTo_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         '************************************************************************
         '* PURPOSE: On Activating the form it will fill the avilable languages in the selection list.
         '************************************************************************

@@ -67,7 +67,7 @@ Public Class frmDL_TranslateOption
     ''' <summary>
     ''' This runs on every activation, so each step here must be safe to repeat.
     ''' </summary>
-    Private Sub frmDT_Indicator_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmDL_TranslateOption_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         System.Windows.Forms.Application.DoEvents()
         Me.Cursor = Cursors.WaitCursor

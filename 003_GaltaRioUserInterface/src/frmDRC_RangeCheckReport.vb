@@ -44,7 +44,7 @@ Public Class frmDRC_RangeCheckReport
         End If
     End Sub
 
-    Private Sub frmDL_TranslateOption_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDRC_RangeCheckReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Disable ToolBar buttons
         AppGeneral.disableAllToolBarButtons(DI5_ToolBar1)
         AppGeneral.Init_DRC_Objects()
@@ -53,7 +53,7 @@ Public Class frmDRC_RangeCheckReport
         AppGeneral2.GetMRU(0, Me.cmbFile)
     End Sub
 
-    Private Sub frmDT_Indicator_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmDRC_RangeCheckReport_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' Lets pending painting finish before the wait cursor is shown.
         System.Windows.Forms.Application.DoEvents()
         Me.Cursor = Cursors.WaitCursor

@@ -86,7 +86,7 @@ Public Class frmDT_Area
     Private Sub frmDT_Area_VisibleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.VisibleChanged
         If Not Visible Then mbLoaded = False
     End Sub
-    Private Sub frmDT_IndClassifications_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmDT_Area_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
         If mbLoaded Then Exit Sub
         mbLoaded = True
         Dim oINIFile As DI5_INIFile.DI5_IniFileReader

@@ -97,7 +97,7 @@ Public Class frmDT_AreaBlocks
 	''' Runs on every activation, not just the first. Colours and both map controls are rebuilt,
 	''' and the tree is cleared and reloaded, so any tree selection is lost each time.
 	''' </summary>
-	Private Sub frmDT_IndClassifications_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+	Private Sub frmDT_AreaBlocks_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 		'Initialise the Ini File Reader
 		Dim oReadINI As DI5_INIFile.DI5_IniFileReader
 		oReadINI = New DI5_INIFile.DI5_IniFileReader(AppGeneral.gsAppPath & "/da.xml")

@@ -99,7 +99,7 @@ Public Class frmDT_AreaFeatures
     ''' Runs on every activation. The colours are re-read from da.xml, the map is recreated, and the
     ''' tree and feature lists are rebuilt from the database.
     ''' </summary>
-    Private Sub frmDT_IndClassifications_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmDT_AreaFeatures_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Dim oIniFile As DI5_INIFile.DI5_IniFileReader
 
         oIniFile = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "/da.xml")

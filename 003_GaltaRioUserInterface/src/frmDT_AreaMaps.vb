@@ -77,7 +77,7 @@ Public Class frmDT_AreaMaps
     ''' cleared and the tree is rebuilt from the root, so the previous selection and list content
     ''' are lost.
     ''' </summary>
-    Private Sub frmDT_IndClassifications_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmDT_AreaMaps_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         ' Default area levels are ensured before the tree and list read level data.
         AppGeneral2.CreateDefaultAreaLevels()
@@ -112,7 +112,7 @@ Public Class frmDT_AreaMaps
     ''' <summary>
     ''' Column shares are recomputed whenever the form or the splitter changes size.
     ''' </summary>
-    Private Sub frmDT_Area_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub frmDT_AreaMaps_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         SetListColumnWidth(Me.lstVWAreas)
     End Sub
 

@@ -76,7 +76,7 @@ Public Class frmDT_AreaNames
 #Region "Private Functions"
 
 
-    Private Sub frmDT_IndClassifications_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmDT_AreaNames_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ApplyUserPreferences()
 
 
@@ -147,7 +147,7 @@ Public Class frmDT_AreaNames
     End Sub
 
 
-    Private Sub frmDT_Area_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmDT_AreaNames_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         SetListColumnWidth(lstVWAreas)
     End Sub
 

@@ -80,7 +80,7 @@ Public Class frmDT_IUS_MinMax
         uc_DI5_CaptionBar.diprop_RTL = AppGeneral.gbRTL
 
     End Sub
-    Private Sub frmDT_IUS_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmDT_IUS_MinMax_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ApplyUserPreferences()
         SetForm()
         Getgridsubval()

@@ -440,7 +440,7 @@ Partial Public Class frmDT_Import
 #End Region
 
 #Region " Class events Loading / Unloading "
-    Private Sub frmDT_Information_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDT_Import_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ApplyUserPreferences()
         ' These override the designer sizes so both file buttons end up 25x21; btnImport is

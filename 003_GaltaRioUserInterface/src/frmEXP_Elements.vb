@@ -444,13 +444,13 @@ Public Class frmEXP_Elements
 
 #Region "L S T S O R T S E L "
 
-    Private Sub lstsortSel_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragDrop
+    Private Sub lstSel_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragDrop
         ' The dropped data is not read. Whatever is highlighted in lstAvl is added, exactly as
         ' with the select-highlighted button.
         Add_Highlighted(Nothing, Nothing)
     End Sub
 
-    Private Sub lstsortSel_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragEnter
+    Private Sub lstSel_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstSel.DragEnter
         If e.Data.GetDataPresent(System.Windows.Forms.DataFormats.Text) Then
             ' KeyState 1 is the left mouse button alone and gives Copy; any other key state gives
             ' Move. lstAvl_ItemDrag sends a SelectedItems collection, not text, so that drag lands
@@ -469,7 +469,7 @@ Public Class frmEXP_Elements
 
 #Region "lstSortAvl "
 
-    Private Sub lstsortAvl_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles lstAvl.ItemDrag
+    Private Sub lstAvl_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles lstAvl.ItemDrag
         ' Copy the selected items to the destination(selected) listview.
         lstAvl.DoDragDrop(lstAvl.SelectedItems, System.Windows.Forms.DragDropEffects.All)
     End Sub

@@ -109,7 +109,7 @@ Public Class frmFindAndReplace
             End If
         Next
     End Sub
-    Private Sub FrmDL_FindAndReplace_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmFindAndReplace_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Enter runs Find All and Esc runs the Close button.
         Me.AcceptButton = Me.btnFindAll
         Me.CancelButton = Me.btnClose
@@ -133,7 +133,7 @@ Public Class frmFindAndReplace
     ''' reapplied on every activation. Shown runs it too: a modal dialog under Mono with no window
     ''' manager is never activated.
     ''' </summary>
-    Private Sub FrmDL_FindAndReplace_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
+    Private Sub frmFindAndReplace_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
         ApplyUserPreferences()
         If meSetModuleName = eModuleName.MAPPING Then
             prp_AllowEditing = False

@@ -331,7 +331,7 @@ Public Class LanguageJobTests
     Public Sub AValueTypedForAnElementGoesIntoItsInformationXmlAtItsPlaceAndOnToTheDatabaseCopyUpToJet()
         DataAdmin2.SetG("gDL_trglng", "DI_French [fr]")
         Dim oEdit As New frmDL_InfoEdit(7, "I", 0, False)
-        Assert.Contains("OleDbConnection", Assert.ThrowsAny(Of Exception)(Sub() DataAdmin2.Invoke(oEdit, "frmMDO_Edit_Load", oEdit, EventArgs.Empty)).ToString())
+        Assert.Contains("OleDbConnection", Assert.ThrowsAny(Of Exception)(Sub() DataAdmin2.Invoke(oEdit, "frmDL_InfoEdit_Load", oEdit, EventArgs.Empty)).ToString())
         Dim oXml As Xml.XmlDocument = CType(DataAdmin2.Member(oEdit, "moxmldoc"), Xml.XmlDocument)
         oXml.LoadXml("<?xml version=""1.0""?><Indicator><Definition>Births</Definition><Source>UN</Source></Indicator>")
         Dim oTree As TreeView = CType(DataAdmin2.Member(oEdit, "tvEdit"), TreeView)
