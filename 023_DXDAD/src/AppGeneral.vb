@@ -225,25 +225,25 @@ Module AppGeneral
 
         Dim iCnt As Integer
         Dim bFound As Boolean
-        Dim Retstring, Forder As String
-        ' Retstring is taken before the found check, so the loop stops one row after the match and
-        ' Retstring holds the next name. Example with A,B,C and current B: "NEXT" gives C,
+        Dim sNextForm, sPrevForm As String
+        ' sNextForm is taken before the found check, so the loop stops one row after the match and
+        ' sNextForm holds the next name. Example with A,B,C and current B: "NEXT" gives C,
         ' anything else gives A. With current C, "NEXT" returns C itself. With current A, the
         ' previous name is Nothing. Names compare without regard to case, but sOrder must be
         ' exactly "NEXT".
         For iCnt = 0 To UBound(arrForms) 'for each form do the following
-            Retstring = arrForms(iCnt, 0)
+            sNextForm = arrForms(iCnt, 0)
             If bFound = True Then Exit For
             If arrForms(iCnt, 0).ToLower = sCurtFrmName.ToLower Then
                 bFound = True 'When we find the current form name
             Else
-                Forder = arrForms(iCnt, 0)
+                sPrevForm = arrForms(iCnt, 0)
             End If
         Next iCnt
         If sOrder = "NEXT" Then
-            Return Retstring 'return the next form name
+            Return sNextForm 'return the next form name
         Else
-            Return Forder 'return the form name before this current form
+            Return sPrevForm 'return the form name before this current form
         End If
     End Function
 
