@@ -177,29 +177,29 @@ Partial Public Class frmAddTime
                 End Select
 
             Case 15
-                Dim tmp1, tmp2 As String
-                tmp1 = tmp.Substring(0, tmp.IndexOf("-"))
-                tmp2 = tmp.Substring(tmp.IndexOf("-") + 1)
+                Dim startPeriod, endPeriod As String
+                startPeriod = tmp.Substring(0, tmp.IndexOf("-"))
+                endPeriod = tmp.Substring(tmp.IndexOf("-") + 1)
 
-                ' tmp and tmp1 both start with yyyy, so the first dot is at index 4 in either. For
+                ' tmp and startPeriod both start with yyyy, so the first dot is at index 4 in either. For
                 ' example "2020.05-2021.01" gives month "05".
-                month = tmp1.Substring(tmp.IndexOf(".") + 1)
+                month = startPeriod.Substring(tmp.IndexOf(".") + 1)
                 If CInt(month) < 1 Or CInt(month) > 12 Then
                     Return False
                 End If
 
-                year1 = tmp1.Substring(0, tmp1.IndexOf("."))
+                year1 = startPeriod.Substring(0, startPeriod.IndexOf("."))
 
                 ' Each half becomes the first day of its month so the two can be compared as
                 ' dates. An end before the start, such as "2020.05-2019.12", is refused.
                 _date1 = CDate(month & "." & 1 & "." & year1)
 
-                month = tmp2.Substring(tmp.IndexOf(".") + 1)
+                month = endPeriod.Substring(tmp.IndexOf(".") + 1)
                 If CInt(month) < 1 Or CInt(month) > 12 Then
                     Return False
                 End If
 
-                year2 = tmp2.Substring(0, tmp2.IndexOf("."))
+                year2 = endPeriod.Substring(0, endPeriod.IndexOf("."))
 
                 _date2 = CDate(month & "." & 1 & "." & year2)
 
@@ -209,18 +209,18 @@ Partial Public Class frmAddTime
                 End If
 
             Case 21
-                Dim tmp1, tmp2 As String
+                Dim startPeriod, endPeriod As String
 
-                tmp1 = tmp.Substring(0, tmp.IndexOf("-"))
-                tmp2 = tmp.Substring(tmp.IndexOf("-") + 1)
+                startPeriod = tmp.Substring(0, tmp.IndexOf("-"))
+                endPeriod = tmp.Substring(tmp.IndexOf("-") + 1)
 
-                month = tmp1.Substring(tmp1.IndexOf(".") + 1, 2)
+                month = startPeriod.Substring(startPeriod.IndexOf(".") + 1, 2)
                 If CInt(month) < 1 Or CInt(month) > 12 Then
                     Return False
                 End If
 
-                pos = tmp1.IndexOf(".") + 1
-                tmp = tmp1.Substring(pos)
+                pos = startPeriod.IndexOf(".") + 1
+                tmp = startPeriod.Substring(pos)
                 day = tmp.Substring(tmp.IndexOf(".") + 1)
 
                 Select Case CInt(month)
@@ -233,22 +233,22 @@ Partial Public Class frmAddTime
                             Return False
                         End If
                     Case Else
-                        If CInt(day) < 1 Or CInt(day) > FebDays(CInt(tmp1.Substring(0, tmp1.IndexOf(".")))) Then
+                        If CInt(day) < 1 Or CInt(day) > FebDays(CInt(startPeriod.Substring(0, startPeriod.IndexOf(".")))) Then
                             Return False
                         End If
                 End Select
 
-                year1 = tmp1.Substring(0, tmp1.IndexOf("."))
+                year1 = startPeriod.Substring(0, startPeriod.IndexOf("."))
 
                 _date1 = New DateTime(CInt(year1), CInt(month), CInt(day))
 
-                month = tmp2.Substring(tmp2.IndexOf(".") + 1, 2)
+                month = endPeriod.Substring(endPeriod.IndexOf(".") + 1, 2)
                 If CInt(month) < 1 Or CInt(month) > 12 Then
                     Return False
                 End If
 
-                pos = tmp2.IndexOf(".") + 1
-                tmp = tmp2.Substring(pos)
+                pos = endPeriod.IndexOf(".") + 1
+                tmp = endPeriod.Substring(pos)
                 day = tmp.Substring(tmp.IndexOf(".") + 1)
 
                 Select Case CInt(month)
@@ -261,12 +261,12 @@ Partial Public Class frmAddTime
                             Return False
                         End If
                     Case Else
-                        If CInt(day) < 1 Or CInt(day) > FebDays(CInt(tmp2.Substring(0, tmp2.IndexOf(".")))) Then
+                        If CInt(day) < 1 Or CInt(day) > FebDays(CInt(endPeriod.Substring(0, endPeriod.IndexOf(".")))) Then
                             Return False
                         End If
                 End Select
 
-                year2 = tmp2.Substring(0, tmp2.IndexOf("."))
+                year2 = endPeriod.Substring(0, endPeriod.IndexOf("."))
 
                 _date2 = New DateTime(CInt(year2), CInt(month), CInt(day))
 
