@@ -135,8 +135,7 @@ Public Class frmSelectWDI
         ucDI5NavigationBar.diprop_SelectedItem = gsarrFormsName(0, 1)
         Dim xmlLangFile As Xml.XmlDocument = GetLanguageFile("")
 
-        Dim tip As ToolTip = moBrowseTip
-        tip.SetToolTip(btnBrowse, GetLngStringValue(xmlLangFile, "BROWSE"))
+        moBrowseTip.SetToolTip(btnBrowse, GetLngStringValue(xmlLangFile, "BROWSE"))
 
         SetNavigationBarText(xmlLangFile, ucDI5NavigationBar)
         SetSelectionList(xmlLangFile, ucDI5SelectionList)
