@@ -376,7 +376,7 @@ Public Class frmSelectDatabase
             Else
                 ' The online table prefix comes from the tag with its underscores removed, not
                 ' from the database row.
-                goDE_Queries.TablePrefix = CType(gsOnlineDataPrefix.Replace("_", ""), String)
+                goDE_Queries.TablePrefix = gsOnlineDataPrefix.Replace("_", "")
             End If
             ' If the language query cannot run, the previous database object is restored.
             If isDatabaseAvailable() = False Then
