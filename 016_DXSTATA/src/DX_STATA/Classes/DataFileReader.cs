@@ -39,34 +39,34 @@ namespace DX_STATA.Classes
 
         /// <summary>
         /// Appends arrayText to the target array, then rebuilds the source without it. The source
-        /// must hold arrayText exactly once: if it is absent, temp2 is one slot short and the copy
+        /// must hold arrayText exactly once: if it is absent, newSource is one slot short and the copy
         /// loop overruns; duplicates leave null slots. Example: source {a,b,c}, target {} moving
         /// "b" gives source {a,c}, target {b}.
         /// </summary>
         private void MoveFromArray(string arrayText, ref string[] sourceArray, ref string[] targetArray)
         {
             //push down target header
-            string[] temp = new string[targetArray.Length + 1];
-            targetArray.CopyTo(temp, 0);
-            temp[temp.Length - 1] = arrayText;
-            targetArray = new string[temp.Length];
-            temp.CopyTo(targetArray, 0);
+            string[] newTarget = new string[targetArray.Length + 1];
+            targetArray.CopyTo(newTarget, 0);
+            newTarget[newTarget.Length - 1] = arrayText;
+            targetArray = new string[newTarget.Length];
+            newTarget.CopyTo(targetArray, 0);
 
             //remove from source header
-            string[] temp2 = new string[sourceArray.Length - 1];
+            string[] newSource = new string[sourceArray.Length - 1];
             int index = 0;
             for (int i = 0; i < sourceArray.Length; i++)
             {
                 if (sourceArray[i] != arrayText)
                 {
-                    temp2[index] = sourceArray[i];
+                    newSource[index] = sourceArray[i];
                     index++;
                 }
             }
 
-            sourceArray = new string[temp2.Length];
+            sourceArray = new string[newSource.Length];
 
-            temp2.CopyTo(sourceArray, 0);
+            newSource.CopyTo(sourceArray, 0);
         }
 
         /// <summary>
