@@ -251,7 +251,7 @@ Friend Module AppGeneral
 
 
     Public Sub main()
-        Dim sAppPath() As String = DevInfo.GetDACommandLineArgs(Environment.CommandLine)
+        Dim sDAArguments() As String = DevInfo.GetDACommandLineArgs(Environment.CommandLine)
         gsAppLng = ""
         gsAppLngCode = ""
         goFrmMain = New frmMain
@@ -280,18 +280,18 @@ Friend Module AppGeneral
             ' When arguments are returned, at least three elements are expected: 0 is the
             ' application path, 1 the language name, 2 the language code. Empty elements keep the
             ' current values.
-            If Not IsNothing(sAppPath) Then
+            If Not IsNothing(sDAArguments) Then
 
-                If sAppPath(0).Length > 0 Then
-                    gsDAAppPath = sAppPath(0)
+                If sDAArguments(0).Length > 0 Then
+                    gsDAAppPath = sDAArguments(0)
                 End If
-                If sAppPath(1).Length > 0 Then
+                If sDAArguments(1).Length > 0 Then
                     ' this is not being set by DA
-                    gsAppLng = sAppPath(1)
+                    gsAppLng = sDAArguments(1)
                 End If
-                If sAppPath(2).Length > 0 Then
+                If sDAArguments(2).Length > 0 Then
                     ' this is not being set by DA
-                    gsAppLngCode = sAppPath(2)
+                    gsAppLngCode = sDAArguments(2)
                 End If
             End If
         End If
