@@ -27,7 +27,7 @@ namespace DX_Import_Free_Format_XLS
         static void Main()
         {
 
-            string[] arg1 = UtilityComp.DevInfo.GetDACommandLineArgs(Environment.CommandLine);
+            string[] daArgs = UtilityComp.DevInfo.GetDACommandLineArgs(Environment.CommandLine);
            
             // Counts every process with this executable's name, including this one, so more than
             // one means another copy is already open.
@@ -43,24 +43,24 @@ namespace DX_Import_Free_Format_XLS
 
             // Indexes 0 to 2 are read only when the launcher passed all three values, even empty
             // ones; an empty value keeps the current setting.
-            if (arg1 != null && arg1.Length >= 3)
+            if (daArgs != null && daArgs.Length >= 3)
             {
-                if ((arg1[0]).Length > 0)
+                if ((daArgs[0]).Length > 0)
                 {
 
-                    DX_Import_Free_Format_XLS.Common.Utility.DAApplicationPath = arg1[0];
+                    DX_Import_Free_Format_XLS.Common.Utility.DAApplicationPath = daArgs[0];
 
                 }
-                if ((arg1[1]).Length > 0)
+                if ((daArgs[1]).Length > 0)
                 {
 
-                    DX_Import_Free_Format_XLS.Common.Utility.DAApplicationLangauge = arg1[1];
+                    DX_Import_Free_Format_XLS.Common.Utility.DAApplicationLangauge = daArgs[1];
 
                 }
-                if ((arg1[2]).Length > 0)
+                if ((daArgs[2]).Length > 0)
                 {
 
-                    DX_Import_Free_Format_XLS.Common.Utility.DAAppliationLangCode = arg1[2];
+                    DX_Import_Free_Format_XLS.Common.Utility.DAAppliationLangCode = daArgs[2];
 
                 }
             }
