@@ -150,12 +150,12 @@ Public Class frmViewSeq
 
 
         Dim loDbView As DataView
-        Dim lxd As DataTable = New DataTable
+        Dim loAssistantTable As DataTable = New DataTable
         ' Rows are read in Assistant_Order, which is the order that moves start from.
-        lxd = goDE_DB.ExecuteDataset(goDE_Queries.GetALLTopics(gsTblPrefix & "Assistant" & goDE_Queries.Language, " Where Topic_Nid=" & giTopicNid & " Order by Assistant_Order asc")).Tables(0)
+        loAssistantTable = goDE_DB.ExecuteDataset(goDE_Queries.GetALLTopics(gsTblPrefix & "Assistant" & goDE_Queries.Language, " Where Topic_Nid=" & giTopicNid & " Order by Assistant_Order asc")).Tables(0)
 
 
-        loDbView = lxd.DefaultView
+        loDbView = loAssistantTable.DefaultView
         Dim lListViewitem As ListViewItem
         For Each drowv As DataRowView In loDbView
             lListViewitem = New ListViewItem
