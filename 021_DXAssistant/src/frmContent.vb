@@ -288,8 +288,8 @@ Public Class frmContent
     ''' </summary>
     Private Sub DeleteAssistantInfo(ByVal sType As String, Optional ByVal bConfirmToDelete As Boolean = False)
         Dim dv As DataView
-        Dim sSql As String = ""
-        Dim str As String = ""
+        Dim sTableName As String = ""
+        Dim sQuery As String = ""
         ' Starting the list with 0 keeps it a valid comma list when no rows match.
         Dim strAll As String = "0"
 
@@ -300,9 +300,9 @@ Public Class frmContent
         End If
 
         Try
-            sSql = gsTblPrefix & "Assistant" & gsDBLngCode
-            str = goDE_Queries.GetAssistantNid(sSql, giTopicNid, sType)
-            dv = goDE_DB.ExtractDataView(str)
+            sTableName = gsTblPrefix & "Assistant" & gsDBLngCode
+            sQuery = goDE_Queries.GetAssistantNid(sTableName, giTopicNid, sType)
+            dv = goDE_DB.ExtractDataView(sQuery)
             For Each drv As DataRowView In dv
                 strAll = strAll + "," + drv("Assistant_Nid").ToString
             Next
@@ -334,9 +334,9 @@ Public Class frmContent
                     dv = goDE_DB.ExtractDataView(goDE_Queries.GetDefaultLanguages(gsTblPrefix, False))
                     For Each drv As DataRowView In dv
                         ' The row is removed from every language table, not only the current one.
-                        sSql = gsTblPrefix & "Assistant_" & drv("Language_Code").ToString
+                        sTableName = gsTblPrefix & "Assistant_" & drv("Language_Code").ToString
                         Try
-                            goDE_DB.ExecuteNonQuery(goDE_Queries.DeleteTopicFrmAssistant(sSql, strAll))
+                            goDE_DB.ExecuteNonQuery(goDE_Queries.DeleteTopicFrmAssistant(sTableName, strAll))
                         Catch ex As Exception
                             ShowErrorMessage(ex)
                         End Try
@@ -512,7 +512,7 @@ Public Class frmContent
 
         Dim bCanSend As Boolean = True 'for overwrite situation
         Dim sSql As String = ""
-        Dim str As String = ""
+        Dim sTableName As String = ""
 
         Try
             iTopicNid = GetTopicNid(sTopicName)
@@ -535,8 +535,8 @@ Public Class frmContent
 
             If bCanSend = True Then
                 'make an updation
-                str = gsTblPrefix & "Assistant" & gsDBLngCode
-                sSql = goDE_Queries.UpdateAssistantContent(str, sText, iTopicNid, sType)
+                sTableName = gsTblPrefix & "Assistant" & gsDBLngCode
+                sSql = goDE_Queries.UpdateAssistantContent(sTableName, sText, iTopicNid, sType)
 
                 Try
                     goDE_DB.ExecuteNonQuery(sSql)
@@ -555,8 +555,8 @@ Public Class frmContent
                 ' so other languages start from this text.
                 dv = goDE_DB.ExtractDataView(goDE_Queries.GetDefaultLanguages(gsTblPrefix, False))
                 For Each drv As DataRowView In dv
-                    str = gsTblPrefix & "Assistant_" & drv("Language_Code").ToString
-                    sSql = goDE_Queries.CreateNewAssistantInfo(str, iTopicNid, sType, sText, GetLastAssistantOrder())
+                    sTableName = gsTblPrefix & "Assistant_" & drv("Language_Code").ToString
+                    sSql = goDE_Queries.CreateNewAssistantInfo(sTableName, iTopicNid, sType, sText, GetLastAssistantOrder())
                     goDE_DB.ExecuteNonQuery(sSql)
                     gbMainDBChanged = True
                 Next
