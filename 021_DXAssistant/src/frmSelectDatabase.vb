@@ -339,7 +339,7 @@ Public Class frmSelectDatabase
     Private Sub ChangeDatabase(ByVal eLocation As DBLocation, ByVal sDBName As String)
         ' change databse based location of database 
         'if eLocation is online then connect on online database otherwise connect offline
-        Dim ds As DataView
+        Dim dv As DataView
         Dim oldDatabase As DataBase = goDE_DB
         goDE_Queries = New Queries
         Dim dbPath As String = ""
@@ -367,10 +367,10 @@ Public Class frmSelectDatabase
             goDE_DB = New DataBase(gsServerType, gsConnectionName, gsPassword, gsDBSource, gsUserName)
         End If
         Try
-            ds = goDE_DB.ExecuteDataset(goDE_Queries.DE_GetDatabase).Tables(0).DefaultView
+            dv = goDE_DB.ExecuteDataset(goDE_Queries.DE_GetDatabase).Tables(0).DefaultView
             ' Row 0 is read directly. If the query returns no rows, the exception is caught and
             ' shown.
-            Dim row As DataRow = ds.Table.Rows.Item(0)
+            Dim row As DataRow = dv.Table.Rows.Item(0)
             If eLocation = DBLocation.offline Then
                 goDE_Queries.TablePrefix = row("AvlDB_Prefix").ToString
             Else
@@ -387,10 +387,10 @@ Public Class frmSelectDatabase
         Catch ex As Exception
             ShowErrorMessage(ex)
         Finally
-            If ds IsNot Nothing Then
-                ds.Dispose()
+            If dv IsNot Nothing Then
+                dv.Dispose()
             End If
-            ds = Nothing
+            dv = Nothing
         End Try
         ' This runs even after a failure above, so gsDBFilepath always names the database just
         ' attempted.
@@ -469,17 +469,17 @@ Public Class frmSelectDatabase
         Return bcontinue
     End Function
     Private Function isDatabaseAvailable() As Boolean
-        Dim ds As DataView
+        Dim dv As DataView
         Try
             gsTblPrefix = goDE_Queries.TablePrefix
 
             If Not goDE_DB Is Nothing Then
-                ds = goDE_DB.ExtractDataView(goDE_Queries.GetDefaultLanguages(gsTblPrefix, False))
-                Dim sLng() As DataRow = ds.Table.Select("Language_Name = '" & gsAppLng & "'")
+                dv = goDE_DB.ExtractDataView(goDE_Queries.GetDefaultLanguages(gsTblPrefix, False))
+                Dim sLng() As DataRow = dv.Table.Select("Language_Name = '" & gsAppLng & "'")
                 ' If the application language is not among the database languages, the database
                 ' default is used. With no default row, Language keeps its previous value.
                 If sLng.Length = 0 Then
-                    Dim dt As DataTable = ds.Table
+                    Dim dt As DataTable = dv.Table
                     Dim drarr() As DataRow = dt.Select("Language_Default = true")
                     If drarr.Length > 0 Then
                         goDE_Queries.Language = drarr(0).Item("Language_Code")
@@ -498,10 +498,10 @@ Public Class frmSelectDatabase
             Return False
 
         Finally
-            If ds IsNot Nothing Then
-                ds.Dispose()
+            If dv IsNot Nothing Then
+                dv.Dispose()
             End If
-            ds = Nothing
+            dv = Nothing
         End Try
 
     End Function
