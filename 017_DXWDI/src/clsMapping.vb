@@ -984,15 +984,15 @@ Partial Public Class clsMapping
 
                 Else
                     Dim dt2 As DataTable
-                    Dim iSource_nid As Integer
+                    Dim iLanguage As Integer
                     dt2 = AppGeneral.goDE_DB.ExecuteDataset(AppGeneral.goDE_Queries.DB_SelectSource("Global", True)).Tables(0)
                     If dt2.Rows.Count > 0 Then
                         sFrmSource_Nid = dt2.Rows(0).Item(0)
                     Else
 
-                        For iSource_nid = 0 To arrLanguage.Length - 1
+                        For iLanguage = 0 To arrLanguage.Length - 1
 
-                            AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "", "", GetGUID.ToUpper, 0, -1, "_" & arrLanguage(iSource_nid)))
+                            AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "", "", GetGUID.ToUpper, 0, -1, "_" & arrLanguage(iLanguage)))
 
                         Next
                         sFrmSource_Nid = AppGeneral.goDE_DB.ExecuteScalar("SELECT @@IDENTITY")
@@ -1003,8 +1003,8 @@ Partial Public Class clsMapping
                     If dt3.Rows.Count > 0 Then
                         sSource_Nid = dt3.Rows(0).Item("IC_Nid")
                     Else
-                        For iSource_nid = 0 To arrLanguage.Length - 1
-                            AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "Global_" & sTempSource, "", GetGUID.ToUpper, CInt(sFrmSource_Nid), -1, "_" & arrLanguage(iSource_nid)))
+                        For iLanguage = 0 To arrLanguage.Length - 1
+                            AppGeneral.goDE_DB.ExecuteNonQuery(AppGeneral.goDE_Queries.DB_AddSource(DI5_DAQuery.Queries.QueryType.Insert, "Global", "Global_" & sTempSource, "", GetGUID.ToUpper, CInt(sFrmSource_Nid), -1, "_" & arrLanguage(iLanguage)))
                         Next
                         sSource_Nid = AppGeneral.goDE_DB.ExecuteScalar("SELECT @@IDENTITY")
                     End If
