@@ -546,7 +546,7 @@ Friend Class NORREDEX3W
 	''' </summary>
 	Public Sub ImportIndicators(ByRef _listbox As CheckedListBox)
 		Using moDevInfoCommand As OleDb.OleDbCommand = moDevInfoConnection.CreateCommand
-			Dim oProjectDate As String = ""
+			Dim sProjectDate As String = ""
 
 			With moDevInfoCommand
 				.CommandType = CommandType.Text
@@ -577,13 +577,13 @@ Friend Class NORREDEX3W
 								If IsDBNull(oReader("projecttitle")) Then
 									' skip it
 								Else
-									oProjectDate = ""
+									sProjectDate = ""
 									' A project with neither date is filed under today's date.
 									If IsDBNull(oReader("startdate")) And IsDBNull(oReader("enddate")) Then
-										oProjectDate = Format(Date.Today, "yyyy.MM.dd")
+										sProjectDate = Format(Date.Today, "yyyy.MM.dd")
 									Else
 										If Not IsDBNull(oReader("startdate")) Then
-											oProjectDate = GetValidDate(oReader("startdate"))
+											sProjectDate = GetValidDate(oReader("startdate"))
 										End If
 
 										' The end date is appended only when its text is not
@@ -592,12 +592,12 @@ Friend Class NORREDEX3W
 										' "2012.03.01-2012.12.31", and an end date alone gives
 										' "2012.12.31". An end date that formats to an empty
 										' string is never appended, since IndexOf of "" is 0.
-										If Not IsDBNull(oReader("enddate")) AndAlso oProjectDate.IndexOf(GetValidDate(oReader("enddate"))) = -1 Then
-											If oProjectDate.Length > 0 Then
-												oProjectDate = oProjectDate & "-"
+										If Not IsDBNull(oReader("enddate")) AndAlso sProjectDate.IndexOf(GetValidDate(oReader("enddate"))) = -1 Then
+											If sProjectDate.Length > 0 Then
+												sProjectDate = sProjectDate & "-"
 											End If
 
-											oProjectDate = oProjectDate & GetValidDate(oReader("enddate"))
+											sProjectDate = sProjectDate & GetValidDate(oReader("enddate"))
 										End If
 									End If
 
@@ -619,10 +619,10 @@ Friend Class NORREDEX3W
 										' The time period table was emptied above, so periods are
 										' shared by exact text: projects with the same range reuse
 										' one TimePeriod_NId.
-										moDevInfoCommand.CommandText = "SELECT TimePeriod_NId FROM UT_timeperiod WHERE timeperiod='" & RemoveQuotes(oProjectDate) & "'"
+										moDevInfoCommand.CommandText = "SELECT TimePeriod_NId FROM UT_timeperiod WHERE timeperiod='" & RemoveQuotes(sProjectDate) & "'"
 										m_TimePeriod = Convert.ToInt32(moDevInfoCommand.ExecuteScalar)
 										If m_TimePeriod <= 0 Then
-											moDevInfoCommand.CommandText = "INSERT INTO UT_timeperiod(timeperiod) VALUES('" & RemoveQuotes(oProjectDate) & "')"
+											moDevInfoCommand.CommandText = "INSERT INTO UT_timeperiod(timeperiod) VALUES('" & RemoveQuotes(sProjectDate) & "')"
 											moDevInfoCommand.ExecuteNonQuery()
 
 											moDevInfoCommand.CommandText = "SELECT @@Identity"
