@@ -712,7 +712,7 @@ Friend Class NORREDEX3W
 	End Sub
 
 	Private Function GetSectorNid(ByVal sID As String, ByVal iClassifcationType As Integer) As String
-		Dim oReturnArray As String = ""
+		Dim sNidList As String = ""
 
 		' An empty or "0" id means no classification, and "-1" tells MapIUS2Classification to skip
 		' the link.
@@ -760,19 +760,19 @@ Friend Class NORREDEX3W
 
 					If sNid = "" Then
 						' skip it
-					ElseIf oReturnArray = "" Then
-						oReturnArray = sNid
+					ElseIf sNidList = "" Then
+						sNidList = sNid
 					Else
-						oReturnArray = oReturnArray & "," & sNid
+						sNidList = sNidList & "," & sNid
 					End If
 				Next
 			End With
 		End Using
 
-		If oReturnArray = "" Then
+		If sNidList = "" Then
 			Return "-1"
 		End If
-		Return oReturnArray
+		Return sNidList
 	End Function
 
 	Private Sub GetAreaNid(ByVal sprojectid As String)
