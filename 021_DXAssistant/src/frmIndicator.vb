@@ -156,11 +156,11 @@ Public Class frmIndicator
     End Sub
 
     Public Sub mnuClearHighlighted_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelRemoveHighlighted.Click, lstSel.DoubleClick
-        Dim mlstview As ListViewItem
+        Dim loListItem As ListViewItem
 
         'Remove alll the highlighted selection from the selected listview
-        For Each mlstview In lstSel.SelectedItems
-            mlstview.Remove()
+        For Each loListItem In lstSel.SelectedItems
+            loListItem.Remove()
         Next
 
         ShowCount()
@@ -324,8 +324,8 @@ Public Class frmIndicator
 
     Private Sub FillList()
         'Filling both avl and sel listview with indicator
-        Dim mDBView As DataRowView
-        Dim moListView As ListViewItem
+        Dim loRowView As DataRowView
+        Dim loListItem As ListViewItem
 
         Me.Cursor = Cursors.WaitCursor
 
@@ -356,20 +356,20 @@ Public Class frmIndicator
             lstAvl.Columns.Add(msIndicator, lstAvl.Width - 3, HorizontalAlignment.Left)
 
             'Add item into listview 
-            For Each mDBView In goDE_DB.ExtractDataView(goDE_Queries.Get_IndicatorInfo_Ids("", DI5_DAQuery.Queries.IDType.NId, "", True))
-                moListView = New ListViewItem
-                moListView.Text = mDBView.Item("Indicator_Name").ToString 'Set listview text
+            For Each loRowView In goDE_DB.ExtractDataView(goDE_Queries.Get_IndicatorInfo_Ids("", DI5_DAQuery.Queries.IDType.NId, "", True))
+                loListItem = New ListViewItem
+                loListItem.Text = loRowView.Item("Indicator_Name").ToString 'Set listview text
 
                 'Set indicator GID as tag
-                moListView.Tag = mDBView.Item("Indicator_GId").ToString
+                loListItem.Tag = loRowView.Item("Indicator_GId").ToString
 
                 'Coloring global rows
-                If mDBView.Item("Indicator_Global") = True Then
-                    moListView.ForeColor = goGlobalColor
+                If loRowView.Item("Indicator_Global") = True Then
+                    loListItem.ForeColor = goGlobalColor
                 End If
 
-                lstAvl.Items.Add(moListView) 'Add listview item into listview
-                moListView = Nothing
+                lstAvl.Items.Add(loListItem) 'Add listview item into listview
+                loListItem = Nothing
 
             Next
         Else 'IUS
@@ -384,32 +384,32 @@ Public Class frmIndicator
             lstSel.Columns.Add(msSubgroup, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
 
             'Add item into listview 
-            For Each mDBView In goDE_DB.ExtractDataView(goDE_Queries.Get_IUSInfo_Ids("", DI5_DAQuery.Queries.LightHeavy.Light, "", ""))
-                moListView = New ListViewItem
-                moListView.Text = mDBView.Item("Indicator_Name").ToString 'Set listview text
+            For Each loRowView In goDE_DB.ExtractDataView(goDE_Queries.Get_IUSInfo_Ids("", DI5_DAQuery.Queries.LightHeavy.Light, "", ""))
+                loListItem = New ListViewItem
+                loListItem.Text = loRowView.Item("Indicator_Name").ToString 'Set listview text
 
                 'Set indicator, unit and subgroup GIDs as tag
-                moListView.Tag = mDBView.Item("Indicator_GId").ToString & " || " & mDBView.Item("Unit_GId").ToString & " || " & mDBView.Item("Subgroup_Val_GId").ToString
+                loListItem.Tag = loRowView.Item("Indicator_GId").ToString & " || " & loRowView.Item("Unit_GId").ToString & " || " & loRowView.Item("Subgroup_Val_GId").ToString
 
                 'Coloring global rows
-                If mDBView.Item("Indicator_Global") = True Then
+                If loRowView.Item("Indicator_Global") = True Then
                     ' SubItems(0) is the item text itself, so this colours only the indicator cell
                     ' and leaves the unit and subgroup cells separate.
-                    moListView.SubItems(0).ForeColor = goGlobalColor
+                    loListItem.SubItems(0).ForeColor = goGlobalColor
                 End If
 
-                moListView.SubItems.Add(mDBView.Item("Unit_Name").ToString)
-                If mDBView.Item("Unit_Global") = True Then
-                    moListView.SubItems(1).ForeColor = goGlobalColor
+                loListItem.SubItems.Add(loRowView.Item("Unit_Name").ToString)
+                If loRowView.Item("Unit_Global") = True Then
+                    loListItem.SubItems(1).ForeColor = goGlobalColor
                 End If
 
-                moListView.SubItems.Add(mDBView.Item("Subgroup_Val").ToString)
-                If mDBView.Item("Subgroup_Val_Global") = True Then
-                    moListView.SubItems(2).ForeColor = goGlobalColor
+                loListItem.SubItems.Add(loRowView.Item("Subgroup_Val").ToString)
+                If loRowView.Item("Subgroup_Val_Global") = True Then
+                    loListItem.SubItems(2).ForeColor = goGlobalColor
                 End If
 
-                lstAvl.Items.Add(moListView) 'Add listview item into listview
-                moListView = Nothing
+                lstAvl.Items.Add(loListItem) 'Add listview item into listview
+                loListItem = Nothing
 
             Next
         End If
