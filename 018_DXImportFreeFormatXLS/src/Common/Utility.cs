@@ -188,7 +188,7 @@ namespace DX_Import_Free_Format_XLS.Common
         public static void LoadPrefrences()
         {
             DI5_IniFileReader oReader; 
-            string sDALngCode;
+            string sDALngFileName;
             string strDALngCode;
 
             if (!File.Exists(Utility.DAApplicationPath + "/" + "pref.xml"))
@@ -198,11 +198,11 @@ namespace DX_Import_Free_Format_XLS.Common
 
             oReader = new DI5_IniFileReader(Utility.DAApplicationPath + "/" + "pref.xml");
             Utility.DAApplicationLangauge = oReader.GetIniValue("language", "app_lng");
-                sDALngCode = Utility.DAApplicationLangauge;
+                sDALngFileName = Utility.DAApplicationLangauge;
                 // Keeps the text after the first "[" and strips brackets and ".xml", e.g. "English
                 // [en].xml" becomes "en". With no "[", IndexOf returns -1 and the whole string is
                 // kept.
-                strDALngCode = sDALngCode.Substring(sDALngCode.IndexOf("[") + 1);
+                strDALngCode = sDALngFileName.Substring(sDALngFileName.IndexOf("[") + 1);
                 strDALngCode = strDALngCode.Replace("[", "");
                 strDALngCode = strDALngCode.Replace("]", "");
                 strDALngCode = strDALngCode.Replace(".xml", "");
