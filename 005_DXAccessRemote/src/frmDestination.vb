@@ -209,34 +209,34 @@ Public Class frmDestination
         ' The server type comes from key "db" + selected value + ".data_type" in section
         ' "onlinedb", e.g. value "3" reads "db3.data_type".
         goApplication.Destination.ServerType = CType(INIFileReader.GetIniValue("onlinedb", "db" + CmbOnlineSelectedValue + ".data_type"), ServerType)
-        Dim dbdest As String
-        Dim dbname As String
-        Dim serveramr As String
+        Dim sSourceDatabase As String
+        Dim sSourceConnection As String
+        Dim sSourceServer As String
         If goApplication.Destination.ServerType = ServerType.MY_SQL Then
             ' Source name, connection name and server are saved before SetExchangeOption and
             ' written back after it, so they carry over whatever that call does to Source; the
             ' Access source is then retested and its prefix reread.
-            dbdest = goApplication.Source.DatabaseName
-            dbname = goApplication.Source.ConnectionName
-            serveramr = goApplication.Source.ServerName
+            sSourceDatabase = goApplication.Source.DatabaseName
+            sSourceConnection = goApplication.Source.ConnectionName
+            sSourceServer = goApplication.Source.ServerName
             goApplication.SetExchangeOption(ServerType.ACCESS, ServerType.MY_SQL)
             With goApplication.Source
-                .DatabaseName = dbdest
-                .ConnectionName = dbname
-                .ServerName = serveramr
+                .DatabaseName = sSourceDatabase
+                .ConnectionName = sSourceConnection
+                .ServerName = sSourceServer
                 .TestConnection(GetConnectionString(ServerType.ACCESS, .DatabaseName, .ServerName, .UserName, .password), False)
                 .Prefix = .GetPrefix()
             End With
             goApplication.Destination.NewUpload = optNew.Checked
         ElseIf goApplication.Destination.ServerType = ServerType.Microsoft_SQL_Server Then
-            dbdest = goApplication.Source.DatabaseName
-            dbname = goApplication.Source.ConnectionName
-            serveramr = goApplication.Source.ServerName
+            sSourceDatabase = goApplication.Source.DatabaseName
+            sSourceConnection = goApplication.Source.ConnectionName
+            sSourceServer = goApplication.Source.ServerName
             goApplication.SetExchangeOption(ServerType.ACCESS, ServerType.Microsoft_SQL_Server)
             With goApplication.Source
-                .DatabaseName = dbdest
-                .ConnectionName = dbname
-                .ServerName = serveramr
+                .DatabaseName = sSourceDatabase
+                .ConnectionName = sSourceConnection
+                .ServerName = sSourceServer
                 .TestConnection(GetConnectionString(ServerType.ACCESS, .DatabaseName, .ServerName, .UserName, .password), False)
                 .Prefix = .GetPrefix()
             End With
