@@ -63,38 +63,38 @@ Public Class dbSQLServer
         oComm.CommandTimeout = 600
         Dim bVal As Boolean = True
         Dim i As Integer
-        Dim o1, o2 As Object
+        Dim oDestValue, oSrcValue As Object
         If sTableName(sTableName.Length - 3) = "_" Then
             sTableName = sTableName.Substring(0, sTableName.Length - 3)
         End If
         Try
-            Dim oReader2 As Data.SqlClient.SqlDataReader = oComm.ExecuteReader
-            Do While (oReader2.Read())
+            Dim oDestReader As Data.SqlClient.SqlDataReader = oComm.ExecuteReader
+            Do While (oDestReader.Read())
                 oReader.Read()
-                For i = 0 To oReader2.FieldCount - 1
+                For i = 0 To oDestReader.FieldCount - 1
                     bVal = True
                     Try
-                        o2 = oReader(i)
+                        oSrcValue = oReader(i)
                     Catch ex As Exception
                         Exit For
                     End Try
-                    o1 = oReader2(i)
-                    o1 = Convert.ChangeType(o1, o2.GetType)
+                    oDestValue = oDestReader(i)
+                    oDestValue = Convert.ChangeType(oDestValue, oSrcValue.GetType)
                     If sTableName.ToUpper = "subgroup_vals".ToUpper Then
-                        If TypeOf (o2) Is Integer AndAlso CInt(o2) = 0 AndAlso CInt(o1) = -1 Then
+                        If TypeOf (oSrcValue) Is Integer AndAlso CInt(oSrcValue) = 0 AndAlso CInt(oDestValue) = -1 Then
                             bVal = False
                         End If
                     End If
                     If bVal Then
-                        If Not o2.Equals(o1) Then
-                            oReader2.Close()
+                        If Not oSrcValue.Equals(oDestValue) Then
+                            oDestReader.Close()
                             Return True
                         End If
                     End If
                 Next
             Loop
-            oReader2.Close()
-            oReader2 = Nothing
+            oDestReader.Close()
+            oDestReader = Nothing
             oComm.Dispose()
             oComm = Nothing
         Catch ex As Exception

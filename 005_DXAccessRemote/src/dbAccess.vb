@@ -367,7 +367,7 @@ Public Class dbAccess
     End Sub
 
     Public Overrides Function ValidateData(ByVal oReader As System.Data.IDataReader, ByVal sTableName As String) As Boolean
-        Dim sp As Object, tp As Object
+        Dim oSrcValue As Object, oDestValue As Object
         Dim sSql As String
         sSql = modMain.GetValidationSQL(msPrefix, sTableName)
         Dim oCmd As New OleDbCommand(sSql, moConnection)
@@ -381,48 +381,48 @@ Public Class dbAccess
             sTemp = sTemp.Substring(0, sTemp.Length - 3)
         End If
         Try
-            Dim oSourceReader As OleDbDataReader = oCmd.ExecuteReader()
-            While oSourceReader.Read
+            Dim oDestReader As OleDbDataReader = oCmd.ExecuteReader()
+            While oDestReader.Read
                 ' Both readers move forward together, so both sides must return the same rows in
                 ' the same order.
                 oReader.Read()
-                For icolumn = 0 To oSourceReader.FieldCount - 1
+                For icolumn = 0 To oDestReader.FieldCount - 1
                     bValueMatch = True
                     Try
                         'For some reason the source data type is different from the 5.0 database type
                         'so trying to convert the data type to destination type to compare
-                        sp = oReader(icolumn)
+                        oSrcValue = oReader(icolumn)
                     Catch ex As Exception
-                        ' The destination has fewer columns than the source, so the rest of this
+                        ' The source has fewer columns than the destination, so the rest of this
                         ' row is not compared.
                         Exit For
                     End Try
 
-                    tp = oSourceReader(icolumn)
-                    ' Converts the source value to the destination type so that Equals compares
+                    oDestValue = oDestReader(icolumn)
+                    ' Converts the destination value to the source value's type so that Equals compares
                     ' values rather than types.
-                    tp = Convert.ChangeType(tp, sp.GetType)
-                    ' Transform rewrites -1 to 0 in the subgroup value columns, so a destination 0
-                    ' against a source -1 counts as a match.
+                    oDestValue = Convert.ChangeType(oDestValue, oSrcValue.GetType)
+                    ' Transform rewrites 0 to -1 in the subgroup value columns, so a source 0
+                    ' against a destination -1 counts as a match.
                     If sTemp.ToUpper = ("subgroup_vals").ToUpper Then
-                        If TypeOf (sp) Is Integer Then
-                            If CInt(sp) = 0 Then
-                                If (CInt(tp) = -1) Then
+                        If TypeOf (oSrcValue) Is Integer Then
+                            If CInt(oSrcValue) = 0 Then
+                                If (CInt(oDestValue) = -1) Then
                                     bValueMatch = False
                                 End If
                             End If
                         End If
                     End If
-                    If bValueMatch AndAlso Not sp.Equals(tp) Then
-                        oSourceReader.Close()
+                    If bValueMatch AndAlso Not oSrcValue.Equals(oDestValue) Then
+                        oDestReader.Close()
                         ' True means a difference was found. If every row matches, the function
                         ' ends without a Return and gives False.
                         Return True
                     End If
                 Next
             End While
-            oSourceReader.Close()
-            oSourceReader = Nothing
+            oDestReader.Close()
+            oDestReader = Nothing
             oCmd.Dispose()
             oCmd = Nothing
         Catch ex As Exception
