@@ -169,10 +169,10 @@ Public Class dbSQLServer
         If Not IsNothing(moConnection) Then moConnection.Dispose()
         moConnection = New Data.SqlClient.SqlConnection(msConnectionString)
         moConnection.Open()
-        Dim oDatase As IDbCommand
-        oDatase = moConnection.CreateCommand
-        oDatase.CommandText = "SELECT * FROM DB_Available_Databases"
-        Dim oReader As IDataReader = oDatase.ExecuteReader
+        Dim oCommand As IDbCommand
+        oCommand = moConnection.CreateCommand
+        oCommand.CommandText = "SELECT * FROM DB_Available_Databases"
+        Dim oReader As IDataReader = oCommand.ExecuteReader
         Do While oReader.Read
             If Not oHash.ContainsKey(oReader("AvlDB_Name").ToString) Then
                 oHash.Add(oReader("AvlDB_Name").ToString, oReader("AvlDB_Name").ToString)
@@ -180,7 +180,7 @@ Public Class dbSQLServer
         Loop
         oReader.Close()
         oReader = Nothing
-        oDatase.Dispose()
+        oCommand.Dispose()
         Return oHash
     End Function
     Public Overrides Function GetDatasetINDB() As System.Data.DataTable
@@ -207,7 +207,7 @@ Public Class dbSQLServer
 
         End With
         Dim sTableName As String
-        Dim b As Boolean
+        Dim bLngSuffix As Boolean
         Dim bLng As Boolean
         Dim oRow As Data.DataRow
 
@@ -225,11 +225,11 @@ Public Class dbSQLServer
                     bLng = False
                 End If
                 If sTableName(sTableName.Length - 3) = "_" Then
-                    b = True
+                    bLngSuffix = True
                 Else
-                    b = False
+                    bLngSuffix = False
                 End If
-                If bLng And b Then
+                If bLng And bLngSuffix Then
                     oTableSet.Rows.Add(sTableName, msPrefix, sTableName.Substring(sTableName.Length - 2))
                 ElseIf bLng Then
                     oTableSet.Rows.Add(sTableName, msPrefix, "")

@@ -872,7 +872,7 @@ Public Class dbMySQLServer
         Dim iTblCol As Integer = 0
         Dim iBlobRow As Integer = 0
         Dim MyColumns() As String
-        Dim Mysql As MySqlCommand
+        Dim MyCommand As MySqlCommand
         Dim MyReader As MySqlDataReader
         Dim bIsNewTable As Boolean = True
         Dim lRowsAffected As Long = 0
@@ -884,10 +884,10 @@ Public Class dbMySQLServer
             ' Load the Table
             sInsertStatement.Length = 0
             sInsertStatement = sInsertStatement.Append("Select column_name from information_schema.columns where table_schema=@Schema and table_name=@TableName")
-            Mysql = New MySqlCommand(sInsertStatement.ToString, moSchemaConnection)
-            Mysql.Parameters.AddWithValue("@Schema", moConnection.Database)
-            Mysql.Parameters.AddWithValue("@TableName", msPrefix & "_" & sTableName)
-            MyReader = Mysql.ExecuteReader
+            MyCommand = New MySqlCommand(sInsertStatement.ToString, moSchemaConnection)
+            MyCommand.Parameters.AddWithValue("@Schema", moConnection.Database)
+            MyCommand.Parameters.AddWithValue("@TableName", msPrefix & "_" & sTableName)
+            MyReader = MyCommand.ExecuteReader
             sInsertStatement.Length = 0
             sInsertStatement = sInsertStatement.Append("Insert into " & msPrefix & "_" & sTableName & " (")
             Do While MyReader.Read()
@@ -902,7 +902,7 @@ Public Class dbMySQLServer
             sInsertSql = String.Copy(sInsertStatement.ToString())
             moSchemaConnection.Dispose()
             moSchemaConnection = Nothing
-            Mysql.Dispose()
+            MyCommand.Dispose()
             MyReader.Close()
             Do While oSrcReader.Read()
                 If iTblRow < 2000 Then
