@@ -306,7 +306,7 @@ Public Class dbSQLServer
     End Sub
 
     Public Overrides Sub Transform()
-        Dim oReader As Data.DataRow
+        Dim oRow As Data.DataRow
         Dim outerLoop As Integer
         Dim iBulkCount As Integer
         Dim sResult As String = ""
@@ -323,14 +323,14 @@ Public Class dbSQLServer
 GetTables:
             'GET THE TABLES
             marrUpdateTable = Nothing
-            For Each oReader In moParent.Source.UserTables.Rows
-                If oReader("TableName").ToString.ToUpper <> "DB_Available_Databases".ToUpper Then
+            For Each oRow In moParent.Source.UserTables.Rows
+                If oRow("TableName").ToString.ToUpper <> "DB_Available_Databases".ToUpper Then
                     If IsNothing(marrUpdateTable) Then
                         ReDim marrUpdateTable(0)
                     Else
                         ReDim Preserve marrUpdateTable(marrUpdateTable.Length)
                     End If
-                    marrUpdateTable(marrUpdateTable.Length - 1) = oReader("TableName").ToString
+                    marrUpdateTable(marrUpdateTable.Length - 1) = oRow("TableName").ToString
                 End If
             Next
         End If

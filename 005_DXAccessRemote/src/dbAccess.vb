@@ -474,7 +474,7 @@ Public Class dbAccess
         Dim sTable As String
         Dim sSQL As String = ""
         Dim dt As DataTable
-        Dim odt As DataRow
+        Dim oRow As DataRow
         Dim oCmd As OleDbCommand
         dt = Nothing
         If msPrefix.Length <= 0 Then
@@ -485,12 +485,12 @@ Public Class dbAccess
         ' copied.
         If IsNothing(marrUpdateTable) OrElse marrUpdateTable.Length <= 0 Then
             marrUpdateTable = Nothing
-            For Each odt In moParent.Source.UserTables().Rows
-                If odt("TableName").ToString.ToUpper <> ("DB_Available_Databases").ToUpper Then
+            For Each oRow In moParent.Source.UserTables().Rows
+                If oRow("TableName").ToString.ToUpper <> ("DB_Available_Databases").ToUpper Then
                     If IsNothing(marrUpdateTable) Then ReDim marrUpdateTable(0) Else ReDim Preserve marrUpdateTable(marrUpdateTable.Length)
-                    marrUpdateTable(marrUpdateTable.Length - 1) = odt("TableName").ToString
+                    marrUpdateTable(marrUpdateTable.Length - 1) = oRow("TableName").ToString
                 End If
-                odt = Nothing
+                oRow = Nothing
             Next
         End If
         ' The two extra steps are creating DB_Available_Databases and inserting its prefix row.

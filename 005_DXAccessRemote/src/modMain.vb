@@ -105,7 +105,7 @@ Public Module modMain
     Sub GetMRU(ByVal eMruKey As MRU_KEY, ByRef oCtrl As ComboBox, Optional ByVal bUseExchangePrefFile As Boolean = False)
         Dim iLoop As Integer
         Dim ssMRU As String = findMRUString(eMruKey)
-        Dim iReader As DI5_INIFile.DI5_IniFileReader
+        Dim oIniReader As DI5_INIFile.DI5_IniFileReader
         Dim sPrefFile As String = ""
         If bUseExchangePrefFile = False Then
             sPrefFile = gsDAAppPath & "/" & DA_APP_PREF_FILE
@@ -117,11 +117,11 @@ Public Module modMain
             Exit Sub
         End If
 
-        iReader = New DI5_IniFileReader(sPrefFile)
+        oIniReader = New DI5_IniFileReader(sPrefFile)
 
         ' Cleared only after the file is found, so a missing file keeps the previous list.
         oCtrl.Items.Clear()
-        With iReader
+        With oIniReader
             Try
                 For iLoop = 1 To 4
                     If .GetIniValue(ssMRU, "mru" & iLoop).Length > 0 Then
@@ -141,7 +141,7 @@ Public Module modMain
             End Try
         End With
 
-        iReader = Nothing
+        oIniReader = Nothing
         If oCtrl.Items.Count > 0 Then
             oCtrl.Text = oCtrl.Items.Item(0).ToString
         End If
@@ -156,7 +156,7 @@ Public Module modMain
         Dim ssMRU As String = findMRUString(eMruKey)
         Dim ssNew As String = ""
         Dim bFound As Boolean = False
-        Dim iReader As DI5_INIFile.DI5_IniFileReader
+        Dim oIniReader As DI5_INIFile.DI5_IniFileReader
         Dim sPrefFile As String = ""
         If bUseExchangePrefFile = False Then
             sPrefFile = gsDAAppPath & "/" & DA_APP_PREF_FILE
@@ -168,9 +168,9 @@ Public Module modMain
             Exit Sub
         End If
 
-        iReader = New DI5_IniFileReader(sPrefFile)
+        oIniReader = New DI5_IniFileReader(sPrefFile)
 
-        With iReader
+        With oIniReader
             Try
                 For iLoop = 1 To 4
                     If .GetIniValue(ssMRU, "mru" & iLoop).Length > 0 Then
@@ -186,7 +186,7 @@ Public Module modMain
             End Try
         End With
 
-        With iReader
+        With oIniReader
             Try
                 If bFound = False Then
                     ' Copies downward from mru4 so each value is moved before it is overwritten,
@@ -219,7 +219,7 @@ Public Module modMain
             End Try
         End With
 
-        iReader = Nothing
+        oIniReader = Nothing
     End Sub
 
 
