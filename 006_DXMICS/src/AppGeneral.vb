@@ -750,8 +750,8 @@ Module AppGeneral
         Dim colNo As Integer
 		Dim drRowsValue As DataRow
 		Dim drColValue As DataRow
-        Dim sStart As Integer
-        Dim soff As Integer
+        Dim iStart As Integer
+        Dim iEnd As Integer
         Dim sSource As String
         Dim sLastRowHeaderCell As String
 
@@ -762,12 +762,12 @@ Module AppGeneral
 
 		' The title search is case-sensitive and looks for lowercase "<div". The table tags and
 		' the XPath below expect uppercase TABLE, TR, TD and TH.
-		sStart = sSource.IndexOf("<div")
-		If sStart <> -1 Then
+		iStart = sSource.IndexOf("<div")
+		If iStart <> -1 Then
 
-            soff = sSource.IndexOf("</div>", sStart)
+            iEnd = sSource.IndexOf("</div>", iStart)
 			' The 6 added to the length keeps the closing "</div>" inside the slice.
-			gsTableHeader = sSource.Substring(sStart, soff - sStart + 6)
+			gsTableHeader = sSource.Substring(iStart, iEnd - iStart + 6)
             RemoveAttrib(gsTableHeader, "<div>")
             ' Once the attributes are stripped, the slice reads like "<div>Title</div>". Dropping
             ' 5 leading and 6 trailing characters leaves the title. Example: 16 characters in,
@@ -775,11 +775,11 @@ Module AppGeneral
             gsTableHeader = gsTableHeader.Substring(5, gsTableHeader.Length - 11)
         End If
 
-		sStart = sSource.IndexOf("<TABLE")
-		soff = sSource.IndexOf("</TABLE>", sStart)
+		iStart = sSource.IndexOf("<TABLE")
+		iEnd = sSource.IndexOf("</TABLE>", iStart)
 
 		' The 8 added keeps the closing "</TABLE>", so the copy is one complete element.
-		Dim strToWrite As String = sSource.Substring(sStart, soff - sStart + 8)
+		Dim strToWrite As String = sSource.Substring(iStart, iEnd - iStart + 8)
 
         ' TABLE, TR and FONT lose every attribute. TD and TH keep only colspan and rowspan, which
         ' the header parsing below reads.
@@ -1100,7 +1100,7 @@ Module AppGeneral
         Dim i As Integer
         Dim sMRUstring As String = findMRUString(eMruKey)
 
-		Dim sINIfile As DI5_INIFile.DI5_IniFileReader
+		Dim oIniReader As DI5_INIFile.DI5_IniFileReader
         Dim sFileToLoad As String = ""
 
         If bUseExchangePrefFile = False Then
@@ -1112,12 +1112,12 @@ Module AppGeneral
         End If
 
         If File.Exists(sFileToLoad) = False Then Exit Sub
-        sINIfile = New DI5_INIFile.DI5_IniFileReader(sFileToLoad)
+        oIniReader = New DI5_INIFile.DI5_IniFileReader(sFileToLoad)
 
         oCtrl.Items.Clear()
 
 
-		With sINIfile
+		With oIniReader
 			Try
 				For i = 1 To 4
 					If .GetIniValue(sMRUstring, "mru" & i).Length > 0 Then
@@ -1135,7 +1135,7 @@ Module AppGeneral
 			End Try
 
 		End With
-		sINIfile = Nothing
+		oIniReader = Nothing
 
 		' The most recent entry becomes the combo text.
 		If oCtrl.Items.Count > 0 Then oCtrl.Text = oCtrl.Items(0).ToString
@@ -1149,7 +1149,7 @@ Module AppGeneral
         Dim i As Integer
         Dim sMRUstring As String = findMRUString(eMruKey)
         Dim bCanDel As Boolean = False
-        Dim sINIfile As DI5_INIFile.DI5_IniFileReader
+        Dim oIniReader As DI5_INIFile.DI5_IniFileReader
         Dim sMRUValue As String
         Dim sFileToLoad As String = ""
 
@@ -1160,9 +1160,9 @@ Module AppGeneral
         End If
 
         If File.Exists(sFileToLoad) = False Then Exit Sub
-        sINIfile = New DI5_INIFile.DI5_IniFileReader(sFileToLoad)
+        oIniReader = New DI5_INIFile.DI5_IniFileReader(sFileToLoad)
 
-        With sINIfile
+        With oIniReader
             Try
                 For i = 1 To 4
                     If .GetIniValue(sMRUstring, "mru" & i).Length > 0 _
@@ -1180,7 +1180,7 @@ Module AppGeneral
         End With
 
 		Try
-			With sINIfile
+			With oIniReader
 				If bCanDel = False Then
 					' For a new path, entries shift down one slot and mru4 is dropped. Example:
 					' A,B,C,D plus E gives E,A,B,C.
@@ -1216,7 +1216,7 @@ Module AppGeneral
         Catch ex As Exception
 
         End Try
-        sINIfile = Nothing
+        oIniReader = Nothing
 
     End Sub
 #End Region
