@@ -86,15 +86,15 @@ Public Class frmMain
     End Sub
 
     Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
-        Dim dianiq As New GaltaRio.UC.DI_UCAboutForm.AboutForm
-        dianiq.ProductVersion = Application.ProductVersion
-        dianiq.ApplicaitonName = "DX App CSPRO"
-        dianiq.ApplicationPath = AppGeneral.gsAppPath
-        dianiq.ApplicationVersion = "5.0"
+        Dim oAboutForm As New GaltaRio.UC.DI_UCAboutForm.AboutForm
+        oAboutForm.ProductVersion = Application.ProductVersion
+        oAboutForm.ApplicaitonName = "DX App CSPRO"
+        oAboutForm.ApplicationPath = AppGeneral.gsAppPath
+        oAboutForm.ApplicationVersion = "5.0"
         ' The about form reads da.xml from the gsDAAppPath folder, not from gsAppPath.
-        dianiq.DAXmlFilePath = AppGeneral.gsDAAppPath & "/da.xml"
-        dianiq.XmlLanguageFile = AppGeneral.GetLanguageFile
-        dianiq.ShowDialog()
+        oAboutForm.DAXmlFilePath = AppGeneral.gsDAAppPath & "/da.xml"
+        oAboutForm.XmlLanguageFile = AppGeneral.GetLanguageFile
+        oAboutForm.ShowDialog()
     End Sub
 
     Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
