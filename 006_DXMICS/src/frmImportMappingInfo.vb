@@ -555,7 +555,7 @@ Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
     End Sub
     Private Sub tvwMapping_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tvwMapping.AfterSelect
         If e.Node.Tag.ToString <> "0" Then
-            Dim iArea_Id As String = CStr(moDT_Area.Select("Area_ID='" & e.Node.Tag.ToString & "'")(0)("Area_Id"))
+            Dim sArea_Id As String = CStr(moDT_Area.Select("Area_ID='" & e.Node.Tag.ToString & "'")(0)("Area_Id"))
             getChildNodes(e.Node)
         Else
             e.Node.Expand()

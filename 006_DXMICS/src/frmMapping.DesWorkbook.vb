@@ -597,9 +597,9 @@ Partial Public Class frmMapping
         With AppGeneral.saveFileDialog1
             .InitialDirectory = AppGeneral.gsSpreadsheetFldrpath
 
-            Dim oPath As String = System.IO.Path.GetFileNameWithoutExtension(AppGeneral.gsHTML_Filename)
+            Dim sHtmlName As String = System.IO.Path.GetFileNameWithoutExtension(AppGeneral.gsHTML_Filename)
 
-            .FileName = "Data_" & oPath & ".xls"
+            .FileName = "Data_" & sHtmlName & ".xls"
 
             .Filter = "Excel files(*.xls)|*.xls"
             If .ShowDialog() = DialogResult.OK Then
