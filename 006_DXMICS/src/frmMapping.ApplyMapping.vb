@@ -110,52 +110,52 @@ Partial Public Class frmMapping
         ' The text comes from the element list. The cell double-clicked in the left grid gives the
         ' position written in the mapped, bind and type tables, so all three must have the same
         ' shape.
-        Dim mRowIndex As Integer
-        Dim mColIndex As Integer
-        Dim moEleType_DT As DataTable
+        Dim iRowIndex As Integer
+        Dim iColIndex As Integer
+        Dim oEleType_DT As DataTable
 
         ' An empty selection changes nothing.
         If sText.Length = 0 Then Exit Sub
         ' Any value other than "COLS" is treated as the row grids.
         If msInvokedBY = "COLS" Then
 
-            mRowIndex = miMapRowNum
-            mColIndex = miMapColNum
+            iRowIndex = miMapRowNum
+            iColIndex = miMapColNum
 
-            moEleType_DT = moMapTypeDT_Cols(CInt(msTableIndex))
+            oEleType_DT = moMapTypeDT_Cols(CInt(msTableIndex))
 
             ' The full text, with its delimiter and GID parts, is kept here. The bind table gets
             ' the same text, but its InitializeRow handler then reduces it to names.
-            moMappedDT_Cols(CInt(msTableIndex)).Rows(mRowIndex)(mColIndex) = sText
+            moMappedDT_Cols(CInt(msTableIndex)).Rows(iRowIndex)(iColIndex) = sText
             moMappedDT_Cols(CInt(msTableIndex)).AcceptChanges()
 
-            moBindColsDT.Rows(mRowIndex)(mColIndex) = sText
+            moBindColsDT.Rows(iRowIndex)(iColIndex) = sText
             moBindColsDT.AcceptChanges()
             ucUGridCol2.Refresh()
             ucUGridCol1.Refresh()
-            ucUGridCol1.Rows(mRowIndex).Height = ucUGridCol2.Rows(mRowIndex).Height
+            ucUGridCol1.Rows(iRowIndex).Height = ucUGridCol2.Rows(iRowIndex).Height
         Else
 
-            mRowIndex = miMapRowNum
-            mColIndex = miMapColNum
+            iRowIndex = miMapRowNum
+            iColIndex = miMapColNum
 
-            moEleType_DT = moMapTypeDT_Rows(CInt(msTableIndex))
+            oEleType_DT = moMapTypeDT_Rows(CInt(msTableIndex))
 
-            moMappedDT_Rows(CInt(msTableIndex)).Rows(mRowIndex)(mColIndex) = sText
+            moMappedDT_Rows(CInt(msTableIndex)).Rows(iRowIndex)(iColIndex) = sText
             moMappedDT_Rows(CInt(msTableIndex)).AcceptChanges()
 
-            moBindRowsDT.Rows(mRowIndex)(mColIndex) = sText
+            moBindRowsDT.Rows(iRowIndex)(iColIndex) = sText
             moBindRowsDT.AcceptChanges()
 
             ucUGridRow2.Refresh()
             ucUGridRow1.Refresh()
-            ucUGridRow1.Rows(mRowIndex).Height = ucUGridRow2.Rows(mRowIndex).Height
+            ucUGridRow1.Rows(iRowIndex).Height = ucUGridRow2.Rows(iRowIndex).Height
         End If
 
         ' The element type is written at the same cell as the mapped text. readDataValues relies
         ' on their lines matching one to one.
-        moEleType_DT.Rows(mRowIndex)(mColIndex) = sElementType
-        moEleType_DT.AcceptChanges()
+        oEleType_DT.Rows(iRowIndex)(iColIndex) = sElementType
+        oEleType_DT.AcceptChanges()
 
     End Sub
 

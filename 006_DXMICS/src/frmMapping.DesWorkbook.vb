@@ -38,8 +38,8 @@ Partial Public Class frmMapping
         Dim i_CI As Integer, sCI As String
         Dim iCount_Ind As Integer, iCount_Unit As Integer, iCount As Integer, iCount_Ind_Unit As Integer
         Dim oDRV As DataRowView, sTime As String
-        Dim iArr_Ind() As String, sInd As String
-        Dim iArr_Unit() As String, sUnit As String
+        Dim sIndNames() As String, sInd As String
+        Dim sUnitNames() As String, sUnit As String
         Dim sArea_Id As String, sArea_Name As String, sDataValue As String
         Dim objDT As DataTable
 
@@ -88,19 +88,19 @@ Partial Public Class frmMapping
                     End If
                 Next
                 If i_CCI = 9 Then
-                    iArr_Ind = sCI.Split("%"c)
+                    sIndNames = sCI.Split("%"c)
                 End If
                 If i_CCI = 10 Then
-                    iArr_Unit = sCI.Split("%"c)
+                    sUnitNames = sCI.Split("%"c)
                 End If
             Next i_CCI
             iCount = 0
 
             ' This first pass only counts the indicator and unit pairs that have rows. That way
             ' the sheet naming below knows whether a suffix is needed before any sheet is written.
-            For iCount_Ind = 0 To iArr_Ind.Length - 1 'Loop For indicator
-                For iCount_Unit = 0 To iArr_Unit.Length - 1    'Loop for unit
-                    oDV.RowFilter = "Indicator_name = '" & AppGeneral.RemoveQuotes(iArr_Ind(iCount_Ind)) & "' and Unit_Name = '" & AppGeneral.RemoveQuotes(iArr_Unit(iCount_Unit)) & "'"
+            For iCount_Ind = 0 To sIndNames.Length - 1 'Loop For indicator
+                For iCount_Unit = 0 To sUnitNames.Length - 1    'Loop for unit
+                    oDV.RowFilter = "Indicator_name = '" & AppGeneral.RemoveQuotes(sIndNames(iCount_Ind)) & "' and Unit_Name = '" & AppGeneral.RemoveQuotes(sUnitNames(iCount_Unit)) & "'"
                     If oDV.Count > 0 Then
                         iCount += 1
                     End If
@@ -110,9 +110,9 @@ Partial Public Class frmMapping
                 bFlag_MultipleInd = True
             End If
             i_CI = 1
-            For iCount_Ind = 0 To iArr_Ind.Length - 1   'Loop for Indicator
-                For iCount_Unit = 0 To iArr_Unit.Length - 1 'Loop for Unit
-                    oDV.RowFilter = "Indicator_name = '" & AppGeneral.RemoveQuotes(iArr_Ind(iCount_Ind)) & "' and Unit_Name = '" & AppGeneral.RemoveQuotes(iArr_Unit(iCount_Unit)) & "'"
+            For iCount_Ind = 0 To sIndNames.Length - 1   'Loop for Indicator
+                For iCount_Unit = 0 To sUnitNames.Length - 1 'Loop for Unit
+                    oDV.RowFilter = "Indicator_name = '" & AppGeneral.RemoveQuotes(sIndNames(iCount_Ind)) & "' and Unit_Name = '" & AppGeneral.RemoveQuotes(sUnitNames(iCount_Unit)) & "'"
                     If oDV.Count <> 0 Then
                         sTime = ""
                         iSheetNo = iSheetNo + 1
@@ -142,9 +142,9 @@ Partial Public Class frmMapping
                             ' Time.Name
                             .Cells(4, 2) = sTime
                             ' Indicator.Name
-                            .Cells(5, 2) = iArr_Ind(iCount_Ind)
+                            .Cells(5, 2) = sIndNames(iCount_Ind)
                             ' Unit.Name
-                            .Cells(7, 2) = iArr_Unit(iCount_Unit)
+                            .Cells(7, 2) = sUnitNames(iCount_Unit)
                             .Cells(3, 1) = "Sector" '--Sector
                             .Cells(4, 1) = "Class" '--Class
                             .Cells(5, 1) = "Indicator" ' Indicator
