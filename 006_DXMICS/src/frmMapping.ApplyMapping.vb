@@ -93,7 +93,7 @@ Partial Public Class frmMapping
 
         ' The header rows are counted from moMappedDT_Cols for the current table. The value cells
         ' start at the column count of moMappedDT_Rows.
-        If iRowIndex >= CInt(moMappedDT_Cols(CInt(msTableIndex)).Rows.Count) Then
+        If iRowIndex >= moMappedDT_Cols(CInt(msTableIndex)).Rows.Count Then
             For iCount As Integer = iColCount To e.Row.Cells.Count - 1
                 e.Row.Cells(iCount).Appearance.TextHAlign = Infragistics.Win.HAlign.Right
             Next
