@@ -31,7 +31,7 @@ Partial Public Class frmMapping
     Private Sub importDXS()
       Dim sFileName As String = ""
       Dim oDXUpload As DataSet
-      Dim mbSelTable As Boolean = False
+      Dim bSelTable As Boolean = False
 
       With openFileDialog1
         .InitialDirectory = gsSpreadsheetFldrpath
@@ -64,7 +64,7 @@ Partial Public Class frmMapping
               If oDXUpload.Tables.Contains(MappedColTblName & i) AndAlso isValidFileFormat_AllTable(oDXUpload, i) Then
                 ' The grids are rebound later only when the currently selected table was among
                 ' those loaded.
-                If i = CInt(msTableIndex) Then mbSelTable = True
+                If i = CInt(msTableIndex) Then bSelTable = True
                 If mbCols Then
                   ' Old tables are disposed before being replaced. Copies are kept because the
                   ' loaded DataSet is disposed in the Finally block.
@@ -90,7 +90,7 @@ Partial Public Class frmMapping
             ' This runs even if the file held no default table for the selected table; in that
             ' case the default table it already had is shown again.
             If mbDefault Then setDefaultTab_Values(moDefaultDT(CInt(msTableIndex)))
-            If mbSelTable Then
+            If bSelTable Then
               If mbCols Then
                 ucUGridCol1.DataSource = moDT_Cols(CInt(msTableIndex))
                 If Not IsNothing(moBindColsDT) Then
@@ -500,11 +500,11 @@ Partial Public Class frmMapping
         ' moBrush, others in black.
         Dim oRows() As DataRow = moDT_Indicator.Select("Indicator_Gid ='" & CType(cmbIndicator.Items(e.Index), DataRowView).Row.ItemArray(2) & "'")
         If oRows.Length > 0 Then
-          Dim oSTitle As String = oRows(0).Item("Indicator_name").ToString()
+          Dim sTitle As String = oRows(0).Item("Indicator_name").ToString()
           If CBool(oRows(0).Item("Indicator_Global")) Then
-            e.Graphics.DrawString(oSTitle, e.Font, moBrush, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            e.Graphics.DrawString(sTitle, e.Font, moBrush, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
           Else
-            e.Graphics.DrawString(oSTitle, e.Font, Brushes.Black, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            e.Graphics.DrawString(sTitle, e.Font, Brushes.Black, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
           End If
         End If
       Catch ex As Exception
@@ -532,11 +532,11 @@ Partial Public Class frmMapping
         ' For units the gid sits at column 3 of the bound row, not column 2.
         Dim oRows() As DataRow = moDT_Unit.Select("Unit_Gid ='" & CType(cmbUnit.Items(e.Index), DataRowView).Row.ItemArray(3) & "'")
         If oRows.Length > 0 Then
-          Dim oSTitle As String = oRows(0).Item("Unit_name").ToString()
+          Dim sTitle As String = oRows(0).Item("Unit_name").ToString()
           If CBool(oRows(0).Item("Unit_Global")) Then
-            e.Graphics.DrawString(oSTitle, e.Font, moBrush, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            e.Graphics.DrawString(sTitle, e.Font, moBrush, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
           Else
-            e.Graphics.DrawString(oSTitle, e.Font, Brushes.Black, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            e.Graphics.DrawString(sTitle, e.Font, Brushes.Black, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
           End If
         End If
       Catch ex As Exception
@@ -564,11 +564,11 @@ Partial Public Class frmMapping
         ' Column 2 of the bound row must hold the subgroup value gid.
         Dim oRows() As DataRow = moDT_Subgroup.Select("Subgroup_Val_GId='" & CType(cmbSubgroup.Items(e.Index), DataRowView).Row.ItemArray(2) & "'")
         If oRows.Length > 0 Then
-          Dim oSTitle As String = oRows(0).Item("Subgroup_Val").ToString()
+          Dim sTitle As String = oRows(0).Item("Subgroup_Val").ToString()
           If CBool(oRows(0).Item("Subgroup_Val_Global")) Then
-            e.Graphics.DrawString(oSTitle, e.Font, moBrush, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            e.Graphics.DrawString(sTitle, e.Font, moBrush, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
           Else
-            e.Graphics.DrawString(oSTitle, e.Font, Brushes.Black, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            e.Graphics.DrawString(sTitle, e.Font, Brushes.Black, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
           End If
         End If
       Catch ex As Exception
