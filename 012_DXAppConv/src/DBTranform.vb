@@ -281,7 +281,7 @@ Partial Friend Class DBTranform
         End While
         MapReader.Close()
         Dim maLayer As GaltaRio.UserInterface.Mapping.ShapeInfo
-        Dim BinaryReader As IO.FileStream
+        Dim MapFileStream As IO.FileStream
         Dim iBuffer, iShxBuffer, iDbfBuffer As Byte()
 
         RaiseEvent InitProgresbar(MapFileList.Count)
@@ -308,20 +308,20 @@ Partial Friend Class DBTranform
 
             If System.IO.File.Exists(g_MapFolder & "/" & MapFileName & ".shp") Then
                 MapDR = MapDS.Tables(0).NewRow
-                BinaryReader = New System.IO.FileStream(g_MapFolder & "/" & MapFileName & ".shp", IO.FileMode.Open, IO.FileAccess.Read)
-                ReDim iBuffer(CInt(BinaryReader.Length - 1))
-                BinaryReader.Read(iBuffer, 0, CInt(BinaryReader.Length))
-                BinaryReader.Close()
+                MapFileStream = New System.IO.FileStream(g_MapFolder & "/" & MapFileName & ".shp", IO.FileMode.Open, IO.FileAccess.Read)
+                ReDim iBuffer(CInt(MapFileStream.Length - 1))
+                MapFileStream.Read(iBuffer, 0, CInt(MapFileStream.Length))
+                MapFileStream.Close()
 
-                BinaryReader = New System.IO.FileStream(g_MapFolder & "/" & MapFileName & ".shx", IO.FileMode.Open, IO.FileAccess.Read)
-                ReDim iShxBuffer(CInt(BinaryReader.Length - 1))
-                BinaryReader.Read(iShxBuffer, 0, CInt(BinaryReader.Length))
-                BinaryReader.Close()
+                MapFileStream = New System.IO.FileStream(g_MapFolder & "/" & MapFileName & ".shx", IO.FileMode.Open, IO.FileAccess.Read)
+                ReDim iShxBuffer(CInt(MapFileStream.Length - 1))
+                MapFileStream.Read(iShxBuffer, 0, CInt(MapFileStream.Length))
+                MapFileStream.Close()
 
-                BinaryReader = New System.IO.FileStream(g_MapFolder & "/" & MapFileName & ".dbf", IO.FileMode.Open, IO.FileAccess.Read)
-                ReDim iDbfBuffer(CInt(BinaryReader.Length - 1))
-                BinaryReader.Read(iDbfBuffer, 0, CInt(BinaryReader.Length))
-                BinaryReader.Close()
+                MapFileStream = New System.IO.FileStream(g_MapFolder & "/" & MapFileName & ".dbf", IO.FileMode.Open, IO.FileAccess.Read)
+                ReDim iDbfBuffer(CInt(MapFileStream.Length - 1))
+                MapFileStream.Read(iDbfBuffer, 0, CInt(MapFileStream.Length))
+                MapFileStream.Close()
 
                 Try
 
@@ -494,7 +494,7 @@ Partial Friend Class DBTranform
         WriteToLog("Reading Subgroup Information: Start")
         Dim SubpopCommand As OleDbCommand
         Dim CreateStr As String
-        Dim Tmp As String
+        Dim SubpopGId As String
         Dim SubpopCount As Integer
         Dim sLanguage As String
         Dim Command As OleDbCommand
@@ -505,27 +505,27 @@ Partial Friend Class DBTranform
             Command.CommandText = "Select * from Subpop_" & sLanguage
             Dim Reader As OleDbDataReader = Command.ExecuteReader
             While Reader.Read
-                Tmp = Reader.Item("SubpopGID").ToString
+                SubpopGId = Reader.Item("SubpopGID").ToString
                 SubpopCount = SubpopCount + 1
                 [Global] = False
-                If Left(Tmp, 1) = "-" Then
+                If Left(SubpopGId, 1) = "-" Then
                     [Global] = True
                 End If
                 Try
                     CreateStr = "Insert Into " & m_TablePrefix & "_Subgroup_Vals_" & sLanguage & "(Subgroup_val,Subgroup_val_GId,Subgroup_val_Global) values('" & AppGeneral.RemoveQuotes(Reader.Item("Subpop").ToString) & "',?," & [Global] & ")"
                     SubpopCommand = New OleDbCommand(CreateStr, m_objDestination)
-                    SubpopCommand.Parameters.AddWithValue("@Subgroup_val_GId", Tmp)
+                    SubpopCommand.Parameters.AddWithValue("@Subgroup_val_GId", SubpopGId)
                     SubpopCommand.ExecuteNonQuery()
                 Catch ex As Exception
 
                     CreateStr = "Insert Into " & m_TablePrefix & "_Subgroup_Vals_" & sLanguage & "(Subgroup_val,Subgroup_val_GId,Subgroup_val_Global) values('Not Imported Properly',?," & [Global] & ")"
                     SubpopCommand = New OleDbCommand(CreateStr, m_objDestination)
-                    SubpopCommand.Parameters.AddWithValue("@Subgroup_val_GId", Tmp)
+                    SubpopCommand.Parameters.AddWithValue("@Subgroup_val_GId", SubpopGId)
                     Try
                         SubpopCommand.ExecuteNonQuery()
                     Catch exp As Exception
                     End Try
-                    WriteToLog("Reading Subgroup Information Error: " & Tmp)
+                    WriteToLog("Reading Subgroup Information Error: " & SubpopGId)
                 End Try
                 RaiseEvent Progress("Tranforming Subgroups ", "Records Affected: " & RecordAffected(SubpopCount), 4, SubpopCount)
             End While
