@@ -297,7 +297,7 @@ Module AppGeneral
                                 ByVal sSourceTable As String, _
                                 Optional ByRef oDI5DB As DataBase = Nothing)
 
-        Dim dtUnita As DataTable
+        Dim dtTables As DataTable
         Dim catCatl As New ADOX.Catalog()
         Dim tblData As ADOX.Table
         Dim sTableName As String = ""
@@ -345,16 +345,16 @@ Module AppGeneral
             Dim oDB As DataBase = New DataBase(DBServerType.MsAccess, sTargetDatabase, DB_PASSWORD, "", "")
 
             'Create connection object to access database
-            dtUnita = CType(oDB.GetConnection, OleDbConnection).GetOleDbSchemaTable(OleDbSchemaGuid.Tables_Info, Nothing)
+            dtTables = CType(oDB.GetConnection, OleDbConnection).GetOleDbSchemaTable(OleDbSchemaGuid.Tables_Info, Nothing)
             Dim I As Integer
-            For I = 0 To dtUnita.Rows.Count - 1
-                sTableName = dtUnita.Rows(I).Item("TABLE_NAME").ToString
+            For I = 0 To dtTables.Rows.Count - 1
+                sTableName = dtTables.Rows(I).Item("TABLE_NAME").ToString
                 If sTableName.ToLower = sTargetTable.ToLower Then
                     ' On a match a count runs against the new link, so the link is opened and read
                     ' before it is handed back.
                     oDB.ExecuteScalar("SELECT Count(*) FROM [" & sTargetTable.Replace("]", "]]") & "]")
-                    dtUnita.Dispose()
-                    dtUnita = Nothing
+                    dtTables.Dispose()
+                    dtTables = Nothing
 
                     ' The open DataBase is handed to the caller only when the caller passed a
                     ' non-Nothing object. On a match oDB is not disposed here.
@@ -364,8 +364,8 @@ Module AppGeneral
                     Exit While
                 End If
             Next
-            dtUnita.Dispose()
-            dtUnita = Nothing
+            dtTables.Dispose()
+            dtTables = Nothing
             oDB.Dispose()
             oDB = Nothing
         End While
@@ -381,17 +381,17 @@ Module AppGeneral
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub loadForms()
-        Dim dsXmlDoc As XmlDocument = GetLanguageFile()
+        Dim xmlDoc As XmlDocument = GetLanguageFile()
         ' Column 0 holds form names that must match the Case strings in FindAndDisplayThisAppForm
         ' exactly. Column 1 holds the step caption.
         gsSPSFormsArray(0, 0) = "frmDBCon_SelectSrcDB"
-        gsSPSFormsArray(0, 1) = GetLngStringValue(dsXmlDoc, "DBC_STEP_1")
+        gsSPSFormsArray(0, 1) = GetLngStringValue(xmlDoc, "DBC_STEP_1")
 
         gsSPSFormsArray(1, 0) = "FrmDBCon_SelectFiles"
-        gsSPSFormsArray(1, 1) = GetLngStringValue(dsXmlDoc, "DBC_STEP_2")
+        gsSPSFormsArray(1, 1) = GetLngStringValue(xmlDoc, "DBC_STEP_2")
 
         gsSPSFormsArray(2, 0) = "FrmDBCon_Subgroup"
-        gsSPSFormsArray(2, 1) = GetLngStringValue(dsXmlDoc, "DBC_STEP_3")
+        gsSPSFormsArray(2, 1) = GetLngStringValue(xmlDoc, "DBC_STEP_3")
 
         goFormsArray(0) = New frmDBCon_SelectSrcDB()
         goFormsArray(1) = New FrmDBCon_SelectFiles()
@@ -829,7 +829,7 @@ Module AppGeneral
         Dim sTemp As String = ""
         obj.StartPosition = FormStartPosition.CenterScreen 'sets to centre screen
 
-        Dim dsXml As XmlDocument = GetLanguageFile()
+        Dim xmlDoc As XmlDocument = GetLanguageFile()
         obj.Text = gsAppName
 
         If bLngBased = False Or eMessageString = MessageStrings.APPLICATION_ERROR Then
@@ -874,7 +874,7 @@ Module AppGeneral
             End Select
             ' VB's & turns the enum into its number, so the key is MSG_ plus the value, e.g.
             ' Confirm_to_exit gives MSG_1 and Path_Not_Found gives MSG_40.
-            sTemp = GetLngStringValue(dsXml, "MSG_" & eMessageString)
+            sTemp = GetLngStringValue(xmlDoc, "MSG_" & eMessageString)
         End If
 
         Dim oButtons As DI5_MessageBox.frmMessage.Msg_Buttons
@@ -882,15 +882,15 @@ Module AppGeneral
         ' Font name and size come from gofrmMain, which must already exist.
         oButtons = obj.dimet_ShowMessageBox(sTemp, eIconType, eButtonType, gofrmMain.Font.Name, CInt(gofrmMain.Font.Size), FontStyle.Regular, _
                                         bLngBased, _
-                                        GetLngStringValue(dsXml, "OK"), _
-                                        GetLngStringValue(dsXml, "CANCEL"), _
-                                        GetLngStringValue(dsXml, "APPLY"), _
-                                        GetLngStringValue(dsXml, "DONE"), _
-                                        GetLngStringValue(dsXml, "YES"), _
-                                        GetLngStringValue(dsXml, "NO"), _
-                                        GetLngStringValue(dsXml, "RETRY"), _
+                                        GetLngStringValue(xmlDoc, "OK"), _
+                                        GetLngStringValue(xmlDoc, "CANCEL"), _
+                                        GetLngStringValue(xmlDoc, "APPLY"), _
+                                        GetLngStringValue(xmlDoc, "DONE"), _
+                                        GetLngStringValue(xmlDoc, "YES"), _
+                                        GetLngStringValue(xmlDoc, "NO"), _
+                                        GetLngStringValue(xmlDoc, "RETRY"), _
                                         sSource, _
-                                        GetLngStringValue(dsXml, "YES_TO_ALL"), _
+                                        GetLngStringValue(xmlDoc, "YES_TO_ALL"), _
                                         bAttachEmail _
                                         )
         obj.Dispose()
@@ -1081,10 +1081,10 @@ Module AppGeneral
 
 #Region "Sets right to left property setting"
     Friend Sub SetRtl()
-        Dim dcLngFile As XmlDocument = GetLanguageFile()
+        Dim xmlDoc As XmlDocument = GetLanguageFile()
 
         ' The comparison ignores case; any other value, including empty, means left to right.
-        If GetLngStringValue(dcLngFile, "PAGEDIRECTION").ToLower = "rtl" Then
+        If GetLngStringValue(xmlDoc, "PAGEDIRECTION").ToLower = "rtl" Then
             RTL = True
         Else
             RTL = False

@@ -703,7 +703,7 @@ Public Class FrmDBCon_Subgroup
     End Sub
 
     Public Sub ApplyUserPreferences()
-        Dim goXMLDom As System.Xml.XmlDocument
+        Dim xmlDoc As System.Xml.XmlDocument
         Try
             lblLngName.Text = "Select Language"
             lblTotal.Text = "Total"
@@ -724,7 +724,7 @@ Public Class FrmDBCon_Subgroup
         Catch ex As Exception
             ShowErrorMessage(ex)
         Finally
-            goXMLDom = Nothing
+            xmlDoc = Nothing
         End Try
 
         ucDI5CaptionBar.diprop_CaptionLeft = gsSPSFormsArray(2, 1)
@@ -1044,28 +1044,28 @@ Public Class FrmDBCon_Subgroup
 
     'to apply language setting
     Private Sub ApplyLanguagesettings()
-        Dim goXMLDom As New System.Xml.XmlDocument
+        Dim xmlDoc As New System.Xml.XmlDocument
         Dim oToolTip = New ToolTip
-        goXMLDom = GetLanguageFile()
+        xmlDoc = GetLanguageFile()
 
-        Call SetNavigationToolTip(goXMLDom, ucDI5NavigationBar1)
-        Call SetToolBarText(goXMLDom, ucDI5ToolBar1)
+        Call SetNavigationToolTip(xmlDoc, ucDI5NavigationBar1)
+        Call SetToolBarText(xmlDoc, ucDI5ToolBar1)
         ucDI5CaptionBar.diprop_RTL = RTL
 
-        oToolTip.SetToolTip(btnOk, GetLngStringValue(goXMLDom, "APPLY"))
-        oToolTip.SetToolTip(btnRemove, GetLngStringValue(goXMLDom, "REMOVE"))
-        oToolTip.SetToolTip(btnImport, GetLngStringValue(goXMLDom, "BROWSE"))
-        tbImport.Text = GetLngStringValue(goXMLDom, "IMPORT")
-        tbsplit.Text = GetLngStringValue(goXMLDom, "SUBGROUP")
-        lblAge.Text = GetLngStringValue(goXMLDom, "AGE")
-        lblLngName.Text = GetLngStringValue(goXMLDom, "MSG_16")
-        lblLocation.Text = GetLngStringValue(goXMLDom, "LOCATION")
-        lblOthers.Text = GetLngStringValue(goXMLDom, "OTHERS")
-        lblSex.Text = GetLngStringValue(goXMLDom, "SEX")
-        lblTotal.Text = GetLngStringValue(goXMLDom, "TOTAL")
-        lblAvalSubgroup.Text = GetLngStringValue(goXMLDom, "DX_CONVERT_AVL_SG")
-        lblUseRegistry.Text = GetLngStringValue(goXMLDom, "USEREGISTRY")
-        ColumnHeader1.Text = GetLngStringValue(goXMLDom, "DX_CONVERT_AVL_SG")
+        oToolTip.SetToolTip(btnOk, GetLngStringValue(xmlDoc, "APPLY"))
+        oToolTip.SetToolTip(btnRemove, GetLngStringValue(xmlDoc, "REMOVE"))
+        oToolTip.SetToolTip(btnImport, GetLngStringValue(xmlDoc, "BROWSE"))
+        tbImport.Text = GetLngStringValue(xmlDoc, "IMPORT")
+        tbsplit.Text = GetLngStringValue(xmlDoc, "SUBGROUP")
+        lblAge.Text = GetLngStringValue(xmlDoc, "AGE")
+        lblLngName.Text = GetLngStringValue(xmlDoc, "MSG_16")
+        lblLocation.Text = GetLngStringValue(xmlDoc, "LOCATION")
+        lblOthers.Text = GetLngStringValue(xmlDoc, "OTHERS")
+        lblSex.Text = GetLngStringValue(xmlDoc, "SEX")
+        lblTotal.Text = GetLngStringValue(xmlDoc, "TOTAL")
+        lblAvalSubgroup.Text = GetLngStringValue(xmlDoc, "DX_CONVERT_AVL_SG")
+        lblUseRegistry.Text = GetLngStringValue(xmlDoc, "USEREGISTRY")
+        ColumnHeader1.Text = GetLngStringValue(xmlDoc, "DX_CONVERT_AVL_SG")
 
 
 
