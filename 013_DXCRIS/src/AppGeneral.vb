@@ -42,8 +42,8 @@ Module AppGeneral
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub Main()
-        Dim str As String = Environment.CommandLine 'Command line arguments
-        Dim rc As Char = "*"
+        Dim sCommandLine As String = Environment.CommandLine 'Command line arguments
+        Dim cSeparator As Char = "*"
 
         'Collect all the running instances of application i.e., Data Admin
         Dim processArray() As Process
@@ -76,16 +76,16 @@ Module AppGeneral
         gsDAAppPath = ""
 
         'To load preference file variables and any other file details to be loaded.
-        If str.Trim() <> "" Then
+        If sCommandLine.Trim() <> "" Then
             Try
                 'path to be parsed from the command line
                 'replace "/a" with blank for the windows executable
-                str = str.Replace("/a ", rc)
+                sCommandLine = sCommandLine.Replace("/a ", cSeparator)
                 ' Environment.CommandLine includes the executable path, so "/a " becomes the split
                 ' marker and element 1 is the text after it. For example, "app.exe" /a C:\DA\
                 ' becomes "app.exe" *C:\DA\, which gives C:\DA\. Without "/a " there is only one
                 ' element, so indexing throws and the catch leaves the path empty.
-                gsDAAppPath = str.Split(rc)(1)
+                gsDAAppPath = sCommandLine.Split(cSeparator)(1)
 
                 ' Drop one trailing slash so later joins such as gsDAAppPath & "\bin" do not
                 ' produce a doubled separator.
