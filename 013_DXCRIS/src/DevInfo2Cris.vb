@@ -53,27 +53,27 @@ Class DevInfo2Cris
     ''' </summary>
     Private Function GetTimeRange(ByRef sDate As String) As String
         Dim sDates() As String
-        Dim sB As String = ""
+        Dim sAttributes As String = ""
 
         Select Case sDate.Length
             Case 9 'YYYY-YYYY
                 sDates = Split(sDate, "-")
-                sB = "startDate=" & Chr(34) & sDates(0) & "-01-01" & Chr(34) & " endDate=" & Chr(34) & sDates(1) & "-01-01" & Chr(34)
+                sAttributes = "startDate=" & Chr(34) & sDates(0) & "-01-01" & Chr(34) & " endDate=" & Chr(34) & sDates(1) & "-01-01" & Chr(34)
             Case Else
 
         End Select
 
-        sDate = sB
+        sDate = sAttributes
 
-        Return sB
+        Return sAttributes
 
     End Function
 
 
     Protected Friend Overrides Function Finish() As Boolean
-        Dim sDialog As New SaveFileDialog
+        Dim oDialog As New SaveFileDialog
 
-        With sDialog
+        With oDialog
             .Filter = "CRIS XML | *.CRIS"
             .InitialDirectory = gsDAAppPath
             .OverwritePrompt = True
@@ -103,8 +103,8 @@ Class DevInfo2Cris
         Dim dsTemp As DataSet
         Dim sT As String
 
-        Dim xD As XmlDocument
-        Dim svrRow As DataRow
+        Dim xmlDoc As XmlDocument
+        Dim drGeoCode As DataRow
 
         Dim drReader As IDataReader
         Dim drSource As DataRow
@@ -115,10 +115,10 @@ Class DevInfo2Cris
         Dim sTemp As String
         Dim sTimeRange As String
 
-        ' svrRow is a local that has not been assigned yet, so this test is always true and
+        ' drGeoCode is a local that has not been assigned yet, so this test is always true and
         ' GetGeoCode always runs here. GetGeoCode itself only loads the table while moGeoCodeDT is
         ' still Nothing.
-        If IsNothing(svrRow) Then
+        If IsNothing(drGeoCode) Then
             'GEO Code table has not been loaded. so we need to manually load it....
             GetGeoCode()
         End If
@@ -252,17 +252,17 @@ Class DevInfo2Cris
             ' Resetting this on each row keeps a match from the previous level from carrying over.
             ' Any lookup failure, including a missing Area_ID column or no matching row, leaves it
             ' Nothing and writes UNKNOWN.
-            svrRow = Nothing
+            drGeoCode = Nothing
             Try
-                svrRow = moGeoCodeDT.Select("Area_ID=" & Chr(39) & drReader.Item("Area_ID").ToString & Chr(39))(0)
+                drGeoCode = moGeoCodeDT.Select("Area_ID=" & Chr(39) & drReader.Item("Area_ID").ToString & Chr(39))(0)
             Catch ex As Exception
 
             End Try
 
-            If IsNothing(svrRow) Then
+            If IsNothing(drGeoCode) Then
                 WriteToFile("<geoLevel key=" & Chr(34) & drReader.Item("Level_NId").ToString & Chr(34) & " country-key=" & Chr(34) & "UNKNOWN" & Chr(34) & " geoType-key=" & Chr(34) & "1" & Chr(34) & ">", "")
             Else
-                WriteToFile("<geoLevel key=" & Chr(34) & drReader.Item("Level_NId").ToString & Chr(34) & " country-key=" & Chr(34) & svrRow.Item("ISO_Ctry_Code").ToString & Chr(34) & " geoType-key=" & Chr(34) & "1" & Chr(34) & ">", "")
+                WriteToFile("<geoLevel key=" & Chr(34) & drReader.Item("Level_NId").ToString & Chr(34) & " country-key=" & Chr(34) & drGeoCode.Item("ISO_Ctry_Code").ToString & Chr(34) & " geoType-key=" & Chr(34) & "1" & Chr(34) & ">", "")
             End If
             WriteToFile("<name lang=" & Chr(34) & "en" & Chr(34) & ">" & drReader.Item("Area_Level").ToString & "</name>", "")
             WriteToFile("</geoLevel>", "")
@@ -287,28 +287,28 @@ Class DevInfo2Cris
         Next
 
         For Each drArea In dsMain.Tables(0).Rows
-            svrRow = Nothing
+            drGeoCode = Nothing
             Try
-                svrRow = moGeoCodeDT.Select("Area_ID=" & Chr(39) & drArea.Item("Area_ID").ToString & Chr(39))(0)
+                drGeoCode = moGeoCodeDT.Select("Area_ID=" & Chr(39) & drArea.Item("Area_ID").ToString & Chr(39))(0)
             Catch
             End Try
-            If IsNothing(svrRow) Then
+            If IsNothing(drGeoCode) Then
                 WriteToFile("<country key=" & Chr(34) & "UNKNOWN" & Chr(34) & ">", "")
             Else
-                WriteToFile("<country key=" & Chr(34) & svrRow.Item("ISO_Ctry_Code").ToString & Chr(34) & ">", "")
+                WriteToFile("<country key=" & Chr(34) & drGeoCode.Item("ISO_Ctry_Code").ToString & Chr(34) & ">", "")
             End If
 
             For iC = 0 To sLang.Length - 1
                 WriteToFile("<name lang=" & Chr(34) & sLang(iC) & Chr(34) & ">" & HttpUtility.HtmlEncode(drArea.Item("Area_Name").ToString) & "</name>", "")
             Next
 
-            If Not IsNothing(svrRow) Then
-                If CBool(svrRow.Item("Area_Global")) = True Then
+            If Not IsNothing(drGeoCode) Then
+                If CBool(drGeoCode.Item("Area_Global")) = True Then
                     sTemp = "global"
                 Else
                     sTemp = "local"
                 End If
-                WriteToFile("<di:country-ext key=" & Chr(34) & svrRow.Item("ISO_Ctry_Code").ToString & Chr(34) & " nameIso=" & Chr(34) & HttpUtility.HtmlEncode(drArea.Item("Area_Name").ToString) & Chr(34) & " scope=" & Chr(34) & sTemp & Chr(34) & " name=" & Chr(34) & HttpUtility.HtmlEncode(drArea.Item("Area_Name").ToString) & Chr(34) & " number=" & Chr(34) & drArea.Item("Area_NID").ToString & Chr(34) & " levelNumber=" & Chr(34) & svrRow.Item("CRIS_GeoLevelKey").ToString & Chr(34) & " MapFile=" & Chr(34) & svrRow.Item("Area_Map").ToString & Chr(34) & " AreaID=" & Chr(34) & drArea.Item("Area_ID").ToString & Chr(34) & " />", "")
+                WriteToFile("<di:country-ext key=" & Chr(34) & drGeoCode.Item("ISO_Ctry_Code").ToString & Chr(34) & " nameIso=" & Chr(34) & HttpUtility.HtmlEncode(drArea.Item("Area_Name").ToString) & Chr(34) & " scope=" & Chr(34) & sTemp & Chr(34) & " name=" & Chr(34) & HttpUtility.HtmlEncode(drArea.Item("Area_Name").ToString) & Chr(34) & " number=" & Chr(34) & drArea.Item("Area_NID").ToString & Chr(34) & " levelNumber=" & Chr(34) & drGeoCode.Item("CRIS_GeoLevelKey").ToString & Chr(34) & " MapFile=" & Chr(34) & drGeoCode.Item("Area_Map").ToString & Chr(34) & " AreaID=" & Chr(34) & drArea.Item("Area_ID").ToString & Chr(34) & " />", "")
             End If
 
             WriteToFile("</country>", "")
@@ -318,13 +318,13 @@ Class DevInfo2Cris
 
         'geocodes
         WriteToFile("<geoCodes>", "GeoCodes...")
-        For Each svrRow In moGeoCodeDT.Rows
-            WriteToFile("<geoCode key=" & Chr(34) & svrRow.Item("CRIS_AreaGId").ToString & Chr(34) & " keyNameSpace=" & Chr(34) & "http://www.devinfo.org/dataexchange/xmlns" & Chr(34) & "  keyType=" & Chr(34) & "polygon" & Chr(34) & " geoType-key=" & Chr(34) & "1" & Chr(34) & " geoLevel-key=" & Chr(34) & svrRow.Item("CRIS_GeoLevelKey").ToString & Chr(34) & ">", "")
-            WriteToFile("<name lang=" & Chr(34) & "en" & Chr(34) & ">" & HttpUtility.HtmlEncode(svrRow.Item("Area_Name").ToString) & "</name>", "")
+        For Each drGeoCode In moGeoCodeDT.Rows
+            WriteToFile("<geoCode key=" & Chr(34) & drGeoCode.Item("CRIS_AreaGId").ToString & Chr(34) & " keyNameSpace=" & Chr(34) & "http://www.devinfo.org/dataexchange/xmlns" & Chr(34) & "  keyType=" & Chr(34) & "polygon" & Chr(34) & " geoType-key=" & Chr(34) & "1" & Chr(34) & " geoLevel-key=" & Chr(34) & drGeoCode.Item("CRIS_GeoLevelKey").ToString & Chr(34) & ">", "")
+            WriteToFile("<name lang=" & Chr(34) & "en" & Chr(34) & ">" & HttpUtility.HtmlEncode(drGeoCode.Item("Area_Name").ToString) & "</name>", "")
 
             WriteToFile("<timeRange />", "")
 
-            If CBool(svrRow.Item("Area_Global")) = True Then
+            If CBool(drGeoCode.Item("Area_Global")) = True Then
                 sTemp = "global"
             Else
                 sTemp = "local"
@@ -333,14 +333,14 @@ Class DevInfo2Cris
             Try
                 ' This finds the parent area's ISO country code. Any failure to find the parent
                 ' writes an empty string into both parent-key and geoCode-key.
-                sT = moGeoCodeDT.Select("Area_Nid=" & svrRow.Item("Area_Parent_NId").ToString)(0).Item("ISO_Ctry_Code").ToString
+                sT = moGeoCodeDT.Select("Area_Nid=" & drGeoCode.Item("Area_Parent_NId").ToString)(0).Item("ISO_Ctry_Code").ToString
             Catch ex As Exception
                 sT = ""
             End Try
 
             ' Timestamps use Now in the current culture's format. The source key is always looked
             ' up in the first language's classification table.
-            WriteToFile("<di:geoCode-ext scope=" & Chr(34) & sTemp & Chr(34) & " country-key=" & Chr(34) & svrRow.Item("ISO_Ctry_Code").ToString & Chr(34) & "  AreaId=" & Chr(34) & svrRow.Item("Area_ID").ToString & Chr(34) & " parent-key=" & Chr(34) & sT & Chr(34) & "  timestampCreated=" & Chr(34) & Now & Chr(34) & "  timestampModified=" & Chr(34) & Now & Chr(34) & "  source-key=" & Chr(34) & GetSourceKey(svrRow.Item("Area_NId").ToString, sLang(0)) & Chr(34) & " geoCode-key=" & Chr(34) & sT & Chr(34) & " />", "")
+            WriteToFile("<di:geoCode-ext scope=" & Chr(34) & sTemp & Chr(34) & " country-key=" & Chr(34) & drGeoCode.Item("ISO_Ctry_Code").ToString & Chr(34) & "  AreaId=" & Chr(34) & drGeoCode.Item("Area_ID").ToString & Chr(34) & " parent-key=" & Chr(34) & sT & Chr(34) & "  timestampCreated=" & Chr(34) & Now & Chr(34) & "  timestampModified=" & Chr(34) & Now & Chr(34) & "  source-key=" & Chr(34) & GetSourceKey(drGeoCode.Item("Area_NId").ToString, sLang(0)) & Chr(34) & " geoCode-key=" & Chr(34) & sT & Chr(34) & " />", "")
             WriteToFile("</geoCode>", "")
         Next
         WriteToFile("</geoCodes>", "Exchanged GeoCodes")
@@ -371,7 +371,7 @@ Class DevInfo2Cris
         WriteToFile("<simpleDim name=" & Chr(34) & "Subpops" & Chr(34) & ">", "")
         WriteToFile("<name lang=" & Chr(34) & "en" & Chr(34) & ">Subpops</name>", "")
 
-        xD = New XmlDocument
+        xmlDoc = New XmlDocument
         drReader = moConnection.ExecuteReader("SELECT * FROM " & msPrefix & "_Subgroup_Vals" & sLanguageCode & " ORDER BY Subgroup_Val", CommandBehavior.Default)
         While drReader.Read
             If CBool(drReader.Item("Subgroup_Val_Global")) = True Then
@@ -492,7 +492,7 @@ Class DevInfo2Cris
             ' The whole file is parsed so that XmlDocument writes the saved output. A parse
             ' failure closes the reader, is shown and ends the conversion, leaving the temp file
             ' in place.
-            xD.LoadXml(stTotalXML.ReadToEnd())
+            xmlDoc.LoadXml(stTotalXML.ReadToEnd())
         Catch ex As Exception
             stTotalXML.Close()
             ShowErrorMessage(ex)
@@ -505,8 +505,8 @@ Class DevInfo2Cris
 
         File.Delete(msTempFile)
 
-        xD.Save(CrisXMLLocation)
-        xD = Nothing
+        xmlDoc.Save(CrisXMLLocation)
+        xmlDoc = Nothing
 
         dsMain.Dispose()
 
@@ -522,7 +522,7 @@ Class DevInfo2Cris
     ''' </summary>
     Protected Friend Overrides Function GetGeoCode() As DataTable
         'ret the dtable w/ geo details
-        Dim sAreaPKCol(0) As DataColumn
+        Dim oAreaPKCol(0) As DataColumn
         Dim drw() As DataRow
         Dim dt As DataTable
         Dim drow As DataRow
@@ -544,10 +544,10 @@ Class DevInfo2Cris
             moGeoCodeDT.Columns(2).Caption = "DevInfo" & vbCrLf & "Area GUID"
 
             'columns still in source db not yet present in Template
-            sAreaPKCol(0) = moGeoCodeDT.Columns("Area_GID")
+            oAreaPKCol(0) = moGeoCodeDT.Columns("Area_GID")
             ' Area_GID becomes the primary key. Duplicate GIDs in the source table make this
             ' assignment throw.
-            moGeoCodeDT.PrimaryKey = sAreaPKCol
+            moGeoCodeDT.PrimaryKey = oAreaPKCol
 
             colC = moGeoCodeDT.Columns
             colC.Add("CRIS_AreaGId", GetType(String)).Caption = "CRIS" & vbCrLf & "GeoCodes"
