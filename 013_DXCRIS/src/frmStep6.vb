@@ -76,8 +76,7 @@ Public Class frmStep6
         Try
             lstAreas.SelectedIndex = lstAreas.FindString(grdMapped.Selected.Rows(0).Cells(2).Text)
             If lstAreas.SelectedIndex = 0 Then
-                Dim sPcn As String = grdMapped.Selected.Rows(0).Cells(3).Text
-                txtSearch.Text = sPcn
+                txtSearch.Text = grdMapped.Selected.Rows(0).Cells(3).Text
             Else
                 txtSearch.Text = ""
             End If
