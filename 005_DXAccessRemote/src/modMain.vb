@@ -224,28 +224,28 @@ Public Module modMain
 
 
     ''' <summary>
-    ''' Loads saved connection number iIndex from the "onlinedb" section and applies it only if a
+    ''' Loads saved connection number sIndex from the "onlinedb" section and applies it only if a
     ''' test connection succeeds; otherwise a warning is shown.
     ''' </summary>
-    Friend Sub GetStoredDBInfo(ByVal iIndex As String, ByVal oSourceValue As dbConnect, ByVal bSource As Boolean)
+    Friend Sub GetStoredDBInfo(ByVal sIndex As String, ByVal oSourceValue As dbConnect, ByVal bSource As Boolean)
         Dim pDIPref As New DI5_IniFileReader(gsAppPath & "/bin/" & DX_APP_PREF_File)
         With oSourceValue
-            .ServerName = pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".data_source")
-            .DatabaseName = pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".name")
+            .ServerName = pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".data_source")
+            .DatabaseName = pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".name")
             ' The prefix comes from the current destination, not from the stored entry.
             .Prefix = goApplication.Destination.Prefix
-            .ConnectionName = pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".connection_name")
+            .ConnectionName = pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".connection_name")
             ' CInt throws if the stored type is empty or not numeric.
-            .ServerType = CInt(pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".data_type"))
+            .ServerType = CInt(pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".data_type"))
             If .ServerType = ServerType.MY_SQL Then
-                .Port = CInt(pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".port"))
+                .Port = CInt(pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".port"))
                 ' For MySQL the port is joined to the host, e.g. "dbhost" and 3306 give
                 ' "dbhost:3306".
                 .ServerName = .ServerName & ":" & .Port
             Else : .ServerType = ServerType.Microsoft_SQL_Server
             End If
-            .UserName = pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".uid")
-            .password = pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".pwd")
+            .UserName = pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".uid")
+            .password = pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".pwd")
             If .TestConnection(GetConnectionString(.ServerType, .DatabaseName, .ServerName, .UserName, .password), bSource) = False Then
                 ShowMsg(MessageStrings.Connection_Failed, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK)
             Else
