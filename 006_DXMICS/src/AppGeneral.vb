@@ -1333,23 +1333,23 @@ Module AppGeneral
     ''' resized to 75 x 21 and take the button font from da.xml. Controls listed in SpecialControl
     ''' keep their font family but take the app size and style.
     ''' </summary>
-    Public Sub ApplyFont(ByVal sFrmName As Form)
-        For Index As Integer = 0 To sFrmName.Controls.Count - 1
-            If sFrmName.Controls(Index).Name.ToLower <> "pnlrtf" Then
-                If TypeOf (sFrmName.Controls(Index)) Is Button = False Then
-                    If SpecialControl(sFrmName.Controls(Index)) = False Then
-                        sFrmName.Controls(Index).Font = New Font(AppFontName, AppFontSize, CType(AppFontStyle, System.Drawing.FontStyle))
+    Public Sub ApplyFont(ByVal oForm As Form)
+        For Index As Integer = 0 To oForm.Controls.Count - 1
+            If oForm.Controls(Index).Name.ToLower <> "pnlrtf" Then
+                If TypeOf (oForm.Controls(Index)) Is Button = False Then
+                    If SpecialControl(oForm.Controls(Index)) = False Then
+                        oForm.Controls(Index).Font = New Font(AppFontName, AppFontSize, CType(AppFontStyle, System.Drawing.FontStyle))
                     Else
-                        sFrmName.Controls(Index).Font = New Font(sFrmName.Controls(Index).Font.Name, AppFontSize, CType(AppFontStyle, System.Drawing.FontStyle))
+                        oForm.Controls(Index).Font = New Font(oForm.Controls(Index).Font.Name, AppFontSize, CType(AppFontStyle, System.Drawing.FontStyle))
                     End If
 
                 Else
-                    sFrmName.Controls(Index).Size = New Size(75, 21)
+                    oForm.Controls(Index).Size = New Size(75, 21)
 
-                    sFrmName.Controls(Index).Font = New Font(ButtonFont, ButtonFontSize, CType(ButtonFontStyle, System.Drawing.FontStyle))
+                    oForm.Controls(Index).Font = New Font(ButtonFont, ButtonFontSize, CType(ButtonFontStyle, System.Drawing.FontStyle))
                 End If
-                If sFrmName.Controls(Index).Controls.Count > 0 Then
-                    ApplyFontChild(sFrmName.Controls(Index))
+                If oForm.Controls(Index).Controls.Count > 0 Then
+                    ApplyFontChild(oForm.Controls(Index))
 
                 End If
             End If
