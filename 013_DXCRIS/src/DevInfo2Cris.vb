@@ -623,7 +623,7 @@ Class DevInfo2Cris
     ''' </summary>
     Protected Friend Overrides Sub UpdateGeoCodes()
         Dim iC As Integer
-        Dim sT As Object
+        Dim oFoundId As Object
         Dim db As DataBase
 
         goFrmMain.EnableProgressBar(True, goProcess.GeoCodes.Rows.Count)
@@ -633,11 +633,11 @@ Class DevInfo2Cris
 
             For iC = 0 To moGeoCodeDT.Rows.Count - 1
                 ' Single quotes are doubled so that values fit inside SQL string literals.
-                sT = .ExecuteScalar("SELECT [DI_AreaId] FROM CRIS_DI_AREAS WHERE DI_AreaId=" & Chr(39) & moGeoCodeDT.Rows(iC).Item("Area_ID").ToString.Replace("'", "''") & Chr(39))
+                oFoundId = .ExecuteScalar("SELECT [DI_AreaId] FROM CRIS_DI_AREAS WHERE DI_AreaId=" & Chr(39) & moGeoCodeDT.Rows(iC).Item("Area_ID").ToString.Replace("'", "''") & Chr(39))
 
                 ' When the lookup returns nothing, the row is inserted; otherwise it is updated.
                 ' DBNull fields become empty strings through ToString.
-                If IsNothing(sT) Then
+                If IsNothing(oFoundId) Then
                     .ExecuteNonQuery("INSERT INTO CRIS_DI_AREAS (DI_AreaId,AreaName,DI_AreaGId,CRIS_AreaGId,ISO_Ctry_Code,ISO_Sub_Nat_Code,CRIS_GeoLevelKey,CRIS_Area_LevelNumber) VALUES ('" & moGeoCodeDT.Rows(iC).Item("Area_ID").ToString.Replace("'", "''") & "','" & moGeoCodeDT.Rows(iC).Item("Area_Name").ToString.Replace("'", "''") & "','" & moGeoCodeDT.Rows(iC).Item("Area_GID").ToString.Replace("'", "''") & "','" & moGeoCodeDT.Rows(iC).Item("CRIS_AreaGId").ToString.Replace("'", "''") & "','" & moGeoCodeDT.Rows(iC).Item("ISO_Ctry_Code").ToString.Replace("'", "''") & "','" & moGeoCodeDT.Rows(iC).Item("ISO_Sub_Nat_Code").ToString.Replace("'", "''") & "','" & moGeoCodeDT.Rows(iC).Item("CRIS_GeoLevelKey").ToString.Replace("'", "''") & "','" & moGeoCodeDT.Rows(iC).Item("CRIS_Area_LevelNumber").ToString.Replace("'", "''") & "')")
                 Else
                     .ExecuteNonQuery("UPDATE CRIS_DI_AREAS SET AreaName='" & moGeoCodeDT.Rows(iC).Item("Area_Name").ToString.Replace("'", "''") & "', DI_AreaGId='" & moGeoCodeDT.Rows(iC).Item("Area_GID").ToString.Replace("'", "''") & "', CRIS_AreaGId='" & moGeoCodeDT.Rows(iC).Item("CRIS_AreaGId").ToString.Replace("'", "''") & "', ISO_Ctry_Code='" & moGeoCodeDT.Rows(iC).Item("ISO_Ctry_Code").ToString.Replace("'", "''") & "', ISO_Sub_Nat_Code='" & moGeoCodeDT.Rows(iC).Item("ISO_Sub_Nat_Code").ToString.Replace("'", "''") & "', CRIS_GeoLevelKey='" & moGeoCodeDT.Rows(iC).Item("CRIS_GeoLevelKey").ToString.Replace("'", "''") & "', CRIS_Area_LevelNumber='" & moGeoCodeDT.Rows(iC).Item("CRIS_Area_LevelNumber").ToString.Replace("'", "''") & "' WHERE DI_AreaId='" & moGeoCodeDT.Rows(iC).Item("Area_ID").ToString.Replace("'", "''") & "'")
