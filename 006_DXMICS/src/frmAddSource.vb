@@ -190,17 +190,17 @@ Public Class frmAddSource
     End Sub
 
     Private Sub ApplyLanguageSettings()
-        Dim sLngDoc As XmlDocument
-        sLngDoc = GetLanguageFile()
+        Dim xmlDoc As XmlDocument
+        xmlDoc = GetLanguageFile()
 
         '' Set the top title
-        Me.Text = GetLngStringValue(sLngDoc, "ADDSOURCE")
-        Me.lblPublisher.Text = GetLngStringValue(sLngDoc, "PUBLISHER")
-        Me.lblTitle.Text = GetLngStringValue(sLngDoc, "TITLE")
-        Me.lblYear.Text = GetLngStringValue(sLngDoc, "YEAR")
+        Me.Text = GetLngStringValue(xmlDoc, "ADDSOURCE")
+        Me.lblPublisher.Text = GetLngStringValue(xmlDoc, "PUBLISHER")
+        Me.lblTitle.Text = GetLngStringValue(xmlDoc, "TITLE")
+        Me.lblYear.Text = GetLngStringValue(xmlDoc, "YEAR")
         Dim toolTip1 As ToolTip = New ToolTip
-        toolTip1.SetToolTip(Btnok, GetLngStringValue(sLngDoc, "OK"))
-        toolTip1.SetToolTip(btnCancel, GetLngStringValue(sLngDoc, "CANCEL"))
+        toolTip1.SetToolTip(Btnok, GetLngStringValue(xmlDoc, "OK"))
+        toolTip1.SetToolTip(btnCancel, GetLngStringValue(xmlDoc, "CANCEL"))
         If RTL = True Then
             cmbISOCode.RightToLeft = RightToLeft.Yes
             lblPublisher.RightToLeft = RightToLeft.Yes
