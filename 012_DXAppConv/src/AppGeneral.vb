@@ -669,8 +669,7 @@ Module AppGeneral
 #Region "Generate Unique ids"
     'Generate unique GUIDs
     Public Function GetGUID() As String
-        Dim sGUID As String = System.Guid.NewGuid.ToString()
-        GetGUID = sGUID
+        GetGUID = System.Guid.NewGuid.ToString()
     End Function
 #End Region
 
