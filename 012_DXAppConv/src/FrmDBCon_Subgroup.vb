@@ -373,7 +373,7 @@ Public Class FrmDBCon_Subgroup
                 Dim nid As Integer
                 Dim sNid As String = sAvalSubgroups(1) 'nid of subgroup
                 'Add into subgroup  table and replace the nids in vals table
-                Dim str As String = "INSERT INTO " & msTablePrefix & "Subgroup_" & msSelectedLngCode & " (Subgroup_Name,Subgroup_GId, Subgroup_Global, Subgroup_Type) "
+                Dim sInsertSql As String = "INSERT INTO " & msTablePrefix & "Subgroup_" & msSelectedLngCode & " (Subgroup_Name,Subgroup_GId, Subgroup_Global, Subgroup_Type) "
                 Dim sGid As String
                 Dim sSubgroupName_New As String
 
@@ -384,7 +384,7 @@ Public Class FrmDBCon_Subgroup
                             sGid = GetGUID()
                             sSubgroupName_New = RemoveQuotes(cmbSex.Text)
                             If IsAlreadyExists_SubgroupName(sSubgroupName_New) = False Then
-                                msSqlString = str & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
+                                msSqlString = sInsertSql & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
                                 msSqlString = msSqlString & bGlobal & " , 1)"
                                 executeQuery(msSqlString)
                             End If
@@ -407,7 +407,7 @@ Public Class FrmDBCon_Subgroup
                             sGid = GetGUID()
                             sSubgroupName_New = RemoveQuotes(cmbLocation.Text)
                             If IsAlreadyExists_SubgroupName(sSubgroupName_New) = False Then
-                                msSqlString = str & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
+                                msSqlString = sInsertSql & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
                                 msSqlString = msSqlString & bGlobal & " , 2)"
                                 executeQuery(msSqlString)
                             End If
@@ -429,7 +429,7 @@ Public Class FrmDBCon_Subgroup
                             sGid = GetGUID()
                             sSubgroupName_New = RemoveQuotes(cmbAge.Text)
                             If IsAlreadyExists_SubgroupName(sSubgroupName_New) = False Then
-                                msSqlString = str & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
+                                msSqlString = sInsertSql & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
                                 msSqlString = msSqlString & bGlobal & " , 3)"
                                 executeQuery(msSqlString)
                             End If
@@ -451,7 +451,7 @@ Public Class FrmDBCon_Subgroup
                             sGid = GetGUID()
                             sSubgroupName_New = RemoveQuotes(cmbOthers.Text)
                             If IsAlreadyExists_SubgroupName(sSubgroupName_New) = False Then
-                                msSqlString = str & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
+                                msSqlString = sInsertSql & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
                                 msSqlString = msSqlString & bGlobal & " , 4)"
                                 executeQuery(msSqlString)
                             End If
@@ -800,8 +800,8 @@ Public Class FrmDBCon_Subgroup
                 nDistrict = dvIUS(0).Item(1).ToString
                 nRegion = dvIUS(0).Item(2).ToString
                 nOthers = dvIUS(0).Item(3).ToString
-                Dim sQuery1 As String
-                sQuery1 = "INSERT INTO " & msTablePrefix & "Subgroup_" & msSelectedLngCode & " (Subgroup_Name,Subgroup_GId, Subgroup_Global, Subgroup_Type) "
+                Dim sInsertSql As String
+                sInsertSql = "INSERT INTO " & msTablePrefix & "Subgroup_" & msSelectedLngCode & " (Subgroup_Name,Subgroup_GId, Subgroup_Global, Subgroup_Type) "
                 Dim sName As String
                 'Sex
                 If Val(nSubDistrict) > 0 Then
@@ -809,7 +809,7 @@ Public Class FrmDBCon_Subgroup
                                     & "_subgroup_" & msLng & " where subgroup_nid=" & nSubDistrict).ToString)
                     sSubgroupGId = GetGUID()
                     If IsAlreadyExists_SubgroupName(sName) = False Then
-                        msSqlString = sQuery1 & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
+                        msSqlString = sInsertSql & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
                         msSqlString = msSqlString & bGlobal & " , 1)"
                         executeQuery(msSqlString)
                     End If
@@ -826,7 +826,7 @@ Public Class FrmDBCon_Subgroup
                                     & "_subgroup_" & msLng & " where subgroup_nid=" & nDistrict).ToString)
                     sSubgroupGId = GetGUID()
                     If IsAlreadyExists_SubgroupName(sName) = False Then
-                        msSqlString = sQuery1 & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
+                        msSqlString = sInsertSql & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
                         msSqlString = msSqlString & bGlobal & " , 2)"
                         executeQuery(msSqlString)
                     End If
@@ -843,7 +843,7 @@ Public Class FrmDBCon_Subgroup
                                     & "_subgroup_" & msLng & " where subgroup_nid=" & nRegion).ToString)
                     sSubgroupGId = GetGUID()
                     If IsAlreadyExists_SubgroupName(sName) = False Then
-                        msSqlString = sQuery1 & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
+                        msSqlString = sInsertSql & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
                         msSqlString = msSqlString & bGlobal & " , 3)"
                         executeQuery(msSqlString)
                     End If
@@ -860,7 +860,7 @@ Public Class FrmDBCon_Subgroup
                                     & "_subgroup_" & msLng & " where subgroup_nid=" & nOthers).ToString)
                     sSubgroupGId = GetGUID()
                     If IsAlreadyExists_SubgroupName(sName) = False Then
-                        msSqlString = sQuery1 & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
+                        msSqlString = sInsertSql & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
                         msSqlString = msSqlString & bGlobal & " , 4)"
                         executeQuery(msSqlString)
                     End If
