@@ -992,31 +992,31 @@ Public Class FrmDBCon_Subgroup
 
     Private Sub RemoveFrmSubgroup(ByVal subgroup_nid As String, ByVal type As Integer)
         Try
-            Dim sSel1 As String
+            Dim sSql As String
             Dim nCount As Integer
-            sSel1 = "select count(*) from " & msPrefix & "_Subgroup_vals_" & msLng & " where "
+            sSql = "select count(*) from " & msPrefix & "_Subgroup_vals_" & msLng & " where "
             Select Case type
                 Case 1
-                    sSel1 = sSel1 & " subgroup_val_sex = "
+                    sSql = sSql & " subgroup_val_sex = "
                 Case 2
-                    sSel1 = sSel1 & " subgroup_val_location = "
+                    sSql = sSql & " subgroup_val_location = "
                 Case 3
-                    sSel1 = sSel1 & " subgroup_val_age = "
+                    sSql = sSql & " subgroup_val_age = "
                 Case 4
-                    sSel1 = sSel1 & " subgroup_val_others = "
+                    sSql = sSql & " subgroup_val_others = "
             End Select
-            sSel1 = sSel1 & subgroup_nid
+            sSql = sSql & subgroup_nid
             Try
                 goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
-                nCount = Convert.ToInt32(goDBCSrcDB.ExecuteScalar(sSel1))
+                nCount = Convert.ToInt32(goDBCSrcDB.ExecuteScalar(sSql))
             Catch ex As Exception
             Finally
                 goDBCSrcDB.Dispose()
             End Try
 
             If nCount = 1 Then
-                sSel1 = "delete from  " & msPrefix & "_Subgroup_" & msLng & " where subgroup_nid=" & subgroup_nid
-                executeQuery(sSel1)
+                sSql = "delete from  " & msPrefix & "_Subgroup_" & msLng & " where subgroup_nid=" & subgroup_nid
+                executeQuery(sSql)
             End If
 
         Catch ex As Exception
