@@ -670,8 +670,8 @@ Partial Friend Class DBTranform
         Dim DS As New DataSet, connection As OleDbConnection
         WriteToLog("Reading IUS Information: Start")
         Dim DA As OleDbDataAdapter, IndicatorTable As DataTable, DR As DataRow, SelectedDR() As DataRow
-        Dim counter As Integer, BReader As OleDbDataReader, newNId As Integer, IUSNId As Integer
-        Dim threMaxLevel As Integer, dtThreDatas As Integer
+        Dim counter As Integer, BReader As OleDbDataReader, newNId As Integer, iUnitNId As Integer
+        Dim threMaxLevel As Integer, iNewIUSNId As Integer
         Dim goalMaxLevel As Integer, instMaxLevel As Integer
         connection = New OleDbConnection(m_objDestination.ConnectionString)
         connection.Open()
@@ -725,19 +725,19 @@ Partial Friend Class DBTranform
             DataCommand.Parameters.Clear()
             DataCommand.CommandText = "SELECT DISTINCT Unit_NId FROM " & m_TablePrefix & "_Unit_" & m_Languages(0) & " WHERE Unit_GId=?"
             DataCommand.Parameters.AddWithValue("@Unit_GId", DR.Item("UnitGID").ToString)
-            IUSNId = CInt(DataCommand.ExecuteScalar)
+            iUnitNId = CInt(DataCommand.ExecuteScalar)
             DataCommand.Parameters.Clear()
             DataCommand.CommandText = "SELECT DISTINCT subgroup_Val_NId FROM " & m_TablePrefix & "_Subgroup_Vals_" & m_Languages(0) & " WHERE subgroup_Val_GId=?"
             DataCommand.Parameters.AddWithValue("@subgroup_Val_GId", DR.Item("subpopGID").ToString)
             threMaxLevel = CInt(DataCommand.ExecuteScalar)
             DataCommand.Parameters.Clear()
 
-            DataCommand.CommandText = "INSERT Into " & m_TablePrefix & "_Indicator_Unit_Subgroup (Indicator_NId,Unit_NId,Subgroup_Val_NId,Min_value,Max_Value) values (" & newNId & "," & IUSNId & "," & threMaxLevel & "," & DR.Item("Min_Value").ToString & "," & DR.Item("Max_Value").ToString & ")"
+            DataCommand.CommandText = "INSERT Into " & m_TablePrefix & "_Indicator_Unit_Subgroup (Indicator_NId,Unit_NId,Subgroup_Val_NId,Min_value,Max_Value) values (" & newNId & "," & iUnitNId & "," & threMaxLevel & "," & DR.Item("Min_Value").ToString & "," & DR.Item("Max_Value").ToString & ")"
             DataCommand.ExecuteNonQuery()
             DataCommand.CommandText = "Select @@Identity"
 
-            dtThreDatas = CInt(DataCommand.ExecuteScalar())
-            m_IUSTable.Rows.Add(New Object() {DR("IUSNID"), dtThreDatas})
+            iNewIUSNId = CInt(DataCommand.ExecuteScalar())
+            m_IUSTable.Rows.Add(New Object() {DR("IUSNID"), iNewIUSNId})
             DataCommand.Connection = connection
 
             SelectedDR = DS.Tables("THEME").Select("IndicatorGId='" & DR.Item("IndicatorGId").ToString & "' AND UnitGId='" & DR.Item("UnitGID").ToString & "' AND subpopGID='" & DR.Item("subpopGID").ToString & "'")
@@ -749,9 +749,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -767,9 +767,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -784,9 +784,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID,RecommendedSource) values (" & newNId & "," & dtThreDatas & "," & DR2.Item("RecommendedSource") & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID,RecommendedSource) values (" & newNId & "," & iNewIUSNId & "," & DR2.Item("RecommendedSource") & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -798,9 +798,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -816,9 +816,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     Else
                         threMaxLevel = 1
@@ -832,9 +832,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     Else
                         goalMaxLevel = 1
@@ -852,9 +852,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     Else
                         instMaxLevel = 1
@@ -868,9 +868,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -887,9 +887,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                         If GoalParentNIds.Length > 0 Then
                             GoalParentNIds = GoalParentNIds & ","
@@ -905,9 +905,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -920,9 +920,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -938,9 +938,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                         If GoalParentNIds.Length > 0 Then
                             GoalParentNIds = GoalParentNIds & ","
@@ -956,9 +956,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -971,9 +971,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
