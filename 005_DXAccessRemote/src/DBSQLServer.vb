@@ -63,38 +63,38 @@ Public Class dbSQLServer
         oComm.CommandTimeout = 600
         Dim bVal As Boolean = True
         Dim i As Integer
-        Dim o1, o2 As Object
+        Dim oDestValue, oSrcValue As Object
         If sTableName(sTableName.Length - 3) = "_" Then
             sTableName = sTableName.Substring(0, sTableName.Length - 3)
         End If
         Try
-            Dim oReader2 As Data.SqlClient.SqlDataReader = oComm.ExecuteReader
-            Do While (oReader2.Read())
+            Dim oDestReader As Data.SqlClient.SqlDataReader = oComm.ExecuteReader
+            Do While (oDestReader.Read())
                 oReader.Read()
-                For i = 0 To oReader2.FieldCount - 1
+                For i = 0 To oDestReader.FieldCount - 1
                     bVal = True
                     Try
-                        o2 = oReader(i)
+                        oSrcValue = oReader(i)
                     Catch ex As Exception
                         Exit For
                     End Try
-                    o1 = oReader2(i)
-                    o1 = Convert.ChangeType(o1, o2.GetType)
+                    oDestValue = oDestReader(i)
+                    oDestValue = Convert.ChangeType(oDestValue, oSrcValue.GetType)
                     If sTableName.ToUpper = "subgroup_vals".ToUpper Then
-                        If TypeOf (o2) Is Integer AndAlso CInt(o2) = 0 AndAlso CInt(o1) = -1 Then
+                        If TypeOf (oSrcValue) Is Integer AndAlso CInt(oSrcValue) = 0 AndAlso CInt(oDestValue) = -1 Then
                             bVal = False
                         End If
                     End If
                     If bVal Then
-                        If Not o2.Equals(o1) Then
-                            oReader2.Close()
+                        If Not oSrcValue.Equals(oDestValue) Then
+                            oDestReader.Close()
                             Return True
                         End If
                     End If
                 Next
             Loop
-            oReader2.Close()
-            oReader2 = Nothing
+            oDestReader.Close()
+            oDestReader = Nothing
             oComm.Dispose()
             oComm = Nothing
         Catch ex As Exception
@@ -169,10 +169,10 @@ Public Class dbSQLServer
         If Not IsNothing(moConnection) Then moConnection.Dispose()
         moConnection = New Data.SqlClient.SqlConnection(msConnectionString)
         moConnection.Open()
-        Dim oDatase As IDbCommand
-        oDatase = moConnection.CreateCommand
-        oDatase.CommandText = "SELECT * FROM DB_Available_Databases"
-        Dim oReader As IDataReader = oDatase.ExecuteReader
+        Dim oCommand As IDbCommand
+        oCommand = moConnection.CreateCommand
+        oCommand.CommandText = "SELECT * FROM DB_Available_Databases"
+        Dim oReader As IDataReader = oCommand.ExecuteReader
         Do While oReader.Read
             If Not oHash.ContainsKey(oReader("AvlDB_Name").ToString) Then
                 oHash.Add(oReader("AvlDB_Name").ToString, oReader("AvlDB_Name").ToString)
@@ -180,7 +180,7 @@ Public Class dbSQLServer
         Loop
         oReader.Close()
         oReader = Nothing
-        oDatase.Dispose()
+        oCommand.Dispose()
         Return oHash
     End Function
     Public Overrides Function GetDatasetINDB() As System.Data.DataTable
@@ -207,7 +207,7 @@ Public Class dbSQLServer
 
         End With
         Dim sTableName As String
-        Dim b As Boolean
+        Dim bLngSuffix As Boolean
         Dim bLng As Boolean
         Dim oRow As Data.DataRow
 
@@ -225,11 +225,11 @@ Public Class dbSQLServer
                     bLng = False
                 End If
                 If sTableName(sTableName.Length - 3) = "_" Then
-                    b = True
+                    bLngSuffix = True
                 Else
-                    b = False
+                    bLngSuffix = False
                 End If
-                If bLng And b Then
+                If bLng And bLngSuffix Then
                     oTableSet.Rows.Add(sTableName, msPrefix, sTableName.Substring(sTableName.Length - 2))
                 ElseIf bLng Then
                     oTableSet.Rows.Add(sTableName, msPrefix, "")
@@ -306,7 +306,7 @@ Public Class dbSQLServer
     End Sub
 
     Public Overrides Sub Transform()
-        Dim oReader As Data.DataRow
+        Dim oRow As Data.DataRow
         Dim outerLoop As Integer
         Dim iBulkCount As Integer
         Dim sResult As String = ""
@@ -323,14 +323,14 @@ Public Class dbSQLServer
 GetTables:
             'GET THE TABLES
             marrUpdateTable = Nothing
-            For Each oReader In moParent.Source.UserTables.Rows
-                If oReader("TableName").ToString.ToUpper <> "DB_Available_Databases".ToUpper Then
+            For Each oRow In moParent.Source.UserTables.Rows
+                If oRow("TableName").ToString.ToUpper <> "DB_Available_Databases".ToUpper Then
                     If IsNothing(marrUpdateTable) Then
                         ReDim marrUpdateTable(0)
                     Else
                         ReDim Preserve marrUpdateTable(marrUpdateTable.Length)
                     End If
-                    marrUpdateTable(marrUpdateTable.Length - 1) = oReader("TableName").ToString
+                    marrUpdateTable(marrUpdateTable.Length - 1) = oRow("TableName").ToString
                 End If
             Next
         End If

@@ -105,7 +105,7 @@ Public Module modMain
     Sub GetMRU(ByVal eMruKey As MRU_KEY, ByRef oCtrl As ComboBox, Optional ByVal bUseExchangePrefFile As Boolean = False)
         Dim iLoop As Integer
         Dim ssMRU As String = findMRUString(eMruKey)
-        Dim iReader As DI5_INIFile.DI5_IniFileReader
+        Dim oIniReader As DI5_INIFile.DI5_IniFileReader
         Dim sPrefFile As String = ""
         If bUseExchangePrefFile = False Then
             sPrefFile = gsDAAppPath & "/" & DA_APP_PREF_FILE
@@ -117,11 +117,11 @@ Public Module modMain
             Exit Sub
         End If
 
-        iReader = New DI5_IniFileReader(sPrefFile)
+        oIniReader = New DI5_IniFileReader(sPrefFile)
 
         ' Cleared only after the file is found, so a missing file keeps the previous list.
         oCtrl.Items.Clear()
-        With iReader
+        With oIniReader
             Try
                 For iLoop = 1 To 4
                     If .GetIniValue(ssMRU, "mru" & iLoop).Length > 0 Then
@@ -141,7 +141,7 @@ Public Module modMain
             End Try
         End With
 
-        iReader = Nothing
+        oIniReader = Nothing
         If oCtrl.Items.Count > 0 Then
             oCtrl.Text = oCtrl.Items.Item(0).ToString
         End If
@@ -156,7 +156,7 @@ Public Module modMain
         Dim ssMRU As String = findMRUString(eMruKey)
         Dim ssNew As String = ""
         Dim bFound As Boolean = False
-        Dim iReader As DI5_INIFile.DI5_IniFileReader
+        Dim oIniReader As DI5_INIFile.DI5_IniFileReader
         Dim sPrefFile As String = ""
         If bUseExchangePrefFile = False Then
             sPrefFile = gsDAAppPath & "/" & DA_APP_PREF_FILE
@@ -168,9 +168,9 @@ Public Module modMain
             Exit Sub
         End If
 
-        iReader = New DI5_IniFileReader(sPrefFile)
+        oIniReader = New DI5_IniFileReader(sPrefFile)
 
-        With iReader
+        With oIniReader
             Try
                 For iLoop = 1 To 4
                     If .GetIniValue(ssMRU, "mru" & iLoop).Length > 0 Then
@@ -186,7 +186,7 @@ Public Module modMain
             End Try
         End With
 
-        With iReader
+        With oIniReader
             Try
                 If bFound = False Then
                     ' Copies downward from mru4 so each value is moved before it is overwritten,
@@ -219,33 +219,33 @@ Public Module modMain
             End Try
         End With
 
-        iReader = Nothing
+        oIniReader = Nothing
     End Sub
 
 
     ''' <summary>
-    ''' Loads saved connection number iIndex from the "onlinedb" section and applies it only if a
+    ''' Loads saved connection number sIndex from the "onlinedb" section and applies it only if a
     ''' test connection succeeds; otherwise a warning is shown.
     ''' </summary>
-    Friend Sub GetStoredDBInfo(ByVal iIndex As String, ByVal oSourceValue As dbConnect, ByVal bSource As Boolean)
+    Friend Sub GetStoredDBInfo(ByVal sIndex As String, ByVal oSourceValue As dbConnect, ByVal bSource As Boolean)
         Dim pDIPref As New DI5_IniFileReader(gsAppPath & "/bin/" & DX_APP_PREF_File)
         With oSourceValue
-            .ServerName = pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".data_source")
-            .DatabaseName = pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".name")
+            .ServerName = pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".data_source")
+            .DatabaseName = pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".name")
             ' The prefix comes from the current destination, not from the stored entry.
             .Prefix = goApplication.Destination.Prefix
-            .ConnectionName = pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".connection_name")
+            .ConnectionName = pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".connection_name")
             ' CInt throws if the stored type is empty or not numeric.
-            .ServerType = CInt(pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".data_type"))
+            .ServerType = CInt(pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".data_type"))
             If .ServerType = ServerType.MY_SQL Then
-                .Port = CInt(pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".port"))
+                .Port = CInt(pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".port"))
                 ' For MySQL the port is joined to the host, e.g. "dbhost" and 3306 give
                 ' "dbhost:3306".
                 .ServerName = .ServerName & ":" & .Port
             Else : .ServerType = ServerType.Microsoft_SQL_Server
             End If
-            .UserName = pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".uid")
-            .password = pDIPref.GetIniValue("onlinedb", "db" & iIndex & ".pwd")
+            .UserName = pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".uid")
+            .password = pDIPref.GetIniValue("onlinedb", "db" & sIndex & ".pwd")
             If .TestConnection(GetConnectionString(.ServerType, .DatabaseName, .ServerName, .UserName, .password), bSource) = False Then
                 ShowMsg(MessageStrings.Connection_Failed, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK)
             Else

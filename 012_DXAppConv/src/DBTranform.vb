@@ -281,7 +281,7 @@ Partial Friend Class DBTranform
         End While
         MapReader.Close()
         Dim maLayer As GaltaRio.UserInterface.Mapping.ShapeInfo
-        Dim BinaryReader As IO.FileStream
+        Dim MapFileStream As IO.FileStream
         Dim iBuffer, iShxBuffer, iDbfBuffer As Byte()
 
         RaiseEvent InitProgresbar(MapFileList.Count)
@@ -308,20 +308,20 @@ Partial Friend Class DBTranform
 
             If System.IO.File.Exists(g_MapFolder & "/" & MapFileName & ".shp") Then
                 MapDR = MapDS.Tables(0).NewRow
-                BinaryReader = New System.IO.FileStream(g_MapFolder & "/" & MapFileName & ".shp", IO.FileMode.Open, IO.FileAccess.Read)
-                ReDim iBuffer(CInt(BinaryReader.Length - 1))
-                BinaryReader.Read(iBuffer, 0, CInt(BinaryReader.Length))
-                BinaryReader.Close()
+                MapFileStream = New System.IO.FileStream(g_MapFolder & "/" & MapFileName & ".shp", IO.FileMode.Open, IO.FileAccess.Read)
+                ReDim iBuffer(CInt(MapFileStream.Length - 1))
+                MapFileStream.Read(iBuffer, 0, CInt(MapFileStream.Length))
+                MapFileStream.Close()
 
-                BinaryReader = New System.IO.FileStream(g_MapFolder & "/" & MapFileName & ".shx", IO.FileMode.Open, IO.FileAccess.Read)
-                ReDim iShxBuffer(CInt(BinaryReader.Length - 1))
-                BinaryReader.Read(iShxBuffer, 0, CInt(BinaryReader.Length))
-                BinaryReader.Close()
+                MapFileStream = New System.IO.FileStream(g_MapFolder & "/" & MapFileName & ".shx", IO.FileMode.Open, IO.FileAccess.Read)
+                ReDim iShxBuffer(CInt(MapFileStream.Length - 1))
+                MapFileStream.Read(iShxBuffer, 0, CInt(MapFileStream.Length))
+                MapFileStream.Close()
 
-                BinaryReader = New System.IO.FileStream(g_MapFolder & "/" & MapFileName & ".dbf", IO.FileMode.Open, IO.FileAccess.Read)
-                ReDim iDbfBuffer(CInt(BinaryReader.Length - 1))
-                BinaryReader.Read(iDbfBuffer, 0, CInt(BinaryReader.Length))
-                BinaryReader.Close()
+                MapFileStream = New System.IO.FileStream(g_MapFolder & "/" & MapFileName & ".dbf", IO.FileMode.Open, IO.FileAccess.Read)
+                ReDim iDbfBuffer(CInt(MapFileStream.Length - 1))
+                MapFileStream.Read(iDbfBuffer, 0, CInt(MapFileStream.Length))
+                MapFileStream.Close()
 
                 Try
 
@@ -494,7 +494,7 @@ Partial Friend Class DBTranform
         WriteToLog("Reading Subgroup Information: Start")
         Dim SubpopCommand As OleDbCommand
         Dim CreateStr As String
-        Dim Tmp As String
+        Dim SubpopGId As String
         Dim SubpopCount As Integer
         Dim sLanguage As String
         Dim Command As OleDbCommand
@@ -505,27 +505,27 @@ Partial Friend Class DBTranform
             Command.CommandText = "Select * from Subpop_" & sLanguage
             Dim Reader As OleDbDataReader = Command.ExecuteReader
             While Reader.Read
-                Tmp = Reader.Item("SubpopGID").ToString
+                SubpopGId = Reader.Item("SubpopGID").ToString
                 SubpopCount = SubpopCount + 1
                 [Global] = False
-                If Left(Tmp, 1) = "-" Then
+                If Left(SubpopGId, 1) = "-" Then
                     [Global] = True
                 End If
                 Try
                     CreateStr = "Insert Into " & m_TablePrefix & "_Subgroup_Vals_" & sLanguage & "(Subgroup_val,Subgroup_val_GId,Subgroup_val_Global) values('" & AppGeneral.RemoveQuotes(Reader.Item("Subpop").ToString) & "',?," & [Global] & ")"
                     SubpopCommand = New OleDbCommand(CreateStr, m_objDestination)
-                    SubpopCommand.Parameters.AddWithValue("@Subgroup_val_GId", Tmp)
+                    SubpopCommand.Parameters.AddWithValue("@Subgroup_val_GId", SubpopGId)
                     SubpopCommand.ExecuteNonQuery()
                 Catch ex As Exception
 
                     CreateStr = "Insert Into " & m_TablePrefix & "_Subgroup_Vals_" & sLanguage & "(Subgroup_val,Subgroup_val_GId,Subgroup_val_Global) values('Not Imported Properly',?," & [Global] & ")"
                     SubpopCommand = New OleDbCommand(CreateStr, m_objDestination)
-                    SubpopCommand.Parameters.AddWithValue("@Subgroup_val_GId", Tmp)
+                    SubpopCommand.Parameters.AddWithValue("@Subgroup_val_GId", SubpopGId)
                     Try
                         SubpopCommand.ExecuteNonQuery()
                     Catch exp As Exception
                     End Try
-                    WriteToLog("Reading Subgroup Information Error: " & Tmp)
+                    WriteToLog("Reading Subgroup Information Error: " & SubpopGId)
                 End Try
                 RaiseEvent Progress("Tranforming Subgroups ", "Records Affected: " & RecordAffected(SubpopCount), 4, SubpopCount)
             End While
@@ -670,8 +670,8 @@ Partial Friend Class DBTranform
         Dim DS As New DataSet, connection As OleDbConnection
         WriteToLog("Reading IUS Information: Start")
         Dim DA As OleDbDataAdapter, IndicatorTable As DataTable, DR As DataRow, SelectedDR() As DataRow
-        Dim counter As Integer, BReader As OleDbDataReader, newNId As Integer, IUSNId As Integer
-        Dim threMaxLevel As Integer, dtThreDatas As Integer
+        Dim counter As Integer, BReader As OleDbDataReader, newNId As Integer, iUnitNId As Integer
+        Dim threMaxLevel As Integer, iNewIUSNId As Integer
         Dim goalMaxLevel As Integer, instMaxLevel As Integer
         connection = New OleDbConnection(m_objDestination.ConnectionString)
         connection.Open()
@@ -725,19 +725,19 @@ Partial Friend Class DBTranform
             DataCommand.Parameters.Clear()
             DataCommand.CommandText = "SELECT DISTINCT Unit_NId FROM " & m_TablePrefix & "_Unit_" & m_Languages(0) & " WHERE Unit_GId=?"
             DataCommand.Parameters.AddWithValue("@Unit_GId", DR.Item("UnitGID").ToString)
-            IUSNId = CInt(DataCommand.ExecuteScalar)
+            iUnitNId = CInt(DataCommand.ExecuteScalar)
             DataCommand.Parameters.Clear()
             DataCommand.CommandText = "SELECT DISTINCT subgroup_Val_NId FROM " & m_TablePrefix & "_Subgroup_Vals_" & m_Languages(0) & " WHERE subgroup_Val_GId=?"
             DataCommand.Parameters.AddWithValue("@subgroup_Val_GId", DR.Item("subpopGID").ToString)
             threMaxLevel = CInt(DataCommand.ExecuteScalar)
             DataCommand.Parameters.Clear()
 
-            DataCommand.CommandText = "INSERT Into " & m_TablePrefix & "_Indicator_Unit_Subgroup (Indicator_NId,Unit_NId,Subgroup_Val_NId,Min_value,Max_Value) values (" & newNId & "," & IUSNId & "," & threMaxLevel & "," & DR.Item("Min_Value").ToString & "," & DR.Item("Max_Value").ToString & ")"
+            DataCommand.CommandText = "INSERT Into " & m_TablePrefix & "_Indicator_Unit_Subgroup (Indicator_NId,Unit_NId,Subgroup_Val_NId,Min_value,Max_Value) values (" & newNId & "," & iUnitNId & "," & threMaxLevel & "," & DR.Item("Min_Value").ToString & "," & DR.Item("Max_Value").ToString & ")"
             DataCommand.ExecuteNonQuery()
             DataCommand.CommandText = "Select @@Identity"
 
-            dtThreDatas = CInt(DataCommand.ExecuteScalar())
-            m_IUSTable.Rows.Add(New Object() {DR("IUSNID"), dtThreDatas})
+            iNewIUSNId = CInt(DataCommand.ExecuteScalar())
+            m_IUSTable.Rows.Add(New Object() {DR("IUSNID"), iNewIUSNId})
             DataCommand.Connection = connection
 
             SelectedDR = DS.Tables("THEME").Select("IndicatorGId='" & DR.Item("IndicatorGId").ToString & "' AND UnitGId='" & DR.Item("UnitGID").ToString & "' AND subpopGID='" & DR.Item("subpopGID").ToString & "'")
@@ -749,9 +749,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -767,9 +767,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -784,9 +784,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID,RecommendedSource) values (" & newNId & "," & dtThreDatas & "," & DR2.Item("RecommendedSource") & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID,RecommendedSource) values (" & newNId & "," & iNewIUSNId & "," & DR2.Item("RecommendedSource") & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -798,9 +798,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -816,9 +816,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     Else
                         threMaxLevel = 1
@@ -832,9 +832,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     Else
                         goalMaxLevel = 1
@@ -852,9 +852,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     Else
                         instMaxLevel = 1
@@ -868,9 +868,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -887,9 +887,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                         If GoalParentNIds.Length > 0 Then
                             GoalParentNIds = GoalParentNIds & ","
@@ -905,9 +905,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -920,9 +920,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -938,9 +938,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                         If GoalParentNIds.Length > 0 Then
                             GoalParentNIds = GoalParentNIds & ","
@@ -956,9 +956,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_Parent_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While
@@ -971,9 +971,9 @@ Partial Friend Class DBTranform
                 BReader = ReaderCommand.ExecuteReader
                 While BReader.Read
                     newNId = CInt(BReader.Item("IC_NId"))
-                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & dtThreDatas
+                    DataCommand.CommandText = "Select COUNT(*) from " & m_TablePrefix & "_indicator_Classifications_IUS WHERE IC_NID=" & newNId & " AND IUSNId=" & iNewIUSNId
                     If CInt(DataCommand.ExecuteScalar) = 0 Then
-                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & dtThreDatas & ")"
+                        DataCommand.CommandText = "INSERT INTO " & m_TablePrefix & "_Indicator_Classifications_IUS (IC_NID,IUSNID) values (" & newNId & "," & iNewIUSNId & ")"
                         DataCommand.ExecuteNonQuery()
                     End If
                 End While

@@ -373,7 +373,7 @@ Public Class FrmDBCon_Subgroup
                 Dim nid As Integer
                 Dim sNid As String = sAvalSubgroups(1) 'nid of subgroup
                 'Add into subgroup  table and replace the nids in vals table
-                Dim str As String = "INSERT INTO " & msTablePrefix & "Subgroup_" & msSelectedLngCode & " (Subgroup_Name,Subgroup_GId, Subgroup_Global, Subgroup_Type) "
+                Dim sInsertSql As String = "INSERT INTO " & msTablePrefix & "Subgroup_" & msSelectedLngCode & " (Subgroup_Name,Subgroup_GId, Subgroup_Global, Subgroup_Type) "
                 Dim sGid As String
                 Dim sSubgroupName_New As String
 
@@ -384,7 +384,7 @@ Public Class FrmDBCon_Subgroup
                             sGid = GetGUID()
                             sSubgroupName_New = RemoveQuotes(cmbSex.Text)
                             If IsAlreadyExists_SubgroupName(sSubgroupName_New) = False Then
-                                msSqlString = str & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
+                                msSqlString = sInsertSql & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
                                 msSqlString = msSqlString & bGlobal & " , 1)"
                                 executeQuery(msSqlString)
                             End If
@@ -407,7 +407,7 @@ Public Class FrmDBCon_Subgroup
                             sGid = GetGUID()
                             sSubgroupName_New = RemoveQuotes(cmbLocation.Text)
                             If IsAlreadyExists_SubgroupName(sSubgroupName_New) = False Then
-                                msSqlString = str & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
+                                msSqlString = sInsertSql & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
                                 msSqlString = msSqlString & bGlobal & " , 2)"
                                 executeQuery(msSqlString)
                             End If
@@ -429,7 +429,7 @@ Public Class FrmDBCon_Subgroup
                             sGid = GetGUID()
                             sSubgroupName_New = RemoveQuotes(cmbAge.Text)
                             If IsAlreadyExists_SubgroupName(sSubgroupName_New) = False Then
-                                msSqlString = str & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
+                                msSqlString = sInsertSql & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
                                 msSqlString = msSqlString & bGlobal & " , 3)"
                                 executeQuery(msSqlString)
                             End If
@@ -451,7 +451,7 @@ Public Class FrmDBCon_Subgroup
                             sGid = GetGUID()
                             sSubgroupName_New = RemoveQuotes(cmbOthers.Text)
                             If IsAlreadyExists_SubgroupName(sSubgroupName_New) = False Then
-                                msSqlString = str & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
+                                msSqlString = sInsertSql & " VALUES('" & sSubgroupName_New & "' , '" & sGid & "' , "
                                 msSqlString = msSqlString & bGlobal & " , 4)"
                                 executeQuery(msSqlString)
                             End If
@@ -703,7 +703,7 @@ Public Class FrmDBCon_Subgroup
     End Sub
 
     Public Sub ApplyUserPreferences()
-        Dim goXMLDom As System.Xml.XmlDocument
+        Dim xmlDoc As System.Xml.XmlDocument
         Try
             lblLngName.Text = "Select Language"
             lblTotal.Text = "Total"
@@ -724,7 +724,7 @@ Public Class FrmDBCon_Subgroup
         Catch ex As Exception
             ShowErrorMessage(ex)
         Finally
-            goXMLDom = Nothing
+            xmlDoc = Nothing
         End Try
 
         ucDI5CaptionBar.diprop_CaptionLeft = gsSPSFormsArray(2, 1)
@@ -800,8 +800,8 @@ Public Class FrmDBCon_Subgroup
                 nDistrict = dvIUS(0).Item(1).ToString
                 nRegion = dvIUS(0).Item(2).ToString
                 nOthers = dvIUS(0).Item(3).ToString
-                Dim sQuery1 As String
-                sQuery1 = "INSERT INTO " & msTablePrefix & "Subgroup_" & msSelectedLngCode & " (Subgroup_Name,Subgroup_GId, Subgroup_Global, Subgroup_Type) "
+                Dim sInsertSql As String
+                sInsertSql = "INSERT INTO " & msTablePrefix & "Subgroup_" & msSelectedLngCode & " (Subgroup_Name,Subgroup_GId, Subgroup_Global, Subgroup_Type) "
                 Dim sName As String
                 'Sex
                 If Val(nSubDistrict) > 0 Then
@@ -809,7 +809,7 @@ Public Class FrmDBCon_Subgroup
                                     & "_subgroup_" & msLng & " where subgroup_nid=" & nSubDistrict).ToString)
                     sSubgroupGId = GetGUID()
                     If IsAlreadyExists_SubgroupName(sName) = False Then
-                        msSqlString = sQuery1 & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
+                        msSqlString = sInsertSql & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
                         msSqlString = msSqlString & bGlobal & " , 1)"
                         executeQuery(msSqlString)
                     End If
@@ -826,7 +826,7 @@ Public Class FrmDBCon_Subgroup
                                     & "_subgroup_" & msLng & " where subgroup_nid=" & nDistrict).ToString)
                     sSubgroupGId = GetGUID()
                     If IsAlreadyExists_SubgroupName(sName) = False Then
-                        msSqlString = sQuery1 & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
+                        msSqlString = sInsertSql & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
                         msSqlString = msSqlString & bGlobal & " , 2)"
                         executeQuery(msSqlString)
                     End If
@@ -843,7 +843,7 @@ Public Class FrmDBCon_Subgroup
                                     & "_subgroup_" & msLng & " where subgroup_nid=" & nRegion).ToString)
                     sSubgroupGId = GetGUID()
                     If IsAlreadyExists_SubgroupName(sName) = False Then
-                        msSqlString = sQuery1 & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
+                        msSqlString = sInsertSql & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
                         msSqlString = msSqlString & bGlobal & " , 3)"
                         executeQuery(msSqlString)
                     End If
@@ -860,7 +860,7 @@ Public Class FrmDBCon_Subgroup
                                     & "_subgroup_" & msLng & " where subgroup_nid=" & nOthers).ToString)
                     sSubgroupGId = GetGUID()
                     If IsAlreadyExists_SubgroupName(sName) = False Then
-                        msSqlString = sQuery1 & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
+                        msSqlString = sInsertSql & " VALUES('" & sName & "' , '" & sSubgroupGId & "' , "
                         msSqlString = msSqlString & bGlobal & " , 4)"
                         executeQuery(msSqlString)
                     End If
@@ -992,31 +992,31 @@ Public Class FrmDBCon_Subgroup
 
     Private Sub RemoveFrmSubgroup(ByVal subgroup_nid As String, ByVal type As Integer)
         Try
-            Dim sSel1 As String
+            Dim sSql As String
             Dim nCount As Integer
-            sSel1 = "select count(*) from " & msPrefix & "_Subgroup_vals_" & msLng & " where "
+            sSql = "select count(*) from " & msPrefix & "_Subgroup_vals_" & msLng & " where "
             Select Case type
                 Case 1
-                    sSel1 = sSel1 & " subgroup_val_sex = "
+                    sSql = sSql & " subgroup_val_sex = "
                 Case 2
-                    sSel1 = sSel1 & " subgroup_val_location = "
+                    sSql = sSql & " subgroup_val_location = "
                 Case 3
-                    sSel1 = sSel1 & " subgroup_val_age = "
+                    sSql = sSql & " subgroup_val_age = "
                 Case 4
-                    sSel1 = sSel1 & " subgroup_val_others = "
+                    sSql = sSql & " subgroup_val_others = "
             End Select
-            sSel1 = sSel1 & subgroup_nid
+            sSql = sSql & subgroup_nid
             Try
                 goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
-                nCount = Convert.ToInt32(goDBCSrcDB.ExecuteScalar(sSel1))
+                nCount = Convert.ToInt32(goDBCSrcDB.ExecuteScalar(sSql))
             Catch ex As Exception
             Finally
                 goDBCSrcDB.Dispose()
             End Try
 
             If nCount = 1 Then
-                sSel1 = "delete from  " & msPrefix & "_Subgroup_" & msLng & " where subgroup_nid=" & subgroup_nid
-                executeQuery(sSel1)
+                sSql = "delete from  " & msPrefix & "_Subgroup_" & msLng & " where subgroup_nid=" & subgroup_nid
+                executeQuery(sSql)
             End If
 
         Catch ex As Exception
@@ -1044,28 +1044,28 @@ Public Class FrmDBCon_Subgroup
 
     'to apply language setting
     Private Sub ApplyLanguagesettings()
-        Dim goXMLDom As New System.Xml.XmlDocument
+        Dim xmlDoc As New System.Xml.XmlDocument
         Dim oToolTip = New ToolTip
-        goXMLDom = GetLanguageFile()
+        xmlDoc = GetLanguageFile()
 
-        Call SetNavigationToolTip(goXMLDom, ucDI5NavigationBar1)
-        Call SetToolBarText(goXMLDom, ucDI5ToolBar1)
+        Call SetNavigationToolTip(xmlDoc, ucDI5NavigationBar1)
+        Call SetToolBarText(xmlDoc, ucDI5ToolBar1)
         ucDI5CaptionBar.diprop_RTL = RTL
 
-        oToolTip.SetToolTip(btnOk, GetLngStringValue(goXMLDom, "APPLY"))
-        oToolTip.SetToolTip(btnRemove, GetLngStringValue(goXMLDom, "REMOVE"))
-        oToolTip.SetToolTip(btnImport, GetLngStringValue(goXMLDom, "BROWSE"))
-        tbImport.Text = GetLngStringValue(goXMLDom, "IMPORT")
-        tbsplit.Text = GetLngStringValue(goXMLDom, "SUBGROUP")
-        lblAge.Text = GetLngStringValue(goXMLDom, "AGE")
-        lblLngName.Text = GetLngStringValue(goXMLDom, "MSG_16")
-        lblLocation.Text = GetLngStringValue(goXMLDom, "LOCATION")
-        lblOthers.Text = GetLngStringValue(goXMLDom, "OTHERS")
-        lblSex.Text = GetLngStringValue(goXMLDom, "SEX")
-        lblTotal.Text = GetLngStringValue(goXMLDom, "TOTAL")
-        lblAvalSubgroup.Text = GetLngStringValue(goXMLDom, "DX_CONVERT_AVL_SG")
-        lblUseRegistry.Text = GetLngStringValue(goXMLDom, "USEREGISTRY")
-        ColumnHeader1.Text = GetLngStringValue(goXMLDom, "DX_CONVERT_AVL_SG")
+        oToolTip.SetToolTip(btnOk, GetLngStringValue(xmlDoc, "APPLY"))
+        oToolTip.SetToolTip(btnRemove, GetLngStringValue(xmlDoc, "REMOVE"))
+        oToolTip.SetToolTip(btnImport, GetLngStringValue(xmlDoc, "BROWSE"))
+        tbImport.Text = GetLngStringValue(xmlDoc, "IMPORT")
+        tbsplit.Text = GetLngStringValue(xmlDoc, "SUBGROUP")
+        lblAge.Text = GetLngStringValue(xmlDoc, "AGE")
+        lblLngName.Text = GetLngStringValue(xmlDoc, "MSG_16")
+        lblLocation.Text = GetLngStringValue(xmlDoc, "LOCATION")
+        lblOthers.Text = GetLngStringValue(xmlDoc, "OTHERS")
+        lblSex.Text = GetLngStringValue(xmlDoc, "SEX")
+        lblTotal.Text = GetLngStringValue(xmlDoc, "TOTAL")
+        lblAvalSubgroup.Text = GetLngStringValue(xmlDoc, "DX_CONVERT_AVL_SG")
+        lblUseRegistry.Text = GetLngStringValue(xmlDoc, "USEREGISTRY")
+        ColumnHeader1.Text = GetLngStringValue(xmlDoc, "DX_CONVERT_AVL_SG")
 
 
 
