@@ -780,10 +780,10 @@ Module AppGeneral
         End If
 
 
-        oFrmArray(0) = New Frm_dx_SelectDatabase
-        oFrmArray(1) = New Frm_DX_Profiles
-        oFrmArray(2) = New Frm_DX_Classifications
-        oFrmArray(3) = New Frm_DX_Notes
+        oFrmArray(FORM_INDEX.FORM_DX_SELECTDATABASE) = New Frm_dx_SelectDatabase
+        oFrmArray(FORM_INDEX.FORM_DX_PROFILES) = New Frm_DX_Profiles
+        oFrmArray(FORM_INDEX.FORM_DX_CLASSIFICATIONS) = New Frm_DX_Classifications
+        oFrmArray(FORM_INDEX.FORM_DX_NOTES) = New Frm_DX_Notes
 
 
         ' Setting MdiParent requires gFrmMain to be an MDI container. Each step form fills the
@@ -1253,35 +1253,35 @@ Module AppGeneral
 
             Case "Frm_DX_SelectDatabase"
                 frmMain.ResetMDIForm()
-                iCurrentFormIndex = 0
+                iCurrentFormIndex = FORM_INDEX.FORM_DX_SELECTDATABASE
 
             Case "Frm_DX_Profiles"
                 frmMain.ResetMDIForm()
-                iCurrentFormIndex = 1
+                iCurrentFormIndex = FORM_INDEX.FORM_DX_PROFILES
 
             Case "Frm_DX_Classifications"
                 If gsProfileNId = "" Then
                     showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
-                    iCurrentFormIndex = 1
+                    iCurrentFormIndex = FORM_INDEX.FORM_DX_PROFILES
                 Else
                     frmMain.ResetMDIForm()
-                    iCurrentFormIndex = 2
+                    iCurrentFormIndex = FORM_INDEX.FORM_DX_CLASSIFICATIONS
                 End If
 
             ' Classifications are reloaded first so the row count reflects the current profile.
             ' Without a profile the user is sent back to step 2, and with no classification rows
             ' back to step 3.
             Case "Frm_DX_Notes"
-                CType(oFrmArray(2), Frm_DX_Classifications).GetClassifications("")
+                CType(oFrmArray(FORM_INDEX.FORM_DX_CLASSIFICATIONS), Frm_DX_Classifications).GetClassifications("")
                 If gsProfileNId = "" Then
                     showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
-                    iCurrentFormIndex = 1
-                ElseIf CType(oFrmArray(2), Frm_DX_Classifications).UltraGridInd.Rows.Count < 1 Then
+                    iCurrentFormIndex = FORM_INDEX.FORM_DX_PROFILES
+                ElseIf CType(oFrmArray(FORM_INDEX.FORM_DX_CLASSIFICATIONS), Frm_DX_Classifications).UltraGridInd.Rows.Count < 1 Then
                     showMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
-                    iCurrentFormIndex = 2
+                    iCurrentFormIndex = FORM_INDEX.FORM_DX_CLASSIFICATIONS
                 Else
                     frmMain.SetToRight()
-                    iCurrentFormIndex = 3
+                    iCurrentFormIndex = FORM_INDEX.FORM_DX_NOTES
 
                     CType(oFrmArray(iCurrentFormIndex), Frm_DX_Notes).SetUCTProperties("", "")
 
@@ -1803,7 +1803,7 @@ Module AppGeneral
             showMsg(geMessageStrings.LANGUAGE_FILE_NOT_FOUND, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
             ' When the language file is missing, the DIInfo navigation button is enabled again and
             ' no process starts.
-            CType(oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
+            CType(oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
             Exit Sub
         End If
 

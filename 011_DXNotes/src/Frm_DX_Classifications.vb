@@ -358,7 +358,7 @@ Public Class Frm_DX_Classifications
                         ' while goDI5UIProc is running. A different form at that index raises an
                         ' exception, which the inner Catch reports.
                         If Not IsNothing(goDI5UIProc) AndAlso goDI5UIProc.HasExited = False Then
-                            CType(oFrmArray(3), Frm_DX_Notes).uctNotes1_DeleteNote()
+                            CType(oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).uctNotes1_DeleteNote()
                         End If
                         GetClassifications()
                         Return True

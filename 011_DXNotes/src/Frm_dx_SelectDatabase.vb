@@ -93,7 +93,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
                 If lngSelected = False Then
                     AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                     'set this flag true so that after clicking ok this dialog box does not open again.
-                    DirectCast(AppGeneral.oFrmArray(0), Frm_dx_SelectDatabase).DI5_SelectionList.diprop_ClearSelectedItems = True
+                    DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_SELECTDATABASE), Frm_dx_SelectDatabase).DI5_SelectionList.diprop_ClearSelectedItems = True
                     AppGeneral.gbMainDBChanged = True
                     Exit Sub
                 End If
@@ -218,7 +218,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
                     If bLanguageChoosen = False Then
                         AppGeneral.showMsg(AppGeneral.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                         'set this flag true so that after clicking ok this dialog box does not open again.
-                        DirectCast(AppGeneral.oFrmArray(0), Frm_dx_SelectDatabase).DI5_SelectionList.diprop_ClearSelectedItems = True
+                        DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_SELECTDATABASE), Frm_dx_SelectDatabase).DI5_SelectionList.diprop_ClearSelectedItems = True
                         AppGeneral.gbMainDBChanged = True
                         Exit Sub
                     End If
@@ -338,11 +338,11 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
                     gFrmMain.ExitUI()
                     bFlag = True
                     AppGeneral.goDI5UIProc = Nothing
-                    AppGeneral.oFrmArray(3).Dispose()
-                    AppGeneral.oFrmArray(3) = New Frm_DX_Notes
-                    AppGeneral.oFrmArray(3).MdiParent = gFrmMain
-                    AppGeneral.oFrmArray(3).Dock = DockStyle.Fill
-                    AppGeneral.oFrmArray(3).FormBorderStyle = Windows.Forms.FormBorderStyle.None
+                    AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES).Dispose()
+                    AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES) = New Frm_DX_Notes
+                    AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES).MdiParent = gFrmMain
+                    AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES).Dock = DockStyle.Fill
+                    AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES).FormBorderStyle = Windows.Forms.FormBorderStyle.None
                 End If
             End If
         Catch ex As Exception

@@ -146,7 +146,7 @@ Partial Public Class frmMain
         Me.mnuAbout.Text = AppGeneral.GetLngStringValue(mo_xml_doc, "ABOUT")
         Me.mnuHelp.Text = AppGeneral.GetLngStringValue(mo_xml_doc, "HELP")
         mo_xml_doc = Nothing
-        AppGeneral.oFrmArray(0).Show()
+        AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_SELECTDATABASE).Show()
 
         ' giWidth and giHeight are taken after the window is maximized. SetToRight, ResizeDIUI and
         ' ResetMDIForm all size windows from them.
@@ -189,7 +189,7 @@ Partial Public Class frmMain
             '**********************************************************
             If message.Msg = &HA12B Then
                 ' &HA12B only clears the filter on the notes form.
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).ClearFilter()
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).ClearFilter()
             End If
 
             '************************************************************************************************
@@ -198,8 +198,8 @@ Partial Public Class frmMain
             If message.Msg = &HA127 Then
                 ' While the partner's selection is cancelled, Save and Clear are disabled and the
                 ' control box is hidden.
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = False
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = False
                 Me.ControlBox = False
             End If
 
@@ -210,14 +210,14 @@ Partial Public Class frmMain
                 ' When the partner exits, Save, Clear, the control box, the notes control and the
                 ' toolbar are all re-enabled. The notes form's properties and preferences file are
                 ' reset first, then its toolbar is set.
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = True
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = True
                 Me.ControlBox = True
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).ResetUCTProperties()
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).ResetPrefFile()
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uctNotes1.Enabled = True
-                AppGeneral.EnableAllToolBarButtons(DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).DI5_ToolBar1)
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).SetToolBar()
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).ResetUCTProperties()
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).ResetPrefFile()
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).uctNotes1.Enabled = True
+                AppGeneral.EnableAllToolBarButtons(DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).DI5_ToolBar1)
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).SetToolBar()
 
             End If
 
@@ -227,12 +227,12 @@ Partial Public Class frmMain
             If message.Msg = &HA126 Then
                 ' Starting a selection clears the notes form's properties and enables Save but not
                 ' Clear. It also disables the notes control and toolbar until &HA123 arrives.
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).SetUCTProperties("", "")
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = False
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).SetUCTProperties("", "")
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = True
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.CancelButton) = False
                 Me.ControlBox = True
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).uctNotes1.Enabled = False
-                AppGeneral.DisableAllToolBarButtons(DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).DI5_ToolBar1)
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).uctNotes1.Enabled = False
+                AppGeneral.DisableAllToolBarButtons(DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).DI5_ToolBar1)
 
             End If
 
@@ -259,7 +259,7 @@ Partial Public Class frmMain
                 ' The section read from the preferences file is the MRU notes string taken at the
                 ' top of WndProc. Its "datanid" value and the temp_Notes.xml path are handed to
                 ' the notes form.
-                DirectCast(AppGeneral.oFrmArray(3), Frm_DX_Notes).SetUCTProperties(prefData.GetIniValue(sSectionTitleNotes, "datanid"), sFileName)
+                DirectCast(AppGeneral.oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).SetUCTProperties(prefData.GetIniValue(sSectionTitleNotes, "datanid"), sFileName)
                 prefData = Nothing
                 xIniData = Nothing
             End If
