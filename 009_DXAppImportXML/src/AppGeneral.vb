@@ -444,7 +444,7 @@ Module AppGeneral
                 iSourceNid = dtbTemp.Rows(0)("IC_Nid")
             Else
                 'Enter the Global Source even if not checked for this case.
-                Dim iGlblSourceNid As String
+                Dim sGlblSourceNid As String
                 ' A name with an underscore is filed under a parent named by its first part. For
                 ' ABC_Survey_2000, the parent ABC is found or inserted using ABC and Survey, and
                 ' the full name is then inserted as a sub-source linked to that parent's Nid.
@@ -453,17 +453,17 @@ Module AppGeneral
                     Dim dtbGlblSource As DataTable
                     dtbGlblSource = gDBConnection.ExecuteDataset(gQuery.DB_SelectSource(sSubsrcCurrSource(0), True)).Tables(0)
                     If dtbGlblSource.Rows.Count > 0 Then
-                        iGlblSourceNid = dtbGlblSource.Rows(0)(0)
+                        sGlblSourceNid = dtbGlblSource.Rows(0)(0)
                         ' If Global source is not present
                     Else
                         'adding Global source
                         gDBConnection.executeNonQuery(gQuery.DB_AddSource(Query.eQueryType.Insert, sSubsrcCurrSource(0), sSubsrcCurrSource(1), "", getGUID.ToUpper(), 0, -1))
                         ' Each @@IDENTITY read must directly follow its own insert, or it returns
                         ' the Nid of a different row.
-                        iGlblSourceNid = gDBConnection.ExecuteScalar("SELECT @@IDENTITY")
+                        sGlblSourceNid = gDBConnection.ExecuteScalar("SELECT @@IDENTITY")
                     End If
                     'Now adding subsource
-                    gDBConnection.executeNonQuery(gQuery.DB_AddSource(Query.eQueryType.Insert, sSubsrcCurrSource(0), sCurrentSource, "", getGUID.ToUpper(), CInt(iGlblSourceNid), -1))
+                    gDBConnection.executeNonQuery(gQuery.DB_AddSource(Query.eQueryType.Insert, sSubsrcCurrSource(0), sCurrentSource, "", getGUID.ToUpper(), CInt(sGlblSourceNid), -1))
                     iSourceNid = gDBConnection.ExecuteScalar("SELECT @@IDENTITY")
                     dtbGlblSource.Dispose()
                     dtbGlblSource = Nothing
@@ -473,15 +473,15 @@ Module AppGeneral
                     Dim dtbGlblSource As DataTable
                     dtbGlblSource = gDBConnection.ExecuteDataset(gQuery.DB_SelectSource("Global", True)).Tables(0)
                     If dtbGlblSource.Rows.Count > 0 Then
-                        iGlblSourceNid = dtbGlblSource.Rows(0)(0)
+                        sGlblSourceNid = dtbGlblSource.Rows(0)(0)
                         ' If Global source is not present
                     Else
                         'adding Global source
                         gDBConnection.executeNonQuery(gQuery.DB_AddSource(Query.eQueryType.Insert, "Global", "", "", getGUID.ToUpper(), 0, -1))
-                        iGlblSourceNid = gDBConnection.ExecuteScalar("SELECT @@IDENTITY")
+                        sGlblSourceNid = gDBConnection.ExecuteScalar("SELECT @@IDENTITY")
                     End If
                     'Now adding subsource
-                    gDBConnection.executeNonQuery(gQuery.DB_AddSource(Query.eQueryType.Insert, "Global", "Global_" & sCurrentSource, "", getGUID.ToUpper(), CInt(iGlblSourceNid), -1))
+                    gDBConnection.executeNonQuery(gQuery.DB_AddSource(Query.eQueryType.Insert, "Global", "Global_" & sCurrentSource, "", getGUID.ToUpper(), CInt(sGlblSourceNid), -1))
                     iSourceNid = gDBConnection.ExecuteScalar("SELECT @@IDENTITY")
                     dtbGlblSource.Dispose()
                     dtbGlblSource = Nothing

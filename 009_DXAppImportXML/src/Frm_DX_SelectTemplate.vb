@@ -189,10 +189,10 @@ Public Class Frm_DX_SelectTemplate
 
     Public Sub importXML()
         Dim iRowCount, iChecked, iUnChecked As Integer
-        Dim iMultiSelectionAvilable As Boolean
+        Dim bMultiSelectionAvilable As Boolean
         Dim aStrMsg() As String = Split(gsXMLfilePath, "{[~]}")
 
-        iChecked = 1 : iMultiSelectionAvilable = False : iUnChecked = 0
+        iChecked = 1 : bMultiSelectionAvilable = False : iUnChecked = 0
         Try
             Me.Cursor = Cursors.WaitCursor
             Dim DatasetXMl As DataSet
@@ -246,7 +246,7 @@ Public Class Frm_DX_SelectTemplate
                         iChecked = 1 : iUnChecked = 0
                     End If
                     For iRowCount = 0 To DtbData.Rows.Count - 1
-                        iMultiSelectionAvilable = False
+                        bMultiSelectionAvilable = False
                         If DtbData.Rows(iRowCount).Item("I_Gid").ToString.ToLower = "null" Or DtbData.Rows(iRowCount).Item("DATA_VALUE").ToString.Length = 0 Then Continue For
 
                         Dim sIndName As String = DtbData.Rows(iRowCount).Item("IUS")
@@ -279,10 +279,10 @@ Public Class Frm_DX_SelectTemplate
 
                             aStrMultiDesrc = Split(DtbData.Rows(iRowCount).Item("Str_ID"), ",")
                             aStarDataValue = Split(sdata, ",")
-                            iMultiSelectionAvilable = True
+                            bMultiSelectionAvilable = True
                         End If
 
-                        If iMultiSelectionAvilable Then
+                        If bMultiSelectionAvilable Then
                             DtbDropDownOptions = DatasetXMl.Tables(1)
                             Dim iSubGid_NId As Integer
                             For iMultiRow As Integer = 0 To aStrMultiDesrc.Length - 1
@@ -393,7 +393,7 @@ Public Class Frm_DX_SelectTemplate
     End Function
 
     Private Function GetTimeperiodNID(ByRef dtbData As DataTable, Optional ByVal sKey As String = "") As String
-        Dim iTime_Nid As String = ""
+        Dim sTime_Nid As String = ""
         Dim sTimeperiod As String = ""
 
         Try
@@ -405,22 +405,22 @@ Public Class Frm_DX_SelectTemplate
             End If
 
             If (IsDBNull(sTimeperiod)) OrElse sTimeperiod.Trim.Length = 0 Then
-                Return iTime_Nid
+                Return sTime_Nid
 
             End If
             Dim dtbTimeCheck As DataTable = gDBConnection.ExecuteDataset(gQuery.GetTimePeriod(sTimeperiod, Query.eIDType.NAMEs)).Tables(0)
             If dtbTimeCheck.Rows.Count > 0 Then
-                iTime_Nid = dtbTimeCheck.Rows(0).Item(0).ToString
+                sTime_Nid = dtbTimeCheck.Rows(0).Item(0).ToString
             Else
                 gDBConnection.executeNonQuery(gQuery.DB_InsertUpdate_Time(Query.eQueryType.Insert, sTimeperiod, ""))
-                iTime_Nid = gDBConnection.ExecuteScalar("SELECT @@IDENTITY").ToString
+                sTime_Nid = gDBConnection.ExecuteScalar("SELECT @@IDENTITY").ToString
             End If
             dtbTimeCheck.Dispose()
             dtbTimeCheck = Nothing
         Catch ex As Exception
             showErrorMessage(ex)
         End Try
-        Return iTime_Nid
+        Return sTime_Nid
     End Function
 
     Private Sub setCombo()
