@@ -29,8 +29,8 @@ Partial Public Class FrmSelectIUS
     End Property
 
     Public WriteOnly Property prp_showApplyButton() As Boolean
-        Set(ByVal iValue As Boolean)
-            mbShowApplyButton = iValue
+        Set(ByVal bValue As Boolean)
+            mbShowApplyButton = bValue
         End Set
     End Property
 
