@@ -249,25 +249,25 @@ Public Class pdaAnswerTypePanel
 
                 Dim arrOptions, arrValues As String()
                 Dim g As UltraGrid = myPdaOthersPanel.PdaSubgroupPanel1.grdSubGroup
-                Dim indicatorGid1 As String = ""
+                Dim rowSubgroupGid As String = ""
                 ' Row i of mdtbGridTable is read through row i of grdSubGroup, so the grid must
                 ' show every table row in the same order.
                 For Iterator As Integer = 0 To myPdaOthersPanel.mdtbGridTable.Rows.Count - 1
                     ' Column 2's value list maps the shown text back to its data value. That value
                     ' is then resolved to a subgroup GUID.
-                    indicatorGid1 = gDBConnection.ExecuteScalar(gQuery.getGUId( _
+                    rowSubgroupGid = gDBConnection.ExecuteScalar(gQuery.getGUId( _
                     Query.eCategory.Subgroup, myPdaOthersPanel.PdaSubgroupPanel1.grdSubGroup.DisplayLayout.Bands(0).Columns(2).ValueList.GetValue( _
                     myPdaOthersPanel.PdaSubgroupPanel1.grdSubGroup.Rows(Iterator).Cells(2).Text, 0)))
                     If subgroupText.Length = 0 Then
                         ' A lookup returning Nothing still adds an empty entry, so texts and GUIDs
                         ' stay paired by position.
-                        subgroupGid = IIf(indicatorGid1 Is Nothing, "", indicatorGid1)
+                        subgroupGid = IIf(rowSubgroupGid Is Nothing, "", rowSubgroupGid)
                         subgroupText = g.Rows(Iterator).Cells(1).Text
                     Else
-                        subgroupGid = subgroupGid & "{{~}}" & IIf(indicatorGid1 Is Nothing, "", indicatorGid1)
+                        subgroupGid = subgroupGid & "{{~}}" & IIf(rowSubgroupGid Is Nothing, "", rowSubgroupGid)
                         subgroupText = subgroupText & "{{~}}" & g.Rows(Iterator).Cells(1).Text
                     End If
-                    indicatorGid1 = ""
+                    rowSubgroupGid = ""
                 Next
                 g = Nothing
 
