@@ -673,21 +673,21 @@ Public Class frmImportMappingInfo
     ''' </summary>
     Private Sub TabControl_TabIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tab.SelectedIndexChanged
         Dim slbltext As String = tab.SelectedTab.Name
-        Dim pnlPanel1 As Panel
+        Dim pnlActiveTab As Panel
         Select Case slbltext
-            Case tbType1.Name : pnlPanel1 = Me.pnlTb1
-            Case tbType2.Name : pnlPanel1 = Me.pnlTb2
-            Case tbType3.Name : pnlPanel1 = Me.pnlTb3
-            Case tbType4.Name : pnlPanel1 = Me.pnlTb4
-            Case tbType5.Name : pnlPanel1 = Me.pnlTb5
-            Case tbType6.Name : pnlPanel1 = Me.pnlTb6
-            Case tbType7.Name : pnlPanel1 = Me.pnlTb7
-            Case tbType8.Name : pnlPanel1 = Me.pnlTb8
-            Case tbType9.Name : pnlPanel1 = Me.pnlTb9
-            Case tbType10.Name : pnlPanel1 = Me.pnlTb10
+            Case tbType1.Name : pnlActiveTab = Me.pnlTb1
+            Case tbType2.Name : pnlActiveTab = Me.pnlTb2
+            Case tbType3.Name : pnlActiveTab = Me.pnlTb3
+            Case tbType4.Name : pnlActiveTab = Me.pnlTb4
+            Case tbType5.Name : pnlActiveTab = Me.pnlTb5
+            Case tbType6.Name : pnlActiveTab = Me.pnlTb6
+            Case tbType7.Name : pnlActiveTab = Me.pnlTb7
+            Case tbType8.Name : pnlActiveTab = Me.pnlTb8
+            Case tbType9.Name : pnlActiveTab = Me.pnlTb9
+            Case tbType10.Name : pnlActiveTab = Me.pnlTb10
         End Select
-        pictureBox1.Parent = pnlPanel1
-        Me.txtSearch.Parent = pnlPanel1
+        pictureBox1.Parent = pnlActiveTab
+        Me.txtSearch.Parent = pnlActiveTab
     End Sub
 #End Region
 

@@ -669,11 +669,11 @@ Public Class frmSelectSPSS
 
             Dim l_process As System.Diagnostics.Process
 
-            Dim ProcStartInfo5 As New System.Diagnostics.ProcessStartInfo(msHtmlfile)
-            ProcStartInfo5.WindowStyle = ProcessWindowStyle.Normal
+            Dim ProcStartInfo As New System.Diagnostics.ProcessStartInfo(msHtmlfile)
+            ProcStartInfo.WindowStyle = ProcessWindowStyle.Normal
 
 
-            l_process = System.Diagnostics.Process.Start(ProcStartInfo5)
+            l_process = System.Diagnostics.Process.Start(ProcStartInfo)
 
 
         Catch ex As Exception
