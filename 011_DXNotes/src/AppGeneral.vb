@@ -295,7 +295,7 @@ Module AppGeneral
         ' PURPOSE: Entry point of the program
         '--------------------------------------------------------------------
 
-        Dim ipro() As Process
+        Dim oProcesses() As Process
 
         gsAppLng = ""
         gsAppLngCode = ""
@@ -304,12 +304,12 @@ Module AppGeneral
         ' If the process is already runnning 
         If Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName).Length > 1 Then
             '=========================================================================================================
-            ipro = Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)
+            oProcesses = Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)
             'minimize the running window first...
-            ShowWindowAsync(ipro(0).MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
+            ShowWindowAsync(oProcesses(0).MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
 
             '...then restore it, which brings it in focus
-            ShowWindowAsync(ipro(0).MainWindowHandle, geShowWindowConstants.SW_RESTORE)
+            ShowWindowAsync(oProcesses(0).MainWindowHandle, geShowWindowConstants.SW_RESTORE)
             '=========================================================================================================
             Application.ExitThread()
 
@@ -831,21 +831,21 @@ Module AppGeneral
         '--------------------------------------------------------------------
 
         Dim nFontSize As Integer = 100
-        Dim sText1 As String = ""
+        Dim sLngText As String = ""
 
         If sText.Length > 0 Then
-            sText1 = GetLngStringValue(GetLanguageFile(), sText.ToUpper)
+            sLngText = GetLngStringValue(GetLanguageFile(), sText.ToUpper)
 
         End If
 
         If sExtraText.Length > 0 Then
-            If sText1.Length > 0 Then
-                oLblPanelCtrl.dimet_SetText(sText1 & " (" & sExtraText & ")", gsAppFontName, giAppFontSize, giAppFontStyle, gbRTL, nFontSize)
+            If sLngText.Length > 0 Then
+                oLblPanelCtrl.dimet_SetText(sLngText & " (" & sExtraText & ")", gsAppFontName, giAppFontSize, giAppFontStyle, gbRTL, nFontSize)
             Else
                 oLblPanelCtrl.dimet_SetText(sExtraText, gsAppFontName, giAppFontSize, giAppFontStyle, gbRTL, nFontSize)
             End If
         Else
-            oLblPanelCtrl.dimet_SetText(sText1, gsAppFontName, giAppFontSize, giAppFontStyle, gbRTL, nFontSize)
+            oLblPanelCtrl.dimet_SetText(sLngText, gsAppFontName, giAppFontSize, giAppFontStyle, gbRTL, nFontSize)
         End If
 
     End Sub
@@ -1350,24 +1350,24 @@ Module AppGeneral
         ' PURPOSE: Set the selection list
         ' PARAMETERS: oXML, oUC_DI5SelectionList
         '--------------------------------------------------------------------
-        Dim oXML1 As XmlDocument = GetLanguageFile()
+        Dim oLngXML As XmlDocument = GetLanguageFile()
 
         With oUC_DI5SelectionList
             'SET THE CAPTIONS
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML1, "Available"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML1, "Selected"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML1, "Files"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oXML1, "Remove all"))
-            If GetLngStringValue(oXML1, "REMOVEHIGHLIGHTED").Length = 0 Then
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oLngXML, "Available"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oLngXML, "Selected"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oLngXML, "Files"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oLngXML, "Remove all"))
+            If GetLngStringValue(oLngXML, "REMOVEHIGHLIGHTED").Length = 0 Then
                 .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, "#Remove highlighted")
             Else
-                .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oXML1, "REMOVEHIGHLIGHTED"))
+                .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oLngXML, "REMOVEHIGHLIGHTED"))
             End If
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oXML1, "Select all"))
-            If GetLngStringValue(oXML1, "SELECTHIGHLIGHTED").Length = 0 Then
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oLngXML, "Select all"))
+            If GetLngStringValue(oLngXML, "SELECTHIGHLIGHTED").Length = 0 Then
                 .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, "#Select highlighted")
             Else
-                .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oXML1, "SELECTHIGHLIGHTED"))
+                .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oLngXML, "SELECTHIGHLIGHTED"))
             End If
 
 

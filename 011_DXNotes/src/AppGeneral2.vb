@@ -258,7 +258,7 @@ Module AppGeneral2
 
     Public Sub SetUltraGrid(ByVal oGrid As UltraGrid, Optional ByVal bEnterKey As Boolean = False)
         Dim ObjkeyGM As GridKeyActionMapping
-        Dim ObjkeyGM1 As GridKeyActionMapping
+        Dim ObjEnterKeyGM As GridKeyActionMapping
 
         With oGrid
             .DisplayLayout.Override.BorderStyleRowSelector = UIElementBorderStyle.Dotted
@@ -290,8 +290,8 @@ Module AppGeneral2
                 If ObjkeyGM.KeyCode = Keys.Tab Then
                     ' Enter gets the same action, disallowed and required states, and modifier-key
                     ' rules as each Tab mapping, so Enter moves the way Tab does.
-                    ObjkeyGM1 = New Infragistics.Win.UltraWinGrid.GridKeyActionMapping(Keys.Enter, ObjkeyGM.ActionCode, ObjkeyGM.StateDisallowed, ObjkeyGM.StateRequired, ObjkeyGM.SpecialKeysDisallowed, ObjkeyGM.SpecialKeysRequired)
-                    oGrid.KeyActionMappings.Add(ObjkeyGM1)
+                    ObjEnterKeyGM = New Infragistics.Win.UltraWinGrid.GridKeyActionMapping(Keys.Enter, ObjkeyGM.ActionCode, ObjkeyGM.StateDisallowed, ObjkeyGM.StateRequired, ObjkeyGM.SpecialKeysDisallowed, ObjkeyGM.SpecialKeysRequired)
+                    oGrid.KeyActionMappings.Add(ObjEnterKeyGM)
                 End If
             Next
         End If
