@@ -533,7 +533,7 @@ Public Class frmIMP_NotesPrefrence
         Const sASSISTANT_TOPIC As String = "Assistant_Topic"
         Dim sTRGTblPrefix As String = ""
         Dim odataview As New DataView
-        Dim odatatable As New DataView
+        Dim odvSource As New DataView
         Dim oHsAssistantID As Hashtable
         Dim sasssitantrowquery As String = ""
         Dim sQuery As String = ""
@@ -558,9 +558,9 @@ Public Class frmIMP_NotesPrefrence
                         ImportEBook(oDT_DB, oDA_Queries, sLngCode)
 
                         Try    'importing assistant_topic
-                            odatatable = oDT_DB.ExtractDataView(oDA_Queries.GetALLTopics(oDA_Queries.TablePrefix & sASSISTANT_TOPIC & sLngCode, ""))
+                            odvSource = oDT_DB.ExtractDataView(oDA_Queries.GetALLTopics(oDA_Queries.TablePrefix & sASSISTANT_TOPIC & sLngCode, ""))
 
-                            For Each row1 As DataRowView In odatatable
+                            For Each row1 As DataRowView In odvSource
                                 Dim odv As New DataView
                                 Try
                                     sQuery = sTRGTblPrefix & sASSISTANT_TOPIC & sLngCode 'checking tablestructure
@@ -590,31 +590,31 @@ Public Class frmIMP_NotesPrefrence
                         Catch ex As Exception
                             ShowErrorMessage(ex)
                         Finally
-                            If Not IsNothing(odatatable) Then
-                                odatatable.Dispose()
-                                odatatable = Nothing
+                            If Not IsNothing(odvSource) Then
+                                odvSource.Dispose()
+                                odvSource = Nothing
                             End If
                         End Try
 
                         Try
-                            odatatable = oDT_DB.ExtractDataView(oDA_Queries.GetAssistantWTopicInfo(oDA_Queries.TablePrefix, sLngCode, ""))
+                            odvSource = oDT_DB.ExtractDataView(oDA_Queries.GetAssistantWTopicInfo(oDA_Queries.TablePrefix, sLngCode, ""))
                             sQuery = sTRGTblPrefix & sAssistant & sLngCode 'checking tablestructure
-                            For Each row1 As DataRowView In odatatable
+                            For Each row1 As DataRowView In odvSource
 
-                                Dim odatatable1 As New DataView
+                                Dim odvTarget As New DataView
 
                                 Try
                                     If Not oHsAssistantID.ContainsKey(row1(sTopicName).ToString) Then
 
                                         sasssitantrowquery = goIMP_QueriesTarget.GetAssistantWTopicInfo(sTRGTblPrefix, sLngCode, " where T.Topic_Name='" & RemoveQuotes(row1(sTopicName).ToString) & "' and A.Assistant_Type='" & RemoveQuotes(row1(sAssistantType).ToString) & "' ")
-                                        odatatable1 = goIMP_ConnectionTarget.ExtractDataView(sasssitantrowquery)
+                                        odvTarget = goIMP_ConnectionTarget.ExtractDataView(sasssitantrowquery)
 
 
                                         If IsDBNull(row1(sAssistant)) Then
                                             row1(sAssistant) = ""
                                         End If
-                                        If odatatable1.Count > 0 Then   'there are records in destination for those topic name, so update
-                                            sasssitantrowquery = goIMP_QueriesTarget.UpdateBlankTopicRecord(sQuery, RemoveQuotes(row1(sAssistant).ToString), row1(sAssistantType), odatatable1.Item(0)(sAssistantNId))
+                                        If odvTarget.Count > 0 Then   'there are records in destination for those topic name, so update
+                                            sasssitantrowquery = goIMP_QueriesTarget.UpdateBlankTopicRecord(sQuery, RemoveQuotes(row1(sAssistant).ToString), row1(sAssistantType), odvTarget.Item(0)(sAssistantNId))
                                         Else    'else there are no records for that topic, so Insert with new topic No.
                                             sasssitantrowquery = goIMP_QueriesTarget.GetALLTopics(sTRGTblPrefix & sASSISTANT_TOPIC & sLngCode, " where Topic_Name ='" & RemoveQuotes(row1(sTopicName).ToString) & "' ")
                                             Dim stopic_nid As String = goIMP_ConnectionTarget.ExtractDataView(sasssitantrowquery).Item(0)(sTopicNid).ToString
@@ -625,9 +625,9 @@ Public Class frmIMP_NotesPrefrence
                                 Catch ex As Exception
                                     ShowErrorMessage(ex)
                                 Finally
-                                    If Not IsNothing(odatatable1) Then
-                                        odatatable1.Dispose()
-                                        odatatable1 = Nothing
+                                    If Not IsNothing(odvTarget) Then
+                                        odvTarget.Dispose()
+                                        odvTarget = Nothing
                                     End If
                                 End Try
 
@@ -635,9 +635,9 @@ Public Class frmIMP_NotesPrefrence
                         Catch ex As Exception
                             ShowErrorMessage(ex)
                         Finally
-                            If Not IsNothing(odatatable) Then
-                                odatatable.Dispose()
-                                odatatable = Nothing
+                            If Not IsNothing(odvSource) Then
+                                odvSource.Dispose()
+                                odvSource = Nothing
                             End If
                         End Try
 
@@ -1108,7 +1108,7 @@ Public Class frmIMP_NotesPrefrence
     End Sub
 
     Private Sub Savedata()
-        Dim slogin As String = ""
+        Dim sCheck As String = ""
         Dim rRow As DataRow
         Dim sNodeName As String
         Dim iLineNo As Integer
@@ -1223,13 +1223,13 @@ Public Class frmIMP_NotesPrefrence
                             rRow1 = rRow
                             sSourceSrcNid = rRow1("Source_NId")
                             sParentSrcNid = rRow1("IUSNId")
-                            slogin = goIMP_ConnectionTarget.ExecuteScalar(goIMP_QueriesTarget.CheckIUSExistance_IUS(rRow1("IUSNId"), rRow1("Source_NId")))
-                            If slogin Is Nothing Then
+                            sCheck = goIMP_ConnectionTarget.ExecuteScalar(goIMP_QueriesTarget.CheckIUSExistance_IUS(rRow1("IUSNId"), rRow1("Source_NId")))
+                            If sCheck Is Nothing Then
                                 goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.InsertSourceIUS_IUS(rRow1("IUSNId"), rRow1("Source_NId")))
                             End If
                             Unitparent = goIMP_ConnectionTarget.ExecuteScalar(goIMP_QueriesTarget.SPT_GetParent_IC_NID_SR_TYPE_IndicatorClassifications(sSourceSrcNid))
-                            slogin = goIMP_ConnectionTarget.ExecuteScalar(goIMP_QueriesTarget.CheckIUSExistance_IUS(sParentSrcNid, Unitparent))
-                            If slogin Is Nothing Then
+                            sCheck = goIMP_ConnectionTarget.ExecuteScalar(goIMP_QueriesTarget.CheckIUSExistance_IUS(sParentSrcNid, Unitparent))
+                            If sCheck Is Nothing Then
                                 goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.InsertSourceIUS_IUS(sParentSrcNid, Unitparent))
                             End If
                             rRow1 = Nothing
@@ -1300,13 +1300,13 @@ Public Class frmIMP_NotesPrefrence
                     rRow1 = rRow
                     sSourceSrcNid = rRow1("Source_NId")
                     sUnitSrcNid = rRow1("IUSNId")
-                    slogin = goIMP_ConnectionTarget.ExecuteScalar(goIMP_QueriesTarget.CheckIUSExistance_IUS(rRow1("IUSNId"), rRow1("Source_NId")))
-                    If slogin Is Nothing Then
+                    sCheck = goIMP_ConnectionTarget.ExecuteScalar(goIMP_QueriesTarget.CheckIUSExistance_IUS(rRow1("IUSNId"), rRow1("Source_NId")))
+                    If sCheck Is Nothing Then
                         goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.InsertSourceIUS_IUS(rRow1("IUSNId"), rRow1("Source_NId")))
                     End If
                     Unitparent = goIMP_ConnectionTarget.ExecuteScalar(goIMP_QueriesTarget.SPT_GetParent_IC_NID_SR_TYPE_IndicatorClassifications(sSourceSrcNid))
-                    slogin = goIMP_ConnectionTarget.ExecuteScalar(goIMP_QueriesTarget.CheckIUSExistance_IUS(sUnitSrcNid, Unitparent))
-                    If slogin Is Nothing Then
+                    sCheck = goIMP_ConnectionTarget.ExecuteScalar(goIMP_QueriesTarget.CheckIUSExistance_IUS(sUnitSrcNid, Unitparent))
+                    If sCheck Is Nothing Then
                         goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.InsertSourceIUS_IUS(sUnitSrcNid, Unitparent))
                     End If
                     rRow1 = Nothing
