@@ -59,9 +59,9 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
 #Region "Methods"
 
     Private Function CheckDate() As Boolean
-        Dim sFromD As Date
-        Dim sToD As Date
-        Dim sEWH As String
+        Dim dFromD As Date
+        Dim dToD As Date
+        Dim sMM As String
         Dim sFromDD As String
         Dim sFromYY As String
         Dim sToDD As String
@@ -76,23 +76,23 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
         ' plain four-digit year, passes without checks.
         Select Case sTimeVal.Length
             Case 7
-                sEWH = sTimeVal.Substring(sTimeVal.IndexOf(".") + 1)
-                If CInt(sEWH) < 1 Or CInt(sEWH) > 12 Then Return False
+                sMM = sTimeVal.Substring(sTimeVal.IndexOf(".") + 1)
+                If CInt(sMM) < 1 Or CInt(sMM) > 12 Then Return False
             Case 9
                 sFromYY = sTimeVal.Substring(0, sTimeVal.IndexOf("-"))
                 sToYY = sTimeVal.Substring(sTimeVal.IndexOf("-") + 1)
                 ' Equal years pass, while 2005-2003 is rejected.
                 If CInt(sFromYY) > CInt(sToYY) Then Return False
             Case 10
-                sEWH = sTimeVal.Substring(sTimeVal.IndexOf(".") + 1, 2)
-                If CInt(sEWH) < 1 Or CInt(sEWH) > 12 Then Return False
+                sMM = sTimeVal.Substring(sTimeVal.IndexOf(".") + 1, 2)
+                If CInt(sMM) < 1 Or CInt(sMM) > 12 Then Return False
                 sTempValue = sTimeVal.Substring(sTimeVal.IndexOf(".") + 1)
                 ' The day is what follows the second dot, e.g. "2004.11.30" gives month 11 and day
                 ' 30.
                 sFromDD = sTempValue.Substring(sTempValue.IndexOf(".") + 1)
                 ' Day limits by month are 31, 30, and 28 or 29 for February by leap year, so
                 ' 2004.02.29 passes and 2004.11.31 is rejected.
-                Select Case CInt(sEWH)
+                Select Case CInt(sMM)
                     Case 1, 3, 5, 7, 8, 10, 12
                         If CInt(sFromDD) < 1 Or CInt(sFromDD) > 31 Then Return False
                     Case 4, 6, 9, 11
@@ -105,26 +105,26 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
                 sToMshYY = sTimeVal.Substring(sTimeVal.IndexOf("-") + 1)
                 ' Both halves share the yyyy.mm layout, so a dot index taken from the whole value
                 ' or from the other half points to the same place.
-                sEWH = sFromMshYY.Substring(sTimeVal.IndexOf(".") + 1)
-                If CInt(sEWH) < 1 Or CInt(sEWH) > 12 Then Return False
+                sMM = sFromMshYY.Substring(sTimeVal.IndexOf(".") + 1)
+                If CInt(sMM) < 1 Or CInt(sMM) > 12 Then Return False
                 sFromYY = sFromMshYY.Substring(0, sToMshYY.IndexOf("."))
                 ' Each month becomes a date on day 1, so the two ends compare by month and year.
                 ' The start may equal the end.
-                sFromD = CDate(sEWH & "." & 1 & "." & sFromYY)
-                sEWH = sToMshYY.Substring(sTimeVal.IndexOf(".") + 1)
-                If CInt(sEWH) < 1 Or CInt(sEWH) > 12 Then Return False
+                dFromD = CDate(sMM & "." & 1 & "." & sFromYY)
+                sMM = sToMshYY.Substring(sTimeVal.IndexOf(".") + 1)
+                If CInt(sMM) < 1 Or CInt(sMM) > 12 Then Return False
                 sToYY = sToMshYY.Substring(0, sToMshYY.IndexOf("."))
-                sToD = (CDate(sEWH & "." & 1 & "." & sToYY))
-                If CDate(sFromD) > CDate(sToD) Then Return False
+                dToD = (CDate(sMM & "." & 1 & "." & sToYY))
+                If CDate(dFromD) > CDate(dToD) Then Return False
             Case 21
                 sFromMshYY = sTimeVal.Substring(0, sTimeVal.IndexOf("-"))
                 sToMshYY = sTimeVal.Substring(sTimeVal.IndexOf("-") + 1)
-                sEWH = sFromMshYY.Substring(sFromMshYY.IndexOf(".") + 1, 2)
-                If CInt(sEWH) < 1 Or CInt(sEWH) > 12 Then Return False
+                sMM = sFromMshYY.Substring(sFromMshYY.IndexOf(".") + 1, 2)
+                If CInt(sMM) < 1 Or CInt(sMM) > 12 Then Return False
                 sTempValue = sFromMshYY.Substring(sFromMshYY.IndexOf(".") + 1)
                 sFromDD = sTempValue.Substring(sTempValue.IndexOf(".") + 1)
                 ' The same day limits apply to each end of the range.
-                Select Case CInt(sEWH)
+                Select Case CInt(sMM)
                     Case 1, 3, 5, 7, 8, 10, 12
                         If CInt(sFromDD) < 1 Or CInt(sFromDD) > 31 Then Return False
                     Case 4, 6, 9, 11
@@ -133,12 +133,12 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
                         If CInt(sFromDD) < 1 Or CInt(sFromDD) > FebruaryDays(sFromMshYY.Substring(0, sFromMshYY.IndexOf("."))) Then Return False
                 End Select
                 sFromYY = sFromMshYY.Substring(0, sFromMshYY.IndexOf("."))
-                sFromD = New Date(CInt(sFromYY), CInt(sEWH), CInt(sFromDD))
-                sEWH = sToMshYY.Substring(sToMshYY.IndexOf(".") + 1, 2)
-                If CInt(sEWH) < 1 Or CInt(sEWH) > 12 Then Return False
+                dFromD = New Date(CInt(sFromYY), CInt(sMM), CInt(sFromDD))
+                sMM = sToMshYY.Substring(sToMshYY.IndexOf(".") + 1, 2)
+                If CInt(sMM) < 1 Or CInt(sMM) > 12 Then Return False
                 sTempValue = sToMshYY.Substring(sToMshYY.IndexOf(".") + 1)
                 sToDD = sTempValue.Substring(sTempValue.IndexOf(".") + 1)
-                Select Case CInt(sEWH)
+                Select Case CInt(sMM)
                     Case 1, 3, 5, 7, 8, 10, 12
                         If CInt(sToDD) < 1 Or CInt(sToDD) > 31 Then Return False
                     Case 4, 6, 9, 11
@@ -147,9 +147,9 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
                         If CInt(sToDD) < 1 Or CInt(sToDD) > FebruaryDays(sToMshYY.Substring(0, sToMshYY.IndexOf("."))) Then Return False
                 End Select
                 sToYY = sToMshYY.Substring(0, sToMshYY.IndexOf("."))
-                sToD = New Date(CInt(sToYY), CInt(sEWH), CInt(sToDD))
+                dToD = New Date(CInt(sToYY), CInt(sMM), CInt(sToDD))
                 ' The range passes when the start day is on or before the end day.
-                If CDate(sFromD) > CDate(sToD) Then Return False
+                If CDate(dFromD) > CDate(dToD) Then Return False
         End Select
         Return True
 
