@@ -115,7 +115,7 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
                 If CInt(sMM) < 1 Or CInt(sMM) > 12 Then Return False
                 sToYY = sToMshYY.Substring(0, sToMshYY.IndexOf("."))
                 dToD = (CDate(sMM & "." & 1 & "." & sToYY))
-                If CDate(dFromD) > CDate(dToD) Then Return False
+                If dFromD > dToD Then Return False
             Case 21
                 sFromMshYY = sTimeVal.Substring(0, sTimeVal.IndexOf("-"))
                 sToMshYY = sTimeVal.Substring(sTimeVal.IndexOf("-") + 1)
@@ -149,7 +149,7 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
                 sToYY = sToMshYY.Substring(0, sToMshYY.IndexOf("."))
                 dToD = New Date(CInt(sToYY), CInt(sMM), CInt(sToDD))
                 ' The range passes when the start day is on or before the end day.
-                If CDate(dFromD) > CDate(dToD) Then Return False
+                If dFromD > dToD Then Return False
         End Select
         Return True
 
