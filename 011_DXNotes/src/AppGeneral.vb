@@ -504,9 +504,9 @@ Module AppGeneral
 
         ' XmlDocument.GetElementById finds only elements whose attribute is declared as an ID type
         ' in the document's DTD.
-        oNode = CType(oxmlLngFile.GetElementById(p_Key.ToUpper), XmlElement)
+        oNode = oxmlLngFile.GetElementById(p_Key.ToUpper)
         If Not oNode Is Nothing Then
-            sString = CType(oNode.Attributes("value").Value, String)
+            sString = oNode.Attributes("value").Value
         End If
 
         '======================================================================================================================
