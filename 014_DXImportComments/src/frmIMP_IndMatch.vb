@@ -74,12 +74,12 @@ Public Class frmIMP_IndMatch
 
         If gbExcelorMDB = True Then
             If gbPiSP2 Then
-                clsImpMapping.InsertRecordInINDMapping(RemoveQuotes(CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Text), CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Tag, CStr(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), Me.cmbAvalablelist.Text)
+                clsImpMapping.InsertRecordInINDMapping(RemoveQuotes(Me.LstLinking.SelectedItems(0).Text), Me.LstLinking.SelectedItems(0).Tag, CStr(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), Me.cmbAvalablelist.Text)
 
             End If
             ' This branch passes True as the GID flag whatever the prefix of the selected item is.
-            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("IND", CStr(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), RemoveQuotes(CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Text), True))
-            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_UpadateIUS("IND", CStr(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), RemoveQuotes(CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Text)))
+            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("IND", CStr(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), RemoveQuotes(Me.LstLinking.SelectedItems(0).Text), True))
+            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_UpadateIUS("IND", CStr(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), RemoveQuotes(Me.LstLinking.SelectedItems(0).Text)))
             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_Update_MAP_IUS())
 
         Else
@@ -97,21 +97,21 @@ Public Class frmIMP_IndMatch
                 If bGIDAvailable Then
                     ' When the chosen indicator has no GID, the mapping is saved with an empty GID
                     ' and only the name.
-                    clsImpMapping.InsertRecordInINDMapping(RemoveQuotes(CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Text), CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Tag, CStr(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), Me.cmbAvalablelist.Text)
+                    clsImpMapping.InsertRecordInINDMapping(RemoveQuotes(Me.LstLinking.SelectedItems(0).Text), Me.LstLinking.SelectedItems(0).Tag, CStr(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), Me.cmbAvalablelist.Text)
                 Else
-                    clsImpMapping.InsertRecordInINDMapping(RemoveQuotes(CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Text), CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Tag, "", Me.cmbAvalablelist.Text)
+                    clsImpMapping.InsertRecordInINDMapping(RemoveQuotes(Me.LstLinking.SelectedItems(0).Text), Me.LstLinking.SelectedItems(0).Tag, "", Me.cmbAvalablelist.Text)
                 End If
             End If
             'Update status for indicator table
-            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("IND", RemoveQuotes(CStr(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Text, bGIDAvailable))
+            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateStatus("IND", RemoveQuotes(CStr(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), Me.LstLinking.SelectedItems(0).Text, bGIDAvailable))
             'Matching by Name
             ' Merge with Lookup table
-            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.LinkIndicator("IND", RemoveQuotes(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).Text), CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Tag, False))
+            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.LinkIndicator("IND", RemoveQuotes(CType(Me.cmbAvalablelist.SelectedItem, ValueDescriptionPair).Text), Me.LstLinking.SelectedItems(0).Tag, False))
 
             ' Same update sequence as the non-Excel branch of ImportINDMapping; keep the two in
             ' step.
-            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(Me.cmbAvalablelist.Text), CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Tag, 0, True, False))
-            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(Me.cmbAvalablelist.Text), CType(Me.LstLinking.SelectedItems(0), System.Windows.Forms.ListViewItem).Tag, 0, True, True))
+            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(Me.cmbAvalablelist.Text), Me.LstLinking.SelectedItems(0).Tag, 0, True, False))
+            goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM(RemoveQuotes(Me.cmbAvalablelist.Text), Me.LstLinking.SelectedItems(0).Tag, 0, True, True))
             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM_IUSNID(False))
             goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.UpdateIUSUM_IUSNID(True))
         End If
