@@ -70,7 +70,7 @@ Public Class Frm_DX_Classifications
                         .Selected.Rows(0).Selected = False
                     End If
                     If .Rows.Count > 0 Then
-                        .Rows(0).Cells(0).Activated = True
+                        .Rows(0).Cells(COL_NID).Activated = True
                     End If
 
                     ' Leaving edit mode and moving to another row makes the grid commit the
@@ -94,7 +94,7 @@ Public Class Frm_DX_Classifications
                     End If
 
                     ' iRowId is -1 when nothing was selected, and then no row is re-activated.
-                    If Not iRowId = -1 And .Rows.Count > 0 Then .Rows(iRowId).Cells(0).Activated = True
+                    If Not iRowId = -1 And .Rows.Count > 0 Then .Rows(iRowId).Cells(COL_NID).Activated = True
                     ' Moving up and back down returns to the same row but forces the grid to
                     ' commit its pending edit.
                     .PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.AboveCell)
@@ -173,18 +173,18 @@ Public Class Frm_DX_Classifications
             UltraGridInd.DataSource = moDS_Type.Tables(DATA_SET_TBL_NAME)
             With UltraGridInd
                 ' Column 0 holds the NId and stays hidden, so only the name can be edited.
-                .DisplayLayout.Bands(0).Columns(0).Hidden = True
-                .DisplayLayout.Bands(0).Columns(1).Hidden = False
+                .DisplayLayout.Bands(0).Columns(COL_NID).Hidden = True
+                .DisplayLayout.Bands(0).Columns(COL_NAME).Hidden = False
                 ' The name column takes 90% of the grid width. A width of 804 pixels gives 723.6,
                 ' which is stored as 724.
-                .DisplayLayout.Bands(0).Columns(1).Width = (UltraGridInd.Width * 90) / 100
-                .DisplayLayout.Bands(0).Columns(1).Header.Caption = "      " & mClassificationText
-                .DisplayLayout.Bands(0).Columns(1).Header.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
+                .DisplayLayout.Bands(0).Columns(COL_NAME).Width = (UltraGridInd.Width * 90) / 100
+                .DisplayLayout.Bands(0).Columns(COL_NAME).Header.Caption = "      " & mClassificationText
+                .DisplayLayout.Bands(0).Columns(COL_NAME).Header.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
             End With
 
 
             If UltraGridInd.Rows.Count > 0 Then
-                UltraGridInd.Rows(0).Cells(1).Activated = True
+                UltraGridInd.Rows(0).Cells(COL_NAME).Activated = True
             End If
             Me.ResumeLayout()
         Catch ex As Exception
@@ -280,7 +280,7 @@ Public Class Frm_DX_Classifications
             If UltraGridInd.Selected.Rows.Count > 0 Then
                 ' An unsaved row at the end has no NId yet, so there is nothing in the database to
                 ' delete.
-                If UltraGridInd.Rows.Count - 1 = UltraGridInd.Selected.Rows(0).Index And UltraGridInd.Selected.Rows(0).Cells(0).Text.Trim.Length = 0 Then
+                If UltraGridInd.Rows.Count - 1 = UltraGridInd.Selected.Rows(0).Index And UltraGridInd.Selected.Rows(0).Cells(COL_NID).Text.Trim.Length = 0 Then
                     Exit Try
                 ElseIf UltraGridInd.Rows.Count - 1 < UltraGridInd.Selected.Rows(0).Index Then
                     Exit Try
@@ -376,19 +376,19 @@ Public Class Frm_DX_Classifications
     End Function
 
     Private Sub UltraGridInd_BeforeRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CancelableRowEventArgs) Handles UltraGridInd.BeforeRowUpdate
-        CheckGridduplicacy(moDS_Type, e, 1, UltraGridInd)
+        CheckGridduplicacy(moDS_Type, e, COL_NAME, UltraGridInd)
     End Sub
     Private Sub UltraGridInd_AfterRowInsert(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles UltraGridInd.AfterRowInsert
-        SaveRecord(e.Row.Index, e.Row.Cells(1).Text)
+        SaveRecord(e.Row.Index, e.Row.Cells(COL_NAME).Text)
     End Sub
 
     Private Sub UltraGridInd_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles UltraGridInd.AfterRowUpdate
-        If e.Row.Cells(1).Text.Trim.Length = 0 Then
+        If e.Row.Cells(COL_NAME).Text.Trim.Length = 0 Then
             AppGeneral.showMsg(AppGeneral.geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
 
-        SaveRecord(e.Row.Index, e.Row.Cells(1).Text)
+        SaveRecord(e.Row.Index, e.Row.Cells(COL_NAME).Text)
     End Sub
 
     Public Function CheckGridduplicacy(ByVal oDS As DataSet, ByVal e As Infragistics.Win.UltraWinGrid.CancelableRowEventArgs, ByVal iCol As Integer, _
