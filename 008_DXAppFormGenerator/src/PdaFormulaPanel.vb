@@ -18,7 +18,7 @@ Public Class PdaFormulaPanel
         Dim sQNum As String = ""
         Dim [cChar] As Char
         Dim iPos As Integer
-        Dim iPos1 As Integer
+        Dim iCharPos As Integer
 
         Try
             sFormulaXML = sFormulaXML.Replace(Chr(13) & Chr(10), "")
@@ -29,12 +29,12 @@ Public Class PdaFormulaPanel
 
                 If [cChar].ToString.ToUpper = "Q" Or [cChar].ToString.ToUpper = "S" Then
                     sQNum = ""
-                    iPos = iPos1
+                    iPos = iCharPos
 
                     sFormulaXML = sFormulaXML.Substring(0, iPos) & "'" & sFormulaXML.Substring(iPos)
-                    iPos1 += 1
+                    iCharPos += 1
 
-                    For iLoop = iPos1 + 1 To sFormulaXML.Length - 1
+                    For iLoop = iCharPos + 1 To sFormulaXML.Length - 1
                         If sFormulaXML.Chars(iLoop).ToString >= "0" And sFormulaXML.Chars(iLoop).ToString <= "9" Then
 
                             sQNum += sFormulaXML.Chars(iLoop).ToString
@@ -43,7 +43,7 @@ Public Class PdaFormulaPanel
 
                             iPos = iLoop
                             sFormulaXML = sFormulaXML.Substring(0, iPos) & "'" & sFormulaXML.Substring(iPos)
-                            iPos1 += 1
+                            iCharPos += 1
                             Exit For
 
                         End If
@@ -51,7 +51,7 @@ Public Class PdaFormulaPanel
 
                     If iLoop = sFormulaXML.Length Then
                         sFormulaXML &= "'"
-                        iPos1 += 1
+                        iCharPos += 1
                     End If
 
                     If Array.IndexOf(Split(sQid, ","), ([cChar] & sQNum).ToUpper) < 0 Then
@@ -65,9 +65,9 @@ Public Class PdaFormulaPanel
                     End If
 
                 End If
-                ' For Each walks the original text, so iPos1 must count every visited character
+                ' For Each walks the original text, so iCharPos must count every visited character
                 ' plus each inserted quote to stay on the same character in sFormulaXML.
-                iPos1 += 1
+                iCharPos += 1
 
             Next
 
