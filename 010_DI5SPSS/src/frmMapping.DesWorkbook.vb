@@ -62,7 +62,7 @@ Partial Public Class frmMapping
             End With
             dvDes.Sort = "Indicator_Name,Unit_name"
 
-            Dim sTemp(), sUnits() As String
+            Dim sIndicators(), sUnits() As String
             For iCnt = 9 To 10
                 Dim sIndicator As String = ""
                 Dim sIndicColumnName As String = ""
@@ -93,7 +93,7 @@ Partial Public Class frmMapping
                 If iCnt = 9 Then
                     ' An empty view leaves the list as "", so Split returns one empty name. Every
                     ' filter then matches nothing and no sheet is written.
-                    sTemp = sIndicColumnName.Split("%"c)
+                    sIndicators = sIndicColumnName.Split("%"c)
                 End If
                 If iCnt = 10 Then
                     sUnits = sIndicColumnName.Split("%"c)
@@ -105,11 +105,11 @@ Partial Public Class frmMapping
             ' names get a suffix so that Excel's unique-name rule holds. For example, prefix "T1"
             ' with three pairs gives "T1-1", "T1-2" and "T1-3".
             Dim iIndicCnt, iUnitCnt, iRecCount As Integer
-            For iIndicCnt = 0 To sTemp.Length - 1
+            For iIndicCnt = 0 To sIndicators.Length - 1
                 For iUnitCnt = 0 To sUnits.Length - 1
                     ' The name is placed inside a single-quoted RowFilter literal, where an
                     ' apostrophe would end the literal early.
-                    dvDes.RowFilter = "Indicator_name = '" + RemoveQuotes(sTemp(iIndicCnt)) + "' and Unit_Name = '" + RemoveQuotes(sUnits(iUnitCnt)) + "'"
+                    dvDes.RowFilter = "Indicator_name = '" + RemoveQuotes(sIndicators(iIndicCnt)) + "' and Unit_Name = '" + RemoveQuotes(sUnits(iUnitCnt)) + "'"
                     If dvDes.Count > 0 Then
                         iRecCount = iRecCount + 1
                     End If
@@ -124,12 +124,12 @@ Partial Public Class frmMapping
                 Dim xlSheet As Excel.Worksheet
                 Dim bAddDefault As Boolean
                 Dim iExcelIndex As Integer
-                Dim temp As Integer = 1
+                Dim iPairNo As Integer = 1
                 Dim sSheetName As String
                 Dim dvDenominator As DataView
-                For iIndicCnt = 0 To sTemp.Length - 1
+                For iIndicCnt = 0 To sIndicators.Length - 1
                     For iUnitCnt = 0 To sUnits.Length - 1
-                        .RowFilter = "Indicator_name = '" + RemoveQuotes(sTemp(iIndicCnt)) + "' and Unit_Name = '" + RemoveQuotes(sUnits(iUnitCnt)) + "'"
+                        .RowFilter = "Indicator_name = '" + RemoveQuotes(sIndicators(iIndicCnt)) + "' and Unit_Name = '" + RemoveQuotes(sUnits(iUnitCnt)) + "'"
                         If .Count = 0 Then
                         Else
                             sSheetName = ""
@@ -145,11 +145,11 @@ Partial Public Class frmMapping
                             End If
                             xlSheet = CType(xlWorkBook, Excel.Workbook).Worksheets(iSheetNo)
                             If bMultiSheetPerPair Then
-                                xlSheet.Name = sSheetPrefix + "-" + CStr(temp)
+                                xlSheet.Name = sSheetPrefix + "-" + CStr(iPairNo)
                             Else
                                 xlSheet.Name = sSheetPrefix
                             End If
-                            temp = temp + 1
+                            iPairNo = iPairNo + 1
 
                             ' Rows 1 to 9 hold the header. The index is incremented before each
                             ' write, so data starts at row 11 and row 10 stays blank.
@@ -157,7 +157,7 @@ Partial Public Class frmMapping
                             With xlSheet
                                 .Cells(1, 1) = "   DevInfo Data Entry Spreadsheet"
                                 .Cells(4, 2) = sSheetName
-                                .Cells(5, 2) = sTemp(iIndicCnt)
+                                .Cells(5, 2) = sIndicators(iIndicCnt)
                                 .Cells(7, 2) = sUnits(iUnitCnt)
                                 .Cells(3, 1) = "Sector"
                                 .Cells(4, 1) = "Class"
