@@ -178,7 +178,7 @@ Public Class frmIMP_IndMatch
         dr.Close()
     End Sub
     Private Sub FillList()
-        Dim drv2 As OleDb.OleDbDataReader
+        Dim drTarget As OleDb.OleDbDataReader
         ' Refills LstLinking with unlinked incoming indicators and, under gbPiSP2, rebuilds the
         ' cached view of target indicators.
         Dim lv As ListViewItem
@@ -193,16 +193,16 @@ Public Class frmIMP_IndMatch
             ' ImportINDMapping. That method filters this view.
             clsImpMapping.mdvAvailIND = goIMP_ConnectionTarget.ExtractDataView(goIMP_QueriesTarget.getUnlinkedTarget("IND"))
         End If
-        drv2 = goIMP_ConnectionTarget.ExecuteReader(goIMP_QueriesTarget.getUnlinkedTarget("IND"), CommandBehavior.Default)
+        drTarget = goIMP_ConnectionTarget.ExecuteReader(goIMP_QueriesTarget.getUnlinkedTarget("IND"), CommandBehavior.Default)
 
-        With drv2
+        With drTarget
             If .HasRows Then
                 Do While .Read
                     lv = New ListViewItem
                     ' Column 3 is kept as the Tag and used as the indicator key in the Apply
                     ' queries; column 4 is the displayed name.
-                    lv.Tag = drv2(3)
-                    lv.Text = drv2(4)
+                    lv.Tag = drTarget(3)
+                    lv.Text = drTarget(4)
                     Me.LstLinking.Items.Add(lv)
                 Loop
             End If

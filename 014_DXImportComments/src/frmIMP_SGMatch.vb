@@ -234,7 +234,7 @@ Public Class frmIMP_SGMatch
         Dim sUnmatchLink As String
         Dim MatchInd As Boolean
         Dim RowColl() As DataRow
-        Dim tempIUSNID As String
+        Dim sSubgroupValNId As String
         Dim sSubgroupValGId As String
         Dim sSubgroupVal As String
         Dim tempSubgroupval As String
@@ -271,7 +271,7 @@ Public Class frmIMP_SGMatch
                 End If
 
                 If RowColl.Length > 0 Then
-                    tempIUSNID = ""
+                    sSubgroupValNId = ""
                     ' If several stored mappings match, only the first row is used.
                     sSubgroupValGId = RowColl(0).Item("Subgroup_GID").ToString
                     sSubgroupVal = RowColl(0).Item("Subgroup").ToString
@@ -284,7 +284,7 @@ Public Class frmIMP_SGMatch
                     ' target subgroups.
                     If clsImpMapping.mdvAvailSubgroup.Count > 0 Then
                         ' This NID goes through CInt below, so it must hold integer text.
-                        tempIUSNID = CStr(clsImpMapping.mdvAvailSubgroup(0).Item("Subgroup_VAl_NID"))
+                        sSubgroupValNId = CStr(clsImpMapping.mdvAvailSubgroup(0).Item("Subgroup_VAl_NID"))
 
                         If AppGeneral.gbExcelorMDB Then
                             AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.UpdateStatus("SUB", CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1), AppGeneral2.RemoveQuotes(sSubgroupVal), True))
@@ -294,9 +294,9 @@ Public Class frmIMP_SGMatch
                             ' Here the status flag is mbGidAvailable, while the GID branch at 545
                             ' always passes True.
                             AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.UpdateStatus("SUB", AppGeneral2.RemoveQuotes(CStr(CType(cmbAvalablelist.SelectedItem, ValueDescriptionPair).ItemData).Substring(1)), AppGeneral2.RemoveQuotes(sSubgroupVal), mbGidAvailable))
-                            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.LinkIndicator("SUB", AppGeneral2.RemoveQuotes(cmbAvalablelist.Text), tempIUSNID, False))
-                            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.UpdateIUSUM(AppGeneral2.RemoveQuotes(cmbAvalablelist.Text), CInt(tempIUSNID), 2, True, False))
-                            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.UpdateIUSUM(AppGeneral2.RemoveQuotes(cmbAvalablelist.Text), CInt(tempIUSNID), 2, True, True))
+                            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.LinkIndicator("SUB", AppGeneral2.RemoveQuotes(cmbAvalablelist.Text), sSubgroupValNId, False))
+                            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.UpdateIUSUM(AppGeneral2.RemoveQuotes(cmbAvalablelist.Text), CInt(sSubgroupValNId), 2, True, False))
+                            AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.UpdateIUSUM(AppGeneral2.RemoveQuotes(cmbAvalablelist.Text), CInt(sSubgroupValNId), 2, True, True))
                             AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.UpdateIUSUM_IUSNID(False))
                             AppGeneral.goIMP_ConnectionTarget.ExecuteNonQuery(AppGeneral.goIMP_QueriesTarget.UpdateIUSUM_IUSNID(True))
                         End If
