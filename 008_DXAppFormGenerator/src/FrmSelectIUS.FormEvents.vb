@@ -49,7 +49,7 @@ Partial Public Class FrmSelectIUS
         Try
             Dim QuestionsTable() As DataRow
             Dim sFormula As String = ""
-            Dim aggresive As Boolean = False
+            Dim bAggregate As Boolean = False
             'HANDLE  Edit case
             If mbShowApplyButton = False Then
                 ' With Apply hidden, OK moves to Cancel's place and Cancel moves to Apply's place,
@@ -174,7 +174,7 @@ Partial Public Class FrmSelectIUS
                         ' The aggregate Data_Value is kept whole. Its first comma-separated token
                         ' is the aggregation type, so "SUM,Q1,Q2" selects Sum below.
                         sFormula = drQuestionToEdit.Item("Data_Value").ToString
-                        aggresive = True
+                        bAggregate = True
 
                     Case GRIDTYPEQUESTION
                         bMultypeQuestion = False
@@ -221,7 +221,7 @@ Partial Public Class FrmSelectIUS
 
             ' This runs only for an aggregate question with at least one comma, and only after the
             ' aggregate panel has been shown.
-            If aggresive = True And Split(sFormula, ",").Length > 1 Then
+            If bAggregate = True And Split(sFormula, ",").Length > 1 Then
                 Dim aggType As String = Split(sFormula, ",")(0).ToUpper
                 Select Case aggType
                     Case Is = "SUM"

@@ -1539,8 +1539,8 @@ Module [Global]
     Private Sub GetLngFolderPath()
         ' The language value is relative to gsAppCmdPath, and a trailing "\" is added. Path
         ' C:\Data with value "lng" gives C:\Data\lng\.
-        Dim pie_File As New DI5_INIFile.DI5_IniFileReader(gsAppCmdPath & "/" & DA_APP_SYS_FILE)
-        With pie_File
+        Dim oSysFile As New DI5_INIFile.DI5_IniFileReader(gsAppCmdPath & "/" & DA_APP_SYS_FILE)
+        With oSysFile
             LanguageFolder = gsAppCmdPath & "/" & .GetIniValue("locations", "language") & "/"
         End With
     End Sub
