@@ -136,8 +136,8 @@ Public Class frmIMP_NotesPrefrence
     ' To Apply the grid style
     Private Sub ApplyGridStyle()
         Try
-            Dim ltRSFile As Xml.XmlDocument
-            ltRSFile = GetLanguageFile("")
+            Dim xmlLngFile As Xml.XmlDocument
+            xmlLngFile = GetLanguageFile("")
             Dim ScreenWidth As Integer
             Dim TableName As String
             Dim col As DataColumn
@@ -153,42 +153,42 @@ Public Class frmIMP_NotesPrefrence
                             Case "indicator_name"
                                 .Columns(TableName).Hidden = False
                                 .Columns(TableName).Width = CInt(ScreenWidth * 25 / 100)
-                                .Columns(TableName).Header.Caption = GetLngStringValue(ltRSFile, "INDICATOR")
+                                .Columns(TableName).Header.Caption = GetLngStringValue(xmlLngFile, "INDICATOR")
                                 .Columns(TableName).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
                             Case "subgroup_val"
                                 .Columns(TableName).Hidden = False
                                 .Columns(TableName).Width = CInt(ScreenWidth * 10 / 100)
-                                .Columns(TableName).Header.Caption = GetLngStringValue(ltRSFile, "SUBGROUP")
+                                .Columns(TableName).Header.Caption = GetLngStringValue(xmlLngFile, "SUBGROUP")
                                 .Columns(TableName).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
                             Case "timeperiod"
                                 .Columns(TableName).Hidden = False
                                 .Columns(TableName).Width = CInt(ScreenWidth * 10 / 100)
-                                .Columns(TableName).Header.Caption = GetLngStringValue(ltRSFile, "TIMEPERIOD")
+                                .Columns(TableName).Header.Caption = GetLngStringValue(xmlLngFile, "TIMEPERIOD")
                                 .Columns(TableName).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
                             Case "area_id"
                                 .Columns(TableName).Hidden = False
                                 .Columns(TableName).Width = CInt(ScreenWidth * 10 / 100)
-                                .Columns(TableName).Header.Caption = GetLngStringValue(ltRSFile, "AREAID")
+                                .Columns(TableName).Header.Caption = GetLngStringValue(xmlLngFile, "AREAID")
                                 .Columns(TableName).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
                             Case "area_name"
                                 .Columns(TableName).Hidden = False
                                 .Columns(TableName).Width = CInt(ScreenWidth * 15 / 100)
-                                .Columns(TableName).Header.Caption = GetLngStringValue(ltRSFile, "AREANAME")
+                                .Columns(TableName).Header.Caption = GetLngStringValue(xmlLngFile, "AREANAME")
                                 .Columns(TableName).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
                             Case "data_value"
                                 .Columns(TableName).Hidden = False
                                 .Columns(TableName).Width = CInt(ScreenWidth * 5 / 100)
-                                .Columns(TableName).Header.Caption = GetLngStringValue(ltRSFile, "DATAVALUE")
+                                .Columns(TableName).Header.Caption = GetLngStringValue(xmlLngFile, "DATAVALUE")
                                 .Columns(TableName).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
                             Case "unit_name"
                                 .Columns(TableName).Hidden = False
                                 .Columns(TableName).Width = CInt(ScreenWidth * 10 / 100)
-                                .Columns(TableName).Header.Caption = GetLngStringValue(ltRSFile, "UNIT")
+                                .Columns(TableName).Header.Caption = GetLngStringValue(xmlLngFile, "UNIT")
                                 .Columns(TableName).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
                             Case "ic_name"
                                 .Columns(TableName).Hidden = False
                                 .Columns(TableName).Width = CInt(ScreenWidth * 26 / 100)
-                                .Columns(TableName).Header.Caption = GetLngStringValue(ltRSFile, "SOURCECOMMON")
+                                .Columns(TableName).Header.Caption = GetLngStringValue(xmlLngFile, "SOURCECOMMON")
                                 .Columns(TableName).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
                             Case Else
                                 .Columns(TableName).Hidden = True
@@ -201,7 +201,7 @@ Public Class frmIMP_NotesPrefrence
                         Select Case TableName.ToLower
                             Case "notes"
                                 .Columns(TableName).Width = CInt(ScreenWidth * 25 / 100)
-                                .Columns(TableName).Header.Caption = GetLngStringValue(ltRSFile, "NOTES_NOTES")
+                                .Columns(TableName).Header.Caption = GetLngStringValue(xmlLngFile, "NOTES_NOTES")
                                 .Columns(TableName).CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
                             Case "profile_name"
                                 .Columns(TableName).Width = CInt(ScreenWidth * 15 / 100)
@@ -234,10 +234,10 @@ Public Class frmIMP_NotesPrefrence
                         .Columns("Notes_approved").CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
                     Next
                 End With
-                ltRSFile = Nothing
+                xmlLngFile = Nothing
                 ScreenWidth = Nothing
             End With
-            ltRSFile = Nothing
+            xmlLngFile = Nothing
             ScreenWidth = Nothing
             UltraGrid1.DisplayLayout.Bands(1).Columns("DATABASENAME").NullText = gsIMP_Filename
         Catch ex As Exception
@@ -1124,7 +1124,7 @@ Public Class frmIMP_NotesPrefrence
 
         Try
             If gbExcelorMDB Then
-                Dim tempindarray() As String
+                Dim sarrFilePaths() As String
                 Dim s As String
                 sNodeName = "UT_"
                 Dim TableName As String = ""
@@ -1132,11 +1132,11 @@ Public Class frmIMP_NotesPrefrence
                 Dim LngCode As String = ""
                 Dim TemplateLng As String = String.Empty
 
-                tempindarray = Split(gsExcelfilePath, "{[~]}")
-                s = tempindarray(iLineNo)
+                sarrFilePaths = Split(gsExcelfilePath, "{[~]}")
+                s = sarrFilePaths(iLineNo)
                 Me.Cursor = Cursors.WaitCursor
                 Try
-                    For iLineNo = 0 To tempindarray.Length - 1
+                    For iLineNo = 0 To sarrFilePaths.Length - 1
 
                         SetProgressbar(0, 100)
 
@@ -1145,7 +1145,7 @@ Public Class frmIMP_NotesPrefrence
                         End If
                         goIMP_QueriesSource = New DI5_DAQuery.Queries
 
-                        s = tempindarray(iLineNo)
+                        s = sarrFilePaths(iLineNo)
                         ConnectionSource = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, s, "<db-password>", "", "")
                         sNodeName = ConnectionSource.ExecuteScalar(goIMP_QueriesSource.Import_Prefix) & "_"
                         LngDt = ConnectionSource.ExecuteDataset(goIMP_QueriesSource.GetDefaultLanguages(sNodeName, True)).Tables(0).DefaultView
@@ -1174,11 +1174,11 @@ Public Class frmIMP_NotesPrefrence
 
                         goStatusBar.progressBar.Value = 20
 
-                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_CreateData_DB("TIME", "", tempindarray(iLineNo)))
+                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_CreateData_DB("TIME", "", sarrFilePaths(iLineNo)))
 
                         goStatusBar.progressBar.Value = 30
 
-                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_CreateData_DB("SRC", "", tempindarray(iLineNo)))
+                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_CreateData_DB("SRC", "", sarrFilePaths(iLineNo)))
 
                         goStatusBar.progressBar.Value = 40
 
@@ -1195,11 +1195,11 @@ Public Class frmIMP_NotesPrefrence
 
                         goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.Droptable("DIUS"))
 
-                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_CreateData_DB("FOOTNOTE", "", tempindarray(iLineNo)))
+                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_CreateData_DB("FOOTNOTE", "", sarrFilePaths(iLineNo)))
 
                         goStatusBar.progressBar.Value = 70
 
-                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_CreateData_DB("DATA_DEL", "", tempindarray(iLineNo)))
+                        goIMP_ConnectionTarget.ExecuteNonQuery(goIMP_QueriesTarget.IMP_CreateData_DB("DATA_DEL", "", sarrFilePaths(iLineNo)))
 
                         goStatusBar.progressBar.Value = 80
 
@@ -1357,20 +1357,20 @@ Public Class frmIMP_NotesPrefrence
     End Sub
 
     Public Sub ApplyUserPreferences()
-        Dim ltRSFile As Xml.XmlDocument
+        Dim xmlLngFile As Xml.XmlDocument
         ApplyFont(Me)
-        ltRSFile = GetLanguageFile()
+        xmlLngFile = GetLanguageFile()
         'sets the text of UI controls
         uc_DI5_CaptionBar.diprop_CaptionLeft = "Step 8 - Notes Matching"
 
-        SetToolBarText(ltRSFile, DI5_ToolBar1)
+        SetToolBarText(xmlLngFile, DI5_ToolBar1)
         uc_DI5_NavigationBar1.diprop_SetForms = ArrayFormsName
-        SetNavigationBarText(ltRSFile, uc_DI5_NavigationBar1)
+        SetNavigationBarText(xmlLngFile, uc_DI5_NavigationBar1)
         uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.FINISH_BUTTON) = False
 
         uc_DI5_NavigationBar1.diprop_SetForms = ArrayFormsName
 
-        ltRSFile = Nothing
+        xmlLngFile = Nothing
     End Sub
 
 
