@@ -448,7 +448,7 @@ Partial Public Class FrmSelectIUS
                     ' arrays that stay parallel by index.
                     If _subID.Length = 0 Then
                         _colType = CStr(IIf(strTemp Is Nothing, "", strTemp))
-                        _subID = CStr(GrdSubGroup.Rows(RowCounter).Cells(1).Text)
+                        _subID = GrdSubGroup.Rows(RowCounter).Cells(1).Text
                     Else
                         _colType = _colType & "{{~}}" & CStr(IIf(strTemp Is Nothing, "", strTemp))
                         _subID = _subID & "{{~}}" & GrdSubGroup.Rows(RowCounter).Cells(1).Text

@@ -161,7 +161,7 @@ Public Class frmValidateFormula
 					lComboCounter = lComboCounter + 1
 				Case Else
 					If mtxtQuestions(lTextCounter).Text.Length > 0 Then
-                        sValue = CStr((mtxtQuestions(lTextCounter).Text))
+                        sValue = mtxtQuestions(lTextCounter).Text
 					End If
 					sTemp = sTemp.Replace("'" & mlblQuestions(kp).Text & "'", sValue)
 					lTextCounter = lTextCounter + 1
