@@ -470,7 +470,7 @@ Partial Public Class frmMapping
                 ' DenominatorCol counts data columns, so the row-label column count is added to
                 ' find the grid column. For example, DenominatorCol 2 with 1 label column colors
                 ' grid column 3.
-                iCounter = CInt(drEnu("DenominatorCol")) + CInt(mdtbRows(miTableIndex).Columns.Count)
+                iCounter = CInt(drEnu("DenominatorCol")) + mdtbRows(miTableIndex).Columns.Count
                 ' Starting after the header rows colors only data rows. All cells share one
                 ' Appearance object.
                 For iRowCount As Integer = mdtbCols(miTableIndex).Rows.Count To dgSPO.Rows.Count - 1
