@@ -295,7 +295,7 @@ Module AppGeneral
         ' PURPOSE: Entry point of the program
         '--------------------------------------------------------------------
 
-        Dim ipro() As Process
+        Dim oProcesses() As Process
 
         gsAppLng = ""
         gsAppLngCode = ""
@@ -304,12 +304,12 @@ Module AppGeneral
         ' If the process is already runnning 
         If Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName).Length > 1 Then
             '=========================================================================================================
-            ipro = Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)
+            oProcesses = Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)
             'minimize the running window first...
-            ShowWindowAsync(ipro(0).MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
+            ShowWindowAsync(oProcesses(0).MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
 
             '...then restore it, which brings it in focus
-            ShowWindowAsync(ipro(0).MainWindowHandle, geShowWindowConstants.SW_RESTORE)
+            ShowWindowAsync(oProcesses(0).MainWindowHandle, geShowWindowConstants.SW_RESTORE)
             '=========================================================================================================
             Application.ExitThread()
 
@@ -504,9 +504,9 @@ Module AppGeneral
 
         ' XmlDocument.GetElementById finds only elements whose attribute is declared as an ID type
         ' in the document's DTD.
-        oNode = CType(oxmlLngFile.GetElementById(p_Key.ToUpper), XmlElement)
+        oNode = oxmlLngFile.GetElementById(p_Key.ToUpper)
         If Not oNode Is Nothing Then
-            sString = CType(oNode.Attributes("value").Value, String)
+            sString = oNode.Attributes("value").Value
         End If
 
         '======================================================================================================================
@@ -780,10 +780,10 @@ Module AppGeneral
         End If
 
 
-        oFrmArray(0) = New Frm_dx_SelectDatabase
-        oFrmArray(1) = New Frm_DX_Profiles
-        oFrmArray(2) = New Frm_DX_Classifications
-        oFrmArray(3) = New Frm_DX_Notes
+        oFrmArray(FORM_INDEX.FORM_DX_SELECTDATABASE) = New Frm_dx_SelectDatabase
+        oFrmArray(FORM_INDEX.FORM_DX_PROFILES) = New Frm_DX_Profiles
+        oFrmArray(FORM_INDEX.FORM_DX_CLASSIFICATIONS) = New Frm_DX_Classifications
+        oFrmArray(FORM_INDEX.FORM_DX_NOTES) = New Frm_DX_Notes
 
 
         ' Setting MdiParent requires gFrmMain to be an MDI container. Each step form fills the
@@ -831,21 +831,21 @@ Module AppGeneral
         '--------------------------------------------------------------------
 
         Dim nFontSize As Integer = 100
-        Dim sText1 As String = ""
+        Dim sLngText As String = ""
 
         If sText.Length > 0 Then
-            sText1 = GetLngStringValue(GetLanguageFile(), sText.ToUpper)
+            sLngText = GetLngStringValue(GetLanguageFile(), sText.ToUpper)
 
         End If
 
         If sExtraText.Length > 0 Then
-            If sText1.Length > 0 Then
-                oLblPanelCtrl.dimet_SetText(sText1 & " (" & sExtraText & ")", gsAppFontName, giAppFontSize, giAppFontStyle, gbRTL, nFontSize)
+            If sLngText.Length > 0 Then
+                oLblPanelCtrl.dimet_SetText(sLngText & " (" & sExtraText & ")", gsAppFontName, giAppFontSize, giAppFontStyle, gbRTL, nFontSize)
             Else
                 oLblPanelCtrl.dimet_SetText(sExtraText, gsAppFontName, giAppFontSize, giAppFontStyle, gbRTL, nFontSize)
             End If
         Else
-            oLblPanelCtrl.dimet_SetText(sText1, gsAppFontName, giAppFontSize, giAppFontStyle, gbRTL, nFontSize)
+            oLblPanelCtrl.dimet_SetText(sLngText, gsAppFontName, giAppFontSize, giAppFontStyle, gbRTL, nFontSize)
         End If
 
     End Sub
@@ -1253,35 +1253,35 @@ Module AppGeneral
 
             Case "Frm_DX_SelectDatabase"
                 frmMain.ResetMDIForm()
-                iCurrentFormIndex = 0
+                iCurrentFormIndex = FORM_INDEX.FORM_DX_SELECTDATABASE
 
             Case "Frm_DX_Profiles"
                 frmMain.ResetMDIForm()
-                iCurrentFormIndex = 1
+                iCurrentFormIndex = FORM_INDEX.FORM_DX_PROFILES
 
             Case "Frm_DX_Classifications"
                 If gsProfileNId = "" Then
                     showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
-                    iCurrentFormIndex = 1
+                    iCurrentFormIndex = FORM_INDEX.FORM_DX_PROFILES
                 Else
                     frmMain.ResetMDIForm()
-                    iCurrentFormIndex = 2
+                    iCurrentFormIndex = FORM_INDEX.FORM_DX_CLASSIFICATIONS
                 End If
 
             ' Classifications are reloaded first so the row count reflects the current profile.
             ' Without a profile the user is sent back to step 2, and with no classification rows
             ' back to step 3.
             Case "Frm_DX_Notes"
-                CType(oFrmArray(2), Frm_DX_Classifications).GetClassifications("")
+                CType(oFrmArray(FORM_INDEX.FORM_DX_CLASSIFICATIONS), Frm_DX_Classifications).GetClassifications("")
                 If gsProfileNId = "" Then
                     showMsg(geMessageStrings.INVALID_USER, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
-                    iCurrentFormIndex = 1
-                ElseIf CType(oFrmArray(2), Frm_DX_Classifications).UltraGridInd.Rows.Count < 1 Then
+                    iCurrentFormIndex = FORM_INDEX.FORM_DX_PROFILES
+                ElseIf CType(oFrmArray(FORM_INDEX.FORM_DX_CLASSIFICATIONS), Frm_DX_Classifications).UltraGridInd.Rows.Count < 1 Then
                     showMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
-                    iCurrentFormIndex = 2
+                    iCurrentFormIndex = FORM_INDEX.FORM_DX_CLASSIFICATIONS
                 Else
                     frmMain.SetToRight()
-                    iCurrentFormIndex = 3
+                    iCurrentFormIndex = FORM_INDEX.FORM_DX_NOTES
 
                     CType(oFrmArray(iCurrentFormIndex), Frm_DX_Notes).SetUCTProperties("", "")
 
@@ -1350,24 +1350,24 @@ Module AppGeneral
         ' PURPOSE: Set the selection list
         ' PARAMETERS: oXML, oUC_DI5SelectionList
         '--------------------------------------------------------------------
-        Dim oXML1 As XmlDocument = GetLanguageFile()
+        Dim oLngXML As XmlDocument = GetLanguageFile()
 
         With oUC_DI5SelectionList
             'SET THE CAPTIONS
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oXML1, "Available"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oXML1, "Selected"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oXML1, "Files"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oXML1, "Remove all"))
-            If GetLngStringValue(oXML1, "REMOVEHIGHLIGHTED").Length = 0 Then
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.AvailableList, GetLngStringValue(oLngXML, "Available"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectedList, GetLngStringValue(oLngXML, "Selected"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.FileList, GetLngStringValue(oLngXML, "Files"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveAllButton, GetLngStringValue(oLngXML, "Remove all"))
+            If GetLngStringValue(oLngXML, "REMOVEHIGHLIGHTED").Length = 0 Then
                 .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, "#Remove highlighted")
             Else
-                .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oXML1, "REMOVEHIGHLIGHTED"))
+                .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.RemoveHighlighted, GetLngStringValue(oLngXML, "REMOVEHIGHLIGHTED"))
             End If
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oXML1, "Select all"))
-            If GetLngStringValue(oXML1, "SELECTHIGHLIGHTED").Length = 0 Then
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectAllButton, GetLngStringValue(oLngXML, "Select all"))
+            If GetLngStringValue(oLngXML, "SELECTHIGHLIGHTED").Length = 0 Then
                 .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, "#Select highlighted")
             Else
-                .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oXML1, "SELECTHIGHLIGHTED"))
+                .dimet_SetCaptions(DI5_SelectionList.DI5_SelListCaptionFor.SelectHighlighted, GetLngStringValue(oLngXML, "SELECTHIGHLIGHTED"))
             End If
 
 
@@ -1803,7 +1803,7 @@ Module AppGeneral
             showMsg(geMessageStrings.LANGUAGE_FILE_NOT_FOUND, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK)
             ' When the language file is missing, the DIInfo navigation button is enabled again and
             ' no process starts.
-            CType(oFrmArray(3), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
+            CType(oFrmArray(FORM_INDEX.FORM_DX_NOTES), Frm_DX_Notes).uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT_BUTTON) = True
             Exit Sub
         End If
 
