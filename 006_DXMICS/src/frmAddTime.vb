@@ -25,7 +25,7 @@ Public Class frmAddTime
 
 #End Region
 
-    Private Sub FrmDE_AddDate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAddTime_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.AcceptButton = Me.btnOk
         Me.CancelButton = Me.btnCancel
         formActivate()

@@ -34,7 +34,7 @@ Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
         InitializeComponent()
         Mirrored = AppGeneral.RTL
     End Sub
-    Private Sub DI5_ImportMappingInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmImportMappingInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' loadListVew reads its path from this text box, so the path must be set before the call
         ' below.
         txtDBSelection.Text = gsMainDatabaseFile
@@ -54,7 +54,7 @@ Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
         End If
         ApplyLanguageSettings()
     End Sub
-    Private Sub DI5_ImportMappingInfo_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmImportMappingInfo_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
     End Sub
     ''' <summary>
     ''' The form is only hidden, so loaded lists and selections persist into the next showing.

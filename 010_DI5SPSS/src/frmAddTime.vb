@@ -15,7 +15,7 @@ Public Class frmAddTime : Inherits GaltaRio.Lib.DI_LibRTL.RTLForm
 
 #Region " FormEvents "
 
-    Private Sub FrmDE_AddDate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAddTime_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.AcceptButton = btnOk
         Me.CancelButton = btnCancel
         AppGeneral.goFrmMain.Cursor = System.Windows.Forms.Cursors.Default

@@ -38,8 +38,8 @@ Public Class frmImportMappingInfo
     End Sub
 #End Region
 
-#Region "DI5_ImportMappingInfo_Load"
-    Private Sub DI5_ImportMappingInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+#Region "frmImportMappingInfo_Load"
+    Private Sub frmImportMappingInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         goFrmMain.Cursor = Cursors.Default
         ' LoadListVew reads the path from this text box, so the path must be set before the call.
