@@ -36,7 +36,7 @@ Module AppGeneral
 
     Public goDE_Queries As Queries
 
-    Public gsServerType As DBServerType
+    Public geServerType As DBServerType
     Public gsUserName As String
     Public gsPassword As String
     Private oXMLReader As DI5_IniFileReader
@@ -866,7 +866,7 @@ Module AppGeneral
         oRegIni = New DI5_IniFileReader(gsDAAppPath & "/" & DA_APP_PREF_FILE)
 
         sSectionName = "database"
-        oRegIni.SetIniValue(sSectionName, "servertype", CInt(gsServerType).ToString)
+        oRegIni.SetIniValue(sSectionName, "servertype", CInt(geServerType).ToString)
         oRegIni.SetIniValue(sSectionName, "location", CInt(geDBLocation).ToString)
         oRegIni.SetIniValue(sSectionName, "dbsource", gsDBSource)
         oRegIni.SetIniValue(sSectionName, "selecteddbname", gsDBFilepath)
@@ -1180,7 +1180,7 @@ Module AppGeneral
         '--------------------------------------------------------------------
         If geDBLocation <> DBLocation.online Then Exit Sub
         Dim sSQL As String = ""
-        If gsServerType = DBServerType.MySql Then Exit Sub
+        If geServerType = DBServerType.MySql Then Exit Sub
 
         ' BACKUP LOG ... WITH TRUNCATE_ONLY is SQL Server syntax, and the connection must be an
         ' OleDbConnection for the cast. Only online databases other than MySQL reach this line.
@@ -1690,7 +1690,7 @@ Module AppGeneral
     ''' Offline, the [selections] entries are cleared only when the stored dbname differs from
     ''' gsSelectedDatabasePath. Online, they are cleared only when dbname, dbsource and
     ''' selecteddbname all differ, because the three tests are joined with And. An offline call also
-    ''' sets the global gsServerType to MSAccess, and a Sybase server type is stored as "0".
+    ''' sets the global geServerType to MSAccess, and a Sybase server type is stored as "0".
     ''' </summary>
     Friend Sub SavePrefrences(ByVal sPath As String)
         '--------------------------------------------------------------------
@@ -1727,13 +1727,13 @@ Module AppGeneral
 
         sSectionName = "database"
 
-        If geDBLocation = DBLocation.offline Then gsServerType = DBServerType.MsAccess
+        If geDBLocation = DBLocation.offline Then geServerType = DBServerType.MsAccess
 
-        If gsServerType = DBServerType.Sybase Then
+        If geServerType = DBServerType.Sybase Then
 
             oRegIni.SetIniValue(sSectionName, "servertype", "0")
         Else
-            oRegIni.SetIniValue(sSectionName, "servertype", CInt(gsServerType).ToString)
+            oRegIni.SetIniValue(sSectionName, "servertype", CInt(geServerType).ToString)
 
         End If
 

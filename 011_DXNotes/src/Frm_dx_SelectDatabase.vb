@@ -464,10 +464,10 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
 
             gsOnlineDataPrefix = SelectedOnlineDbTag
 
-            gsServerType = CInt(ini.GetIniValue("onlinedb", "db" + SelectedOnlineConn + ".data_type"))
+            geServerType = CInt(ini.GetIniValue("onlinedb", "db" + SelectedOnlineConn + ".data_type"))
             gsUserName = ini.GetIniValue("onlinedb", "db" + SelectedOnlineConn + ".uid")
             gsPassword = ini.GetIniValue("onlinedb", "db" + SelectedOnlineConn + ".pwd")
-            goDE_DB = New DataBase(gsServerType, gsConnectionName, gsPassword, gsDBSource, gsUserName)
+            goDE_DB = New DataBase(geServerType, gsConnectionName, gsPassword, gsDBSource, gsUserName)
         End If
 
 
@@ -575,7 +575,7 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
             ShowErrorMessage(ex)
         End Try
         If geDBLocation = AppGeneral.DBLocation.offline Then
-            gsServerType = DBServerType.MsAccess
+            geServerType = DBServerType.MsAccess
             gsUserName = ""
             gsPassword = "<ACCESS_DB_PASSWORD>"
             gsLastSelectedFile = sSelectedDatabasePath
@@ -623,28 +623,28 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
         For i = 0 To dsLanguage.Tables(0).Rows.Count - 1
             sLanguage = dsLanguage.Tables(0).Rows(i).Item(1).ToString()
             If geDBLocation = AppGeneral.DBLocation.online Then
-                sQuery = goDE_Queries.CreateNotes(True, gsTblPrefix, sLanguage, gsServerType)
+                sQuery = goDE_Queries.CreateNotes(True, gsTblPrefix, sLanguage, geServerType)
             Else
                 sQuery = goDE_Queries.CreateNotes(False, gsTblPrefix, sLanguage, -1)
             End If
             goDE_DB.ExecuteNonQuery(sQuery)
 
             If geDBLocation = AppGeneral.DBLocation.online Then
-                sQuery = goDE_Queries.CreateClassification(True, gsTblPrefix, sLanguage, gsServerType)
+                sQuery = goDE_Queries.CreateClassification(True, gsTblPrefix, sLanguage, geServerType)
             Else
                 sQuery = goDE_Queries.CreateClassification(False, gsTblPrefix, sLanguage, -1)
             End If
             goDE_DB.ExecuteNonQuery(sQuery)
         Next
         If geDBLocation = AppGeneral.DBLocation.online Then
-            sQuery = goDE_Queries.CreateProfile(True, gsTblPrefix, sLanguage, gsServerType)
+            sQuery = goDE_Queries.CreateProfile(True, gsTblPrefix, sLanguage, geServerType)
         Else
             sQuery = goDE_Queries.CreateProfile(False, gsTblPrefix, sLanguage, -1)
         End If
         goDE_DB.ExecuteNonQuery(sQuery)
 
         If geDBLocation = AppGeneral.DBLocation.online Then
-            sQuery = goDE_Queries.CreateNotesData(True, gsTblPrefix, sLanguage, gsServerType)
+            sQuery = goDE_Queries.CreateNotesData(True, gsTblPrefix, sLanguage, geServerType)
         Else
             sQuery = goDE_Queries.CreateNotesData(False, gsTblPrefix, sLanguage, -1)
         End If

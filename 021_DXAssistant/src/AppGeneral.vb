@@ -182,7 +182,7 @@ Module AppGeneral
     Public gdtbTopicSection As System.Data.DataTable
     Public giUser_Nid As Integer
     Public geUserAccess As AccessTo
-    Public gsServerType As DI5_DB.DBServerType
+    Public geServerType As DI5_DB.DBServerType
     Public gsUserName As String
     Public gsPassword As String
     Public giWidth As Integer
@@ -1121,15 +1121,15 @@ Module AppGeneral
 
         ' An offline database is always an Access file, whatever server type was chosen before.
         If geDBLocation = DBLocation.offline Then
-            gsServerType = DI5_DB.DBServerType.MsAccess
+            geServerType = DI5_DB.DBServerType.MsAccess
         End If
 
         ' The value 0 is also what ConnectDB maps to SqlServer, so SqlExpress and SqlServer are
         ' saved under the same code.
-        If gsServerType = DI5_DB.DBServerType.SqlExpress Then
+        If geServerType = DI5_DB.DBServerType.SqlExpress Then
             oXMLPrefFileReader.SetIniValue(sSection, "servertype", "0")
         Else
-            oXMLPrefFileReader.SetIniValue(sSection, "servertype", CInt(gsServerType).ToString)
+            oXMLPrefFileReader.SetIniValue(sSection, "servertype", CInt(geServerType).ToString)
         End If
 
         oXMLPrefFileReader.SetIniValue(sSection, "location", CInt(geDBLocation).ToString)

@@ -361,10 +361,10 @@ Public Class frmSelectDatabase
             gsDBSource = oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".data_source")
             gsOnlineDataPrefix = SelectedOnlineDbTag
             dbPath = sDBName
-            gsServerType = CInt(oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".data_type"))
+            geServerType = CInt(oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".data_type"))
             gsUserName = oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".uid")
             gsPassword = oPreference.GetIniValue("onlinedb", "db" & SelectedOnlineConn & ".pwd")
-            goDE_DB = New DataBase(gsServerType, gsConnectionName, gsPassword, gsDBSource, gsUserName)
+            goDE_DB = New DataBase(geServerType, gsConnectionName, gsPassword, gsDBSource, gsUserName)
         End If
         Try
             dv = goDE_DB.ExecuteDataset(goDE_Queries.DE_GetDatabase).Tables(0).DefaultView

@@ -504,9 +504,9 @@ Public Class frmTopics
                         lsEBookTable = AppGeneral.gsTblPrefix & "Assistant_eBook_" & lodrWrRow("Language_Code").ToString
                         lsTopicTable = AppGeneral.gsTblPrefix & "Assistant_Topic_" & lodrWrRow("Language_Code").ToString
                         Try
-                            goDE_DB.ExecuteNonQuery(goDE_Queries.CreateAssistantEBookTbl(lsEBookTable, True, AppGeneral.gsServerType))
-                            goDE_DB.ExecuteNonQuery(goDE_Queries.CreateAssistantTbl(lsAssistantTblName, True, AppGeneral.gsServerType))
-                            goDE_DB.ExecuteNonQuery(goDE_Queries.CreateAssistantTopicTbl(lsTopicTable, True, AppGeneral.gsServerType))
+                            goDE_DB.ExecuteNonQuery(goDE_Queries.CreateAssistantEBookTbl(lsEBookTable, True, AppGeneral.geServerType))
+                            goDE_DB.ExecuteNonQuery(goDE_Queries.CreateAssistantTbl(lsAssistantTblName, True, AppGeneral.geServerType))
+                            goDE_DB.ExecuteNonQuery(goDE_Queries.CreateAssistantTopicTbl(lsTopicTable, True, AppGeneral.geServerType))
                         Catch ex As Exception
                             AppGeneral.ShowErrorMessage(ex)
                         End Try
