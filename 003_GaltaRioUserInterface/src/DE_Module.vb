@@ -286,7 +286,7 @@ Module DE_Module
         End Using
     End Sub
 
-    Public Function ShowMessage1(ByVal sMsg As String) As Object
+    Public Function ShowMessage(ByVal sMsg As String) As Object
         MsgBox(sMsg)
 
     End Function

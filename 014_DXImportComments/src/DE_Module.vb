@@ -315,7 +315,7 @@ Public Module DE_Module
         oCtrl.BackColor = odispColor
 
     End Sub
-    Public Sub ShowMessage1(ByVal sMsg As String)
+    Public Sub ShowMessage(ByVal sMsg As String)
         MsgBox(sMsg)
     End Sub
 
