@@ -192,7 +192,7 @@ Public Class frmSPT_Options
         Try
             msTablePrefix = goUserSelection_SPT.DataPrefix
             msLngCode = goUserSelection_SPT.DefaultLanguage
-            goSPT_SrcDB = New DataBase(DBServerType.MsAccess, gsSPT_DbFldrPath, "unitednations2000", "", "")
+            goSPT_SrcDB = New DataBase(DBServerType.MsAccess, gsSPT_DbFldrPath, System.Configuration.ConfigurationManager.AppSettings("SPT_DB_PWD"), "", "")
             moDA_SrcQueries = New DI5_DAQuery.Queries()
             ' Drops the last character of the data prefix, e.g. "ab_" becomes "ab". A failure
             ' anywhere in this Try leaves iMaxLevel at 1, so the list still gets one level.

@@ -17,14 +17,15 @@ Public Class DI5_RegistryUpdate
     ''' </summary>
     Private miVersion As Integer = -1
 
-    'HARD-CODED OL_DB Strings (that can never change throughout all DevInfo versions)
+    'HARD-CODED OL_DB Strings (that can never change throughout all DevInfo versions); the
+    'online database's name and login are the host program's settings (appSettings of its .config)
     Private Const TBL_PREFIX As String = "UT"
     Private Const TBL_DEF_LNG As String = "en"
     Private Const OL_DB_TYPE As Integer = 0 '0 = SQL Server, 1 = MS-Access
     Private Const OL_DB_SERVER As String = "203.0.113.10"
-    Private Const OL_DB_NAME As String = "devinfobetainfo"
-    Private Const OL_DB_UN As String = "dbuser01"
-    Private Const OL_DB_PWD As String = "<ONLINE_DB_PASSWORD>"
+    Private Shared ReadOnly OL_DB_NAME As String = System.Configuration.ConfigurationManager.AppSettings("OL_DB_NAME")
+    Private Shared ReadOnly OL_DB_UN As String = System.Configuration.ConfigurationManager.AppSettings("OL_DB_UN")
+    Private Shared ReadOnly OL_DB_PWD As String = System.Configuration.ConfigurationManager.AppSettings("OL_DB_PWD")
 #End Region
 
 #Region "Events"
