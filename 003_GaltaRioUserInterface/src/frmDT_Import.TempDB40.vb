@@ -71,40 +71,40 @@ Partial Public Class frmDT_Import
             'Indicator
             AppGeneral2.CreateLinkTable(sTempDBFlName, sDI4DB, "LNK_Ind", "Indicator" & sLng, oDBDI5)
             iCounter = 0
-' Repeats the count until the link returns at least one row, so copying only starts once the
-' linked table can be read. An empty source Indicator table keeps this loop running, as do the
-' same loops for Unit, Subpop, IUS, Area and the sector tables below.
+' CreateLinkTable returns once the link has been read, and the count throws if it cannot be
+' read, so the count only repeats on a value below zero. An empty source table (count 0) goes
+' on like one with rows, here and in the same loops for Unit, Subpop, IUS, Area and sectors.
 wait_Ind:
             iCounter = oDBDI5.ExecuteScalar("SELECT count(*) FROM [LNK_Ind]")
-            If iCounter <= 0 Then GoTo wait_Ind
+            If iCounter < 0 Then GoTo wait_Ind
             iProgressBar += 5 : AppGeneral.goStatusBar.progressBar.Value = iProgressBar
             'Unit
             AppGeneral2.CreateLinkTable(sTempDBFlName, sDI4DB, "LNK_Unit", "Unit" & sLng, oDBDI5)
             iCounter = 0
 wait_Unit:
             iCounter = oDBDI5.ExecuteScalar("SELECT count(*) FROM LNK_Unit")
-            If iCounter <= 0 Then GoTo wait_Unit
+            If iCounter < 0 Then GoTo wait_Unit
             iProgressBar += 5 : AppGeneral.goStatusBar.progressBar.Value = iProgressBar
             'Subpop
             AppGeneral2.CreateLinkTable(sTempDBFlName, sDI4DB, "LNK_SP", "Subpop" & sLng, oDBDI5)
             iCounter = 0
 wait_SP:
             iCounter = oDBDI5.ExecuteScalar("SELECT count(*) FROM LNK_SP")
-            If iCounter <= 0 Then GoTo wait_SP
+            If iCounter < 0 Then GoTo wait_SP
             iProgressBar += 5 : AppGeneral.goStatusBar.progressBar.Value = iProgressBar
             'IUS
             AppGeneral2.CreateLinkTable(sTempDBFlName, sDI4DB, "LNK_IUS", "Indicator_Unit_Subpop", oDBDI5)
             iCounter = 0
 wait_IUS:
             iCounter = oDBDI5.ExecuteScalar("SELECT count(*) FROM LNK_IUS")
-            If iCounter <= 0 Then GoTo wait_IUS
+            If iCounter < 0 Then GoTo wait_IUS
             iProgressBar += 5 : AppGeneral.goStatusBar.progressBar.Value = iProgressBar
             'Area
             AppGeneral2.CreateLinkTable(sTempDBFlName, sDI4DB, "LNK_Area", "Area" & sLng, oDBDI5)
             iCounter = 0
 wait_area:
             iCounter = oDBDI5.ExecuteScalar("SELECT count(*) FROM LNK_Area")
-            If iCounter <= 0 Then GoTo wait_area
+            If iCounter < 0 Then GoTo wait_area
             iProgressBar += 5 : AppGeneral.goStatusBar.progressBar.Value = iProgressBar
 
 
@@ -112,28 +112,28 @@ wait_area:
             iCounter = 0
 wait_s1:
             iCounter = oDBDI5.ExecuteScalar("SELECT count(*) FROM LNK_S1")
-            If iCounter <= 0 Then GoTo wait_s1
+            If iCounter < 0 Then GoTo wait_s1
             iProgressBar += 5 : AppGeneral.goStatusBar.progressBar.Value = iProgressBar
 
             AppGeneral2.CreateLinkTable(sTempDBFlName, sDI4DB, "LNK_S2", "SectorLabel2" & sLng, oDBDI5)
             iCounter = 0
 wait_s2:
             iCounter = oDBDI5.ExecuteScalar("SELECT count(*) FROM LNK_S2")
-            If iCounter <= 0 Then GoTo wait_s2
+            If iCounter < 0 Then GoTo wait_s2
             iProgressBar += 5 : AppGeneral.goStatusBar.progressBar.Value = iProgressBar
 
             AppGeneral2.CreateLinkTable(sTempDBFlName, sDI4DB, "LNK_S", "Sector", oDBDI5)
             iCounter = 0
 wait_s:
             iCounter = oDBDI5.ExecuteScalar("SELECT count(*) FROM LNK_S")
-            If iCounter <= 0 Then GoTo wait_s
+            If iCounter < 0 Then GoTo wait_s
             iProgressBar += 5 : AppGeneral.goStatusBar.progressBar.Value = iProgressBar
 
             AppGeneral2.CreateLinkTable(sTempDBFlName, sDI4DB, "LNK_IS", "Indicator_Sector", oDBDI5)
             iCounter = 0
 wait_IS:
             iCounter = oDBDI5.ExecuteScalar("SELECT count(*) FROM LNK_IS")
-            If iCounter <= 0 Then GoTo wait_IS
+            If iCounter < 0 Then GoTo wait_IS
             iProgressBar += 5 : AppGeneral.goStatusBar.progressBar.Value = iProgressBar
 
 
