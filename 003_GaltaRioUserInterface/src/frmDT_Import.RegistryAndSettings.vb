@@ -144,8 +144,8 @@ Partial Public Class frmDT_Import
     With lstImportIUS
       .ContextMenu = AppGeneral.gfrmMain.mnuCTX
 
-      ' The sFor keys must match the values SetFormTypeAndOption assigns to mSelectedFor. A key
-      ' with no Case adds no columns.
+      ' The sFor keys are the list kinds that the Fill routines pass (SG_VALUES where
+      ' SetFormTypeAndOption sets mSelectedFor to SG_VAL). A key with no Case adds no columns.
       Select Case sFor
          'Start D4179: List box interface to work with table interface and name change.
         Case "IND" ' Only Indicators
