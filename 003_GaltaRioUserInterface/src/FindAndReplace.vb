@@ -176,16 +176,17 @@ Public Class FindAndReplace
         bExitFor = False
 
         With moDataGrid
-            ' A single find stops at the first match in any column. mifindTxtIndex is shared
-            ' across columns, so the next find starts from the row after the match and goes
-            ' back to the first column.
+            ' A single find stops at the first match in any column. The next find goes on in
+            ' the column of that match (miCols) from the row after it, and searches each later
+            ' column from row 0.
             If iCols = -1 Then
                 For i = 0 To .DisplayLayout.Bands(0).Columns.Count - 1
-                    If .DisplayLayout.Bands(0).Columns.Item(i).Hidden <> True Then
+                    If .DisplayLayout.Bands(0).Columns.Item(i).Hidden <> True AndAlso (i >= miCols OrElse mifindTxtIndex = 0) Then
                         findTEXT(findTxt, i, findAllTxt, matchCase, matchWholeWord, matchWordOnly, replaceAllTxt, replaceTxt, check_FoundTxt, bExitFor, findCounter)
                         If bExitFor Then
                             Exit For
                         End If
+                        mifindTxtIndex = 0
                     End If
                 Next
             Else

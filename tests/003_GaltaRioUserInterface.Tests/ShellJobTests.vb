@@ -296,6 +296,20 @@ Public Class ShellJobTests
     End Sub
 
     <Fact>
+    Public Sub ASingleFindInEveryColumnFindsALaterColumnsMatchInAnEarlierRow()
+        Dim oTable As New DataTable
+        oTable.Columns.Add("A") : oTable.Columns.Add("B")
+        oTable.Rows.Add("x", "cat") : oTable.Rows.Add("cat", "x")
+        Dim oGrid As New Infragistics.Win.UltraWinGrid.UltraGrid With {.DataSource = oTable}
+        Dim oFind As New FindAndReplace(oGrid, True)
+        GetType(FindAndReplace).GetField("moDataGrid", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oFind, oGrid)
+        DataAdmin2.Invoke(oFind, "mFrmFindAndReplace_findValue", "cat", frmFindAndReplace.SearchColumn.SourceColumn, False, False, False, False, False, "")
+        Assert.True(oGrid.Rows(1).Cells(0).Selected)
+        DataAdmin2.Invoke(oFind, "mFrmFindAndReplace_findValue", "cat", frmFindAndReplace.SearchColumn.SourceColumn, False, False, False, False, False, "")
+        Assert.True(oGrid.Rows(0).Cells(1).Selected)
+    End Sub
+
+    <Fact>
     Public Sub ContextCommandsSelectAndUnselectTheListItems()
         Dim oMenu As ContextMenu = CType(DataAdmin2.Member(mo.Main, "mnuCTX"), ContextMenu)
         Dim oList As New ListView With {.CheckBoxes = True}
