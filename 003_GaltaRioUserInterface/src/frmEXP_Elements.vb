@@ -113,8 +113,9 @@ Public Class frmEXP_Elements
     ''' </summary>
     Private Sub frmEXP_Elements_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         bProcessing = True
-        ' The Time and Source tabs are enabled only while gbEXP_SelectedDatabase is False.
-        If AppGeneral.gbEXP_SelectedDatabase = False Then
+        ' The Time and Source tabs are enabled only while gbEXP_SelectedDatabase is True: their
+        ' selections only narrow the data export, which a template has not.
+        If AppGeneral.gbEXP_SelectedDatabase = True Then
             tpTime.Enabled = True
             tbSource.Enabled = True
         Else

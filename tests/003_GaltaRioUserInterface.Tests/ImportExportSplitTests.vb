@@ -261,6 +261,16 @@ Public Class ImportExportSplitTests
     End Sub
 
     <Fact>
+    Public Sub TheElementsStepOfADatabaseEnablesTheTimeTabThatItLetsBePicked()
+        OpenExportDatabase("1", "1")
+        DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "EXP", "frmEXP_Elements")
+        Dim oTabs As TabControl = CType(DataAdmin2.Member(Shown("frmEXP_Elements"), "tbElements"), TabControl)
+        oTabs.SelectedIndex = 3
+        Assert.Equal("tpTime", oTabs.SelectedTab.Name)
+        Assert.True(oTabs.SelectedTab.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub AGridIsWrittenToAWorkbookInTheFormatChosenInTheExportOptions()
         Dim oOptions As New frmExportOptions
         DataAdmin2.OnDialog("frmExportOptions", Sub(oForm)
