@@ -671,7 +671,7 @@ Public Class frmEXP_Elements
                 Case Tabselected.TAB_SG
                     sText = oDrv.Item("Subgroup_Val")
                     sID_Global = oDrv.Item("Subgroup_Val_Global")
-                    sID = oDrv.Item("Unit_NId").ToString
+                    sID = oDrv.Item("Subgroup_Val_NID").ToString
                 Case Tabselected.TAB_TIME
                     sText = oDrv.Item("TimePeriod")
                     sID_Global = "False"

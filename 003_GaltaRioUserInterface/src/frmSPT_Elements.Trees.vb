@@ -152,7 +152,7 @@ Partial Public Class frmSPT_Elements
 				Case Tabselected.TAB_SG
 					sItemStr = dr("Subgroup_Val")
 					sValStr = dr("Subgroup_Val_Global")
-					lsID = dr("Unit_NId").ToString
+					lsID = dr("Subgroup_Val_NID").ToString
 				Case Tabselected.TAB_TIME
 					sItemStr = dr("TimePeriod")
 					' Time periods carry no global flag, so a fixed "False" is stored.
