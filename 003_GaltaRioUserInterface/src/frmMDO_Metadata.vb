@@ -310,7 +310,7 @@ Public Class frmMDO_Metadata
                     sMdFile = gsFldrTemp & "/md.htm"
                     oWord = CreateObject("Word.Application")
                     oDoc = oWord.Documents.Open(gsFldrTemp & "/md.rtf")
-                    oDoc.SaveAs(sMdFile, 7)
+                    oDoc.SaveAs(sMdFile, 8)
                     oDoc.Close()
                     oDoc = Nothing
                     oWord.Quit()

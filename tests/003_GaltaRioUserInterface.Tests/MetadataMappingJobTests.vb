@@ -86,6 +86,20 @@ Public Class MetadataMappingJobTests
         Assert.Equal("", oXml.SelectSingleNode("/Indicator/Source").InnerText)
     End Sub
 
+    <Fact>
+    Public Sub AClassificationsMetadataIsExportedAsHtml()
+        Dim sTemp As String = CStr(DataAdmin2.G("gsFldrTemp"))
+        Using oBox As New RichTextBox With {.Text = "Sector notes"}
+            oBox.SaveFile(sTemp & "/md.rtf")
+        End Using
+        Using oForm As New frmMDO_Metadata
+            Dim oType As FieldInfo = GetType(frmMDO_Metadata).GetField("meMetadataType", BindingFlags.NonPublic Or BindingFlags.Instance)
+            oType.SetValue(oForm, [Enum].Parse(oType.FieldType, "Sector"))
+            DataAdmin2.Invoke(oForm, "ExportMetaData", [Enum].Parse(DataAdmin2.T("ExportData+DI5ExportType"), "HTML"))
+        End Using
+        Assert.StartsWith("<html>", File.ReadAllText(sTemp & "/md.htm"))
+    End Sub
+
     ''' <summary>Opens the map step of a Mapping link after its template is chosen, as Next does once Jet opens it.</summary>
     Private Function MapStep(ByVal sLink As String) As Form
         ClickLink(sLink)
