@@ -336,7 +336,7 @@ Public Class frmDE_UM_Manage
                 Exit For
             End If
         Next
-        lblDBName.Text &= "\" & DE_Module.goUserSelection.SelectedDbName
+        lblDBName.Text = lblDBName.Text.Split("\"c)(0) & "\" & DE_Module.goUserSelection.SelectedDbName
         oXMLDoc = Nothing
     End Sub
 

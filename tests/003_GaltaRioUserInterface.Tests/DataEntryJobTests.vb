@@ -149,6 +149,23 @@ Public Class DataEntryJobTests
     End Sub
 
     <Fact>
+    Public Sub UsersManageNamesTheDatabaseOnceHoweverOftenItsTabIsActivated()
+        DataAdmin2.SetG("gbPiSP2", False)
+        DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DU")
+        Dim oSelect As Form = Loaded("frmDE_UM_Select")
+        PickOnline(oSelect, Nothing, "admin", "secret")
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
+        DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        Dim oManage As Form = Loaded("frmDE_UM_Manage")
+        Dim sName As String = CType(DataAdmin2.Member(oManage, "lblDBName"), Label).Text
+        DataAdmin2.Invoke(oManage, "frmDE_UM_Manage_Load", oManage, EventArgs.Empty)
+        DataAdmin2.Invoke(oManage, "frmDE_UM_Manage_Load", oManage, EventArgs.Empty)
+        oTimer.Stop()
+        Assert.Equal("DBName\Test data", sName)
+        Assert.Equal(sName, CType(DataAdmin2.Member(oManage, "lblDBName"), Label).Text)
+    End Sub
+
+    <Fact>
     Public Sub SaveAsCopiesTheWorkingCopyToTheNewFileBeforeReopeningItWithJet()
         Dim sWork As String = Path.Combine(mo.AppDir, "DE_Temp0.tpl")
         Dim sSaveAs As String = Path.Combine(mo.AppDir, "Saved.mdb")
