@@ -296,6 +296,8 @@ Public Class frmDL_InfoEdit
             sSaveLang = moDL_Queries.Language
             moDL_Queries.Language = msTrgLngCode
 
+            ' Load disposed gDL_SrcDB, so a new connection is opened before the update, as in UpdateXML.
+            gDL_SrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, gDL_newCopiedFile, "<database-password>", "", "")
             gDL_SrcDB.ExecuteNonQuery(moDL_Queries.UpdateMetadataInfo(miElementNId, msElementType, sText))
 
             moDL_Queries.Language = Replace(sSaveLang, "_", "")
