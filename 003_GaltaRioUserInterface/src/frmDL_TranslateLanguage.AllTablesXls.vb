@@ -108,11 +108,13 @@ Partial Public Class frmDL_TranslateLanguage
         Catch ex As Exception
             ShowErrorMessage(ex)
         Finally
-            'release the objects
-            For Each oWb In oApp.Workbooks
-                oWb.Save()
-                oWb.Close(True)
-            Next
+            'release the objects (no workbooks when Excel could not be loaded)
+            If oApp IsNot Nothing Then
+                For Each oWb In oApp.Workbooks
+                    oWb.Save()
+                    oWb.Close(True)
+                Next
+            End If
 
             oExcel.Close()
             currentCulture.CurrentCulture = currentCultureInfo
@@ -131,10 +133,13 @@ Partial Public Class frmDL_TranslateLanguage
             ShowErrorMessage(ex)
         End Try
         goStatusBar.progressBar.Value = 12
-        ' The copied workbook is opened with whatever program is associated with its extension.
-        Dim loProcessStartInfo As New ProcessStartInfo(sTrgFilePath)
-        loProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
-        Dim loProcess As Process = Process.Start(loProcessStartInfo)
+        ' The copied workbook, if the copy was made, is opened with whatever program is
+        ' associated with its extension.
+        If File.Exists(sTrgFilePath) Then
+            Dim loProcessStartInfo As New ProcessStartInfo(sTrgFilePath)
+            loProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
+            Dim loProcess As Process = Process.Start(loProcessStartInfo)
+        End If
         goStatusBar.progressBar.Visible = False
         Cursor = Cursors.Default
     End Sub
@@ -192,7 +197,9 @@ Partial Public Class frmDL_TranslateLanguage
             Finally
                 goStatusBar.progressBar.Visible = False
                 moDA_SrcQueries = Nothing
-                gDL_SrcDB.Dispose()
+                If Not gDL_SrcDB Is Nothing Then
+                    gDL_SrcDB.Dispose()
+                End If
                 gDL_SrcDB = Nothing
             End Try
         End If
