@@ -110,7 +110,9 @@ Partial Public Class frmDL_TranslateLanguage
             Catch ex As Exception
                 AppGeneral.ShowErrorMessage(ex)
             Finally
-                AppGeneral.gDL_SrcDB.Dispose()
+                If Not AppGeneral.gDL_SrcDB Is Nothing Then
+                    AppGeneral.gDL_SrcDB.Dispose()
+                End If
                 dt_tbl_not_exists = Nothing
             End Try
         Next
@@ -212,7 +214,9 @@ Partial Public Class frmDL_TranslateLanguage
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
         Finally
-            AppGeneral.gDL_SrcDB.Dispose()
+            If Not AppGeneral.gDL_SrcDB Is Nothing Then
+                AppGeneral.gDL_SrcDB.Dispose()
+            End If
         End Try
     End Sub
     ''' <summary>
@@ -325,7 +329,9 @@ Partial Public Class frmDL_TranslateLanguage
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
         Finally
-            AppGeneral.gDL_SrcDB.Dispose()
+            If Not AppGeneral.gDL_SrcDB Is Nothing Then
+                AppGeneral.gDL_SrcDB.Dispose()
+            End If
             moDA_SrcQueries = Nothing
         End Try
     End Sub
@@ -374,7 +380,9 @@ Partial Public Class frmDL_TranslateLanguage
                 AppGeneral.ShowErrorMessage(ex)
             Finally
                 AppGeneral.goStatusBar.progressBar.Visible = False
-                AppGeneral.gDL_SrcDB.Dispose()
+                If Not AppGeneral.gDL_SrcDB Is Nothing Then
+                    AppGeneral.gDL_SrcDB.Dispose()
+                End If
                 mSaveValues = False
                 moDA_SrcQueries = Nothing
             End Try
@@ -422,7 +430,9 @@ Partial Public Class frmDL_TranslateLanguage
                 AppGeneral.ShowErrorMessage(ex)
             Finally
                 AppGeneral.goStatusBar.progressBar.Visible = False
-                AppGeneral.gDL_SrcDB.Dispose()
+                If Not AppGeneral.gDL_SrcDB Is Nothing Then
+                    AppGeneral.gDL_SrcDB.Dispose()
+                End If
                 mSaveValues = False
                 DA_Queries = Nothing
             End Try
@@ -443,7 +453,9 @@ Partial Public Class frmDL_TranslateLanguage
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
         Finally
-            AppGeneral.gDL_SrcDB.Dispose()
+            If Not AppGeneral.gDL_SrcDB Is Nothing Then
+                AppGeneral.gDL_SrcDB.Dispose()
+            End If
             DA_Queries = Nothing
         End Try
     End Sub
@@ -549,7 +561,9 @@ Partial Public Class frmDL_TranslateLanguage
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
         Finally
-            AppGeneral.gDL_SrcDB.Dispose()
+            If Not AppGeneral.gDL_SrcDB Is Nothing Then
+                AppGeneral.gDL_SrcDB.Dispose()
+            End If
         End Try
 
     End Function
@@ -596,7 +610,9 @@ Partial Public Class frmDL_TranslateLanguage
             AppGeneral.ShowErrorMessage(ex)
         Finally
             fillTable = Nothing
-            AppGeneral.gDL_SrcDB.Dispose()
+            If Not AppGeneral.gDL_SrcDB Is Nothing Then
+                AppGeneral.gDL_SrcDB.Dispose()
+            End If
             moDA_SrcQueries = Nothing
         End Try
 

@@ -653,7 +653,9 @@ Partial Public Class frmDL_TranslateLanguage
             Catch x As Exception
                 ShowErrorMessage(x)
             Finally
-                gDL_SrcDB.Dispose()
+                If Not gDL_SrcDB Is Nothing Then
+                    gDL_SrcDB.Dispose()
+                End If
                 moDA_SrcQueries = Nothing
             End Try
         End If

@@ -214,7 +214,9 @@ Partial Public Class frmDL_TranslateLanguage
         Catch ex As Exception
             ShowErrorMessage(ex)
         Finally
-            gDL_SrcDB.Dispose()
+            If Not gDL_SrcDB Is Nothing Then
+                gDL_SrcDB.Dispose()
+            End If
         End Try
 
 
@@ -371,7 +373,9 @@ Partial Public Class frmDL_TranslateLanguage
                 drResult.Dispose()
                 drResult = Nothing
             End If
-            gDL_SrcDB.Dispose()
+            If Not gDL_SrcDB Is Nothing Then
+                gDL_SrcDB.Dispose()
+            End If
         End Try
 
         If (tree_parentNode.GetNodeCount(True) > 0) Then
@@ -414,7 +418,9 @@ Partial Public Class frmDL_TranslateLanguage
         Catch ex As Exception
             ShowErrorMessage(ex)
         Finally
-            gDL_SrcDB.Dispose()
+            If Not gDL_SrcDB Is Nothing Then
+                gDL_SrcDB.Dispose()
+            End If
             moDA_SrcQueries = Nothing
         End Try
     End Sub
@@ -491,7 +497,9 @@ Partial Public Class frmDL_TranslateLanguage
         Catch ex As Exception
             ShowErrorMessage(ex)
         Finally
-            gDL_SrcDB.Dispose()
+            If Not gDL_SrcDB Is Nothing Then
+                gDL_SrcDB.Dispose()
+            End If
             moDA_SrcQueries = Nothing
         End Try
 

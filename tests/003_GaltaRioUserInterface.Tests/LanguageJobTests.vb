@@ -347,6 +347,34 @@ Public Class LanguageJobTests
     End Sub
 
     <Fact>
+    Public Sub OkOnAClassificationsInformationOpensItsOwnConnectionToTheDatabaseCopyUpToJet()
+        DataAdmin2.SetG("gDL_trglng", "DI_French [fr]")
+        Dim oEdit As New frmDL_InfoEdit(7, "IC", 0, False)
+        Assert.Contains("OleDbConnection", Assert.ThrowsAny(Of Exception)(Sub() DataAdmin2.Invoke(oEdit, "frmDL_InfoEdit_Load", oEdit, EventArgs.Empty)).ToString())
+        ' The shared connection as Load leaves it: disposed, its connection gone.
+        DataAdmin2.SetG("gDL_SrcDB", Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(DI5_DB.DataBase)))
+        CType(DataAdmin2.Member(oEdit, "rtbEditInfo"), RichTextBox).Text = "Education"
+        Assert.Contains("OleDbConnection", Assert.ThrowsAny(Of Exception)(Sub() DataAdmin2.Invoke(oEdit, "cmdOK_Click", oEdit, EventArgs.Empty)).ToString())
+        oEdit.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ATreeLevelWhoseDatabaseCopyCannotBeOpenedShowsOnlyThatError()
+        Dim sShown As New List(Of String)
+        Try
+            Dim oTr As Form = OpenXmlTranslation()
+            oTr.GetType().GetField("mTablePrefix", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oTr, "UT_")
+            DataAdmin2.SetG("gDL_SrcDB", Nothing)
+            Dim oTimer As Timer = Answer(sShown)
+            Assert.Null(DataAdmin2.Invoke(oTr, "getTreeChildRecords", 1, "", "AREA"))
+            oTimer.Stop()
+            Assert.Contains("OleDb", Assert.Single(sShown))
+        Finally
+            mo.CloseTabs("DL")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ATopicsCellButtonOpensItsIntroductionInTwoEditorsAndReadsTheDatabaseCopyUpToJet()
         Dim sShown As New List(Of String)
         Try
