@@ -60,6 +60,8 @@ Public Class frmDT_AreaBlocks
 	Private moMapFillClr As Color
 	Private moMapBorderClr As Color
 	Private moMapSelClr As Color
+	' Set while the step stays shown, so that only a return from another step loads it again.
+	Private mbLoaded As Boolean = False
 
 #End Region
 
@@ -93,11 +95,18 @@ Public Class frmDT_AreaBlocks
 		End If
 	End Sub
 
+	Private Sub frmDT_AreaBlocks_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
+		If Not Visible Then mbLoaded = False
+	End Sub
+
 	''' <summary>
-	''' Runs on every activation, not just the first. Colours and both map controls are rebuilt,
-	''' and the tree is cleared and reloaded, so any tree selection is lost each time.
+	''' Runs on the first activation after the step is shown, not when a message box closes.
+	''' Colours and both map controls are rebuilt, and the tree is cleared and reloaded, so any
+	''' tree selection is lost then.
 	''' </summary>
 	Private Sub frmDT_AreaBlocks_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+		If mbLoaded Then Exit Sub
+		mbLoaded = True
 		'Initialise the Ini File Reader
 		Dim oReadINI As DI5_INIFile.DI5_IniFileReader
 		oReadINI = New DI5_INIFile.DI5_IniFileReader(AppGeneral.gsAppPath & "/da.xml")
