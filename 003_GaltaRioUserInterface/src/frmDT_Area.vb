@@ -570,7 +570,7 @@ Public Class frmDT_Area
         Dim ret As DI5_MessageBox.frmMessage.Msg_Buttons
         ret = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel)
         If ret = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
-
+            gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked

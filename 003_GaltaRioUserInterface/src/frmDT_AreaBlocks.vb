@@ -238,6 +238,7 @@ Public Class frmDT_AreaBlocks
 		Dim response As frmMessage.Msg_Buttons
 		response = ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing)
 		If response = frmMessage.Msg_Buttons.Yes Then
+			gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
 		End If
 	End Sub
 

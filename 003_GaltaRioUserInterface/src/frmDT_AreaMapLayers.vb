@@ -187,7 +187,7 @@ Public Class frmDT_AreaMapLayers
         If ShowMsg(MessageStrings.Confirm_to_exit, _
                         DI5_MessageBox.frmMessage.Msg_IconType.Question, _
                         DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
-            Exit Sub
+            gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         End If
     End Sub
 
