@@ -411,7 +411,7 @@ Public Class frmDT_IUS_MinMax
                 Next
             End If
             If sCellValue.Length > 0 Then
-                If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.YesToAll Then
+                If AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                     AppGeneral.goDT_DB.ExecuteNonQuery(AppGeneral.goDA_Queries.DB_DeleteIUSSubGroup(sCellValue))
                 End If
             End If
