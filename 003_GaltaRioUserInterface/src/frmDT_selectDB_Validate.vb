@@ -238,7 +238,7 @@ Public Class frmDT_selectDB_Validate : Inherits RTLForm
             Try
                 If IO.File.Exists(msFilename) Then IO.File.Delete(msFilename)
                 IO.File.Copy(gsVLD_TemplateFile, msFilename)
-                IO.File.SetAttributes(gsVLD_TemplateFile, IO.FileAttributes.Normal)
+                IO.File.SetAttributes(msFilename, IO.FileAttributes.Normal)
                 gsVLD_TemplateFile = msFilename
             Catch ex As Exception
                 ShowErrorMessage(ex)
