@@ -155,6 +155,75 @@ Public Class TemplateJobTests
         Next
     End Sub
 
+    ''' <summary>Clicks Yes on the next message box that opens.</summary>
+    Private Shared Function AnswerYes() As Timer
+        Return DataAdmin2.OnDialog("frmMessage", Sub(oBox) CType(oBox.Controls.Find("btnYes", True)(0), Button).PerformClick())
+    End Function
+
+    <Fact>
+    Public Sub AreaStepsCancelConfirmedWithYesClosesTheTemplate()
+        For Each sForm As String In New String() {"frmDT_AreaMapLayers", "frmDT_Area", "frmDT_AreaBlocks"}
+            Dim oForm As Form = OpenStep(sForm)
+            AnswerYes()
+            DataAdmin2.Invoke(oForm, "uc_DI5_NavigationBar1_DINav_Cancel_Clicked")
+            Assert.False(CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages.Cast(Of TabPage)().Any(Function(p) CStr(p.Tag) = "DT"), sForm)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AreaBlocksKeepsItsTreeWhenAMessageBoxCloses()
+        Dim oBlocks As Form = OpenStep("frmDT_AreaBlocks")
+        Dim oTree As TreeView = CType(Ctl(oBlocks, "trvAreas"), TreeView)
+        Dim oNode As TreeNode = oTree.Nodes.Add("Block")
+        ' With no node selected the Add button says so in a box, which re-activates the step as it closes.
+        oTree.SelectedNode = Nothing
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
+        CType(Ctl(oBlocks, "cmdAddUpdate"), Button).PerformClick()
+        oTimer.Dispose()
+        Assert.True(oTree.Nodes.Contains(oNode))
+    End Sub
+
+    <Fact>
+    Public Sub MinMaxDeleteConfirmedWithYesDeletesTheSelectedRows()
+        Dim oMinMax As Form = OpenStep("frmDT_IUS_MinMax")
+        Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = CType(Ctl(oMinMax, "UltraGridIUS"), Infragistics.Win.UltraWinGrid.UltraGrid)
+        Dim oTable As New DataTable
+        For i As Integer = 0 To 11 : oTable.Columns.Add("C" & i) : Next
+        oTable.Rows.Add("7") : oTable.Rows.Add("8")
+        oGrid.DataSource = oTable
+        oGrid.Selected.Rows.Add(oGrid.Rows(0))
+        Dim sTable As String = Text.RegularExpressions.Regex.Match(CObj(DataAdmin2.G("goDA_Queries")).DB_DeleteIUSSubGroup("7"), "FROM (\S+)").Groups(1).Value
+        Dim oDbWas As Object = DataAdmin2.G("goDT_DB"), bSaved As Object = DataAdmin2.G("gbDT_AppSaved")
+        Using oFixture As New MariaDbFixture, oDB As DI5_DB.DataBase = oFixture.Open()
+            oDB.ExecuteNonQuery("CREATE TABLE " & sTable & " (IUSNId INT)")
+            oDB.ExecuteNonQuery("INSERT INTO " & sTable & " VALUES (7), (8)")
+            DataAdmin2.SetG("goDT_DB", oDB)
+            Try
+                AnswerYes()
+                DataAdmin2.Invoke(oMinMax, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 4)
+            Finally
+                DataAdmin2.SetG("goDT_DB", oDbWas)
+                DataAdmin2.SetG("gbDT_AppSaved", bSaved)
+            End Try
+            Assert.Equal("8", CStr(oDB.ExecuteScalar("SELECT GROUP_CONCAT(IUSNId) FROM " & sTable)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ValidationCopiesAReadOnlyDatabaseToAWritableCopy()
+        AnswerAll(Sub() DataAdmin2.Invoke(mo.Main, "RunThisApplication", "VALID"))
+        Dim oValid As Form = mo.Main.MdiChildren.First(Function(f) f.Name = "frmDT_selectDB_Validate")
+        Dim sFile As String = mo.AppDir & "/readonly.mdb", sCopy As String = mo.AppDir & "/Validate_Template.mdb"
+        File.WriteAllText(sFile, "database")
+        File.SetAttributes(sFile, FileAttributes.ReadOnly)
+        DataAdmin2.SetG("gsVLD_TemplateFile", sFile)
+        oValid.GetType().GetField("msFilename", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(oValid, sCopy)
+        DataAdmin2.Invoke(oValid, "copyToTemp")
+        Assert.Equal(sCopy, DataAdmin2.G("gsVLD_TemplateFile"))
+        Assert.Equal(0, CInt(File.GetAttributes(sCopy) And FileAttributes.ReadOnly))
+        Assert.Equal(FileAttributes.ReadOnly, File.GetAttributes(sFile) And FileAttributes.ReadOnly)
+    End Sub
+
     <Fact>
     Public Sub InformationSheetOpensForAnIndicator()
         Dim oInfo As New GaltaRio.UserInterface.frmDT_Information
