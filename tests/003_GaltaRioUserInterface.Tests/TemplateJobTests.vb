@@ -198,10 +198,16 @@ Public Class TemplateJobTests
             oDB.ExecuteNonQuery("CREATE TABLE " & sTable & " (IUSNId INT)")
             oDB.ExecuteNonQuery("INSERT INTO " & sTable & " VALUES (7), (8)")
             DataAdmin2.SetG("goDT_DB", oDB)
+            ' After Yes the grid is read again through OleDb, which shows an error for this connection.
+            Dim oOK As Timer = Nothing
             Try
-                AnswerYes()
+                DataAdmin2.OnDialog("frmMessage", Sub(oBox)
+                                                      oOK = DataAdmin2.AnswerOK()
+                                                      CType(oBox.Controls.Find("btnYes", True)(0), Button).PerformClick()
+                                                  End Sub)
                 DataAdmin2.Invoke(oMinMax, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 4)
             Finally
+                If oOK IsNot Nothing Then oOK.Stop()
                 DataAdmin2.SetG("goDT_DB", oDbWas)
                 DataAdmin2.SetG("gbDT_AppSaved", bSaved)
             End Try
