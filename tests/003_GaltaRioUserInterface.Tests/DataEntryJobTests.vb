@@ -131,8 +131,12 @@ Public Class DataEntryJobTests
         PickOnline(oSelect, Nothing, "admin", "secret")
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-        oTimer.Stop()
         Dim oManage As Form = Loaded("frmDE_UM_Manage")
+        ' Activated again and again, the step names the database once.
+        DataAdmin2.Invoke(oManage, "frmDE_UM_Manage_Load", oManage, EventArgs.Empty)
+        DataAdmin2.Invoke(oManage, "frmDE_UM_Manage_Load", oManage, EventArgs.Empty)
+        oTimer.Stop()
+        Assert.Equal("DBName\Test data", CType(DataAdmin2.Member(oManage, "lblDBName"), Label).Text)
         Dim oGrid As Object = DataAdmin2.Member(oManage, "UltraGridUsers")
         Assert.Equal(2, CType(oGrid.DataSource, DataTable).Rows.Count)
 
@@ -146,23 +150,6 @@ Public Class DataEntryJobTests
         Dim oUsers As DataTable = CType(oGrid.DataSource, DataTable)
         Assert.Equal(3, oUsers.Rows.Count)
         Assert.Equal("T", oUsers.Select("User_Name = 'editor'")(0)("Access_To").ToString)
-    End Sub
-
-    <Fact>
-    Public Sub UsersManageNamesTheDatabaseOnceHoweverOftenItsTabIsActivated()
-        DataAdmin2.SetG("gbPiSP2", False)
-        DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DU")
-        Dim oSelect As Form = Loaded("frmDE_UM_Select")
-        PickOnline(oSelect, Nothing, "admin", "secret")
-        Dim oTimer As Timer = DataAdmin2.AnswerOK()
-        DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-        Dim oManage As Form = Loaded("frmDE_UM_Manage")
-        Dim sName As String = CType(DataAdmin2.Member(oManage, "lblDBName"), Label).Text
-        DataAdmin2.Invoke(oManage, "frmDE_UM_Manage_Load", oManage, EventArgs.Empty)
-        DataAdmin2.Invoke(oManage, "frmDE_UM_Manage_Load", oManage, EventArgs.Empty)
-        oTimer.Stop()
-        Assert.Equal("DBName\Test data", sName)
-        Assert.Equal(sName, CType(DataAdmin2.Member(oManage, "lblDBName"), Label).Text)
     End Sub
 
     <Fact>
