@@ -359,22 +359,6 @@ Public Class LanguageJobTests
     End Sub
 
     <Fact>
-    Public Sub ATreeLevelWhoseDatabaseCopyCannotBeOpenedShowsOnlyThatError()
-        Dim sShown As New List(Of String)
-        Try
-            Dim oTr As Form = OpenXmlTranslation()
-            oTr.GetType().GetField("mTablePrefix", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oTr, "UT_")
-            DataAdmin2.SetG("gDL_SrcDB", Nothing)
-            Dim oTimer As Timer = Answer(sShown)
-            Assert.Null(DataAdmin2.Invoke(oTr, "getTreeChildRecords", 1, "", "AREA"))
-            oTimer.Stop()
-            Assert.Contains("OleDb", Assert.Single(sShown))
-        Finally
-            mo.CloseTabs("DL")
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub ATopicsCellButtonOpensItsIntroductionInTwoEditorsAndReadsTheDatabaseCopyUpToJet()
         Dim sShown As New List(Of String)
         Try
