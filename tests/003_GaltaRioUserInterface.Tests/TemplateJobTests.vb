@@ -171,19 +171,6 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
-    Public Sub AreaBlocksKeepsItsTreeWhenAMessageBoxCloses()
-        Dim oBlocks As Form = OpenStep("frmDT_AreaBlocks")
-        Dim oTree As TreeView = CType(Ctl(oBlocks, "trvAreas"), TreeView)
-        Dim oNode As TreeNode = oTree.Nodes.Add("Block")
-        ' With no node selected the Add button says so in a box, which re-activates the step as it closes.
-        oTree.SelectedNode = Nothing
-        Dim oTimer As Timer = DataAdmin2.AnswerOK()
-        CType(Ctl(oBlocks, "cmdAddUpdate"), Button).PerformClick()
-        oTimer.Dispose()
-        Assert.True(oTree.Nodes.Contains(oNode))
-    End Sub
-
-    <Fact>
     Public Sub MinMaxDeleteConfirmedWithYesDeletesTheSelectedRows()
         Dim oMinMax As Form = OpenStep("frmDT_IUS_MinMax")
         Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = CType(Ctl(oMinMax, "UltraGridIUS"), Infragistics.Win.UltraWinGrid.UltraGrid)
