@@ -154,8 +154,8 @@ Public Class frmDT_SG_Age
 
     End Sub
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
-        ' Only OK closes the tab. Any other answer keeps the form open.
-        If (ShowMsg(MessageStrings.Confirm_to_exit, 2, 3, True, Nothing) = vbOK) Then
+        ' Only Yes closes the tab. Any other answer keeps the form open.
+        If (ShowMsg(MessageStrings.Confirm_to_exit, 2, 3, True, Nothing) = vbYes) Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
 
         End If

@@ -243,7 +243,7 @@ Partial Public Class frmDT_SG_Others
     Private Sub uc_DI5_NavigationBar1_DINav_Cancel_Clicked() Handles uc_DI5_NavigationBar1.DINav_Cancel_Clicked
         Dim iMsgBtnClicked As DI5_MessageBox.frmMessage.Msg_Buttons
         iMsgBtnClicked = ShowMsg(MessageStrings.Confirm_to_exit, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing)
-        If iMsgBtnClicked = DI5_MessageBox.frmMessage.Msg_Buttons.OK Then
+        If iMsgBtnClicked = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
             gfrmMain.RemoveTabPage(gfrmMain.TabControlMain.SelectedTab)
         Else
             Exit Sub

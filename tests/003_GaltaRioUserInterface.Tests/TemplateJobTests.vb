@@ -161,8 +161,8 @@ Public Class TemplateJobTests
     End Function
 
     <Fact>
-    Public Sub AreaStepsCancelConfirmedWithYesClosesTheTemplate()
-        For Each sForm As String In New String() {"frmDT_AreaMapLayers", "frmDT_Area", "frmDT_AreaBlocks"}
+    Public Sub StepsCancelConfirmedWithYesClosesTheTemplate()
+        For Each sForm As String In New String() {"frmDT_AreaMapLayers", "frmDT_Area", "frmDT_AreaBlocks", "frmDT_SG_Others", "frmDT_SG_Age"}
             Dim oForm As Form = OpenStep(sForm)
             AnswerYes()
             DataAdmin2.Invoke(oForm, "uc_DI5_NavigationBar1_DINav_Cancel_Clicked")
