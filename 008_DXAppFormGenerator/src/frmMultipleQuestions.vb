@@ -207,8 +207,12 @@ Public Class frmMultipleQuestions
 
                 Dim tnParent As TreeNode = TreeView1.Nodes(0)
                 iMaxNo = tnParent.Nodes.Count
-                ' Only the highest-numbered page node is removed; with no pages nothing happens.
+                ' Only the highest-numbered page node and its Pages row are removed; with no pages
+                ' nothing happens.
                 If iMaxNo > 0 Then
+                    For Each dr As DataRow In gdtsDSetQuestions.Tables("Pages").Select("Page_No ='" & tnParent.Nodes(iMaxNo - 1).Tag.ToString & "'")
+                        gdtsDSetQuestions.Tables("Pages").Rows.Remove(dr)
+                    Next
                     tnParent.Nodes(iMaxNo - 1).Remove()
                     tnParent.ExpandAll()
                 End If

@@ -233,6 +233,22 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub AssignQuestionsToPages_ADeletedLastPageStaysDeleted()
+        NewDefinition()
+        AddQuestion("Boys", "TBN")
+        [Global].gbReloadDataset = False
+        Dim frm As frmMultipleQuestions = CType([Global].oFormsArray(5), frmMultipleQuestions)
+        Call_(frm, "frmMultipleQuestions_Activated", frm, EventArgs.Empty)
+        ClickToolBar(frm.DI5_ToolBar1, 1)
+        ClickToolBar(frm.DI5_ToolBar1, 1)
+        ClickToolBar(frm.DI5_ToolBar1, 4)
+        ' Coming back to the step rebuilds the tree from the Pages table.
+        Call_(frm, "frmMultipleQuestions_Activated", frm, EventArgs.Empty)
+        Assert.Equal(1, frm.TreeView1.Nodes(0).Nodes.Count)
+        Assert.Single([Global].gdtsDSetQuestions.Tables("Pages").Rows)
+    End Sub
+
+    <Fact>
     Public Sub SaveTheFormDefinition_AddsTheFixedRowsAndHidesJumpTargets()
         NewDefinition()
         AddQuestion("Any children?", "TBN")
