@@ -164,6 +164,8 @@ Public Class pdaAnswerTypePanel
 
         btnValidate.Visible = False
         DisposeAllControls()
+        mbMultiTypeQuestion = False
+        CmbSub.Enabled = True
         Dim bCanLoadSubgroupPanel As Boolean
         Dim bCanLoadAnswerPanel As Boolean
         Dim bCanLoadTextQuestions As Boolean
@@ -192,7 +194,6 @@ Public Class pdaAnswerTypePanel
                 bCanLoadMultipleChoiceQs = False
                 bCanLoadTextQuestions = False
                 bCanLoadAnswerPanel = False
-                mbMultiTypeQuestion = False
                 Select Case CmbType.SelectedValue.ToString
                     Case "TB", "TBN"
                         'Single Choice Question with normal text values

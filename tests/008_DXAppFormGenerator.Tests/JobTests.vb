@@ -153,6 +153,23 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub CalculatedFormula_ChosenAfterACheckboxIsNoMultiChoiceQuestion()
+        NewDefinition()
+        Dim host As New Form
+        Dim pnl As New pdaAnswerTypePanel
+        host.Controls.Add(pnl)
+        ' No database is open here, so each lookup's error box is closed.
+        WithModals(Sub()
+                       host.Show()
+                       pnl.CmbType.SelectedValue = "CH"
+                       pnl.CmbType.SelectedValue = "CALCULATE"
+                   End Sub)
+        Assert.False(CBool(Field(pnl, "mbMultiTypeQuestion")))
+        Assert.True(pnl.CmbSub.Enabled)
+        host.Close()
+    End Sub
+
+    <Fact>
     Public Sub AggregateQuestion_BuildsTheSumFormula()
         NewDefinition()
         AddQuestion("Boys", "TBN")
