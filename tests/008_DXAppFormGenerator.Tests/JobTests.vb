@@ -153,6 +153,23 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub CalculatedFormula_ChosenAfterACheckboxIsNoMultiChoiceQuestion()
+        NewDefinition()
+        Dim host As New Form
+        Dim pnl As New pdaAnswerTypePanel
+        host.Controls.Add(pnl)
+        ' No database is open here, so each lookup's error box is closed.
+        WithModals(Sub()
+                       host.Show()
+                       pnl.CmbType.SelectedValue = "CH"
+                       pnl.CmbType.SelectedValue = "CALCULATE"
+                   End Sub)
+        Assert.False(CBool(Field(pnl, "mbMultiTypeQuestion")))
+        Assert.True(pnl.CmbSub.Enabled)
+        host.Close()
+    End Sub
+
+    <Fact>
     Public Sub AggregateQuestion_BuildsTheSumFormula()
         NewDefinition()
         AddQuestion("Boys", "TBN")
@@ -230,6 +247,22 @@ Public Class JobTests
         Dim ds As DataSet = SaveAndRead(Path.Combine(NewFolder(), "p.xml"))
         Assert.Equal(1, ds.Tables("Pages").Rows.Count)
         Assert.Equal("Q1,Q2", ds.Tables("Pages").Rows(0)("Questions"))
+    End Sub
+
+    <Fact>
+    Public Sub AssignQuestionsToPages_ADeletedLastPageStaysDeleted()
+        NewDefinition()
+        AddQuestion("Boys", "TBN")
+        [Global].gbReloadDataset = False
+        Dim frm As frmMultipleQuestions = CType([Global].oFormsArray(5), frmMultipleQuestions)
+        Call_(frm, "frmMultipleQuestions_Activated", frm, EventArgs.Empty)
+        ClickToolBar(frm.DI5_ToolBar1, 1)
+        ClickToolBar(frm.DI5_ToolBar1, 1)
+        ClickToolBar(frm.DI5_ToolBar1, 4)
+        ' Coming back to the step rebuilds the tree from the Pages table.
+        Call_(frm, "frmMultipleQuestions_Activated", frm, EventArgs.Empty)
+        Assert.Equal(1, frm.TreeView1.Nodes(0).Nodes.Count)
+        Assert.Single([Global].gdtsDSetQuestions.Tables("Pages").Rows)
     End Sub
 
     <Fact>
