@@ -74,6 +74,14 @@ Public Class DXImportCommentsTests
         Assert.Equal(0, frm.Parent.Controls.GetChildIndex(frm))
     End Sub
 
+    ''' <summary>Back on step 1 stays there: no step comes before it.</summary>
+    <Fact>
+    Public Sub BackOnStep1_StaysOnStep1()
+        Press(Ctl(Of Control)(AppGeneral.ArrayForms(0), "uc_DI5_NavigationBar1"), "Back")
+        Assert.Equal(0, AppGeneral.CurrentFormIndex)
+        Assert.False(AppGeneral.ArrayForms(1).Visible)
+    End Sub
+
     ''' <summary>
     ''' In step 2 (part 003's) a double-click checks the chosen database on Jet, which refuses
     ''' it here; for a DevInfo database it keeps the path, and Next copies it to the working copy
