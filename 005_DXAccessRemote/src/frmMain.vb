@@ -283,15 +283,15 @@ Public Class frmMain
 
             moThread = New Threading.Thread(AddressOf goApplication.Destination.Transform)
 
-            AddHandler goApplication.StartTables, AddressOf StartTableProgress
-            AddHandler goApplication.NotifyTables, AddressOf TableProgress
-            AddHandler goApplication.StartUpload, AddressOf StartUpload
-            AddHandler goApplication.TransformComplete, AddressOf TransformComplete
-            AddHandler goApplication.NotifyProgress, AddressOf NotifyProgress
-            AddHandler goApplication.DisableProgressbar, AddressOf DisableProgressbar
+            ' The transfer thread raises these events; each handler is invoked on this form's thread.
+            AddHandler goApplication.StartTables, Sub(iTotal As Integer) Me.Invoke(New Action(Of Integer)(AddressOf StartTableProgress), iTotal)
+            AddHandler goApplication.NotifyTables, Sub(iCurrent As Integer) Me.Invoke(New Action(Of Integer)(AddressOf TableProgress), iCurrent)
+            AddHandler goApplication.StartUpload, Sub(iTotal As Integer) Me.Invoke(New Action(Of Integer)(AddressOf StartUpload), iTotal)
+            AddHandler goApplication.TransformComplete, Sub() Me.Invoke(New MethodInvoker(AddressOf TransformComplete))
+            AddHandler goApplication.NotifyProgress, Sub(iCurrent As Long) Me.Invoke(New Action(Of Long)(AddressOf NotifyProgress), iCurrent)
+            AddHandler goApplication.DisableProgressbar, Sub() Me.Invoke(New MethodInvoker(AddressOf DisableProgressbar))
 
-            ' The progress handlers below run on the transfer thread and set control values
-            ' directly. With this check off, those calls do not raise InvalidOperationException.
+            ' The transfer thread shows its own message boxes at the end; the check stays off for them.
             System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
 
             prgRecords.ProgressBar.Visible = True
