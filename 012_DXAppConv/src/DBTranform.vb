@@ -1079,7 +1079,7 @@ Partial Friend Class DBTranform
             ctr = 0
             For Each drView As DataRowView In dvView
                 TimePeriodNId = m_TimeTable.Select("old=" & drView.Item(0).ToString)(0).Item("New").ToString
-                lngCommand.CommandText = "Update " & m_TablePrefix & "_Data SET TIMEPERIOD_NID =" & TimePeriodNId & " where TIMEPERIOD_NID= " & drView.Item(0).ToString
+                lngCommand.CommandText = "Update " & m_TablePrefix & "_Data SET TIMEPERIOD_NID =-" & TimePeriodNId & " where TIMEPERIOD_NID= " & drView.Item(0).ToString
                 Try
                     lngCommand.ExecuteNonQuery()
                 Catch ex As Exception
