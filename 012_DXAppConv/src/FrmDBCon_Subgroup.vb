@@ -97,7 +97,7 @@ Public Class FrmDBCon_Subgroup
             Dim objDs As DataView
             Dim strSql As String
             Try
-                strSql = " select * from " & msPrefix & "_subgroup_vals_" & msLng & " where subgroup_val_nid=" & strSubgroupNID1
+                strSql = " select * from " & msTablePrefix & "subgroup_vals_" & msSelectedLngCode & " where subgroup_val_nid=" & strSubgroupNID1
 
                 goDBCSrcDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MsAccess, g_DestinationDb.FileNameWPath, "YOUR_DB_PASSWORD", "", "")
                 objDs = goDBCSrcDB.ExtractDataView(strSql)
