@@ -22,6 +22,11 @@ Public Class Frm_DX_Profiles
     ''' Key of the profile saved last, used to select it again after the reload.
     ''' </summary>
     Dim miID As Integer
+    ''' <summary>
+    ''' Set while the step stays shown, so that only an entry from another step or a closed import
+    ''' dialog loads the list again, not the activation that follows a message box.
+    ''' </summary>
+    Dim mbLoaded As Boolean
 
 
     Public Sub New()
@@ -40,8 +45,11 @@ Public Class Frm_DX_Profiles
     End Sub
 
     Private Sub Frm_DX_Profiles_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        ' Runs on every activation, so the profile list is reloaded and the form goes back to
-        ' selection mode. Any unsaved input in the entry fields is discarded.
+        ' Runs on the first activation after the step is entered or the import dialog closed, so
+        ' the profile list is reloaded and the form goes back to selection mode. Any unsaved input
+        ' in the entry fields is discarded then.
+        If mbLoaded Then Exit Sub
+        mbLoaded = True
         FillRecord()
         End Sub
 
@@ -568,6 +576,7 @@ Public Class Frm_DX_Profiles
         End Try
 
         ' Outside the Try block, so the next step is shown even if storing the preference failed.
+        mbLoaded = False
         AppGeneral.FindAndDisplayThisAppForm(AppGeneral.GetNavigationForm(garrDEForms, MyClass.Name, "NEXT"))
     End Sub
 
@@ -580,6 +589,7 @@ Public Class Frm_DX_Profiles
 
     Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles uc_DI5_NavigationBar1.DINav_Previous_Clicked
 
+        mbLoaded = False
         AppGeneral.FindAndDisplayThisAppForm(AppGeneral.GetNavigationForm(garrDEForms, MyClass.Name, "PREV"))
 
     End Sub
@@ -606,6 +616,7 @@ Public Class Frm_DX_Profiles
         End Try
 
         If Not sFormName = MyClass.Name Then
+            mbLoaded = False
             AppGeneral.FindAndDisplayThisAppForm(sFormName)
             uc_DI5_NavigationBar1.diprop_SelectedItem = MyClass.Name
 
@@ -652,6 +663,7 @@ Public Class Frm_DX_Profiles
             Case DI5_TLB_POS_IMPORT
                 frmDXImport = New Frm_DX_Import
                 frmDXImport.di_prp_Paranet = "P"
+                mbLoaded = False
                 frmDXImport.ShowDialog()
                 Me.Refresh()
                 frmDXImport.Dispose()
