@@ -318,7 +318,7 @@ Partial Public Class FrmDE_AddDate
         Catch ex As InvalidCastException
             ' CInt throws InvalidCastException on a part that is not a number, such as an unfilled
             ' "__".
-            ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            Return False
         End Try
         Return True
     End Function
