@@ -315,9 +315,9 @@ Partial Public Class FrmDE_AddDate
                         Return False
                     End If
             End Select
-        Catch ex As InvalidCastException
+        Catch ex As Exception
             ' CInt throws InvalidCastException on a part that is not a number, such as an unfilled
-            ' "__".
+            ' "__", and DateTime.Parse throws FormatException on year zero.
             Return False
         End Try
         Return True

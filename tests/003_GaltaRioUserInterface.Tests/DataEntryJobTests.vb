@@ -253,6 +253,23 @@ Public Class DataEntryJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ATimePeriodWhoseSecondHalfHasYearZeroIsRefusedAndNotAdded()
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
+        For Each sPeriod As String In {"2001.05-0000.05", "2001.05.31-0000.05.31"}
+            Using oAdd As New FrmDE_AddDate()
+                Dim sAdded As String = Nothing
+                AddHandler oAdd.dateAdded, Sub(s) sAdded = s
+                oAdd.Show()
+                CType(DataAdmin2.Member(oAdd, "CmbFormat"), ComboBox).Text = If(sPeriod.Length = 15, "yyyy.mm-yyyy.mm", "yyyy.mm.dd-yyyy.mm.dd")
+                DataAdmin2.Member(oAdd, "AxMaskEdBox").Text = sPeriod
+                Assert.False(CBool(DataAdmin2.Invoke(oAdd, "bClickButton")))
+                Assert.Null(sAdded)
+            End Using
+        Next
+        oTimer.Stop()
+    End Sub
+
     ''' <summary>Types a list item's new label into the editor that its BeginEdit opened, and presses Enter.</summary>
     Private Shared Sub TypeLabel(ByVal oList As ListView, ByVal sText As String)
         Const INSIDE As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
