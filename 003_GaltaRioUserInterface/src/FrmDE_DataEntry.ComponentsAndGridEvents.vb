@@ -282,7 +282,7 @@ Partial Public Class FrmDE_DataEntry
     ''' <summary>
     ''' A cell still in edit mode is committed first so its value is part of the save. Offline, the
     ''' tab stays open unless mbCloseForm is set. mbDontExit vetoes one close and is cleared here.
-    ''' The database path always closes the tab after Savedata.
+    ''' The database path closes the tab after Savedata unless the save failed.
     ''' </summary>
     Private Sub uc_DI5_NavigationBar1_DINav_Finish_Clicked() Handles uc_DI5_NavigationBar1.DINav_Finish_Clicked
         Dim sDataValue As String = ""
@@ -302,6 +302,10 @@ Partial Public Class FrmDE_DataEntry
             End If
         Else
             Savedata()
+            If mbSaveFailed Then
+                Me.Cursor = Windows.Forms.Cursors.Default
+                Exit Sub
+            End If
         End If
         AppGeneral.gfrmMain.RemoveTabPage(AppGeneral.gfrmMain.TabControlMain.SelectedTab)
         Me.Cursor = Windows.Forms.Cursors.Default

@@ -270,6 +270,43 @@ Public Class DataEntryJobTests
         oTimer.Stop()
     End Sub
 
+    <Fact>
+    Public Sub ASaveThatFailsOnTheDatabaseNeitherStoresTheFileNorClosesTheGrid()
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
+        Dim oEntry As Form = NextStep(PickElements(), "FrmDE_DataEntry")
+        Dim oGrid As Object = DataAdmin2.Member(oEntry, "UltraGrid")
+        oGrid.Rows(0).Cells(3).Value = "50"
+        oGrid.ActiveRow = oGrid.Rows(1)
+        ' Offline, an opened database is saved by copying its working copy over it.
+        Dim sDir As String = Path.Combine(mo.AppDir, "Saved" & Guid.NewGuid().ToString("N")) & "/"
+        Directory.CreateDirectory(sDir)
+        File.WriteAllText(sDir & "Work.mdb", "working copy")
+        File.WriteAllText(sDir & "Health.mdb", "stored")
+        Dim oSel As Object = DataAdmin2.T("DE_Module").GetField("goUserSelection").GetValue(Nothing)
+        oSel.DBSource = sDir
+        oSel.SelectedDbName = "Health.mdb"
+        DataAdmin2.SetG("gDE_TempDatabasePath", sDir & "Work.mdb")
+        DataAdmin2.SetG("gsCurrentDE_Operation", "OPEN")
+        Dim oLocation As FieldInfo = DataAdmin2.T("DE_Module").GetField("geDBLocation")
+        Using oDB As DI5_DB.DataBase = moDb.Open()
+            oDB.ExecuteNonQuery("RENAME TABLE UT_Data TO UT_Data_Away")
+        End Using
+        Try
+            oLocation.SetValue(Nothing, [Enum].Parse(oLocation.FieldType, "offline"))
+            DataAdmin2.Invoke(oEntry, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.Save_button))
+            Assert.Equal("stored", File.ReadAllText(sDir & "Health.mdb"))
+            oLocation.SetValue(Nothing, [Enum].Parse(oLocation.FieldType, "online"))
+            DataAdmin2.Invoke(oEntry, "uc_DI5_NavigationBar1_DINav_Finish_Clicked")
+            Assert.Same(oEntry, Loaded("FrmDE_DataEntry"))
+        Finally
+            oLocation.SetValue(Nothing, [Enum].Parse(oLocation.FieldType, "online"))
+            Using oDB As DI5_DB.DataBase = moDb.Open()
+                oDB.ExecuteNonQuery("RENAME TABLE UT_Data_Away TO UT_Data")
+            End Using
+            oTimer.Stop()
+        End Try
+    End Sub
+
     ''' <summary>Types a list item's new label into the editor that its BeginEdit opened, and presses Enter.</summary>
     Private Shared Sub TypeLabel(ByVal oList As ListView, ByVal sText As String)
         Const INSIDE As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
