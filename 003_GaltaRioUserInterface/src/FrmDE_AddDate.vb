@@ -315,10 +315,10 @@ Partial Public Class FrmDE_AddDate
                         Return False
                     End If
             End Select
-        Catch ex As InvalidCastException
+        Catch ex As Exception
             ' CInt throws InvalidCastException on a part that is not a number, such as an unfilled
-            ' "__".
-            ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ' "__", and DateTime.Parse throws FormatException on year zero.
+            Return False
         End Try
         Return True
     End Function
