@@ -218,18 +218,18 @@ Friend Class IndicatorInfo
             ' the export.
             If Not IsNothing(oExcel) Then
                 ' Changes are discarded on close; the data was already saved above.
-                oBooks.Close(False)
+                If Not IsNothing(oBooks) Then oBooks.Close(False)
                
                 oExcel.Quit()
                 ' Only Excel over COM holds references to release; other workbook objects are plain .NET ones.
                 If Runtime.InteropServices.Marshal.IsComObject(oExcel) Then
-                    Runtime.InteropServices.Marshal.ReleaseComObject(oSheets)
-                    Runtime.InteropServices.Marshal.ReleaseComObject(oBooks)
+                    If Not IsNothing(oSheets) Then Runtime.InteropServices.Marshal.ReleaseComObject(oSheets)
+                    If Not IsNothing(oBooks) Then Runtime.InteropServices.Marshal.ReleaseComObject(oBooks)
                     Runtime.InteropServices.Marshal.ReleaseComObject(oExcel)
                 End If
 
-                GC.SuppressFinalize(oSheets)
-                GC.SuppressFinalize(oBooks)
+                If Not IsNothing(oSheets) Then GC.SuppressFinalize(oSheets)
+                If Not IsNothing(oBooks) Then GC.SuppressFinalize(oBooks)
                 GC.SuppressFinalize(oExcel)
             End If
         End Try

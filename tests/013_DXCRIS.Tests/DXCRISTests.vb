@@ -277,6 +277,14 @@ Public Class DXCRISTests
     End Sub
 
     <Fact>
+    Public Sub GenerateSpreadSheet_WithTheTemplateMissing_ThrowsTheFileError()
+        Directory.CreateDirectory(gsTempPath)
+        gsTemplateFile = Path.Combine(gsAppPath, "missing.xls")
+        Dim oIndicator As New IndicatorInfo With {.IndicatorName = "HIV prevalence", .UnitGID = "U-PCT"}
+        Assert.Throws(Of FileNotFoundException)(Sub() oIndicator.GenerateSpreadSheet())
+    End Sub
+
+    <Fact>
     Public Sub NextIndicator_DataOfAnUnmappedGeoCodeGetsNoArea()
         goProcess = DXCris.Load(False)
         Dim oProcess As Cris2Devinfo = CType(goProcess, Cris2Devinfo)
