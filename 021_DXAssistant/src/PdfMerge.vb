@@ -58,6 +58,7 @@ Public Class PdfMerge
 
                 End While
             Catch ex As Exception
+                AppGeneral.ShowErrorMessage(ex)
             End Try
 
             ' This is reached even when a source fails inside the loop, so pages already added are

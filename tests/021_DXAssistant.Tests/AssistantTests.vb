@@ -206,6 +206,21 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
+    Public Sub A_source_that_fails_during_the_merge_is_reported()
+        ResetProgram()
+        Dim sFirst As String = gsTempFldrPath & "first.pdf"
+        Dim oDoc As New iTextSharp.text.Document()
+        iTextSharp.text.pdf.PdfWriter.GetInstance(oDoc, New FileStream(sFirst, FileMode.Create))
+        oDoc.Open()
+        oDoc.Add(New iTextSharp.text.Paragraph("Cover"))
+        oDoc.Close()
+        Using oDriver As New UiDriver("OK")
+            PdfMerge.MergeFiles(gsTempFldrPath & "eBook.pdf", {sFirst, gsTempFldrPath & "missing.pdf"})
+            Assert.Single(oDriver.Messages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Finish_saves_the_viewing_order_of_a_section_moved_up_and_ends_the_program()
         MakeAssistantDatabase()
         ResetProgram()
