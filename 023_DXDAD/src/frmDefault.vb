@@ -137,14 +137,14 @@ Public Class frmDefault
 
                         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
-                        DAD_DI5()
+                        Dim bConverted As Boolean = DAD_DI5()
 
                         Me.Cursor = System.Windows.Forms.Cursors.Default
 
                         Try
-                            File.Copy(msTempDBPath, sFileName)
+                            If bConverted Then File.Copy(msTempDBPath, sFileName)
                         Catch exp As Exception
-                            Console.Write(exp.Message)
+                            ShowErrorMessage(exp)
                         End Try
 
                         'Clear Current Settings
@@ -220,7 +220,7 @@ Public Class frmDefault
         Next
 
     End Sub
-    Private Sub DAD_DI5()
+    Private Function DAD_DI5() As Boolean
         Dim oCmd As OleDbCommand
         Dim oCnn As OleDbConnection
         Dim iICSourceNID, iICSubClassficationNID, iIndicatorNID, iIUS_NID As Integer
@@ -464,12 +464,13 @@ Public Class frmDefault
             Next
 
             oCnn.Close()
+            Return True
         Catch exp As Exception
-            Console.Write(exp.Message)
-            Exit Sub
+            ShowErrorMessage(exp)
+            Return False
         End Try
 
-    End Sub
+    End Function
     Private Sub InsertImportValues(ByRef _InsertCommand As OleDbCommand, ByVal sSelectionNIDs As String)
 
         Dim oDataset As DataSet

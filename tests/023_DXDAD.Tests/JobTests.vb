@@ -88,7 +88,7 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Finish_CopiesTheTemplateAndOpensItThroughJet()
+    Public Sub Finish_CopiesTheTemplate_AndAJetErrorIsShownWithNoFileWritten()
         Start()
         Dim frm As frmDefault = CType(oFormsArray(2), frmDefault)
         gsDADFileName = WriteDAD(NewFolder(), "dad.htm")
@@ -101,19 +101,13 @@ Partial Public Class JobTests
         frm.txtTime.Text = "2008"
         frm.txtArea.Text = "Kenya"
         frm.txtAreaId.Text = "KEN"
-        Dim oOut As New StringWriter
-        Dim oConsole As TextWriter = Console.Out
-        Console.SetOut(oOut)
-        Try
-            WithModals(Sub() Call_(frm, "uc_DI5_NavigationBar1_DINav_Finish_Clicked"))
-        Finally
-            Console.SetOut(oConsole)
-        End Try
+        Dim sShown As String = ""
+        WithModals(Sub() Call_(frm, "uc_DI5_NavigationBar1_DINav_Finish_Clicked"), Sub(f) sShown = Answer(f, "btnOK"))
         ' The template is copied to the temp database, then the Jet connection (missing here) stops
-        ' the conversion and the temp database is copied to the chosen file.
+        ' the conversion: its error is shown and nothing is copied to the chosen file.
         Assert.Equal("template", File.ReadAllText(gsTempFldrPath & "DAD_Temp.mdb"))
-        Assert.True(File.Exists(Path.Combine(gsDataFldrpath, "DATA_dad.mdb")))
-        Assert.Contains("not implemented", oOut.ToString())
+        Assert.False(File.Exists(Path.Combine(gsDataFldrpath, "DATA_dad.mdb")))
+        Assert.Contains("not implemented", sShown)
     End Sub
 
     <Fact>
