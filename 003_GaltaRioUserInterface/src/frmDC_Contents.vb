@@ -535,7 +535,7 @@ Public Class frmDC_Contents
                     File.SetAttributes(sTrgFldrPath & System.IO.Path.GetFileName(sSrcFileNameWPath), IO.FileAttributes.Normal)
 
                 Catch ex As Exception
-
+                    ShowErrorMessage(ex)
                 End Try
                 ' An overwrite returns False just like a refusal, because that name is already
                 ' listed and must not be added twice.
@@ -701,8 +701,8 @@ Public Class frmDC_Contents
             If Not String.IsNullOrEmpty(path) Then
                 path = msButtonImageFldrPath & path
                 ' Image.FromFile keeps the file open until the image is disposed.
-                ' DisposeHomePageButtonImages releases these before the step is left or a button
-                ' is deleted.
+                ' DisposeHomePageButtonImages releases these before the step is left, a button
+                ' is deleted or an image is copied over.
                 Dim img As Drawing.Image = Drawing.Image.FromFile(path)
                 ' Blanking the cell text leaves only the picture in the cell.
                 moUltraGrid.Rows(rowIndex).Cells(ImageColumn).Value = ""
@@ -736,6 +736,8 @@ Public Class frmDC_Contents
             ' This must come before ClearValuesForNewHomePageButton, which empties
             ' TempImagePathForButton, and before the grid reload, so LoadImage finds the copied
             ' file. When no new image was browsed the path is empty and the existing file is kept.
+            ' The grid's images are released first, as they hold their files open.
+            DisposeHomePageButtonImages()
             CopyImageFile()
             ClearValuesForNewHomePageButton()
 

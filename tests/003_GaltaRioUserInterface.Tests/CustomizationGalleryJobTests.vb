@@ -209,4 +209,18 @@ Public Class CustomizationGalleryJobTests
         Assert.True(File.Exists(sDest & "presentations/Rainfall - Table.mht"))
         Assert.Equal("var rfileNames=['rainfall','broken'] ", File.ReadAllLines(sDest & "filenames.js")(0))
     End Sub
+    <Fact>
+    Public Sub AFailedOverwriteOfAButtonImageIsShown()
+        NewCustomization()
+        Dim oForm As Form = ShowStep("frmDC_Contents")
+        Dim sFolder As String = mo.AppDir & "/dcimages/"
+        Directory.CreateDirectory(sFolder)
+        File.WriteAllText(sFolder & "button.png", "old")
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Timer = DataAdmin2.AnswerOK(oTexts)
+        ' The chosen image is gone by the time it is copied over the stored one of that name.
+        DataAdmin2.Invoke(oForm, "copy_File", mo.AppDir & "/gone/button.png", sFolder, False)
+        oTimer.Stop()
+        Assert.NotEmpty(oTexts)
+    End Sub
 End Class
