@@ -604,8 +604,9 @@ Public Class frmDT_AreaMaps
 
                             Try
                                 ' Layer data is looked up by the source Layer_Nid. If no metadata
-                                ' row matches, oDR_L(0) throws, the error is shown and
-                                ' lArea_Map_Layer_NId becomes -1.
+                                ' row matches, oDR_L(0) throws, the error is shown,
+                                ' lArea_Map_Layer_NId becomes -1 and the rows of this layer are
+                                ' skipped.
                                 Dim oDR_L() As DataRow = oDT_MetaData.Select("Layer_Nid = " & .Item(i)("Layer_Nid"))
                                 sFileName = .Item(i)("Layer_Name").ToString
 
@@ -631,6 +632,7 @@ Public Class frmDT_AreaMaps
                             Catch ex As Exception
                                 AppGeneral.ShowErrorMessage(ex)
                                 lArea_Map_Layer_NId = -1
+                                Continue For
                             End Try
                             'Done with area map layer
 
@@ -714,7 +716,7 @@ Public Class frmDT_AreaMaps
                             If Not IsNothing(oDA) Then oDA.Dispose()
                             If Not IsNothing(oCB) Then oCB.Dispose()
 
-                        Else
+                        ElseIf lArea_Map_Layer_NId <> -1 Then
                             ' Later rows of an already inserted layer only link their area. They
                             ' reuse the layer NId and resolve the feature type the same way as
                             ' above.
