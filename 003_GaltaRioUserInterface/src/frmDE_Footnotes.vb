@@ -396,7 +396,6 @@ Public Class frmDE_Footnotes
         lstAvl.Columns.Clear()
         lstAvl.Columns.Add(AppGeneral2.GetLngStringValue(mDoc, "FOOTNOTES"), lstAvl.Width, HorizontalAlignment.Left)
 
-        lstSel.Items.Clear()
         lstSel.Columns.Clear()
         lstSel.Columns.Add(AppGeneral2.GetLngStringValue(mDoc, "FOOTNOTES"), lstSel.Width - 5, HorizontalAlignment.Left)
 

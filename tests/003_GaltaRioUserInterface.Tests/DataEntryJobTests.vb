@@ -375,4 +375,29 @@ Public Class DataEntryJobTests
         oTimer.Stop()
         Assert.Equal("India (IND)", sName)
     End Sub
+
+    <Fact>
+    Public Sub EscapeOnANewFootnoteKeepsTheChosenOne()
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
+        PickElements()
+        Dim oNotes As New frmDE_Footnotes
+        oNotes.Show()
+        Application.DoEvents()
+        Dim oAvl As ListView = CType(DataAdmin2.Member(oNotes, "lstAvl"), ListView)
+        Dim oSel As ListView = CType(DataAdmin2.Member(oNotes, "lstSel"), ListView)
+        oAvl.FindItemWithText("Provisional").Selected = True
+        Click(oNotes, "btnAvlSelHighlite")
+        DataAdmin2.Invoke(oNotes, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.DiToolBarButtons.ADD))
+        ' Escape in the new item's label editor.
+        Const INSIDE As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim oItems As Object = GetType(ListView).GetField("item_control", INSIDE).GetValue(oAvl)
+        Dim oEditor As TextBox = CType(CObj(oItems).GetType().GetField("edit_text_box", INSIDE).GetValue(oItems), TextBox)
+        oEditor.GetType().GetMethod("OnKeyDown", INSIDE).Invoke(oEditor, {New KeyEventArgs(Keys.Escape)})
+        Application.DoEvents()
+        Dim iCount As Integer = oAvl.Items.Count
+        oNotes.Close()
+        oTimer.Stop()
+        Assert.Equal(1, iCount)
+        Assert.Equal("Provisional", Assert.Single(oSel.Items.Cast(Of ListViewItem)()).Text)
+    End Sub
 End Class
