@@ -380,6 +380,7 @@ Public Class frmDE_UM_Manage
                     Call AppGeneral.ShowErrorMessage(oExcep)
                 End Try
             Case CType(DI5_ToolBar.clsButton.ButtonTypes.Edit_button, Integer)
+                If UltraGridUsers.ActiveRow Is Nothing Then Return
                 oFrmUser = New frmDE_UM_Details
                 oFrmUser.ActionMode = frmDE_UM_Details.Mode.Edit
                 oFrmUser.AccessTo = CType(UltraGridUsers.ActiveRow.Cells("Access_To").Value, String)
@@ -393,8 +394,10 @@ Public Class frmDE_UM_Manage
 
                 oFrmUser = Nothing
             Case CType(DI5_ToolBar.clsButton.ButtonTypes.Delete_button, Integer)
+                If UltraGridUsers.ActiveRow Is Nothing Then Return
                 ' The signed-in user can never be deleted. AndAlso skips the confirmation box
-                ' entirely in that case. The grid is reloaded whether or not anything was deleted.
+                ' entirely in that case. With a row active, the grid is reloaded whether or not
+                ' anything was deleted.
                 If UltraGridUsers.ActiveRow.Cells("User_NId").Value <> AppGeneral.giUser_Nid AndAlso AppGeneral.ShowMsg(AppGeneral.MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.DeleteCancel, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Delete Then
 
                     ' Access for the current database prefix is removed first, then the user
