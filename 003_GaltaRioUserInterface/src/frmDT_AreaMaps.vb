@@ -548,9 +548,9 @@ Public Class frmDT_AreaMaps
                 Me.Refresh()
                 For i = 0 To .Count - 1
                     ' Source rows are assumed to be grouped by Layer_NId. Only the first row of
-                    ' each run inserts the layer; later rows of the same run (bLayerNIdDup = True)
-                    ' reuse the lArea_Map_Layer_NId kept from that first row. iLayerNId starts at
-                    ' -1, so the first row always counts as new.
+                    ' each run whose area is found inserts the layer; later rows of the same run
+                    ' (bLayerNIdDup = True) reuse the lArea_Map_Layer_NId kept from that row.
+                    ' iLayerNId starts at -1, so the first row always counts as new.
                     If iLayerNId <> .Item(i)("Layer_NId") Then
                         iLayerNId = .Item(i)("Layer_NId")
                         bLayerNIdDup = False
@@ -755,6 +755,9 @@ Public Class frmDT_AreaMaps
                                              lFeature_Type_NId,
                                              lArea_Map_Layer_NId)
                         End If
+                    ElseIf Not bLayerNIdDup Then
+                        ' No layer was inserted for this row, so the next row of its layer inserts it.
+                        iLayerNId = -1
                     End If
 
                     ' The bar runs from 0 to the row count given to SetProgressbar, and it is
