@@ -548,9 +548,9 @@ Public Class frmDT_AreaMaps
                 Me.Refresh()
                 For i = 0 To .Count - 1
                     ' Source rows are assumed to be grouped by Layer_NId. Only the first row of
-                    ' each run inserts the layer; later rows of the same run (bLayerNIdDup = True)
-                    ' reuse the lArea_Map_Layer_NId kept from that first row. iLayerNId starts at
-                    ' -1, so the first row always counts as new.
+                    ' each run whose area is found inserts the layer; later rows of the same run
+                    ' (bLayerNIdDup = True) reuse the lArea_Map_Layer_NId kept from that row.
+                    ' iLayerNId starts at -1, so the first row always counts as new.
                     If iLayerNId <> .Item(i)("Layer_NId") Then
                         iLayerNId = .Item(i)("Layer_NId")
                         bLayerNIdDup = False
@@ -604,8 +604,9 @@ Public Class frmDT_AreaMaps
 
                             Try
                                 ' Layer data is looked up by the source Layer_Nid. If no metadata
-                                ' row matches, oDR_L(0) throws, the error is shown and
-                                ' lArea_Map_Layer_NId becomes -1.
+                                ' row matches, oDR_L(0) throws, the error is shown,
+                                ' lArea_Map_Layer_NId becomes -1 and the rows of this layer are
+                                ' skipped.
                                 Dim oDR_L() As DataRow = oDT_MetaData.Select("Layer_Nid = " & .Item(i)("Layer_Nid"))
                                 sFileName = .Item(i)("Layer_Name").ToString
 
@@ -631,6 +632,7 @@ Public Class frmDT_AreaMaps
                             Catch ex As Exception
                                 AppGeneral.ShowErrorMessage(ex)
                                 lArea_Map_Layer_NId = -1
+                                Continue For
                             End Try
                             'Done with area map layer
 
@@ -714,7 +716,7 @@ Public Class frmDT_AreaMaps
                             If Not IsNothing(oDA) Then oDA.Dispose()
                             If Not IsNothing(oCB) Then oCB.Dispose()
 
-                        Else
+                        ElseIf lArea_Map_Layer_NId <> -1 Then
                             ' Later rows of an already inserted layer only link their area. They
                             ' reuse the layer NId and resolve the feature type the same way as
                             ' above.
@@ -753,6 +755,9 @@ Public Class frmDT_AreaMaps
                                              lFeature_Type_NId,
                                              lArea_Map_Layer_NId)
                         End If
+                    ElseIf Not bLayerNIdDup Then
+                        ' No layer was inserted for this row, so the next row of its layer inserts it.
+                        iLayerNId = -1
                     End If
 
                     ' The bar runs from 0 to the row count given to SetProgressbar, and it is

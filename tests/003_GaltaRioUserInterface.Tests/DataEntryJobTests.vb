@@ -429,4 +429,47 @@ Public Class DataEntryJobTests
         oTimer.Stop()
         Assert.Equal("India (IND)", sName)
     End Sub
+
+    <Fact>
+    Public Sub EscapeOnANewFootnoteKeepsTheChosenOne()
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
+        PickElements()
+        Dim oNotes As New frmDE_Footnotes
+        oNotes.Show()
+        Application.DoEvents()
+        Dim oAvl As ListView = CType(DataAdmin2.Member(oNotes, "lstAvl"), ListView)
+        Dim oSel As ListView = CType(DataAdmin2.Member(oNotes, "lstSel"), ListView)
+        oAvl.FindItemWithText("Provisional").Selected = True
+        Click(oNotes, "btnAvlSelHighlite")
+        DataAdmin2.Invoke(oNotes, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.DiToolBarButtons.ADD))
+        ' Escape in the new item's label editor.
+        Const INSIDE As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim oItems As Object = GetType(ListView).GetField("item_control", INSIDE).GetValue(oAvl)
+        Dim oEditor As TextBox = CType(CObj(oItems).GetType().GetField("edit_text_box", INSIDE).GetValue(oItems), TextBox)
+        oEditor.GetType().GetMethod("OnKeyDown", INSIDE).Invoke(oEditor, {New KeyEventArgs(Keys.Escape)})
+        Application.DoEvents()
+        Dim iCount As Integer = oAvl.Items.Count
+        oNotes.Close()
+        oTimer.Stop()
+        Assert.Equal(1, iCount)
+        Assert.Equal("Provisional", Assert.Single(oSel.Items.Cast(Of ListViewItem)()).Text)
+    End Sub
+
+    <Fact>
+    Public Sub UsersEditAndDeleteWithNoActiveRowDoNothing()
+        DataAdmin2.SetG("gbPiSP2", False)
+        DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DU")
+        Dim oSelect As Form = Loaded("frmDE_UM_Select")
+        PickOnline(oSelect, Nothing, "admin", "secret")
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
+        DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
+        oTimer.Stop()
+        Dim oManage As Form = Loaded("frmDE_UM_Manage")
+        Dim oGrid As Object = DataAdmin2.Member(oManage, "UltraGridUsers")
+        Dim iUsers As Integer = CType(oGrid.DataSource, DataTable).Rows.Count
+        oGrid.ActiveRow = Nothing
+        DataAdmin2.Invoke(oManage, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.Edit_button))
+        DataAdmin2.Invoke(oManage, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.Delete_button))
+        Assert.Equal(iUsers, CType(oGrid.DataSource, DataTable).Rows.Count)
+    End Sub
 End Class
