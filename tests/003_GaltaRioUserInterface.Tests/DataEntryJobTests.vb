@@ -139,6 +139,11 @@ Public Class DataEntryJobTests
         Assert.Equal("DBName\Test data", CType(DataAdmin2.Member(oManage, "lblDBName"), Label).Text)
         Dim oGrid As Object = DataAdmin2.Member(oManage, "UltraGridUsers")
         Assert.Equal(2, CType(oGrid.DataSource, DataTable).Rows.Count)
+        ' With no user row active, Edit and Delete do nothing.
+        oGrid.ActiveRow = Nothing
+        DataAdmin2.Invoke(oManage, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.Edit_button))
+        DataAdmin2.Invoke(oManage, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.Delete_button))
+        Assert.Equal(2, CType(oGrid.DataSource, DataTable).Rows.Count)
 
         DataAdmin2.OnDialog("frmDE_UM_Details", Sub(oForm)
                                                     CType(DataAdmin2.Member(oForm, "txtUserName"), TextBox).Text = "editor"
@@ -453,23 +458,5 @@ Public Class DataEntryJobTests
         oTimer.Stop()
         Assert.Equal(1, iCount)
         Assert.Equal("Provisional", Assert.Single(oSel.Items.Cast(Of ListViewItem)()).Text)
-    End Sub
-
-    <Fact>
-    Public Sub UsersEditAndDeleteWithNoActiveRowDoNothing()
-        DataAdmin2.SetG("gbPiSP2", False)
-        DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DU")
-        Dim oSelect As Form = Loaded("frmDE_UM_Select")
-        PickOnline(oSelect, Nothing, "admin", "secret")
-        Dim oTimer As Timer = DataAdmin2.AnswerOK()
-        DataAdmin2.Invoke(oSelect, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
-        oTimer.Stop()
-        Dim oManage As Form = Loaded("frmDE_UM_Manage")
-        Dim oGrid As Object = DataAdmin2.Member(oManage, "UltraGridUsers")
-        Dim iUsers As Integer = CType(oGrid.DataSource, DataTable).Rows.Count
-        oGrid.ActiveRow = Nothing
-        DataAdmin2.Invoke(oManage, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.Edit_button))
-        DataAdmin2.Invoke(oManage, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.clsButton.ButtonTypes.Delete_button))
-        Assert.Equal(iUsers, CType(oGrid.DataSource, DataTable).Rows.Count)
     End Sub
 End Class
