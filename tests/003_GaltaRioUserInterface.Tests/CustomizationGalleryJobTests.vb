@@ -171,7 +171,7 @@ Public Class CustomizationGalleryJobTests
         DataAdmin2.Invoke(mo.Main, "lnlOG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnlOG_New"), Nothing)
         Application.DoEvents()
         Dim oFirst As Object = DataAdmin2.G("goOnlineGallery")
-        DataAdmin2.OnDialog("frmMessage", Sub(oBox) CType(oBox.Controls.Find("btnYes", True)(0), Button).PerformClick())
+        DataAdmin2.Answer("btnYes")
         DataAdmin2.Invoke(Child("frmOG_Select"), "uc_DI5_NavigationBar1_DINav_Cancel_Clicked")
         Application.DoEvents()
         DataAdmin2.Invoke(mo.Main, "lnlOG_New_LinkClicked", DataAdmin2.Member(mo.Main, "lnlOG_New"), Nothing)

@@ -130,6 +130,24 @@ Public Class DataAdmin
         Return oTimer
     End Function
 
+    ''' <summary>Answers the next message box with the named button (btnOK, btnCancel, btnYes ...).</summary>
+    Public Shared Sub Answer(ByVal sButton As String)
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then
+                                            Dim oFound() As Control = oForm.Controls.Find(sButton, True)
+                                            If oFound.Length > 0 Then
+                                                oTimer.Stop()
+                                                CType(oFound(0), Button).PerformClick()
+                                                Exit For
+                                            End If
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+    End Sub
+
     ''' <summary>
     ''' Closes the main window's tabs of these modules (every tab when none is named) through its own
     ''' RemoveTabPage, then sets the window's title again, as its close button does.

@@ -323,36 +323,18 @@ Public Class ShellJobTests
         Assert.All(oList.Items.Cast(Of ListViewItem)(), Sub(i) Assert.False(i.Checked))
     End Sub
 
-    ''' <summary>Answers the next message box with the named button (btnOK, btnCancel, btnYes ...).</summary>
-    Private Shared Sub Answer(ByVal sButton As String)
-        Dim oTimer As New Timer With {.Interval = 200}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms
-                                        If TypeOf oForm Is DI5_MessageBox.frmMessage Then
-                                            Dim oFound() As Control = oForm.Controls.Find(sButton, True)
-                                            If oFound.Length > 0 Then
-                                                oTimer.Stop()
-                                                CType(oFound(0), Button).PerformClick()
-                                                Exit For
-                                            End If
-                                        End If
-                                    Next
-                                End Sub
-        oTimer.Start()
-    End Sub
-
     <Fact>
     Public Sub ExitAsksFirstAndThenClosesEveryTab()
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DSR")
         DataAdmin2.Invoke(mo.Main, "RunThisApplication", "DRC")
         Dim oClosing As New System.ComponentModel.CancelEventArgs
-        Answer("btnCancel")
+        DataAdmin2.Answer("btnCancel")
         DataAdmin2.Invoke(mo.Main, "frmMain_Closing", mo.Main, oClosing)
         Assert.True(oClosing.Cancel)
         Assert.NotNull(TabFor("DSR"))
 
         oClosing = New System.ComponentModel.CancelEventArgs
-        Answer("btnOK")
+        DataAdmin2.Answer("btnOK")
         DataAdmin2.Invoke(mo.Main, "frmMain_Closing", mo.Main, oClosing)
         Assert.False(oClosing.Cancel)
         Assert.Empty(CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages)

@@ -155,16 +155,11 @@ Public Class TemplateJobTests
         Next
     End Sub
 
-    ''' <summary>Clicks Yes on the next message box that opens.</summary>
-    Private Shared Function AnswerYes() As Timer
-        Return DataAdmin2.OnDialog("frmMessage", Sub(oBox) CType(oBox.Controls.Find("btnYes", True)(0), Button).PerformClick())
-    End Function
-
     <Fact>
     Public Sub StepsCancelConfirmedWithYesClosesTheTemplate()
         For Each sForm As String In New String() {"frmDT_AreaMapLayers", "frmDT_Area", "frmDT_AreaBlocks", "frmDT_SG_Others", "frmDT_SG_Age"}
             Dim oForm As Form = OpenStep(sForm)
-            AnswerYes()
+            DataAdmin2.Answer("btnYes")
             DataAdmin2.Invoke(oForm, "uc_DI5_NavigationBar1_DINav_Cancel_Clicked")
             Assert.False(CType(DataAdmin2.Member(mo.Main, "TabControlMain"), TabControl).TabPages.Cast(Of TabPage)().Any(Function(p) CStr(p.Tag) = "DT"), sForm)
         Next
