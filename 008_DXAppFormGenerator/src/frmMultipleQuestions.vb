@@ -58,6 +58,11 @@ Public Class frmMultipleQuestions
         End Try
 
     End Sub
+    Private Sub frmMultipleQuestions_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
+        ' Activated refills the list unticked, so the ticks of the page on show are kept when the
+        ' step loses the focus (to a message box or another step).
+        If msLastPageNo <> "-1" Then savePageInfo(msLastPageNo)
+    End Sub
     Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
 
         ' The root "Pages" node has Tag "-1" and holds no questions, so selecting it loads nothing

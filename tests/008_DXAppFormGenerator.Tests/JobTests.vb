@@ -266,6 +266,23 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub AssignQuestionsToPages_TicksOutliveLeavingTheStep()
+        NewDefinition()
+        AddQuestion("Boys", "TBN")
+        AddQuestion("Girls", "TBN")
+        [Global].gbReloadDataset = False
+        Dim frm As frmMultipleQuestions = CType([Global].oFormsArray(5), frmMultipleQuestions)
+        Call_(frm, "frmMultipleQuestions_Activated", frm, EventArgs.Empty)
+        ClickToolBar(frm.DI5_ToolBar1, 1)
+        frm.TreeView1.SelectedNode = frm.TreeView1.Nodes(0).Nodes(0)
+        frm.lvwQuestions.Items(1).Checked = True
+        ' The step loses the focus and gets it back, which refills the list unticked.
+        CallOn(GetType(Form), frm, "OnDeactivate", EventArgs.Empty)
+        Call_(frm, "frmMultipleQuestions_Activated", frm, EventArgs.Empty)
+        Assert.Equal("Q2", [Global].gdtsDSetQuestions.Tables("Pages").Rows(0)("Questions"))
+    End Sub
+
+    <Fact>
     Public Sub SaveTheFormDefinition_AddsTheFixedRowsAndHidesJumpTargets()
         NewDefinition()
         AddQuestion("Any children?", "TBN")
