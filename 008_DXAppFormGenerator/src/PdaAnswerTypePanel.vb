@@ -143,7 +143,7 @@ Public Class pdaAnswerTypePanel
                 CmbSub.ValueMember = "Subgroup_Val_NId"
                 CmbSub.DataSource = mdtbSubGroupDtable
                 CmbSub.SelectedIndex = -1
-                If Not myPdaOthersPanel.mdtbGridTable Is Nothing Then
+                If Not IsNothing(myPdaOthersPanel) AndAlso Not myPdaOthersPanel.mdtbGridTable Is Nothing Then
                     myPdaOthersPanel.mdtbGridTable.Rows.Clear()
                 End If
             End If
