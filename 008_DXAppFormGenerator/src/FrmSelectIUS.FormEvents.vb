@@ -463,7 +463,7 @@ Partial Public Class FrmSelectIUS
                         ' A display string owns one Stringtbl row. A new string gets a new row,
                         ' and its ID is taken as the row count after the add, so adding a third
                         ' row records ID 3.
-                        If gdtsDSetQuestions.Tables("Stringtbl").Select("Display_String = '" & arrStringValue(RowCounter) & "'").Length = 0 Then
+                        If gdtsDSetQuestions.Tables("Stringtbl").Select("Display_String = '" & removeQuotes(arrStringValue(RowCounter)) & "'").Length = 0 Then
                             drSub = gdtsDSetQuestions.Tables("Stringtbl").NewRow
                             drSub.Item(1) = arrStringValue(RowCounter)
                             drSub.Item(2) = arrStringSubgroupID(RowCounter)
@@ -480,14 +480,14 @@ Partial Public Class FrmSelectIUS
                             ' same string with another subgroup overwrites the row's subgroup when
                             ' one is given, then reuses its ID, so other questions sharing that
                             ' string see the new subgroup.
-                            If gdtsDSetQuestions.Tables("Stringtbl").Select("Subgroup_VAL_Gid = '" & arrStringSubgroupID(RowCounter) & "' And Display_String = '" & arrStringValue(RowCounter) & "'").Length <> 0 Then
+                            If gdtsDSetQuestions.Tables("Stringtbl").Select("Subgroup_VAL_Gid = '" & arrStringSubgroupID(RowCounter) & "' And Display_String = '" & removeQuotes(arrStringValue(RowCounter)) & "'").Length <> 0 Then
                                 If strStringID.Length > 0 Then
-                                    strStringID = strStringID & "," & gdtsDSetQuestions.Tables("Stringtbl").Select("Subgroup_VAL_Gid = '" & arrStringSubgroupID(RowCounter) & "' And Display_String = '" & arrStringValue(RowCounter) & "'")(0).Item(0)
+                                    strStringID = strStringID & "," & gdtsDSetQuestions.Tables("Stringtbl").Select("Subgroup_VAL_Gid = '" & arrStringSubgroupID(RowCounter) & "' And Display_String = '" & removeQuotes(arrStringValue(RowCounter)) & "'")(0).Item(0)
                                 Else
-                                    strStringID = gdtsDSetQuestions.Tables("Stringtbl").Select("Subgroup_VAL_Gid = '" & arrStringSubgroupID(RowCounter) & "' And Display_String = '" & arrStringValue(RowCounter) & "'")(0).Item(0)
+                                    strStringID = gdtsDSetQuestions.Tables("Stringtbl").Select("Subgroup_VAL_Gid = '" & arrStringSubgroupID(RowCounter) & "' And Display_String = '" & removeQuotes(arrStringValue(RowCounter)) & "'")(0).Item(0)
                                 End If
                             Else
-                                dr = gdtsDSetQuestions.Tables("Stringtbl").Select("Display_String = '" & arrStringValue(RowCounter) & "'")(0)
+                                dr = gdtsDSetQuestions.Tables("Stringtbl").Select("Display_String = '" & removeQuotes(arrStringValue(RowCounter)) & "'")(0)
                                 If arrStringSubgroupID(RowCounter).Length > 0 Then
                                     dr.Item(2) = arrStringSubgroupID(RowCounter)
                                     gdtsDSetQuestions.Tables("Stringtbl").AcceptChanges()

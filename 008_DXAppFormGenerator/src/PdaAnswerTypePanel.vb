@@ -283,7 +283,7 @@ Public Class pdaAnswerTypePanel
                         ' Stringtbl keeps one row per display string. Item(0) is the ID, Item(1)
                         ' the text and Item(2) the subgroup GUID. The question stores these IDs,
                         ' not the text.
-                        If gdtsDSetQuestions.Tables("Stringtbl").Select("Display_String = '" & arrOptions(Iterator) & "'").Length = 0 Then
+                        If gdtsDSetQuestions.Tables("Stringtbl").Select("Display_String = '" & removeQuotes(arrOptions(Iterator)) & "'").Length = 0 Then
                             drow = gdtsDSetQuestions.Tables("Stringtbl").NewRow()
                             drow.Item(1) = arrOptions(Iterator)
                             drow.Item(2) = arrValues(Iterator)
@@ -298,17 +298,17 @@ Public Class pdaAnswerTypePanel
                             End If
                             gdtsDSetQuestions.Tables("Stringtbl").AcceptChanges()
                         Else
-                            If gdtsDSetQuestions.Tables("Stringtbl").Select("Subgroup_VAL_Gid = '" & arrValues(Iterator) & "' And Display_String = '" & arrOptions(Iterator) & "'").Length <> 0 Then
+                            If gdtsDSetQuestions.Tables("Stringtbl").Select("Subgroup_VAL_Gid = '" & arrValues(Iterator) & "' And Display_String = '" & removeQuotes(arrOptions(Iterator)) & "'").Length <> 0 Then
                                 If str_DataValue.Length > 0 Then
-                                    str_DataValue = str_DataValue & "," & gdtsDSetQuestions.Tables("Stringtbl").Select("Subgroup_VAL_Gid = '" & arrValues(Iterator) & "' And Display_String = '" & arrOptions(Iterator) & "'")(0).Item(0)
+                                    str_DataValue = str_DataValue & "," & gdtsDSetQuestions.Tables("Stringtbl").Select("Subgroup_VAL_Gid = '" & arrValues(Iterator) & "' And Display_String = '" & removeQuotes(arrOptions(Iterator)) & "'")(0).Item(0)
                                 Else
-                                    str_DataValue = gdtsDSetQuestions.Tables("Stringtbl").Select("Subgroup_VAL_Gid = '" & arrValues(Iterator) & "' And Display_String = '" & arrOptions(Iterator) & "'")(0).Item(0)
+                                    str_DataValue = gdtsDSetQuestions.Tables("Stringtbl").Select("Subgroup_VAL_Gid = '" & arrValues(Iterator) & "' And Display_String = '" & removeQuotes(arrOptions(Iterator)) & "'")(0).Item(0)
                                 End If
                             Else
                                 ' Same text with a different GUID reuses the row and overwrites
                                 ' its GUID in place. Every question already pointing at this ID
                                 ' then sees the new GUID.
-                                drowSub = gdtsDSetQuestions.Tables("Stringtbl").Select("Display_String = '" & arrOptions(Iterator) & "'")(0)
+                                drowSub = gdtsDSetQuestions.Tables("Stringtbl").Select("Display_String = '" & removeQuotes(arrOptions(Iterator)) & "'")(0)
                                 If arrValues(Iterator).Length > 0 Then
                                     drowSub.Item(2) = arrValues(Iterator)
                                     gdtsDSetQuestions.Tables("Stringtbl").AcceptChanges()
