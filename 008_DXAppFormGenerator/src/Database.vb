@@ -110,8 +110,8 @@ Public Class Database
     End Function
     
     ''' <summary>
-    ''' On an OdbcException the message is discarded and Nothing is returned. Other exceptions
-    ''' reach the caller.
+    ''' Errors from the query reach the caller; Nothing is returned only when the query gives no
+    ''' row or a null value.
     ''' </summary>
     Public Function ExecuteScalar(ByVal query As String) As Object
 
@@ -125,6 +125,8 @@ Public Class Database
         Catch ex As OdbcException
             Dim strErrorText As String
             strErrorText = ex.Message
+            p_Command.Dispose()
+            Throw
         End Try
 
         p_Command.Parameters.Clear()
