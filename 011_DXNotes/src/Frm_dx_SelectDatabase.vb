@@ -118,11 +118,11 @@ Partial Public Class Frm_dx_SelectDatabase : Inherits RTLForm
 
             ChangeDatabase(AppGeneral.DBLocation.online, SelectedOnlineDb)
 
-            If UserCheck(UserNameInPanel, PwdInPanel) = False Then
-                Exit Sub
-            End If
             If AppGeneral.DE_bCheckDatabase() = False Then
                 ApplyUserPreferences()
+                Exit Sub
+            End If
+            If UserCheck(UserNameInPanel, PwdInPanel) = False Then
                 Exit Sub
             End If
             AppGeneral.SavePrefrences()

@@ -59,6 +59,18 @@ Public Class DXNotesTests
     End Sub
 
     <Fact>
+    Public Sub SelectDatabase_DatasetWithoutItsLanguageTable_AsksForADatabaseAndStaysOnStep1()
+        MakeOnlineDataset()
+        Execute("DROP TABLE UT_Language")
+        Using oAnswer As New DialogAnswer("OK")
+            LoginOnline("Admin", "pw")
+            Assert.Equal({"Select a database."}, oAnswer.Messages.ToArray)
+        End Using
+        Assert.Null(goDE_DB)
+        Assert.False(oFrmArray(1).Visible)
+    End Sub
+
+    <Fact>
     Public Sub SelectDatabase_OfflineMdb_IsCheckedThroughJet()
         Dim sFolder As String = Path.Combine(OutputPath, "data")
         Directory.CreateDirectory(sFolder)
