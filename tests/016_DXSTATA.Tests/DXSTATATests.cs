@@ -282,6 +282,16 @@ namespace DX_STATA.Tests
             Assert.Equal("INSERT INTO [UT_Subgroup_Vals_en]  (Subgroup_Val,Subgroup_Val_GId,Subgroup_Val_Global,Subgroup_Val_Age,Subgroup_Val_Sex,Subgroup_Val_Location,Subgroup_Val_Others) \r\nVALUES  ('Children''s' , 'G1' , false , 1 , 2 ,3,4);\r\n", sSql);
         }
 
+        [Fact]
+        public void TheAreaStatementStoresTheGIdAsGiven()
+        {
+            string sSql = DataObjects.DataProcessor.FillPlaceholders(
+                DX_STATA.Classes.DataObjects.CommandKeyValues.Default.AreaInsert,
+                new object[] { "1", "N01", "North", "G1", "2", "false" });
+
+            Assert.Equal("INSERT INTO  [UT_Area_en]  (Area_Parent_NId,Area_ID,Area_Name,Area_GId,Area_Level,Area_Global)  \r\nVALUES (1, 'N01' , 'North' , 'G1' , 2 ,false);", sSql);
+        }
+
         /// <summary>Types the name into Mono's save dialog (Utility.goDlgsave) and presses Save.</summary>
         private static void SaveAs(string sFileName)
         {

@@ -75,7 +75,7 @@ namespace DX_STATA.Classes.DataObjects
         [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
         [global::System.Configuration.UserScopedSettingAttribute()]
         [global::System.Configuration.DefaultSettingValueAttribute("INSERT INTO  [UT_Area_en]  (Area_Parent_NId,Area_ID,Area_Name,Area_GId,Area_Level" +
-            ",Area_Global)  \r\nVALUES (@1, \'@2\' , \'@3\' , \'@4 \' , @5 ,@6);")]
+            ",Area_Global)  \r\nVALUES (@1, \'@2\' , \'@3\' , \'@4\' , @5 ,@6);")]
         public string AreaInsert {
             get {
                 return ((string)(this["AreaInsert"]));
