@@ -105,6 +105,26 @@ namespace DX_STATA.Tests
         }
 
         [Fact]
+        public void AnAreaLevelThatIsNoNumberIsRefusedAndTheColumnStaysUnmapped()
+        {
+            GoToMapping("literacy.xml");
+            Step2.tab.SelectedTab = Step2.tbColumns;
+            ComboBox cmbColumnHeaders = Ctl<ComboBox>(Step2, "cmbColumnHeaders");
+
+            cmbColumnHeaders.Text = "Region name";
+            Ctl<ComboBox>(Step2, "cmbDIElement").Text = "Area";
+            Ctl<TextBox>(Step2, "txtAreaLevel").Text = "one";
+            using (DialogAnswer oAnswer = new DialogAnswer("OK"))
+            {
+                Step2.btnAdd.PerformClick();
+                Assert.Equal(new[] { "The value is not valid." }, oAnswer.Messages);
+            }
+
+            Assert.Empty(((DataTable)Step2.dgMapDetails.DataSource).Rows);
+            Assert.Contains("Region name", (string[])cmbColumnHeaders.DataSource);
+        }
+
+        [Fact]
         public void AValueColumnGetsItsIndicatorUnitAndSubgroup()
         {
             GoToMapping("literacy.xml");

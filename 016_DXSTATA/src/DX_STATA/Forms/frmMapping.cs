@@ -149,7 +149,11 @@ namespace DX_STATA.Forms
                     // from the constructor.
                     if ((txtAreaLevel.Text.Length > 0) && (txtAreaLevel.Text != "0"))
                     {
-                        AreaLevel = int.Parse(txtAreaLevel.Text);
+                        if (!int.TryParse(txtAreaLevel.Text, out AreaLevel))
+                        {
+                            Utility.ShowMsg(MessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK);
+                            return;
+                        }
                         diElementMap.ElementMap.AreaLevel = AreaLevel;
                     }
                 }
