@@ -1108,7 +1108,8 @@ Partial Friend Class DBTranform
                 If drView.Item(0).ToString.Length > 0 Then
                     If CInt(drView.Item(0).ToString) > 0 Then
                         sNewNId = CStr(dtOldNewNIDs.Select("DI4_NId=" & CInt(drView.Item(0)))(0).Item("FootNote_NId"))
-                        lngCommand.CommandText = "Update " & m_TablePrefix & "_Data SET FOOTNOTE_NID =" & sNewNId & " where FOOTNOTE_NID= " & drView.Item(0).ToString
+                        'held as -1-new until the Abs update below: apart from the old ids still to come and from -1 (no footnote)
+                        lngCommand.CommandText = "Update " & m_TablePrefix & "_Data SET FOOTNOTE_NID =-1-" & sNewNId & " where FOOTNOTE_NID= " & drView.Item(0).ToString
 
                     Else
                         lngCommand.CommandText = "Update " & m_TablePrefix & "_Data SET FOOTNOTE_NID =-1 where FOOTNOTE_NID= " & drView.Item(0).ToString
@@ -1122,7 +1123,7 @@ Partial Friend Class DBTranform
                 RaiseEvent Progress("Tranforming Data", "Records Affected: " & RecordAffected(ChangeType), ctr, ctr)
                 ctr = ctr + 1
             Next
-            lngCommand.CommandText = "Update " & m_TablePrefix & "_Data SET FOOTNOTE_NID =Abs(FOOTNOTE_NID) WHERE Footnote_NId<>-1"
+            lngCommand.CommandText = "Update " & m_TablePrefix & "_Data SET FOOTNOTE_NID =Abs(FOOTNOTE_NID)-1 WHERE Footnote_NId<-1"
             lngCommand.ExecuteNonQuery()
             dvView.Dispose()
             dtTable.Dispose()
