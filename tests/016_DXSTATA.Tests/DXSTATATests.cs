@@ -105,6 +105,26 @@ namespace DX_STATA.Tests
         }
 
         [Fact]
+        public void AnAreaLevelThatIsNoNumberIsRefusedAndTheColumnStaysUnmapped()
+        {
+            GoToMapping("literacy.xml");
+            Step2.tab.SelectedTab = Step2.tbColumns;
+            ComboBox cmbColumnHeaders = Ctl<ComboBox>(Step2, "cmbColumnHeaders");
+
+            cmbColumnHeaders.Text = "Region name";
+            Ctl<ComboBox>(Step2, "cmbDIElement").Text = "Area";
+            Ctl<TextBox>(Step2, "txtAreaLevel").Text = "one";
+            using (DialogAnswer oAnswer = new DialogAnswer("OK"))
+            {
+                Step2.btnAdd.PerformClick();
+                Assert.Equal(new[] { "The value is not valid." }, oAnswer.Messages);
+            }
+
+            Assert.Empty(((DataTable)Step2.dgMapDetails.DataSource).Rows);
+            Assert.Contains("Region name", (string[])cmbColumnHeaders.DataSource);
+        }
+
+        [Fact]
         public void AValueColumnGetsItsIndicatorUnitAndSubgroup()
         {
             GoToMapping("literacy.xml");
@@ -280,6 +300,16 @@ namespace DX_STATA.Tests
                 new object[] { "Children's", "G1", "false", 1, 2, 3, 4 });
 
             Assert.Equal("INSERT INTO [UT_Subgroup_Vals_en]  (Subgroup_Val,Subgroup_Val_GId,Subgroup_Val_Global,Subgroup_Val_Age,Subgroup_Val_Sex,Subgroup_Val_Location,Subgroup_Val_Others) \r\nVALUES  ('Children''s' , 'G1' , false , 1 , 2 ,3,4);\r\n", sSql);
+        }
+
+        [Fact]
+        public void TheAreaStatementStoresTheGIdAsGiven()
+        {
+            string sSql = DataObjects.DataProcessor.FillPlaceholders(
+                DX_STATA.Classes.DataObjects.CommandKeyValues.Default.AreaInsert,
+                new object[] { "1", "N01", "North", "G1", "2", "false" });
+
+            Assert.Equal("INSERT INTO  [UT_Area_en]  (Area_Parent_NId,Area_ID,Area_Name,Area_GId,Area_Level,Area_Global)  \r\nVALUES (1, 'N01' , 'North' , 'G1' , 2 ,false);", sSql);
         }
 
         /// <summary>Types the name into Mono's save dialog (Utility.goDlgsave) and presses Save.</summary>
