@@ -702,7 +702,7 @@ Public Class frmDC_Contents
                 path = msButtonImageFldrPath & path
                 ' Image.FromFile keeps the file open until the image is disposed.
                 ' DisposeHomePageButtonImages releases these before the step is left, a button
-                ' is deleted or an image is copied over.
+                ' is deleted, an image is copied over or the grid is built again.
                 Dim img As Drawing.Image = Drawing.Image.FromFile(path)
                 ' Blanking the cell text leaves only the picture in the cell.
                 moUltraGrid.Rows(rowIndex).Cells(ImageColumn).Value = ""
@@ -722,6 +722,8 @@ Public Class frmDC_Contents
     End Function
 
     Private Function loadHomePageButtonGrid()
+        ' The rows' images hold their files open, so they are released before the rows are replaced.
+        DisposeHomePageButtonImages()
         moUltraGrid.DataSource = GetDataTableForButtons()
         FormatUltraGrid()
     End Function

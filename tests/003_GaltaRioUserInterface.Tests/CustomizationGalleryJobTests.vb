@@ -223,4 +223,18 @@ Public Class CustomizationGalleryJobTests
         oTimer.Stop()
         Assert.NotEmpty(oTexts)
     End Sub
+
+    <Fact>
+    Public Sub TheGridReleasesItsButtonImagesWhenItIsBuiltAgain()
+        NewCustomization()
+        Directory.CreateDirectory(Work & "Bin/graphics/Adaptation/Buttons")
+        Call New System.Drawing.Bitmap(8, 8).Save(Work & "Bin/graphics/Adaptation/Buttons/b.png")
+        File.WriteAllText(Work & "DI5UI.xml", File.ReadAllText(Work & "DI5UI.xml").Replace("key=""button1"" image="""" url=""""", "key=""button1"" image=""b.png"" url=""http://a"""))
+        Dim oForm As Form = ShowStep("frmDC_Contents")
+        Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = CType(DataAdmin2.Member(oForm, "moUltraGrid"), Infragistics.Win.UltraWinGrid.UltraGrid)
+        Dim oImage As System.Drawing.Image = oGrid.Rows(0).Cells(CStr(DataAdmin2.Member(oForm, "ImageColumn"))).Appearance.Image
+        ' Coming back to the step builds the grid again from DI5UI.xml.
+        DataAdmin2.Invoke(oForm, "frm_Activated", oForm, EventArgs.Empty)
+        Assert.Throws(Of ArgumentException)(Function() oImage.Width)
+    End Sub
 End Class
