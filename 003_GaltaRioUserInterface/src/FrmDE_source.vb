@@ -1136,6 +1136,7 @@ Public Class FrmDE_source
 
             End If
         Catch ex As Exception
+            ShowErrorMessage(ex)
         Finally
             Me.Cursor = Cursors.Default
             goStatusBar.progressBar.Visible = False

@@ -259,6 +259,29 @@ Public Class DataEntryJobTests
     End Sub
 
     <Fact>
+    Public Sub AnImportOfSourcesThatStopsPartwayIsShown()
+        Dim oSource As Form = PickElements()
+        ' A source of another database as the look-in form hands it on; the comma in its name splits it in two.
+        Dim oLookIn As Object = DataAdmin2.G("gfrmDELookin")
+        Dim oFields() As Object = {"mSelectedValuesCount", 1, "mSelectedParent", "UNESCO", "mSelectedValues", "UNESCO_Survey 2010, round 2",
+                                   "mSelectedNid", "3", "mSelectedMetaData", "", "mSelectedXSLTFile", "", "mSelectedXSLTData", ""}
+        For i As Integer = 0 To oFields.Length - 2 Step 2
+            oLookIn.GetType().GetField(CStr(oFields(i)), BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oLookIn, oFields(i + 1))
+        Next
+        Dim oTexts As New List(Of String)
+        Dim oTimer As Timer = DataAdmin2.AnswerOK(oTexts)
+        DataAdmin2.Invoke(oSource, "ApplyImportValues")
+        oTimer.Stop()
+        Using oDB As DI5_DB.DataBase = moDb.Open()
+            oDB.ExecuteNonQuery("DELETE FROM UT_Indicator_Classifications_en WHERE IC_Name = 'UNESCO_Survey 2010'")
+            oDB.ExecuteNonQuery("DELETE FROM UT_Element_XSLT WHERE Element_NId <> 3")
+            oDB.ExecuteNonQuery("DELETE FROM UT_XSLT WHERE XSLT_NId <> 1")
+        End Using
+        ' Besides the SQL Server "backup log" statements that fail on MySQL.
+        Assert.Contains(oTexts, Function(s) Not s.Contains("Truncate_Only"))
+    End Sub
+
+    <Fact>
     Public Sub ATimePeriodWhoseSecondHalfHasYearZeroIsRefusedAndNotAdded()
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         For Each sPeriod As String In {"2001.05-0000.05", "2001.05.31-0000.05.31"}
