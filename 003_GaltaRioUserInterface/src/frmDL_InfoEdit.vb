@@ -207,9 +207,10 @@ Public Class frmDL_InfoEdit
 
         'if this gives an error, then the path to the node doesn't match the doc structure.
         For i = thisxmlapath.Count - 2 To 1 Step -1
-            ' Tree indexes are used directly as ChildNodes indexes, so each tree level must keep
-            ' the same child order as the document.
-            xn = xn.ChildNodes(thisxmlapath(i))
+            ' Tree indexes are used as ChildNodes indexes, so each tree level must keep the same
+            ' child order as the document; below an element with attributes, its (ATTRIBUTES)
+            ' tree node comes first, so the index there is one less.
+            xn = xn.ChildNodes(thisxmlapath(i) - IIf(xn.Attributes.Count > 0, 1, 0))
         Next i
 
         'Finally set the text

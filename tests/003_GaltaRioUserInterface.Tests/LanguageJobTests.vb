@@ -347,6 +347,23 @@ Public Class LanguageJobTests
     End Sub
 
     <Fact>
+    Public Sub AValueTypedBelowAnElementWithAttributesGoesIntoItsOwnPlace()
+        Dim oEdit As New frmDL_InfoEdit(7, "I", 0, False)
+        Dim oXml As Xml.XmlDocument = CType(DataAdmin2.Member(oEdit, "moxmldoc"), Xml.XmlDocument)
+        oXml.LoadXml("<?xml version=""1.0""?><Indicator id=""7""><Definition>Births</Definition><Source>UN</Source></Indicator>")
+        Dim oTree As TreeView = CType(DataAdmin2.Member(oEdit, "tvEdit"), TreeView)
+        oEdit.DisplayXmlNode(oXml, oTree.Nodes)
+        oTree.Nodes(0).Tag = "Root"
+        ' Below Indicator, its (ATTRIBUTES) node comes first, then Definition.
+        oTree.SelectedNode = oTree.Nodes(0).Nodes(1).Nodes(1).Nodes(0)
+        CType(DataAdmin2.Member(oEdit, "txtValue"), TextBox).Text = "Deaths"
+        DataAdmin2.Invoke(oEdit, "txtValue_Leave", oEdit, EventArgs.Empty)
+        Assert.Equal("Deaths", oXml.SelectSingleNode("/Indicator/Definition").InnerText)
+        Assert.Equal("UN", oXml.SelectSingleNode("/Indicator/Source").InnerText)
+        oEdit.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub OkOnAClassificationsInformationOpensItsOwnConnectionToTheDatabaseCopyUpToJet()
         DataAdmin2.SetG("gDL_trglng", "DI_French [fr]")
         Dim oEdit As New frmDL_InfoEdit(7, "IC", 0, False)
