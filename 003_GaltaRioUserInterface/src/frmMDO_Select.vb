@@ -319,9 +319,11 @@ Public Class frmMDO_Select
             End If
 
         Catch ex As Exception
-            ' A copy error is only shown to the user, and the method still goes on to open the
-            ' temp path below.
+            ' A copy error is shown, and as the connection is already removed, no source stays
+            ' chosen.
             MsgBox(ex.Message)
+            gMD_SrcDatabasePath = ""
+            Return False
         End Try
 
         ChangeDatabase(DBLocation.offline, Trim(gMD_TempDatabasePath))

@@ -162,7 +162,7 @@ Public Class frmMap_Select
     End Sub
     Private Function ConnectDatabase() As Boolean
 
-        ' Only the explicit early returns give False; every path that reaches the copy step
+        ' Only the explicit early returns give False; every path whose copy step succeeds
         ' returns True.
         ConnectDatabase = True
 
@@ -213,6 +213,9 @@ Public Class frmMap_Select
             End If
         Catch ex As Exception
             ShowErrorMessage(ex)
+            ' The connection is already removed, so no source stays chosen.
+            gsMap_SrcDatabasePath = ""
+            Return False
         End Try
 
         'connect database
