@@ -47,8 +47,8 @@ Public Class frmDT_Information
     Public Property DBQuery() As DI5_DAQuery.Queries
         Set(ByVal Value As DI5_DAQuery.Queries)
             _DBQuery = New DI5_DAQuery.Queries
-            ' Only Language and TablePrefix are copied from Value, with underscores removed. For
-            ' example, "UT_" becomes "UT", so the layer query reads "UTArea_Map_Layer".
+            ' Only Language and TablePrefix are copied from Value, with underscores removed.
+            ' Queries puts the joining underscore back, so "UT_" still reads "UT_Area_Map_Layer".
             _DBQuery.Language = Value.Language.Replace("_", "")
             _DBQuery.TablePrefix = Value.TablePrefix.Replace("_", "")
         End Set
