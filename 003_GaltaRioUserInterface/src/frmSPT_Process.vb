@@ -906,9 +906,9 @@ Public Class frmSPT_Process
     ''' </summary>
     Private Function findAllChildArea_Nid(ByVal area_nid As String) As String
 
-        ' Static, so this one string is shared by every call on this form instance and is
-        ' never reset. The returned list also holds ids gathered by earlier calls.
-        Static sSelectedAreaNIDretval As String = "0"
+        ' Each call starts its own list, so ids gathered for an earlier selection are not
+        ' returned again.
+        Dim sSelectedAreaNIDretval As String = "0"
         Dim sSelectedAreaNID As String = "0"
         Dim dvData As System.Data.DataView
         Dim drData As System.Data.DataRowView
@@ -922,10 +922,9 @@ Public Class frmSPT_Process
                 Next
                 sSelectedAreaNIDretval = sSelectedAreaNIDretval & "," & sSelectedAreaNID
                 ' Recurses with the whole generation just found to fetch the next one, and
-                ' stops when a query returns no rows. The result comes from the Static string,
-                ' not from the recursive return value. Example: if 7 has children 8 and 9, and
-                ' 12 is the only child of those, a first call with 7 returns "0,0,8,9,0,12".
-                findAllChildArea_Nid(sSelectedAreaNID)
+                ' stops when a query returns no rows. Example: if 7 has children 8 and 9, and
+                ' 12 is the only child of those, a call with 7 returns "0,0,8,9,0,0,12,0".
+                sSelectedAreaNIDretval = sSelectedAreaNIDretval & "," & findAllChildArea_Nid(sSelectedAreaNID)
             End If
         Catch exp As Exception
             ShowErrorMessage(exp)

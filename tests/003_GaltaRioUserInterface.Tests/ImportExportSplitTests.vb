@@ -362,4 +362,21 @@ Public Class ImportExportSplitTests
         Assert.Contains(oTexts, Function(s) s.Contains("OleDb is not implemented") AndAlso s.Contains("deleteReocrdsFrmDatabase"))
         Assert.Contains(oTexts, Function(s) s.Contains("Compacting an Access database"))
     End Sub
+
+    <Fact>
+    Public Sub AnAreaSplitKeepsTheChosenAreaWithItsAncestorsAndChildrenOnly()
+        ' World (1) with its children India (2) and Nepal (3), then India alone: a second file or a second split on the same step.
+        Dim oOld As Object = DataAdmin2.G("goSPT_SrcDB")
+        Dim Ids As Func(Of Object, String()) = Function(o) CStr(o).Split(","c).Where(Function(s) s <> "0").Distinct().OrderBy(Function(s) s).ToArray()
+        Try
+            Using oProcess As New frmSPT_Process, oConnection As DI5_DB.DataBase = moDb.Open()
+                DataAdmin2.SetG("goSPT_SrcDB", oConnection)
+                GetType(frmSPT_Process).GetField("moDA_SrcQueries", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oProcess, New DI5_DAQuery.Queries With {.TablePrefix = "UT", .Language = "en"})
+                Assert.Equal({"1", "2", "3"}, Ids(DataAdmin2.Invoke(oProcess, "findAllArea_NId", "1", True)))
+                Assert.Equal({"1", "2"}, Ids(DataAdmin2.Invoke(oProcess, "findAllArea_NId", "2", True)))
+            End Using
+        Finally
+            DataAdmin2.SetG("goSPT_SrcDB", oOld)
+        End Try
+    End Sub
 End Class
