@@ -428,6 +428,7 @@ Partial Public Class frmMain
     Private Sub lnkMAP_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkMAP_AREA.LinkClicked, lnkMAP_Features.LinkClicked, lnkMAP_Blocks.LinkClicked
         ' The map type in use before this click. It is compared below with the new geMapLink.
         Dim leCurMapType As MapLink = geMapLink
+        Dim lsCurStep2 As String = garrMAPForms(1, 1)
 
         If Not IsNothing(sender) Then
 
@@ -463,13 +464,17 @@ Partial Public Class frmMain
                                 TabControlMain.SelectedTab = mMainTab
 
                             Else
-                                ' Only Yes saves. No and Cancel both go on to close and restart
-                                ' the map tab.
+                                ' Only Yes saves. No goes on to close and restart the map tab;
+                                ' Cancel keeps the open map and its type.
                                 If gbMAP_AppSaved = False Then
                                     Dim liRetval As DI5_MessageBox.frmMessage.Msg_Buttons
                                     liRetval = ShowMsg(MessageStrings.SaveFile, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNoCancel, True, Nothing)
                                     If liRetval = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
                                         MAP_SaveData()
+                                    ElseIf liRetval = DI5_MessageBox.frmMessage.Msg_Buttons.Cancel Then
+                                        geMapLink = leCurMapType
+                                        garrMAPForms(1, 1) = lsCurStep2
+                                        Exit Sub
                                     End If
                                 End If
 

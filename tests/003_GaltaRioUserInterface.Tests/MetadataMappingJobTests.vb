@@ -167,6 +167,24 @@ Public Class MetadataMappingJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CancelInTheSavePromptOfAnotherMapLinkKeepsTheUnsavedMap()
+        Dim oArea As Form = MapStep("lnkMAP_AREA")
+        Dim sStep2 As String = CType(DataAdmin2.G("garrMAPForms"), String(,))(1, 1)
+        Try
+            DataAdmin2.SetG("gbMAP_AppSaved", False)
+            DataAdmin2.Answer("btnCancel")
+            ClickLink("lnkMAP_Features")
+            Assert.Same(oArea, Child("frmMap_Area"))
+            Assert.False(oArea.IsDisposed)
+            Assert.Equal(1, CInt(DataAdmin2.G("geMapLink")))
+            Assert.Equal(sStep2, CType(DataAdmin2.G("garrMAPForms"), String(,))(1, 1))
+        Finally
+            DataAdmin2.SetG("gbMAP_AppSaved", True)
+            CloseTab("MAP")
+        End Try
+    End Sub
+
     ' Whether a dark pixel of the caption is drawn inside the button's border.
     Private Shared Function HasCaption(ByVal oButton As Button) As Boolean
         Using oImage As New Drawing.Bitmap(oButton.Width, oButton.Height)
