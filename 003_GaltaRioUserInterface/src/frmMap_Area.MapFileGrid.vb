@@ -417,7 +417,7 @@ Partial Public Class frmMap_Area
 
                     sMapNid = ugMapFile.ActiveRow.Cells(1).Text
 
-                    If sMapNid <> "-1" And sMapNid <> "" Then
+                    If Not sMapNid.StartsWith("-") And sMapNid <> "" Then
 
                         ' The info dialog receives "AreaId,AreaName" as one comma-joined
                         ' string.
@@ -437,7 +437,7 @@ Partial Public Class frmMap_Area
 
                     sMapNid = ugMapFile.ActiveRow.Cells(1).Text
 
-                    If sMapNid <> "-1" And sMapNid <> "" Then
+                    If Not sMapNid.StartsWith("-") And sMapNid <> "" Then
 
                         ' The layer name is offered as the default file name. Only the chosen
                         ' folder and the base name without extension are passed on.

@@ -185,6 +185,48 @@ Public Class MetadataMappingJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ExportAndInfoSkipAnAreaRowWithoutALayer()
+        Dim oArea As Form = MapStep("lnkMAP_AREA")
+        Dim oSave As SaveFileDialog = CType(DataAdmin2.Member(mo.Main, "savetplFile"), SaveFileDialog)
+        ' The save dialog, the info dialog or a message box, were any to open, is counted and
+        ' cancelled. The look is from a thread of its own, since the test's thread would wait in it.
+        Dim oOpened As New List(Of String)
+        Dim oTimer As New Threading.Timer(
+            Sub(state)
+                Dim oForms As List(Of Form) = Application.OpenForms.Cast(Of Form)().Where(Function(f) (TypeOf f Is frmMap_Info OrElse TypeOf f Is DI5_MessageBox.frmMessage) AndAlso f.Visible).ToList()
+                Dim oDialog As Form = CType(DataAdmin2.Member(oSave, "form"), Form)
+                If oDialog IsNot Nothing AndAlso oDialog.Visible Then oForms.Add(oDialog)
+                For Each oForm As Form In oForms
+                    SyncLock oOpened
+                        oOpened.Add(oForm.GetType().Name)
+                    End SyncLock
+                    oForm.BeginInvoke(New Action(Sub() If oForm Is oDialog Then CType(DataAdmin2.Member(oSave, "cancelButton"), Button).PerformClick() Else oForm.Close()))
+                Next
+            End Sub, Nothing, Threading.Timeout.Infinite, 300)
+        Try
+            ' The grid as FillMapFileDatagrid fills it for two areas without a layer: placeholder layer ids -1 and -2.
+            Dim oTable As New DataTable("tblMapFile")
+            For Each sColumn As String In {"AreaNId", "LayerNId", "AreaName", "AreaId", "MapFile"}
+                oTable.Columns.Add(sColumn, If(sColumn.EndsWith("NId"), GetType(Integer), GetType(String)))
+            Next
+            oTable.Rows.Add(5, -1, "Kenya", "KEN", Nothing)
+            oTable.Rows.Add(6, -2, "Tanzania", "TZA", "Ghost")
+            Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = CType(DataAdmin2.Member(oArea, "ugMapFile"), Infragistics.Win.UltraWinGrid.UltraGrid)
+            oGrid.DataSource = oTable
+            oGrid.ActiveRow = oGrid.Rows(1)
+            oSave.FileName = ""
+            oTimer.Change(300, 300)
+            DataAdmin2.Invoke(oArea, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 10)
+            DataAdmin2.Invoke(oArea, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 5)
+            Assert.Equal("", oSave.FileName)
+            Assert.Empty(oOpened)
+        Finally
+            oTimer.Dispose()
+            CloseTab("MAP")
+        End Try
+    End Sub
+
     ' Whether a dark pixel of the caption is drawn inside the button's border.
     Private Shared Function HasCaption(ByVal oButton As Button) As Boolean
         Using oImage As New Drawing.Bitmap(oButton.Width, oButton.Height)
