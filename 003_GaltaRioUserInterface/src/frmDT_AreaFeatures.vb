@@ -714,7 +714,7 @@ Public Class frmDT_AreaFeatures
         If (trvAreas.SelectedNode Is Nothing) Then Exit Sub
         If lstFeatures.SelectedItems.Count = 0 Then Exit Sub
 
-        If (ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes) Then
+        If (ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes) Then
             RemoveFeatLayerAssociation(CType(trvAreas.SelectedNode.Tag, Integer), CInt(lstFeatures.SelectedItems(0).Tag))
 
             lstFeatures.Items.Remove(lstFeatures.SelectedItems(0))

@@ -166,6 +166,47 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
+    Public Sub FeatureDeleteConfirmedWithYesRemovesTheAreasLinkToTheFeature()
+        Dim oFeat As Form = OpenStep("frmDT_AreaFeatures")
+        Dim oTree As TreeView = CType(Ctl(oFeat, "trvAreas"), TreeView), oList As ListView = CType(Ctl(oFeat, "lstFeatures"), ListView)
+        Dim oQueries As Object = DataAdmin2.G("goDA_Queries")
+        Dim sArea As String = Text.RegularExpressions.Regex.Match(oQueries.Get_AreaInfo_IDs("5", DI5_DAQuery.Queries.IDType.Parent_NId, False), "FROM (\S+)").Groups(1).Value
+        Dim sFeat As String = Text.RegularExpressions.Regex.Match(oQueries.Get_AreaFeat_IDs("", DI5_DAQuery.Queries.IDType.NId), "FROM (\S+)").Groups(1).Value
+        Dim sMap As String = Text.RegularExpressions.Regex.Match(oQueries.Get_AreaMapInfo_IDs("5", DI5_DAQuery.Queries.IDType.NId, ""), "FROM (\S+)").Groups(1).Value
+        Dim oDbWas As Object = DataAdmin2.G("goDT_DB")
+        Using oFixture As New MariaDbFixture, oDB As DI5_DB.DataBase = oFixture.Open(), oDelDB As DI5_DB.DataBase = oFixture.Open()
+            oDB.ExecuteNonQuery("CREATE TABLE " & sArea & " (Area_NId INT, Area_Parent_NId INT, Area_ID VARCHAR(20), Area_Name VARCHAR(50), Area_GId VARCHAR(50), Area_Level INT, Area_Map VARCHAR(50), Area_Block VARCHAR(50), Area_Global BIT)")
+            oDB.ExecuteNonQuery("CREATE TABLE " & sFeat & " (Feature_Type_NId INT, Feature_Type VARCHAR(50))")
+            oDB.ExecuteNonQuery("CREATE TABLE " & sMap & " (Area_Map_NId INT, Area_NId INT, Feature_Layer BIT, Feature_Type_NId INT, Layer_NId INT)")
+            oDB.ExecuteNonQuery("INSERT INTO " & sFeat & " VALUES (3, 'Roads')")
+            oDB.ExecuteNonQuery("INSERT INTO " & sMap & " VALUES (1, 5, 1, 3, 9), (2, 6, 1, 3, 9)")
+            DataAdmin2.SetG("goDT_DB", oDB)
+            Try
+                Dim oNode As New TreeNode("North") With {.Tag = 5}
+                oTree.Nodes.Clear()
+                oTree.Nodes.Add(oNode)
+                oTree.SelectedNode = oNode
+                ' Picking the feature reads it with an OleDb reader, which only a Jet template gives;
+                ' the reader left open is why the delete runs on a connection of its own.
+                Try
+                    oList.Items(0).Selected = True
+                Catch ex As InvalidCastException
+                End Try
+                DataAdmin2.SetG("goDT_DB", oDelDB)
+                DataAdmin2.OnDialog("frmMessage", Sub(oBox)
+                                                      Dim oYes() As Control = oBox.Controls.Find("btnYes", True)
+                                                      If oYes.Length > 0 Then CType(oYes(0), Button).PerformClick() Else oBox.Close()
+                                                  End Sub)
+                DataAdmin2.Invoke(oFeat, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", 4)
+            Finally
+                DataAdmin2.SetG("goDT_DB", oDbWas)
+            End Try
+            Assert.Equal(0, oList.Items.Count)
+            Assert.Equal("6", CStr(oDelDB.ExecuteScalar("SELECT GROUP_CONCAT(Area_NId) FROM " & sMap)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MinMaxDeleteConfirmedWithYesDeletesTheSelectedRows()
         Dim oMinMax As Form = OpenStep("frmDT_IUS_MinMax")
         Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = CType(Ctl(oMinMax, "UltraGridIUS"), Infragistics.Win.UltraWinGrid.UltraGrid)
