@@ -416,7 +416,8 @@ Public Class frmDT_AreaBlocks
 
 		End If
 
-		' -1 means a duplicate name was rejected. The map and tree are then left untouched.
+		' -1 means a duplicate name was rejected or the save failed. The map and tree are then
+		' left untouched.
 		If iNewAreaNId <> -1 Then
 			'Create shapefile for the new block
 			sShapeFileName = ""
@@ -521,7 +522,7 @@ Public Class frmDT_AreaBlocks
 
 	''' <summary>
 	''' Inserts or updates one area row after a duplicate-name lookup. Returns the saved NId, or
-	''' -1 when ADD or UPDATE finds a duplicate.
+	''' -1 when ADD or UPDATE finds a duplicate or the save fails.
 	''' </summary>
 	Private Function CreateArea(ByVal eOperation As PgOperation, ByVal iAreaNId As Integer, ByVal iParentNId As Integer, ByVal sAreaID As String, ByVal sAreaName As String, ByVal sAreaGid As String, ByVal iAreaLevel As Integer, ByVal sShpFileName As String, ByVal sAreaBlock As String, ByVal bGlobal As Boolean) As Integer
 		Dim oDR As OleDbDataReader, bDuplicate As Boolean
@@ -580,6 +581,7 @@ Public Class frmDT_AreaBlocks
 			End If
 		Catch ex As Exception
 			ShowErrorMessage(ex)
+			Return -1
 		End Try
 	End Function
 

@@ -207,6 +207,38 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
+    Public Sub AreaBlockWhoseSaveFailsAddsNoNode()
+        Dim oBlocks As Form = OpenStep("frmDT_AreaBlocks")
+        Dim oTree As TreeView = CType(Ctl(oBlocks, "trvAreas"), TreeView), oList As ListView = CType(Ctl(oBlocks, "lstVWAreas"), ListView)
+        Dim sArea As String = Text.RegularExpressions.Regex.Match(CObj(DataAdmin2.G("goDA_Queries")).Get_AreaInfo_IDs("-1", DI5_DAQuery.Queries.IDType.Parent_NId, False), "FROM (\S+)").Groups(1).Value
+        Dim oDbWas As Object = DataAdmin2.G("goDT_DB")
+        Using oFixture As New MariaDbFixture, oDB As DI5_DB.DataBase = oFixture.Open()
+            oDB.ExecuteNonQuery("CREATE TABLE " & sArea & " (Area_NId INT, Area_Parent_NId INT, Area_ID VARCHAR(20), Area_Name VARCHAR(50), Area_GId VARCHAR(50), Area_Level INT, Area_Map VARCHAR(50), Area_Block VARCHAR(50), Area_Global BIT)")
+            DataAdmin2.SetG("goDT_DB", oDB)
+            Try
+                AnswerAll(Sub()
+                              oTree.Nodes.Clear()
+                              oTree.Nodes.Add(New TreeNode("Area") With {.Tag = -1})
+                              ' The areas of the level are read with an OleDb reader, which only a Jet
+                              ' template gives; the reader left open makes the block's insert throw.
+                              Try
+                                  oTree.SelectedNode = oTree.Nodes(0)
+                              Catch ex As InvalidCastException
+                              End Try
+                              DataAdmin2.Invoke(oBlocks, "SetNewMode")
+                              oList.Items.Add(New ListViewItem(New String() {"North", "N1", "1", ""}) With {.Tag = 5, .Checked = True})
+                              Ctl(oBlocks, "txtAreaID").Text = "B1"
+                              Ctl(oBlocks, "txtAreaName").Text = "Block 1"
+                              DataAdmin2.Invoke(oBlocks, "cmdAddUpdate_Click", oBlocks, EventArgs.Empty)
+                          End Sub)
+            Finally
+                DataAdmin2.SetG("goDT_DB", oDbWas)
+            End Try
+            Assert.Empty(oTree.Nodes(0).Nodes)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MinMaxDeleteConfirmedWithYesDeletesTheSelectedRows()
         Dim oMinMax As Form = OpenStep("frmDT_IUS_MinMax")
         Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = CType(Ctl(oMinMax, "UltraGridIUS"), Infragistics.Win.UltraWinGrid.UltraGrid)
