@@ -1226,6 +1226,8 @@ Public Class frmDT_Area
 
         Dim sTypeIds As String
         Dim iLastLayerNId As Integer
+        ' Areas whose earlier map links this import has already removed.
+        Dim oClearedAreaNIds As New List(Of Integer)
         Dim sLayerName As String
         Dim odtareaid As DataTable
 
@@ -1318,8 +1320,12 @@ Public Class frmDT_Area
                     End If
                     odtareaid.Dispose()
                     If iAreaNId_New <> -1 Then
-                        'Remove Area-Map-layer associations if any
-                        RemoveAreaMapAssociations(iAreaNId_New, False)
+                        'Remove Area-Map-layer associations if any, once, so that the links this
+                        ' import adds for the area's earlier layers stay
+                        If Not oClearedAreaNIds.Contains(iAreaNId_New) Then
+                            RemoveAreaMapAssociations(iAreaNId_New, False)
+                            oClearedAreaNIds.Add(iAreaNId_New)
+                        End If
                         'Add Map-Layer information for the first row only
                         If bNewLayer = False Then
                             'Create a new Map Layer with New Cool Feature ID

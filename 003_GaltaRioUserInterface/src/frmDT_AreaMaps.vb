@@ -523,6 +523,8 @@ Public Class frmDT_AreaMaps
             Dim bIsFeatureLayer As Boolean = False
             Dim lFeature_Type_NId As Integer = -1
             Dim sFeature_Type As String = ""
+            ' Areas whose earlier map links this import has already removed.
+            Dim oClearedAreaNIds As New List(Of Integer)
 
             Dim i As Integer
             Dim oDTFeaturelayer As DataTable
@@ -574,8 +576,12 @@ Public Class frmDT_AreaMaps
                     ' A row whose Area_Id has no match in the target adds nothing; only the
                     ' progress bar moves on.
                     If lAreaIDNID <> -1 Then
-                        'Delete existing Area - Map association 
-                        AppGeneral.RemoveAreaMapAssociations(lAreaIDNID, False)
+                        'Delete existing Area - Map association, once, so that the links this
+                        ' import adds for the area's earlier layers stay
+                        If Not oClearedAreaNIds.Contains(lAreaIDNID) Then
+                            AppGeneral.RemoveAreaMapAssociations(lAreaIDNID, False)
+                            oClearedAreaNIds.Add(lAreaIDNID)
+                        End If
 
                         If bLayerNIdDup = False Then
 
