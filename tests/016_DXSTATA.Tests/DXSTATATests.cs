@@ -90,6 +90,14 @@ namespace DX_STATA.Tests
 
             cmbColumnHeaders.Text = "Region name";
             Ctl<ComboBox>(Step2, "cmbDIElement").Text = "Area";
+            // A level that is no number is refused and maps nothing.
+            Ctl<TextBox>(Step2, "txtAreaLevel").Text = "one";
+            using (DialogAnswer oAnswer = new DialogAnswer("OK"))
+            {
+                Step2.btnAdd.PerformClick();
+                Assert.Equal(new[] { "The value is not valid." }, oAnswer.Messages);
+            }
+            Assert.Empty(((DataTable)Step2.dgMapDetails.DataSource).Rows);
             Ctl<TextBox>(Step2, "txtAreaLevel").Text = "1";
             Step2.btnAdd.PerformClick();
 
@@ -101,26 +109,6 @@ namespace DX_STATA.Tests
             oMapped.Rows[0][Constants.Default.DeleteRowCaption] = true;
             Step2.btnDelete.PerformClick();
             Assert.Empty(oMapped.Rows);
-            Assert.Contains("Region name", (string[])cmbColumnHeaders.DataSource);
-        }
-
-        [Fact]
-        public void AnAreaLevelThatIsNoNumberIsRefusedAndTheColumnStaysUnmapped()
-        {
-            GoToMapping("literacy.xml");
-            Step2.tab.SelectedTab = Step2.tbColumns;
-            ComboBox cmbColumnHeaders = Ctl<ComboBox>(Step2, "cmbColumnHeaders");
-
-            cmbColumnHeaders.Text = "Region name";
-            Ctl<ComboBox>(Step2, "cmbDIElement").Text = "Area";
-            Ctl<TextBox>(Step2, "txtAreaLevel").Text = "one";
-            using (DialogAnswer oAnswer = new DialogAnswer("OK"))
-            {
-                Step2.btnAdd.PerformClick();
-                Assert.Equal(new[] { "The value is not valid." }, oAnswer.Messages);
-            }
-
-            Assert.Empty(((DataTable)Step2.dgMapDetails.DataSource).Rows);
             Assert.Contains("Region name", (string[])cmbColumnHeaders.DataSource);
         }
 
