@@ -299,6 +299,7 @@ Public Class frmMDO_Select
 
         If Not AppGeneral2.IsGaltaRio5Database(gMD_SrcDatabasePath) Then
             ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.Warning, Msg_ButtonType.OK, True, Nothing)
+            gMD_SrcDatabasePath = ""
             Return False
         End If
 

@@ -190,6 +190,7 @@ Public Class frmMap_Select
         'Check if selected file is of proper database type -DIV5.0
         If IsGaltaRio5Database(gsMap_SrcDatabasePath) = False Then
             ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.Question, Msg_ButtonType.OK, True, Nothing)
+            gsMap_SrcDatabasePath = ""
             Return False
         End If
 

@@ -36,8 +36,8 @@ Public Class MetadataMappingJobTests
         Next
     End Sub
 
-    ''' <summary>Chooses a .tpl file of a first step (its folder, then the file) and presses Next.</summary>
-    Private Function NextWithTemplate(ByVal oStep As Form) As String
+    ''' <summary>Chooses a .tpl file of a first step (its folder, then the file) and presses Next twice.</summary>
+    Private Sub NextWithTemplate(ByVal oStep As Form)
         Dim sFolder As String = Path.Combine(mo.AppDir, "Data" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(sFolder)
         File.WriteAllBytes(sFolder & "/World.tpl", New Byte() {0, 1, 0, 0})
@@ -47,18 +47,20 @@ Public Class MetadataMappingJobTests
         CType(DataAdmin2.Member(oStep, "DI5_SelectionList"), DI5_SelectionList.DI5_SelectionList).diprop_SetSelectedItems = "World.tpl"
         Dim oTexts As New List(Of String)
         Dim oTimer As Timer = DataAdmin2.AnswerOK(oTexts)
+        ' Without Jet the file is no database; Next again on it is refused again, and no source stays chosen.
+        DataAdmin2.Invoke(oStep, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         DataAdmin2.Invoke(oStep, "uc_DI5_NavigationBar1_DINav_Next_Clicked")
         oTimer.Stop()
-        Assert.Single(oTexts)
-        Return sFolder & "/World.tpl"
-    End Function
+        Assert.Equal(2, oTexts.Count)
+    End Sub
 
     <Fact>
     Public Sub MetadataOpensTheTemplateUpToJetAndTheEditorBuildsItsFormFromTheShippedMask()
         ClickLink("lnkMDU_Open")
         Dim oSelect As Form = Child("frmMDO_Select")
         Assert.NotNull(oSelect)
-        Assert.Equal(NextWithTemplate(oSelect), DataAdmin2.G("gMD_SrcDatabasePath"))
+        NextWithTemplate(oSelect)
+        Assert.Equal("", DataAdmin2.G("gMD_SrcDatabasePath"))
         Assert.Null(Child("frmMDO_Metadata"))
         CloseTab("MDO")
 
@@ -105,7 +107,8 @@ Public Class MetadataMappingJobTests
         ClickLink(sLink)
         Dim oSelect As Form = Child("frmMap_Select")
         Assert.NotNull(oSelect)
-        Assert.Equal(NextWithTemplate(oSelect), DataAdmin2.G("gsMap_SrcDatabasePath"))
+        NextWithTemplate(oSelect)
+        Assert.Equal("", DataAdmin2.G("gsMap_SrcDatabasePath"))
         ' Without Jet the step has no database, so its setup error is shown: it is answered.
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         DataAdmin2.Run("AppGeneral", "FindAndDisplayThisAppForm", "MAP", "frmMap_Area")
