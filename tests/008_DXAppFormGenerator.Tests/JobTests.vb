@@ -272,6 +272,8 @@ Public Class JobTests
         AddQuestion("Girls", "TBN")
         [Global].gbReloadDataset = False
         Dim frm As frmMultipleQuestions = CType([Global].oFormsArray(5), frmMultipleQuestions)
+        ' Shown, as the step is when reached, so that picking a page in its tree raises the tree's events.
+        frm.Show()
         Call_(frm, "frmMultipleQuestions_Activated", frm, EventArgs.Empty)
         ClickToolBar(frm.DI5_ToolBar1, 1)
         frm.TreeView1.SelectedNode = frm.TreeView1.Nodes(0).Nodes(0)
