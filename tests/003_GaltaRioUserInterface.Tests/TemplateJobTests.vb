@@ -29,6 +29,14 @@ Public Class TemplateJobTests
         End Try
     End Sub
 
+    ''' <summary>The table that a query of the template's queries reads from.</summary>
+    Private Shared Function TableOf(ByVal sQuery As String) As String
+        Return Text.RegularExpressions.Regex.Match(sQuery, "FROM (\S+)").Groups(1).Value
+    End Function
+
+    ''' <summary>The columns of the area table that the area steps read and write.</summary>
+    Private Const AreaColumns As String = " (Area_NId INT, Area_Parent_NId INT, Area_ID VARCHAR(20), Area_Name VARCHAR(50), Area_GId VARCHAR(50), Area_Level INT, Area_Map VARCHAR(50), Area_Block VARCHAR(50), Area_Global BIT)"
+
     ''' <summary>Opens a Template step the way the navigation bar does and returns its form.</summary>
     Private Function OpenStep(ByVal sForm As String) As Form
         AnswerAll(Sub()
@@ -170,12 +178,12 @@ Public Class TemplateJobTests
         Dim oFeat As Form = OpenStep("frmDT_AreaFeatures")
         Dim oTree As TreeView = CType(Ctl(oFeat, "trvAreas"), TreeView), oList As ListView = CType(Ctl(oFeat, "lstFeatures"), ListView)
         Dim oQueries As Object = DataAdmin2.G("goDA_Queries")
-        Dim sArea As String = Text.RegularExpressions.Regex.Match(oQueries.Get_AreaInfo_IDs("5", DI5_DAQuery.Queries.IDType.Parent_NId, False), "FROM (\S+)").Groups(1).Value
-        Dim sFeat As String = Text.RegularExpressions.Regex.Match(oQueries.Get_AreaFeat_IDs("", DI5_DAQuery.Queries.IDType.NId), "FROM (\S+)").Groups(1).Value
-        Dim sMap As String = Text.RegularExpressions.Regex.Match(oQueries.Get_AreaMapInfo_IDs("5", DI5_DAQuery.Queries.IDType.NId, ""), "FROM (\S+)").Groups(1).Value
+        Dim sArea As String = TableOf(oQueries.Get_AreaInfo_IDs("5", DI5_DAQuery.Queries.IDType.Parent_NId, False))
+        Dim sFeat As String = TableOf(oQueries.Get_AreaFeat_IDs("", DI5_DAQuery.Queries.IDType.NId))
+        Dim sMap As String = TableOf(oQueries.Get_AreaMapInfo_IDs("5", DI5_DAQuery.Queries.IDType.NId, ""))
         Dim oDbWas As Object = DataAdmin2.G("goDT_DB")
         Using oFixture As New MariaDbFixture, oDB As DI5_DB.DataBase = oFixture.Open(), oDelDB As DI5_DB.DataBase = oFixture.Open()
-            oDB.ExecuteNonQuery("CREATE TABLE " & sArea & " (Area_NId INT, Area_Parent_NId INT, Area_ID VARCHAR(20), Area_Name VARCHAR(50), Area_GId VARCHAR(50), Area_Level INT, Area_Map VARCHAR(50), Area_Block VARCHAR(50), Area_Global BIT)")
+            oDB.ExecuteNonQuery("CREATE TABLE " & sArea & AreaColumns)
             oDB.ExecuteNonQuery("CREATE TABLE " & sFeat & " (Feature_Type_NId INT, Feature_Type VARCHAR(50))")
             oDB.ExecuteNonQuery("CREATE TABLE " & sMap & " (Area_Map_NId INT, Area_NId INT, Feature_Layer BIT, Feature_Type_NId INT, Layer_NId INT)")
             oDB.ExecuteNonQuery("INSERT INTO " & sFeat & " VALUES (3, 'Roads')")
@@ -210,10 +218,10 @@ Public Class TemplateJobTests
     Public Sub AreaBlockWhoseSaveFailsAddsNoNode()
         Dim oBlocks As Form = OpenStep("frmDT_AreaBlocks")
         Dim oTree As TreeView = CType(Ctl(oBlocks, "trvAreas"), TreeView), oList As ListView = CType(Ctl(oBlocks, "lstVWAreas"), ListView)
-        Dim sArea As String = Text.RegularExpressions.Regex.Match(CObj(DataAdmin2.G("goDA_Queries")).Get_AreaInfo_IDs("-1", DI5_DAQuery.Queries.IDType.Parent_NId, False), "FROM (\S+)").Groups(1).Value
+        Dim sArea As String = TableOf(CObj(DataAdmin2.G("goDA_Queries")).Get_AreaInfo_IDs("-1", DI5_DAQuery.Queries.IDType.Parent_NId, False))
         Dim oDbWas As Object = DataAdmin2.G("goDT_DB")
         Using oFixture As New MariaDbFixture, oDB As DI5_DB.DataBase = oFixture.Open()
-            oDB.ExecuteNonQuery("CREATE TABLE " & sArea & " (Area_NId INT, Area_Parent_NId INT, Area_ID VARCHAR(20), Area_Name VARCHAR(50), Area_GId VARCHAR(50), Area_Level INT, Area_Map VARCHAR(50), Area_Block VARCHAR(50), Area_Global BIT)")
+            oDB.ExecuteNonQuery("CREATE TABLE " & sArea & AreaColumns)
             DataAdmin2.SetG("goDT_DB", oDB)
             Try
                 AnswerAll(Sub()
@@ -247,7 +255,7 @@ Public Class TemplateJobTests
         oTable.Rows.Add("7") : oTable.Rows.Add("8")
         oGrid.DataSource = oTable
         oGrid.Selected.Rows.Add(oGrid.Rows(0))
-        Dim sTable As String = Text.RegularExpressions.Regex.Match(CObj(DataAdmin2.G("goDA_Queries")).DB_DeleteIUSSubGroup("7"), "FROM (\S+)").Groups(1).Value
+        Dim sTable As String = TableOf(CObj(DataAdmin2.G("goDA_Queries")).DB_DeleteIUSSubGroup("7"))
         Dim oDbWas As Object = DataAdmin2.G("goDT_DB"), bSaved As Object = DataAdmin2.G("gbDT_AppSaved")
         Using oFixture As New MariaDbFixture, oDB As DI5_DB.DataBase = oFixture.Open()
             oDB.ExecuteNonQuery("CREATE TABLE " & sTable & " (IUSNId INT)")
