@@ -335,13 +335,16 @@ Public Class DataEntryJobTests
         End Try
     End Sub
 
-    ''' <summary>Types a list item's new label into the editor that its BeginEdit opened, and presses Enter.</summary>
-    Private Shared Sub TypeLabel(ByVal oList As ListView, ByVal sText As String)
+    ''' <summary>
+    ''' Types a list item's new label (none when sText is Nothing) into the editor that its BeginEdit
+    ''' opened, and presses eKey there (Enter, or Escape to leave the edit).
+    ''' </summary>
+    Private Shared Sub TypeLabel(ByVal oList As ListView, ByVal sText As String, Optional ByVal eKey As Keys = Keys.Enter)
         Const INSIDE As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
         Dim oItems As Object = GetType(ListView).GetField("item_control", INSIDE).GetValue(oList)
         Dim oEditor As TextBox = CType(CObj(oItems).GetType().GetField("edit_text_box", INSIDE).GetValue(oItems), TextBox)
-        oEditor.Text = sText
-        oEditor.GetType().GetMethod("OnKeyDown", INSIDE).Invoke(oEditor, {New KeyEventArgs(Keys.Enter)})
+        If sText IsNot Nothing Then oEditor.Text = sText
+        oEditor.GetType().GetMethod("OnKeyDown", INSIDE).Invoke(oEditor, {New KeyEventArgs(eKey)})
         Application.DoEvents()
     End Sub
 
@@ -471,11 +474,7 @@ Public Class DataEntryJobTests
         Click(oNotes, "btnAvlSelHighlite")
         DataAdmin2.Invoke(oNotes, "DI5_ToolBar1_DI_ToolBar_Button_Clicked", CInt(DI5_ToolBar.DiToolBarButtons.ADD))
         ' Escape in the new item's label editor.
-        Const INSIDE As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-        Dim oItems As Object = GetType(ListView).GetField("item_control", INSIDE).GetValue(oAvl)
-        Dim oEditor As TextBox = CType(CObj(oItems).GetType().GetField("edit_text_box", INSIDE).GetValue(oItems), TextBox)
-        oEditor.GetType().GetMethod("OnKeyDown", INSIDE).Invoke(oEditor, {New KeyEventArgs(Keys.Escape)})
-        Application.DoEvents()
+        TypeLabel(oAvl, Nothing, Keys.Escape)
         Dim iCount As Integer = oAvl.Items.Count
         oNotes.Close()
         oTimer.Stop()
