@@ -283,7 +283,7 @@ Public Class frmDL_InfoEdit
             sr = New IO.StreamReader(gsFldrTemp & "/md.rtf")
             Do
                 sLine = sr.ReadLine()
-                sText = sText & sLine
+                sText = sText & sLine & vbLf
             Loop Until sLine Is Nothing
             sr.Close()
             sr = Nothing
