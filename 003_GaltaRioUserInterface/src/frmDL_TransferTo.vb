@@ -528,9 +528,9 @@ Public Class frmDL_TransferTo
         'to read settings from xml file with destination_language
         source_xmlFilename = gsFldrTemplates & "/" & "Destination_Language.xml"
 
-        lfileStr = New System.IO.FileStream(source_xmlFilename, IO.FileMode.Open)
-        xmlReader = New System.Xml.XmlTextReader(lfileStr)
         Try
+            lfileStr = New System.IO.FileStream(source_xmlFilename, IO.FileMode.Open)
+            xmlReader = New System.Xml.XmlTextReader(lfileStr)
             mDataset.ReadXml(xmlReader)
             mDataset.Tables("Destination").DefaultView.Sort = "LANGUAGE_NAME"
 
@@ -561,8 +561,8 @@ Public Class frmDL_TransferTo
         Catch ex As Exception
             AppGeneral.ShowErrorMessage(ex)
         Finally
-            xmlReader.Close()
-            lfileStr.Close()
+            If xmlReader IsNot Nothing Then xmlReader.Close()
+            If lfileStr IsNot Nothing Then lfileStr.Close()
             lfileStr = Nothing
             xmlReader = Nothing
         End Try
