@@ -102,11 +102,8 @@ Module Import_LookIn
 
             'Make a copy of indicator information
             NewImagesString = sIndInfo
-            'Traverse the collection of images
-            For Each key As String In Images.Keys
-                'Replace the existing image ids with new ids
-                NewImagesString = NewImagesString.Replace(key, Images.Item(key).ToString())
-            Next
+            'Replace each whole existing image name ("Icon_NId.Icon_Type") with its new name, once
+            NewImagesString = System.Text.RegularExpressions.Regex.Replace(NewImagesString, "(?<!\d)\d+\.\w+", Function(m) If(Images.ContainsKey(m.Value), Images.Item(m.Value).ToString(), m.Value))
 
             'Update indicator information with new images information
             Call UpdateIndInfo(TargetDB, TargetQurey, NewImagesString, sIndGID)

@@ -978,9 +978,7 @@ Public Class frmMDO_Metadata
                             End If
                             sMetadataText = drwSelection.Item(iIndex)("Indicator_Info").ToString
 
-                            For Each item As KeyValuePair(Of String, String) In dicValueMapper
-                                sMetadataText = sMetadataText.Replace(item.Key, item.Value)
-                            Next
+                            sMetadataText = System.Text.RegularExpressions.Regex.Replace(sMetadataText, "(?<!\d)\d+\.\w+", Function(m) If(dicValueMapper.ContainsKey(m.Value), dicValueMapper(m.Value), m.Value))
 
                             Call UpdateIndInfo(sMetadataText, drwSelection.Item(iIndex)("Indicator_GId").ToString)
                         End If
@@ -1016,9 +1014,7 @@ Public Class frmMDO_Metadata
                             End If
                             sMetadataText = drwSelection.Item(iIndex)("Metadata_Text").ToString
 
-                            For Each item As KeyValuePair(Of String, String) In dicValueMapper
-                                sMetadataText = sMetadataText.Replace(item.Key, item.Value)
-                            Next
+                            sMetadataText = System.Text.RegularExpressions.Regex.Replace(sMetadataText, "(?<!\d)\d+\.\w+", Function(m) If(dicValueMapper.ContainsKey(m.Value), dicValueMapper(m.Value), m.Value))
 
                             Call UpdateMapInfo(sMetadataText, drwSelection.Item(iIndex)("Layer_Name").ToString)
                         End If
@@ -1076,9 +1072,7 @@ Public Class frmMDO_Metadata
                                     End If
                                 End If
 
-                                For Each item As KeyValuePair(Of String, String) In dicValueMapper
-                                    sMetadataText = sMetadataText.Replace(item.Key, item.Value)
-                                Next
+                                sMetadataText = System.Text.RegularExpressions.Regex.Replace(sMetadataText, "(?<!\d)\d+\.\w+", Function(m) If(dicValueMapper.ContainsKey(m.Value), dicValueMapper(m.Value), m.Value))
                             End If
                             Call UpdateSourceInfo(sMetadataText, drwSelection.Item(iIndex)("IC_Name").ToString)
                         End If

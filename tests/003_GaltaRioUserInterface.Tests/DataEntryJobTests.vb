@@ -282,6 +282,44 @@ Public Class DataEntryJobTests
     End Sub
 
     <Fact>
+    Public Sub AnImportedSourcesMetadataNamesEachCopiedIconOnceByItsNewNumber()
+        Dim oSource As Form = PickElements()
+        DataAdmin2.SetG("gbPiSP2", True)
+        ' The other database (tables UX_) has icons 1.gif and 2.gif in source 3's metadata; here they become 2.gif and 3.gif.
+        Dim oSrcDB As DI5_DB.DataBase = moDb.Open()
+        Dim oSrcQueries As New DI5_DAQuery.Queries With {.TablePrefix = "UX", .Language = "en"}
+        TALMENEX.clsIcons.CreateIconsTblsForAllLngs(oSrcDB, oSrcQueries, True)
+        TALMENEX.clsIcons.CreateIconsTblsForAllLngs(oSrcDB, New DI5_DAQuery.Queries With {.TablePrefix = "UT", .Language = "en"}, True)
+        For Each sSql As String In {"DELETE FROM UX_Icons", "INSERT INTO UX_Icons VALUES (1, 'gif', 1, 1, 'MS', 3, 'a'), (2, 'gif', 1, 1, 'MS', 3, 'b')",
+                                    "DELETE FROM UT_Icons", "ALTER TABLE UT_Icons AUTO_INCREMENT = 2"}
+            oSrcDB.ExecuteNonQuery(sSql)
+        Next
+        Dim oLookIn As Object = DataAdmin2.G("gfrmDELookin")
+        Dim Put As Action(Of Object()) = Sub(oFields)
+                                             For i As Integer = 0 To oFields.Length - 2 Step 2
+                                                 oLookIn.GetType().GetField(CStr(oFields(i)), BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oLookIn, oFields(i + 1))
+                                             Next
+                                         End Sub
+        Dim oKept() As Object = {"mo_SelectedDB", DataAdmin2.Member(oLookIn, "mo_SelectedDB"), "moDA_Queries", DataAdmin2.Member(oLookIn, "moDA_Queries")}
+        Put({"mSelectedValuesCount", 1, "mSelectedParent", "UNESCO", "mSelectedValues", "UNESCO_Survey 2010", "mSelectedNid", "3",
+             "mSelectedMetaData", "<p>__DIIMG__1.gif __DIIMG__2.gif 12.gif</p>", "mSelectedXSLTFile", "", "mSelectedXSLTData", "",
+             "mo_SelectedDB", oSrcDB, "moDA_Queries", oSrcQueries})
+        Dim oTimer As Timer = DataAdmin2.AnswerOK()
+        DataAdmin2.Invoke(oSource, "ApplyImportValues")
+        oTimer.Stop()
+        DataAdmin2.SetG("gbPiSP2", False)
+        Put(oKept)
+        Using oDB As DI5_DB.DataBase = moDb.Open()
+            Dim sInfo As String = oDB.ExecuteScalar("SELECT IC_Info FROM UT_Indicator_Classifications_en WHERE IC_Name = 'UNESCO_Survey 2010'").ToString
+            oDB.ExecuteNonQuery("DELETE FROM UT_Indicator_Classifications_en WHERE IC_Name = 'UNESCO_Survey 2010'")
+            oDB.ExecuteNonQuery("DELETE FROM UT_Element_XSLT WHERE Element_NId <> 3")
+            oDB.ExecuteNonQuery("DELETE FROM UT_XSLT WHERE XSLT_NId <> 1")
+            Assert.Equal("<p>__DIIMG__2.gif __DIIMG__3.gif 12.gif</p>", sInfo)
+        End Using
+        oSrcDB.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub ATimePeriodWhoseSecondHalfHasYearZeroIsRefusedAndNotAdded()
         Dim oTimer As Timer = DataAdmin2.AnswerOK()
         For Each sPeriod As String In {"2001.05-0000.05", "2001.05.31-0000.05.31"}
