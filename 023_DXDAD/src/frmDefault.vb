@@ -129,10 +129,6 @@ Public Class frmDefault
                         Me.Refresh()
                         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
-                        'First check if the file being created does not exists, if it exists then delete the file
-                        If File.Exists(.FileName) Then
-                            File.Delete(.FileName)
-                        End If
                         Dim sFileName As String = .FileName
 
                         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -142,7 +138,7 @@ Public Class frmDefault
                         Me.Cursor = System.Windows.Forms.Cursors.Default
 
                         Try
-                            If bConverted Then File.Copy(msTempDBPath, sFileName)
+                            If bConverted Then File.Copy(msTempDBPath, sFileName, True)
                         Catch exp As Exception
                             ShowErrorMessage(exp)
                         End Try

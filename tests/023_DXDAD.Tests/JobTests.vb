@@ -101,12 +101,15 @@ Partial Public Class JobTests
         frm.txtTime.Text = "2008"
         frm.txtArea.Text = "Kenya"
         frm.txtAreaId.Text = "KEN"
+        File.WriteAllText(Path.Combine(gsDataFldrpath, "DATA_dad.mdb"), "earlier export")
         Dim sShown As String = ""
+        ' An earlier export is chosen again; the dialog's replace question would open inside WithModals' timer.
+        saveFileDialog1.OverwritePrompt = False
         WithModals(Sub() Call_(frm, "uc_DI5_NavigationBar1_DINav_Finish_Clicked"), Sub(f) sShown = Answer(f, "btnOK"))
         ' The template is copied to the temp database, then the Jet connection (missing here) stops
-        ' the conversion: its error is shown and nothing is copied to the chosen file.
+        ' the conversion: its error is shown and nothing is copied over the chosen file, which stays.
         Assert.Equal("template", File.ReadAllText(gsTempFldrPath & "DAD_Temp.mdb"))
-        Assert.False(File.Exists(Path.Combine(gsDataFldrpath, "DATA_dad.mdb")))
+        Assert.Equal("earlier export", File.ReadAllText(Path.Combine(gsDataFldrpath, "DATA_dad.mdb")))
         Assert.Contains("not implemented", sShown)
     End Sub
 
