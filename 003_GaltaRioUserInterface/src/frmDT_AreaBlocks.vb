@@ -374,8 +374,8 @@ Public Class frmDT_AreaBlocks
 			' "{[~]}12_A1{[~]}15_A2". The next step strips the leading separators.
 			For lItem = 0 To .Items.Count - 1
 				If .Items(lItem).Checked Then
-					sAreaNIdCheckedList &= "," & .Items(lItem).Tag
-					sAreaBlockString &= "{[~]}" & .Items(lItem).Tag & "_" & .Items(lItem).SubItems(1).Text
+					sAreaNIdCheckedList &= "," & GetSelAreaNId(.Items(lItem).Tag)
+					sAreaBlockString &= "{[~]}" & GetSelAreaNId(.Items(lItem).Tag) & "_" & .Items(lItem).SubItems(1).Text
 
 				End If
 			Next
