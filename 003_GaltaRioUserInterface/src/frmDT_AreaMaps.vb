@@ -388,10 +388,11 @@ Public Class frmDT_AreaMaps
             .FullRowSelect = True
         End With
 
-        ' Each area under iAreaNId becomes one list row per map layer, or one row with blank layer
-        ' columns when it has none.
+        ' Each area under iAreaNId (when searching, only those whose name holds sSearch in any
+        ' case) becomes one list row per map layer, or one row with blank layer columns when it has none.
         Dim dvAreaLevels As DataView = AppGeneral.goDT_DB.ExtractDataView(AppGeneral.goDA_Queries.Get_AreaInfoLevels_IDs(iAreaNId, DI5_DAQuery.Queries.IDType.Parent_NId))
         For Each oEachDataRowView In dvAreaLevels
+            If sSearch.Length > 0 AndAlso InStr(CStr(oEachDataRowView("Area_Name")), sSearch, CompareMethod.Text) = 0 Then Continue For
             ' The parameter is reused for the current area, so each row's Tag carries that area's
             ' NId, which the information sheet button reads.
             iAreaNId = CInt(oEachDataRowView("Area_NId"))

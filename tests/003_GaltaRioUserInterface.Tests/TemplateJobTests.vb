@@ -280,6 +280,32 @@ Public Class TemplateJobTests
     End Sub
 
     <Fact>
+    Public Sub AreaMapsSearchListsOnlyTheAreasWhoseNameHoldsTheText()
+        Dim oMaps As Form = OpenStep("frmDT_AreaMaps")
+        Dim oQueries As Object = DataAdmin2.G("goDA_Queries")
+        Dim sLevels As String = oQueries.Get_AreaInfoLevels_IDs(-1, DI5_DAQuery.Queries.IDType.Parent_NId)
+        Dim sLayers As String = oQueries.Get_AreaMapLayerInfo_IDs("1", DI5_DAQuery.Queries.IDType.Area, DI5_DAQuery.Queries.IDType.MapLayer, DI5_DAQuery.Queries.LightHeavy.Heavy)
+        Dim sTables() As String = Text.RegularExpressions.Regex.Matches(sLevels & " " & sLayers, "(?:FROM|JOIN) \(*(\S+)").Cast(Of Text.RegularExpressions.Match)().Select(Function(m) m.Groups(1).Value).Distinct().ToArray()
+        Dim oDbWas As Object = DataAdmin2.G("goDT_DB")
+        Using oFixture As New MariaDbFixture, oDB As DI5_DB.DataBase = oFixture.Open()
+            ' The area table, then the level table and the map tables, each with every column that the list reads from them.
+            oDB.ExecuteNonQuery("CREATE TABLE " & sTables(0) & AreaColumns)
+            For Each sTable As String In sTables.Skip(1)
+                oDB.ExecuteNonQuery("CREATE TABLE " & sTable & " (Area_Level INT, Area_Level_Name VARCHAR(50), Area_NId INT, Layer_NId INT, Layer_Name VARCHAR(50), Start_Date DATE, End_Date DATE, Layer_Size INT, Layer_Shp BLOB, Layer_Shx BLOB, Layer_dbf BLOB, Layer_Type INT)")
+            Next
+            oDB.ExecuteNonQuery("INSERT INTO " & sTables(1) & " (Area_Level, Area_Level_Name) VALUES (1, 'Country')")
+            oDB.ExecuteNonQuery("INSERT INTO " & sTables(0) & " (Area_NId, Area_Parent_NId, Area_ID, Area_Name, Area_Level, Area_Global) VALUES (1, -1, 'N1', 'North', 1, 0), (2, -1, 'S1', 'South', 1, 0)")
+            DataAdmin2.SetG("goDT_DB", oDB)
+            Try
+                DataAdmin2.Invoke(oMaps, "FillAreaListView", -1, "nOR")
+            Finally
+                DataAdmin2.SetG("goDT_DB", oDbWas)
+            End Try
+            Assert.Equal({"N1"}, CType(Ctl(oMaps, "lstVWAreas"), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MinMaxDeleteConfirmedWithYesDeletesTheSelectedRows()
         Dim oMinMax As Form = OpenStep("frmDT_IUS_MinMax")
         Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = CType(Ctl(oMinMax, "UltraGridIUS"), Infragistics.Win.UltraWinGrid.UltraGrid)
