@@ -477,8 +477,8 @@ Public Class frmDT_AreaBlocks
 				' Hashtable.Add throws on a repeated key. Two checked areas with the same Area
 				' ID therefore end in the error message and an empty result.
 				For iCount = 0 To UBound(sArray)
-					'Split each different shapefile information on the basis of "_" as it separates AreaNId and Gid
-					sAreaNId_GIDs = Split(sArray(iCount), "_", -1)
+					'Split each different shapefile information on the first "_" as it separates AreaNId and Gid (which may itself hold "_")
+					sAreaNId_GIDs = Split(sArray(iCount), "_", 2)
 					'Extract the shapefile to the Temp folder
 					hsShapeFiles.Add(sAreaNId_GIDs(1), ExtractShapeFile(sAreaNId_GIDs(0), -1))
 				Next

@@ -216,12 +216,31 @@ Public Class TemplateJobTests
 
     <Fact>
     Public Sub AreaBlockWhoseSaveFailsAddsNoNode()
+        AddAreaBlock(AreaColumns, {New ListViewItem(New String() {"North", "N1", "1", ""}) With {.Tag = 5, .Checked = True}},
+                     Sub(oTree, oDB, sArea) Assert.Empty(oTree.Nodes(0).Nodes))
+    End Sub
+
+    <Fact>
+    Public Sub AreaBlockWithASiblingBlockTickedSavesTheSiblingsNIdAsMember()
+        ' No Area_NId column: the duplicate lookup then fails before it opens a reader, and the insert goes through.
+        ' Block 7 (of areas 3 and 4) and area 5, both ticked.
+        AddAreaBlock(AreaColumns.Replace("Area_NId INT, ", ""),
+                     {New ListViewItem(New String() {"East", "E1", "1", ""}) With {.Tag = "7_3,4", .Checked = True},
+                      New ListViewItem(New String() {"North", "N1", "1", ""}) With {.Tag = 5, .Checked = True}},
+                     Sub(oTree, oDB, sArea) Assert.Equal("7,5", CStr(oDB.ExecuteScalar("SELECT Area_Block FROM " & sArea))))
+    End Sub
+
+    ''' <summary>
+    ''' Area Blocks over an area table made with sColumns on MariaDB: ticks oItems under the root, types block B1,
+    ''' clicks Add, then hands the tree, the database and the area table to oCheck.
+    ''' </summary>
+    Private Sub AddAreaBlock(ByVal sColumns As String, ByVal oItems() As ListViewItem, ByVal oCheck As Action(Of TreeView, DI5_DB.DataBase, String))
         Dim oBlocks As Form = OpenStep("frmDT_AreaBlocks")
         Dim oTree As TreeView = CType(Ctl(oBlocks, "trvAreas"), TreeView), oList As ListView = CType(Ctl(oBlocks, "lstVWAreas"), ListView)
         Dim sArea As String = TableOf(CObj(DataAdmin2.G("goDA_Queries")).Get_AreaInfo_IDs("-1", DI5_DAQuery.Queries.IDType.Parent_NId, False))
         Dim oDbWas As Object = DataAdmin2.G("goDT_DB")
         Using oFixture As New MariaDbFixture, oDB As DI5_DB.DataBase = oFixture.Open()
-            oDB.ExecuteNonQuery("CREATE TABLE " & sArea & AreaColumns)
+            oDB.ExecuteNonQuery("CREATE TABLE " & sArea & sColumns)
             DataAdmin2.SetG("goDT_DB", oDB)
             Try
                 AnswerAll(Sub()
@@ -231,43 +250,10 @@ Public Class TemplateJobTests
                               ' template gives; the reader left open makes the block's insert throw.
                               Try
                                   oTree.SelectedNode = oTree.Nodes(0)
-                              Catch ex As InvalidCastException
-                              End Try
-                              DataAdmin2.Invoke(oBlocks, "SetNewMode")
-                              oList.Items.Add(New ListViewItem(New String() {"North", "N1", "1", ""}) With {.Tag = 5, .Checked = True})
-                              Ctl(oBlocks, "txtAreaID").Text = "B1"
-                              Ctl(oBlocks, "txtAreaName").Text = "Block 1"
-                              DataAdmin2.Invoke(oBlocks, "cmdAddUpdate_Click", oBlocks, EventArgs.Empty)
-                          End Sub)
-            Finally
-                DataAdmin2.SetG("goDT_DB", oDbWas)
-            End Try
-            Assert.Empty(oTree.Nodes(0).Nodes)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub AreaBlockWithASiblingBlockTickedSavesTheSiblingsNIdAsMember()
-        Dim oBlocks As Form = OpenStep("frmDT_AreaBlocks")
-        Dim oTree As TreeView = CType(Ctl(oBlocks, "trvAreas"), TreeView), oList As ListView = CType(Ctl(oBlocks, "lstVWAreas"), ListView)
-        Dim sArea As String = TableOf(CObj(DataAdmin2.G("goDA_Queries")).Get_AreaInfo_IDs("-1", DI5_DAQuery.Queries.IDType.Parent_NId, False))
-        Dim oDbWas As Object = DataAdmin2.G("goDT_DB")
-        Using oFixture As New MariaDbFixture, oDB As DI5_DB.DataBase = oFixture.Open()
-            ' No Area_NId column: the duplicate lookup then fails before it opens a reader, and the insert goes through.
-            oDB.ExecuteNonQuery("CREATE TABLE " & sArea & AreaColumns.Replace("Area_NId INT, ", ""))
-            DataAdmin2.SetG("goDT_DB", oDB)
-            Try
-                AnswerAll(Sub()
-                              oTree.Nodes.Clear()
-                              oTree.Nodes.Add(New TreeNode("Area") With {.Tag = -1})
-                              Try
-                                  oTree.SelectedNode = oTree.Nodes(0)
                               Catch ex As Exception
                               End Try
                               DataAdmin2.Invoke(oBlocks, "SetNewMode")
-                              ' Block 7 (of areas 3 and 4) and area 5, both ticked.
-                              oList.Items.Add(New ListViewItem(New String() {"East", "E1", "1", ""}) With {.Tag = "7_3,4", .Checked = True})
-                              oList.Items.Add(New ListViewItem(New String() {"North", "N1", "1", ""}) With {.Tag = 5, .Checked = True})
+                              oList.Items.AddRange(oItems)
                               Ctl(oBlocks, "txtAreaID").Text = "B1"
                               Ctl(oBlocks, "txtAreaName").Text = "Block 1"
                               DataAdmin2.Invoke(oBlocks, "cmdAddUpdate_Click", oBlocks, EventArgs.Empty)
@@ -275,7 +261,7 @@ Public Class TemplateJobTests
             Finally
                 DataAdmin2.SetG("goDT_DB", oDbWas)
             End Try
-            Assert.Equal("7,5", CStr(oDB.ExecuteScalar("SELECT Area_Block FROM " & sArea)))
+            oCheck(oTree, oDB, sArea)
         End Using
     End Sub
 
