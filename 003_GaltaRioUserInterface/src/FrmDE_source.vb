@@ -1115,13 +1115,11 @@ Public Class FrmDE_source
                     If gbPiSP2 Then
                         If icnid.Length > 0 AndAlso CInt(icnid) > 0 Then
                             ' ImportElement returns a map from icon names in the source database to
-                            ' those in this one ("Icon_NId.Icon_Type"). Each whole icon name in the
-                            ' metadata text is replaced by its mapped name once, before the text is
-                            ' saved. Example: "12.gif" mapped to "45.gif" turns "__DIIMG__12.gif" into
-                            ' "__DIIMG__45.gif" and leaves "112.gif" alone.
+                            ' those in this one ("Icon_NId.Icon_Type"); RenameIcons puts the new names
+                            ' into the metadata text before it is saved.
                             dicIconElement = GaltaRio.UserInterface.TALMENEX.clsIcons.ImportElement(CInt(sNidArr(iCtr)), CInt(icnid), GaltaRio.UserInterface.TALMENEX.clsIcons.ElementTypes.Classification, gfrmDELookin.SourceQueries, gfrmDELookin.SourceDatabase, goDE_Queries, goDE_DB)
                             dicCorNidMetaData = GaltaRio.UserInterface.TALMENEX.clsIcons.ImportElement(CInt(sNidArr(iCtr)), CInt(icnid), GaltaRio.UserInterface.TALMENEX.clsIcons.ElementTypes.MetadataSource, gfrmDELookin.SourceQueries, gfrmDELookin.SourceDatabase, goDE_Queries, goDE_DB)
-                            outXmlConentTable = System.Text.RegularExpressions.Regex.Replace(RemoveQuotes(sMetaDataArr(iCtr)), "(?<!\d)\d+\.\w+", Function(m) If(dicCorNidMetaData.ContainsKey(m.Value), dicCorNidMetaData(m.Value), m.Value))
+                            outXmlConentTable = GaltaRio.UserInterface.TALMENEX.clsIcons.RenameIcons(RemoveQuotes(sMetaDataArr(iCtr)), dicCorNidMetaData)
                             UpdateSourceInfo(outXmlConentTable, "", CInt(icnid))
                         End If
                     End If

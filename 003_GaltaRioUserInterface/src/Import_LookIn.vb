@@ -103,7 +103,7 @@ Module Import_LookIn
             'Make a copy of indicator information
             NewImagesString = sIndInfo
             'Replace each whole existing image name ("Icon_NId.Icon_Type") with its new name, once
-            NewImagesString = System.Text.RegularExpressions.Regex.Replace(NewImagesString, "(?<!\d)\d+\.\w+", Function(m) If(Images.ContainsKey(m.Value), Images.Item(m.Value).ToString(), m.Value))
+            NewImagesString = RenameIcons(NewImagesString, Images)
 
             'Update indicator information with new images information
             Call UpdateIndInfo(TargetDB, TargetQurey, NewImagesString, sIndGID)

@@ -978,7 +978,7 @@ Public Class frmMDO_Metadata
                             End If
                             sMetadataText = drwSelection.Item(iIndex)("Indicator_Info").ToString
 
-                            sMetadataText = System.Text.RegularExpressions.Regex.Replace(sMetadataText, "(?<!\d)\d+\.\w+", Function(m) If(dicValueMapper.ContainsKey(m.Value), dicValueMapper(m.Value), m.Value))
+                            sMetadataText = TALMENEX.clsIcons.RenameIcons(sMetadataText, dicValueMapper)
 
                             Call UpdateIndInfo(sMetadataText, drwSelection.Item(iIndex)("Indicator_GId").ToString)
                         End If
@@ -1014,7 +1014,7 @@ Public Class frmMDO_Metadata
                             End If
                             sMetadataText = drwSelection.Item(iIndex)("Metadata_Text").ToString
 
-                            sMetadataText = System.Text.RegularExpressions.Regex.Replace(sMetadataText, "(?<!\d)\d+\.\w+", Function(m) If(dicValueMapper.ContainsKey(m.Value), dicValueMapper(m.Value), m.Value))
+                            sMetadataText = TALMENEX.clsIcons.RenameIcons(sMetadataText, dicValueMapper)
 
                             Call UpdateMapInfo(sMetadataText, drwSelection.Item(iIndex)("Layer_Name").ToString)
                         End If
@@ -1072,7 +1072,7 @@ Public Class frmMDO_Metadata
                                     End If
                                 End If
 
-                                sMetadataText = System.Text.RegularExpressions.Regex.Replace(sMetadataText, "(?<!\d)\d+\.\w+", Function(m) If(dicValueMapper.ContainsKey(m.Value), dicValueMapper(m.Value), m.Value))
+                                sMetadataText = TALMENEX.clsIcons.RenameIcons(sMetadataText, dicValueMapper)
                             End If
                             Call UpdateSourceInfo(sMetadataText, drwSelection.Item(iIndex)("IC_Name").ToString)
                         End If

@@ -79,6 +79,15 @@ Public Class clsIcons
         End Try
         Return dicRenamed
     End Function
+
+    ''' <summary>
+    ''' Gives sText with each whole icon name ("Icon_NId.Icon_Type") that ImportElement renamed replaced
+    ''' by its new name, once: "12.gif" mapped to "45.gif" turns "__DIIMG__12.gif" into "__DIIMG__45.gif"
+    ''' and leaves "112.gif" alone.
+    ''' </summary>
+    Public Shared Function RenameIcons(ByVal sText As String, ByVal dicRenamed As Dictionary(Of String, String)) As String
+        Return System.Text.RegularExpressions.Regex.Replace(sText, "(?<!\d)\d+\.\w+", Function(m) If(dicRenamed.ContainsKey(m.Value), dicRenamed(m.Value), m.Value))
+    End Function
 End Class
 
 End Namespace
